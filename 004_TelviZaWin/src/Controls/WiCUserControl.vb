@@ -1,0 +1,37 @@
+Namespace Controls
+
+Public Class WiCUserControl
+    Inherits UserControl
+
+    Private mgr As XPThemeManager
+
+    Public Sub New()
+        SetStyle(ControlStyles.AllPaintingInWmPaint Or _
+                 ControlStyles.SupportsTransparentBackColor, True)
+
+        mgr = New XPThemeManager(Me)
+    End Sub
+
+    Protected Overrides Sub OnPaintBackground(ByVal pe As System.Windows.Forms.PaintEventArgs)
+        ' The parent's themed background is drawn only when the application is themed and
+        ' BackColor has transparency. Otherwise the normal fill is used.
+        If (Not XPThemeManager.IsAppThemed Or Me.BackColor.A = 255) Then
+            MyBase.OnPaintBackground(pe)
+        Else
+            mgr.OpenThemeData("BUTTON")
+            mgr.DrawThemeParentBackground(pe.Graphics, Me.ClientRectangle)
+            mgr.CloseThemeData()
+        End If
+    End Sub
+
+    Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
+        ' When themed, the Paint event is not raised; only the background is drawn.
+        If (Not XPThemeManager.IsAppThemed) Then
+            MyBase.OnPaint(pe)
+        Else
+            OnPaintBackground(pe)
+        End If
+    End Sub
+
+End Class
+End Namespace

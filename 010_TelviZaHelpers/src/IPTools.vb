@@ -1,0 +1,6 @@
+Public Class IPTools
+
+    Public Shared Sub TcpListen()
+
+    End Sub
+End Class

@@ -1,0 +1,18 @@
+''' <summary>
+''' Clase de funciones para tratamiento de valores numéricos
+''' </summary>
+''' <remarks></remarks>
+Public Class Numerics
+
+    ''' <summary>
+    ''' Genera un nuevo valor Long para el ID de proceso
+    ''' </summary>
+    ''' <returns>Valor Long único de proceso</returns>
+    ''' <remarks></remarks>
+    Public Shared Function NewProcessId() As Long
+        Randomize()
+        Dim ProcId As Long = CLng(Format(Now, "ddmmyyhhMMss") & Int(9999 * Rnd()))
+        Return ProcId
+    End Function
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class frmVentas
+    Inherits DevExpress.XtraEditors.XtraForm
+
+End Class

@@ -1,0 +1,6 @@
+Partial Class frmVentas
+	Inherits DevExpress.XtraEditors.XtraForm
+
+	Friend WithEvents Configuracion As DevExpress.XtraNavBar.NavBarGroup
+
+End Class

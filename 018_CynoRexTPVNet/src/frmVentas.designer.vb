@@ -1,0 +1,91 @@
+Imports DevExpress.XtraTab
+Imports DevExpress.XtraEditors
+Imports TelviZa.Win.Controls
+
+Partial Public Class frmVentas
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    Friend WithEvents ckBarraAlt As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ckBarraComp As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ckBarraArtHab As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ckBarraFamArt As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents Sector As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents Visibilidad As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents Aspecto As DevExpress.XtraNavBar.NavBarGroup
+    Friend WithEvents PopupEditFamilia As DevExpress.XtraEditors.PopupContainerEdit
+    Friend WithEvents PopupContainerFamilia As DevExpress.XtraEditors.PopupContainerControl
+    Friend WithEvents BtFamSalir As TelviZa.Win.Controls.WiCPanelButton
+    Friend WithEvents BtFamClick As TelviZa.Win.Controls.WiCPanelButton
+    Friend WithEvents BtFamAceptar As TelviZa.Win.Controls.WiCPanelButton
+    Friend WithEvents TabFamilias As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents TFamParam As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents btFamAddColor As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btFamDelColor As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents GCColores As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GVColores As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents cbFamFuenteSel As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents cbFamFuente As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents BtFamFueSel As DevExpress.XtraEditors.CheckButton
+    Friend WithEvents BtFamFue As DevExpress.XtraEditors.CheckButton
+    Friend WithEvents ColorEditFam As DevExpress.XtraEditors.ColorEdit
+    Friend WithEvents FontEditFamSel As DevExpress.XtraEditors.FontEdit
+    Friend WithEvents FontEditFam As DevExpress.XtraEditors.FontEdit
+    Friend WithEvents SEFamTam As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents SEFamCol As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents SEFamFilas As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lbColores1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbFuenteSel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbFuente1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents ckFamDesc As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ckFamColores As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ckFamImagen As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lbAlto1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbColumnas1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbFilas1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents TabFamDiseño As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents ckActivarBt As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents PnFamilia As DevExpress.XtraEditors.PanelControl
+    Friend WithEvents lbImpr3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbPosicion1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbImpr2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cbFamImp3 As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents SEFamPosicion As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents cbFamImp2 As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lbColor1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents cbFamImp1 As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents lbImpr1 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents ckOcultarFambt As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents CEFamBoton As DevExpress.XtraEditors.ColorEdit
+    Friend WithEvents FEFamBt As DevExpress.XtraEditors.FontEdit
+    Friend WithEvents lbFuente2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents ckFambtNegrita As DevExpress.XtraEditors.CheckButton
+    Friend WithEvents cbFamBtSize As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents CEFambtFuente As DevExpress.XtraEditors.ColorEdit
+    Friend WithEvents ckFamColorFondo As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents PopupEditHabSupAlt As DevExpress.XtraEditors.PopupContainerEdit
+    Friend WithEvents PopupContainerHabSupAlt As DevExpress.XtraEditors.PopupContainerControl
+    Friend WithEvents bt3Salir As TelviZa.Win.Controls.WiCPanelButton
+    Friend WithEvents bt3Aceptar As TelviZa.Win.Controls.WiCPanelButton
+    Friend WithEvents TabHabSupAlt As DevExpress.XtraTab.XtraTabControl
+    Friend WithEvents THabSupAltParam As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents bt3AddColor As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents bt3DelColor As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents GC3Colores As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GV3Colores As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents cb3size As DevExpress.XtraEditors.ComboBoxEdit
+    Friend WithEvents ck3Bold As DevExpress.XtraEditors.CheckButton
+    Friend WithEvents CE3Color As DevExpress.XtraEditors.ColorEdit
+    Friend WithEvents FE3Fuente As DevExpress.XtraEditors.FontEdit
+    Friend WithEvents SE3Alto As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents SE3Col As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents SE3Filas As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents lbColores2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbFuente3 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents ck3UsarColores As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents ck3Imagen As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lbAlto2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbColumnas2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents lbFilas2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents ck3Flotante As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lbInactividad As DevExpress.XtraEditors.LabelControl
+End Class

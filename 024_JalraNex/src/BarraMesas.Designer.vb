@@ -1,0 +1,33 @@
+Partial Class BarraMesas
+    Inherits DevExpress.XtraEditors.XtraUserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'BarraMesas
+        '
+        Me.Appearance.BackColor = System.Drawing.Color.Transparent
+        Me.Appearance.Options.UseBackColor = True
+        Me.DoubleBuffered = True
+        Me.Name = "BarraMesas"
+        Me.Size = New System.Drawing.Size(200, 72)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

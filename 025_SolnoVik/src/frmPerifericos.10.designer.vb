@@ -1,0 +1,4 @@
+Partial Class frmPerifericos
+    Inherits DevExpress.XtraEditors.XtraForm
+
+End Class

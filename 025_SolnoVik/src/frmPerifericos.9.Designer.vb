@@ -1,0 +1,4 @@
+Partial Public Class frmPerifericos
+    Inherits DevExpress.XtraEditors.XtraForm
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmConfigurarEmpresaGeneral
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TbPConfiguracionEmpresa As System.Windows.Forms.TabControl
+    Friend WithEvents TBGeneral As System.Windows.Forms.TabPage
+    Friend WithEvents TBOtros As System.Windows.Forms.TabPage
+    Friend WithEvents TBAuditoria As System.Windows.Forms.TabPage
+    Friend WithEvents txt00 As System.Windows.Forms.TextBox
+    Friend WithEvents btCancelar As System.Windows.Forms.Button
+    Friend WithEvents btAceptar As System.Windows.Forms.Button
+    Friend WithEvents lbNif As System.Windows.Forms.Label
+    Friend WithEvents lbNumero As System.Windows.Forms.Label
+    Friend WithEvents lbFax As System.Windows.Forms.Label
+    Friend WithEvents lbWeb As System.Windows.Forms.Label
+    Friend WithEvents lbTelefono1 As System.Windows.Forms.Label
+    Friend WithEvents lbProvincia As System.Windows.Forms.Label
+    Friend WithEvents lbPoblacion As System.Windows.Forms.Label
+    Friend WithEvents lbDomicilio As System.Windows.Forms.Label
+    Friend WithEvents txt02 As System.Windows.Forms.TextBox
+    Friend WithEvents lbNombre As System.Windows.Forms.Label
+    Friend WithEvents txt01 As System.Windows.Forms.TextBox
+    Friend WithEvents txt05 As System.Windows.Forms.TextBox
+    Friend WithEvents txt07 As System.Windows.Forms.TextBox
+    Friend WithEvents txt12 As System.Windows.Forms.TextBox
+    Friend WithEvents txt11 As System.Windows.Forms.TextBox
+    Friend WithEvents txt10 As System.Windows.Forms.TextBox
+    Friend WithEvents txt08 As System.Windows.Forms.TextBox
+    Friend WithEvents txt06 As System.Windows.Forms.TextBox
+    Friend WithEvents txt04 As System.Windows.Forms.TextBox
+    Friend WithEvents txt03 As System.Windows.Forms.TextBox
+    Friend WithEvents txt09 As System.Windows.Forms.TextBox
+    Friend WithEvents lbTelefono2 As System.Windows.Forms.Label
+    Friend WithEvents txt13 As System.Windows.Forms.TextBox
+    Friend WithEvents lbRegistroMercantil As System.Windows.Forms.Label
+    Friend WithEvents lbEmail2 As System.Windows.Forms.Label
+    Friend WithEvents lbEmail1 As System.Windows.Forms.Label
+    Friend WithEvents txt14 As System.Windows.Forms.TextBox
+    Friend WithEvents TbTiendas As System.Windows.Forms.TabPage
+    Friend WithEvents piLupa04 As System.Windows.Forms.PictureBox
+    Friend WithEvents piLupa06 As System.Windows.Forms.PictureBox
+    Friend WithEvents txt15 As System.Windows.Forms.TextBox
+    Friend WithEvents txt21 As System.Windows.Forms.TextBox
+    Friend WithEvents txt19 As System.Windows.Forms.TextBox
+    Friend WithEvents txt17 As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lb01 As System.Windows.Forms.Label
+    Friend WithEvents dt01 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents pi01 As System.Windows.Forms.PictureBox
+End Class

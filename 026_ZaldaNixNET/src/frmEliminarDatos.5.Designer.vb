@@ -1,0 +1,49 @@
+Partial Class frmEliminarDatos
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtFiltroFabH As System.Windows.Forms.TextBox
+    Friend WithEvents PiSubFamiliaH As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroSubH As System.Windows.Forms.TextBox
+    Friend WithEvents PiFamiliaH As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroFamH As System.Windows.Forms.TextBox
+    Friend WithEvents PiDescripcionH As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroDesH As System.Windows.Forms.TextBox
+    Friend WithEvents PiArticulosH As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroArtH As System.Windows.Forms.TextBox
+    Friend WithEvents PiProveedorD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroProD As System.Windows.Forms.TextBox
+    Friend WithEvents PiMarcaD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroMarD As System.Windows.Forms.TextBox
+    Friend WithEvents PiFabricanteD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroFabD As System.Windows.Forms.TextBox
+    Friend WithEvents PiSubFamiliaD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroSubD As System.Windows.Forms.TextBox
+    Friend WithEvents PiFamiliaD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroFamD As System.Windows.Forms.TextBox
+    Friend WithEvents PiDescripcionD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroDesD As System.Windows.Forms.TextBox
+    Friend WithEvents PiArticulosD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroArtD As System.Windows.Forms.TextBox
+    Friend WithEvents BtAceptar As System.Windows.Forms.Button
+    Friend WithEvents BtCancelar As System.Windows.Forms.Button
+    Friend WithEvents ckFinalizados As System.Windows.Forms.CheckBox
+    Friend WithEvents btConectar As System.Windows.Forms.Button
+    Friend WithEvents ckFinalizadosVentas As System.Windows.Forms.CheckBox
+    Friend WithEvents PB As System.Windows.Forms.ProgressBar
+    Friend WithEvents lbPB As System.Windows.Forms.Label
+    Friend WithEvents ckSinStock As System.Windows.Forms.CheckBox
+    Friend WithEvents ckMovAlmEliminar As System.Windows.Forms.CheckBox
+    Friend WithEvents PiTemporadaH As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroTempH As System.Windows.Forms.TextBox
+    Friend WithEvents PiTemporadaD As System.Windows.Forms.PictureBox
+    Friend WithEvents txtFiltroTempD As System.Windows.Forms.TextBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents PiLupaVariosCajaCC As System.Windows.Forms.PictureBox
+    Friend WithEvents PiLupaVariosTiendaCC As System.Windows.Forms.PictureBox
+    Friend WithEvents txtVariosCajaCC As System.Windows.Forms.TextBox
+    Friend WithEvents txtVariosTiendaCC As System.Windows.Forms.TextBox
+    Friend WithEvents CCDiarioH As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CCDiarioD As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ckVariosCC As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,3 @@
+Public Class frmMissatge
+
+End Class
