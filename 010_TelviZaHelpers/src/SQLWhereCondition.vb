@@ -181,7 +181,7 @@ Public Class SQLWhereCondition
                     If mProvider = SQLWhereProvider.SQLWhereAccess Then
                         mSearchCondition &= "#" & Format(Expresion, "yyyy/MM/dd") & "#"
                     Else
-                        mSearchCondition &= "CONVERT(DATETIME,'" & QuoteValue(Format(Expresion, "yyyy-MM-dd hh:mm:ss")) & "',102)"
+                        mSearchCondition &= "CONVERT(DATETIME,'" & QuoteValue(Format(Expresion, "yyyy-MM-dd HH:mm:ss")) & "',102)"
                     End If
                 Case SQLWhereDataType.SQLWhereNumeric
                     mSearchCondition &= Expresion
@@ -324,7 +324,7 @@ Public Class SQLWhereCondition
                 If mProvider = SQLWhereProvider.SQLWhereAccess Then
                     mSearchCondition &= "#" & Format(Expresion1, "yyyy/MM/dd") & "#"
                 Else
-                    mSearchCondition &= "CONVERT(DATETIME,'" & QuoteValue(Format(Expresion1, "yyyy-MM-dd hh:mm:ss")) & "',102)"
+                    mSearchCondition &= "CONVERT(DATETIME,'" & QuoteValue(Format(Expresion1, "yyyy-MM-dd HH:mm:ss")) & "',102)"
                 End If
             Case SQLWhereDataType.SQLWhereNumeric
                 mSearchCondition &= Expresion1

@@ -1,0 +1,26 @@
+Imports TelviZa.Helpers
+Imports Xunit
+
+Public Class SQLWhereConditionTests
+
+    <Fact>
+    Public Sub CondicionConParentesisYFechaEnFormato24Horas()
+        Dim w As New SQLWhereCondition()
+        w.AddComparision(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, SQLWhereCondition.SQLWhereDataType.SQLWhereCharacter, "Nombre", SQLWhereCondition.SQLWhereComparision.SQLWhereIsEqual, "O'Brien")
+        w.AddBrackets(SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, SQLWhereCondition.SQLWhereBrackets.SQLWhereOpen)
+        w.AddComparision(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, SQLWhereCondition.SQLWhereDataType.SQLWhereDate, "Fecha", SQLWhereCondition.SQLWhereComparision.SQLWhereGreaterOrEqual, New Date(2024, 3, 5, 15, 30, 0))
+        w.AddComparision(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, SQLWhereCondition.SQLWhereDataType.SQLWhereNumeric, "Caja", SQLWhereCondition.SQLWhereComparision.SQLWhereIsNotNull)
+
+        Dim s As String = System.Text.RegularExpressions.Regex.Replace(w.SearchCondition, "\s+", " ").Trim()
+        Assert.Equal("WHERE ( Nombre = 'O''Brien' ) OR ( ( Fecha >= CONVERT(DATETIME,'2024-03-05 15:30:00',102) ) AND ( Caja IS NOT NULL ) )", s)
+    End Sub
+
+    <Fact>
+    Public Sub TokensDeUnaListaSeparadaPorPuntoYComa()
+        Dim lista As String = "rojo;verde;azul"
+        Assert.Equal(3, [String].NumToken(lista & ";", ";"))
+        Assert.Equal("verde", [String].Token(lista, 2, ";"))
+        Assert.Equal("", [String].Token(lista, 4, ";"))
+    End Sub
+
+End Class
