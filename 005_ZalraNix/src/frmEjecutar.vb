@@ -15,7 +15,7 @@ Public Class frmEjecutar
     Private sFechaProceso As String
 
 
-    Private Sub frmEjecutar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmEjecutar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lbFichero.Text = ""
         lbBD.Text = ""
     End Sub

@@ -382,4 +382,65 @@ Module ModIni
 
     End Function
 
+    ''' <summary>
+    ''' Post-install driver: VgeScriptNet.exe <carpeta de instalación> [<instancia SQL>] [ES|EN]. Without an
+    ''' instance the install is SQL Server Compact (SydeRel). Each line of vgeSplash is shown, its step
+    ''' run, and the line marked OK or FAILED.
+    ''' </summary>
+    Public Sub Main(ByVal CmdArgs() As String)
+        Dim sInstalldir As String = IIf(CmdArgs.Length > 0, CmdArgs(0), Application.StartupPath)
+        Dim sInstancia As String = IIf(CmdArgs.Length > 1, CmdArgs(1), "")
+        Dim sIdioma As String = IIf(CmdArgs.Length > 2, UCase(CmdArgs(2)), "ES")
+        Dim bCompact As Boolean = (sInstancia = "")
+        Dim bInstalada As Boolean
+
+        Application.EnableVisualStyles()
+        With My.Forms.vgeSplash
+            vgeSplash.Caption(Traducir(IIf(bCompact, "SplashSydeRel", "SplashTelviZa"), sIdioma))
+            .lbinf.Text = Traducir("LbInf", sIdioma)
+            .Show()
+            Application.DoEvents()
+
+            bInstalada = EjecutarPaso(.lbinfo0, .pbOK0, .pbFAILED0, Traducir("LbInfo0", sIdioma), Function() bCompact OrElse InstanciaInstalada(Environment.MachineName, sInstancia))
+            EjecutarPaso(.lbinfo1, .pbOK1, .pbFAILED1, Traducir(IIf(bCompact, "LbInfo1SydeRel", "LbInfo1TelviZa"), sIdioma), Function() bInstalada)
+            If bCompact Then
+                EjecutarPaso(.lbinfo2, .pbOK2, .pbFAILED2, Traducir("LbInfo2", sIdioma), Function() AbrirConexionCompact())
+            Else
+                EjecutarPaso(.lbinfo2, .pbOK2, .pbFAILED2, .lbinfo2.Text, Function()
+                                                                               FirewallPuertosSQL(sInstancia)
+                                                                               Return True
+                                                                           End Function)
+            End If
+            EjecutarPaso(.lbinfo3, .pbOK3, .pbFAILED3, Traducir("LbInfo3", sIdioma), Function() Interaction.Shell("regsvr32 /s """ & sInstalldir & "\VgeSql2005.DLL""", AppWinStyle.Hide, True, 45000) = 0)
+            EjecutarPaso(.lbinfo4, .pbOK4, .pbFAILED4, Traducir("LbInfo4", sIdioma), Function()
+                                                                                          EstablecerRecursoCompartido(sInstalldir, "VGE")
+                                                                                          FireWallSoftwareExcepciones(sInstalldir)
+                                                                                          Return True
+                                                                                      End Function)
+            EjecutarPaso(.lbinfo5, .pbOK5, .pbFAILED5, Traducir("LbInfo5", sIdioma), Function() IniciarServicio("VGEAGENTNET") And IniciarServicio("QUAVOLIN"))
+
+            Threading.Thread.Sleep(2000)
+            .Close()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Shows the line, runs the step and marks the line; an exception marks it FAILED.
+    ''' </summary>
+    Private Function EjecutarPaso(ByVal lbInfo As Label, ByVal pbOK As PictureBox, ByVal pbFAILED As PictureBox, ByVal sTexto As String, ByVal Paso As Func(Of Boolean)) As Boolean
+        Dim bOk As Boolean = False
+        lbInfo.Text = sTexto
+        lbInfo.Visible = True
+        Application.DoEvents()
+        Try
+            bOk = Paso()
+        Catch ex As Exception
+            bOk = False
+        End Try
+        pbOK.Visible = bOk
+        pbFAILED.Visible = Not bOk
+        Application.DoEvents()
+        Return bOk
+    End Function
+
 End Module

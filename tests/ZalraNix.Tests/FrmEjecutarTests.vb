@@ -1,0 +1,68 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+Public Class FrmEjecutarTests
+
+    Private Shared Function Llamar(ByVal f As Object, ByVal sMetodo As String, ParamArray args() As Object) As Object
+        Return f.GetType().GetMethod(sMetodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
+    End Function
+
+    Private Shared Function Temporal() As String
+        Dim s As String = Path.Combine(Path.GetTempPath(), "zn_" & Guid.NewGuid().ToString("N")) & "/"
+        Directory.CreateDirectory(s)
+        Return s
+    End Function
+
+    Private Shared Sub EscribirVgeIni(ByVal iPuerto As Integer)
+        File.WriteAllText(Path.Combine(Application.StartupPath, "Vge.ini"), "[ConfiguraciónEnvio]" & vbCrLf & "RutaFtp=127.0.0.1:" & iPuerto & vbCrLf & "DirectorioFtp=ZalraNix" & vbCrLf & "FtpUsuario=vge" & vbCrLf & "FtpPwd=vge" & vbCrLf & "ModoPasivo=S" & vbCrLf)
+    End Sub
+
+    <Fact>
+    Public Sub Importar_DescargaLosTJDelFtpYLosBorraDelServidor()
+        Using ftp As New FtpServidor("vge", "vge")
+            EscribirVgeIni(ftp.Puerto)
+            Directory.CreateDirectory(Path.Combine(ftp.Carpeta, "ZalraNix", "Envio"))
+            File.WriteAllText(Path.Combine(ftp.Carpeta, "ZalraNix", "Envio", "TJ000001.Dat"), "RTJCDATAWARE00000001" & vbCrLf & "PIE000000002" & vbCrLf)
+            File.WriteAllText(Path.Combine(ftp.Carpeta, "ZalraNix", "Envio", "OTRO.Dat"), "x")
+            ZalraNix.Aplicacion.RutaImportacion = Temporal()
+            ZalraNix.Aplicacion.RutaLog = Temporal()
+            Using f As New ZalraNix.frmEjecutar
+                Llamar(f, "DescargarFicherosFtp", "", "", "", "", False, 1000)
+            End Using
+            Assert.True(File.Exists(ZalraNix.Aplicacion.RutaImportacion & "TJ000001.Dat"))
+            Assert.False(File.Exists(ZalraNix.Aplicacion.RutaImportacion & "OTRO.Dat"))
+            Assert.False(File.Exists(Path.Combine(ftp.Carpeta, "ZalraNix", "Envio", "TJ000001.Dat")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Exportar_SubeLosFicherosIDDeLaTiendaYLosBorraEnLocal()
+        Using ftp As New FtpServidor("vge", "vge")
+            EscribirVgeIni(ftp.Puerto)
+            Dim sDir As String = Temporal()
+            ZalraNix.Aplicacion.RutaLog = Temporal()
+            File.WriteAllText(sDir & "ID00004220240105", "RTJCDATAWARE00000042")
+            File.WriteAllText(sDir & "ID00009920240105", "otra tienda")
+            Using f As New ZalraNix.frmEjecutar
+                Assert.True(CBool(Llamar(f, "EnviarFicherosFtp", sDir, "000042")))
+            End Using
+            Assert.True(File.Exists(Path.Combine(ftp.Carpeta, "ZalraNix", "ID00004220240105")))
+            Assert.False(File.Exists(sDir & "ID00004220240105"))
+            Assert.True(File.Exists(sDir & "ID00009920240105"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ValidarFichero_PideCabeceraDatawareYPie()
+        Dim sDir As String = Temporal()
+        File.WriteAllText(sDir & "TJ1.Dat", "RTJCDATAWARE00000001" & vbCrLf & "011234567890123000250" & vbCrLf & "PIE000000003" & vbCrLf & vbCrLf)
+        File.WriteAllText(sDir & "TJ2.Dat", "RTJCDATAWARE00000001" & vbCrLf & "011234567890123000250" & vbCrLf)
+        Using f As New ZalraNix.frmEjecutar
+            Assert.True(CBool(Llamar(f, "ValidarFichero", sDir & "TJ1.Dat")))
+            Assert.False(CBool(Llamar(f, "ValidarFichero", sDir & "TJ2.Dat")))
+        End Using
+    End Sub
+
+End Class
