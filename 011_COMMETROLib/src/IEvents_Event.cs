@@ -12,6 +12,6 @@ namespace COMMETROLib
         /// <summary>
         /// Adding the first handler calls Advise; removing the last one calls Unadvise.
         /// </summary>
-        event IEvents_OnMetrologyTareEventHandler OnMetrologyTare;
+        event IEvents_OnReturnToZeroEventHandler OnReturnToZero;
     }
 }

@@ -22,7 +22,7 @@ namespace COMMETROLib
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
 
-        public void add_OnReturnToZero( IEvents_OnReturnToZeroEventHandler handler )
+        public void AddOnReturnToZero( IEvents_OnReturnToZeroEventHandler handler )
         {
             lock( this )
             {
@@ -40,7 +40,7 @@ namespace COMMETROLib
             }
         }
 
-        public void remove_OnReturnToZero( IEvents_OnReturnToZeroEventHandler handler )
+        public void RemoveOnReturnToZero( IEvents_OnReturnToZeroEventHandler handler )
         {
             lock( this )
             {
@@ -70,6 +70,12 @@ namespace COMMETROLib
                     }
                 }
             }
+        }
+
+        public event IEvents_OnReturnToZeroEventHandler OnReturnToZero
+        {
+            add { AddOnReturnToZero( value ); }
+            remove { RemoveOnReturnToZero( value ); }
         }
 
         /// <summary>

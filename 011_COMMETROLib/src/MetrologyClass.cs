@@ -266,5 +266,7 @@ namespace COMMETROLib
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(56)]
         public virtual extern void GetTransducerSerial([MarshalAs(UnmanagedType.BStr)] out string sTransducerSerial);
+
+        public virtual extern event IEvents_OnReturnToZeroEventHandler OnReturnToZero;
     }
 }

@@ -47,6 +47,32 @@ namespace TalleLix
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(20)]
         void BorrarInfoTransaccion();
+
+        // Details of the last transaction, read after Ejecutar.
+
+        string CodigoMerchant { get; }
+
+        string TCOD { get; }
+
+        string FechaTransaccion { get; }
+
+        string HoraTransaccion { get; }
+
+        string NumeroAutorizacion { get; }
+
+        string NumeroTransaccionPayLINK { get; }
+
+        int ImporteCentimos { get; }
+
+        string RespuestaHost { get; }
+
+        string NumeroTarjeta { get; }
+
+        string CaducidadTarjeta { get; }
+
+        string TipoTransaccion { get; }
+
+        string CodigoResultado { get; }
     }
 
     /// <summary>
@@ -85,6 +111,30 @@ namespace TalleLix
         [MethodImpl(MethodImplOptions.InternalCall)]
         [DispId(20)]
         public virtual extern void BorrarInfoTransaccion();
+
+        public virtual extern string CodigoMerchant { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string TCOD { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string FechaTransaccion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string HoraTransaccion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string NumeroAutorizacion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string NumeroTransaccionPayLINK { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern int ImporteCentimos { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string RespuestaHost { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string NumeroTarjeta { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string CaducidadTarjeta { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string TipoTransaccion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+
+        public virtual extern string CodigoResultado { [MethodImpl(MethodImplOptions.InternalCall)] get; }
     }
 
     [ClassInterface(ClassInterfaceType.None)]

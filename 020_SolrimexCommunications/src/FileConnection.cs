@@ -299,6 +299,12 @@ namespace Solrimex.Communications
                         }
 
                         mLocalFilename = sb.ToString();
+
+                        // The file size follows the name's NUL as decimal digits.
+                        long size = 0;
+                        for( ++i; i < dataSize && bin[i] >= '0' && bin[i] <= '9'; ++i )
+                            size = size * 10 + (bin[i] - '0');
+                        mTotalFileSize = size;
                         ++mTransferBlock;
                     }
 

@@ -99,6 +99,23 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
         public const byte CLAVE_PESO_GRAMOS = 0xC0; // 192 decimal
         public const byte CLAVE_PESO_DIVISIONES = 0xC1; // 193 decimal
+
+        // Claves of the weighing commands the service object sends and waits for (the board answers with the same
+        // clave, or with the RPTA_* one for requests).
+        public const byte MEN_PESAJE_FIRMW_ESTA_EN_MODO_FUNCIONAMIENTO_NORMAL = CLAVE_MODO_TRABAJO_NORMAL;
+        public const byte MEN_PESAJE_FIRMW_ESTA_EN_MODO_AJUSTE = CLAVE_MODO_TRABAJO_AJUSTE;
+        public const byte MEN_PESAJE_TARAR = CLAVE_TARAR;
+        public const byte MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM = CLAVE_TARAR;
+        public const byte MEN_PESAJE_FIJAR_TARA = CLAVE_FIJAR_TARA;
+        public const byte MEN_PESAJE_MEMORIZADO_PESO = CLAVE_MEMORIZAR_PESO;
+        public const byte MEN_PESAJE_AUTOTARAR = CLAVE_AUTO_TARA;
+        public const byte MEN_PESAJE_PESAJE_ESCRITURA_PASO_POR_CERO_Y_PESO_MINIMO = CLAVE_ESCRITURA_PASO_POR_CERO_PESO_MINIMO;
+        public const byte MEN_PESAJE_DESACTIVA_ESCRITURA_Y_LECTURA_PASO_POR_CERO_Y_PESO_MINIMO = CLAVE_ESCRITURA_PASO_POR_CERO_PESO_MINIMO_DESACTIVAR;
+        public const byte MEN_PESAJE_PESAJE_LECTURA_PASO_POR_CERO_Y_PESO_MINIMO = CLAVE_LECTURA_PASO_POR_CERO_PESO_MINIMO;
+        public const byte MEN_PESAJE_RD_PARAMETROS_PESAJE = CLAVE_RD_PARAM_PESAJE;
+        public const byte MEN_PESAJE_PETICION_DIV_ESCALONES = CLAVE_PETICION_DIVISIONES_ESCALONES;
+        public const byte MEN_PESAJE_PETICION_DE_HASH = CLAVE_PETICION_HASH_GRABADO;
+        public const byte MEN_PESAJE_PESO_GROSS_NET_TARET = CLAVE_PETICION_PESADA;
         
         // -------------------------
 

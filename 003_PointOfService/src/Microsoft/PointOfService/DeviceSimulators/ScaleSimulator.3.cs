@@ -629,10 +629,10 @@ namespace Microsoft.PointOfService.DeviceSimulators
 		/// <param name="errorResponse"> Error response. </param>
 		private void OnErrorEvent(ErrorCode errorCode, int errorCodeExtended, ErrorLocus errorLocus, ErrorResponse errorResponse)
 		{
-			if (DeviceError != null)
+			if (ErrorEvent != null)
 			{
 				// Triggers external event:
-				DeviceError(this, new DeviceErrorEventArgs(errorCode, errorCodeExtended, errorLocus, errorResponse));
+				ErrorEvent(this, new DeviceErrorEventArgs(errorCode, errorCodeExtended, errorLocus, errorResponse));
 			}
 
 		}
@@ -668,10 +668,10 @@ namespace Microsoft.PointOfService.DeviceSimulators
                 }
 			}
 
-			if (DirectIO != null)
+			if (DirectIOEvent != null)
 			{
 				// Triggers external event:
-				DirectIO(this, new DirectIOEventArgs(eventNumber, data, obj));
+				DirectIOEvent(this, new DirectIOEventArgs(eventNumber, data, obj));
 
 				// The sent flag is set after any event, not just event 1, so any event delivered
 				// also blocks event 1 until it is re-armed.

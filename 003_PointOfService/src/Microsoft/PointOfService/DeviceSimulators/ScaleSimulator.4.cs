@@ -71,7 +71,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     byte[] bytCuerpo2 = Utilidades.CadenaToByteArrayConFinLinea(data);
                     byte[] bytMensaje = Utilidades.Concat(bytCuerpo1, bytCuerpo2);
 
-                    DisplayDirectIO((int)DirectIO.Command.CustomerDisplay, bytMensaje);
+                    DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.CustomerDisplay, bytMensaje);
                 }
             }
         }
@@ -344,8 +344,18 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
             KeyEventArgs teclaPulsacion = new KeyEventArgs(key);
 
-            keybd_event(teclaPulsacion.KeyValue, 1, 0, 0);
-            keybd_event(teclaPulsacion.KeyValue, 1, KEYEVENTF_KEYUP, 0);
+            // Without Windows' user32 (under Mono) there is no synthetic key press to send.
+            try
+            {
+                keybd_event(teclaPulsacion.KeyValue, 1, 0, 0);
+                keybd_event(teclaPulsacion.KeyValue, 1, KEYEVENTF_KEYUP, 0);
+            }
+            catch (EntryPointNotFoundException)
+            {
+            }
+            catch (DllNotFoundException)
+            {
+            }
         }
 
         /// <summary>
@@ -392,7 +402,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
             data[0] = (byte)longitud;
             data[1] = 0;
             data[2] = 1;
-            data[3] = (byte)DirectIO.MessageType.ComandoBalanza;
+            data[3] = (byte)DeviceSimulators.DirectIO.MessageType.ComandoBalanza;
             data[4] = 0;
             data[5] = clave;
 
@@ -426,7 +436,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
             data[0] = (byte)longitud;
             data[1] = 0;
             data[2] = 1;
-            data[3] = (byte)DirectIO.MessageType.ComandoBalanza;
+            data[3] = (byte)DeviceSimulators.DirectIO.MessageType.ComandoBalanza;
             data[4] = 0;
             data[5] = clave;
             bytLong = Utilidades.ConvertirLongEnBytes(long1);
@@ -468,7 +478,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
             data[0] = (byte)longitud;
             data[1] = 0;
             data[2] = 1;
-            data[3] = (byte)DirectIO.MessageType.ComandoBalanza;
+            data[3] = (byte)DeviceSimulators.DirectIO.MessageType.ComandoBalanza;
             data[4] = 0;
             data[5] = clave;
             data[6] = byte1;
@@ -498,45 +508,45 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
             switch (clave)
             {
-                case (byte)DirectIO.ComandoBalanzaTipo.PesajeZeroBRT:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.PesajeZeroBRT:
 
                     parar = EnviarComandoBalanzaPorTipo(clave);
 
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.PesajeZeroNULL:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.PesajeZeroNULL:
 
                     parar = EnviarComandoBalanzaPorTipo(clave);
 
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.Tara:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.Tara:
 
                     // Sends the tara field as the tare value, followed by the fixed trailer bytes
                     // 0xFF and 0x00.
                     parar = EnviarComandoBalanzaPorTipo(clave, tara, 0xFF, 0x00);
 
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.CapturaTara:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.CapturaTara:
 
                     parar = EnviarComandoBalanzaPorTipo(clave);
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.CapturaTaraMostrar:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.CapturaTaraMostrar:
 
                     parar = EnviarComandoBalanzaPorTipo(clave);
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.CapturaTaraMostrarObtenerPT:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.CapturaTaraMostrarObtenerPT:
 
                     parar = EnviarComandoBalanzaPorTipo(clave);
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.ConsultarPA:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ConsultarPA:
 
                     // Querying and removing PA both send the ITPrecioVenta command, with argument
                     // 1 and 0 respectively.
-                    parar = EnviarComandoBalanzaPorTipo((byte)DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 1);
+                    parar = EnviarComandoBalanzaPorTipo((byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 1);
 
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.QuitarPA:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.QuitarPA:
 
-                    parar = EnviarComandoBalanzaPorTipo((byte)DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 0);
+                    parar = EnviarComandoBalanzaPorTipo((byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 0);
 
                     break;
                 case 64:
@@ -546,7 +556,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     parar = EnviarComandoBalanzaPorTipo(clave);
 
                     break;
-                case (byte)DirectIO.ComandoBalanzaTipo.ComandoDirecto:
+                case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ComandoDirecto:
 
                     parar = EnviarComandoBalanzaPorTipo(clave);
 
@@ -570,7 +580,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
             if (ComprobarPermisoVenta())
             {
-                OnDirectIOEvent((int)DirectIO.EventosBalanza.PermisoVenta, 0, String.Empty);
+                OnDirectIOEvent((int)DeviceSimulators.DirectIO.EventosBalanza.PermisoVenta, 0, String.Empty);
             }
 
             // The plate-weight flag is cleared even outside unit mode, so no stale event is sent
@@ -579,7 +589,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
             {
                 if (modoVentaUnitario == true)
                 {
-                    OnDirectIOEvent((int)DirectIO.EventosBalanza.UnitySales, 0, String.Empty);
+                    OnDirectIOEvent((int)DeviceSimulators.DirectIO.EventosBalanza.UnitySales, 0, String.Empty);
                 }
 
                 enviarEventoPesoPlato = false;
@@ -686,7 +696,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         }
 
                         EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleBoolCambioRango"));
-                        this.DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Config, this.dataConfiguracionLeds);
+                        this.DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Config, this.dataConfiguracionLeds);
 
                         // Cleared after the configuration is sent, so it is only resent when the
                         // range changes again.
@@ -702,7 +712,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     if (this.lineDisplayDescriptor != this.lineDisplayDescriptorAnterior ||
                         this.lineDisplayDescriptorAtributos != this.lineDisplayDescriptorAtributosAnterior)
                     {
-                        if (!this.ejecutandoPublicidad)
+                        if (!ejecutandoPublicidad)
                         {
                             this.lineDisplayDescriptorAnterior = this.lineDisplayDescriptor;
                             this.lineDisplayDescriptorAtributosAnterior = this.lineDisplayDescriptorAtributos;
@@ -710,7 +720,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             bytes = new byte[1];
                             bytes[0] = 0; //Al estar siempre en el mismo modo, no hay problema al usar el descriptor.
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleProcesamientoDisplayNecesidadCambioFlags"));
-                            this.DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Individual, bytes);
+                            this.DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Individual, bytes);
                         }
                     }
 
@@ -720,7 +730,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         bytes = new byte[1];
                         bytes[0] = 0; //Al estar siempre en el mismo modo, no hay problema al usar el descriptor.
                         EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleProcesamientoDisplayNecesidadCambioFlags2"));
-                        this.DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Individual, bytes);
+                        this.DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Individual, bytes);
                         MostrarPTDisplay(FlagTaraPreprogramada);
                     }
                     #endregion
@@ -742,7 +752,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 Utilidades.ConvertirLongEnBytes(Utilidades.TransformaDecimalFormatoDisplay(window.DecPesoG, 0)));//Convierte el peso a string con un formato que el display entienda
                             //Envia el mensaje al DIL
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplayEnvioDatosDisplaySinGuiones"));
-                            DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo3);
+                            DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo3);
                         }
 
                         if (this.PesoDivAnterior != this.PesoDiv)
@@ -752,7 +762,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 Utilidades.ConvertirLongEnBytes(Utilidades.TransformaDecimalFormatoDisplay(window.DecPesoDiv, 0)));//Convierte el peso a string con un formato que el display entienda
                             //Envia el mensaje al DIL
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplayEnvioDatosDisplaySinGuionesVentanaImporte"));
-                            DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo5);
+                            DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo5);
                         }
 
                         if (this.AutoTaraDiv != this.AutoTaraDivAnterior)
@@ -761,7 +771,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             byte[] bytCuerpo6 = Utilidades.Concat(bytIDdisplayTara,
                                 Utilidades.ConvertirLongEnBytes(Utilidades.TransformaDecimalFormatoDisplay(window.DecAutotaraDiv, 0)));
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplayEnvioDatosDisplaySinGuionesVentanaPrecio"));
-                            DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo6);
+                            DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo6);
                         }
                     }
                     else
@@ -777,7 +787,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 this.window.LblPeso == "------" || this.window.LblPeso == "error")
                             {//Si no hay código comercio válido o no se quiere mostrar el gulioptero
                                 byte[] bytCuerpo1 = { 0 };
-                                DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Show, bytCuerpo1);
+                                DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Show, bytCuerpo1);
                             }
                             else
                             {//Si el código es válido, envía los datos
@@ -792,7 +802,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                                 Utilidades.ConvertirLongEnBytes(Utilidades.TransformaDecimalFormatoDisplay(window.DecPeso, (int)ScaleConst.PESO_NUMERO_DECIMALES_PESO)));//Convierte el peso a string con un formato que el display entienda
                                 //Envia el mensaje al DIL
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplayEnvioDatosDisplaySinGuionesVentanaPeso"));
-                                DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo3);
+                                DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo3);
                             }
                         }
                         #endregion
@@ -806,7 +816,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             {//Si no hay código comercio válido o no se quiere mostrar el gulioptero
                                 byte[] bytCuerpo1_5 = { 3 };
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplayMuestraGuionesEnvioDatosVentanaPrecio"));
-                                DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Show, bytCuerpo1_5);
+                                DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Show, bytCuerpo1_5);
                             }
                             else
                             {//Si el código es válido, envía los datos
@@ -816,7 +826,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                                     window.DecPrecio, (int)ScaleConst.MONEDA_NUMERO_DECIMALES_PRECIO, window.IntRedondeo)));//Convierte el importe a string con un formato que el display entienda
                                 //Envia el mensaje al DIL
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplaySinGuionesVarImporteEnvioDatosVentanaImporte"));
-                                DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo5);
+                                DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo5);
                             }
                         }
                         #endregion
@@ -832,7 +842,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 byte[] bytCuerpo1_5 = new byte[1] { 1 };
 
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplayMuestraGuionesEnvioDatosVentanaPrecio"));
-                                DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Show, bytCuerpo1_5);
+                                DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Show, bytCuerpo1_5);
                             }
                             else
                             {//Si el código es válido, envía los datos
@@ -845,14 +855,14 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                         Utilidades.TransformaDecimalFormatoDisplay(window.DecPrecioUnitario, (int)ScaleConst.MONEDA_NUMERO_DECIMALES_PRECIOUNITARIO)));//Convierte el precio unitario a string con un formato que el display entienda
                                 //Envia el mensaje al DIL
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplaySinGuionesVarPrecioEnvioDatosVentanaPrecio"));
-                                DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo6);
+                                DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo6);
                             }
                         }
                         #endregion
 
                         //Tara
                         #region Tara
-                        if (this.tareEnabled == true && this.window.LblTaraAnterior != this.window.LblTara)
+                        if (tareEnabled == true && this.window.LblTaraAnterior != this.window.LblTara)
                         {
                             this.window.LblTaraAnterior = this.window.LblTara;
 
@@ -862,7 +872,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                     Utilidades.ConvertirLongEnBytes(Utilidades.TransformaDecimalFormatoDisplay(window.DecTara, (int)ScaleConst.PESO_NUMERO_DECIMALES_TARA)));//Convierte la tara a string con un formato que el display entienda
                                 //Envia el mensaje al DIL
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleThreadDisplaySinGuionesVarTaraEnvioDatosVentanaTara"));
-                                DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo6);
+                                DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Data32, bytCuerpo6);
                             }
                             else
                             {
@@ -871,7 +881,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 {
                                     this.flagActivacionUnitario = false;
                                     byte[] bytCuerpo6 = { 2 };
-                                    DisplayDirectIO((int)DirectIO.Command.SmartLedDisplay_Clear, bytCuerpo6);
+                                    DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.SmartLedDisplay_Clear, bytCuerpo6);
                                     MostrarPTDisplay(false);
                                 }
                             }
@@ -918,7 +928,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     this.boolMensajeBloqueanteUnico = false;
                     EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleFuncBloqueante") + " " + this.mensajeBloqueanteMensaje + " / bytCuerpo2[0]... " +
                                 bytCuerpo2[0]);
-                    DisplayDirectIO((int)DirectIO.Command.CustomerDisplay, bytMensaje);
+                    DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.CustomerDisplay, bytMensaje);
                 }
 
             }
@@ -982,7 +992,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                 bytCuerpo1[11] = (byte)' ';
             }
 
-            DisplayDirectIO((int)DirectIO.Command.CustomerDisplay, bytCuerpo1);
+            DisplayDirectIO((int)DeviceSimulators.DirectIO.Command.CustomerDisplay, bytCuerpo1);
         }
 
         private void ProcesamientoVentana()
@@ -1001,7 +1011,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     boolArticuloPresente = false;
                 }
 
-                OnDirectIOEvent((int)DirectIO.EventosBalanza.AranceleCero, 0, String.Empty);
+                OnDirectIOEvent((int)DeviceSimulators.DirectIO.EventosBalanza.AranceleCero, 0, String.Empty);
             }
 
             #region calculos útiles

@@ -79,7 +79,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 				// The form is closed before rethrowing. Because the constructor calls this method,
 				// construction then fails with an Extended PosControlException.
 				this.Close();
-				throw new PosControlException(util.AccesoMensajes.ObtenerTraduccion("ExceptionErrorDetected") + " " + e.Message, ErrorCode.Extended);
+				throw new PosControlException(AccesoMensajes.ObtenerTraduccion("ExceptionErrorDetected") + " " + e.Message, ErrorCode.Extended);
 			}
 		}
 
