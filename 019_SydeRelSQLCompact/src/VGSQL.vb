@@ -42,7 +42,7 @@ Public Class VGSQL
         VGCnn = oConexion
 
     End Function
-    Public Shared Function ExecuteSQL2DT(ByVal strSQL As String, ByRef sMostrarMsg As String) As DataTable
+    Public Shared Function ExecuteSQL2DT(ByVal strSQL As String, Optional ByRef sMostrarMsg As String = "") As DataTable
 
         Try
             Dim dt As New DataTable

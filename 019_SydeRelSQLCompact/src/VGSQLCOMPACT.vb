@@ -49,7 +49,7 @@ Public Class VGSQLCOMPACT
 
     End Function
 
-    Public Shared Function ExecuteSQL2DT(ByVal strSQL As String, ByRef sMostrarMsg As String) As DataTable
+    Public Shared Function ExecuteSQL2DT(ByVal strSQL As String, Optional ByRef sMostrarMsg As String = "") As DataTable
         ' Cleared first, so an empty message after the call means success.
         sMostrarMsg = ""
         Try
@@ -77,7 +77,7 @@ Public Class VGSQLCOMPACT
     ''' Returns an empty string on success and Nothing on failure; iFilasAfectadas keeps the
     ''' caller's value when the call fails before execution.
     ''' </summary>
-    Public Shared Function ExecuteSQL(ByVal sQuery As String, ByRef sMostrarMsg As String, Optional ByRef iFilasAfectadas As Integer = 0, Optional ByVal parametros As SqlCeParameter() = Nothing) As Object
+    Public Shared Function ExecuteSQL(ByVal sQuery As String, Optional ByRef sMostrarMsg As String = "", Optional ByRef iFilasAfectadas As Integer = 0, Optional ByVal parametros As SqlCeParameter() = Nothing) As Object
         Dim oCommand As SqlCeCommand
         Dim sDefable As String = ""
         ExecuteSQL = ""
@@ -111,7 +111,7 @@ Public Class VGSQLCOMPACT
     '
     'Se usa al hacer un count(), ya sea para obtener el codigo que viene.
     '
-    Public Shared Function ExecuteSQLScalar(ByVal sQuery As String, ByRef sMostrarMsg As String) As Object
+    Public Shared Function ExecuteSQLScalar(ByVal sQuery As String, Optional ByRef sMostrarMsg As String = "") As Object
         Dim oCommand As SqlCeCommand
         Dim sDefable As String = ""
         ExecuteSQLScalar = ""

@@ -1,4 +1,4 @@
-Imports TelviZa.Helpers
+Imports IniFileIO = TelviZa.Helpers.IniFileIO
 Public Class frmManagement
 
     Dim oConexion As System.Data.SqlServerCe.SqlCeConnection

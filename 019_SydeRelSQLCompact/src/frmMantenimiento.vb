@@ -1,4 +1,4 @@
-Imports TelviZa.Helpers
+Imports IniFileIO = TelviZa.Helpers.IniFileIO
 
 Public Class frmMantenimiento
 
@@ -10,7 +10,7 @@ Public Class frmMantenimiento
         End If
         If Not ICFG Is Nothing Then
             txtBase.Text = ICFG.GetString("UltimaEmpresa", "BaseDeDatos", "")
-            txtPwd.Text = Encriptar(ICFG.GetString("UltimaEmpresa", "Password", ""), False)
+            txtPwd.Text = Aplicacion.Encriptar(ICFG.GetString("UltimaEmpresa", "Password", ""), False)
             ' Saved values are kept only when the SQLCOMPACT entry is "S" in either case;
             ' otherwise both fields are cleared.
             If ICFG.GetString("UltimaEmpresa", "SQLCOMPACT", "N").ToUpper <> "S" Then

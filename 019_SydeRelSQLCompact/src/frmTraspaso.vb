@@ -1,4 +1,4 @@
-Imports TelviZa.Helpers
+Imports IniFileIO = TelviZa.Helpers.IniFileIO
 
 ''' <summary>
 ''' Form that collects the source server, credentials and database, plus the target folder, file

@@ -1,0 +1,154 @@
+Imports System.Data
+Imports System.Data.SqlClient
+Imports System.Data.SqlServerCe
+Imports System.Diagnostics
+Imports System.Globalization
+Imports System.IO
+Imports System.Threading
+Imports SydeRelSQLCompact
+Imports Xunit
+
+' 019's classes keep their connections and settings in Shared fields, so its tests must not run at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The SQL Server stand-in (stubs/SqlServer), started for these tests on a temp data folder. It listens
+''' on 1433 because 019's ORIGEN argument names the server without a port.
+''' </summary>
+Public Class ServidorSqlPrueba
+    Implements IDisposable
+
+    Public Const Usuario As String = "sa"
+    Public ReadOnly Clave As String = "Pw" & Guid.NewGuid().ToString("N").Substring(0, 8)
+    Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "sqlsrv" & Guid.NewGuid().ToString("N"))
+    Private oProceso As Process
+
+    Public Sub New()
+        Dim sExe As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(ServidorSqlPrueba).Assembly.CodeBase).LocalPath), "SqlServer.exe")
+        Dim psi As New ProcessStartInfo("mono", """" & sExe & """ 1433 """ & Path.Combine(Carpeta, "data") & """ " & Usuario & " " & Clave)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardError = True
+        Dim sError As String = ""
+        ' Another run may hold the port for a while: try again for up to half a minute.
+        For iIntento As Integer = 1 To 30
+            oProceso = Process.Start(psi)
+            Dim sLinea As String = oProceso.StandardOutput.ReadLine()
+            If sLinea IsNot Nothing AndAlso sLinea.StartsWith("listening") Then Return
+            sError = oProceso.StandardError.ReadToEnd()
+            oProceso.WaitForExit()
+            Thread.Sleep(1000)
+        Next
+        Throw New InvalidOperationException("The SQL Server stand-in did not start (port 1433 busy?): " & sError)
+    End Sub
+
+    Public Function Conexion(ByVal sBase As String) As String
+        Return "Data Source=127.0.0.1;Initial Catalog=" & sBase & ";User Id=" & Usuario & ";Pwd=" & Clave & ";"
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SqlConnection.ClearAllPools()
+        If Not oProceso.HasExited Then oProceso.Kill()
+        oProceso.WaitForExit()
+        Directory.Delete(Carpeta, True)
+    End Sub
+End Class
+
+Public Class ConversionTests
+    Implements IClassFixture(Of ServidorSqlPrueba)
+
+    Private ReadOnly oServidor As ServidorSqlPrueba
+
+    Public Sub New(ByVal servidor As ServidorSqlPrueba)
+        oServidor = servidor
+    End Sub
+
+    Private Sub Ejecutar(ByVal oCn As SqlConnection, ByVal sSQL As String, ParamArray parametros() As SqlParameter)
+        Using oCmd As New SqlCommand(sSQL, oCn)
+            oCmd.Parameters.AddRange(parametros)
+            oCmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Filas(ByVal oCmd As IDbCommand) As List(Of String)
+        Dim lista As New List(Of String)
+        Using r As IDataReader = oCmd.ExecuteReader()
+            While r.Read()
+                Dim valores As New List(Of String)
+                For i As Integer = 0 To r.FieldCount - 1
+                    Dim v As Object = r.GetValue(i)
+                    If TypeOf v Is Byte() Then
+                        valores.Add(BitConverter.ToString(DirectCast(v, Byte())))
+                    ElseIf TypeOf v Is Decimal OrElse TypeOf v Is Double Then
+                        ' Scale is not kept as such (money 1.2500 may come back as 1.25).
+                        valores.Add(CDec(v).ToString("0.####", CultureInfo.InvariantCulture))
+                    ElseIf TypeOf v Is Date Then
+                        valores.Add(DirectCast(v, Date).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture))
+                    Else
+                        valores.Add(Convert.ToString(v, CultureInfo.InvariantCulture))
+                    End If
+                Next
+                lista.Add(String.Join("|", valores))
+            End While
+        End Using
+        Return lista
+    End Function
+
+    <Fact>
+    Public Sub UnattendedConversionCopiesTheServerRowsIntoTheSdf()
+        Dim sBase As String = "Origen" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Using oCn As New SqlConnection(oServidor.Conexion("master"))
+            oCn.Open()
+            Ejecutar(oCn, "CREATE DATABASE [" & sBase & "]")
+        End Using
+        Dim sSelect As String = "SELECT IdArticulo, IdFamilia, Descripcion, Precio, Alta, Activo, Foto FROM Articulos ORDER BY IdArticulo"
+        Dim esperadas As List(Of String)
+        Using oCn As New SqlConnection(oServidor.Conexion(sBase))
+            oCn.Open()
+            Ejecutar(oCn, "CREATE TABLE Vge_Tablas (Tabla NVARCHAR(100) NOT NULL PRIMARY KEY, nivel INT NOT NULL, Dependencias NVARCHAR(200) NULL)")
+            Ejecutar(oCn, "CREATE TABLE Familias (IdFamilia INT IDENTITY(1,1) NOT NULL, Nombre NVARCHAR(50) NOT NULL, CONSTRAINT PK_Familias PRIMARY KEY (IdFamilia))")
+            Ejecutar(oCn, "CREATE TABLE Articulos (IdArticulo INT IDENTITY(1,1) NOT NULL, IdFamilia INT NOT NULL, Descripcion NVARCHAR(100) NULL, " &
+                          "Precio MONEY NULL, Alta DATETIME NULL, Activo BIT NOT NULL DEFAULT 1, Foto IMAGE NULL, CONSTRAINT PK_Articulos PRIMARY KEY (IdArticulo), " &
+                          "CONSTRAINT FK_Articulos_Familias FOREIGN KEY (IdFamilia) REFERENCES Familias (IdFamilia))")
+            Ejecutar(oCn, "INSERT INTO Vge_Tablas (Tabla, nivel) VALUES ('Familias', 1) INSERT INTO Vge_Tablas (Tabla, nivel, Dependencias) VALUES ('Articulos', 2, 'Familias')")
+            ' A deleted first row leaves the identities starting at 2, which the copy must keep.
+            Ejecutar(oCn, "INSERT INTO Familias (Nombre) VALUES ('Borrada') INSERT INTO Familias (Nombre) VALUES ('Panadería') INSERT INTO Familias (Nombre) VALUES ('Bebidas') DELETE FROM Familias WHERE IdFamilia = 1")
+            Dim oFoto As New SqlParameter("@Foto", SqlDbType.Image) With {.Value = New Byte() {137, 80, 78, 71, 0, 255}}
+            Ejecutar(oCn, "INSERT INTO Articulos (IdFamilia, Descripcion, Precio, Alta, Foto) VALUES (2, @Descripcion, @Precio, @Alta, @Foto)",
+                     New SqlParameter("@Descripcion", "Pan de 'pueblo'"), New SqlParameter("@Precio", 1.25D), New SqlParameter("@Alta", New Date(2026, 12, 14, 9, 30, 0)), oFoto)
+            Ejecutar(oCn, "INSERT INTO Articulos (IdFamilia, Descripcion, Precio, Alta, Activo) VALUES (3, 'Agua', 0.5, '15/12/2026 18:00:00', 0)")
+            esperadas = Filas(New SqlCommand(sSelect, oCn))
+        End Using
+        Assert.Equal(2, esperadas.Count)
+
+        Dim sSdf As String = Path.Combine(oServidor.Carpeta, sBase & ".sdf")
+        Dim oCultura As CultureInfo = Thread.CurrentThread.CurrentCulture
+        ' The copy writes dates in the current culture's text and reads them back as dd/MM/yyyy.
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
+        Try
+            Dim oAplicacion As New Aplicacion(New String() {"ORIGEN=127.0.0.1," & sBase & "," & ServidorSqlPrueba.Usuario & "," & oServidor.Clave & ";DESTINO=" & sSdf & ",clave"})
+        Finally
+            Thread.CurrentThread.CurrentCulture = oCultura
+            MdfToSdf.CerrarConexiones()
+        End Try
+
+        Using oCe As New SqlCeConnection("Data Source=" & sSdf & ";Password=clave")
+            oCe.Open()
+            Assert.Equal(esperadas, Filas(New SqlCeCommand(sSelect, oCe)))
+            Assert.Equal(New List(Of String) From {"2|Panadería", "3|Bebidas"}, Filas(New SqlCeCommand("SELECT IdFamilia, Nombre FROM Familias ORDER BY IdFamilia", oCe)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsReportedAsTheLoginError()
+        VGSQL.CerrarConexion()
+        BaseDeDatosSQL.Server = "127.0.0.1"
+        BaseDeDatosSQL.Database = "master"
+        BaseDeDatosSQL.User = ServidorSqlPrueba.Usuario
+        BaseDeDatosSQL.Pwd = oServidor.Clave & "x"
+        Dim sMensaje As String = ""
+        Dim dt As DataTable = VGSQL.ExecuteSQL2DT("SELECT 1", sMensaje)
+        Assert.Null(dt)
+        Assert.Contains("Login failed for user 'sa'", sMensaje)
+    End Sub
+End Class

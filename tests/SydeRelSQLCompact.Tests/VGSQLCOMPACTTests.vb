@@ -1,0 +1,108 @@
+Imports System.Data
+Imports System.Data.SqlServerCe
+Imports System.IO
+Imports SydeRelSQLCompact
+Imports Xunit
+
+' Each test makes its own .sdf in a temp folder and reaches it through 019's VGSQLCOMPACT.
+Public Class VGSQLCOMPACTTests
+    Implements IDisposable
+
+    Private ReadOnly sCarpeta As String = Path.Combine(Path.GetTempPath(), "sdf" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly sFichero As String
+
+    Public Sub New()
+        Directory.CreateDirectory(sCarpeta)
+        sFichero = Path.Combine(sCarpeta, "tpv.sdf")
+        BaseDeDatosSQLCompact.Database = sFichero
+        BaseDeDatosSQLCompact.Pwd = "clave"
+        Using oEng As New SqlCeEngine(VGSQLCOMPACT.ConnectionStringsCE)
+            oEng.CreateDatabase()
+        End Using
+        Dim sError As String = ""
+        VGSQLCOMPACT.ExecuteSQL("CREATE TABLE [Articulos] ([Id] INT NOT NULL IDENTITY(1,1), [Descripcion] NVARCHAR(50) NULL, [Precio] MONEY NULL, [Alta] DATETIME NULL, [Foto] IMAGE NULL, CONSTRAINT [PK_Articulos] PRIMARY KEY ([Id]))", sError)
+        Assert.Equal("", sError)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        VGSQLCOMPACT.CerrarConexion()
+        Directory.Delete(sCarpeta, True)
+    End Sub
+
+    Private Sub Insertar(ByVal sDescripcion As String, ByVal dPrecio As Decimal, ByVal dAlta As Date)
+        Dim sError As String = ""
+        Dim iFilas As Integer
+        Dim oParams() As SqlCeParameter = {New SqlCeParameter("@Descripcion", sDescripcion), New SqlCeParameter("@Precio", dPrecio),
+                                           New SqlCeParameter("@Alta", dAlta), New SqlCeParameter("@Foto", SqlDbType.Image)}
+        oParams(3).Value = New Byte() {1, 2, 3}
+        Dim oRet As Object = VGSQLCOMPACT.ExecuteSQL("INSERT INTO [Articulos] ([Descripcion],[Precio],[Alta],[Foto]) VALUES (@Descripcion,@Precio,@Alta,@Foto)", sError, iFilas, oParams)
+        Assert.Equal("", sError)
+        Assert.Equal("", oRet)
+        Assert.Equal(1, iFilas)
+    End Sub
+
+    <Fact>
+    Public Sub RowsInsertedWithParametersAreReadBack()
+        Insertar("Pan", 1.25D, New Date(2026, 12, 14, 9, 30, 0))
+        Insertar("Leche", 0.9D, New Date(2026, 12, 15, 18, 0, 0))
+
+        Dim sError As String = ""
+        Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT TOP 1 * FROM [Articulos] WHERE Descripcion = 'LECHE' AND Alta >= CONVERT(Datetime,'15/12/2026 00:00:00',103) ORDER BY Id", sError)
+        Assert.Equal("", sError)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal(2, dt.Rows(0)("Id"))
+        Assert.Equal("Leche", dt.Rows(0)("Descripcion"))
+        Assert.Equal(0.9D, CDec(dt.Rows(0)("Precio")))
+        Assert.Equal(New Date(2026, 12, 15, 18, 0, 0), dt.Rows(0)("Alta"))
+        Assert.Equal(New Byte() {1, 2, 3}, dt.Rows(0)("Foto"))
+        Assert.Equal(2, CInt(VGSQLCOMPACT.ExecuteSQLScalar("SELECT MAX(Id) As MaxID from Articulos", sError)))
+    End Sub
+
+    <Fact>
+    Public Sub SchemaViewsListTablesColumnsAndKey()
+        ' The queries frmManagement.Conectar runs to fill its tree.
+        Dim sError As String = ""
+        Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES", sError)
+        Dim dtCol As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT COLUMN_NAME,TABLE_NAME,DATA_TYPE,CHARACTER_MAXIMUM_LENGTH,IS_NULLABLE FROM INFORMATION_SCHEMA.COLUMNS", sError)
+        Dim dtIndexes As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT COLUMN_NAME,TABLE_NAME FROM INFORMATION_SCHEMA.INDEXES WHERE PRIMARY_KEY=1", sError)
+        Assert.Equal("", sError)
+        Assert.Equal("Articulos", dt.Rows(0)("TABLE_NAME"))
+        Dim dr() As DataRow = dtCol.Select("TABLE_NAME='Articulos' AND COLUMN_NAME='Descripcion'")
+        Assert.Equal("nvarchar", dr(0)("DATA_TYPE"))
+        Assert.Equal(50, CInt(dr(0)("CHARACTER_MAXIMUM_LENGTH")))
+        Assert.Equal("YES", dr(0)("IS_NULLABLE"))
+        Assert.Equal("Id", dtIndexes.Select("TABLE_NAME='Articulos'")(0)("COLUMN_NAME"))
+    End Sub
+
+    <Fact>
+    Public Sub CompactKeepsTheRows()
+        Insertar("Pan", 1.25D, New Date(2026, 12, 14, 9, 30, 0))
+        Dim sError As String = ""
+        VGSQLCOMPACT.ExecuteSQL("DELETE FROM Articulos WHERE Id = 0", sError)
+
+        ' As frmMantenimiento.btCompactar_Click does: close, compact into .tmp, swap.
+        VGSQLCOMPACT.CerrarConexion()
+        Using oEng As New SqlCeEngine("Data Source=" & sFichero & "; Password =clave")
+            oEng.Compact("Data Source = " & sFichero & ".tmp" & "; Password =clave")
+        End Using
+        File.Delete(sFichero)
+        File.Move(sFichero & ".tmp", sFichero)
+
+        Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT Descripcion FROM Articulos", sError)
+        Assert.Equal("", sError)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("Pan", dt.Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub RefusedStatementComesBackAsErrorText()
+        Dim sError As String = ""
+        Dim iFilas As Integer = 7
+        Dim oRet As Object = VGSQLCOMPACT.ExecuteSQL("INSERT INTO [NoExiste] ([Id]) VALUES (1)", sError, iFilas)
+        Assert.Null(oRet)
+        Assert.NotEqual("", sError)
+        Assert.Equal(7, iFilas)
+        Assert.Null(VGSQLCOMPACT.ExecuteSQL2DT("SELECT * FROM [NoExiste]", sError))
+        Assert.Contains("NoExiste", sError)
+    End Sub
+End Class
