@@ -14,7 +14,6 @@ Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports System.Math
 Imports System.Data.SqlClient
-Imports TelviZa.Helpers
 Imports TelviZa.Helpers.Conversiones
 
 Partial Class VgeServicios

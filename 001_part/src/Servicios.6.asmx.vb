@@ -228,9 +228,5 @@ Partial Public Class VgeServicios
 
     End Function
 
-    Private Shared Function LiteralNumerico(ByVal valor As Object) As String
-        Return Convert.ToDecimal(valor).ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
-
 
 End Class

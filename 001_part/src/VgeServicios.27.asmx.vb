@@ -223,8 +223,4 @@ Partial Public Class VgeServicios
 
 #End Region
 
-    Private Shared Function LiteralNumerico(ByVal valor As Object) As String
-        Return Convert.ToDecimal(valor).ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
-
 End Class

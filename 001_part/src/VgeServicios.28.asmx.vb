@@ -359,14 +359,6 @@ Partial Public Class VgeServicios
         Return sRes
     End Function
 
-    Private Shared Function ValorNumericoSQL(ByVal oValor As Object) As String
-        ' Commas become dots and the text is parsed with the invariant culture, so "12,5" and
-        ' "12.5" both yield "12.5". Text with both separators, such as "1.234,5", turns into
-        ' "1.234.5" and throws a FormatException, which the caller returns as its message. The
-        ' output carries no quotes, so it is concatenated into the SQL unquoted.
-        Return Convert.ToDecimal(Replace(CStr(oValor), ",", "."), CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
-    End Function
-
 #End Region
 
 

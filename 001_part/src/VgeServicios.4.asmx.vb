@@ -595,15 +595,4 @@ Partial Public Class VgeServicios
 
     End Function
 
-    Private Shared Function LiteralNumericoSql(ByVal valor As Object) As String
-        ' SQL literals need '.' as the decimal separator whatever the culture: in a comma-decimal
-        ' culture 12.5 prints as "12,5", which inside VALUES would read as two values. Commas
-        ' become dots, and "R" prints a form that parses back to the same Double. A DBNull or
-        ' empty value fails to parse, which is why callers check for DBNull first. A value with
-        ' thousands separators such as "1.234,5" also throws, and that rolls back the whole
-        ' receipt.
-        Dim dValor As Double = Double.Parse(Replace(Convert.ToString(valor), ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture)
-        Return dValor.ToString("R", CultureInfo.InvariantCulture)
-    End Function
-
 End Class

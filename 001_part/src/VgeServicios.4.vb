@@ -691,7 +691,7 @@ Partial Class VgeServicios
     Private Shared Function NumeroSQLPedido(ByVal valor As Object) As String
         Dim sValor As String = Replace(CStr(valor), ",", ".")
         Dim dValor As Double
-        If Not Double.TryParse(sValor, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, dValor) Then
+        If Not Double.TryParse(sValor, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, dValor) Then
             Throw New FormatException("Valor numérico no válido: " & sValor)
         End If
         Return sValor

@@ -615,21 +615,6 @@ Partial Public Class VgeServicios
 
     End Function
 
-    ''' <summary>
-    ''' Turns a value into a numeric SQL literal. A comma becomes the decimal point, so "12,5" gives
-    ''' 12.5. Text that also has a thousands separator, such as "1.234,5", becomes "1.234.5", fails
-    ''' the parse and throws FormatException, which the outer Catch turns into a False return. The
-    ''' checked text itself is returned, not the parsed Double, so "007" goes into the SQL as 007.
-    ''' </summary>
-    Private Shared Function LiteralNumerico(ByVal oValor As Object) As String
-        Dim sValor As String = Replace(oValor, ",", ".")
-        Dim dValor As Double
-        If Not Double.TryParse(sValor, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, dValor) Then
-            Throw New FormatException("Valor numérico no válido: " & sValor)
-        End If
-        Return sValor
-    End Function
-
 #End Region
 
 #End Region

@@ -8,7 +8,6 @@ Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 Imports ICSharpCode.SharpZipLib.Core
 Imports ICSharpCode.SharpZipLib.Zip
-Imports TelviZa.Helpers
 
 Partial Public Class VgeServicios
     Inherits System.Web.Services.WebService

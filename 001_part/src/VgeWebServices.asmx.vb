@@ -36,7 +36,7 @@ Partial Public Class VgeServicios
 
         ' The client id selects the database, so the credential check and every statement below
         ' run against that client's data.
-        CadenaConexion = CynoRex.Aplicacion.CadenaDeConexion(IdClienteSydeRel)
+        CadenaConexion = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
         oConn = Nothing
         Insertar = False
         Respuesta = ""
@@ -49,7 +49,7 @@ Partial Public Class VgeServicios
         AdjustDSTimeZone(dttRegistro)
 
         Try
-            oConn = CynoRex.Aplicacion.AbrirConexion(CadenaConexion)
+            oConn = Aplicacion.AbrirConexion(CadenaConexion)
         Catch ex As Exception
             ' The connection never opened, so there is nothing to close on this path.
             Return ex.Message
@@ -61,7 +61,7 @@ Partial Public Class VgeServicios
             ' section). That lookup alone decides between insert and update. A DBNull in any key
             ' column fails the string or boolean conversion, and the outer Catch returns that
             ' message. An empty table fails here the same way.
-            dtProduct = CynoRex.Aplicacion.ExecuteSQL2DT(oConn, "SELECT * FROM TpvArticulosConfiguracion WHERE CodigoDeArticulo='" & Replace(dttRegistro.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "' AND EsFamilia=" & IIf(dttRegistro.Rows(0).Item("EsFamilia"), 1, 0) & " AND SeccionId=N'" & Replace(dttRegistro.Rows(0).Item("SeccionId"), "'", "''") & "'")
+            dtProduct = Aplicacion.ExecuteSQL2DT(oConn, "SELECT * FROM TpvArticulosConfiguracion WHERE CodigoDeArticulo='" & Replace(dttRegistro.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "' AND EsFamilia=" & IIf(dttRegistro.Rows(0).Item("EsFamilia"), 1, 0) & " AND SeccionId=N'" & Replace(dttRegistro.Rows(0).Item("SeccionId"), "'", "''") & "'")
             ' A missing result table is treated the same as no matching row, and the entry is
             ' inserted.
             If dtProduct Is Nothing OrElse dtProduct.Rows.Count = 0 Then
@@ -72,7 +72,7 @@ Partial Public Class VgeServicios
             ' Errors from either ALTER are ignored, so the save goes ahead even if the trigger
             ' cannot be altered.
             Try
-                CynoRex.Aplicacion.ExecuteSQL(oConn, "ALTER TABLE [TpvArticulosConfiguracion] DISABLE TRIGGER TpvArticulosConfiguracion_DateTrig")
+                Aplicacion.ExecuteSQL(oConn, "ALTER TABLE [TpvArticulosConfiguracion] DISABLE TRIGGER TpvArticulosConfiguracion_DateTrig")
             Catch ex As Exception
             End Try
             ' The insert writes only row 0. The update branch writes every row, and each row is
@@ -200,7 +200,7 @@ Partial Public Class VgeServicios
 
                 End With
 
-                CynoRex.Aplicacion.ExecuteSQL(oConn, SQL)
+                Aplicacion.ExecuteSQL(oConn, SQL)
             Else
                 ' Each row gets its own UPDATE. A row whose key matches no entry changes nothing
                 ' and raises no error.
@@ -318,12 +318,12 @@ Partial Public Class VgeServicios
 
                         SQL += " AND  SeccionId='" & Replace(.Rows(f).Item("SeccionId"), "'", "''") & "'"
                     End With
-                    CynoRex.Aplicacion.ExecuteSQL(oConn, SQL)
+                    Aplicacion.ExecuteSQL(oConn, SQL)
                 Next
             End If
             ' This is reached only when every write succeeded. Keep it after the last ExecuteSQL.
             Try
-                CynoRex.Aplicacion.ExecuteSQL(oConn, "ALTER TABLE [TpvArticulosConfiguracion] ENABLE TRIGGER TpvArticulosConfiguracion_DateTrig")
+                Aplicacion.ExecuteSQL(oConn, "ALTER TABLE [TpvArticulosConfiguracion] ENABLE TRIGGER TpvArticulosConfiguracion_DateTrig")
             Catch ex As Exception
 
             End Try
@@ -333,19 +333,9 @@ Partial Public Class VgeServicios
             Respuesta = ex.Message
         End Try
         ' Reached on both success and failure, because the Catch above swallows the exception.
-        CynoRex.Aplicacion.CerrarConexion(oConn)
+        Aplicacion.CerrarConexion(oConn)
 
         Return Respuesta
-    End Function
-
-    ''' <summary>
-    ''' Formats with the invariant culture so the decimal separator is always a point: 12.5 becomes
-    ''' "12.5", never "12,5", which would split into two SQL values. A string input is parsed the
-    ''' same way, so "12,5" reads as 125. Text that is not numeric throws, and the caller reports
-    ''' that as the response.
-    ''' </summary>
-    Private Shared Function ValorNumericoSQL(ByVal Valor As Object) As String
-        Return Convert.ToDecimal(Valor, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
     End Function
 
 End Class

@@ -13,7 +13,6 @@ Imports System.Drawing.Imaging
 Imports System.Web.UI.WebControls
 Imports Newtonsoft.Json
 Imports ICSharpCode.SharpZipLib.Zip
-Imports TelviZa.Helpers
 
 Partial Public Class VgeServicios
     Inherits System.Web.Services.WebService

@@ -187,13 +187,13 @@ namespace WebAdmin {
         private void OnInsertCliente1OperationCompleted(object arg) {
             // When el is null nothing is raised. The returned string, any Error and the Cancelled
             // flag for that call are then not passed on anywhere.
-            if ((this.el != null)) {
+            if ((this.InsertCliente1Completed != null)) {
                 // InvokeAsync hands this callback an InvokeCompletedEventArgs, so the cast matches
                 // the object it receives.
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // Results, Error, Cancelled and UserState are forwarded unchanged. UserState is
                 // what lets a handler match this completion to the call that started it.
-                this.el(this, new InsertCliente1CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertCliente1Completed(this, new InsertCliente1CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -455,13 +455,13 @@ namespace WebAdmin {
         private void OnInsertCliente2OperationCompleted(object arg) {
             // When em is null nothing is raised, and the call's result and any Error are not
             // passed on.
-            if ((this.em != null)) {
+            if ((this.InsertCliente2Completed != null)) {
                 // InvokeAsync supplies an InvokeCompletedEventArgs here, which this cast relies
                 // on.
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // The four values are forwarded unchanged. UserState identifies which
                 // InsertCliente2Async call this completion belongs to.
-                this.em(this, new InsertCliente2CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertCliente2Completed(this, new InsertCliente2CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         

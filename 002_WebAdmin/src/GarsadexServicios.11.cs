@@ -69,11 +69,11 @@ namespace WebAdmin
         /// is passed on, and the outcome, including any error, goes nowhere.
         /// </summary>
         private void OnObtenerTipoClienteSydeRelOperationCompleted(object arg) {
-            if ((this.gv != null)) {
+            if ((this.ObtenerTipoClienteSydeRelCompleted != null)) {
                 // InvokeAsync hands over an InvokeCompletedEventArgs, so Results, Error, Cancelled
                 // and UserState are copied from it into the typed arguments.
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.gv(this, new ObtenerTipoClienteSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerTipoClienteSydeRelCompleted(this, new ObtenerTipoClienteSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // ObtenerTipoClienteSydeRel
@@ -208,9 +208,9 @@ namespace WebAdmin
         /// When gw is null the reply, with its 13 returned values, is not passed on.
         /// </summary>
         private void OnAutentificacionSydeRelOperationCompleted(object arg) {
-            if ((this.gw != null)) {
+            if ((this.AutentificacionSydeRelCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.gw(this, new AutentificacionSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.AutentificacionSydeRelCompleted(this, new AutentificacionSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // AutentificacionSydeRel
@@ -266,9 +266,9 @@ namespace WebAdmin
 
         private void OnCerrarSesionesAbiertasSydeRelOperationCompleted(object arg) {
             // When gx is null the completion result is not passed on.
-            if ((this.gx != null)) {
+            if ((this.CerrarSesionesAbiertasSydeRelCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.gx(this, new CerrarSesionesAbiertasSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CerrarSesionesAbiertasSydeRelCompleted(this, new CerrarSesionesAbiertasSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // CerrarSesionesAbiertasSydeRel
@@ -320,9 +320,9 @@ namespace WebAdmin
 
         private void OnSesionActivaOperationCompleted(object arg) {
             // When gy is null the completion result is not passed on.
-            if ((this.gy != null)) {
+            if ((this.SesionActivaCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.gy(this, new SesionActivaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.SesionActivaCompleted(this, new SesionActivaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // SesionActiva
@@ -375,9 +375,9 @@ namespace WebAdmin
 
         private void OnRealizarCopiaSeguridadOperationCompleted(object arg) {
             // When gz is null the completion result is not passed on.
-            if ((this.gz != null)) {
+            if ((this.RealizarCopiaSeguridadCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.gz(this, new RealizarCopiaSeguridadCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.RealizarCopiaSeguridadCompleted(this, new RealizarCopiaSeguridadCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // RealizarCopiaSeguridad
@@ -430,9 +430,9 @@ namespace WebAdmin
 
         private void OnCrearBaseDatosCompactOperationCompleted(object arg) {
             // When ha is null the completion result is not passed on.
-            if ((this.ha != null)) {
+            if ((this.CrearBaseDatosCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ha(this, new CrearBaseDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CrearBaseDatosCompactCompleted(this, new CrearBaseDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // CrearBaseDatosCompact
@@ -488,9 +488,9 @@ namespace WebAdmin
 
         private void OnCumplimentarDatosCompactOperationCompleted(object arg) {
             // When hb is null the completion result is not passed on.
-            if ((this.hb != null)) {
+            if ((this.CumplimentarDatosCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hb(this, new CumplimentarDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CumplimentarDatosCompactCompleted(this, new CumplimentarDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // CumplimentarDatosCompact
@@ -539,9 +539,9 @@ namespace WebAdmin
 
         private void OnCompactarDatosCompactOperationCompleted(object arg) {
             // When hc is null the completion result is not passed on.
-            if ((this.hc != null)) {
+            if ((this.CompactarDatosCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hc(this, new CompactarDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CompactarDatosCompactCompleted(this, new CompactarDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // CompactarDatosCompact
@@ -592,9 +592,9 @@ namespace WebAdmin
 
         private void OnRealizarCopiaSeguridadCompactOperationCompleted(object arg) {
             // When hd is null the completion result is not passed on.
-            if ((this.hd != null)) {
+            if ((this.RealizarCopiaSeguridadCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hd(this, new RealizarCopiaSeguridadCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.RealizarCopiaSeguridadCompactCompleted(this, new RealizarCopiaSeguridadCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // RealizarCopiaSeguridadCompact
@@ -647,9 +647,9 @@ namespace WebAdmin
 
         private void OnRealizarCopiaSeguridadCompactStandardOperationCompleted(object arg) {
             // When he is null the completion result is not passed on.
-            if ((this.he != null)) {
+            if ((this.RealizarCopiaSeguridadCompactStandardCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.he(this, new RealizarCopiaSeguridadCompactStandardCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.RealizarCopiaSeguridadCompactStandardCompleted(this, new RealizarCopiaSeguridadCompactStandardCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         #endregion // RealizarCopiaSeguridadCompactStandard

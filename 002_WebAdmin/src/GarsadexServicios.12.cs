@@ -74,11 +74,11 @@ namespace WebAdmin {
         private void OnResumenVentasOperationCompleted(object arg) {
             // When hr holds no delegate the completion is dropped, together with any Error it
             // carries.
-            if ((this.hr != null)) {
+            if ((this.ResumenVentasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // Results, Error, the cancelled flag and the user state are passed on unchanged,
                 // with this proxy as sender.
-                this.hr(this, new ResumenVentasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ResumenVentasCompleted(this, new ResumenVentasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -144,9 +144,9 @@ namespace WebAdmin {
         
         private void OnUltimasVentasOperationCompleted(object arg) {
             // Completions are discarded while hs is null.
-            if ((this.hs != null)) {
+            if ((this.UltimasVentasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hs(this, new UltimasVentasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.UltimasVentasCompleted(this, new UltimasVentasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -214,9 +214,9 @@ namespace WebAdmin {
         
         private void OnVentasPorFamiliasOperationCompleted(object arg) {
             // Nothing is raised while ht is null.
-            if ((this.ht != null)) {
+            if ((this.VentasPorFamiliasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ht(this, new VentasPorFamiliasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.VentasPorFamiliasCompleted(this, new VentasPorFamiliasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -271,9 +271,9 @@ namespace WebAdmin {
         
         private void OnSituacionActualTiendasOperationCompleted(object arg) {
             // Nothing is raised while hu is null.
-            if ((this.hu != null)) {
+            if ((this.SituacionActualTiendasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hu(this, new SituacionActualTiendasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.SituacionActualTiendasCompleted(this, new SituacionActualTiendasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -326,9 +326,9 @@ namespace WebAdmin {
         
         private void OnVentasPorMesesOperationCompleted(object arg) {
             // Nothing is raised while hv is null.
-            if ((this.hv != null)) {
+            if ((this.VentasPorMesesCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hv(this, new VentasPorMesesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.VentasPorMesesCompleted(this, new VentasPorMesesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -380,9 +380,9 @@ namespace WebAdmin {
         
         private void OnPedidosPendientesOperationCompleted(object arg) {
             // Nothing is raised while hw is null.
-            if ((this.hw != null)) {
+            if ((this.PedidosPendientesCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hw(this, new PedidosPendientesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.PedidosPendientesCompleted(this, new PedidosPendientesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -435,9 +435,9 @@ namespace WebAdmin {
         
         private void OnFichaArticuloStockOperationCompleted(object arg) {
             // Nothing is raised while hx is null.
-            if ((this.hx != null)) {
+            if ((this.FichaArticuloStockCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hx(this, new FichaArticuloStockCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.FichaArticuloStockCompleted(this, new FichaArticuloStockCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -495,9 +495,9 @@ namespace WebAdmin {
         
         private void OnBuscarOperationCompleted(object arg) {
             // Nothing is raised while hy is null.
-            if ((this.hy != null)) {
+            if ((this.BuscarCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hy(this, new BuscarCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.BuscarCompleted(this, new BuscarCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -559,9 +559,9 @@ namespace WebAdmin {
         
         private void OnEnviarMensajeSydeRelOperationCompleted(object arg) {
             // Nothing is raised while hz is null.
-            if ((this.hz != null)) {
+            if ((this.EnviarMensajeSydeRelCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.hz(this, new EnviarMensajeSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.EnviarMensajeSydeRelCompleted(this, new EnviarMensajeSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -614,9 +614,9 @@ namespace WebAdmin {
         
         private void OnMisDatosOperationCompleted(object arg) {
             // Nothing is raised while ia is null.
-            if ((this.ia != null)) {
+            if ((this.MisDatosCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ia(this, new MisDatosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.MisDatosCompleted(this, new MisDatosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -670,9 +670,9 @@ namespace WebAdmin {
         
         private void OnEnviarPasswordPorMailOperationCompleted(object arg) {
             // Nothing is raised while ib is null.
-            if ((this.ib != null)) {
+            if ((this.EnviarPasswordPorMailCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ib(this, new EnviarPasswordPorMailCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.EnviarPasswordPorMailCompleted(this, new EnviarPasswordPorMailCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         

@@ -34,9 +34,9 @@ namespace WebAdmin {
         private void OnGetStocksPSOperationCompleted(object arg) {
             // The completion is dispatched through the field k rather than a named event field;
             // when k is null the result, including any error, is dropped silently.
-            if ((this.k != null)) {
+            if ((this.GetStocksPSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.k(this, new GetStocksPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.GetStocksPSCompleted(this, new GetStocksPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -232,9 +232,9 @@ namespace WebAdmin {
         private void OnInsertCustomerPSOperationCompleted(object arg) {
             // Dispatches through l; with no handler attached the returned customer code and string
             // reply are discarded.
-            if ((this.l != null)) {
+            if ((this.InsertCustomerPSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.l(this, new InsertCustomerPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertCustomerPSCompleted(this, new InsertCustomerPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -278,9 +278,9 @@ namespace WebAdmin {
         private void OnExecutePSOperationCompleted(object arg) {
             // Dispatches through m; if m is null the outcome of the remote command, including
             // faults, is not observed.
-            if ((this.m != null)) {
+            if ((this.ExecutePSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.m(this, new ExecutePSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ExecutePSCompleted(this, new ExecutePSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -331,9 +331,9 @@ namespace WebAdmin {
         
         private void OnInsertOrderXMLPSOperationCompleted(object arg) {
             // Dispatches through n; when n is null the order import result is lost.
-            if ((this.n != null)) {
+            if ((this.InsertOrderXMLPSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.n(this, new InsertOrderXMLPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertOrderXMLPSCompleted(this, new InsertOrderXMLPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -384,9 +384,9 @@ namespace WebAdmin {
         private void OnAltaInventarioFisicoOperationCompleted(object arg) {
             // Dispatches through o; with no handler attached the string reply for the inventory
             // upload is dropped.
-            if ((this.o != null)) {
+            if ((this.AltaInventarioFisicoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.o(this, new AltaInventarioFisicoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.AltaInventarioFisicoCompleted(this, new AltaInventarioFisicoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -429,9 +429,9 @@ namespace WebAdmin {
         
         private void OnAltaModificacionSeccionesOperationCompleted(object arg) {
             // Dispatches through p; if p is null the sections upload result is not reported.
-            if ((this.p != null)) {
+            if ((this.AltaModificacionSeccionesCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.p(this, new AltaModificacionSeccionesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.AltaModificacionSeccionesCompleted(this, new AltaModificacionSeccionesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -474,9 +474,9 @@ namespace WebAdmin {
         
         private void OnAltaModificacionTPVCrmEstadisticaOperationCompleted(object arg) {
             // Dispatches through q; with no handler the statistics upload outcome is discarded.
-            if ((this.q != null)) {
+            if ((this.AltaModificacionTPVCrmEstadisticaCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.q(this, new AltaModificacionTPVCrmEstadisticaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.AltaModificacionTPVCrmEstadisticaCompleted(this, new AltaModificacionTPVCrmEstadisticaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -519,9 +519,9 @@ namespace WebAdmin {
         
         private void OnAltaModificacionTPVPerifericosOperationCompleted(object arg) {
             // Dispatches through r; if r is null the peripherals upload result is lost.
-            if ((this.r != null)) {
+            if ((this.AltaModificacionTPVPerifericosCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.r(this, new AltaModificacionTPVPerifericosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.AltaModificacionTPVPerifericosCompleted(this, new AltaModificacionTPVPerifericosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         

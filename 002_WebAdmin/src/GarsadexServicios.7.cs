@@ -35,9 +35,9 @@ namespace WebAdmin {
         /// and the results, including any Error, reach no caller.
         /// </summary>
         private void OnObtenerDescripcionSubFamiliasIdiomasOperationCompleted(object arg) {
-            if ((this.cy != null)) {
+            if ((this.ObtenerDescripcionSubFamiliasIdiomasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.cy(this, new ObtenerDescripcionSubFamiliasIdiomasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerDescripcionSubFamiliasIdiomasCompleted(this, new ObtenerDescripcionSubFamiliasIdiomasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -107,9 +107,9 @@ namespace WebAdmin {
         }
         
         private void OnObtenerDesgloseMonetarioOperationCompleted(object arg) {
-            if ((this.cz != null)) {
+            if ((this.ObtenerDesgloseMonetarioCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.cz(this, new ObtenerDesgloseMonetarioCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerDesgloseMonetarioCompleted(this, new ObtenerDesgloseMonetarioCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -164,9 +164,9 @@ namespace WebAdmin {
         }
         
         private void OnObtenerPoblacionOperationCompleted(object arg) {
-            if ((this.da != null)) {
+            if ((this.ObtenerPoblacionCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.da(this, new ObtenerPoblacionCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerPoblacionCompleted(this, new ObtenerPoblacionCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -212,9 +212,9 @@ namespace WebAdmin {
         }
         
         private void OnObtenerPermisosUsuariosOperationCompleted(object arg) {
-            if ((this.db != null)) {
+            if ((this.ObtenerPermisosUsuariosCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.db(this, new ObtenerPermisosUsuariosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerPermisosUsuariosCompleted(this, new ObtenerPermisosUsuariosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -260,9 +260,9 @@ namespace WebAdmin {
         }
         
         private void OnObtenerPermisosGruposOperationCompleted(object arg) {
-            if ((this.dc != null)) {
+            if ((this.ObtenerPermisosGruposCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dc(this, new ObtenerPermisosGruposCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerPermisosGruposCompleted(this, new ObtenerPermisosGruposCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -335,9 +335,9 @@ namespace WebAdmin {
         }
         
         private void OnObtenerPuntosDesgloseOperationCompleted(object arg) {
-            if ((this.dd != null)) {
+            if ((this.ObtenerPuntosDesgloseCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dd(this, new ObtenerPuntosDesgloseCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerPuntosDesgloseCompleted(this, new ObtenerPuntosDesgloseCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -380,9 +380,9 @@ namespace WebAdmin {
         }
         
         private void OnObtenerClienteOperationCompleted(object arg) {
-            if ((this.de != null)) {
+            if ((this.ObtenerClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.de(this, new ObtenerClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerClienteCompleted(this, new ObtenerClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -455,9 +455,9 @@ namespace WebAdmin {
         }
         
         private void OnInsertAlbaranClienteFOperationCompleted(object arg) {
-            if ((this.df != null)) {
+            if ((this.InsertAlbaranClienteFCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.df(this, new InsertAlbaranClienteFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertAlbaranClienteFCompleted(this, new InsertAlbaranClienteFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -523,9 +523,9 @@ namespace WebAdmin {
         }
         
         private void OnInsertPedidoClienteFOperationCompleted(object arg) {
-            if ((this.dg != null)) {
+            if ((this.InsertPedidoClienteFCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dg(this, new InsertPedidoClienteFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertPedidoClienteFCompleted(this, new InsertPedidoClienteFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -582,9 +582,9 @@ namespace WebAdmin {
         }
         
         private void OnInsertPedidoClienteXMLOperationCompleted(object arg) {
-            if ((this.dh != null)) {
+            if ((this.InsertPedidoClienteXMLCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dh(this, new InsertPedidoClienteXMLCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertPedidoClienteXMLCompleted(this, new InsertPedidoClienteXMLCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
     }

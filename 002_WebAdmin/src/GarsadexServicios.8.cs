@@ -176,12 +176,12 @@ namespace WebAdmin {
             // When this.di is null, the completion is dropped, including any error the call
             // raised. A caller of InsertClienteFAsync gets no sign that the call failed or
             // finished.
-            if ((this.di != null)) {
+            if ((this.InsertClienteFCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // The raw InvokeCompletedEventArgs is rewrapped so the handler gets the reply
                 // array, error, cancel flag and user state in one typed object. When Error is set,
                 // the reply array is not to be relied on.
-                this.di(this, new InsertClienteFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertClienteFCompleted(this, new InsertClienteFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -236,9 +236,9 @@ namespace WebAdmin {
         /// A null this.dj drops the stock result and any error without notice.
         /// </summary>
         private void OnObtenerStocksFOperationCompleted(object arg) {
-            if ((this.dj != null)) {
+            if ((this.ObtenerStocksFCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dj(this, new ObtenerStocksFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerStocksFCompleted(this, new ObtenerStocksFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -288,9 +288,9 @@ namespace WebAdmin {
         /// A null this.dk drops the result and any error without notice.
         /// </summary>
         private void OnObtenerDatosFOperationCompleted(object arg) {
-            if ((this.dk != null)) {
+            if ((this.ObtenerDatosFCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dk(this, new ObtenerDatosFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerDatosFCompleted(this, new ObtenerDatosFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -339,9 +339,9 @@ namespace WebAdmin {
         /// A null this.dl drops the result and any error without notice.
         /// </summary>
         private void OnObtenerDatosXMLOperationCompleted(object arg) {
-            if ((this.dl != null)) {
+            if ((this.ObtenerDatosXMLCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dl(this, new ObtenerDatosXMLCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerDatosXMLCompleted(this, new ObtenerDatosXMLCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -390,9 +390,9 @@ namespace WebAdmin {
         /// A null this.dm drops the value and any error without notice.
         /// </summary>
         private void OnObtenerValorFOperationCompleted(object arg) {
-            if ((this.dm != null)) {
+            if ((this.ObtenerValorFCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dm(this, new ObtenerValorFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerValorFCompleted(this, new ObtenerValorFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -441,9 +441,9 @@ namespace WebAdmin {
         /// A null this.dn drops the command result and any error without notice.
         /// </summary>
         private void OnEjecutarFOperationCompleted(object arg) {
-            if ((this.dn != null)) {
+            if ((this.EjecutarFCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dn(this, new EjecutarFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.EjecutarFCompleted(this, new EjecutarFCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -503,9 +503,9 @@ namespace WebAdmin {
         /// A null this.dp drops the result and any error without notice.
         /// </summary>
         private void OnListadoDeExistenciasEnFechaOperationCompleted(object arg) {
-            if ((this.dp != null)) {
+            if ((this.ListadoDeExistenciasEnFechaCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dp(this, new ListadoDeExistenciasEnFechaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ListadoDeExistenciasEnFechaCompleted(this, new ListadoDeExistenciasEnFechaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -600,9 +600,9 @@ namespace WebAdmin {
         /// A null this.dq drops the result, including the flag and sMensajeError, without notice.
         /// </summary>
         private void OnInsertarLineaInventarioOperationCompleted(object arg) {
-            if ((this.dq != null)) {
+            if ((this.InsertarLineaInventarioCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.dq(this, new InsertarLineaInventarioCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertarLineaInventarioCompleted(this, new InsertarLineaInventarioCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         

@@ -237,14 +237,14 @@ namespace WebAdmin {
         private void OnUpdateCliente2OperationCompleted(object arg) {
             // When ej is null the result is dropped. Any error from the call is then lost without
             // a trace, because it is carried only inside the event args.
-            if ((this.ej != null)) {
+            if ((this.UpdateCliente2Completed != null)) {
                 // The cast is valid because the base protocol passes InvokeCompletedEventArgs to
                 // every SendOrPostCallback registered through InvokeAsync.
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // Results, Error, Cancelled and UserState are passed on as they are. If Error is
                 // set, reading the result from the args throws, so handlers should check Error
                 // first.
-                this.ej(this, new UpdateCliente2CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.UpdateCliente2Completed(this, new UpdateCliente2CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -419,11 +419,11 @@ namespace WebAdmin {
         private void OnInsertClienteOperationCompleted(object arg) {
             // Nothing is raised when ek is null. The outcome, including any error, is then
             // discarded.
-            if ((this.ek != null)) {
+            if ((this.InsertClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // Handlers must check Error and Cancelled before reading the result, because
                 // reading the result of a failed call throws.
-                this.ek(this, new InsertClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertClienteCompleted(this, new InsertClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         

@@ -40,7 +40,7 @@ namespace WebAdmin {
         
         private System.Threading.SendOrPostCallback InsertOrderXMLPSOperationCompleted;
         
-        private GarsadexCredencialesUsuario garsadexCredencialesUsuarioValueField;
+        private VgeCredencialesUsuario garsadexCredencialesUsuarioValueField;
         
         private System.Threading.SendOrPostCallback AltaInventarioFisicoOperationCompleted;
         

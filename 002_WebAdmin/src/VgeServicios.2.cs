@@ -55,11 +55,11 @@ namespace WebAdmin {
         /// </summary>
         private void OnCargarReciboOperationCompleted(object arg) {
             // If eu is null, the completion is discarded, and that includes any error it carries.
-            if ((this.eu != null)) {
+            if ((this.CargarReciboCompleted != null)) {
                 // InvokeAsync always hands this callback an InvokeCompletedEventArgs, so the cast
                 // matches what is passed in.
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.eu(this, new CargarReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CargarReciboCompleted(this, new CargarReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -198,9 +198,9 @@ namespace WebAdmin {
         
         private void OnInsertReciboOperationCompleted(object arg) {
             // If ev is null, the outcome of the insert is discarded, including any error.
-            if ((this.ev != null)) {
+            if ((this.InsertReciboCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ev(this, new InsertReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertReciboCompleted(this, new InsertReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -257,9 +257,9 @@ namespace WebAdmin {
         
         private void OnUpdateReciboOperationCompleted(object arg) {
             // If ew is null, the completion and any error in it are discarded.
-            if ((this.ew != null)) {
+            if ((this.UpdateReciboCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ew(this, new UpdateReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.UpdateReciboCompleted(this, new UpdateReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -336,9 +336,9 @@ namespace WebAdmin {
         
         private void OnInsertAlbaranTraspasoOperationCompleted(object arg) {
             // If ex is null, the completion and any error are discarded.
-            if ((this.ex != null)) {
+            if ((this.InsertAlbaranTraspasoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ex(this, new InsertAlbaranTraspasoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertAlbaranTraspasoCompleted(this, new InsertAlbaranTraspasoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -401,9 +401,9 @@ namespace WebAdmin {
         
         private void OnCancelarAlbaranTraspasoOperationCompleted(object arg) {
             // If ey is null, the completion and any error are discarded.
-            if ((this.ey != null)) {
+            if ((this.CancelarAlbaranTraspasoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ey(this, new CancelarAlbaranTraspasoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CancelarAlbaranTraspasoCompleted(this, new CancelarAlbaranTraspasoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -458,9 +458,9 @@ namespace WebAdmin {
         
         private void OnCargarAlbaranClienteOperationCompleted(object arg) {
             // If ez is null, the loaded DataSet and any error are discarded.
-            if ((this.ez != null)) {
+            if ((this.CargarAlbaranClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ez(this, new CargarAlbaranClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CargarAlbaranClienteCompleted(this, new CargarAlbaranClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -529,9 +529,9 @@ namespace WebAdmin {
         
         private void OnInsertAlbaranClienteOperationCompleted(object arg) {
             // If fa is null, the insert result and any error are discarded.
-            if ((this.fa != null)) {
+            if ((this.InsertAlbaranClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fa(this, new InsertAlbaranClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertAlbaranClienteCompleted(this, new InsertAlbaranClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -582,9 +582,9 @@ namespace WebAdmin {
         
         private void OnCargarFacturaClienteOperationCompleted(object arg) {
             // If fb is null, the loaded invoice and any error are discarded.
-            if ((this.fb != null)) {
+            if ((this.CargarFacturaClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fb(this, new CargarFacturaClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CargarFacturaClienteCompleted(this, new CargarFacturaClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         

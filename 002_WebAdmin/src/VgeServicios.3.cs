@@ -68,11 +68,11 @@ namespace WebAdmin {
         /// values.
         /// </summary>
         private void OnInsertFacturaClienteOperationCompleted(object arg) {
-            if ((this.fc != null)) {
+            if ((this.InsertFacturaClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // Error, Cancelled and UserState are handed on unchanged, so a failed call still
                 // reaches this point and is reported through the arguments.
-                this.fc(this, new InsertFacturaClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertFacturaClienteCompleted(this, new InsertFacturaClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -136,9 +136,9 @@ namespace WebAdmin {
         /// 0.
         /// </summary>
         private void OnCargarPedidoClienteOperationCompleted(object arg) {
-            if ((this.fd != null)) {
+            if ((this.CargarPedidoClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fd(this, new CargarPedidoClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CargarPedidoClienteCompleted(this, new CargarPedidoClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -215,9 +215,9 @@ namespace WebAdmin {
         /// table.
         /// </summary>
         private void OnInsertPedidoClienteOperationCompleted(object arg) {
-            if ((this.fe != null)) {
+            if ((this.InsertPedidoClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fe(this, new InsertPedidoClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertPedidoClienteCompleted(this, new InsertPedidoClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -409,9 +409,9 @@ namespace WebAdmin {
         /// the message.
         /// </summary>
         private void OnEliminarPedidoOperationCompleted(object arg) {
-            if ((this.ff != null)) {
+            if ((this.EliminarPedidoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ff(this, new EliminarPedidoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.EliminarPedidoCompleted(this, new EliminarPedidoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -550,9 +550,9 @@ namespace WebAdmin {
         /// The results layout is the same as in EndActualizarPedido: the bool, then the message.
         /// </summary>
         private void OnActualizarPedidoOperationCompleted(object arg) {
-            if ((this.fg != null)) {
+            if ((this.ActualizarPedidoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fg(this, new ActualizarPedidoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ActualizarPedidoCompleted(this, new ActualizarPedidoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -618,9 +618,9 @@ namespace WebAdmin {
         /// The results layout is the same as in EndActualizarCabeceraPedido.
         /// </summary>
         private void OnActualizarCabeceraPedidoOperationCompleted(object arg) {
-            if ((this.fh != null)) {
+            if ((this.ActualizarCabeceraPedidoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fh(this, new ActualizarCabeceraPedidoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ActualizarCabeceraPedidoCompleted(this, new ActualizarCabeceraPedidoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -679,9 +679,9 @@ namespace WebAdmin {
         /// The DataSet is at index 0 of the results, the same as in EndCargarPresupuesto.
         /// </summary>
         private void OnCargarPresupuestoOperationCompleted(object arg) {
-            if ((this.fi != null)) {
+            if ((this.CargarPresupuestoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fi(this, new CargarPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.CargarPresupuestoCompleted(this, new CargarPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -746,9 +746,9 @@ namespace WebAdmin {
         /// The results layout is the same as in EndInsertPresupuesto: bool, number, message.
         /// </summary>
         private void OnInsertPresupuestoOperationCompleted(object arg) {
-            if ((this.fj != null)) {
+            if ((this.InsertPresupuestoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fj(this, new InsertPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertPresupuestoCompleted(this, new InsertPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
     }

@@ -36,9 +36,9 @@ namespace WebAdmin {
         }
 
         private void OnSaldoOperationCompleted(object arg) {
-            if ((this.en != null)) {
+            if ((this.SaldoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.en(this, new SaldoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.SaldoCompleted(this, new SaldoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -92,9 +92,9 @@ namespace WebAdmin {
         }
 
         private void OnNumeroFilasArticulosOperationCompleted(object arg) {
-            if ((this.eo != null)) {
+            if ((this.NumeroFilasArticulosCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.eo(this, new NumeroFilasArticulosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.NumeroFilasArticulosCompleted(this, new NumeroFilasArticulosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -143,9 +143,9 @@ namespace WebAdmin {
         }
 
         private void OnConsultaStocksOperationCompleted(object arg) {
-            if ((this.ep != null)) {
+            if ((this.ConsultaStocksCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.ep(this, new ConsultaStocksCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ConsultaStocksCompleted(this, new ConsultaStocksCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -194,9 +194,9 @@ namespace WebAdmin {
         }
 
         private void OnUpdateIPOperationCompleted(object arg) {
-            if ((this.eq != null)) {
+            if ((this.UpdateIPCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.eq(this, new UpdateIPCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.UpdateIPCompleted(this, new UpdateIPCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -242,9 +242,9 @@ namespace WebAdmin {
         }
 
         private void OnObtenerIPOperationCompleted(object arg) {
-            if ((this.er != null)) {
+            if ((this.ObtenerIPCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.er(this, new ObtenerIPCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ObtenerIPCompleted(this, new ObtenerIPCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -414,9 +414,9 @@ namespace WebAdmin {
         }
 
         private void OnInsertTesoreriaOperationCompleted(object arg) {
-            if ((this.es != null)) {
+            if ((this.InsertTesoreriaCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.es(this, new InsertTesoreriaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertTesoreriaCompleted(this, new InsertTesoreriaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 
@@ -505,9 +505,9 @@ namespace WebAdmin {
         }
 
         private void OnInsertMovClienteOperationCompleted(object arg) {
-            if ((this.et != null)) {
+            if ((this.InsertMovClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.et(this, new InsertMovClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.InsertMovClienteCompleted(this, new InsertMovClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 

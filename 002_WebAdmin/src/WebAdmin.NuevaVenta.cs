@@ -82,11 +82,11 @@ namespace WebAdmin {
         private void OnActualizarCabeceraPresupuestoOperationCompleted(object arg) {
             // When no handler is attached, the result, including any error, is dropped without a
             // trace.
-            if ((this.fk != null)) {
+            if ((this.ActualizarCabeceraPresupuestoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 // Results keeps the same layout as the synchronous call: index 0 is the bool and
                 // index 1 is the message. Error is set instead when the call failed.
-                this.fk(this, new ActualizarCabeceraPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ActualizarCabeceraPresupuestoCompleted(this, new ActualizarCabeceraPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -158,9 +158,9 @@ namespace WebAdmin {
         /// </summary>
         private void OnEliminarPresupuestoOperationCompleted(object arg) {
             // With no handler attached, the outcome and any error are discarded.
-            if ((this.fl != null)) {
+            if ((this.EliminarPresupuestoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fl(this, new EliminarPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.EliminarPresupuestoCompleted(this, new EliminarPresupuestoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
         
@@ -390,9 +390,9 @@ namespace WebAdmin {
         private void OnProcesoCobrarOnline1OperationCompleted(object arg) {
             // With no handler attached, the document number and the table to print from an async
             // call are lost.
-            if ((this.fm != null)) {
+            if ((this.ProcesoCobrarOnline1Completed != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
-                this.fm(this, new ProcesoCobrarOnline1CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
+                this.ProcesoCobrarOnline1Completed(this, new ProcesoCobrarOnline1CompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
             }
         }
 

@@ -34,7 +34,7 @@ namespace SqlServerStandIn
     partial class Engine : IDisposable
     {
         readonly Server server;
-        static readonly bool Trace = Environment.GetEnvironmentVariable("SQLSTANDIN_TRACE") == "1";
+        static readonly bool Trace = !string.IsNullOrEmpty(Environment.GetEnvironmentVariable("SQLSTANDIN_TRACE"));
         SqliteConnection conn;
         SqliteTransaction tx;
         public string Database;
@@ -56,6 +56,9 @@ namespace SqlServerStandIn
 
         public bool InTransaction { get { return tx != null; } }
 
+        /// <summary>A pooled connection taken again starts without the SET options of its last user.</summary>
+        public void ResetOptions() { fmtOnly = false; browse = false; }
+
         public void Use(string db)
         {
             string path = server.PathOf(db);
@@ -72,9 +75,11 @@ namespace SqlServerStandIn
             TSqlTranslator.RegisterFunctions();
             var c = new SqliteConnection("Data Source=" + path + ";Version=3;");
             c.Open();
-            // WAL: readers of one database do not wait for another session's writer
-            Run(c, "PRAGMA busy_timeout=30000; PRAGMA journal_mode=WAL; PRAGMA foreign_keys=ON;");
+            Run(c, "PRAGMA busy_timeout=30000; PRAGMA foreign_keys=ON;");
             Run(c, "ATTACH DATABASE ':memory:' AS sys; ATTACH DATABASE ':memory:' AS master;");
+            // master's numbers table (type 'P'), which callers also read to try a connection
+            Run(c, "CREATE TABLE master.spt_values (name TEXT, number INT, type TEXT, low INT, high INT, status INT); " +
+                   "WITH RECURSIVE n(i) AS (SELECT 0 UNION ALL SELECT i + 1 FROM n WHERE i < 2047) INSERT INTO master.spt_values SELECT NULL, i, 'P', NULL, NULL, 0 FROM n;");
             Run(c, ServerSchemaViews());
             return c;
         }

@@ -4,8 +4,10 @@
 //
 //   mono SqlServer.exe <port> <data folder> <user> <password> [<database> <script.sql>]
 //
+// <port> may be written <loopback address>:<port> (e.g. 127.0.0.5:1433) to listen on another
+// loopback address than 127.0.0.1.
 // With a database and a T-SQL script, the database is made anew from the script (batches split at
-// GO lines) before the server starts listening. "listening on 127.0.0.1:<port>" is printed once it
+// GO lines) before the server starts listening. "listening on <address>:<port>" is printed once it
 // accepts connections.
 using System;
 using System.Collections.Generic;
@@ -48,13 +50,20 @@ namespace SqlServerStandIn
         public string DataFolder, User, Password;
         readonly object logLock = new object();
 
-        public void Log(string s) { lock (logLock) Console.Error.WriteLine(s); }
+        /// <summary>To stderr, or to the file SQLSTANDIN_TRACE names (when it is not "1").</summary>
+        public void Log(string s)
+        {
+            string f = Environment.GetEnvironmentVariable("SQLSTANDIN_TRACE");
+            lock (logLock)
+                if (!string.IsNullOrEmpty(f) && f != "1") File.AppendAllText(f, s + Environment.NewLine);
+                else Console.Error.WriteLine(s);
+        }
 
         public static int Main(string[] args)
         {
             if (args.Length < 4)
             {
-                Console.Error.WriteLine("usage: SqlServer.exe <port> <data folder> <user> <password> [<database> <script.sql>]");
+                Console.Error.WriteLine("usage: SqlServer.exe [<loopback address>:]<port> <data folder> <user> <password> [<database> <script.sql>]");
                 return 2;
             }
             var s = new Server { DataFolder = Path.GetFullPath(args[1]), User = args[2], Password = args[3] };
@@ -65,11 +74,20 @@ namespace SqlServerStandIn
                 string err = s.RunScript(args[4], File.ReadAllText(args[5]));
                 if (err != null) { Console.Error.WriteLine(err); return 1; }
             }
-            var listener = new TcpListener(IPAddress.Loopback, int.Parse(args[0]));
-            // a port whose last connections still wait out TIME_WAIT can be taken again at once
-            listener.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
+            // "<port>" listens on 127.0.0.1; "<loopback address>:<port>" (127.x.x.x) lets a test take port 1433 of
+            // an address of its own while another server holds 127.0.0.1:1433
+            var address = IPAddress.Loopback;
+            string port = args[0];
+            int colon = port.LastIndexOf(':');
+            if (colon > 0)
+            {
+                address = IPAddress.Parse(port.Substring(0, colon));
+                port = port.Substring(colon + 1);
+                if (!IPAddress.IsLoopback(address)) { Console.Error.WriteLine("only loopback addresses are served"); return 2; }
+            }
+            var listener = new TcpListener(address, int.Parse(port));
             listener.Start();
-            Console.WriteLine("listening on 127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port);
+            Console.WriteLine("listening on " + address + ":" + ((IPEndPoint)listener.LocalEndpoint).Port);
             Console.Out.Flush();
             while (true)
             {
@@ -147,7 +165,7 @@ namespace SqlServerStandIn
         public void DropDatabaseFiles(string db)
         {
             db = NameOf(db);
-            foreach (var ext in new[] { ".mdf", ".mdf-wal", ".mdf-shm", ".link", ".detached" })
+            foreach (var ext in new[] { ".mdf", ".link", ".detached" })
             {
                 string f = Path.Combine(DataFolder, db + ext);
                 if (File.Exists(f)) File.Delete(f);

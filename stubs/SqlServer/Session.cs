@@ -33,9 +33,23 @@ namespace SqlServerStandIn
                         {
                             case 0x12: PreLogin(); break;
                             case 0x10: if (!Login(m.Data)) return; break;
-                            case 0x01: Batch(m); break;
-                            case 0x03: Rpc(m); break;
-                            case 0x0E: Transaction(m); break;
+                            case 0x01: case 0x03: case 0x0E:
+                                try
+                                {
+                                    if (m.Type == 0x01) Batch(m);
+                                    else if (m.Type == 0x03) Rpc(m);
+                                    else Transaction(m);
+                                }
+                                catch (Exception ex) when (!(ex is IOException) && !(ex is SocketException))
+                                {
+                                    // a request this stand-in cannot take is answered as an error, and the session goes on
+                                    server.Log("request: " + ex);
+                                    var t = new TokenWriter();
+                                    t.Message(true, 50000, 1, 16, ex.Message);
+                                    t.Done(0xFD, 0x02, 0, 0); t.Flush();
+                                    tds.Send(4, t.ToArray());
+                                }
+                                break;
                             case 0x06:
                                 {
                                     var t = new TokenWriter(); t.Done(0xFD, 0x20, 0, 0); t.Flush(); tds.Send(4, t.ToArray());
@@ -133,6 +147,7 @@ namespace SqlServerStandIn
         {
             if ((m.Status & 0x08) == 0 && (m.Status & 0x10) == 0) return;
             if (engine.InTransaction) engine.Rollback();
+            engine.ResetOptions();
             if (!string.Equals(engine.Database, loginDatabase, StringComparison.OrdinalIgnoreCase))
             {
                 string old = engine.Database;

@@ -75,6 +75,17 @@ namespace TSql
                 }
                 if (parts.Count < 3) continue;
                 Func<int, string> name = p => p < 0 ? "" : t[p].Name;
+                TSqlToken column = null;
+                if (parts.Count == 4)
+                {
+                    // db.schema.table.column (the schema is dbo, sys or left out) rather than server.db.schema.table
+                    string second = name(parts[1]);
+                    if (second == "" || second.Equals("dbo", StringComparison.OrdinalIgnoreCase) || second.Equals("sys", StringComparison.OrdinalIgnoreCase))
+                    {
+                        column = t[parts[3]];
+                        parts.RemoveAt(3);
+                    }
+                }
                 int last = parts[parts.Count - 1];
                 string obj = name(last);
                 string schema = name(parts[parts.Count - 2]);
@@ -92,7 +103,9 @@ namespace TSql
                 }
                 else
                     repl = t[last];
-                t.RemoveRange(i, last - i + 1);
+                int end = last;
+                if (column != null) { end = Next(t, Next(t, last)); repl = W(repl.Text + "." + column.Text); }
+                t.RemoveRange(i, end - i + 1);
                 t.Insert(i, repl);
             }
         }

@@ -12,8 +12,9 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The SQL Server stand-in (stubs/SqlServer), started for these tests on a temp data folder. It listens
-''' on 1433 because 019's ORIGEN argument names the server without a port.
+''' The SQL Server stand-in (stubs/SqlServer), started for these tests on a temp data folder. 019's ORIGEN
+''' argument names the server without a port, so it listens on port 1433 of a loopback address of its own
+''' (127.0.0.x), which leaves 127.0.0.1:1433 to any other server.
 ''' </summary>
 Public Class ServidorSqlPrueba
     Implements IDisposable
@@ -21,29 +22,27 @@ Public Class ServidorSqlPrueba
     Public Const Usuario As String = "sa"
     Public ReadOnly Clave As String = "Pw" & Guid.NewGuid().ToString("N").Substring(0, 8)
     Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "sqlsrv" & Guid.NewGuid().ToString("N"))
+    Public Direccion As String
     Private oProceso As Process
 
     Public Sub New()
         Dim sExe As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(ServidorSqlPrueba).Assembly.CodeBase).LocalPath), "SqlServer.exe")
-        Dim psi As New ProcessStartInfo("mono", """" & sExe & """ 1433 """ & Path.Combine(Carpeta, "data") & """ " & Usuario & " " & Clave)
-        psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
-        psi.RedirectStandardError = True
-        Dim sError As String = ""
-        ' Another run may hold the port for a while: try again for up to half a minute.
-        For iIntento As Integer = 1 To 30
+        Dim oAzar As New Random()
+        For iIntento As Integer = 1 To 10
+            Direccion = "127.0.0." & oAzar.Next(2, 250)
+            Dim psi As New ProcessStartInfo("mono", """" & sExe & """ " & Direccion & ":1433 """ & Path.Combine(Carpeta, "data") & """ " & Usuario & " " & Clave)
+            psi.UseShellExecute = False
+            psi.RedirectStandardOutput = True
             oProceso = Process.Start(psi)
             Dim sLinea As String = oProceso.StandardOutput.ReadLine()
             If sLinea IsNot Nothing AndAlso sLinea.StartsWith("listening") Then Return
-            sError = oProceso.StandardError.ReadToEnd()
             oProceso.WaitForExit()
-            Thread.Sleep(1000)
         Next
-        Throw New InvalidOperationException("The SQL Server stand-in did not start (port 1433 busy?): " & sError)
+        Throw New InvalidOperationException("The SQL Server stand-in did not start")
     End Sub
 
     Public Function Conexion(ByVal sBase As String) As String
-        Return "Data Source=127.0.0.1;Initial Catalog=" & sBase & ";User Id=" & Usuario & ";Pwd=" & Clave & ";"
+        Return "Data Source=" & Direccion & ";Initial Catalog=" & sBase & ";User Id=" & Usuario & ";Pwd=" & Clave & ";"
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -126,7 +125,7 @@ Public Class ConversionTests
         ' The copy writes dates in the current culture's text and reads them back as dd/MM/yyyy.
         Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
         Try
-            Dim oAplicacion As New Aplicacion(New String() {"ORIGEN=127.0.0.1," & sBase & "," & ServidorSqlPrueba.Usuario & "," & oServidor.Clave & ";DESTINO=" & sSdf & ",clave"})
+            Dim oAplicacion As New Aplicacion(New String() {"ORIGEN=" & oServidor.Direccion & "," & sBase & "," & ServidorSqlPrueba.Usuario & "," & oServidor.Clave & ";DESTINO=" & sSdf & ",clave"})
         Finally
             Thread.CurrentThread.CurrentCulture = oCultura
             MdfToSdf.CerrarConexiones()
@@ -142,7 +141,7 @@ Public Class ConversionTests
     <Fact>
     Public Sub WrongPasswordIsReportedAsTheLoginError()
         VGSQL.CerrarConexion()
-        BaseDeDatosSQL.Server = "127.0.0.1"
+        BaseDeDatosSQL.Server = oServidor.Direccion
         BaseDeDatosSQL.Database = "master"
         BaseDeDatosSQL.User = ServidorSqlPrueba.Usuario
         BaseDeDatosSQL.Pwd = oServidor.Clave & "x"
