@@ -156,7 +156,7 @@ Public Class WiCPanelButton
         If Not oImgButton Is Nothing Then
             'creo la nueva cadena como si fuera el nuevo boton
             strformat.LineAlignment = StringAlignment.Center
-            strformat.HotkeyPrefix = Drawing.Text.HotkeyPrefix.Show
+            strformat.HotkeyPrefix = System.Drawing.Text.HotkeyPrefix.Show
             ' The text is measured at 10000 pixels wide, so only explicit line breaks add height.
             Dim intTextHeigthn As Double = e.Graphics.MeasureString(Text, Font, 10000, strformat).Height
             rectPanelPictureImage.X = intImagePadding
