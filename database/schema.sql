@@ -204,6 +204,7 @@ CREATE TABLE [AlbaranTraspaso] (
     [Posicion] int IDENTITY(1,1) NOT NULL,
     [Serie] nvarchar(50) NOT NULL,
     [AgenciaDeTransporte] nvarchar(255) NULL,
+    [AlbaranCliente] int NULL,
     [AlbaranCliSerie] nvarchar(255) NULL,
     [BaseImponible1] money NULL,
     [BaseImponible1a] nvarchar(255) NULL,
@@ -2081,8 +2082,6 @@ CREATE TABLE [Mesas] (
     [FechaUltimaModificacion] datetime NULL,
     [Imagen] image NULL,
     [Nombre] nvarchar(255) NULL,
-    [NumeroDeCaja] int NULL,
-    [SeccionId] nvarchar(50) NULL,
     [Visible] bit NULL,
     PRIMARY KEY ([NumeroDeTienda], [Caja], [Salon], [Mesa])
 )
@@ -2235,7 +2234,8 @@ GO
 
 CREATE TABLE [Partes] (
     [Asunto] nvarchar(255) NULL,
-    [CodigoDeCliente] int NULL
+    [CodigoDeCliente] int NULL,
+    [IdParte] int NULL
 )
 GO
 
@@ -2986,6 +2986,7 @@ CREATE TABLE [Recibos] (
     [Importe] money NULL,
     [Importe1] money NULL,
     [Importe2] money NULL,
+    [Impreso] int NULL,
     [Justificante] nvarchar(255) NULL,
     [Nombre] nvarchar(255) NULL,
     [NumeroDeTienda] int NULL,
@@ -2996,6 +2997,7 @@ CREATE TABLE [Recibos] (
     [SerieDocumentoOrigen] nvarchar(50) NULL,
     [Situacion] nvarchar(255) NULL,
     [TipoDocumento] int NULL,
+    [UltimaImpresion] int NULL,
     [Vendedor] int NULL,
     PRIMARY KEY ([NumeroRecibo])
 )
@@ -3893,6 +3895,13 @@ SELECT CodigoDeArticulo, Almacen, SUM(StockReal) AS StkActual FROM Stocks GROUP 
 GO
 CREATE VIEW [vTotalPteRecibir] AS
 SELECT CodigoDeArticulo, Almacen, SUM(CantidadPteRecibir) AS SumaCantidadPteRecibir FROM DetallePedidosProveedor GROUP BY CodigoDeArticulo, Almacen
+GO
+-- Clears the offer fields of the articles and models that are on offer, before the till's
+-- communications service marks the promotions in force again (018 ServicioComunicaciones; its
+-- SQL Server Compact branch in VGSQL.EjecutarProcesoAlmacenado runs the same two statements).
+CREATE PROCEDURE [Vge_EliminarDatosPromocionesEnArticulos] AS
+UPDATE Articulos SET EnOferta = 0, CodigoPromocion = '', TipoPromocion = '' WHERE EnOferta = 1
+UPDATE ArticulosModelo SET EnOferta = 0, CodigoPromocion = '', TipoPromocion = '' WHERE EnOferta = 1
 GO
 
 INSERT INTO Vge_Tablas (Tabla, nivel, Dependencias) VALUES ('AgenciasDeTransporte', 0, NULL)

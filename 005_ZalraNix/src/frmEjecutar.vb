@@ -213,7 +213,7 @@ Public Class frmEjecutar
             End With
             ' The local file is removed only after the upload succeeds. On failure it stays and is
             ' sent again by a later run.
-            If EnviarFicherosFtp(Aplicacion.RutaExportacion, sCodigoEmpresa) Then
+            If EnviarFicherosFtp(Aplicacion.RutaExportacion, Format(lCodigoEmpresa, "000000")) Then
                 If System.IO.File.Exists(Aplicacion.RutaExportacion & sArchivo) Then
                     System.IO.File.Delete(Aplicacion.RutaExportacion & sArchivo)
                 End If

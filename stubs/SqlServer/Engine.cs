@@ -113,7 +113,8 @@ namespace SqlServerStandIn
         }
 
         public void Commit() { if (tx != null) { tx.Commit(); tx.Dispose(); tx = null; } }
-        public void Rollback() { if (tx != null) { tx.Rollback(); tx.Dispose(); tx = null; } }
+        // the catalog tables filled inside the transaction are rolled back with it: fill them again when next read
+        public void Rollback() { if (tx != null) { tx.Rollback(); tx.Dispose(); tx = null; catalogVersion = -1; } }
 
         /// <summary>The @names declared in an sp_executesql parameter list, in order.</summary>
         public static List<string> ParamNames(string decl)
@@ -143,6 +144,9 @@ namespace SqlServerStandIn
             catch (SqlError e) { outs.Add(new Outcome { Error = e }); }
             catch (ReturnSignal) { }
             catch (Exception e) { outs.Add(new Outcome { Error = Map(e) }); }
+            // an error stops the batch before the SET FMTONLY OFF that FillSchema puts at its end: without
+            // this, every later statement of the connection would be passed over
+            if (outs.Any(o => o.Error != null)) ResetOptions();
             return outs;
         }
 
@@ -663,7 +667,7 @@ namespace SqlServerStandIn
                 string name = r.GetName(i) ?? "";
                 if (name.Length > 128 || !Regex.IsMatch(name, @"^[^()'|+*/,=<>\r\n]*$")) name = "";
                 var c = ColumnFor(name, vals, decl[i]);
-                if (rs.Base != null) { c.Identity = rs.Base[i].Identity; c.Key = rs.Base[i].Key; c.BaseTable = rs.Base[i].BaseTable; c.BaseColumn = rs.Base[i].BaseColumn; }
+                if (rs.Base != null) { c.Identity = rs.Base[i].Identity; c.Key = rs.Base[i].Key; c.NotNull = rs.Base[i].NotNull; c.BaseTable = rs.Base[i].BaseTable; c.BaseColumn = rs.Base[i].BaseColumn; }
                 rs.Columns.Add(c);
                 for (int k = 0; k < rs.Rows.Count; k++) rs.Rows[k][i] = Coerce(c, rs.Rows[k][i]);
             }
@@ -683,6 +687,8 @@ namespace SqlServerStandIn
                 c.BaseColumn = x.Table.Columns.Contains("BaseColumnName") && !(x["BaseColumnName"] is DBNull) ? (string)x["BaseColumnName"] : null;
                 c.Key = x.Table.Columns.Contains("IsKey") && x["IsKey"] is bool && (bool)x["IsKey"];
                 c.Identity = x.Table.Columns.Contains("IsAutoIncrement") && x["IsAutoIncrement"] is bool && (bool)x["IsAutoIncrement"];
+                // a NOT NULL column left empty in a new row is left out of SqlCommandBuilder's INSERT, so its default applies
+                c.NotNull = x.Table.Columns.Contains("AllowDBNull") && x["AllowDBNull"] is bool && !(bool)x["AllowDBNull"];
                 if (string.IsNullOrEmpty(c.BaseTable)) c.BaseTable = null;
                 rs.Base.Add(c);
             }

@@ -18,6 +18,7 @@ namespace SqlServerStandIn
         public bool Max;
         public bool Identity;
         public bool Key;
+        public bool NotNull;
         public string BaseTable, BaseColumn;
     }
 
@@ -197,7 +198,7 @@ namespace SqlServerStandIn
                 w.Write(0);
                 ushort flags = 0x0001 | 0x0008;
                 if (c.Identity) flags = 0x0010;
-                else if (c.Key) flags = 0x0008;
+                else if (c.Key || c.NotNull) flags = 0x0008;
                 w.Write(flags);
                 TypeInfo(c);
                 BVarChar(c.Name);

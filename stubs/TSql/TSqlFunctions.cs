@@ -398,6 +398,23 @@ namespace TSql
         }
     }
 
+    /// <summary>PATINDEX('%pattern%', text): 1-based place of the first match of a LIKE pattern (% and _), 0 when none.</summary>
+    [SqliteFunction(Name = "TSQL_PATINDEX", Arguments = 2, FuncType = FunctionType.Scalar)]
+    public class TSqlPatIndexFunction : SqliteFunction
+    {
+        public override object Invoke(object[] args)
+        {
+            if (args[0] is DBNull || args[1] is DBNull) return DBNull.Value;
+            string p = Convert.ToString(args[0], CultureInfo.InvariantCulture);
+            string s = Convert.ToString(args[1], CultureInfo.InvariantCulture);
+            var rx = new System.Text.StringBuilder();
+            foreach (char c in p.Trim('%')) rx.Append(c == '_' ? "." : c == '%' ? ".*?" : System.Text.RegularExpressions.Regex.Escape(c.ToString()));
+            if (!p.EndsWith("%")) rx.Append("$");
+            var m = System.Text.RegularExpressions.Regex.Match(s, (p.StartsWith("%") ? "" : "^") + rx, System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
+            return m.Success ? (long)(m.Index + 1) : 0L;
+        }
+    }
+
     [SqliteFunction(Name = "TSQL_NEWID", Arguments = 0, FuncType = FunctionType.Scalar)]
     public class TSqlNewIdFunction : SqliteFunction
     {

@@ -112,7 +112,8 @@ namespace TSql
 
         static void ObjectFunctions(List<TSqlToken> t, string database)
         {
-            for (int i = 0; i < t.Count; i++)
+            // from the end, so that a call inside another's arguments is rewritten first
+            for (int i = t.Count - 1; i >= 0; i--)
             {
                 if (t[i].Kind != TSqlTokenKind.Word) continue;
                 int open = Next(t, i);
@@ -128,6 +129,21 @@ namespace TSql
                     string arg = Join(t.GetRange(open + 1, cl - open - 1)).Trim();
                     string sub = t[i].Is("OBJECT_NAME") ? "(SELECT name FROM sys.objects WHERE object_id = (" + arg + "))"
                         : "(SELECT dbid FROM master.sysdatabases WHERE name = " + (arg.Length == 0 ? "'" + database.Replace("'", "''") + "'" : "(" + arg + ")") + ")";
+                    t.RemoveRange(i, cl - i + 1);
+                    t.Insert(i, W(sub));
+                }
+                else if (t[i].Is("OBJECTPROPERTY"))
+                {
+                    // OBJECTPROPERTY(id, 'IsTable' | 'IsUserTable' | 'IsView' | 'IsProcedure'): NULL when there is no such object
+                    int cl = Close(t, open);
+                    var args = SplitArgs(t, open + 1, cl);
+                    if (args.Count != 2) continue;
+                    int pr = Next(t, args[1][0] - 1);
+                    if (pr < 0 || t[pr].Kind != TSqlTokenKind.String) continue;
+                    string prop = StringValue(t[pr]).Trim().ToUpperInvariant();
+                    string type = prop == "ISTABLE" || prop == "ISUSERTABLE" ? "U" : prop == "ISVIEW" ? "V" : prop == "ISPROCEDURE" ? "P" : null;
+                    if (type == null) continue;
+                    string sub = "(SELECT CASE WHEN type = '" + type + "' THEN 1 ELSE 0 END FROM sys.objects WHERE object_id = (" + Join(t.GetRange(args[0][0], args[0][1] - args[0][0])).Trim() + "))";
                     t.RemoveRange(i, cl - i + 1);
                     t.Insert(i, W(sub));
                 }

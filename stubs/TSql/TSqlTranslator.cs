@@ -126,6 +126,10 @@ namespace TSql
                 {
                     string two = i + 1 < n ? sql.Substring(i, 2) : "";
                     if (two == "<>" || two == "!=" || two == ">=" || two == "<=" || two == "||" || two == "!<" || two == "!>") i += 2; else i++;
+                    // SQL Server also reads "> =" (and "< =", "! =") with blanks between as one operator
+                    int eq = i;
+                    while ((c == '>' || c == '<' || c == '!') && i == start + 1 && eq < n && (sql[eq] == ' ' || sql[eq] == '\t')) eq++;
+                    if (eq > i && eq < n && sql[eq] == '=') { list.Add(new TSqlToken(TSqlTokenKind.Symbol, c + "=")); i = eq + 1; continue; }
                     list.Add(new TSqlToken(TSqlTokenKind.Symbol, sql.Substring(start, i - start)));
                 }
             }
@@ -259,12 +263,18 @@ namespace TSql
                 t = r;
             }
 
+            // INSERT t (...) -> INSERT INTO t (...)
+            if (t[first].Is("INSERT") && second >= 0 && t[second].IsWordOrQuoted && !t[second].Is("INTO"))
+            { t.Insert(second, new TSqlToken(TSqlTokenKind.Space, " ")); t.Insert(second, new TSqlToken(TSqlTokenKind.Word, "INTO")); }
+
             ReplaceWords(t);
+            NestedJoins(t);
             MarkConcatenation(t);
             RewriteFunctions(t);
             RewriteTop(t);
             first = Next(t, -1);
-            if (t[first].Is("DELETE")) DeleteFrom(t, first);
+            if (t[first].Is("SELECT")) SelectInto(t, first);
+            if (t[first].Is("DELETE")) { DeleteTop(t, first); DeleteFrom(t, first); }
             else if (t[first].Is("UPDATE")) UpdateFrom(t, first);
 
             first = Next(t, -1);
@@ -279,6 +289,7 @@ namespace TSql
         }
 
         static readonly Regex DmyDate = new Regex(@"^\s*(\d{1,2})[/.-](\d{1,2})[/.-](\d{4})(?:\s+(\d{1,2}):(\d{2})(?::(\d{2})(?:[.,:](\d{1,3}))?)?\s*([AaPp][Mm])?)?\s*$");
+        static readonly Regex YmdDate = new Regex(@"^\s*(\d{4})(\d{2})(\d{2})\s+(\d{1,2}):(\d{2})(?::(\d{2}))?\s*$");
         static readonly Regex IsoDate = new Regex(@"^\s*(\d{4})-(\d{1,2})-(\d{1,2})(?:[ T](\d{1,2}):(\d{2})(?::(\d{2})(?:\.(\d{1,7}))?)?)?\s*$");
 
         /// <summary>A date written as 'dd/MM/yyyy [HH:mm[:ss]]' (Spanish day-month order) or 'yyyy-MM-dd[THH:mm:ss]'
@@ -302,6 +313,15 @@ namespace TSql
                 }
                 if (h > 23 || mi > 59 || se > 59) return null;
                 return FormatIso(new DateTime(y, mo, d, h, mi, se, ms));
+            }
+            // 'yyyyMMdd HH:mm[:ss]' (SQL Server's unseparated form, with a time so that it is no code)
+            m = YmdDate.Match(s);
+            if (m.Success)
+            {
+                int y = int.Parse(m.Groups[1].Value), mo = int.Parse(m.Groups[2].Value), d = int.Parse(m.Groups[3].Value);
+                int h = int.Parse(m.Groups[4].Value), mi = int.Parse(m.Groups[5].Value), se = m.Groups[6].Success ? int.Parse(m.Groups[6].Value) : 0;
+                if (y < 1753 || mo < 1 || mo > 12 || d < 1 || d > DateTime.DaysInMonth(y, mo) || h > 23 || mi > 59 || se > 59) return null;
+                return FormatIso(new DateTime(y, mo, d, h, mi, se));
             }
             m = IsoDate.Match(s);
             if (m.Success && (m.Groups[4].Success || s.Contains("T")))
@@ -342,7 +362,7 @@ namespace TSql
             {"CHARINDEX", "TSQL_CHARINDEX"}, {"SUBSTRING", "substr"}, {"YEAR", "TSQL_YEAR"}, {"MONTH", "TSQL_MONTH"},
             {"DAY", "TSQL_DAY"}, {"DATALENGTH", "length"}, {"NEWID", "TSQL_NEWID"}, {"REPLICATE", "TSQL_REPLICATE"},
             {"SPACE", "TSQL_SPACE"}, {"FLOOR", "TSQL_FLOOR"}, {"CEILING", "TSQL_CEILING"}, {"STR", "TSQL_STR"},
-            {"ISNUMERIC", "TSQL_ISNUMERIC"}, {"POWER", "TSQL_POWER"}, {"ASCII", "unicode"},
+            {"ISNUMERIC", "TSQL_ISNUMERIC"}, {"POWER", "TSQL_POWER"}, {"ASCII", "unicode"}, {"PATINDEX", "TSQL_PATINDEX"},
         };
 
         static readonly HashSet<string> TableHints = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
@@ -421,6 +441,12 @@ namespace TSql
                     int pv = Prev(t, i);
                     bool afterDefault = pv >= 0 && t[pv].Is("DEFAULT");
                     t.Insert(i, new TSqlToken(TSqlTokenKind.Word, afterDefault ? "(TSQL_GETDATE())" : "TSQL_GETDATE()"));
+                    continue;
+                }
+                // x COLLATE Latin1_General_CS_AS / Modern_Spanish_CI_AS: SQLite's BINARY or NOCASE
+                if (tok.Is("COLLATE") && nx >= 0 && t[nx].IsWordOrQuoted && !t[nx].Is("NOCASE") && !t[nx].Is("BINARY") && !t[nx].Is("RTRIM"))
+                {
+                    t[nx] = new TSqlToken(TSqlTokenKind.Word, t[nx].Name.IndexOf("_CS", StringComparison.OrdinalIgnoreCase) >= 0 ? "BINARY" : "NOCASE");
                     continue;
                 }
                 if (tok.Is("NONCLUSTERED") || tok.Is("CLUSTERED"))
@@ -656,7 +682,20 @@ namespace TSql
             }
         }
 
-        /// <summary>ALTER TABLE: foreign keys and identity reseeds are dropped (SQLite keeps neither apart from the
+        /// <summary>SELECT list INTO t FROM ... -> CREATE TABLE t AS SELECT list FROM ... (a #temporary table as a TEMP table).</summary>
+        static void SelectInto(List<TSqlToken> t, int sel)
+        {
+            int into = FindTop(t, sel + 1, "INTO", "FROM");
+            if (into < 0 || !t[into].Is("INTO")) return;
+            int name = Next(t, into);
+            if (name < 0 || !t[name].IsWordOrQuoted) return;
+            string table = t[name].Name;
+            bool temp = table.StartsWith("#");
+            t.RemoveRange(into, name - into + 1);
+            t.Insert(sel, new TSqlToken(TSqlTokenKind.Word, "CREATE " + (temp ? "TEMP " : "") + "TABLE " + QuotedToken(table).Text + " AS "));
+        }
+
+        /// <summary>ALTER TABLE: foreign keys, identity reseeds and trigger switches are dropped (SQLite keeps none apart from the
         /// table); ADD of a column stays.</summary>
         static List<TSqlToken> AlterTable(List<TSqlToken> t, int tableKw)
         {
@@ -665,7 +704,7 @@ namespace TSql
             int nm2 = Next(t, name);
             if (nm2 >= 0 && t[nm2].Is(".")) { name = Next(t, nm2); nm2 = Next(t, name); }
             if (nm2 < 0) return t;
-            if (t[nm2].Is("ALTER") || t[nm2].Is("CHECK") || t[nm2].Is("NOCHECK") || t[nm2].Is("WITH")) return null;
+            if (t[nm2].Is("ALTER") || t[nm2].Is("CHECK") || t[nm2].Is("NOCHECK") || t[nm2].Is("WITH") || t[nm2].Is("ENABLE") || t[nm2].Is("DISABLE")) return null;
             if (t[nm2].Is("ADD"))
             {
                 int w = Next(t, nm2);
@@ -710,6 +749,36 @@ namespace TSql
             for (int k = close + 1; k < t.Count; k++)
                 if ((t[k].Is("ON") || t[k].Is("TEXTIMAGE_ON")) && Next(t, k) >= 0 && t[Next(t, k)].Name.Equals("PRIMARY", StringComparison.OrdinalIgnoreCase))
                 { int e = Next(t, k); t.RemoveRange(k, e - k + 1); k--; }
+            // inside the body: a key's ON [PRIMARY] and WITH (index options) go; a table constraint that
+            // follows a column without a comma (as SQL Server allows) gets its comma
+            int depth = 0;
+            for (int k = open + 1; k < close; k++)
+            {
+                if (t[k].Is("(")) { depth++; continue; }
+                if (t[k].Is(")")) { depth--; continue; }
+                if (depth != 0 || t[k].Kind != TSqlTokenKind.Word) continue;
+                int nx = Next(t, k);
+                if (nx < 0 || nx >= close) continue;
+                if (t[k].Is("ON") && t[nx].IsWordOrQuoted && !t[nx].Is("DELETE") && !t[nx].Is("UPDATE"))
+                { t.RemoveRange(k, nx - k + 1); close -= nx - k + 1; k--; continue; }
+                if (t[k].Is("WITH") && t[nx].Is("("))
+                { int c = Close(t, nx); t.RemoveRange(k, c - k + 1); close -= c - k + 1; k--; continue; }
+                int pv = Prev(t, k);
+                if (pv <= open || t[pv].Is(",")) continue;
+                bool tableLevel = false;
+                int w = t[k].Is("CONSTRAINT") ? Next(t, nx) : k;
+                if (w < 0 || w >= close) continue;
+                if (t[w].Is("FOREIGN")) tableLevel = true;
+                else if (t[w].Is("PRIMARY") || t[w].Is("UNIQUE"))
+                {
+                    int a = Next(t, w);
+                    if (a >= 0 && t[a].Is("KEY")) a = Next(t, a);
+                    tableLevel = a >= 0 && a < close && t[a].Is("(");
+                }
+                if (t[k].Is("CONSTRAINT") ? !tableLevel : (!tableLevel || t[pv].Is("CONSTRAINT") || Prev(t, pv) >= 0 && t[Prev(t, pv)].Is("CONSTRAINT"))) continue;
+                t.Insert(k, new TSqlToken(TSqlTokenKind.Symbol, ","));
+                close++; k++;
+            }
 
             var items = SplitArgs(t, open + 1, close);
             string identityCol = null;
@@ -733,7 +802,7 @@ namespace TSql
                     if (t[k].Is("MAX") && Prev(t, k) >= 0 && t[Prev(t, k)].Is("(")) t[k] = new TSqlToken(TSqlTokenKind.Number, "-1");
                 // COLLATE x_CI_.. -> NOCASE
                 for (int k = s; k < e; k++)
-                    if (t[k].Is("COLLATE")) { int c = Next(t, k); if (c >= 0) t[c] = new TSqlToken(TSqlTokenKind.Word, t[c].Text.IndexOf("_CS", StringComparison.OrdinalIgnoreCase) >= 0 ? "BINARY" : "NOCASE"); }
+                    if (t[k].Is("COLLATE")) { int c = Next(t, k); if (c >= 0 && !t[c].Is("BINARY") && !t[c].Is("NOCASE")) t[c] = new TSqlToken(TSqlTokenKind.Word, t[c].Text.IndexOf("_CS", StringComparison.OrdinalIgnoreCase) >= 0 ? "BINARY" : "NOCASE"); }
                 bool isConstraint = t[a].Is("CONSTRAINT") || t[a].Is("PRIMARY") || t[a].Is("UNIQUE") || t[a].Is("FOREIGN") || t[a].Is("CHECK");
                 if (isConstraint)
                 {
@@ -826,11 +895,125 @@ namespace TSql
             return null;
         }
 
+        static readonly HashSet<string> FromEnds = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
+        { "WHERE", "GROUP", "ORDER", "HAVING", "UNION", "EXCEPT", "INTERSECT", "FOR", "OPTION", "SELECT" };
+
+        /// <summary>Nested joins as SQL Server reads them, "A RIGHT JOIN B LEFT JOIN C ON c1 ON c2", get the brackets SQLite
+        /// needs: "A RIGHT JOIN (B LEFT JOIN C ON c1) ON c2". FROM lists without a nested join are left as they are.</summary>
+        static void NestedJoins(List<TSqlToken> t)
+        {
+            for (int i = 0; i < t.Count; i++)
+            {
+                if (!t[i].Is("FROM")) continue;
+                int depth = 0, end = t.Count;
+                for (int k = i + 1; k < t.Count; k++)
+                {
+                    if (t[k].Is("(")) depth++;
+                    else if (t[k].Is(")")) { if (depth == 0) { end = k; break; } depth--; }
+                    else if (depth == 0 && t[k].Kind == TSqlTokenKind.Word && (FromEnds.Contains(t[k].Text) || StatementStarts.Contains(t[k].Text))) { end = k; break; }
+                }
+                var wraps = new List<int[]>();
+                try
+                {
+                    int p = Next(t, i);
+                    while (p >= 0 && p < end)
+                    {
+                        p = JoinedSource(t, p, end, wraps, false);
+                        if (p < end && t[p].Is(",")) p = Next(t, p); else break;
+                    }
+                }
+                catch (FormatException) { continue; }
+                var marks = new List<KeyValuePair<int, string>>();
+                foreach (var w in wraps) { marks.Add(new KeyValuePair<int, string>(w[0], "(")); marks.Add(new KeyValuePair<int, string>(w[1] + 1, ")")); }
+                marks.Sort((a, b) => b.Key.CompareTo(a.Key));
+                foreach (var m in marks) t.Insert(m.Key, new TSqlToken(TSqlTokenKind.Symbol, m.Value));
+            }
+        }
+
+        static bool IsJoinStart(List<TSqlToken> t, int k)
+        {
+            if (k < 0 || k >= t.Count || t[k].Kind != TSqlTokenKind.Word) return false;
+            if (!(t[k].Is("INNER") || t[k].Is("LEFT") || t[k].Is("RIGHT") || t[k].Is("FULL") || t[k].Is("CROSS") || t[k].Is("JOIN"))) return false;
+            return !((t[k].Is("LEFT") || t[k].Is("RIGHT")) && k + 1 < t.Count && t[k + 1].Is("("));
+        }
+
+        /// <summary>A table (or joined tables) from index p; returns the index of the token after it. On the right of a
+        /// join, a table followed straight by another join starts a nested join, which is noted in wraps.</summary>
+        static int JoinedSource(List<TSqlToken> t, int p, int end, List<int[]> wraps, bool right)
+        {
+            int start = p;
+            p = JoinPrimary(t, p, end);
+            if (right && !IsJoinStart(t, p)) return p;
+            bool nested = right;
+            while (p < end && IsJoinStart(t, p))
+            {
+                bool cross = t[p].Is("CROSS");
+                while (p < end && !t[p].Is("JOIN")) { if (t[p].Is("APPLY")) throw new FormatException(); p = NextOr(t, p, end); }
+                p = NextOr(t, p, end);
+                if (cross) { p = JoinPrimary(t, p, end); continue; }
+                p = JoinedSource(t, p, end, wraps, true);
+                if (p >= end || !t[p].Is("ON")) throw new FormatException();
+                // the condition runs to the next join, ON, comma or the end of the FROM list
+                int depth = 0;
+                p = NextOr(t, p, end);
+                while (p < end)
+                {
+                    if (t[p].Is("(")) depth++;
+                    else if (t[p].Is(")")) depth--;
+                    else if (depth == 0 && (IsJoinStart(t, p) || t[p].Is("ON") || t[p].Is(","))) break;
+                    p = NextOr(t, p, end);
+                }
+            }
+            if (nested) wraps.Add(new[] { start, Prev(t, p) });
+            return p;
+        }
+
+        static int NextOr(List<TSqlToken> t, int p, int end)
+        {
+            int n = Next(t, p);
+            return n < 0 || n > end ? end : n;
+        }
+
+        static int JoinPrimary(List<TSqlToken> t, int p, int end)
+        {
+            if (p < 0 || p >= end) throw new FormatException();
+            if (t[p].Is("(")) p = Close(t, p);
+            else
+            {
+                if (!t[p].IsWordOrQuoted) throw new FormatException();
+                while (NextOr(t, p, end) < end && t[NextOr(t, p, end)].Is(".")) p = NextOr(t, NextOr(t, p, end), end);
+                if (NextOr(t, p, end) < end && t[NextOr(t, p, end)].Is("(")) p = Close(t, NextOr(t, p, end));
+            }
+            if (p >= end) throw new FormatException();
+            int n = NextOr(t, p, end);
+            if (n < end && t[n].Is("AS")) n = NextOr(t, n, end);
+            else if (n < end && !(t[n].IsWordOrQuoted && !IsClauseWord(t[n]) && !t[n].Is("HAVING"))) return n;
+            if (n >= end) throw new FormatException();
+            return NextOr(t, n, end);
+        }
+
         static bool IsClauseWord(TSqlToken x)
         {
             foreach (var w in new[] { "ON", "JOIN", "INNER", "LEFT", "RIGHT", "OUTER", "CROSS", "FULL", "WHERE", "GROUP", "ORDER", "SET", "UNION" })
                 if (x.Is(w)) return true;
             return false;
+        }
+
+        /// <summary>DELETE TOP (n) [FROM] t [WHERE w] -> DELETE FROM t WHERE rowid IN (SELECT rowid FROM t [WHERE w] LIMIT n).</summary>
+        static void DeleteTop(List<TSqlToken> t, int del)
+        {
+            int top = Next(t, del);
+            if (top < 0 || !t[top].Is("TOP")) return;
+            int v = Next(t, top);
+            if (v < 0) return;
+            string limit = t[v].Is("(") ? Trimmed(t, v + 1, Close(t, v)) : t[v].Text;
+            int k = Next(t, t[v].Is("(") ? Close(t, v) : v);
+            if (k >= 0 && t[k].Is("FROM")) k = Next(t, k);
+            if (k < 0 || !t[k].IsWordOrQuoted) return;
+            string table = t[k].Text;
+            string rest = Join(t.GetRange(k + 1, t.Count - k - 1)).Trim();
+            t.RemoveRange(del, t.Count - del);
+            t.Add(new TSqlToken(TSqlTokenKind.Word, "DELETE FROM " + table + " WHERE rowid IN (SELECT rowid FROM " + table + (rest.Length > 0 ? " " + rest : "") + " LIMIT " + limit + ")"));
         }
 
         /// <summary>DELETE [FROM] t FROM t JOIN ... WHERE w -> DELETE FROM t WHERE rowid IN (SELECT t.rowid FROM t JOIN ... WHERE w).</summary>

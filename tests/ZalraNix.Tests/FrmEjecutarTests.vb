@@ -55,6 +55,40 @@ Public Class FrmEjecutarTests
     End Sub
 
     <Fact>
+    Public Sub ExportarModoE_EscribeYSubeElDiaYAvanzaLaFechaDeProceso()
+        Dim oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Using sql As New ServidorSql(), ftp As New FtpServidor("vge", "vge")
+            EscribirVgeIni(ftp.Puerto)
+            Dim sDia As String = Now.AddDays(3).ToString("dd/MM/yyyy")
+            sql.Ejecutar("INSERT INTO EmpresaParametros (Seccion, Clave, Valor) VALUES ('Compras', 'ExportacionPedidoCodigoEmpresa', '42')")
+            sql.Ejecutar("INSERT INTO Estadisticas (NumeroDeTienda, FechaFactura) VALUES (42, '" & sDia & " 10:00:00')")
+            sql.Ejecutar("INSERT INTO MovimientosPuntos (NumeroTarjeta, FechaEntrada, Puntos, Serie, TipoDocumento) VALUES ('1234567890123', '" & sDia & " 10:00:00', 25, 'A', 'T')")
+            sql.Ejecutar("INSERT INTO MovimientosPuntos (NumeroTarjeta, FechaEntrada, Puntos, Serie, TipoDocumento) VALUES ('1234567890123', '" & sDia & " 12:00:00', 5, '', 'X')")
+            ZalraNix.Aplicacion.Servidor = sql.Direccion
+            ZalraNix.Aplicacion.BaseDatos = ServidorSql.Base
+            ZalraNix.Aplicacion.Usuario = ServidorSql.Usuario
+            ZalraNix.Aplicacion.Password = sql.Clave
+            ZalraNix.Aplicacion.FechaProceso = ""
+            ZalraNix.Aplicacion.RutaExportacion = Temporal()
+            ZalraNix.Aplicacion.RutaLog = Temporal()
+            ' The program reads and writes its dates as dd/MM/yyyy, as on the Spanish machines it runs on.
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+            Try
+                Using f As New ZalraNix.frmEjecutar
+                    Assert.True(CBool(Llamar(f, "ConectarBD")))
+                    Llamar(f, "Exportar")
+                End Using
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = oCultura
+            End Try
+            Dim d As Date = Date.ParseExact(sDia, "dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture)
+            Dim sSubido As String = Path.Combine(ftp.Carpeta, "ZalraNix", "ID000042" & d.ToString("yyyyMMdd"))
+            Assert.Equal(New String() {"RTJCDATAWARE00000042", "000042" & d.ToString("yyyyMMdd") & "1234567890123000025000005", "PIE000000003"}, File.ReadAllLines(sSubido))
+            Assert.Equal(d, CDate(sql.Valor("SELECT FechaUltimoProceso FROM zEnlaceSABECO")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ValidarFichero_PideCabeceraDatawareYPie()
         Dim sDir As String = Temporal()
         File.WriteAllText(sDir & "TJ1.Dat", "RTJCDATAWARE00000001" & vbCrLf & "011234567890123000250" & vbCrLf & "PIE000000003" & vbCrLf & vbCrLf)
