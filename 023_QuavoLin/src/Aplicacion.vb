@@ -454,18 +454,17 @@ Imports System.IO
     End Sub
 
     ''' <summary>
-    ''' Goes two folders up from the startup path. Example: "C:\App\Server\Bin" gives
-    ''' "C:\App\Logs\VGECC_yyyyMMdd.log". A startup path with no "\" makes Mid receive a negative
-    ''' length and throw.
+    ''' Goes two folders up from the program's folder. Example: "C:\App\Server\Bin" gives
+    ''' "C:\App\Logs\VGECC_yyyyMMdd.log".
     ''' </summary>
     Public Shared Function NombreFicheroLog() As String
-        NombreFicheroLog = Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, "\") - 1)
-        NombreFicheroLog = Mid(NombreFicheroLog, 1, InStrRev(NombreFicheroLog, "\")) & "Logs"
+        NombreFicheroLog = Path.GetDirectoryName(Path.GetDirectoryName(GetType(Aplicacion).Assembly.Location))
+        NombreFicheroLog = Mid(NombreFicheroLog, 1, InStrRev(NombreFicheroLog, Path.DirectorySeparatorChar)) & "Logs"
         If Not Directory.Exists(NombreFicheroLog) Then
             Directory.CreateDirectory(NombreFicheroLog)
         End If
         ' Uses the local date, so the name changes at local midnight.
-        NombreFicheroLog = NombreFicheroLog & "\" & "VGECC_" & Format(Now.Date, "yyyyMMdd") & ".log"
+        NombreFicheroLog = NombreFicheroLog & Path.DirectorySeparatorChar & "VGECC_" & Format(Now.Date, "yyyyMMdd") & ".log"
     End Function
 
     ''' <summary>

@@ -878,7 +878,7 @@ Partial Public Class CCServicio
                 ' CONVERT style 103 reads dd/mm/yyyy, so both range strings must be in that
                 ' day-first form.
                 sSqlMensaje = sSqlMensaje & dttTienda.Rows(0).Item("NumeroDeTienda") & ", 1, 0, 0, CONVERT(Datetime,'" & sFechaDesdeCambiosDePrecios & "',103),CONVERT(Datetime,'" & sFechaHastaCambiosDePrecios & "',103))"
-                ExecuteSQL(sSqlMensaje, Nothing)
+                ExecuteSQL(sSqlMensaje, 0)
             End If
 
         Catch ex As Exception

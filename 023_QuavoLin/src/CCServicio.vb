@@ -17,7 +17,7 @@ Partial Public Class CCServicio
     Private Shared iIntentosGastados As Integer
     Private Shared bNoPuedoConectarme As Boolean
     Private Shared bSincronizarConCentral As Boolean
-    Private Shared oweb As web.GarsadexServicios
+    Private Shared oweb As web.VgeServicios
     Private Shared blnProcesando As Boolean
     Private Shared blnServicio As Boolean 'Esta variable global se usará como semáforo
 
@@ -87,7 +87,14 @@ Partial Public Class CCServicio
             blnServicio = True
             Dim i As Integer
             Dim servicioSQL As ServiceController = Nothing
-            Dim Servicios() As ServiceController = ServiceController.GetServices
+            Dim Servicios() As ServiceController
+            Try
+                Servicios = ServiceController.GetServices
+            Catch ex As NotImplementedException
+                ' Mono has no service list: the server counts as running when it takes a connection.
+                blnServicio = False
+                Return ServidorSQLResponde()
+            End Try
             'Buscamos el servicio de sql...
 
             Dim strServidor As String = oAplicacion.Server

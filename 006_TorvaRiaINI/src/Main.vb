@@ -1,0 +1,9 @@
+Module Main
+    ''' <summary>
+    ''' Opens the settings editor of the synchronisation service.
+    ''' </summary>
+    Public Sub Main()
+        Application.EnableVisualStyles()
+        Application.Run(New Form1)
+    End Sub
+End Module

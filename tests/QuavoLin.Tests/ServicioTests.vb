@@ -1,0 +1,117 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+Imports QuavoLin
+
+''' <summary>
+''' The service as a user runs it: settings written by the settings editor (006), the service
+''' started, its timers' jobs run through the queue against the till's and the central databases.
+''' </summary>
+<Collection("Servidores")>
+Public Class ServicioTests
+    Private ReadOnly oServidores As Servidores
+    Private ReadOnly sXml As String = Path.ChangeExtension(GetType(CCServicio).Assembly.Location, ".xml")
+
+    Public Sub New(ByVal s As Servidores)
+        oServidores = s
+    End Sub
+
+    ''' <summary>Fills the editor's fields and saves them as its Aceptar button does after the connection test.</summary>
+    Private Sub GuardarConEditor(ByVal sServidor As String, ByVal sBase As String, ByVal sUsuario As String, ByVal sClave As String)
+        Dim tForm As Type = GetType(TorvaRia.INI.Form1)
+        tForm.GetField("sSettingsPath", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, sXml)
+        Using f As New TorvaRia.INI.Form1
+            tForm.GetMethod("LoadSettings", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+            f.Controls.Find("cbServidor", True)(0).Text = sServidor
+            f.Controls.Find("cbBases", True)(0).Text = sBase
+            f.Controls.Find("txUsuario", True)(0).Text = sUsuario
+            f.Controls.Find("txPwd", True)(0).Text = sClave
+            tForm.GetMethod("SaveSettings", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+        End Using
+    End Sub
+
+    Private Shared Function Llamar(ByVal sMetodo As String, ByVal o As Object, ParamArray args() As Object) As Object
+        Return GetType(CCServicio).GetMethod(sMetodo, BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance).Invoke(o, args)
+    End Function
+
+    <Fact>
+    Public Sub ElDiarioDeCajaDeLaTiendaLlegaALaCentralConLaSubidaDiaria()
+        For Each iTicket As Integer In {101, 102}
+            Servidores.Ejecutar(Servidores.PuertoTienda, "TIENDA", "INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Concepto, ConceptoId, FormaDePago, CobroOPago, " &
+                "Importe, Situacion, Vendedor, Divisa, Serie, Impreso, Cancelado, ImporteZ, CodigoZ, PosicionCinta, FormatoDocumento, EnviadoACentral, lUnico) " &
+                "VALUES (1, 1, GETDATE(), " & iTicket & ", 'Venta', 'V', 'EFECTIVO', 'C', 12.5, 'N', 1, 'EUR', 'A', 1, 0, 0, 0, " & iTicket & ", 'T', 0, NEWID())")
+        Next
+        GuardarConEditor("127.0.0.1," & Servidores.PuertoTienda, "TIENDA", "sa", "Clave.1")
+
+        Dim oServicio As New CCServicio
+        Llamar("OnStart", oServicio, New Object() {New String() {}})
+        Try
+            ' The daily timer's tick queues the job; the queue timer's tick runs it.
+            Llamar("RelojDiario_Elapsed", Nothing, Nothing, Nothing)
+            Llamar("ProcesaCola", Nothing)
+        Finally
+            Llamar("OnStop", oServicio)
+        End Try
+
+        Dim dtCentral As DataTable = Servidores.Consultar(Servidores.PuertoCentral, "VGE", "SELECT Tienda, Caja, Ticket, Importe FROM DiarioCaja ORDER BY Ticket")
+        Assert.Equal(2, dtCentral.Rows.Count)
+        Assert.Equal(101, CInt(dtCentral.Rows(0)("Ticket")))
+        Assert.Equal(12.5D, CDec(dtCentral.Rows(1)("Importe")))
+        Assert.Equal(0, Servidores.Consultar(Servidores.PuertoTienda, "TIENDA", "SELECT Posicion FROM DiarioCaja WHERE EnviadoACentral=0").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub LaSincronizacionTraeALaTiendaUnaZonaCambiadaEnLaCentral()
+        ' The central sends this store its changes of the varied tables (Zonas among them).
+        Dim dtBits As DataTable = Servidores.Consultar(Servidores.PuertoCentral, "VGE", "SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME='Tiendas' AND DATA_TYPE='bit'")
+        Dim sBits As String = String.Join(", ", dtBits.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Dim sCeros As String = String.Join(", ", dtBits.Rows.Cast(Of DataRow).Select(Function(r) If(r(0).ToString() = "SincronizarTablasVarias", "1", "0")))
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "DELETE FROM Tiendas WHERE NumeroDeTienda=1")
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Tiendas (NumeroDeTienda, " & sBits & ") VALUES (1, " & sCeros & ")")
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Zonas (Zona, NombreZona, FechaUltimaModificacion) VALUES ('NORTE', 'Zona norte', GETDATE())")
+        ' The store last took the central's changes yesterday.
+        Servidores.Ejecutar(Servidores.PuertoTienda, "TIENDA", "UPDATE Tiendas SET FechaUltimaIncorporacion=DATEADD(day, -1, GETDATE()) WHERE NumeroDeTienda=1")
+        GuardarConEditor("127.0.0.1," & Servidores.PuertoTienda, "TIENDA", "sa", "Clave.1")
+
+        Dim oServicio As New CCServicio
+        Llamar("OnStart", oServicio, New Object() {New String() {}})
+        Try
+            Llamar("RelojSincronizar_Elapsed", Nothing, Nothing, Nothing)
+            Llamar("ProcesaCola", Nothing)
+        Finally
+            Llamar("OnStop", oServicio)
+        End Try
+
+        Dim dtZona As DataTable = Servidores.Consultar(Servidores.PuertoTienda, "TIENDA", "SELECT NombreZona FROM Zonas WHERE Zona='NORTE'")
+        Assert.Equal(1, dtZona.Rows.Count)
+        Assert.Equal("Zona norte", dtZona.Rows(0)("NombreZona"))
+    End Sub
+
+    <Fact>
+    Public Sub SinServidorSQLLaColaNoEjecutaNingunTrabajo()
+        GuardarConEditor("127.0.0.1,14799", "TIENDA", "sa", "Clave.1")
+
+        Dim oServicio As New CCServicio
+        Llamar("OnStart", oServicio, New Object() {New String() {}})
+        Try
+            Llamar("RelojDiario_Elapsed", Nothing, Nothing, Nothing)
+            Llamar("ProcesaCola", Nothing)
+            Dim aCola As Queue = GetType(CCServicio).GetField("aCola", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+            Assert.Equal(New Object() {"ProcesaDiario"}, aCola.ToArray())
+        Finally
+            Llamar("OnStop", oServicio)
+        End Try
+        Assert.Contains("No se pudo conectar al servidor: 127.0.0.1,14799", File.ReadAllText(Aplicacion.Filename))
+    End Sub
+
+    <Fact>
+    Public Sub ElServicioLeeLaConfiguracionCompactQueGuardaElEditor()
+        GuardarConEditor("SQL Server Compact", "/datos/tienda.sdf", "", "clave")
+
+        Dim oLeida As Aplicacion = CCServicio.LeerConfiguracion(sXml)
+        Assert.True(oLeida.SqlCompact)
+        Assert.Equal("/datos/tienda.sdf", oLeida.BaseDatos)
+        Assert.Equal("vg", oLeida.Usuario)
+        Assert.Equal(5, oLeida.Reintentos)
+    End Sub
+End Class
