@@ -51,7 +51,7 @@ Public Class Main
                                     ' For a startup folder "C:\VGE\Tpv" this gives
                                     ' "C:\VGE\BackUp\Tpv\". Here sRutaDestino is the folder copied
                                     ' from, and sRutaOrigen is the folder copied to.
-                                    sRutaDestino = Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, "\")) & "BackUp\Tpv\"
+                                    sRutaDestino = Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, Path.DirectorySeparatorChar)) & "BackUp\Tpv\"
                                     sRutaOrigen = Application.StartupPath & "\"
 
                                     Dim aFicheros() As String
@@ -81,16 +81,16 @@ Public Class Main
                                             ' This is read after the copy, so it records the
                                             ' restored executable. Only Major.Minor.Build is kept,
                                             ' e.g. 5.2.310.
-                                            sVersion = System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "SydeRel.Exe").FileMajorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "SydeRel.Exe").FileMinorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "SydeRel.Exe").FileBuildPart.ToString
+                                            sVersion = System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "SydeRel.exe").FileMajorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "SydeRel.exe").FileMinorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "SydeRel.exe").FileBuildPart.ToString
                                         Else
-                                            sVersion = System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "VgeTpvNet.Exe").FileMajorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "VgeTpvNet.Exe").FileMinorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "VgeTpvNet.Exe").FileBuildPart.ToString
+                                            sVersion = System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "VgeTpvNet.exe").FileMajorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "VgeTpvNet.exe").FileMinorPart.ToString & "." & System.Diagnostics.FileVersionInfo.GetVersionInfo(sRutaOrigen & "VgeTpvNet.exe").FileBuildPart.ToString
                                         End If
                                         ConfTpv.WriteString(System.Environment.MachineName, "VersionTpvNet", sVersion)
                                     End If
                                     If aParam(0).ToUpper = "RECUPERARBACKUPSYDEREL" Then
-                                        Process.Start(Application.StartupPath & "\SydeRel.exe")
+                                        Process.Start((Application.StartupPath & "\SydeRel.exe").Replace("\", Path.DirectorySeparatorChar))
                                     Else
-                                        Process.Start(Application.StartupPath & "\VgeTpvNet.exe")
+                                        Process.Start((Application.StartupPath & "\VgeTpvNet.exe").Replace("\", Path.DirectorySeparatorChar))
                                     End If
 
                                 End If
@@ -105,7 +105,7 @@ Public Class Main
                                         ' The tool must exit before its own executable is
                                         ' refreshed from ClientUpdate\Server below. ArchExeLocal
                                         ' is the same path as ArchExe.
-                                        VgeTpvNetProcess = Start(ArchExe, "LIC=" & aParam(1).ToUpper)
+                                        VgeTpvNetProcess = Start(ArchExe.Replace("\", Path.DirectorySeparatorChar), "LIC=" & aParam(1).ToUpper)
                                         VgeTpvNetProcess.WaitForExit()
                                         VgeTpvNetProcess.Close()
                                         ' Copy failures are ignored, and the update still starts.
@@ -139,7 +139,7 @@ Public Class Main
                                         ' are "3,PC1,,D:\VGE". The log line is written before the
                                         ' launch.
                                         EscribirEnLog("Lanzar " & RutaVgeUpdate() & "VgeUpdateNet.exe " & Chr(51) & "," & vServer & ",," & vRuta)
-                                        Process.Start(RutaVgeUpdate() & "VgeUpdateNet.exe", Chr(51) & "," & vServer & ",," & vRuta)
+                                        Process.Start((RutaVgeUpdate() & "VgeUpdateNet.exe").Replace("\", Path.DirectorySeparatorChar), Chr(51) & "," & vServer & ",," & vRuta)
                                     End If
                                 End If
                         End Select
@@ -151,15 +151,15 @@ Public Class Main
             ' With no arguments the tool runs without any, and each till restarts only if its
             ' executable exists. If the tool is missing, neither till is restarted.
             If File.Exists(ArchExe) Then 'Licencia Cerrada - Abierta
-                VgeTpvNetProcess = Start(ArchExe)
+                VgeTpvNetProcess = Start(ArchExe.Replace("\", Path.DirectorySeparatorChar))
                 VgeTpvNetProcess.WaitForExit()
                 VgeTpvNetProcess.Close()
 
                 If File.Exists(Application.StartupPath & "\VgeTpvNet.exe") Then
-                    Process.Start(Application.StartupPath & "\VgeTpvNet.exe")
+                    Process.Start((Application.StartupPath & "\VgeTpvNet.exe").Replace("\", Path.DirectorySeparatorChar))
                 End If
                 If File.Exists(Application.StartupPath & "\SydeRel.exe") Then
-                    Process.Start(Application.StartupPath & "\SydeRel.exe")
+                    Process.Start((Application.StartupPath & "\SydeRel.exe").Replace("\", Path.DirectorySeparatorChar))
                 End If
             End If
         End If
@@ -237,7 +237,7 @@ Public Class Main
         ' Only the local modes fall back, to a "Server\" folder beside the startup folder. A
         ' remote path is returned even when its share is missing.
         If UsoLocal AndAlso Not Directory.Exists("\\" & RutaUpdate & "\VGE\") Then
-            Return Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, "\")) & "Server\"
+            Return Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, Path.DirectorySeparatorChar)) & "Server\"
         Else
             Return "\\" & RutaUpdate & "\VGE\"
         End If
@@ -261,7 +261,7 @@ Public Class Main
 
             For i = 0 To sFilesFolder.Length - 1
                 If File.GetAttributes(sFilesFolder(i)) <> FileAttributes.Directory Then
-                    sTemp = Mid(sFilesFolder(i), InStrRev(sFilesFolder(i), "\") + 1)
+                    sTemp = Mid(sFilesFolder(i), InStrRev(sFilesFolder(i), Path.DirectorySeparatorChar) + 1)
                     ' Database, log, backup, INI, batch and text files are never restored.
                     If Right(sTemp.ToUpper, 4) <> ".MDF" AndAlso Right(sTemp.ToUpper, 4) <> ".LDF" _
                     AndAlso Right(sTemp.ToUpper, 4) <> ".LOG" AndAlso Right(sTemp.ToUpper, 4) <> ".BAK" _
