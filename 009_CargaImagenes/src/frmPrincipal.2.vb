@@ -57,7 +57,7 @@ Partial Public Class frmPrincipal
             sDirPpal = Mid$(sDirPpal, 1, InStrRev(sDirPpal, "\"))
             sIniPath = sDirPpal & "VgeTpvNet.ini"
 
-            If IO.File.Exists(sIniPath.ToUpper) Then
+            If IO.File.Exists(sIniPath) Then
                 oIniFile = New TelviZa.Helpers.IniFileIO(sIniPath)
                 sArgBase = oIniFile.GetString("UltimaEmpresa", "BaseDeDatos", "")
                 sArgServidor = oIniFile.GetString("UltimaEmpresa", "Servidor", "")
@@ -313,7 +313,7 @@ Partial Public Class frmPrincipal
             End If
 
             ' Files are written to the folder in txtDirectorio1, not txtDirectorio.
-            sRutaAuxiliar = sRutaAuxiliar & "\" & sIMG
+            sRutaAuxiliar = IO.Path.Combine(sRutaAuxiliar, sIMG)
             ' The combo text must be exactly one of these patterns, ignoring case. Any other value
             ' saves no file.
             Select Case cboExtension1.Text.ToUpper

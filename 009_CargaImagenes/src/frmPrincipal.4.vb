@@ -319,7 +319,7 @@ Partial Public Class frmPrincipal
                         End If
 
                         If Not hayImagenes Then
-                            lbProceso.ForeColor = Drawing.Color.DarkGreen
+                            lbProceso.ForeColor = System.Drawing.Color.DarkGreen
                             lbProceso.Text = "Proceso completado OK"
                         End If
 
@@ -339,7 +339,7 @@ Partial Public Class frmPrincipal
                     btnCargarDatos.Enabled = True
 
                     If hayImagenes Then
-                        lbProceso.ForeColor = Drawing.Color.Red
+                        lbProceso.ForeColor = System.Drawing.Color.Red
                         lbProceso.Text = "Proceso completado K0"
                     End If
                 Else

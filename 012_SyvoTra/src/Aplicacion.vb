@@ -72,7 +72,7 @@ Public Class Aplicacion
             If intNumeroDeCaja = -1 Then
                 MsgBox("Parámetro Número de Caja incorrecto")
             End If
-            Resolucion = "" & myIni.GetString("Caja", "Resolucion", "")
+            Resolucion = "" & myIni.GetString(Database, "Resolucion", "")
             Seccion = "" & myIni.GetString("UltimaEmpresa", "Seccion", "1")
             Sector = "" & myIni.GetString("UltimaEmpresa", "Sector", SectorBase)
 

@@ -32,7 +32,7 @@ Public Class frmINI
     ''' </summary>
     Private Sub CargarServidoresSQL()
         Dim drTemp As DataRow
-        Dim dtServers As DataTable
+        Dim dtServers As System.Data.DataTable
         Dim strHostServer As String = ""
         Dim strServidor As String
 
@@ -69,7 +69,7 @@ Public Class frmINI
     End Sub
     Private Sub CargarServidoresSQLEmergencia()
         Dim drTemp As DataRow
-        Dim dtServers As DataTable
+        Dim dtServers As System.Data.DataTable
         Dim strHostServer As String = ""
         Dim strServidor As String
 
@@ -100,7 +100,7 @@ Public Class frmINI
     Private Sub CargarBDDSQL()
         If cbServidor.Text = "" Then Exit Sub
 
-        Dim dtTemp As DataTable
+        Dim dtTemp As System.Data.DataTable
         Dim i As Integer
         Dim SQLConexion As SqlConnection
         Dim strSQL As String
@@ -161,10 +161,10 @@ Public Class frmINI
         pnbConectar.Text = Aplicacion.CadenaTraducida("Generico", "Conexion")
 
 
-        pnbSalir.ImageButton = CType(Aplicacion.resImagenes.GetResource("General.Salir.png"), Image)
-        pnbAceptar.ImageButton = CType(Aplicacion.resImagenes.GetResource("General.Aceptar.png"), Image)
-        pnbConectar.Image = CType(Aplicacion.resImagenes.GetResource("General.Emergencia.png"), Image)
-        pnbCabecera.Image = CType(Aplicacion.resImagenes.GetResource("48x48-ConfigurarINI.png"), Image)
+        pnbSalir.ImageButton = CType(Aplicacion.resImagenes.GetResource("General.Salir.png"), System.Drawing.Image)
+        pnbAceptar.ImageButton = CType(Aplicacion.resImagenes.GetResource("General.Aceptar.png"), System.Drawing.Image)
+        pnbConectar.Image = CType(Aplicacion.resImagenes.GetResource("General.Emergencia.png"), System.Drawing.Image)
+        pnbCabecera.Image = CType(Aplicacion.resImagenes.GetResource("48x48-ConfigurarINI.png"), System.Drawing.Image)
         pnbCabecera.Text = Aplicacion.CadenaTraducida(Me.Name, "Cabecera")
         lbServidor.Text = Aplicacion.CadenaTraducida(Me.Name, "Servidor")
         lbBase.Text = Aplicacion.CadenaTraducida(Me.Name, "Base")

@@ -715,7 +715,7 @@ Public Class frmSincronizar
             End If
         Else
             Dim Archivo As String = Application.StartupPath + "\GARSADEXTpvNet.ini"
-            If IO.File.Exists(Archivo.ToUpper) Then
+            If IO.File.Exists(Archivo) Then
                 Dim MyIniFile As New TelviZa.Helpers.IniFileIO(Archivo)
                 ConnectionParams.Database = MyIniFile.GetString("UltimaEmpresa", "BaseDeDatos", "")
                 ConnectionParams.Server = MyIniFile.GetString("UltimaEmpresa", "Servidor", "")

@@ -360,7 +360,7 @@ Public Class EditorTestForm
             Dim strSistema, strIniFile As String
             strSistema = System.Environment.SystemDirectory
             strIniFile = Application.StartupPath & "\VGETpvNet.ini"
-            If (File.Exists(strIniFile.ToUpper())) Then
+            If (File.Exists(strIniFile)) Then
                 Dim FIO As New TelviZa.Helpers.IniFileIO(strIniFile)
                 sArgBase = FIO.GetString("UltimaEmpresa", "BaseDeDatos", "")
                 sArgServidor = FIO.GetString("UltimaEmpresa", "Servidor", "")
@@ -668,7 +668,7 @@ Public Class EditorTestForm
 
 #Region "Acciones de HTML Editor Control"
 
-    Private Sub htmlEditorControl_HtmlException(ByVal sender As Object, ByVal args As Microsoft.ConsultingServices.HtmlEditor.HtmlExceptionEventArgs)
+    Private Sub htmlEditorControl_HtmlException(ByVal sender As Object, ByVal args As Microsoft.ConsultingServices.HtmlEditor.HtmlExceptionEventArgs) Handles htmlEditorControl.HtmlException
         Dim Msg As String = args.Operation
         Dim ExObj As Exception = args.ExceptionObject
         Dim Et As String = ExObj.Message
