@@ -789,6 +789,16 @@ L0:
         End Try
     End Sub
 
+    Public Shared gsFicheroGARSADEXIni As String
+
+    ''' <summary>
+    ''' Fichero de configuración con la lista de empresas ([EMPRESAS]): el ZALDANIX.INI de la aplicación
+    ''' </summary>
+    Public Shared Sub ObtenerGarsadexIni()
+        ObtenerZaldaNixIni()
+        gsFicheroGARSADEXIni = gsFicheroIni
+    End Sub
+
     Public Shared Function RutaRecursoCompartido() As String
         Dim RutaRecursoCompartidoDEL_Servidor As String
         If Right(Application.StartupPath, 1) = "\" Then
@@ -1001,7 +1011,7 @@ L0:
             Else
                 sPath = Application.StartupPath
             End If
-            sPath = sPath & "\VGESECUR.INI"
+            sPath = sPath & "\VgeSecur.ini"
             oIniIO = New IniFileIO(sPath)
 
             If File.Exists(sPath) Then
@@ -1397,7 +1407,7 @@ L0:
         'conectam
         sConnectionBuilder.DataSource = sServidor
         sConnectionBuilder.InitialCatalog = "master"
-        sConnectionBuilder.IntegratedSecurity = True
+        sConnectionBuilder.IntegratedSecurity = False
         sConnectionBuilder.UserID = sUsuario
         sConnectionBuilder.Password = sPass
         tmpConnection = New SqlConnection(sConnectionBuilder.ConnectionString)
@@ -1458,7 +1468,7 @@ L0:
 
                 sConnectionBuilder.DataSource = sServidor
                 sConnectionBuilder.InitialCatalog = "master"
-                sConnectionBuilder.IntegratedSecurity = True
+                sConnectionBuilder.IntegratedSecurity = False
                 sConnectionBuilder.UserID = sUsuario
                 sConnectionBuilder.Password = sPass
                 tmpConnection = New SqlConnection(sConnectionBuilder.ConnectionString)
@@ -1760,7 +1770,7 @@ L0:
 
     End Sub
     Public Shared WSLicencia As New ZaldaNix.NET.wsLicencia.VgeLicencia
-    Public Shared strLicenciaUrl As String = "http://licencias.example/Licencia.asmx"
+    Public Shared strLicenciaUrl As String = "http://127.0.0.1:8080/Licencia.asmx"
 
     Public Shared Sub EnviarMail(Optional ByVal sMailDe As String = "", Optional ByVal sPara As String = "", Optional ByVal sSMTP As String = "", _
             Optional ByVal sSMPTUsuario As String = "", Optional ByVal sSMTPPwd As String = "", Optional ByVal iPuertoSMTP As Integer = 0)
@@ -1807,15 +1817,7 @@ L0:
     End Sub
 
     Public Shared Function Leer_Ini(ByVal Seccion As String, ByVal Llave As String, ByVal FicheroINI As String) As String
-        Dim ret As Long
-        Dim strTemp As String
-
-        strTemp = New String(" "c, 255)
-        ret = GetPrivateProfileStringKey(Seccion, Llave, "", strTemp, Len(strTemp), FicheroINI)
-        If InStr(strTemp, vbNullChar) Then
-            strTemp = Mid$(strTemp, 1, ret)
-        End If
-        Leer_Ini = strTemp
+        Leer_Ini = New IniFileIO(FicheroINI).GetString(Seccion, Llave, "")
     End Function
 
     Public Shared Sub SeleccionarTablasMigrar()

@@ -581,7 +581,7 @@ Public Class Licencia
         SerialDemo = Join(x, "")
     End Function
 
-    Public Shared Function Encriptar(ByVal lngParametro1 As Long, ByVal lngParametro2 As Long) As String
+    Private Shared Function Encriptar(ByVal lngParametro1 As Long, ByVal lngParametro2 As Long) As String
         Dim dblValorBase As Long
         Dim sCadena1 As String
         Dim dblEncriptado As Double

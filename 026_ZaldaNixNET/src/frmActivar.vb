@@ -55,7 +55,7 @@ Public Class frmActivar
 
         ' The activation menu stays enabled only when registration is not yet OK, the license file
         ' exists next to the executable, and this is not a demo version.
-        If tRegistro.Estat = EstatSerialitzacio.RegistreOk OrElse Not System.IO.File.Exists(Application.StartupPath & "\garsadex.lic") OrElse tRegistro.VersioDemo Then
+        If tRegistro.Estat = EstatSerialitzacio.RegistreOk OrElse Not System.IO.File.Exists(Application.StartupPath & "\Vge.lic") OrElse tRegistro.VersioDemo Then
             MDIServer.ActivarToolStripMenuItem.Enabled = 0
         Else
             MDIServer.ActivarToolStripMenuItem.Enabled = 1

@@ -595,9 +595,9 @@ Public Class frmAdministrarAgent
     Private Function InicializarPantalla() As Boolean
         'Comprobacion de ejecución simultanea
         Dim bEnEjecucion As Boolean
-        ' Refuses to queue anything while GarsadexAgentEnEjecucion is "S". Any other value, or a
+        ' Refuses to queue anything while VgeAgentEnEjecucion is "S". Any other value, or a
         ' missing key, lets the run go on.
-        bEnEjecucion = IIf(Aplicacion.oIniIO.GetString("Tareas programadas", "GarsadexAgentEnEjecucion", "N") = "S", True, False)
+        bEnEjecucion = IIf(Aplicacion.oIniIO.GetString("Tareas programadas", "VgeAgentEnEjecucion", "N") = "S", True, False)
         If bEnEjecucion Then
             MsgBox("En estos momentos no se pueden lanzar las tareas, GarsadexAgentNET se encuentra en ejecución.", MsgBoxStyle.Information)
             InicializarPantalla = False
@@ -713,7 +713,7 @@ Public Class frmAdministrarAgent
 
 
             'Presetar usuario 'vg' para logar en la tienda sin necesidad de poner nada en consulta empresas
-            oIniSecur = New IniFileIO(Mid(Aplicacion.gsFicheroIni, 1, InStrRev(Aplicacion.gsFicheroIni, "\")) & "GarsadexSecur.ini")
+            oIniSecur = New IniFileIO(Mid(Aplicacion.gsFicheroIni, 1, InStrRev(Aplicacion.gsFicheroIni, "\")) & "VgeSecur.ini")
             txtUsuario.Text = Aplicacion.Encriptar(oIniSecur.GetString("Seguridad", "IdUsuario", ""), True)
             txtPwd.Text = Aplicacion.Encriptar(oIniSecur.GetString("Seguridad", "Password", ""), True)
 

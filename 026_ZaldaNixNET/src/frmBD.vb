@@ -159,7 +159,7 @@ Public Class frmBD
             ' This keeps the folder of gsFicheroIni including its trailing backslash, e.g.
             ' "C:\App\conf.ini" gives "C:\App\". With no backslash, Mid returns "" and the file
             ' name is used on its own.
-            iniFileIO = New IniFileIO(Mid(gsFicheroIni, 1, InStrRev(gsFicheroIni, "\")) & "GarsadexSecur.ini")
+            iniFileIO = New IniFileIO(Mid(gsFicheroIni, 1, InStrRev(gsFicheroIni, "\")) & "VgeSecur.ini")
             txtUsuario.Text = Encriptar(iniFileIO.GetString("Seguridad", "IdUsuario", ""), True)
             txtPwd.Text = Encriptar(iniFileIO.GetString("Seguridad", "Password", ""), True)
             ' The user from the main ini is used only when the security file gives no user.
@@ -204,7 +204,7 @@ Public Class frmBD
 
     Private Sub ObtenerNombreBasePorDefecto()
         Dim sBase As String = ""
-        Dim sLic As String = oIniIO.GetString("Path aplicación", "Path", Environment.CurrentDirectory) & "\Garsadex.lic"
+        Dim sLic As String = oIniIO.GetString("Path aplicación", "Path", Environment.CurrentDirectory) & "\Vge.lic"
         Dim sCarga As String = ""
         Dim sCarga2() As String = Nothing
 

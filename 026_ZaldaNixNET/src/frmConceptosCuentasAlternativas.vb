@@ -23,7 +23,7 @@ Public Class frmConceptosCuentasAlternativas
     Private Function ConectarBD() As Boolean
         ' Establece la conexión con y abre la base de datos.
         ConectarBD = False
-        Dim fich As New IniFileIO(Mid(gsFicheroIni, 1, InStrRev(gsFicheroIni, "\")) & "GarsadexSecur.ini")
+        Dim fich As New IniFileIO(Mid(gsFicheroIni, 1, InStrRev(gsFicheroIni, "\")) & "VgeSecur.ini")
         If Usuario = "" Then
             Usuario = Encriptar(fich.GetString("Seguridad", "IdUsuario", ""), True)
         End If

@@ -338,7 +338,7 @@ Partial Public Class frmConfigurarEmpresaArchivo
             ' F12 goes through the same path as clicking Aceptar.
             btAceptar.PerformClick()
         ElseIf e.KeyCode = Keys.F1 Then
-            Help(HelpTopicId)
+            Aplicacion.Help(HelpTopicId)
         End If
 
     End Sub

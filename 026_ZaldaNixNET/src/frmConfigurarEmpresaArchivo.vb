@@ -6,6 +6,9 @@ Imports System.Data.SqlClient.SqlDataAdapter
 Partial Public Class frmConfigurarEmpresaArchivo
     Inherits System.Windows.Forms.Form
 
+    Dim strConnectionString As String
+    Dim sSql As String
+
 #Region "Funciones VB"
 
     ''' <summary>

@@ -407,7 +407,7 @@ Public Class frmConfigurarEmpresaCRM
         ElseIf e.KeyCode = Keys.F12 Then
             BtAceptar.PerformClick()
         ElseIf e.KeyCode = Keys.F1 Then
-            Help(HelpTopicId)
+            Aplicacion.Help(HelpTopicId)
         End If
     End Sub
 

@@ -239,7 +239,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
             btAceptar.PerformClick()
         ElseIf e.KeyCode = Keys.F1 Then
             ' Ayuda
-            Help(HelpTopicId)
+            Aplicacion.Help(HelpTopicId)
         End If
 
     End Sub

@@ -321,7 +321,7 @@ Public Class frmConfigurarEmpresaInformes
     End Sub
     Private Sub frmConfigurarEmpresaInformes_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F1 Then
-            Help(HelpTopicId)
+            Aplicacion.Help(HelpTopicId)
         End If
     End Sub
     Private Sub frmConfigurarEmpresaInformes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

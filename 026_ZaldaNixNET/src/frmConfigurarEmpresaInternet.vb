@@ -324,7 +324,7 @@ Public Class frmConfigurarEmpresaInternet
 
     Private Sub frmConfigurarEmpresaInternet_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         ' The topic shown is the one set in Load.
-        If e.KeyCode = Keys.F1 Then Call Help(HelpTopicId)
+        If e.KeyCode = Keys.F1 Then Call Aplicacion.Help(HelpTopicId)
 
     End Sub
 

@@ -329,7 +329,7 @@ Public Class frmControlPresencia
                             If turnoEntrada <> "" Then
                                 tiempoMinutos = fechaEntradaTurno.TimeOfDay
                                 If DateTime.Compare(tiempoMinutos.ToString(), turnoEntrada) > 0 Then
-                                    If Math.Abs(DateDiff(DateInterval.Minute, tiempoMinutos.ToString(), turnoEntrada)) > MargenPuntualidad Then
+                                    If Math.Abs(DateDiff(DateInterval.Minute, CDate(tiempoMinutos.ToString()), CDate(turnoEntrada))) > MargenPuntualidad Then
                                         dr("Impuntualidad") = True
                                         GoTo __VALIDA_IMPUNTUALIDAD
                                     End If
@@ -641,13 +641,13 @@ __VALIDA_IMPUNTUALIDAD:
                     MHorario = CDate(MListaHoras(i))
                     Select Case sTipo
                         Case "E"
-                            If lDiff = -1 OrElse Math.Abs(DateDiff(DateInterval.Minute, Mhora, Split(MListaHoras(i), "-")(0))) < lDiff Then
+                            If lDiff = -1 OrElse Math.Abs(DateDiff(DateInterval.Minute, Mhora, CDate(Split(MListaHoras(i), "-")(0)))) < lDiff Then
                                 sTurnoTipo = Split(MListaHoras(i), "-")(0)
                                 Mtiempo = Split(MListaHoras(i), "-")(0)
                                 lDiff = Math.Abs(DateDiff(DateInterval.Minute, Mhora, Mtiempo))
                             End If
                         Case "S"
-                            If lDiff = -1 OrElse Math.Abs(DateDiff(DateInterval.Minute, Mhora, Split(MListaHoras(i), "-")(1))) < lDiff Then
+                            If lDiff = -1 OrElse Math.Abs(DateDiff(DateInterval.Minute, Mhora, CDate(Split(MListaHoras(i), "-")(1)))) < lDiff Then
                                 sTurnoTipo = Split(MListaHoras(i), "-")(1)
                                 Mtiempo = Split(MListaHoras(i), "-")(1)
                                 lDiff = Math.Abs(DateDiff(DateInterval.Minute, Mhora, Mtiempo))

@@ -159,13 +159,13 @@ Partial Public Class frmEliminarDatos
             If File.Exists(Aplicacion.gsFicheroIni) Then
                 Aplicacion.oIniIO = New IniFileIO(Aplicacion.gsFicheroIni)
 
-                ' Reads GarsadexSecur.ini from the same folder as the main ini file. For example,
-                ' C:\App\Brime.ini becomes C:\App\GarsadexSecur.ini.
-                Dim IniFic As New IniFileIO(Mid(Aplicacion.gsFicheroIni, 1, InStrRev(Aplicacion.gsFicheroIni, "\")) & "GarsadexSecur.ini")
+                ' Reads VgeSecur.ini from the same folder as the main ini file. For example,
+                ' C:\App\Brime.ini becomes C:\App\VgeSecur.ini.
+                Dim IniFic As New IniFileIO(Mid(Aplicacion.gsFicheroIni, 1, InStrRev(Aplicacion.gsFicheroIni, "\")) & "VgeSecur.ini")
                 txtUsuario.Text = Aplicacion.Encriptar(IniFic.GetString("Seguridad", "IdUsuario", ""), True)
                 txtPwd.Text = Aplicacion.Encriptar(IniFic.GetString("Seguridad", "Password", ""), True)
 
-                ' With no user in GarsadexSecur.ini, the user comes from the main ini file. A
+                ' With no user in VgeSecur.ini, the user comes from the main ini file. A
                 ' built-in password is filled in only for user "vg" with an empty password.
                 If txtUsuario.Text = "" Then
                     txtUsuario.Text = Aplicacion.oIniIO.GetString("Seguridad", "Usuario", "vg")
@@ -248,7 +248,7 @@ Partial Public Class frmEliminarDatos
     ''' <summary>
     ''' F12 accepts and Escape cancels, the same as the buttons.
     ''' </summary>
-    Private Sub frmEliminarDatos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmEliminarDatos_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyData
             Case Keys.F12
                 BtAceptar_Click(sender, e)
@@ -257,7 +257,7 @@ Partial Public Class frmEliminarDatos
         End Select
     End Sub
 
-    Private Sub frmEliminarDatos_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmEliminarDatos_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         InicializarValores()
     End Sub
 

@@ -71,7 +71,7 @@ Public Class frmRegistrar
         If RegistrarProducto() = False Then Exit Sub
         '-----------------------------------------------------------------
         Try
-            Dim sFCadena As String = Application.StartupPath & "\garsadex.lic"
+            Dim sFCadena As String = Application.StartupPath & "\Vge.lic"
             Dim OptVarios As System.Windows.Forms.ToolStripMenuItem
             OptVarios = MDIServer.ActivarToolStripMenuItem
             ' The menu is enabled only when the product is not registered, the licence file exists
@@ -118,7 +118,7 @@ Public Class frmRegistrar
         ' The service is queried only for a non-empty serial that differs from the stored one, and
         ' only blank fields are filled, so typed values are kept.
         If txtSerie.Text <> "" AndAlso txtSerie.Text <> tRegistro.NumSerie Then
-            WSLicencia.Url = strLicenciaUrl
+            Aplicacion.WSLicencia.Url = strLicenciaUrl
             txtRegistro.Text = NumeroRegistro()
             ckRegistro.CheckState = CheckState.Unchecked
             ckActivacion.CheckState = CheckState.Unchecked
@@ -126,43 +126,43 @@ Public Class frmRegistrar
             ' If a call fails, the fields filled before it keep their values.
             Try
                 If txtEmpresa.Text = "" Then
-                    txtEmpresa.Text = WSLicencia.Empresa(txtSerie.Text)
+                    txtEmpresa.Text = Aplicacion.WSLicencia.Empresa(txtSerie.Text)
                 End If
                 If txtUsuario.Text = "" Then
-                    txtUsuario.Text = WSLicencia.Usuario(txtSerie.Text)
+                    txtUsuario.Text = Aplicacion.WSLicencia.Usuario(txtSerie.Text)
                 End If
                 If txtDomicilio.Text = "" Then
-                    txtDomicilio.Text = WSLicencia.Domicilio(txtSerie.Text)
+                    txtDomicilio.Text = Aplicacion.WSLicencia.Domicilio(txtSerie.Text)
                 End If
                 If txtCP.Text = "" Then
-                    txtCP.Text = WSLicencia.CodigoPostal(txtSerie.Text)
+                    txtCP.Text = Aplicacion.WSLicencia.CodigoPostal(txtSerie.Text)
                 End If
                 If txtPoblacion.Text = "" Then
-                    txtPoblacion.Text = WSLicencia.Poblacion(txtSerie.Text)
+                    txtPoblacion.Text = Aplicacion.WSLicencia.Poblacion(txtSerie.Text)
                 End If
                 If txtTelf.Text = "" Then
-                    txtTelf.Text = WSLicencia.Telefono(txtSerie.Text)
+                    txtTelf.Text = Aplicacion.WSLicencia.Telefono(txtSerie.Text)
                 End If
                 If txtFax.Text = "" Then
-                    txtFax.Text = WSLicencia.Fax(txtSerie.Text)
+                    txtFax.Text = Aplicacion.WSLicencia.Fax(txtSerie.Text)
                 End If
                 If txtEmail.Text = "" Then
-                    txtEmail.Text = WSLicencia.Email(txtSerie.Text)
+                    txtEmail.Text = Aplicacion.WSLicencia.Email(txtSerie.Text)
                 End If
                 If cbNegocio.Text = "" Then
-                    cbNegocio.Text = WSLicencia.TipoNegocio(txtSerie.Text)
+                    cbNegocio.Text = Aplicacion.WSLicencia.TipoNegocio(txtSerie.Text)
                 End If
                 If txtPersona.Text = "" Then
-                    txtPersona.Text = WSLicencia.PersonaContacto(txtSerie.Text)
+                    txtPersona.Text = Aplicacion.WSLicencia.PersonaContacto(txtSerie.Text)
                 End If
                 If txtCIF.Text = "" Then
-                    txtCIF.Text = WSLicencia.CifDistribuidor(txtSerie.Text)
+                    txtCIF.Text = Aplicacion.WSLicencia.CifDistribuidor(txtSerie.Text)
                 End If
                 If txtDisCliente.Text = "" Then
-                    txtDisCliente.Text = WSLicencia.ClienteDistribuidor(txtSerie.Text)
+                    txtDisCliente.Text = Aplicacion.WSLicencia.ClienteDistribuidor(txtSerie.Text)
                 End If
                 If txtDisContrato.Text = "" Then
-                    txtDisContrato.Text = WSLicencia.ContratoDistribuidor(txtSerie.Text)
+                    txtDisContrato.Text = Aplicacion.WSLicencia.ContratoDistribuidor(txtSerie.Text)
                 End If
             Catch ex As Exception
                 MsgBox("error lic: " & ex.Message)

@@ -295,7 +295,7 @@ Error_trap:
                             .Columns.Insert(I, colGridDataNivel)
                             .Columns(I).Visible = False
                             .Columns(I).ReadOnly = True
-                            .Columns(I).Width = 1
+                            .Columns(I).Width = 5
 
                         Case 4
                             Dim colGridDataLectura As New DataGridViewCheckBoxColumn()
@@ -311,7 +311,7 @@ Error_trap:
                             .Columns.Add(Col.ColumnName, Col.Caption)
                             .Columns(I).Visible = False
                             .Columns(I).ReadOnly = True
-                            .Columns(I).Width = 1
+                            .Columns(I).Width = 5
 
                     End Select
                 Next I
