@@ -585,12 +585,13 @@ CREATE TABLE [Bancos] (
 GO
 
 CREATE TABLE [Cajas] (
-    [NumeroDeCaja] int NOT NULL,
+    [NumeroDeCaja] smallint NOT NULL,
     [NumeroDeTienda] int NOT NULL,
     [ClaveBackoffice] nvarchar(50) NULL,
     [ClienteHabitual] int NULL,
     [FechaUltimaModificacion] datetime NULL,
     [FENVOBEXTerminalId] nvarchar(255) NULL,
+    [FENVOBEXId] nvarchar(255) NULL,
     [IDPinPad] nvarchar(255) NULL,
     [IP] nvarchar(255) NULL,
     [IPFecha] datetime NULL,

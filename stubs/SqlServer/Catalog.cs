@@ -35,7 +35,8 @@ namespace SqlServerStandIn
             "CREATE TABLE sys.foreign_keys (object_id INT, name TEXT COLLATE NOCASE, schema_id INT, parent_object_id INT, referenced_object_id INT, key_index_id INT, type TEXT, delete_referential_action INT, update_referential_action INT, delete_referential_action_desc TEXT, update_referential_action_desc TEXT, is_disabled BIT)",
             "CREATE TABLE sys.foreign_key_columns (constraint_object_id INT, constraint_column_id INT, parent_object_id INT, parent_column_id INT, referenced_object_id INT, referenced_column_id INT)",
             "CREATE TABLE temp.sysobjects (id INT, name TEXT COLLATE NOCASE, xtype TEXT COLLATE NOCASE, type TEXT COLLATE NOCASE, uid INT, parent_obj INT, crdate DATETIME)",
-            "CREATE TABLE temp.syscolumns (id INT, name TEXT COLLATE NOCASE, colid INT, xtype INT, xusertype INT, length INT, prec INT, scale INT, isnullable INT)",
+            // the column types SQL Server gives them (callers read prec with GetInt16)
+            "CREATE TABLE temp.syscolumns (id INT, name TEXT COLLATE NOCASE, colid SMALLINT, xtype TINYINT, xusertype SMALLINT, length SMALLINT, prec SMALLINT, scale INT, isnullable INT)",
             "CREATE TABLE temp.systypes (name TEXT COLLATE NOCASE, xtype INT, xusertype INT, length INT, prec INT, scale INT)",
         };
 

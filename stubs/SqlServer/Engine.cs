@@ -86,7 +86,7 @@ namespace SqlServerStandIn
 
         static string ServerSchemaViews()
         {
-            return TSqlTranslator.SchemaViewsSql("BASE TABLE")
+            return TSqlTranslator.SchemaViewsSql("BASE TABLE", "dbo")
                 .Replace("name NOT LIKE 'sqlite_%'", "name NOT LIKE 'sqlite_%' AND name NOT LIKE '\\_\\_%' ESCAPE '\\'");
         }
 
@@ -135,11 +135,22 @@ namespace SqlServerStandIn
 
         // ------------------------------------------------------------------ batches
 
-        public List<Outcome> ExecuteBatch(string sql, Dictionary<string, object> parameters)
+        /// <summary>Runs a batch; scoped (an sp_executesql call) gives back the session's SET FMTONLY and
+        /// NO_BROWSETABLE when it ends, as SQL Server does for options set inside dynamic SQL: the client puts them
+        /// before a parameterized command's text and sends nothing to undo them.</summary>
+        public List<Outcome> ExecuteBatch(string sql, Dictionary<string, object> parameters, bool scoped = false)
+        {
+            bool fmt = fmtOnly, brw = browse;
+            try { return Batch(sql, parameters); }
+            finally { if (scoped) { fmtOnly = fmt; browse = brw; } }
+        }
+
+        List<Outcome> Batch(string sql, Dictionary<string, object> parameters)
         {
             outs = new List<Outcome>();
             vars = parameters ?? new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
             depth = 0;
+            if (Trace) server.Log("batch> " + sql);
             try { RunBatch(sql); }
             catch (SqlError e) { outs.Add(new Outcome { Error = e }); }
             catch (ReturnSignal) { }
@@ -711,7 +722,8 @@ namespace SqlServerStandIn
                     : baseType == "IMAGE" || baseType.Contains("BINARY") ? SqlType.VarBinary
                     : baseType == "UNIQUEIDENTIFIER" ? SqlType.Guid
                     : baseType == "BIGINT" ? SqlType.BigInt : SqlType.Int;
-                if (c.Type == SqlType.NVarChar) c.Max = true;
+                // only a (MAX), text or undeclared column is long: SqlCommandBuilder takes no long column as a key
+                if (c.Type == SqlType.NVarChar) c.Max = baseType.Contains("TEXT") || !decl.Contains("(") || decl.Contains("-1") || decl.ToUpperInvariant().Contains("MAX");
                 if (c.Type == SqlType.Decimal) DecimalShape(c, decl, vs);
                 return c;
             }

@@ -122,8 +122,11 @@ namespace SqlServerStandIn
         public string NameOf(string db)
         {
             db = Clean(db);
+            // only a database's own files name it (a script or backup of the same name beside them does not)
             foreach (var f in Directory.GetFiles(DataFolder))
             {
+                string ext = Path.GetExtension(f).ToLowerInvariant();
+                if (ext != ".mdf" && ext != ".link") continue;
                 string n = Path.GetFileNameWithoutExtension(f);
                 if (n.Equals(db, StringComparison.OrdinalIgnoreCase)) return n;
             }

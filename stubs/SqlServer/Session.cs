@@ -277,7 +277,7 @@ namespace SqlServerStandIn
                     ps[i].Name = n;
                     vars[n] = ps[i].Value;
                 }
-                outs = engine.ExecuteBatch(sql, vars);
+                outs = engine.ExecuteBatch(sql, vars, true);
                 ps.RemoveRange(0, Math.Min(2, ps.Count));
             }
             else

@@ -177,10 +177,12 @@ namespace SqlServerStandIn
         void RunNested(string sql, Dictionary<string, object> scope)
         {
             var saved = vars;
+            bool fmt = fmtOnly, brw = browse;
             if (scope != null) vars = scope;
             try { RunBatch(sql); }
             catch (ReturnSignal) { }
-            finally { vars = saved; }
+            // SET options set inside a procedure or dynamic SQL end with it
+            finally { vars = saved; fmtOnly = fmt; browse = brw; }
         }
 
         /// <summary>RPC call of a stored procedure with named parameters.</summary>

@@ -27,44 +27,46 @@ namespace TSql
         /// <summary>SQL that makes the INFORMATION_SCHEMA views (as TEMP views, named INFORMATION_SCHEMA_X, which the
         /// translator writes for INFORMATION_SCHEMA.X) on an open SQLite connection. tableType is the TABLE_TYPE
         /// shown for tables ("TABLE" for SQL Server Compact, "BASE TABLE" for SQL Server).</summary>
-        public static string SchemaViewsSql(string tableType)
+        public static string SchemaViewsSql(string tableType, string schema = null)
         {
             string tt = tableType.Replace("'", "''");
+            // the schema shown in TABLE_SCHEMA/CONSTRAINT_SCHEMA: callers join the views on it, so it must not be NULL where the server has one
+            string sc = schema == null ? "NULL" : "'" + schema.Replace("'", "''") + "'";
             const string userTables = "SELECT name FROM main.sqlite_master WHERE type='table' AND name NOT LIKE 'sqlite_%'";
             const string baseType = "lower(trim(CASE WHEN instr(c.type,'(')>0 THEN substr(c.type,1,instr(c.type,'(')-1) ELSE c.type END))";
             string dataType = "CASE " + baseType + " WHEN 'integer' THEN 'int' WHEN '' THEN 'sql_variant' ELSE " + baseType + " END";
             string len = "CASE WHEN instr(c.type,'(')>0 AND " + baseType + " IN ('char','varchar','nchar','nvarchar','binary','varbinary') THEN CAST(substr(c.type,instr(c.type,'(')+1) AS INTEGER) " +
                          "WHEN " + baseType + " IN ('ntext','text','image') THEN 1073741823 ELSE NULL END";
             return
-                "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_TABLES AS SELECT NULL AS TABLE_CATALOG, NULL AS TABLE_SCHEMA, name AS TABLE_NAME, '" + tt + "' AS TABLE_TYPE FROM (" + userTables + ")" +
-                " UNION ALL SELECT NULL, NULL, name, 'VIEW' FROM main.sqlite_master WHERE type='view';\n" +
-                "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_COLUMNS AS SELECT NULL AS TABLE_CATALOG, NULL AS TABLE_SCHEMA, t.name AS TABLE_NAME, c.name AS COLUMN_NAME, c.cid + 1 AS ORDINAL_POSITION," +
+                "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_TABLES AS SELECT NULL AS TABLE_CATALOG, " + sc + " AS TABLE_SCHEMA, name AS TABLE_NAME, '" + tt + "' AS TABLE_TYPE FROM (" + userTables + ")" +
+                " UNION ALL SELECT NULL, " + sc + ", name, 'VIEW' FROM main.sqlite_master WHERE type='view';\n" +
+                "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_COLUMNS AS SELECT NULL AS TABLE_CATALOG, " + sc + " AS TABLE_SCHEMA, t.name AS TABLE_NAME, c.name AS COLUMN_NAME, c.cid + 1 AS ORDINAL_POSITION," +
                 " c.dflt_value AS COLUMN_DEFAULT, CASE WHEN c.\"notnull\" = 1 OR c.pk = 1 AND lower(c.type) = 'integer' THEN 'NO' ELSE 'YES' END AS IS_NULLABLE, " + dataType + " AS DATA_TYPE, " +
                 len + " AS CHARACTER_MAXIMUM_LENGTH, NULL AS NUMERIC_PRECISION, NULL AS NUMERIC_SCALE," +
                 " CASE WHEN c.pk = 1 AND lower(c.type) = 'integer' THEN 1 ELSE NULL END AS AUTOINC_INCREMENT" +
                 " FROM (" + userTables + ") t JOIN pragma_table_info(t.name) c;\n" +
                 "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_INDEXES AS" +
-                " SELECT NULL AS TABLE_CATALOG, NULL AS TABLE_SCHEMA, t.name AS TABLE_NAME, 'PK_' || t.name AS INDEX_NAME, 1 AS PRIMARY_KEY, 1 AS \"UNIQUE\", c.pk AS ORDINAL_POSITION, c.name AS COLUMN_NAME" +
+                " SELECT NULL AS TABLE_CATALOG, " + sc + " AS TABLE_SCHEMA, t.name AS TABLE_NAME, 'PK_' || t.name AS INDEX_NAME, 1 AS PRIMARY_KEY, 1 AS \"UNIQUE\", c.pk AS ORDINAL_POSITION, c.name AS COLUMN_NAME" +
                 " FROM (" + userTables + ") t JOIN pragma_table_info(t.name) c WHERE c.pk > 0" +
-                " UNION ALL SELECT NULL, NULL, t.name, il.name, 0, il.\"unique\", ii.seqno + 1, ii.name" +
+                " UNION ALL SELECT NULL, " + sc + ", t.name, il.name, 0, il.\"unique\", ii.seqno + 1, ii.name" +
                 " FROM (" + userTables + ") t JOIN pragma_index_list(t.name) il JOIN pragma_index_info(il.name) ii WHERE il.origin <> 'pk';\n" +
                 "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_TABLE_CONSTRAINTS AS" +
-                " SELECT NULL AS CONSTRAINT_CATALOG, NULL AS CONSTRAINT_SCHEMA, 'PK_' || t.name AS CONSTRAINT_NAME, NULL AS TABLE_CATALOG, NULL AS TABLE_SCHEMA, t.name AS TABLE_NAME, 'PRIMARY KEY' AS CONSTRAINT_TYPE" +
+                " SELECT NULL AS CONSTRAINT_CATALOG, " + sc + " AS CONSTRAINT_SCHEMA, 'PK_' || t.name AS CONSTRAINT_NAME, NULL AS TABLE_CATALOG, " + sc + " AS TABLE_SCHEMA, t.name AS TABLE_NAME, 'PRIMARY KEY' AS CONSTRAINT_TYPE" +
                 " FROM (" + userTables + ") t WHERE EXISTS (SELECT 1 FROM pragma_table_info(t.name) c WHERE c.pk > 0)" +
-                " UNION ALL SELECT NULL, NULL, il.name, NULL, NULL, t.name, 'UNIQUE' FROM (" + userTables + ") t JOIN pragma_index_list(t.name) il WHERE il.origin = 'u'" +
-                " UNION ALL SELECT NULL, NULL, 'FK_' || t.name || '_' || fk.\"table\" || '_' || fk.id, NULL, NULL, t.name, 'FOREIGN KEY' FROM (" + userTables + ") t JOIN pragma_foreign_key_list(t.name) fk WHERE fk.seq = 0;\n" +
+                " UNION ALL SELECT NULL, " + sc + ", il.name, NULL, " + sc + ", t.name, 'UNIQUE' FROM (" + userTables + ") t JOIN pragma_index_list(t.name) il WHERE il.origin = 'u'" +
+                " UNION ALL SELECT NULL, " + sc + ", 'FK_' || t.name || '_' || fk.\"table\" || '_' || fk.id, NULL, " + sc + ", t.name, 'FOREIGN KEY' FROM (" + userTables + ") t JOIN pragma_foreign_key_list(t.name) fk WHERE fk.seq = 0;\n" +
                 "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_KEY_COLUMN_USAGE AS" +
-                " SELECT NULL AS CONSTRAINT_CATALOG, NULL AS CONSTRAINT_SCHEMA, 'PK_' || t.name AS CONSTRAINT_NAME, NULL AS TABLE_CATALOG, NULL AS TABLE_SCHEMA, t.name AS TABLE_NAME, c.name AS COLUMN_NAME, c.pk AS ORDINAL_POSITION" +
+                " SELECT NULL AS CONSTRAINT_CATALOG, " + sc + " AS CONSTRAINT_SCHEMA, 'PK_' || t.name AS CONSTRAINT_NAME, NULL AS TABLE_CATALOG, " + sc + " AS TABLE_SCHEMA, t.name AS TABLE_NAME, c.name AS COLUMN_NAME, c.pk AS ORDINAL_POSITION" +
                 " FROM (" + userTables + ") t JOIN pragma_table_info(t.name) c WHERE c.pk > 0" +
-                " UNION ALL SELECT NULL, NULL, 'FK_' || t.name || '_' || fk.\"table\" || '_' || fk.id, NULL, NULL, t.name, fk.\"from\", fk.seq + 1 FROM (" + userTables + ") t JOIN pragma_foreign_key_list(t.name) fk;\n" +
+                " UNION ALL SELECT NULL, " + sc + ", 'FK_' || t.name || '_' || fk.\"table\" || '_' || fk.id, NULL, " + sc + ", t.name, fk.\"from\", fk.seq + 1 FROM (" + userTables + ") t JOIN pragma_foreign_key_list(t.name) fk;\n" +
                 "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_REFERENTIAL_CONSTRAINTS AS" +
-                " SELECT NULL AS CONSTRAINT_CATALOG, NULL AS CONSTRAINT_SCHEMA, 'FK_' || t.name || '_' || fk.\"table\" || '_' || fk.id AS CONSTRAINT_NAME, NULL AS UNIQUE_CONSTRAINT_CATALOG, NULL AS UNIQUE_CONSTRAINT_SCHEMA," +
+                " SELECT NULL AS CONSTRAINT_CATALOG, " + sc + " AS CONSTRAINT_SCHEMA, 'FK_' || t.name || '_' || fk.\"table\" || '_' || fk.id AS CONSTRAINT_NAME, NULL AS UNIQUE_CONSTRAINT_CATALOG, " + sc + " AS UNIQUE_CONSTRAINT_SCHEMA," +
                 " 'PK_' || fk.\"table\" AS UNIQUE_CONSTRAINT_NAME, 'SIMPLE' AS MATCH_OPTION, fk.on_update AS UPDATE_RULE, fk.on_delete AS DELETE_RULE, t.name AS CONSTRAINT_TABLE_NAME, fk.\"table\" AS UNIQUE_CONSTRAINT_TABLE_NAME" +
                 " FROM (" + userTables + ") t JOIN pragma_foreign_key_list(t.name) fk WHERE fk.seq = 0;\n" +
                 "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_PROVIDER_TYPES AS SELECT column1 AS TYPE_NAME, column2 AS DATA_TYPE FROM (VALUES" +
                 " ('bigint',20),('binary',128),('bit',11),('datetime',135),('float',5),('image',128),('int',3),('money',6),('nchar',130),('ntext',130),('numeric',131)," +
                 " ('nvarchar',130),('real',4),('smallint',2),('tinyint',17),('uniqueidentifier',72),('varbinary',128));\n" +
-                "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_VIEWS AS SELECT NULL AS TABLE_CATALOG, NULL AS TABLE_SCHEMA, name AS TABLE_NAME, sql AS VIEW_DEFINITION FROM main.sqlite_master WHERE type='view';\n";
+                "CREATE TEMP VIEW IF NOT EXISTS INFORMATION_SCHEMA_VIEWS AS SELECT NULL AS TABLE_CATALOG, " + sc + " AS TABLE_SCHEMA, name AS TABLE_NAME, sql AS VIEW_DEFINITION FROM main.sqlite_master WHERE type='view';\n";
         }
 
         // ------------------------------------------------------------ helpers for the functions
