@@ -1,5 +1,5 @@
 Imports TelviZa.Win.Controls.Utils
-Imports TelviZa.Helpers
+Imports IniFileIO = TelviZa.Helpers.IniFileIO
 
 Public Class Aplicacion
     Public Shared Server As String
@@ -52,7 +52,7 @@ Public Class Aplicacion
     Public Shared oIniIO As IniFileIO
     Public Shared sIdioma As String = ""
 
-    Public Shared owebCredenciales As web.GarsadexCredencialesUsuario
+    Public Shared owebCredenciales As web.VgeCredencialesUsuario
 
     Public Shared oweb As New web.GarsadexServicios()
 

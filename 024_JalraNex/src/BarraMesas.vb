@@ -380,7 +380,7 @@ Public Class BarraMesas
         Dim sWHERECAJAMESA As String
 
         blnVerSoloFoto = Parametros.SeleccionMesa.Formulario.blnVerSoloFoto
-        fntAux = Parametros.SeleccionMesa.Formulario.fntBarraFuente()
+        fntAux = Parametros.SeleccionMesa.Formulario.fntBarraFuente
         intPaddingImagenTexto = Parametros.SeleccionMesa.Formulario.intBarraEspacioImagenTexto
         intBtnDisplaySize = Parametros.SeleccionMesa.Formulario.intBarraMaxAltoBoton
         blnControlFuente = True

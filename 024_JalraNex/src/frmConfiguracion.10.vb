@@ -10,7 +10,6 @@ Imports DevExpress.XtraEditors
 Partial Public Class frmConfiguracion
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Property Seccion() As String
     ''' <summary>
     ''' Deletes configuration rows matching dr's article code and section; dr must hold both
     ''' columns.

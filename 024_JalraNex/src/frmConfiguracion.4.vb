@@ -10,22 +10,6 @@ Imports System.Data.SqlClient
 Partial Public Class frmConfiguracion
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Friend WithEvents DGV As System.Windows.Forms.DataGridView
-    Friend WithEvents Articulos As DevExpress.XtraTab.XtraTabPage
-    Friend WithEvents DGVF As System.Windows.Forms.DataGridView
-
-    Dim dttArticulos As DataTable
-    Private dttFamilias As DataTable
-
-    ''' <summary>
-    ''' When True, both CellValidated handlers return without checking or copying anything.
-    ''' </summary>
-    Private bNoValidar As Boolean
-    ''' <summary>
-    ''' Shared so the Fuentes predicate can read it. It holds the font name last checked by either
-    ''' grid, in any instance of the form.
-    ''' </summary>
-    Private Shared sFuente As String
 
     ''' <summary>
     ''' Parses "name;size;style;style" into a point-size Font for the grid previews.
@@ -169,7 +153,7 @@ Partial Public Class frmConfiguracion
                         ' Single quotes are doubled so a code containing one stays inside the SQL
                         ' literal.
                         Dim sSQL As String = "SELECT CodigoDeFamilia,Descripcion FROM FamiliasDeArticulos WHERE CodigoDeFamilia='" & Replace(s, "'", "''") & "'"
-                        Dim dtt As DataTable = VGSQL.ExecuteSQL2DT(sSQL, False, True)
+                        Dim dtt As System.Data.DataTable = VGSQL.ExecuteSQL2DT(sSQL, False, True)
                         ' A Nothing result and an empty one both mean the family does not exist.
                         If dtt Is Nothing OrElse dtt.Rows.Count = 0 Then
                             DevExpress.XtraEditors.XtraMessageBox.Show("Familia inexistente", Aplicacion.CadenaTraducida("Generico", "msg.Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -277,7 +261,7 @@ Partial Public Class frmConfiguracion
                 Case "CodigoDeArticulo"
                     If Index = -1 Then
                         Dim sSQL As String = "SELECT CodigoDeArticulo,Descripcion FROM Articulos WHERE CodigoDeArticulo='" & Replace(s, "'", "''") & "'"
-                        Dim dtt As DataTable = VGSQL.ExecuteSQL2DT(sSQL, False, True)
+                        Dim dtt As System.Data.DataTable = VGSQL.ExecuteSQL2DT(sSQL, False, True)
                         If dtt Is Nothing OrElse dtt.Rows.Count = 0 Then
                             DevExpress.XtraEditors.XtraMessageBox.Show("Articulo inexistente", Aplicacion.CadenaTraducida("Generico", "msg.Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                             DGV.CancelEdit()

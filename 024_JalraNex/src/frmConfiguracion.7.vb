@@ -53,10 +53,10 @@ Partial Public Class frmConfiguracion
                             ' ToWin32 stores the colour as a COLORREF integer with red in the low
                             ' byte. Pure red (255,0,0) becomes 255, and pure blue (0,0,255)
                             ' becomes 16711680.
-                            Row.Cells("Color").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                            Row.Cells("Color").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                         Next
                         If DGV.SelectedRows.Count = 0 Then
-                            DGV.Rows(DGV.CurrentRow.Index).Cells("Color").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                            DGV.Rows(DGV.CurrentRow.Index).Cells("Color").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                         End If
                         DGV.RefreshEdit()
                     End If
@@ -66,10 +66,10 @@ Partial Public Class frmConfiguracion
                         If DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                         ColorDialog.ShowDialog()
                         For Each Row As DataGridViewRow In DGVF.SelectedRows
-                            Row.Cells("Color").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                            Row.Cells("Color").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                         Next
                         If DGVF.SelectedRows.Count = 0 Then
-                            DGVF.Rows(DGVF.CurrentRow.Index).Cells("Color").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                            DGVF.Rows(DGVF.CurrentRow.Index).Cells("Color").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                         End If
                         DGVF.RefreshEdit()
                     End If
@@ -310,10 +310,10 @@ Partial Public Class frmConfiguracion
                     End If
                     ColorDialog.ShowDialog()
                     For Each Row As DataGridViewRow In DGV.SelectedRows
-                        Row.Cells("ColorFuente").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                        Row.Cells("ColorFuente").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                     Next
                     If DGV.SelectedRows.Count = 0 Then
-                        DGV.Rows(DGV.CurrentRow.Index).Cells("ColorFuente").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                        DGV.Rows(DGV.CurrentRow.Index).Cells("ColorFuente").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                     End If
 
                     DGV.RefreshEdit()
@@ -325,10 +325,10 @@ Partial Public Class frmConfiguracion
                     End If
                     ColorDialog.ShowDialog()
                     For Each Row As DataGridViewRow In DGVF.SelectedRows
-                        Row.Cells("ColorFuente").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                        Row.Cells("ColorFuente").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                     Next
                     If DGVF.SelectedRows.Count = 0 Then
-                        DGVF.Rows(DGVF.CurrentRow.Index).Cells("ColorFuente").Value = Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
+                        DGVF.Rows(DGVF.CurrentRow.Index).Cells("ColorFuente").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                     End If
 
                     DGVF.RefreshEdit()

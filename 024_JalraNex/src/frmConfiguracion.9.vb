@@ -9,8 +9,6 @@ Imports DevExpress.XtraGrid.Views.BandedGrid
 Partial Public Class frmConfiguracion
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Public Property Seccion() As String
-
     ''' <summary>
     ''' Saves one grid row's till configuration for its section, updating the stored entry when one
     ''' exists and inserting it otherwise.

@@ -11,7 +11,7 @@ Public Class frmINI
     Private Sub CargarServidoresSQL()
         Dim NewRow As DataRow
         Dim LastServer As String = ""
-        Dim SQLServers As DataTable
+        Dim SQLServers As System.Data.DataTable
         Dim strItem As String
 
         Try

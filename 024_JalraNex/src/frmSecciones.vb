@@ -6,7 +6,7 @@ Imports TelviZa.Helpers
 ''' </summary>
 Public Class frmSecciones
 
-    Private dttSecciones As DataTable
+    Private dttSecciones As System.Data.DataTable
     Private intColumnas As Integer
     Private intFilas As Integer
     Private intAnchoBoton As Integer
@@ -48,7 +48,7 @@ Public Class frmSecciones
     Private Sub CargarSecciones()
 
   
-        dttSecciones = New DataTable
+        dttSecciones = New System.Data.DataTable
         Dim sSQL As String
         sSQL = "SELECT SeccionID as Salon FROM Secciones ORDER BY SeccionID"
         dttSecciones = VGSQL.ExecuteSQL2DT(sSQL, False, True)

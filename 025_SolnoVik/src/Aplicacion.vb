@@ -1,4 +1,4 @@
-Imports TelviZa.Helpers
+Imports IniFileIO = TelviZa.Helpers.IniFileIO
 Imports TelviZa.Win.Controls.Utils
 Imports TelviZa.Win.Helpers
 

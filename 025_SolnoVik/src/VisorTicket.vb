@@ -7,13 +7,13 @@ Imports TelviZa.Helpers
 Public Class VisorTicket
     Dim alTicket As New ArrayList
     Dim oPrinter As DirectPrintHelper
-    Dim dttTPVPeriferico As DataTable
+    Dim dttTPVPeriferico As System.Data.DataTable
 
-    Public Property Periferico() As DataTable
+    Public Property Periferico() As System.Data.DataTable
         Get
             Return dttTPVPeriferico
         End Get
-        Set(ByVal value As DataTable)
+        Set(ByVal value As System.Data.DataTable)
             ' Stores a copy, so later changes to the caller's table don't reach this form;
             ' assigning Nothing throws here.
             dttTPVPeriferico = value.Copy

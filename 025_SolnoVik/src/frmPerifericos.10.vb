@@ -237,16 +237,6 @@ Partial Public Class frmPerifericos
 
     End Sub
 
-    ''' <summary>
-    ''' Turns field text into a numeric SQL literal that reads the same whatever the UI culture.
-    ''' Float style accepts surrounding spaces, a sign, a decimal point and an exponent but no
-    ''' thousands separator, so "1.5" returns "1.5" while "1,5" throws. Empty text also throws, so
-    ''' every numeric field must hold a value before a save.
-    ''' </summary>
-    Private Function NumeroSQL(ByVal Texto As String) As String
-        Dim Valor As Decimal = Decimal.Parse(Texto.Trim(), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture)
-        Return Valor.ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 
 #End Region

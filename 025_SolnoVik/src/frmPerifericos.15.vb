@@ -240,7 +240,7 @@ Partial Public Class frmPerifericos
         btConfTickets.Enabled = ckActivarT.Checked
         btConfAvTk.Enabled = ckActivarT.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarT.Checked, "1", "0") & " WHERE NumeroDePeriferico=1 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarT.Checked, "1", "0") & " WHERE NumeroDePeriferico=1 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 
@@ -249,7 +249,7 @@ Partial Public Class frmPerifericos
         btConfDoc.Enabled = ckActivarD.Checked
         btConfAvDoc.Enabled = ckActivarD.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarD.Checked, "1", "0") & " WHERE NumeroDePeriferico=2 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarD.Checked, "1", "0") & " WHERE NumeroDePeriferico=2 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 
@@ -258,7 +258,7 @@ Partial Public Class frmPerifericos
         btConfVisor.Enabled = ckActivarV.Checked
         btConfAvVisor.Enabled = ckActivarV.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarV.Checked, "1", "0") & " WHERE NumeroDePeriferico=3 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarV.Checked, "1", "0") & " WHERE NumeroDePeriferico=3 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 
@@ -267,7 +267,7 @@ Partial Public Class frmPerifericos
         btConfCajon.Enabled = ckActivarC.Checked
         btConfAvCajon.Enabled = ckActivarC.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarC.Checked, "1", "0") & " WHERE NumeroDePeriferico=4 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarC.Checked, "1", "0") & " WHERE NumeroDePeriferico=4 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 
@@ -276,7 +276,7 @@ Partial Public Class frmPerifericos
         ' The scale has no search button, so only its advanced link follows the box.
         btConfAvBalanza.Enabled = ckActivarB.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarB.Checked, "1", "0") & " WHERE NumeroDePeriferico=5 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarB.Checked, "1", "0") & " WHERE NumeroDePeriferico=5 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 
@@ -285,7 +285,7 @@ Partial Public Class frmPerifericos
         btConfEtiq.Enabled = ckActivarE.Checked
         btConfAvEt.Enabled = ckActivarE.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarE.Checked, "1", "0") & " WHERE NumeroDePeriferico=6 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarE.Checked, "1", "0") & " WHERE NumeroDePeriferico=6 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 
@@ -294,7 +294,7 @@ Partial Public Class frmPerifericos
         btConfPrint4.Enabled = ckActivarPrint4.Checked
         btConfAvPrint4.Enabled = ckActivarPrint4.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarPrint4.Checked, "1", "0") & " WHERE NumeroDePeriferico=7 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarPrint4.Checked, "1", "0") & " WHERE NumeroDePeriferico=7 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 
@@ -303,7 +303,7 @@ Partial Public Class frmPerifericos
         btConfPrint5.Enabled = ckActivarPrint5.Checked
         btConfAvPrint5.Enabled = ckActivarPrint5.Checked
         '3.0.1.7 Guardar la selección en la tabla de la BBDD
-        CynoRex.Win.Helpers.VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarPrint5.Checked, "1", "0") & " WHERE NumeroDePeriferico=8 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
+        VGSQL.ExecuteSQLScalar("UPDATE TpvPerifericos SET Activo=" & IIf(ckActivarPrint5.Checked, "1", "0") & " WHERE NumeroDePeriferico=8 AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
 
     End Sub
 

@@ -153,19 +153,4 @@ Partial Public Class frmPerifericos
 
     End Sub
 
-    ''' <summary>
-    ''' Returns a numeric SQL literal in invariant form, for example "9600" gives 9600 and "1.5"
-    ''' gives 1.5, so the current culture never puts a comma into the statement.
-    ''' </summary>
-    Private Shared Function ValorNumericoSQL(ByVal sValor As String) As String
-        Dim dValor As Decimal
-        ' NumberStyles.Float accepts a sign, a dot and an exponent, but not a thousands separator,
-        ' so "1,5" fails here and must be converted before the call.
-        If Decimal.TryParse(sValor, NumberStyles.Float, CultureInfo.InvariantCulture, dValor) Then
-            Return dValor.ToString(CultureInfo.InvariantCulture)
-        End If
-        ' Text that does not parse is passed to SQL Server to convert, with its quotes doubled.
-        ' Non-numeric text then makes the whole statement fail on the server instead of here.
-        Return "CONVERT(decimal(38,10),N'" & Replace(sValor, "'", "''") & "')"
-    End Function
 End Class

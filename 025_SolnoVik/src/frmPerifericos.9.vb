@@ -237,16 +237,5 @@ Partial Public Class frmPerifericos
 
     End Sub
 
-    ''' <summary>
-    ''' Returns the text unchanged when it parses as an invariant-culture decimal, so it goes into
-    ''' the SQL as a bare number. Anything else becomes a quoted N'...' literal with its quotes
-    ''' doubled. For example, "9600" gives 9600, "1.5" gives 1.5, "1,5" gives N'1,5' and "" gives
-    ''' N''.
-    ''' </summary>
-    Private Shared Function ValorNumericoSQL(ByVal texto As String) As String
-        Dim valor As Decimal
-        If Decimal.TryParse(texto, NumberStyles.Float, CultureInfo.InvariantCulture, valor) Then Return texto
-        Return "N'" & Replace(texto, "'", "''") & "'"
-    End Function
 
 End Class

@@ -14,7 +14,7 @@ Partial Public Class frmPerifericos
     ''' PreparaLayout throws, CargarPerifericos is skipped, so the fields keep their designer
     ''' defaults.
     ''' </summary>
-    Private Sub frmPerifericos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmPerifericos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Layout is prepared before the stored settings are loaded into the controls.
             PreparaLayout()

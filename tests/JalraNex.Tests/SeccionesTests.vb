@@ -1,0 +1,111 @@
+Imports System.Data
+Imports System.Data.SqlServerCe
+Imports System.IO
+Imports System.Reflection
+Imports JalraNex
+Imports Xunit
+
+' The tables layout on a till database (.sdf made from database/schema.sql), opened as the till
+' starts it with SQLCOMPACT=S: a section "Terraza" of one row and one column with table 1.
+Public Class SeccionesTests
+    Implements IDisposable
+
+    Private ReadOnly sCarpeta As String = Path.Combine(Path.GetTempPath(), "jalranex" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(sCarpeta)
+        Dim sBase As String = Path.Combine(sCarpeta, "tpv.sdf")
+        Using oEng As New SqlCeEngine("Data Source=" & sBase)
+            oEng.CreateDatabase()
+        End Using
+        Using cn As New SqlCeConnection("Data Source=" & sBase)
+            cn.Open()
+            Dim sRaiz As String = AppDomain.CurrentDomain.BaseDirectory
+            While Not File.Exists(Path.Combine(sRaiz, "TPV.slnx"))
+                sRaiz = Path.GetDirectoryName(sRaiz.TrimEnd("/"c, "\"c))
+            End While
+            For Each sLote As String In System.Text.RegularExpressions.Regex.Split(File.ReadAllText(Path.Combine(sRaiz, "database", "schema.sql")), "^GO\s*$", System.Text.RegularExpressions.RegexOptions.Multiline)
+                If sLote.Contains("CREATE TABLE") Then Ejecutar(cn, sLote)
+            Next
+            Ejecutar(cn, "INSERT INTO Empresa (NumeroDeEmpresa, Nombre, Tarifa) VALUES (1, N'Bar', 'T1')")
+            Ejecutar(cn, "INSERT INTO TiposDeTarifa (Tarifa, IvaIncluido) VALUES ('T1', 1)")
+            Ejecutar(cn, "INSERT INTO Tiendas (NumeroDeTienda, Serie, Idioma) VALUES (1, 'A', N'Español')")
+            Ejecutar(cn, "INSERT INTO Cajas (NumeroDeTienda, NumeroDeCaja) VALUES (1, 1)")
+            Ejecutar(cn, "INSERT INTO Clientes (CodigoDeCliente, Nombre) VALUES (1, N'Contado')")
+            Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) VALUES (1, 1, 'Caja', 'Configuracion', 'Cliente', '1')")
+            Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) VALUES (1, 1, 'Caja', 'Configuracion', 'Sector', 'RES')")
+            For Each sParametro As String In {"BarraFilas;2", "BarraColumnas;3", "BarraMaxAltoBoton;80", "BarraFuente;Tahoma;10;Regular", "BarraListaColores;White;Red;Green;Blue;Gray"}
+                Ejecutar(cn, "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', '" & sParametro.Split(";"c)(0) & "', '" & sParametro.Substring(sParametro.IndexOf(";"c) + 1) & "')")
+            Next
+            Ejecutar(cn, "INSERT INTO Secciones (SeccionId, CodigoDeCliente, Filas, Columnas, SizeBtn, Fuente, VerSoloImagen) VALUES (N'Terraza', 1, 1, 1, 80, 'Tahoma;10;Regular', 0)")
+            Ejecutar(cn, "INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, N'Terraza', 1, '1', 1, 1, 1)")
+        End Using
+
+        Aplicacion.Database = sBase
+        Aplicacion.Pwd = ""
+        Aplicacion.blnSQLCompac = True
+        Aplicacion.intNumeroDeTienda = 1
+        Aplicacion.intNumeroDeCaja = 1
+        Aplicacion.sIdioma = "ESP"
+        Aplicacion.resImagenes = New Helpers.ResourceManager("JalraNex.Imagenes")
+        Assert.True(Aplicacion.CargarValores(False))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        VGSQL.CerrarConexion()
+        CType(Aplicacion.oConexion, IDisposable).Dispose()
+        Directory.Delete(sCarpeta, True)
+    End Sub
+
+    Private Shared Sub Ejecutar(ByVal cn As SqlCeConnection, ByVal sSQL As String)
+        Using cmd As New SqlCeCommand(sSQL, cn)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Control(ByVal frm As Object, ByVal sNombre As String) As Object
+        Return frm.GetType().GetProperty(sNombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm, Nothing)
+    End Function
+
+    Private Shared Function Mesas(ByVal sSalon As String) As Integer()
+        Dim dt As DataTable = VGSQL.ExecuteSQL2DT("SELECT Mesa FROM Mesas WHERE NumeroDeTienda=1 AND Salon=N'" & sSalon & "' ORDER BY Mesa", False, False)
+        Return dt.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("Mesa"))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ColumnAddedInTheDesignerAddsATableAtTheNextPosition()
+        ' As frmSeccionFicha opens the designer (F4).
+        Aplicacion.Seccion = "Terraza"
+        Using frm As New frmDiseño()
+            frm.Seccion = "Terraza"
+            frm.Cliente = 1
+            frm.RedimensionarControles()
+            frm.Show()
+            Windows.Forms.Application.DoEvents()
+
+            Control(frm, "SEColumnas").Value = 2
+
+            Assert.Equal({1, 2}, Mesas("Terraza"))
+            Assert.Equal(2, CInt(VGSQL.ExecuteSQLScalar("SELECT Columnas FROM Secciones WHERE SeccionId=N'Terraza'", False)))
+            Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TpvVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Mesa=2 AND SeccionId=N'Terraza'", False)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenamedSectionTakesItsTables()
+        Using frm As New frmCambioNombre()
+            frm.Seccion = "Terraza"
+            frm.Show()
+            Windows.Forms.Application.DoEvents()
+
+            Control(frm, "txSeccion").Text = "Jardín"
+            Control(frm, "pnbAceptar").PerformClick()
+
+            Assert.Equal(Windows.Forms.DialogResult.OK, frm.DialogResult)
+        End Using
+        Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM Secciones WHERE SeccionId=N'Jardín'", False)))
+        Assert.Equal(0, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM Secciones WHERE SeccionId=N'Terraza'", False)))
+        Assert.Equal({1}, Mesas("Jardín"))
+    End Sub
+
+End Class
