@@ -433,7 +433,7 @@ Public Class BarraArticulos
         Dim strWhere As String = ""
         Dim strCampos As String = ""
         Dim strMenuArticulosIN As String = ""
-        TelviZa.Helpers.SQL.String2INClause(Parametros.Menu.Configuracion.strArticulosMenu, TelviZa.Helpers.SQL.Tipo.NVarchar, strMenuArticulosIN, ",")
+        TelviZa.Helpers.SQL.String2INClause(Parametros.Menu.Configuracion.strArticulosMenu, TelviZa.Helpers.SQL.Tipo.Texto, strMenuArticulosIN, ",")
         strFamilia = Familia
         If Parametros.PantallaPrincipal.Articulos.blnBarraMostrarImagen Then
             If Parametros.PantallaPrincipal.Articulos.intBarraCampoImagen < 4 Then
@@ -580,7 +580,7 @@ Public Class BarraArticulos
         If strFamilia = Familia And strSubfamilia = SubFamilia Then Exit Sub
         Dim strCampos As String
         Dim strMenuArticulosIN As String = ""
-        TelviZa.Helpers.SQL.String2INClause(Parametros.Menu.Configuracion.strArticulosMenu, TelviZa.Helpers.SQL.Tipo.NVarchar, strMenuArticulosIN, ",")
+        TelviZa.Helpers.SQL.String2INClause(Parametros.Menu.Configuracion.strArticulosMenu, TelviZa.Helpers.SQL.Tipo.Texto, strMenuArticulosIN, ",")
 
         strFamilia = Familia
         ' Same queries as the family-only overload, with an added Subfamilia filter.

@@ -104,21 +104,21 @@ Partial Public Class BarraTeclado
                 ' pnbBackSpace keeps its designer font (Wingdings 3), because its caption depends
                 ' on that font.
                 If oMiBoton.Name <> "pnbBackSpace" Then
-                    oMiBoton.Font = PantallaPrincipal.Teclado.fntBarraFuente
+                    oMiBoton.Font = Parametros.PantallaPrincipal.Teclado.fntBarraFuente
                 End If
             End If
         Next
-        pnbMacro1.Text = PantallaPrincipal.Teclado.strTextoMacro1
-        pnbMacro2.Text = PantallaPrincipal.Teclado.strTextoMacro2
-        pnbMacro3.Text = PantallaPrincipal.Teclado.strTextoMacro3
-        pnbMacro4.Text = PantallaPrincipal.Teclado.strTextoMacro4
-        pnbMacro1.Visible = PantallaPrincipal.Teclado.blnVisibleMacro1
-        pnbMacro2.Visible = PantallaPrincipal.Teclado.blnVisibleMacro2
-        pnbMacro3.Visible = PantallaPrincipal.Teclado.blnVisibleMacro3
-        pnbMacro4.Visible = PantallaPrincipal.Teclado.blnVisibleMacro4
+        pnbMacro1.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro1
+        pnbMacro2.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro2
+        pnbMacro3.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro3
+        pnbMacro4.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro4
+        pnbMacro1.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro1
+        pnbMacro2.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro2
+        pnbMacro3.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro3
+        pnbMacro4.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro4
 
         'Boton Descuentos
-        pnbDto.Text = PantallaPrincipal.Teclado.strTextoBotonDescuento
+        pnbDto.Text = Parametros.PantallaPrincipal.Teclado.strTextoBotonDescuento
 
         ' This theme list is matched independently of the one in BarraTeclado_Load and of the
         ' names in CargarFondo. A theme name has to be added in each place it should affect.
@@ -173,7 +173,7 @@ Partial Public Class BarraTeclado
         For Each oc In Controls
             If oc.GetType.ToString = "TelviZa.Win.Controls.WiCPanelButton" Then
                 If oc.Name <> "pnbBackSpace" Then
-                    oc.Font = PantallaPrincipal.Teclado.fntBarraFuente
+                    oc.Font = Parametros.PantallaPrincipal.Teclado.fntBarraFuente
                 End If
                 ' Handlers are attached only here and not in Reinicializar, so each button carries
                 ' a single Click and a single MouseDown handler.
@@ -181,17 +181,17 @@ Partial Public Class BarraTeclado
                 AddHandler oc.MouseDown, AddressOf ClickDerechoEnBoton
             End If
         Next
-        pnbMacro1.Text = PantallaPrincipal.Teclado.strTextoMacro1
-        pnbMacro2.Text = PantallaPrincipal.Teclado.strTextoMacro2
-        pnbMacro3.Text = PantallaPrincipal.Teclado.strTextoMacro3
-        pnbMacro4.Text = PantallaPrincipal.Teclado.strTextoMacro4
-        pnbMacro1.Visible = PantallaPrincipal.Teclado.blnVisibleMacro1
-        pnbMacro2.Visible = PantallaPrincipal.Teclado.blnVisibleMacro2
-        pnbMacro3.Visible = PantallaPrincipal.Teclado.blnVisibleMacro3
-        pnbMacro4.Visible = PantallaPrincipal.Teclado.blnVisibleMacro4
+        pnbMacro1.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro1
+        pnbMacro2.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro2
+        pnbMacro3.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro3
+        pnbMacro4.Text = Parametros.PantallaPrincipal.Teclado.strTextoMacro4
+        pnbMacro1.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro1
+        pnbMacro2.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro2
+        pnbMacro3.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro3
+        pnbMacro4.Visible = Parametros.PantallaPrincipal.Teclado.blnVisibleMacro4
 
         'Boton Descuentos
-        pnbDto.Text = PantallaPrincipal.Teclado.strTextoBotonDescuento
+        pnbDto.Text = Parametros.PantallaPrincipal.Teclado.strTextoBotonDescuento
 
         ' Only the background is applied here. The key positions come from the Resize handler.
         CargarFondo()
@@ -230,7 +230,7 @@ Partial Public Class BarraTeclado
             .Top = 0
         End With
 
-        Select Case PantallaPrincipal.Teclado.intFilas
+        Select Case Parametros.PantallaPrincipal.Teclado.intFilas
             Case 1
                 ' A single row holds 16 fixed keys plus up to 4 macro keys, which makes 20 slots.
                 ' One slot is removed for each hidden macro.
@@ -242,7 +242,7 @@ Partial Public Class BarraTeclado
                 ' For example, with Width 1000 and no macros: 975 \ 16 = 60. Enter then sits in
                 ' slot 15 at 15 * 62 = 930 and ends at 990.
                 anchoboton = (Me.Width - 25) \ ancho
-                alto = PantallaPrincipal.Teclado.intBarraMaxAltoBoton
+                alto = Parametros.PantallaPrincipal.Teclado.intBarraMaxAltoBoton
                 Me.Height = alto
 
                 With pnb1
@@ -423,7 +423,7 @@ Partial Public Class BarraTeclado
 
                 ' For example, with Width 600 and no macros: 591 \ 8 = 73.
                 anchoboton = (Me.Width - 9) \ ancho
-                alto = PantallaPrincipal.Teclado.intBarraMaxAltoBoton
+                alto = Parametros.PantallaPrincipal.Teclado.intBarraMaxAltoBoton
                 ' Two rows plus one 2 px gap.
                 Me.Height = (alto * 2) + 2
 
@@ -598,7 +598,7 @@ Partial Public Class BarraTeclado
                 If pnbMacro1.Visible OrElse pnbMacro2.Visible Then ancho += 1
                 If pnbMacro3.Visible OrElse pnbMacro4.Visible Then ancho += 1
                 anchoboton = (Me.Width - 9) \ ancho
-                alto = PantallaPrincipal.Teclado.intBarraMaxAltoBoton
+                alto = Parametros.PantallaPrincipal.Teclado.intBarraMaxAltoBoton
                 ' Three rows plus two 2 px gaps.
                 Me.Height = (alto * 3) + 4
 
@@ -775,7 +775,7 @@ Partial Public Class BarraTeclado
                 End If
                 ' For example, with Width 305 and no macros: 300 \ 4 = 75.
                 anchoboton = (Me.Width - 5) \ ancho
-                alto = PantallaPrincipal.Teclado.intBarraMaxAltoBoton
+                alto = Parametros.PantallaPrincipal.Teclado.intBarraMaxAltoBoton
                 ' Four rows plus three 2 px gaps.
                 Me.Height = (alto * 4) + 6
 

@@ -24,7 +24,7 @@ Public Class CASHLOGY
         End If
 
         'Arrancamos el conector de Cashlogy
-        Shell(Parametros.Cajon.Configuracion.strRutaConectorCashLogyPOS, AppWinStyle.Hide)
+        Shell.Shell(Parametros.Cajon.Configuracion.strRutaConectorCashLogyPOS, AppWinStyle.Hide)
 
         ' Shell returns without waiting for the connector to listen, so a refused connection here
         ' ends in the error box below.

@@ -3,7 +3,7 @@ Imports CynoRex
 Imports CynoRex.Helpers
 Imports System.Data.SqlClient
 Imports CynoRex.TPV.Net.Helpers.DAL
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports DevExpress.XtraEditors
 
 Imports System.IO

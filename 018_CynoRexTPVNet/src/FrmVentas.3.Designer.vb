@@ -1,5 +1,4 @@
 Imports TelviZa.Win.Controls
-Imports CynoRex.Win.Controls
 Imports DevExpress.XtraEditors.Repository
 
 Partial Class frmVentas

@@ -9,12 +9,6 @@ Partial Public Class frmVentas
 
 #Region "Declaraciones"
 
-    ''' <summary>
-    ''' These are plain auto-properties rather than WithEvents fields, so no Handles clause can bind
-    ''' to them. Their events have to be attached with AddHandler.
-    ''' </summary>
-    Private Property Grid As DevExpress.XtraGrid.GridControl
-    Private Property GridView As DevExpress.XtraGrid.Views.Grid.GridView
 
 
     ''' <summary>

@@ -337,7 +337,7 @@ Public Class Licencia
     End Function
 
     Private Function RecursoEstaComptartido() As Boolean
-        Dim sRutaGarsadexLic As String = ComprobarVersiones.RutaGarsadexUpdate() & "Garsadex.lic"
+        Dim sRutaGarsadexLic As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
 
         If File.Exists(sRutaGarsadexLic) Then
             Return True
@@ -356,7 +356,7 @@ Public Class Licencia
 
         Try
             bRes = True
-            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaGarsadexUpdate() & "Garsadex.lic"
+            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
 
             If File.Exists(sGarsadexLicFileName) Then
 
@@ -396,8 +396,8 @@ Public Class Licencia
         Try
             bRes = False
 
-            If File.Exists(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic") Then
-                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
+                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
                 Do While oSF.Peek > -1
                     sDatosLic = oSF.ReadLine
                     iCont = iCont + 1
@@ -728,7 +728,7 @@ Public Class Licencia
             sFechaRegistro = ""
             sSeparador = "licenciavg"
 
-            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaGarsadexUpdate() & "Garsadex.lic"
+            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
 
             If File.Exists(sGarsadexLicFileName) Then
 
@@ -851,14 +851,14 @@ Public Class Licencia
 
         Try
 
-            If File.Exists(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic") Then
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
                 Dim iCont As Integer = 0
                 Dim sVersioEncriptada As String = ""
                 Dim sLinea As String = ""
                 Dim aVersio As String()
 
                 Dim sr As StreamReader
-                sr = New StreamReader(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+                sr = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
 
                 Do While sr.Peek > -1
                     sLinea = sr.ReadLine
@@ -910,8 +910,8 @@ Public Class Licencia
             C_DataActualitzacio = "$"
             C_UltimAvis = "}"
 
-            If File.Exists(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic") Then
-                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
+                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
                 Do While oSF.Peek > -1
                     strLinea = oSF.ReadLine
                     iCont = iCont + 1
@@ -1151,7 +1151,7 @@ Public Class Licencia
                 If lNumUsuarios = -1 Then
                     'Error de conexion al server
                     sMsg = Aplicacion.CadenaTraducida("Licencia", "msg_ConexionServer", False)
-                    sMsg = String.Format(sMsg, NombreServer(), ComprobarVersiones.RutaGarsadexUpdate)
+                    sMsg = String.Format(sMsg, NombreServer(), ComprobarVersiones.RutaVgeUpdate)
                     drNew("Permiso") = False
                     drNew("Mens") = sMsg
                     drNew("Icono") = MsgBoxStyle.Critical : drNew("Titulo") = "Usuarios concurrentes"
@@ -1516,7 +1516,7 @@ Public Class Licencia
 
 
         Try
-            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaGarsadexUpdate() & "Garsadex.lic"
+            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
             If Parametros.General.Configuracion.blnMostrarMensajesError Then
                 MsgBox("21 - ArchivoLicencia: " & sGarsadexLicFileName)
             End If
@@ -1583,7 +1583,7 @@ Public Class Licencia
                 Rutinas.Encriptar(strLicenciaWeb & "0" & strLicenciaWeb & "1" & strLicenciaWeb & IIf(aModulos(0), 1, 0) & strLicenciaWeb & IIf(aModulos(1), 1, 0) & strLicenciaWeb & IIf(aModulos(2), 1, 0) & strLicenciaWeb & IIf(aModulos(3), 1, 0) & strLicenciaWeb & IIf(aModulos(4), 1, 0) & strLicenciaWeb & IIf(aModulos(5), 1, 0) & strLicenciaWeb & IIf(aModulos(6), 1, 0) & strLicenciaWeb & IIf(aModulos(7), 1, 0) & strLicenciaWeb & IIf(aModulos(8), 1, 0) & strLicenciaWeb & "L" & strLicenciaWeb & "10" & strLicenciaWeb & CLng(Mid(StrModuls, 8, 3)) & strLicenciaWeb & CLng(Mid(StrModuls, 5, 3)) & strLicenciaWeb & "0" & strLicenciaWeb & StrTipusProducte & strLicenciaWeb & IIf(Mid(StrModuls, 1, 1) = 9, 1, 0), True))
 
                 Dim sr2 As StreamReader
-                sr2 = New StreamReader(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+                sr2 = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
                 strLinea = ""
 
                 iCont = 1
@@ -1601,7 +1601,7 @@ Public Class Licencia
 
                 sr2.Close()
 
-                sw = New StreamWriter(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic", False, System.Text.Encoding.Default)
+                sw = New StreamWriter(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", False, System.Text.Encoding.Default)
                 sw.Write(strLinea)
                 sw.Close()
 
@@ -1615,7 +1615,7 @@ Public Class Licencia
             If ComprobarVersiones.EsInstalacionServidor() Then
                 DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("Licencia", "msg_NoLic", False), "Administrador de TelviZa", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-                TelviZa.Win.Helpers.Shell.Shell(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "ZaldaNixNet.exe", AppWinStyle.NormalFocus)
+                TelviZa.Win.Helpers.Shell.Shell(ComprobarVersiones.RutaVgeUpdate.ToUpper & "ZaldaNixNet.exe", AppWinStyle.NormalFocus)
             Else
                 DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("Licencia", "msg_NoLicContact", False), "Administrador de TelviZa", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
@@ -1734,7 +1734,7 @@ Public Class Licencia
                     If lUsuariosConcurrentes = -1 Then
                         'Error de conexion al server
                         sMsg = Aplicacion.CadenaTraducida("Licencia", "msg_ConexionServer", False)
-                        sMsg = String.Format(sMsg, NombreServer(), ComprobarVersiones.RutaGarsadexUpdate)
+                        sMsg = String.Format(sMsg, NombreServer(), ComprobarVersiones.RutaVgeUpdate)
                         bRes = False
                         DevExpress.XtraEditors.XtraMessageBox.Show(sMsg, Aplicacion.CadenaTraducida("Licencia", "RegistroProducto", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
@@ -1782,8 +1782,8 @@ Public Class Licencia
 
         Try
 
-            If File.Exists(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic") Then
-                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaGarsadexUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
+                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
                 Do While oSF.Peek > -1
                     strLinea = oSF.ReadLine
                     iCont = iCont + 1

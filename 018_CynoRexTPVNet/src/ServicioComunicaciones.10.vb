@@ -3,7 +3,7 @@ Imports CynoRex.Helpers
 Imports System.Data.SqlClient
 Imports System.ServiceProcess
 Imports CynoRex.Helpers.Servicio
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Web.Services
 Imports CynoRex.Helpers.Local
 Imports CynoRex.Win.Helpers

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports CrystalDecisions.CrystalReports.Engine
 Imports System.ServiceProcess
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Security.Cryptography
 Imports CynoRex.Win.Helpers
 Imports CynoRex.Helpers

@@ -1,11 +1,9 @@
 Imports System.ServiceProcess
 Imports System.Net.Mail
-Imports System.IO.File
 
 Imports Microsoft.PointOfService
 Imports System.Data.SqlClient
 
-Imports Interop.cgactivexapi
 Imports ICSharpCode.SharpZipLib.Zip
 
 Imports System.Net.Sockets

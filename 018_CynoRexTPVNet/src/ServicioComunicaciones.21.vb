@@ -1,4 +1,3 @@
-Imports TelviZa.Helpers
 Imports System.Net.Mail
 Imports System.IO
 Imports System.Net

@@ -18,115 +18,115 @@ Partial Public Class ServicioComunicaciones
     ''' statement is reported through sError as the exception message followed by the SQL text.
     ''' sError is only assigned on failure, so the caller should clear it before the call.
     ''' </summary>
-    Private Shared Sub AltaModificacionArticulo(ByVal bAlta, _
-                                              ByVal CodigoDeArticulo, _
-                                              ByVal Descripcion, _
-                                              ByVal Familia, _
-                                              ByVal Subfamilia, _
-                                              ByVal Fabricante, _
-                                              ByVal Marca, _
-                                              ByVal Temporada, _
-                                              ByVal IdMatriz, _
-                                              ByVal Modelo, _
-                                              ByVal Color, _
-                                              ByVal Talla, _
-                                              ByVal PrecioCosteReal, _
-                                              ByVal PrecioCosteMedio, _
-                                              ByVal PrecioCosteStandard, _
-                                              ByVal TipoIva, _
-                                              ByVal StockMinimo, _
-                                              ByVal UnidadDeMedida, _
-                                              ByVal TratarStock, _
-                                              ByVal ProveedorHabitual, _
-                                              ByVal CantidadPteServir, _
-                                              ByVal CantidadPteRecibir, _
-                                              ByVal Peso, _
-                                              ByVal FechaAlta, _
-                                              ByVal FechaBaja, _
-                                              ByVal CantidadPorCaja, _
-                                              ByVal Ubicacion, _
-                                              ByVal CodigoBarras_ean13, _
-                                              ByVal CodigoArticuloDelProveedor, _
-                                              ByVal DescripcionTecnica, _
-                                              ByVal DescripcionAbreviada, _
-                                              ByVal Imagen, _
-                                              ByVal Imagen1, _
-                                              ByVal Imagen2, _
-                                              ByVal OcultarEnVentas, _
-                                              ByVal CantidadBaseDeFabricacion, _
-                                              ByVal FechaCalculoDelCoste, _
-                                              ByVal CosteCalculado, _
-                                              ByVal ControlParlotserie, _
-                                              ByVal Garantia, _
-                                              ByVal CantidadPorPalet, _
-                                              ByVal NoEtiqueta, _
-                                              ByVal Obsoleto, _
-                                              ByVal OcultarEnCompras, _
-                                              ByVal EnInternet, _
-                                              ByVal Margen, _
-                                              ByVal TipoMargen, _
-                                              ByVal Redondeo, _
-                                              ByVal EnEscaparate, _
-                                              ByVal Novedad, _
-                                              ByVal TipoEtiqueta, _
-                                              ByVal Descatalogado, _
-                                              ByVal FechaDescatalogado, _
-                                              ByVal TipoReparto, _
-                                              ByVal CodigoReparto, _
-                                              ByVal FechaUltimaModificacionImagen1, _
-                                              ByVal FechaUltimaModificacionImagen2, _
-                                              ByVal FechaUltimaModificacionImagen3, _
-                                              ByVal DevolucionACentral, _
-                                              ByVal OcultarEnTPV, _
-                                              ByVal TipoIvaTienda, _
-                                              ByVal TipoTienda, _
-                                              ByVal FechaNovedad, _
-                                              ByVal CantidadPorCajaDistribucion, _
-                                              ByVal CantidadPorCajaCompras, _
-                                              ByVal TratamientoPeso, _
-                                              ByVal ArticulosExtendidoFecha1, _
-                                              ByVal ArticulosExtendidoFecha2, _
-                                              ByVal ArticulosExtendidoFecha3, _
-                                              ByVal ArticulosExtendidoObservaciones1, _
-                                              ByVal ArticulosExtendidoObservaciones2, _
-                                              ByVal ArticulosExtendidoObservaciones3, _
-                                              ByVal ArticulosExtendidoNombre1, _
-                                              ByVal ArticulosExtendidoNombre2, _
-                                              ByVal ArticulosExtendidoNombre3, _
-                                              ByVal ArticulosExtendidoNombreEx1, _
-                                              ByVal ArticulosExtendidoNombreEx2, _
-                                              ByVal ArticulosExtendidoNumerador1, _
-                                              ByVal ArticulosExtendidoNumerador2, _
-                                              ByVal ArticulosExtendidoNumerador3, _
-                                              ByVal ArticulosExtendidoAcumulado1, _
-                                              ByVal ArticulosExtendidoAcumulado2, _
-                                              ByVal ArticulosExtendidoAcumulado3, _
-                                              ByVal ArticulosExtendidoBooleano1, _
-                                              ByVal ArticulosExtendidoBooleano2, _
-                                              ByVal ArticulosExtendidoBooleano3, _
-                                              ByVal IdOfertaProveedorHabitual, _
-                                              ByVal CodigoBarras_ean13_Secundario, _
-                                              ByVal AlmacenReposicion, _
-                                              ByVal CantidadMinimaCompras, _
-                                              ByVal ArticulosExtendidoHtml1, _
-                                              ByVal ArticulosExtendidoHtml2, _
-                                              ByVal ArticulosExtendidoHtml3, _
-                                              ByVal ArticulosExtendidoHtml4, _
-                                              ByVal ArticulosExtendidoHtml5, _
-                                              ByVal ArticulosExtendidoHtml6, _
-                                              ByVal ArticulosExtendidoHtml7, _
-                                              ByVal ArticulosExtendidoHtml8, _
-                                              ByVal ArticulosExtendidoHtml9, _
-                                              ByVal ArticulosExtendidoHtml10, _
-                                              ByVal ArticulosExtendidoHtml11, _
-                                              ByVal ArticulosExtendidoHtml12, _
-                                              ByVal ArticulosExtendidoHtml13, _
-                                              ByVal ArticulosExtendidoHtml14, _
-                                              ByVal ArticulosExtendidoHtml15, _
-                                              ByVal ArticulosExtendidoHtml16, _
-                                              ByVal ArticulosExtendidoHtml17, _
-                                              ByVal ArticulosExtendidoHtml18, _
-                                              ByVal CantidadMinimaComprasTiendas, _
+    Private Shared Sub AltaModificacionArticulo(ByVal bAlta As Object, _
+                                              ByVal CodigoDeArticulo As Object, _
+                                              ByVal Descripcion As Object, _
+                                              ByVal Familia As Object, _
+                                              ByVal Subfamilia As Object, _
+                                              ByVal Fabricante As Object, _
+                                              ByVal Marca As Object, _
+                                              ByVal Temporada As Object, _
+                                              ByVal IdMatriz As Object, _
+                                              ByVal Modelo As Object, _
+                                              ByVal Color As Object, _
+                                              ByVal Talla As Object, _
+                                              ByVal PrecioCosteReal As Object, _
+                                              ByVal PrecioCosteMedio As Object, _
+                                              ByVal PrecioCosteStandard As Object, _
+                                              ByVal TipoIva As Object, _
+                                              ByVal StockMinimo As Object, _
+                                              ByVal UnidadDeMedida As Object, _
+                                              ByVal TratarStock As Object, _
+                                              ByVal ProveedorHabitual As Object, _
+                                              ByVal CantidadPteServir As Object, _
+                                              ByVal CantidadPteRecibir As Object, _
+                                              ByVal Peso As Object, _
+                                              ByVal FechaAlta As Object, _
+                                              ByVal FechaBaja As Object, _
+                                              ByVal CantidadPorCaja As Object, _
+                                              ByVal Ubicacion As Object, _
+                                              ByVal CodigoBarras_ean13 As Object, _
+                                              ByVal CodigoArticuloDelProveedor As Object, _
+                                              ByVal DescripcionTecnica As Object, _
+                                              ByVal DescripcionAbreviada As Object, _
+                                              ByVal Imagen As Object, _
+                                              ByVal Imagen1 As Object, _
+                                              ByVal Imagen2 As Object, _
+                                              ByVal OcultarEnVentas As Object, _
+                                              ByVal CantidadBaseDeFabricacion As Object, _
+                                              ByVal FechaCalculoDelCoste As Object, _
+                                              ByVal CosteCalculado As Object, _
+                                              ByVal ControlParlotserie As Object, _
+                                              ByVal Garantia As Object, _
+                                              ByVal CantidadPorPalet As Object, _
+                                              ByVal NoEtiqueta As Object, _
+                                              ByVal Obsoleto As Object, _
+                                              ByVal OcultarEnCompras As Object, _
+                                              ByVal EnInternet As Object, _
+                                              ByVal Margen As Object, _
+                                              ByVal TipoMargen As Object, _
+                                              ByVal Redondeo As Object, _
+                                              ByVal EnEscaparate As Object, _
+                                              ByVal Novedad As Object, _
+                                              ByVal TipoEtiqueta As Object, _
+                                              ByVal Descatalogado As Object, _
+                                              ByVal FechaDescatalogado As Object, _
+                                              ByVal TipoReparto As Object, _
+                                              ByVal CodigoReparto As Object, _
+                                              ByVal FechaUltimaModificacionImagen1 As Object, _
+                                              ByVal FechaUltimaModificacionImagen2 As Object, _
+                                              ByVal FechaUltimaModificacionImagen3 As Object, _
+                                              ByVal DevolucionACentral As Object, _
+                                              ByVal OcultarEnTPV As Object, _
+                                              ByVal TipoIvaTienda As Object, _
+                                              ByVal TipoTienda As Object, _
+                                              ByVal FechaNovedad As Object, _
+                                              ByVal CantidadPorCajaDistribucion As Object, _
+                                              ByVal CantidadPorCajaCompras As Object, _
+                                              ByVal TratamientoPeso As Object, _
+                                              ByVal ArticulosExtendidoFecha1 As Object, _
+                                              ByVal ArticulosExtendidoFecha2 As Object, _
+                                              ByVal ArticulosExtendidoFecha3 As Object, _
+                                              ByVal ArticulosExtendidoObservaciones1 As Object, _
+                                              ByVal ArticulosExtendidoObservaciones2 As Object, _
+                                              ByVal ArticulosExtendidoObservaciones3 As Object, _
+                                              ByVal ArticulosExtendidoNombre1 As Object, _
+                                              ByVal ArticulosExtendidoNombre2 As Object, _
+                                              ByVal ArticulosExtendidoNombre3 As Object, _
+                                              ByVal ArticulosExtendidoNombreEx1 As Object, _
+                                              ByVal ArticulosExtendidoNombreEx2 As Object, _
+                                              ByVal ArticulosExtendidoNumerador1 As Object, _
+                                              ByVal ArticulosExtendidoNumerador2 As Object, _
+                                              ByVal ArticulosExtendidoNumerador3 As Object, _
+                                              ByVal ArticulosExtendidoAcumulado1 As Object, _
+                                              ByVal ArticulosExtendidoAcumulado2 As Object, _
+                                              ByVal ArticulosExtendidoAcumulado3 As Object, _
+                                              ByVal ArticulosExtendidoBooleano1 As Object, _
+                                              ByVal ArticulosExtendidoBooleano2 As Object, _
+                                              ByVal ArticulosExtendidoBooleano3 As Object, _
+                                              ByVal IdOfertaProveedorHabitual As Object, _
+                                              ByVal CodigoBarras_ean13_Secundario As Object, _
+                                              ByVal AlmacenReposicion As Object, _
+                                              ByVal CantidadMinimaCompras As Object, _
+                                              ByVal ArticulosExtendidoHtml1 As Object, _
+                                              ByVal ArticulosExtendidoHtml2 As Object, _
+                                              ByVal ArticulosExtendidoHtml3 As Object, _
+                                              ByVal ArticulosExtendidoHtml4 As Object, _
+                                              ByVal ArticulosExtendidoHtml5 As Object, _
+                                              ByVal ArticulosExtendidoHtml6 As Object, _
+                                              ByVal ArticulosExtendidoHtml7 As Object, _
+                                              ByVal ArticulosExtendidoHtml8 As Object, _
+                                              ByVal ArticulosExtendidoHtml9 As Object, _
+                                              ByVal ArticulosExtendidoHtml10 As Object, _
+                                              ByVal ArticulosExtendidoHtml11 As Object, _
+                                              ByVal ArticulosExtendidoHtml12 As Object, _
+                                              ByVal ArticulosExtendidoHtml13 As Object, _
+                                              ByVal ArticulosExtendidoHtml14 As Object, _
+                                              ByVal ArticulosExtendidoHtml15 As Object, _
+                                              ByVal ArticulosExtendidoHtml16 As Object, _
+                                              ByVal ArticulosExtendidoHtml17 As Object, _
+                                              ByVal ArticulosExtendidoHtml18 As Object, _
+                                              ByVal CantidadMinimaComprasTiendas As Object, _
                                               ByRef sError As String)
 
 
@@ -1406,16 +1406,5 @@ Partial Public Class ServicioComunicaciones
     ''' would split it into two entries of the comma-separated VALUES or SET list, shift every
     ''' later column and break the statement.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal valor As Object) As String
-        ' Commas become dots before parsing, so "12,5" and "12.5" both give 12.5, returned as
-        ' "12.5". The result keeps the scale it was parsed with: "3,50" gives "3.50".
-        ' NumberStyles.Float also accepts a sign, surrounding spaces and an exponent, so "1E3"
-        ' gives "1000". A value that uses dots for thousands and a comma for decimals, such as
-        ' "1.234,5", becomes "1.234.5" and throws FormatException. Numbers outside the Decimal
-        ' range throw OverflowException. Either exception reaches the outer Catch, and no
-        ' statement runs.
-        Dim numero As Decimal = Decimal.Parse(Replace(CStr(valor), ",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture)
-        Return numero.ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 End Class

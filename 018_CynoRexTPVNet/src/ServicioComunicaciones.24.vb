@@ -180,19 +180,5 @@ Partial Public Class ServicioComunicaciones
     ''' <summary>
     ''' Devuelve el valor numerico con punto decimal para insertarlo en una sentencia SQL
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal valor As Object) As String
-        ' A comma decimal becomes a dot, so "12,5" is returned as "12.5". A value with a thousands
-        ' separator, such as "1.234,5", becomes "1.234.5", which fails the check below.
-        Dim sValor As String = Replace(valor, ",", ".")
-        Dim dValor As Double
-        ' NumberStyles.Float does not accept group separators. The FormatException is caught by
-        ' the callers and passed back through sError.
-        If Not Double.TryParse(sValor, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, dValor) Then
-            Throw New FormatException("Valor numerico no valido: " & sValor)
-        End If
-        ' The checked string is returned, not the parsed Double, so the digits reach SQL exactly
-        ' as they were sent.
-        Return sValor
-    End Function
 
 End Class

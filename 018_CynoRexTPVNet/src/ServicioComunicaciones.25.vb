@@ -12,15 +12,15 @@ Partial Public Class ServicioComunicaciones
     ''' and sError is left unchanged on success.
     ''' </summary>
     Private Shared Sub AltaModificacionVendedores(ByVal bAlta As Boolean, _
-                    ByVal Vendedor, ByVal Nombre, ByVal Domicilio, ByVal Poblacion, ByVal CodigoPostal, _
-                    ByVal DniCif, ByVal Telefono, ByVal Fax, ByVal Observaciones, ByVal JefeDeVentas, _
-                    ByVal Obsoleto, ByVal PorcentajeComisionDirecta, _
-                    ByVal PorcentajeComisionIndirecta, ByVal Cuota, ByVal TipoDeComision, _
-                    ByVal FechaUltimaLiquidacion, ByVal Serie, ByVal Pais, ByVal Provincia, _
-                    ByVal Zona, ByVal Email, ByVal FechaAlta, ByVal FechaBaja, ByVal Movil, ByVal Tienda, _
-                    ByVal Imagen, ByVal PuestoTrabajo, ByVal Clave, ByVal UsuarioVGE, _
-                    ByVal UsuarioCentral, ByVal TipoTrabajador, ByVal VgeComunicacion, _
-                    ByVal Horario, ByRef sError As String)
+                    ByVal Vendedor As Object, ByVal Nombre As Object, ByVal Domicilio As Object, ByVal Poblacion As Object, ByVal CodigoPostal As Object, _
+                    ByVal DniCif As Object, ByVal Telefono As Object, ByVal Fax As Object, ByVal Observaciones As Object, ByVal JefeDeVentas As Object, _
+                    ByVal Obsoleto As Object, ByVal PorcentajeComisionDirecta As Object, _
+                    ByVal PorcentajeComisionIndirecta As Object, ByVal Cuota As Object, ByVal TipoDeComision As Object, _
+                    ByVal FechaUltimaLiquidacion As Object, ByVal Serie As Object, ByVal Pais As Object, ByVal Provincia As Object, _
+                    ByVal Zona As Object, ByVal Email As Object, ByVal FechaAlta As Object, ByVal FechaBaja As Object, ByVal Movil As Object, ByVal Tienda As Object, _
+                    ByVal Imagen As Object, ByVal PuestoTrabajo As Object, ByVal Clave As Object, ByVal UsuarioVGE As Object, _
+                    ByVal UsuarioCentral As Object, ByVal TipoTrabajador As Object, ByVal VgeComunicacion As Object, _
+                    ByVal Horario As Object, ByRef sError As String)
 
         ' Declared outside the Try so the Catch can report whatever part of the statement was
         ' built before the failure.
@@ -466,9 +466,6 @@ Partial Public Class ServicioComunicaciones
     ''' under es-ES becomes "12.5". A string Valor is read by CDec with the current culture, and
     ''' a DBNull Valor makes CDec throw.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        Return CDec(Valor).ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 #End Region
 

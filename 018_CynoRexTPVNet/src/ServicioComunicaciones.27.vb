@@ -2,7 +2,7 @@ Imports System.ServiceProcess
 Imports CynoRex.Datos
 Imports System.Security.Cryptography
 Imports System.Data.SqlClient
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Helpers
 Imports System.Data.SqlServerCe
 Imports System.Xml.XPath

@@ -3,7 +3,7 @@ Imports System.Data.SqlServerCe
 Imports System.ServiceProcess
 Imports System.ServiceProcess.ServiceController
 Imports Microsoft.VisualBasic
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
@@ -15,25 +15,25 @@ Partial Class ServicioComunicaciones
 #Region " Alta/Modificacion  de Clientes y GruposClientes"
 
 
-    Private Shared Sub AltaModificacionClientes(ByVal bAlta, ByVal CodigoDeCliente, ByVal Nombre, ByVal RazonSocial, ByVal Domicilio, ByVal CodigoPostal, ByVal Poblacion, ByVal CIF, _
-                                                 ByVal Exportacion, ByVal Telefono1, ByVal Telefono2, ByVal Fax, ByVal Vendedor, ByVal Ruta, ByVal ClienteObsoleto, ByVal TipoDeCliente, _
-                                                 ByVal Tarifa, ByVal RecargoEnElIva, ByVal ExentoDeIva, ByVal VentasConIvaIncluido, ByVal TipoFacturacion, ByVal FacturaPorAlbaran, ByVal NumeroDeCopiasFactura, _
-                                                 ByVal FacturacionPorCentros, ByVal AlbaranValorado, ByVal SuministroTotal, ByVal Descuento1, ByVal Descuento2, ByVal DescuentoPp, ByVal NivelDeSolvencia, ByVal Observaciones, _
-                                                 ByVal DiaInicioVacaciones, ByVal MesInicioVacaciones, ByVal DiaFinVacaciones, ByVal MesFinVacaciones, ByVal CodigoArticuloSegunCliente, ByVal CodigoProveedorSegunCliente, _
-                                                 ByVal Portes, ByVal AgenciaDeTransporte, ByVal FormaDePago, ByVal DiaDePago1, ByVal DiaDePago2, ByVal EntidadParaCobro, ByVal DomicilioAgenciaCobro, ByVal CodigoPostalCobro, _
-                                                 ByVal PoblacionCobro, ByVal CodigoDeCuenta, ByVal CuentaContable, ByVal CuentaContableVentas, ByVal CuentaContableCartera, ByVal Web, ByVal Email1, ByVal Email2, _
-                                                 ByVal LimiteDeRiesgo, ByVal Intracomunitario, ByVal FechaAlta, ByVal Divisa, ByVal Serie, ByVal Financiacion, ByVal Pais, ByVal Provincia, ByVal Zona, ByVal Grupo, ByVal FechaBaja, ByVal Idioma, ByVal Imagen, ByVal BancoHabitual, _
-                                                 ByVal ClienteGenerico, ByVal CentroCoste, ByVal Programa, ByVal Nacional, ByVal MostrarNotaDocumento, ByVal Bloqueado, ByVal AgruparFacturacionSuPedido, ByVal EsGrupo, ByVal ForzarEnFactura, ByVal Tienda, _
-                                                 ByVal ClientesExtendidoFecha1, ByVal ClientesExtendidoFecha2, ByVal ClientesExtendidoFecha3, _
-                                                 ByVal ClientesExtendidoObservaciones1, ByVal ClientesExtendidoObservaciones2, ByVal ClientesExtendidoObservaciones3, _
-                                                 ByVal ClientesExtendidoNombre1, ByVal ClientesExtendidoNombre2, ByVal ClientesExtendidoNombre3, ByVal ClientesExtendidoNombreEx1, ByVal ClientesExtendidoNombreEx2, _
-                                                 ByVal ClientesExtendidoNumerador1, ByVal ClientesExtendidoNumerador2, ByVal ClientesExtendidoNumerador3, _
-                                                 ByVal ClientesExtendidoAcumulado1, ByVal ClientesExtendidoAcumulado2, ByVal ClientesExtendidoAcumulado3, _
-                                                 ByVal ClientesExtendidoBooleano1, ByVal ClientesExtendidoBooleano2, ByVal ClientesExtendidoBooleano3, ByVal VgeComunicacion, ByVal TarjetaFidelizacion, ByVal GenerarChequeRegalo, _
-                                                 ByVal MultiplicadorPuntos, ByVal FacturaElectronica, ByVal TipoCalculoPortes, ByVal NumeroDeCopiasAlbaran, ByVal AEAT_NIFRepresentanteLegal, ByVal AEAT_TipoDocIdentificativo, _
-                                                 ByVal AEAT_ClaveOperacion, ByVal DocumentosElectronicos, ByVal UsarIBAN, ByVal Activacion60, ByVal Activacion75, _
-                                                 ByVal Activacion85, ByVal ActivacionADiasPago, _
-                                                 ByVal BIC, ByVal IBAN, ByVal Juridica, ByVal Mandato, ByVal FechaMandato, _
+    Private Shared Sub AltaModificacionClientes(ByVal bAlta As Object, ByVal CodigoDeCliente As Object, ByVal Nombre As Object, ByVal RazonSocial As Object, ByVal Domicilio As Object, ByVal CodigoPostal As Object, ByVal Poblacion As Object, ByVal CIF As Object, _
+                                                 ByVal Exportacion As Object, ByVal Telefono1 As Object, ByVal Telefono2 As Object, ByVal Fax As Object, ByVal Vendedor As Object, ByVal Ruta As Object, ByVal ClienteObsoleto As Object, ByVal TipoDeCliente As Object, _
+                                                 ByVal Tarifa As Object, ByVal RecargoEnElIva As Object, ByVal ExentoDeIva As Object, ByVal VentasConIvaIncluido As Object, ByVal TipoFacturacion As Object, ByVal FacturaPorAlbaran As Object, ByVal NumeroDeCopiasFactura As Object, _
+                                                 ByVal FacturacionPorCentros As Object, ByVal AlbaranValorado As Object, ByVal SuministroTotal As Object, ByVal Descuento1 As Object, ByVal Descuento2 As Object, ByVal DescuentoPp As Object, ByVal NivelDeSolvencia As Object, ByVal Observaciones As Object, _
+                                                 ByVal DiaInicioVacaciones As Object, ByVal MesInicioVacaciones As Object, ByVal DiaFinVacaciones As Object, ByVal MesFinVacaciones As Object, ByVal CodigoArticuloSegunCliente As Object, ByVal CodigoProveedorSegunCliente As Object, _
+                                                 ByVal Portes As Object, ByVal AgenciaDeTransporte As Object, ByVal FormaDePago As Object, ByVal DiaDePago1 As Object, ByVal DiaDePago2 As Object, ByVal EntidadParaCobro As Object, ByVal DomicilioAgenciaCobro As Object, ByVal CodigoPostalCobro As Object, _
+                                                 ByVal PoblacionCobro As Object, ByVal CodigoDeCuenta As Object, ByVal CuentaContable As Object, ByVal CuentaContableVentas As Object, ByVal CuentaContableCartera As Object, ByVal Web As Object, ByVal Email1 As Object, ByVal Email2 As Object, _
+                                                 ByVal LimiteDeRiesgo As Object, ByVal Intracomunitario As Object, ByVal FechaAlta As Object, ByVal Divisa As Object, ByVal Serie As Object, ByVal Financiacion As Object, ByVal Pais As Object, ByVal Provincia As Object, ByVal Zona As Object, ByVal Grupo As Object, ByVal FechaBaja As Object, ByVal Idioma As Object, ByVal Imagen As Object, ByVal BancoHabitual As Object, _
+                                                 ByVal ClienteGenerico As Object, ByVal CentroCoste As Object, ByVal Programa As Object, ByVal Nacional As Object, ByVal MostrarNotaDocumento As Object, ByVal Bloqueado As Object, ByVal AgruparFacturacionSuPedido As Object, ByVal EsGrupo As Object, ByVal ForzarEnFactura As Object, ByVal Tienda As Object, _
+                                                 ByVal ClientesExtendidoFecha1 As Object, ByVal ClientesExtendidoFecha2 As Object, ByVal ClientesExtendidoFecha3 As Object, _
+                                                 ByVal ClientesExtendidoObservaciones1 As Object, ByVal ClientesExtendidoObservaciones2 As Object, ByVal ClientesExtendidoObservaciones3 As Object, _
+                                                 ByVal ClientesExtendidoNombre1 As Object, ByVal ClientesExtendidoNombre2 As Object, ByVal ClientesExtendidoNombre3 As Object, ByVal ClientesExtendidoNombreEx1 As Object, ByVal ClientesExtendidoNombreEx2 As Object, _
+                                                 ByVal ClientesExtendidoNumerador1 As Object, ByVal ClientesExtendidoNumerador2 As Object, ByVal ClientesExtendidoNumerador3 As Object, _
+                                                 ByVal ClientesExtendidoAcumulado1 As Object, ByVal ClientesExtendidoAcumulado2 As Object, ByVal ClientesExtendidoAcumulado3 As Object, _
+                                                 ByVal ClientesExtendidoBooleano1 As Object, ByVal ClientesExtendidoBooleano2 As Object, ByVal ClientesExtendidoBooleano3 As Object, ByVal VgeComunicacion As Object, ByVal TarjetaFidelizacion As Object, ByVal GenerarChequeRegalo As Object, _
+                                                 ByVal MultiplicadorPuntos As Object, ByVal FacturaElectronica As Object, ByVal TipoCalculoPortes As Object, ByVal NumeroDeCopiasAlbaran As Object, ByVal AEAT_NIFRepresentanteLegal As Object, ByVal AEAT_TipoDocIdentificativo As Object, _
+                                                 ByVal AEAT_ClaveOperacion As Object, ByVal DocumentosElectronicos As Object, ByVal UsarIBAN As Object, ByVal Activacion60 As Object, ByVal Activacion75 As Object, _
+                                                 ByVal Activacion85 As Object, ByVal ActivacionADiasPago As Object, _
+                                                 ByVal BIC As Object, ByVal IBAN As Object, ByVal Juridica As Object, ByVal Mandato As Object, ByVal FechaMandato As Object, _
                                                  ByRef sError As String)
 
 
@@ -1397,11 +1397,6 @@ Partial Class ServicioComunicaciones
     ''' and the caller's Catch reports it. NumberStyles.Float allows a sign, surrounding spaces and
     ''' an exponent, but no thousands separators.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        ' Parsing to Decimal and formatting back means only a valid number reaches the SQL text,
-        ' and the output always uses "." whatever the thread culture is.
-        Return Decimal.Parse(Replace(Valor, ",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 #End Region
 

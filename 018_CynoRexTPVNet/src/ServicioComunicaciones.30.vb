@@ -7,7 +7,7 @@ Partial Public Class ServicioComunicaciones
     ''' Inserts or updates one store-group link, keyed by TiendaMaster and Tienda.
     ''' FechaUltimaModificacion is received but never written for this table.
     ''' </summary>
-    Private Shared Sub AltaModificacionTiendasGrupo(ByVal bAlta, ByVal TiendaMaster, ByVal Tienda, ByVal Pertenece, ByVal FechaUltimaModificacion, ByRef sError As String)
+    Private Shared Sub AltaModificacionTiendasGrupo(ByVal bAlta As Object, ByVal TiendaMaster As Object, ByVal Tienda As Object, ByVal Pertenece As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
         Dim sSQL As String = ""
         Try
             ' bAlta is an untyped Object. A DBNull value here throws, and the exception is
@@ -43,9 +43,9 @@ Partial Public Class ServicioComunicaciones
     ''' FechaUltimaModificacion. sError is set only when an exception occurs and is otherwise left
     ''' unchanged, so callers must clear it before the call.
     ''' </summary>
-    Private Shared Sub AltaModificacionCajas(ByVal bAlta, ByVal NumeroDeTienda, ByVal NumeroDeCaja, ByVal NombreCaja, ByVal NumeroDeFacturaCliente, ByVal NumeroDeTicketCliente, ByVal ClienteHabitual, _
-                                            ByVal VendedorHabitual, ByVal VentasEnReposo, ByVal ClaveBackoffice, ByVal Perfil, ByVal TipoTerminal, ByVal IP, ByVal IPFecha, ByVal Pda, _
-                                            ByVal SydeRelActiva, ByVal IPServidor, ByVal IDPinPad, ByVal FechaUltimaModificacion, ByVal RegistrarActividad, _
+    Private Shared Sub AltaModificacionCajas(ByVal bAlta As Object, ByVal NumeroDeTienda As Object, ByVal NumeroDeCaja As Object, ByVal NombreCaja As Object, ByVal NumeroDeFacturaCliente As Object, ByVal NumeroDeTicketCliente As Object, ByVal ClienteHabitual As Object, _
+                                            ByVal VendedorHabitual As Object, ByVal VentasEnReposo As Object, ByVal ClaveBackoffice As Object, ByVal Perfil As Object, ByVal TipoTerminal As Object, ByVal IP As Object, ByVal IPFecha As Object, ByVal Pda As Object, _
+                                            ByVal SydeRelActiva As Object, ByVal IPServidor As Object, ByVal IDPinPad As Object, ByVal FechaUltimaModificacion As Object, ByVal RegistrarActividad As Object, _
                                             ByRef sError As String)
         Dim sSQL As String = ""
         Try
@@ -237,7 +237,7 @@ Partial Public Class ServicioComunicaciones
     ''' Inserts or updates one printer character translation, keyed by IdCharset plus the exact
     ''' SecuenciaEntrada text. On failure, sError receives the message and the SQL.
     ''' </summary>
-    Private Shared Sub AltaModificacionTPVPerifericosCharset(ByVal bAlta, ByVal IdCharset, ByVal SecuenciaEntrada, ByVal SecuenciaSalida, ByVal Id, ByVal FechaUltimaModificacion, ByRef sError As String)
+    Private Shared Sub AltaModificacionTPVPerifericosCharset(ByVal bAlta As Object, ByVal IdCharset As Object, ByVal SecuenciaEntrada As Object, ByVal SecuenciaSalida As Object, ByVal Id As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
         Dim sSQL As String = ""
         Try
             If bAlta Then
@@ -288,12 +288,5 @@ Partial Public Class ServicioComunicaciones
             sError = ex.Message & " SQL= " & sSQL
         End Try
     End Sub
-    Private Shared Function NumeroSQL(ByVal valor As Object) As String
-        ' Key values reach SQL as invariant decimals whatever the input culture. For example,
-        ' "12,5" becomes "12.5". NumberStyles.Float does not accept thousands separators, so
-        ' "1.234,5" turns into "1.234.5" and throws FormatException. DBNull also throws here, so
-        ' callers check for it first unless the value is a key.
-        Return Decimal.Parse(Replace(CStr(valor), ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
-    End Function
 #End Region
 End Class

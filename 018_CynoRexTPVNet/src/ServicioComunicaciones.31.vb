@@ -298,10 +298,5 @@ Partial Public Class ServicioComunicaciones
     ''' can never split the comma-separated VALUES or SET list. Text holding both marks, such as
     ''' "1.234,50", becomes "1.234.50" and throws, and the caller reports that through sError.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        ' NumberStyles.Float also accepts an exponent, so "1E2" is written as 100.
-        Dim dValor As Decimal = Decimal.Parse(Replace(Valor, ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture)
-        Return dValor.ToString(CultureInfo.InvariantCulture)
-    End Function
 
 End Class

@@ -253,16 +253,5 @@ Partial Public Class ServicioComunicaciones
     ''' "1.234.5", fails the check and throws, so text that is not a number never reaches the
     ''' statement.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        Dim sValor As String = Replace(Valor, ",", ".")
-        Dim dValor As Double
-        ' Float allows a sign, a decimal point and an exponent but not thousands separators.
-        ' Only the check uses the parsed value; the returned text is the string after the
-        ' comma replacement.
-        If Not Double.TryParse(sValor, NumberStyles.Float, CultureInfo.InvariantCulture, dValor) Then
-            Throw New FormatException("Valor numérico no válido: " & sValor)
-        End If
-        Return sValor
-    End Function
 
 End Class

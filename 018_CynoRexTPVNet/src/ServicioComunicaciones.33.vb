@@ -25,10 +25,6 @@ Partial Public Class ServicioComunicaciones
     ''' such as "1.234,5", becomes "1.234.5" and fails to parse. An empty or null value fails too.
     ''' Either exception is caught by the calling method.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal valor As Object) As String
-        Dim numero As Decimal = Decimal.Parse(Replace(valor & "", ",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture)
-        Return numero.ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 
     ''' <summary>

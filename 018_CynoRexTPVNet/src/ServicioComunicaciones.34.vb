@@ -10,7 +10,7 @@ Partial Public Class ServicioComunicaciones
     ''' goes as a parameter. Errors are not rethrown. Their message goes to sError, which is only
     ''' assigned on failure, so the caller must clear it beforehand.
     ''' </summary>
-    Private Shared Sub AltaModificacionFabricante(ByVal bAlta, ByVal Fabricante, ByVal Nombre, ByVal EnInternet, ByVal FechaAlta, ByVal FechaBaja, ByVal ProveedorHabitual, ByVal Imagen, ByRef sError As String)
+    Private Shared Sub AltaModificacionFabricante(ByVal bAlta As Object, ByVal Fabricante As Object, ByVal Nombre As Object, ByVal EnInternet As Object, ByVal FechaAlta As Object, ByVal FechaBaja As Object, ByVal ProveedorHabitual As Object, ByVal Imagen As Object, ByRef sError As String)
         Dim Consulta As String
         Dim bImagen As Boolean = False
         Try
@@ -148,9 +148,9 @@ Partial Public Class ServicioComunicaciones
     ''' <summary>
     ''' Same pattern as AltaModificacionFabricante, for product families keyed on CodigoDeFamilia.
     ''' </summary>
-    Private Shared Sub AltaModificacionFamilia(ByVal bAlta, ByVal CodigoDeFamilia, ByVal Descripcion, ByVal CuentaContableVentas, ByVal CuentaContableCompras, ByVal TratarStock, _
-                                               ByVal OcultarEnVentas, ByVal OcultarEnCompras, ByVal MargenComercial, ByVal MargenCoste, ByVal Redondeo, ByVal EnInternet, _
-                                               ByVal FechaAlta, ByVal FechaBaja, ByVal Imagen, ByVal ProveedorHabitual, ByRef sError As String)
+    Private Shared Sub AltaModificacionFamilia(ByVal bAlta As Object, ByVal CodigoDeFamilia As Object, ByVal Descripcion As Object, ByVal CuentaContableVentas As Object, ByVal CuentaContableCompras As Object, ByVal TratarStock As Object, _
+                                               ByVal OcultarEnVentas As Object, ByVal OcultarEnCompras As Object, ByVal MargenComercial As Object, ByVal MargenCoste As Object, ByVal Redondeo As Object, ByVal EnInternet As Object, _
+                                               ByVal FechaAlta As Object, ByVal FechaBaja As Object, ByVal Imagen As Object, ByVal ProveedorHabitual As Object, ByRef sError As String)
         Dim Consulta As String
         Dim bImagen As Boolean = False
         Try

@@ -379,18 +379,5 @@ Partial Public Class ServicioComunicaciones
     ''' literal. Anything unparseable throws FormatException. The callers catch it and report it
     ''' through sError, so no statement is run.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        Dim dValor As Decimal
-        ' CStr formats a numeric Valor with the current culture, so a Double 12.5 can arrive as
-        ' "12,5". Turning the comma into a dot before the invariant parse gives 12.5 either way. A
-        ' grouped value such as "1.234,5" becomes "1.234.5", which fails to parse and throws.
-        If Not Decimal.TryParse(Replace(CStr(Valor), ",", "."), Global.System.Globalization.NumberStyles.Float, Global.System.Globalization.CultureInfo.InvariantCulture, dValor) Then
-            Throw New FormatException("Valor numérico no válido: " & CStr(Valor))
-        End If
-        ' The invariant culture always writes a dot as the decimal separator, so the literal does
-        ' not depend on the machine's regional settings. Decimal keeps the parsed scale, so
-        ' "21,00" is written as 21.00.
-        Return dValor.ToString(Global.System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 End Class

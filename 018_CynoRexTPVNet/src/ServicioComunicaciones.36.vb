@@ -17,9 +17,9 @@ Partial Public Class ServicioComunicaciones
 	''' caller; only its message goes into sError, which is not cleared on success, so callers must
 	''' reset it beforehand.
 	''' </summary>
-	Private Shared Sub AltaModificacionMarca(ByVal bAlta, ByVal Fabricante, ByVal Marca, _
-   ByVal Descripcion, ByVal EnInternet, ByVal FechaAlta, ByVal FechaBaja, ByVal ProveedorHabitual, _
-   ByVal Imagen, ByRef sError As String)
+	Private Shared Sub AltaModificacionMarca(ByVal bAlta As Object, ByVal Fabricante As Object, ByVal Marca As Object, _
+   ByVal Descripcion As Object, ByVal EnInternet As Object, ByVal FechaAlta As Object, ByVal FechaBaja As Object, ByVal ProveedorHabitual As Object, _
+   ByVal Imagen As Object, ByRef sError As String)
 
 		Try
 			Dim sSQL As String
@@ -149,9 +149,9 @@ Partial Public Class ServicioComunicaciones
 	''' Follows the same contract as AltaModificacionMarca. On update Nombre is the key and is never
 	''' changed itself.
 	''' </summary>
-	Private Shared Sub AltaModificacionModista(ByVal bAlta, ByVal Nombre, ByVal DniCif, ByVal Domicilio, ByVal Poblacion, ByVal CodigoPostal _
-  , ByVal Provincia, ByVal Pais, ByVal Tienda, ByVal Telefono, ByVal Movil, ByVal Fax, ByVal Email, ByVal Obsoleto, ByVal Observaciones _
-  , ByVal Codigo, ByRef sError As String)
+	Private Shared Sub AltaModificacionModista(ByVal bAlta As Object, ByVal Nombre As Object, ByVal DniCif As Object, ByVal Domicilio As Object, ByVal Poblacion As Object, ByVal CodigoPostal As Object _
+  , ByVal Provincia As Object, ByVal Pais As Object, ByVal Tienda As Object, ByVal Telefono As Object, ByVal Movil As Object, ByVal Fax As Object, ByVal Email As Object, ByVal Obsoleto As Object, ByVal Observaciones As Object _
+  , ByVal Codigo As Object, ByRef sError As String)
 		Try
 			Dim sSQL As String
 			If bAlta Then

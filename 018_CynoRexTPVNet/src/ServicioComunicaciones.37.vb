@@ -649,27 +649,4 @@ Partial Public Class ServicioComunicaciones
     ''' only validates: the result is the input with commas swapped, not a reformatting of the
     ''' parsed Double.
     ''' </summary>
-    Private Shared Function ValorNumericoSQL(ByVal Valor As Object) As String
-        ' CStr follows the current culture, so a Double under a comma-decimal culture comes
-        ' out as "12,5". Swapping the comma gives the point form the SQL literal needs.
-        ' Thousands separators are not handled: "1.234,5" becomes "1.234.5" and fails the
-        ' parse below.
-        Dim sValor As String = Replace(CStr(Valor), ",", ".")
-        Dim dValor As Double
-        ' NumberStyles.Float allows a sign, surrounding whitespace, a decimal point and an
-        ' exponent, but no group separators. The invariant parse also accepts the words NaN
-        ' and Infinity, which the extra checks reject so that text never reaches the SQL. An
-        ' out-of-range value such as 1e400 is rejected either by the parse or by the infinity
-        ' check.
-        If Not Double.TryParse(sValor, NumberStyles.Float, CultureInfo.InvariantCulture, dValor) _
-           OrElse Double.IsNaN(dValor) OrElse Double.IsInfinity(dValor) Then
-            ' The message carries the offending text. In AltaModificacionSerie it is caught by
-            ' the Try block and reported in sError together with the partial statement.
-            Throw New FormatException("Valor numérico no válido: " & sValor)
-        End If
-        ' Returning sValor rather than dValor.ToString keeps the caller's digits exactly. For
-        ' example, "0.10" stays "0.10", with no rounding and no exponent form introduced for
-        ' large values.
-        Return sValor
-    End Function
 End Class

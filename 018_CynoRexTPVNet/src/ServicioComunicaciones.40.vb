@@ -7,159 +7,159 @@ Partial Public Class ServicioComunicaciones
 
 #Region "Funciones privadas"
     Private Shared Sub AltaModificacionPerfilesTienda(ByVal bAlta As Object, _
-                                                      ByVal Perfil, _
-                                                      ByVal Descripcion, _
-                                                      ByVal Tarifa, _
-                                                      ByVal TipoIvaPorDefecto, _
-                                                      ByVal FormaDePago, _
-                                                      ByVal RupturaStock, _
-                                                      ByVal ComentarioTicket, _
-                                                      ByVal CantidadPorDefecto, _
-                                                      ByVal FamiliaPorDefecto, _
-                                                      ByVal AccesoPorCodigoDeBarras, _
-                                                      ByVal SaltoAutomaticoDeLinea, _
-                                                      ByVal PrecioCosteEnMargen, _
-                                                      ByVal IdiomaEnTicket, _
-                                                      ByVal LineasDespuesTicket, _
-                                                      ByVal FormatoTicket, _
-                                                      ByVal ImprimirTicket, _
-                                                      ByVal PedirConformidadImprimirTicket, _
-                                                      ByVal DeshabilitarBotonImprimir, _
-                                                      ByVal PermitirRedondeo, _
-                                                      ByVal ArticuloRedondeo, _
-                                                      ByVal BloquearPrecio, _
-                                                      ByVal BloquearDescuento, _
-                                                      ByVal VerImagen, _
-                                                      ByVal ArticulosPorDescripcion, _
-                                                      ByVal FechaUltimoCierre, _
-                                                      ByVal PasarMovimientosADiaAnterior, _
-                                                      ByVal RegistroDeIncidencias, _
-                                                      ByVal ArqueoCiego, _
-                                                      ByVal PreciosEspeciales, _
-                                                      ByVal AcumularDescuentos, _
-                                                      ByVal AlmacenCentral, _
-                                                      ByVal FormatoFactura, _
-                                                      ByVal OcultarIva, _
-                                                      ByVal CantidadMax, _
-                                                      ByVal PrecioMax, _
-                                                      ByVal DescuentoMax, _
-                                                      ByVal ProveedorHabitual, _
-                                                      ByVal CambioVendedorAlInicio, _
-                                                      ByVal AlbaranEnFormatoDocumento, _
-                                                      ByVal NombreVendedor, _
-                                                      ByVal PersonaDeContacto, _
-                                                      ByVal Bloqueado, _
-                                                      ByVal TipoDeNegocio, _
-                                                      ByVal ComunicacionesActivadas, _
-                                                      ByVal InstalacionCentral, _
-                                                      ByVal UsuarioCom, _
-                                                      ByVal ContraseñaCom, _
-                                                      ByVal TelefonoModemCentral, _
-                                                      ByVal CompactarDC, _
-                                                      ByVal CaminoLectura, _
-                                                      ByVal CaminoEscritura, _
-                                                      ByVal ShellPostComunicacion, _
-                                                      ByVal NumeroMaximoReintentos, _
-                                                      ByVal TiempoEntreReintentos, _
-                                                      ByVal TiempoMaximoConexion, _
-                                                      ByVal Ver, _
-                                                      ByVal TipoDeMedio, _
-                                                      ByVal Host, _
-                                                      ByVal PuertoFtp, _
-                                                      ByVal TimeOut, _
-                                                      ByVal AnchoTic, _
-                                                      ByVal DatosClienteTic, _
-                                                      ByVal TipoCabeceraTic, _
-                                                      ByVal DatosTiendaTic, _
-                                                      ByVal LineasDetalleTic, _
-                                                      ByVal ColumnaDetalleTic, _
-                                                      ByVal Col1PorTic, _
-                                                      ByVal Col2PorTic, _
-                                                      ByVal Col3PorTic, _
-                                                      ByVal Col4PorTic, _
-                                                      ByVal Col5PorTic, _
-                                                      ByVal Col6PorTic, _
-                                                      ByVal Col1ConTic, _
-                                                      ByVal Col2ConTic, _
-                                                      ByVal Col3ConTic, _
-                                                      ByVal Col4ConTic, _
-                                                      ByVal Col5ConTic, _
-                                                      ByVal Col6ConTic, _
-                                                      ByVal AnchoFac, _
-                                                      ByVal DatosClienteFac, _
-                                                      ByVal TipoCabeceraFac, _
-                                                      ByVal DatosTiendaFac, _
-                                                      ByVal LineasDetalleFac, _
-                                                      ByVal ColumnaDetalleFac, _
-                                                      ByVal Col1PorFac, _
-                                                      ByVal Col2PorFac, _
-                                                      ByVal Col3PorFac, _
-                                                      ByVal Col4PorFac, _
-                                                      ByVal Col5PorFac, _
-                                                      ByVal Col6PorFac, _
-                                                      ByVal Col1ConFac, _
-                                                      ByVal Col2ConFac, _
-                                                      ByVal Col3ConFac, _
-                                                      ByVal Col4ConFac, _
-                                                      ByVal Col5ConFac, _
-                                                      ByVal Col6ConFac, _
-                                                      ByVal EliminarAlTransmitir, _
-                                                      ByVal ArticulosEnviar, _
-                                                      ByVal ArticulosRecibir, _
-                                                      ByVal ClientesEnviar, _
-                                                      ByVal ClientesRecibir, _
-                                                      ByVal InventarioFisicoEnviar, _
-                                                      ByVal InventarioFisicoRecibir, _
-                                                      ByVal StockOtrasTiendasEnviar, _
-                                                      ByVal StockOtrasTiendasRecibir, _
-                                                      ByVal PedCentralEnviar, _
-                                                      ByVal PedCentralRecibir, _
-                                                      ByVal AlbCentralEnviar, _
-                                                      ByVal AlbCentralRecibir, _
-                                                      ByVal VentasTpvEnviar, _
-                                                      ByVal VentasTpvRecibir, _
-                                                      ByVal MovAlmacenEnviar, _
-                                                      ByVal MovAlmacenRecibir, _
-                                                      ByVal SistemasSeguridadEnviar, _
-                                                      ByVal SistemasSeguridadRecibir, _
-                                                      ByVal VariosEnviar, _
-                                                      ByVal VariosRecibir, _
-                                                      ByVal Opcion1Enviar, _
-                                                      ByVal Opcion1Recibir, _
-                                                      ByVal Opcion2Enviar, _
-                                                      ByVal Opcion2Recibir, _
-                                                      ByVal Opcion3Enviar, _
-                                                      ByVal Opcion3Recibir, _
-                                                      ByVal SaldoCajaVivo, _
-                                                      ByVal MostrarColStock, _
-                                                      ByVal OcultarStock, _
-                                                      ByVal CintaControl, _
-                                                      ByVal SistemaEmergencia, _
-                                                      ByVal RedondeoIvaLineal, _
-                                                      ByVal ComentarioTicket1, _
-                                                      ByVal ComentarioTicket2, _
-                                                      ByVal ComentarioVale, _
-                                                      ByVal Reservado1, _
-                                                      ByVal Reservado2, _
-                                                      ByVal Reservado3, _
-                                                      ByVal eComerce, _
-                                                      ByVal ProximaTarifaPvp1, _
-                                                      ByVal ProximaTarifaPvp2, _
-                                                      ByVal ProximaTarifaPvp3, _
-                                                      ByVal ProximaTarifaPvp4, _
-                                                      ByVal ProximaTarifaPvp5, _
-                                                      ByVal PVP1, _
-                                                      ByVal PVP2, _
-                                                      ByVal PVP3, _
-                                                      ByVal PVP4, _
-                                                      ByVal PVP5, _
-                                                      ByVal PrecioCosteMedio, _
-                                                      ByVal PrecioCosteStandard, _
-                                                      ByVal PrecioCosteReal, _
-                                                      ByVal Promociones, _
-                                                      ByVal Serie, _
-                                                      ByVal ArticulosImgEnviar, _
-                                                      ByVal ArticulosImgRecibir, _
+                                                      ByVal Perfil As Object, _
+                                                      ByVal Descripcion As Object, _
+                                                      ByVal Tarifa As Object, _
+                                                      ByVal TipoIvaPorDefecto As Object, _
+                                                      ByVal FormaDePago As Object, _
+                                                      ByVal RupturaStock As Object, _
+                                                      ByVal ComentarioTicket As Object, _
+                                                      ByVal CantidadPorDefecto As Object, _
+                                                      ByVal FamiliaPorDefecto As Object, _
+                                                      ByVal AccesoPorCodigoDeBarras As Object, _
+                                                      ByVal SaltoAutomaticoDeLinea As Object, _
+                                                      ByVal PrecioCosteEnMargen As Object, _
+                                                      ByVal IdiomaEnTicket As Object, _
+                                                      ByVal LineasDespuesTicket As Object, _
+                                                      ByVal FormatoTicket As Object, _
+                                                      ByVal ImprimirTicket As Object, _
+                                                      ByVal PedirConformidadImprimirTicket As Object, _
+                                                      ByVal DeshabilitarBotonImprimir As Object, _
+                                                      ByVal PermitirRedondeo As Object, _
+                                                      ByVal ArticuloRedondeo As Object, _
+                                                      ByVal BloquearPrecio As Object, _
+                                                      ByVal BloquearDescuento As Object, _
+                                                      ByVal VerImagen As Object, _
+                                                      ByVal ArticulosPorDescripcion As Object, _
+                                                      ByVal FechaUltimoCierre As Object, _
+                                                      ByVal PasarMovimientosADiaAnterior As Object, _
+                                                      ByVal RegistroDeIncidencias As Object, _
+                                                      ByVal ArqueoCiego As Object, _
+                                                      ByVal PreciosEspeciales As Object, _
+                                                      ByVal AcumularDescuentos As Object, _
+                                                      ByVal AlmacenCentral As Object, _
+                                                      ByVal FormatoFactura As Object, _
+                                                      ByVal OcultarIva As Object, _
+                                                      ByVal CantidadMax As Object, _
+                                                      ByVal PrecioMax As Object, _
+                                                      ByVal DescuentoMax As Object, _
+                                                      ByVal ProveedorHabitual As Object, _
+                                                      ByVal CambioVendedorAlInicio As Object, _
+                                                      ByVal AlbaranEnFormatoDocumento As Object, _
+                                                      ByVal NombreVendedor As Object, _
+                                                      ByVal PersonaDeContacto As Object, _
+                                                      ByVal Bloqueado As Object, _
+                                                      ByVal TipoDeNegocio As Object, _
+                                                      ByVal ComunicacionesActivadas As Object, _
+                                                      ByVal InstalacionCentral As Object, _
+                                                      ByVal UsuarioCom As Object, _
+                                                      ByVal ContraseñaCom As Object, _
+                                                      ByVal TelefonoModemCentral As Object, _
+                                                      ByVal CompactarDC As Object, _
+                                                      ByVal CaminoLectura As Object, _
+                                                      ByVal CaminoEscritura As Object, _
+                                                      ByVal ShellPostComunicacion As Object, _
+                                                      ByVal NumeroMaximoReintentos As Object, _
+                                                      ByVal TiempoEntreReintentos As Object, _
+                                                      ByVal TiempoMaximoConexion As Object, _
+                                                      ByVal Ver As Object, _
+                                                      ByVal TipoDeMedio As Object, _
+                                                      ByVal Host As Object, _
+                                                      ByVal PuertoFtp As Object, _
+                                                      ByVal TimeOut As Object, _
+                                                      ByVal AnchoTic As Object, _
+                                                      ByVal DatosClienteTic As Object, _
+                                                      ByVal TipoCabeceraTic As Object, _
+                                                      ByVal DatosTiendaTic As Object, _
+                                                      ByVal LineasDetalleTic As Object, _
+                                                      ByVal ColumnaDetalleTic As Object, _
+                                                      ByVal Col1PorTic As Object, _
+                                                      ByVal Col2PorTic As Object, _
+                                                      ByVal Col3PorTic As Object, _
+                                                      ByVal Col4PorTic As Object, _
+                                                      ByVal Col5PorTic As Object, _
+                                                      ByVal Col6PorTic As Object, _
+                                                      ByVal Col1ConTic As Object, _
+                                                      ByVal Col2ConTic As Object, _
+                                                      ByVal Col3ConTic As Object, _
+                                                      ByVal Col4ConTic As Object, _
+                                                      ByVal Col5ConTic As Object, _
+                                                      ByVal Col6ConTic As Object, _
+                                                      ByVal AnchoFac As Object, _
+                                                      ByVal DatosClienteFac As Object, _
+                                                      ByVal TipoCabeceraFac As Object, _
+                                                      ByVal DatosTiendaFac As Object, _
+                                                      ByVal LineasDetalleFac As Object, _
+                                                      ByVal ColumnaDetalleFac As Object, _
+                                                      ByVal Col1PorFac As Object, _
+                                                      ByVal Col2PorFac As Object, _
+                                                      ByVal Col3PorFac As Object, _
+                                                      ByVal Col4PorFac As Object, _
+                                                      ByVal Col5PorFac As Object, _
+                                                      ByVal Col6PorFac As Object, _
+                                                      ByVal Col1ConFac As Object, _
+                                                      ByVal Col2ConFac As Object, _
+                                                      ByVal Col3ConFac As Object, _
+                                                      ByVal Col4ConFac As Object, _
+                                                      ByVal Col5ConFac As Object, _
+                                                      ByVal Col6ConFac As Object, _
+                                                      ByVal EliminarAlTransmitir As Object, _
+                                                      ByVal ArticulosEnviar As Object, _
+                                                      ByVal ArticulosRecibir As Object, _
+                                                      ByVal ClientesEnviar As Object, _
+                                                      ByVal ClientesRecibir As Object, _
+                                                      ByVal InventarioFisicoEnviar As Object, _
+                                                      ByVal InventarioFisicoRecibir As Object, _
+                                                      ByVal StockOtrasTiendasEnviar As Object, _
+                                                      ByVal StockOtrasTiendasRecibir As Object, _
+                                                      ByVal PedCentralEnviar As Object, _
+                                                      ByVal PedCentralRecibir As Object, _
+                                                      ByVal AlbCentralEnviar As Object, _
+                                                      ByVal AlbCentralRecibir As Object, _
+                                                      ByVal VentasTpvEnviar As Object, _
+                                                      ByVal VentasTpvRecibir As Object, _
+                                                      ByVal MovAlmacenEnviar As Object, _
+                                                      ByVal MovAlmacenRecibir As Object, _
+                                                      ByVal SistemasSeguridadEnviar As Object, _
+                                                      ByVal SistemasSeguridadRecibir As Object, _
+                                                      ByVal VariosEnviar As Object, _
+                                                      ByVal VariosRecibir As Object, _
+                                                      ByVal Opcion1Enviar As Object, _
+                                                      ByVal Opcion1Recibir As Object, _
+                                                      ByVal Opcion2Enviar As Object, _
+                                                      ByVal Opcion2Recibir As Object, _
+                                                      ByVal Opcion3Enviar As Object, _
+                                                      ByVal Opcion3Recibir As Object, _
+                                                      ByVal SaldoCajaVivo As Object, _
+                                                      ByVal MostrarColStock As Object, _
+                                                      ByVal OcultarStock As Object, _
+                                                      ByVal CintaControl As Object, _
+                                                      ByVal SistemaEmergencia As Object, _
+                                                      ByVal RedondeoIvaLineal As Object, _
+                                                      ByVal ComentarioTicket1 As Object, _
+                                                      ByVal ComentarioTicket2 As Object, _
+                                                      ByVal ComentarioVale As Object, _
+                                                      ByVal Reservado1 As Object, _
+                                                      ByVal Reservado2 As Object, _
+                                                      ByVal Reservado3 As Object, _
+                                                      ByVal eComerce As Object, _
+                                                      ByVal ProximaTarifaPvp1 As Object, _
+                                                      ByVal ProximaTarifaPvp2 As Object, _
+                                                      ByVal ProximaTarifaPvp3 As Object, _
+                                                      ByVal ProximaTarifaPvp4 As Object, _
+                                                      ByVal ProximaTarifaPvp5 As Object, _
+                                                      ByVal PVP1 As Object, _
+                                                      ByVal PVP2 As Object, _
+                                                      ByVal PVP3 As Object, _
+                                                      ByVal PVP4 As Object, _
+                                                      ByVal PVP5 As Object, _
+                                                      ByVal PrecioCosteMedio As Object, _
+                                                      ByVal PrecioCosteStandard As Object, _
+                                                      ByVal PrecioCosteReal As Object, _
+                                                      ByVal Promociones As Object, _
+                                                      ByVal Serie As Object, _
+                                                      ByVal ArticulosImgEnviar As Object, _
+                                                      ByVal ArticulosImgRecibir As Object, _
                                                       ByRef sError As String)
         Try
             Dim sSQL

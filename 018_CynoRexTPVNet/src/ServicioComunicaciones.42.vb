@@ -256,9 +256,6 @@ Partial Public Class ServicioComunicaciones
     ''' becomes "12.5" in the SQL. Empty, DBNull or non-numeric input, or a value with thousands
     ''' separators like "1.234,5", throws here, and the caller reports it through sError.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal valor As Object) As String
-        Return Decimal.Parse(Replace(Convert.ToString(valor), ",", "."), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture).ToString(Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 
 End Class

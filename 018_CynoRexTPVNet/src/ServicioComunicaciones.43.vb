@@ -1,7 +1,7 @@
 Imports System.Web.Services
 Imports CynoRex.Helpers
 Imports CynoRex.Helpers.SqlServer
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Drawing
 Imports System.Globalization
 
@@ -13,11 +13,11 @@ Partial Public Class ServicioComunicaciones
     ''' statement. A parameter passed as DBNull.Value is written as SQL null. Errors are not
     ''' thrown; they are returned in sError, which is left untouched on success.
     ''' </summary>
-    Private Shared Sub AltaModificacionTpvArticulosConfiguracion(ByVal bAlta, ByVal CodigoDeArticulo, ByVal EsFamilia, ByVal Descripcion, ByVal PosicionBarra, ByVal Color, ByVal Fuente, _
-            ByVal NumeroPeriferico1, ByVal NombrePeriferico1, ByVal TiendaPeriferico1, ByVal CajaPeriferico1, _
-            ByVal NumeroPeriferico2, ByVal NombrePeriferico2, ByVal TiendaPeriferico2, ByVal CajaPeriferico2, _
-            ByVal NumeroPeriferico3, ByVal NombrePeriferico3, ByVal TiendaPeriferico3, ByVal CajaPeriferico3, _
-            ByVal Ocultar, ByVal ColorFuente, ByVal SeccionId, ByVal FechaUltimaModificacion, ByRef sError As String)
+    Private Shared Sub AltaModificacionTpvArticulosConfiguracion(ByVal bAlta As Object, ByVal CodigoDeArticulo As Object, ByVal EsFamilia As Object, ByVal Descripcion As Object, ByVal PosicionBarra As Object, ByVal Color As Object, ByVal Fuente As Object, _
+            ByVal NumeroPeriferico1 As Object, ByVal NombrePeriferico1 As Object, ByVal TiendaPeriferico1 As Object, ByVal CajaPeriferico1 As Object, _
+            ByVal NumeroPeriferico2 As Object, ByVal NombrePeriferico2 As Object, ByVal TiendaPeriferico2 As Object, ByVal CajaPeriferico2 As Object, _
+            ByVal NumeroPeriferico3 As Object, ByVal NombrePeriferico3 As Object, ByVal TiendaPeriferico3 As Object, ByVal CajaPeriferico3 As Object, _
+            ByVal Ocultar As Object, ByVal ColorFuente As Object, ByVal SeccionId As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
 
         ' Declared outside the Try so the Catch can report the statement that was being built
         ' or run when it failed.
@@ -345,7 +345,4 @@ Partial Public Class ServicioComunicaciones
     ''' 2.50 stays 2.50. A non-numeric value throws, and the caller's Catch turns that into
     ''' sError.
     ''' </summary>
-    Private Shared Function NumeroSql(ByVal valor As Object) As String
-        Return Convert.ToDecimal(valor).ToString(CultureInfo.InvariantCulture)
-    End Function
 End Class

@@ -9,10 +9,6 @@ Partial Public Class ServicioComunicaciones
 
 #Region "Utilizadas por las altas/modificaciones generales"
 
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        Return Decimal.Parse(Replace(CStr(Valor), ",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
-
     Private Shared Sub AltaModificacionEscandallos(ByVal bAlta As Object, ByVal CodigoDeArticulo As Object, ByVal ArticuloAlQueCompone As Object, ByVal Cantidad As Object, ByVal UnidadDeMedida As Object, ByVal Merma As Object, ByVal Modelo As Object, ByVal Color As Object, ByVal Talla As Object, ByVal ModeloAlQueCompone As Object, ByVal ColorAlQueCompone As Object, ByVal TallaAlQueCompone As Object, ByRef sError As String)
         Try
             Dim sSQL As Object

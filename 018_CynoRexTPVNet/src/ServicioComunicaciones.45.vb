@@ -7,9 +7,6 @@ Partial Public Class ServicioComunicaciones
 #Region "Funciones privadas"
 
 #Region "Mantenimiento"
-    Private Shared Function ValorNumericoSql(ByVal Valor As Object) As String
-        Return Convert.ToDecimal(Valor).ToString(CultureInfo.InvariantCulture)
-    End Function
 
     Private Shared Sub AltaModificacionPerfilesCaja(ByVal bAlta As Object, ByVal Perfil As Object, ByVal Descripcion As Object, ByVal TipoTerminal As Object, ByVal ImprimirDiarioEnImpresoraPredeterminada As Object, ByVal CopiaTicket As Object, ByVal EncendidoAuto As Object, ByVal SeccionDefecto As Object, ByVal ApagadoAuto As Object, ByVal Reservado1 As Object, ByVal Reservado2 As Object, ByVal Reservado3 As Object, ByRef sError As String)
         Try

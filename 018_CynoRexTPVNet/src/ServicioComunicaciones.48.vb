@@ -18,7 +18,7 @@ Partial Public Class ServicioComunicaciones
     ''' DBNull.Value means store null. Any failure is caught and its message put in sError. On
     ''' success sError keeps whatever the caller passed in, so the caller should clear it first.
     ''' </summary>
-    Private Shared Sub AltaModificacionConceptoCuenta(ByVal bAlta, ByVal IdConcepto, ByVal Descripcion, ByVal CuentaDebe, ByVal CuentaHaber, ByVal Tabla, ByVal Campo, ByVal Valor, ByVal Asiento, ByVal Apunte, ByVal Cobros, ByVal Pagos, ByVal Modificable, ByVal CodigoConcepto, ByVal DescripcionAbreviada, ByRef sError As String)
+    Private Shared Sub AltaModificacionConceptoCuenta(ByVal bAlta As Object, ByVal IdConcepto As Object, ByVal Descripcion As Object, ByVal CuentaDebe As Object, ByVal CuentaHaber As Object, ByVal Tabla As Object, ByVal Campo As Object, ByVal Valor As Object, ByVal Asiento As Object, ByVal Apunte As Object, ByVal Cobros As Object, ByVal Pagos As Object, ByVal Modificable As Object, ByVal CodigoConcepto As Object, ByVal DescripcionAbreviada As Object, ByRef sError As String)
         Try
             Dim sConsulta As String
             If bAlta Then
@@ -213,7 +213,7 @@ Partial Public Class ServicioComunicaciones
     ''' Inserts or updates a department. Descripcion is the only column written, and the update also
     ''' matches on it.
     ''' </summary>
-    Private Shared Sub AltaModificacionDepartamento(ByVal bAlta, ByVal Descripcion, ByRef sError As String)
+    Private Shared Sub AltaModificacionDepartamento(ByVal bAlta As Object, ByVal Descripcion As Object, ByRef sError As String)
         Try
             Dim sConsulta As String
             If bAlta Then
@@ -243,8 +243,8 @@ Partial Public Class ServicioComunicaciones
     ''' Inserts or updates a currency keyed by Divisa. The flag image is the only value passed as a
     ''' parameter. Failures come back through sError.
     ''' </summary>
-    Private Shared Sub AltaModificacionDivisa(ByVal bAlta, ByVal Divisa, ByVal NombreDivisa, ByVal Bandera, ByVal BaseCambio, _
-                                             ByVal Cambio, ByVal RedondeoImporte, ByVal FechaUltimoCambio, ByVal Comunitaria, ByRef sError As String)
+    Private Shared Sub AltaModificacionDivisa(ByVal bAlta As Object, ByVal Divisa As Object, ByVal NombreDivisa As Object, ByVal Bandera As Object, ByVal BaseCambio As Object, _
+                                             ByVal Cambio As Object, ByVal RedondeoImporte As Object, ByVal FechaUltimoCambio As Object, ByVal Comunitaria As Object, ByRef sError As String)
         Dim bImagen As Boolean = False
 
         Try
@@ -383,7 +383,7 @@ Partial Public Class ServicioComunicaciones
     ''' <summary>
     ''' Inserts or updates a language keyed by Idioma. Idioma is written only on insert.
     ''' </summary>
-    Private Shared Sub AltaModificacionIdioma(ByVal bAlta, ByVal Idioma, ByVal NombreIdioma, ByVal Siglas, ByRef sError As String)
+    Private Shared Sub AltaModificacionIdioma(ByVal bAlta As Object, ByVal Idioma As Object, ByVal NombreIdioma As Object, ByVal Siglas As Object, ByRef sError As String)
         Try
             Dim sConsulta As String
             If bAlta Then
@@ -431,9 +431,6 @@ Partial Public Class ServicioComunicaciones
     ''' "12,5" becomes "12.5", is parsed as 12.5 and is written back as "12.5". Text that does not
     ''' parse throws, and the caller's Try hands the message back through sError.
     ''' </summary>
-    Private Shared Function LiteralNumerico(ByVal Valor As Object) As String
-        Return Decimal.Parse(Replace(Valor, ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
-    End Function
 
 #End Region
 

@@ -5,9 +5,6 @@ Partial Public Class ServicioComunicaciones
     ''' culture. A comma is treated as the decimal mark first, so "3,5" and "3.5" both become 3.5.
     ''' Text that does not parse throws, and the caller's Try turns that into sError.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        Return Decimal.Parse(Replace(CStr(Valor), ",", "."), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
     ''' <summary>
     ''' Inserts one Tareas row when bAlta is True, otherwise updates the row whose Tarea matches. A

@@ -380,15 +380,5 @@ Partial Public Class ServicioComunicaciones
     ''' Turns a value into a culture-independent numeric SQL literal. A comma is treated as the
     ''' decimal separator, so "12,5" becomes "12.5" and "7" stays "7".
     ''' </summary>
-    Private Shared Function LiteralNumerico(ByVal valor As Object) As String
-        ' Because every comma becomes a dot, a value with grouping separators, such as
-        ' "1.000,5", turns into "1.000.5" and fails to parse. The resulting FormatException
-        ' reaches the caller's Catch and is reported through sError. NumberStyles.Float also
-        ' accepts an exponent, so "1E3" parses as 1000.
-        Dim numero As Decimal = Decimal.Parse(Replace(CStr(valor), ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture)
-        ' Formatting with the invariant culture always produces a dot, so the literal is read
-        ' the same way by SQL Server whatever the service's regional settings.
-        Return numero.ToString(CultureInfo.InvariantCulture)
-    End Function
 
 End Class

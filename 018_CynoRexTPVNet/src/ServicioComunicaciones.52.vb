@@ -511,13 +511,5 @@ Partial Public Class ServicioComunicaciones
     ''' Formats a number as an unquoted SQL literal. It is used for Cliente, Base and
     ''' UnidadMonetaria.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        ' Commas become dots and the text is parsed with the invariant culture, so the result
-        ' always has a dot separator whatever the machine culture is. For example, "12,50"
-        ' becomes "12.50", which parses to 12.50 and is written as 12.50. A value that carries
-        ' grouping marks, such as "1.234,5", turns into "1.234.5" and fails to parse; the
-        ' exception ends in the caller's sError.
-        Return Decimal.Parse(Replace(CStr(Valor), ",", "."), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture).ToString(Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 End Class

@@ -10,9 +10,6 @@ Partial Public Class ServicioComunicaciones
     ''' culture. For example, "12,5" becomes 12.5. A value holding both separators, such as
     ''' "1.234,5", fails to parse and ends up in sError.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        Return Decimal.Parse(Replace(Valor, ",", "."), NumberStyles.Float, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
-    End Function
 
     Private Shared Sub AltaModificacionPuntosDesglose(ByVal bAlta As Object, ByVal CodigoPromocion As Object, _
                                           ByVal CodigoProducto As Object, ByVal EsArticulo As Object, _

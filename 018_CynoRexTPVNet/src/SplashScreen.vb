@@ -1,6 +1,5 @@
 Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.TPV.Net.Helpers.ResourceManager
-Imports TelviZa.Helpers
 
 Public Class SplashScreen
     Inherits DevExpress.XtraEditors.XtraForm

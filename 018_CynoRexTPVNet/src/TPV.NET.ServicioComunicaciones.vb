@@ -342,9 +342,6 @@ Partial Public Class ServicioComunicaciones
     ''' 12,5 under a comma-decimal culture. Values that cannot be converted to Decimal, including
     ''' DBNull, throw, and the callers' Catch blocks report this through sError.
     ''' </summary>
-    Private Shared Function NumeroSQL(ByVal Valor As Object) As String
-        Return Convert.ToDecimal(Valor).ToString(System.Globalization.CultureInfo.InvariantCulture)
-    End Function
 
 
 End Class

@@ -7,7 +7,7 @@ Imports System.Data.SqlServerCe
 ''' maintenance step through it. On a failure, each method logs the error, resets the connection
 ''' outside transactions, and retries once.
 ''' </summary>
-Public Class VGSQL
+Partial Public Class VGSQL
 
     Private Shared oConexion As System.Data.SqlClient.SqlConnection
     Private Shared oConexionCE As System.Data.SqlServerCe.SqlCeConnection

@@ -1,7 +1,6 @@
 Imports TelviZa.Helpers.DataTable
 Imports CynoRex.TPV.Net.Helpers.vgDataTable
 Imports CynoRex.TPV.Net.Helpers
-Imports TelviZa.Helpers
 Imports CynoRex.Helpers
 Imports CynoRex.TPV.Net.Parametros
 Imports CynoRex.TPV.Net.Parametros.Especiales

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors
 Imports CynoRex.Win.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports SkinTpvNetVerdeNET
 
 Partial Public Class Venta

@@ -21,10 +21,10 @@ Partial Public Class Venta
             If SeleccionMesa.Formulario.blnMostrarVentasEnReposoVacias = False Or Parametros.Vendedores.Formulario.blnVincularVentaUnica Then
                 'Borrar de la mesa
                 strSQL = "DELETE FROM TPVVentasEnReposoLin WHERE NumeroDeTienda={0} AND Mesa={1} AND NumeroDeCaja={2}  AND SeccionId='{3}'"
-                strSQL = String.Format(strSQL, intNumeroDeTienda, Cabecera.Rows(0).Item("Mesa"), Helpers.Aplicacion.intNumeroDeCaja, Helpers.Aplicacion.Seccion)
+                strSQL = String.Format(strSQL, intNumeroDeTienda, Cabecera.Rows(0).Item("Mesa"), Aplicacion.intNumeroDeCaja, Aplicacion.Seccion)
                 ExecuteSQL(strSQL, , True)
                 strSQL = "DELETE FROM TPVVentasEnReposo WHERE NumeroDeTienda={0} AND Mesa={1}  AND NumeroDeCaja={2}  AND SeccionId='{3}'"
-                strSQL = String.Format(strSQL, intNumeroDeTienda, Cabecera.Rows(0).Item("Mesa"), Helpers.Aplicacion.intNumeroDeCaja, Helpers.Aplicacion.Seccion)
+                strSQL = String.Format(strSQL, intNumeroDeTienda, Cabecera.Rows(0).Item("Mesa"), Aplicacion.intNumeroDeCaja, Aplicacion.Seccion)
                 ExecuteSQL(strSQL, , True)
             Else
                 With Cabecera

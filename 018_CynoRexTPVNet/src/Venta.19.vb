@@ -1,6 +1,5 @@
 Imports TelviZa.Helpers.SQL
 Imports ICSharpCode.SharpZipLib.Zip
-Imports Interop.cgactivexapi
 Imports System.Runtime.InteropServices
 Imports System.Printing
 Imports DevExpress.XtraEditors

@@ -6,7 +6,7 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 Imports System.Math
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 
 Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D

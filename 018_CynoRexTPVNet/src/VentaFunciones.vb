@@ -1,4 +1,4 @@
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.TPV.Net.Parametros
 Imports CynoRex.TPV.Net.General
@@ -366,7 +366,7 @@ Partial Public Class Venta
                             ' Retry reads once more with no further prompt; if that reading
                             ' also fails the line is still added with quantity 0. Cancel
                             ' returns 0 and adds nothing.
-                            If XtraMessageBox.Show(CadenaTraducida("Generico", "msg_BalanzaInestable", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.RetryCancel, MessageBoxIcon.Error) = Windows.Forms.DialogResult.Retry Then
+                            If XtraMessageBox.Show(CadenaTraducida("Generico", "msg_BalanzaInestable", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.RetryCancel, MessageBoxIcon.Error) = System.Windows.Forms.DialogResult.Retry Then
                                 If Parametros.Balanza.Configuracion.dttBalanza.Rows(0).Item("TipoPuerto").ToUpper = "O" Then
                                     Try
                                         PrecioVentaAx = PorDescuento

@@ -1,4 +1,3 @@
-Imports TelviZa.Helpers
 
 Public Class VisorVenta
 
@@ -285,7 +284,7 @@ Public Class VisorVenta
             ' The number of decimals comes from DecimalesImporte in the first row of the company
             ' table, so that row must exist. The text is set even in the designer, where the
             ' symbol step is skipped.
-            lbImporte.Text = Format(dImporte, [String].FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
+            lbImporte.Text = Format(dImporte, TelviZa.Helpers.String.FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
             If Not (Me.DesignMode) Then
 
 
@@ -386,7 +385,7 @@ Public Class VisorVenta
         Set(ByVal value As Double)
             ' Unlike Importe, this setter does not switch panels.
             dImporteTot = value
-            lbImporteTot.Text = Format(dImporteTot, [String].FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
+            lbImporteTot.Text = Format(dImporteTot, TelviZa.Helpers.String.FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
 
             If Not (Me.DesignMode) Then
 
@@ -479,7 +478,7 @@ Public Class VisorVenta
         Set(ByVal value As Double)
             dRecibido = value
             ' Received and change are shown without a currency symbol.
-            lbR.Text = Format(value, [String].FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
+            lbR.Text = Format(value, TelviZa.Helpers.String.FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
         End Set
     End Property
     Private dCambio As Double
@@ -490,7 +489,7 @@ Public Class VisorVenta
 
         Set(ByVal value As Double)
             dCambio = value
-            lbC.Text = Format(value, [String].FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
+            lbC.Text = Format(value, TelviZa.Helpers.String.FormatStringNumeric(CInt(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))))
         End Set
     End Property
     ''' <summary>

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On 
 
-Imports TelviZa.Win.Helpers
 Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.TPV.Net.Parametros
 

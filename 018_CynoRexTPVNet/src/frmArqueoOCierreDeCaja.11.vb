@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Win.Controls
 
 Imports DevExpress.Data
@@ -167,11 +166,6 @@ Partial Public Class frmArqueoOCierreDeCaja
 #End Region
 
     ' Prepara un valor para incluirlo como texto dentro de una sentencia SQL
-    Private Function TextoSQL(ByVal objValor As Object) As String
-        ' A Nothing value becomes an empty string, and each single quote is doubled so the value
-        ' stays inside a quoted literal.
-        Return Replace(objValor & "", "'", "''")
-    End Function
 
     Protected Overrides Sub OnActivated(e As EventArgs)
         ' blnCargando is only set at the end of Load. The editor therefore opens on the first

@@ -1,6 +1,5 @@
 Option Explicit On 
 
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Win.Helpers.Grid
 Imports TelviZa.DAL.DbmSql
 Imports TelviZa.DAL.DbmSqlCe
@@ -195,20 +194,20 @@ Partial Public Class frmArqueoOCierreDeCaja
                                 BtAceptarD.Enabled = False
                                 If Not AccionDeclaracionDeFondos() Then Return blnReturnValue
 
-                                If Parametros.General.Configuracion.blnUtilizarLog Then EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Grabacion Z(saldo caja vivo)")
+                                If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Grabacion Z(saldo caja vivo)")
                                 GuardaDeclaracionDeFondos()
                                 CreaInicioDiaSaldoVivo()
                                 ' Print errors are only logged, so the control tape, start-of-day
                                 ' print and seller reload still run once the close has been saved.
                                 Try
-                                    If Parametros.General.Configuracion.blnUtilizarLog Then EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Inicio Impresion Z (saldo caja vivo)")
+                                    If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Inicio Impresion Z (saldo caja vivo)")
                                     ImprimirDeclaracion()
                                     ' Lets pending window messages run between the two report
                                     ' prints.
                                     Application.DoEvents()
                                     ImprimirSalidaFondos()
                                 Catch ex As Exception
-                                    If Parametros.General.Configuracion.blnUtilizarLog Then EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Error Imprimiendo Z" & ex.Message)
+                                    If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Error Imprimiendo Z" & ex.Message)
                                 End Try
                                 Rutinas.GuardaCintaDeControl(intZ)
                                 ImprimirInicioDia()
@@ -258,17 +257,17 @@ Partial Public Class frmArqueoOCierreDeCaja
                             ' On a failed withdrawal the button is enabled again so the cashier
                             ' can correct the amounts and retry.
                             If Not AccionSalidaDeFondos() Then btAceptarS.Enabled = True : Return blnReturnValue
-                            If Parametros.General.Configuracion.blnUtilizarLog Then EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Grabacion Z")
+                            If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Grabacion Z")
                             GuardaDeclaracionDeFondos()
                             GuardaSalidaDeFondos()
                             CreaInicioDia()
                             Try
-                                If Parametros.General.Configuracion.blnUtilizarLog Then EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Inicio Impresion Z")
+                                If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Inicio Impresion Z")
                                 ImprimirDeclaracion()
                                 Application.DoEvents()
                                 ImprimirSalidaFondos()
                             Catch ex As Exception
-                                If Parametros.General.Configuracion.blnUtilizarLog Then EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Error Imprimiendo Z" & ex.Message)
+                                If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Error Imprimiendo Z" & ex.Message)
                             End Try
                             Rutinas.GuardaCintaDeControl(intZ)
                             ImprimirInicioDia()

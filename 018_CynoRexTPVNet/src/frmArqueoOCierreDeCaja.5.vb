@@ -1,5 +1,4 @@
 Imports DevExpress.XtraEditors
-Imports TelviZa.Win.Helpers
 
 Partial Public Class frmArqueoOCierreDeCaja
     Inherits DevExpress.XtraEditors.XtraForm

@@ -246,10 +246,6 @@ Partial Public Class frmArqueoOCierreDeCaja
     ''' Nothing or DBNull becomes an empty string. Single quotes are doubled for a SQL literal, e.g.
     ''' it's becomes it''s.
     ''' </summary>
-    Private Shared Function TextoSQL(ByVal valor As Object) As String
-        If valor Is Nothing OrElse IsDBNull(valor) Then Return ""
-        Return Replace(valor.ToString(), "'", "''")
-    End Function
 #End Region
 
 End Class

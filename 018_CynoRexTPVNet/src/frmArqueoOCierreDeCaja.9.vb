@@ -10,7 +10,7 @@ Imports DevExpress.XtraGrid
 Imports System.Text
 Imports System.IO
 Imports CynoRex.TPV.Net.Parametros
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.XML
 Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.TPV.Net.DAL.TelviZaDataSet
@@ -1117,7 +1117,7 @@ Partial Public Class frmArqueoOCierreDeCaja
             ' Impresión del ticket de cierre en formato raw
             If General.Configuracion.blnMostrarMensajesError Then MsgBox("Lanzar Impresion")
             Select Case Impresion.Ticket.intTipoImpresoraFiscal
-                Case ImpresoraFiscal.Talleres
+                Case Constantes.TipoImpresoraFiscal.Talleres
                     If Impresion.Ticket.strRutaImpresoraFiscal <> "" Then
                         ' Example name: store 1, till 2 and closing 15 give T1C2_Z15.bon in the
                         ' fiscal printer folder.
@@ -1139,7 +1139,7 @@ Partial Public Class frmArqueoOCierreDeCaja
                         ' system's default ANSI code page.
                         My.Computer.FileSystem.WriteAllText(ficheroZ, datosImpresion, False, System.Text.Encoding.Default) 'Linea de escritura
                     End If
-                Case ImpresoraFiscal.Opos
+                Case Constantes.TipoImpresoraFiscal.Opos
                     ' The OPOS printer prints an X report for a declaration of funds and a Z
                     ' report for a closing.
                     If blnModoDeclaracionFondos = True Then

@@ -5,7 +5,6 @@ Imports TelviZa.Helpers.String
 Imports TelviZa.Helpers.SQL.DAL
 Imports TelviZa.Helpers.DateAndTime
 Imports CynoRex.Helpers.SQL.DAL
-Imports TelviZa.Helpers
 Imports CynoRex.TPV.Net.Helpers.Tables
 Imports CynoRex.TPV.Net.Helpers.DAL.Rutinas
 Imports CynoRex.TPV.Net.web
@@ -88,16 +87,16 @@ WhereCondiciones:
             ' ProcesaTecla, so both places must change together or the filter will name the wrong
             ' table.
             If Parametros.General.Configuracion.blnActivarTallasYColores AndAlso Not SeleccionMultiple Then
-                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.AndConcatenation, _
+                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                                                             False, "ArticulosModelo.CodigoDeArticulo", strPatron & Quote(AllTrim(txtCodigoDeArticuloBusqueda.Text)) & "%")
                 ' The barcode pattern is joined with Or, so the code box also matches the EAN13
                 ' barcode.
-                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.OrConcatenation, _
+                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, _
                                                             False, "ArticulosModelo.CodigoBarras_ean13", strPatron & Quote(AllTrim(txtCodigoDeArticuloBusqueda.Text)) & "%")
             Else
-                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.AndConcatenation, _
+                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                                                                         False, "Articulos.CodigoDeArticulo", strPatron & Quote(AllTrim(txtCodigoDeArticuloBusqueda.Text)) & "%")
-                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.OrConcatenation, _
+                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, _
                                                                         False, "Articulos.CodigoBarras_ean13", strPatron & Quote(AllTrim(txtCodigoDeArticuloBusqueda.Text)) & "%")
             End If
         End If
@@ -105,41 +104,41 @@ WhereCondiciones:
         ' Filtro Descripcion
         If TrimmedLen(txtDescripcionBusqueda.Text) > 0 Then
             If Parametros.General.Configuracion.blnActivarTallasYColores AndAlso Not SeleccionMultiple Then
-                strCondicion.AddPattern(, _
+                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                    False, "ArticulosModelo.Descripcion", strPatron & Quote(AllTrim(txtDescripcionBusqueda.Text)) & "%")
             Else
-                strCondicion.AddPattern(, _
+                strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                                       False, "Articulos.Descripcion", strPatron & Quote(AllTrim(txtDescripcionBusqueda.Text)) & "%")
             End If
         End If
 
         ' Filtro Familia
         If TrimmedLen(txtFamiliaDescripcionBusqueda.Text) > 0 Then
-            strCondicion.AddPattern(, _
+            strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                        False, "FamiliasDeArticulos.Descripcion", strPatron & Quote(AllTrim(txtFamiliaDescripcionBusqueda.Text)) & "%")
         End If
 
         ' Filtro Fabricante
         If TrimmedLen(txtFabricanteBusqueda.Text) > 0 Then
-            strCondicion.AddPattern(, _
+            strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                        False, "Fabricantes.Nombre", strPatron & Quote(AllTrim(txtFabricanteBusqueda.Text)) & "%")
         End If
 
         ' Filtro Marca
         If TrimmedLen(txtMarcaBusqueda.Text) > 0 Then
-            strCondicion.AddPattern(, _
+            strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                        False, "Marcas.Descripcion", strPatron & Quote(AllTrim(txtMarcaBusqueda.Text)) & "%")
         End If
 
         ' Subfamilia
         If TrimmedLen(txtSubFamiliaBusqueda.Text) > 0 Then
-            strCondicion.AddPattern(, _
+            strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                        False, "Subfamilias.Descripcion", strPatron & Quote(AllTrim(txtSubFamiliaBusqueda.Text)) & "%")
         End If
 
         ' Temporada
         If TrimmedLen(txtTemporadaBusqueda.Text) > 0 Then
-            strCondicion.AddPattern(, _
+            strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                        False, "Temporadas.Descripcion", strPatron & Quote(AllTrim(txtTemporadaBusqueda.Text)) & "%")
         End If
 
@@ -147,16 +146,16 @@ WhereCondiciones:
         ' Filrar Articulos con Stocks
         If TratarStock Then
             If Parametros.General.Configuracion.blnActivarTallasYColores AndAlso Not SeleccionMultiple Then
-                strCondicion.AddComparision(SQLWhereCondition.SQLWhereConcatenation.AndConcatenation, _
-                                        SQLWhereCondition.SQLWhereDataType.booleantype, _
+                strCondicion.AddComparision(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
+                                        SQLWhereCondition.SQLWhereDataType.SQLWhereBoolean, _
                                         "ArticulosModelo.TratarStock", _
-                                        SQLWhereCondition.SQLWhereComparision.igual, _
+                                        SQLWhereCondition.SQLWhereComparision.SQLWhereIsEqual, _
                                         1)
             Else
-                strCondicion.AddComparision(SQLWhereCondition.SQLWhereConcatenation.AndConcatenation, _
-                                        SQLWhereCondition.SQLWhereDataType.booleantype, _
+                strCondicion.AddComparision(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
+                                        SQLWhereCondition.SQLWhereDataType.SQLWhereBoolean, _
                                         "Articulos.TratarStock", _
-                                        SQLWhereCondition.SQLWhereComparision.igual, _
+                                        SQLWhereCondition.SQLWhereComparision.SQLWhereIsEqual, _
                                         1)
             End If
 

@@ -1,5 +1,4 @@
 Imports TelviZa.Win
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Business.Documentos.Ventas
 Imports TelviZa.Web
 Imports System.Data.SqlClient

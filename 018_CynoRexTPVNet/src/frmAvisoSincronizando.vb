@@ -655,7 +655,7 @@ Public Class frmAvisoSincronizando
             ' The date is sent as "dd/MM/yyyy HH:mm:ss", so milliseconds never reach the service.
             dColGeneric = WS.ObtenerDatosSincronizar(iOfficeClienteID, Format(CDate(sFechas), "dd/MM/yyyy HH:mm:ss"), intNumeroDeTienda, sUltimaFechaModificacionCentral, sError)
             If Not dColGeneric Is Nothing Then
-                AdjustDSTimeZone(dColGeneric)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dColGeneric)
                 ' The copy is taken after the time zone adjustment and is independent of
                 ' dColGeneric. Adding the Error column and removing rows later leave the DataSet
                 ' unchanged.

@@ -1,7 +1,6 @@
 #Region "Imports"
 
 Imports DevExpress.XtraEditors
-Imports TelviZa.Helpers
 Imports CynoRex.TPV.Net.Structs
 Imports CynoRex.TPV.Net.Factory
 Imports CynoRex.TPV.Net.Helpers.DAL

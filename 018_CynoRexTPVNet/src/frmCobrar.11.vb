@@ -86,19 +86,6 @@ Partial Public Class frmCobrar
 
 #Region "Properties"
 
-    ''' <summary>
-    ''' Reset to 0 whenever a card changes the customer.
-    ''' </summary>
-    Public Property RestoDelVale As Double
-
-    Public Property ImporteValesSeleccionados As Double
-
-    ''' <summary>
-    ''' Set here only to the end-of-promotion threshold.
-    ''' </summary>
-    Public Property Puntos As Integer
-    Public Property PuntosVenta As Integer
-    Public Property PuntosAcumulados As Integer
 
 #End Region
 

@@ -3,7 +3,6 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraGrid.Views.Grid.ViewInfo
 Imports CynoRex.BLL
 Imports system.Configuration
-Imports TelviZa.Win.Helpers
 Imports CynoRex.TPV.Net.Constantes
 Imports TelviZa.Win.Controls
 Partial Public Class frmCobrar

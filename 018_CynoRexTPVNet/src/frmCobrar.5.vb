@@ -24,7 +24,7 @@ Partial Public Class frmCobrar
         '--------------------------------------------------------
         'Han activado el compartir ventas.
         '--------------------------------------------------------
-        If Parametros.Caja.Configuracion.blnCompartirVentasEntreCajas AndAlso Parametros.Caja.Configuracion.blnMostrarVentasDeTodasLasCajas AndAlso Helpers.DAL.Rutinas.ComprobarSiVentaRobadaAlCobrar Then
+        If Parametros.Caja.Configuracion.blnCompartirVentasEntreCajas AndAlso Parametros.Caja.Configuracion.blnMostrarVentasDeTodasLasCajas AndAlso ComprobarSiVentaRobada() Then
             '--------------------------------------------------------
             'Venta Robada
             '--------------------------------------------------------

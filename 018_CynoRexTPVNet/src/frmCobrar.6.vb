@@ -3,7 +3,6 @@ Imports CynoRex.TPV.Net.Parametros
 Imports TelviZa.Win.Controls
 Imports TelviZa.Win.Helpers.Validacion
 Imports TelviZa.Win.Helpers.ControlesDeUsuario
-Imports TelviZa.Win.Helpers
 
 Partial Public Class frmCobrar
     Inherits DevExpress.XtraEditors.XtraForm

@@ -2,7 +2,6 @@
 
 Imports DevExpress.XtraGrid.Views.Grid
 Imports TelviZa.Win.Controls
-Imports TelviZa.Helpers
 
 #End Region
 

@@ -2,7 +2,6 @@
 
 Imports System.Math
 Imports TelviZa.Win.Controls
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Comun.Functions
 Imports System.Data.SqlClient
 Imports CynoRex.Helpers.Zen
@@ -235,7 +234,7 @@ Partial Public Class frmCobrar
                         Else
                             BtVendedor.ImageButton = Aplicacion.resImagenes.GetResource("General.Vendedor.png")
                         End If
-                        BtVendedor.Text = BotonVendedor(Venta.Vendedor)
+                        BtVendedor.Text = Helpers.Literales.BotonVendedor(Venta.Vendedor)
                     End Try
 
                 Else
@@ -248,7 +247,7 @@ Partial Public Class frmCobrar
                         End If
                     End If
 
-                    BtVendedor.Text = BotonVendedor(Venta.Vendedor)
+                    BtVendedor.Text = Helpers.Literales.BotonVendedor(Venta.Vendedor)
 
                 End If
         End Select

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraBars.Docking
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Drawing.Imaging
 
 Partial Class frmConfTareas

@@ -1,7 +1,7 @@
 Imports System.ServiceProcess
 Imports CynoRex.Helpers
 Imports CynoRex.Helpers.VGSQL
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 
 Partial Public Class frmConfTareas
     Inherits DevExpress.XtraEditors.XtraForm

@@ -3,7 +3,7 @@ Imports DevExpress.XtraBars
 Imports DevExpress.XtraGrid.Views.Grid
 Imports CynoRex.Win.Helpers
 Imports DevExpress.XtraEditors.Controls
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 
 Partial Public Class frmConfTareas
     Inherits DevExpress.XtraEditors.XtraForm

@@ -10,7 +10,6 @@ Imports DevExpress.XtraGrid.Views.Grid.ViewInfo
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraEditors
 Imports TelviZa.Win.Controls
-Imports TelviZa.Win.Helpers
 Imports CynoRex.TPV.Net.Helpers.DAL
 Imports CynoRex.TPV.Net.Parametros
 

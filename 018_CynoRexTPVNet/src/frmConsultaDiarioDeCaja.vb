@@ -1,7 +1,6 @@
 Imports DevExpress.XtraEditors
 Imports System.Security.Principal
 Imports TelviZa.Win.Controls
-Imports TelviZa.Win.Helpers
 Imports TelviZa.ControlsAplicacion.Win
 Imports DevExpress.XtraGrid.Views.Grid
 Imports TelviZa.BL.TPV

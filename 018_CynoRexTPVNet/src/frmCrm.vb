@@ -1,4 +1,4 @@
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Helpers.Cadenas
 Imports System.Windows.Forms
 Imports CynoRex.Helpers.Sql
@@ -161,8 +161,8 @@ Public Class frmCrm
 
         ' The font scales with form width. For example, 1140 px gives 10 pt.
         Dim tamano As Double = Me.Width / 114
-        Dim pFont As New System.Drawing.Font("Tahoma", tamano, Drawing.FontStyle.Bold, Drawing.GraphicsUnit.Point, 0)
-        Dim pFontNormal As New System.Drawing.Font("Tahoma", tamano, Drawing.FontStyle.Regular, Drawing.GraphicsUnit.Point, 0)
+        Dim pFont As New System.Drawing.Font("Tahoma", tamano, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, 0)
+        Dim pFontNormal As New System.Drawing.Font("Tahoma", tamano, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0)
 
         Dim rad As RadioGroup = Nothing
 

@@ -1,4 +1,4 @@
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Formularios
 Imports CynoRex.TPV.Net.Aplicacion
 Imports CynoRex.TPV.Net.Parametros

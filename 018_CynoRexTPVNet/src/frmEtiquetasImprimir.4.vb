@@ -72,8 +72,8 @@ Partial Public Class frmEtiquetasImprimir
 
         ' A shop-defined model caption replaces the translated one only when it is neither null
         ' nor empty.
-        If General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") IsNot DBNull.Value AndAlso General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") <> "" Then
-            CCodigoDeArticulo.Caption = General.Empresa.dttEmpresa.Rows(0)("LiteralModelo")
+        If Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") IsNot DBNull.Value AndAlso Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") <> "" Then
+            CCodigoDeArticulo.Caption = Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralModelo")
         Else
             CCodigoDeArticulo.Caption = CadenaTraducida("frmArticulos", "Lista_Grid_Col_CodigoArticulo")
         End If
@@ -82,7 +82,7 @@ Partial Public Class frmEtiquetasImprimir
         ' Unlike the model caption, only null is checked here, so an empty LiteralFamilia gives
         ' the column an empty caption. IIf evaluates both branches, so CadenaTraducida always
         ' runs.
-        CFamilia.Caption = IIf(General.Empresa.dttEmpresa.Rows(0)("LiteralFamilia") Is DBNull.Value, CadenaTraducida("Generico", "Familia"), General.Empresa.dttEmpresa.Rows(0)("LiteralFamilia"))
+        CFamilia.Caption = IIf(Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralFamilia") Is DBNull.Value, CadenaTraducida("Generico", "Familia"), Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralFamilia"))
         CPrecioEtiqueta.Caption = CadenaTraducida("frmArticulos", "Lista_Grid_Col_Precio") & " " & CadenaTraducida("Accion", "OcultoImpresionEtiquetas").ToLower
         CPrecioAnterior.Caption = CadenaTraducida("Generico", "PrecioAnterior")
         CObs.Caption = CadenaTraducida("Generico", "Observaciones")
@@ -90,7 +90,7 @@ Partial Public Class frmEtiquetasImprimir
 
         ' On touch screens the grid is read-only, with no new-item row, so lines can only come
         ' from the picker buttons.
-        If General.Configuracion.blnPantallaTactil Then
+        If Parametros.General.Configuracion.blnPantallaTactil Then
             Me.GCabecera.IndicatorWidth = 30
             Me.GCabecera.OptionsView.NewItemRowPosition = DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.None
             Me.GCabecera.OptionsBehavior.Editable = False
@@ -111,18 +111,18 @@ Partial Public Class frmEtiquetasImprimir
 
         ' A configured row height wins. Without one, only touch screens get 30 and other setups
         ' keep the grid default.
-        If General.Configuracion.intAltoFilaEnGrids > 0 Then
-            Me.GCabecera.RowHeight = General.Configuracion.intAltoFilaEnGrids
+        If Parametros.General.Configuracion.intAltoFilaEnGrids > 0 Then
+            Me.GCabecera.RowHeight = Parametros.General.Configuracion.intAltoFilaEnGrids
         Else
-            If General.Configuracion.blnPantallaTactil Then Me.GCabecera.RowHeight = 30
+            If Parametros.General.Configuracion.blnPantallaTactil Then Me.GCabecera.RowHeight = 30
         End If
 
         ' Both price columns use the company's price decimals, so label and old prices always show
         ' the same precision.
         CPrecioEtiqueta.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
-        CPrecioEtiqueta.DisplayFormat.FormatString = TelviZa.Helpers.String.FormatStringNumeric(General.Empresa.intDecimalesPrecio)
+        CPrecioEtiqueta.DisplayFormat.FormatString = TelviZa.Helpers.String.FormatStringNumeric(Parametros.General.Empresa.intDecimalesPrecio)
         CPrecioAnterior.DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
-        CPrecioAnterior.DisplayFormat.FormatString = TelviZa.Helpers.String.FormatStringNumeric(General.Empresa.intDecimalesPrecio)
+        CPrecioAnterior.DisplayFormat.FormatString = TelviZa.Helpers.String.FormatStringNumeric(Parametros.General.Empresa.intDecimalesPrecio)
 
         ' The position column stays in the data but is never shown.
         Me.CPosicion.Visible = False
@@ -156,8 +156,8 @@ Partial Public Class frmEtiquetasImprimir
 
         Me.pnbSalir.Text = Navegacion.strSalir
         Me.BtImprimir.Text = CadenaTraducida("Generico", "pnbImprimir", "F2")
-        If General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") IsNot DBNull.Value AndAlso General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") <> "" Then
-            Me.BtArticulos.Text = TextoBoton(General.Empresa.dttEmpresa.Rows(0)("LiteralModelo"), "F7")
+        If Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") IsNot DBNull.Value AndAlso Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralModelo") <> "" Then
+            Me.BtArticulos.Text = TextoBoton(Parametros.General.Empresa.dttEmpresa.Rows(0)("LiteralModelo"), "F7")
         Else
             Me.BtArticulos.Text = CadenaTraducida("Diseño", "Articulos", "F7")
         End If

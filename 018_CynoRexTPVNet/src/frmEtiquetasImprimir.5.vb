@@ -6,7 +6,6 @@ Imports CynoRex.TPV.Net.Helpers
 Imports DevExpress.XtraEditors
 Imports System.Windows.Forms
 Imports TelviZa.Win.Controls
-Imports TelviZa.Win.Helpers
 Imports System.Convert
 Imports System.Math
 Imports Microsoft.VisualBasic

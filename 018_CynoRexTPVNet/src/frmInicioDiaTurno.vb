@@ -275,7 +275,7 @@ Public Class frmInicioDiaTurno
 
         With Me
             .Text = CadenaTraducida(.Name, "FormText", False)
-            .llnDescripcion.Text = String.Format(CadenaTraducida(.Name, "llnDescripcion", False), Strings.Format(Now(), sFormatoFecha & " HH:mm:ss"), Net.strDivisa)
+            .llnDescripcion.Text = String.Format(CadenaTraducida(.Name, "llnDescripcion", False), Strings.Format(Now(), sFormatoFecha & " HH:mm:ss"), Aplicacion.strDivisa)
         End With
 
         Me.BtAnterior.Text = Net.Parametros.Navegacion.strAnterior
@@ -587,7 +587,7 @@ Public Class frmInicioDiaTurno
         Rutinas.Traducir(dtsDatosInforme)
 
         ' The XML copy is written on every opening, whatever the print settings are.
-        dtsDatosInforme.WriteXml(Net.strDirectorioDatos & Parametros.Impresion.InicioDeDia.strFicheroDocumentoImpreso & ".xml", XmlWriteMode.WriteSchema)
+        dtsDatosInforme.WriteXml(Aplicacion.strDirectorioDatos & Parametros.Impresion.InicioDeDia.strFicheroDocumentoImpreso & ".xml", XmlWriteMode.WriteSchema)
 
 
         If Parametros.Impresion.InicioDeDia.blnFormatoTicket Then
@@ -600,7 +600,7 @@ Public Class frmInicioDiaTurno
             lstrTicket = documentoT.ArrayTicket
 
             'Para la descarga
-            Call CintaDeControl.EscribeAFichero(Net.strFicheroCintaDeControl, lstrTicket)
+            Call CintaDeControl.EscribeAFichero(Aplicacion.strFicheroCintaDeControl, lstrTicket)
 
             ' The ticket is always written to the control tape. It is printed or previewed only
             ' when printing is on and the peripheral's first row is Activo.

@@ -104,22 +104,22 @@ Partial Public Class frmInventarios
 
         ' Each line of the current sale is added to the count only if its article exists and has
         ' TratarStock set. The quote doubling keeps the code inside the N'...' literal.
-        If Me.Venta.Lineas.Rows.Count > 0 Then
-            For i = 0 To Me.Venta.Lineas.Rows.Count - 1
+        If Aplicacion.Venta.Lineas.Rows.Count > 0 Then
+            For i = 0 To Aplicacion.Venta.Lineas.Rows.Count - 1
                 dttArticulos = VGSQL.ExecuteSQL2DT("SELECT CodigoDeArticulo,TratarStock FROM Articulos " & _
-                                       "WHERE CodigoDeArticulo=N'" & Replace(Me.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
+                                       "WHERE CodigoDeArticulo=N'" & Replace(Aplicacion.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
 
                 If dttArticulos IsNot Nothing AndAlso dttArticulos.Rows.Count > 0 AndAlso dttArticulos.Rows(0).Item("TratarStock") Then
                     ' A ModoConexion of 1 writes the line locally. Any other value sends it
                     ' through the web service.
                     If dttTienda.Rows(0).Item("ModoConexion") = 1 Then
-                        Me.InsertaLinea(Me.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), Me.Venta.Lineas.Rows(i).Item("CantidadFacturada"))
+                        Me.InsertaLinea(Aplicacion.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), Aplicacion.Venta.Lineas.Rows(i).Item("CantidadFacturada"))
                     Else
                         Dim strTextoError As String = ""
                         Dim strMensaje As String = ""
                         ' The count type is "T" when ckTotal is checked and "R" otherwise. The
                         ' date is sent as dd/MM/yyyy whatever the machine culture.
-                        Aplicacion.WS.InsertarLineaInventario(Aplicacion.iOfficeClienteID, cbInventarios.Text, Me.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), intNumeroDeTienda, IIf(Me.ckTotal.Checked, "T", "R"), Format(DTFecha.EditValue, "dd/MM/yyyy"), Me.txtRef.Text, Me.Venta.Lineas.Rows(i).Item("CantidadFacturada"), lngError, strMensaje, strTextoError)
+                        Aplicacion.WS.InsertarLineaInventario(Aplicacion.iOfficeClienteID, cbInventarios.Text, Aplicacion.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), intNumeroDeTienda, IIf(Me.ckTotal.Checked, "T", "R"), Format(DTFecha.EditValue, "dd/MM/yyyy"), Me.txtRef.Text, Aplicacion.Venta.Lineas.Rows(i).Item("CantidadFacturada"), lngError, strMensaje, strTextoError)
                         ' A non-empty error text shows a message and adds no grid row for this
                         ' article. The loop still goes on to the next sale line.
                         If strTextoError <> "" Then
@@ -127,7 +127,7 @@ Partial Public Class frmInventarios
                         Else
                             ' The error code and message from the web service call are passed on
                             ' with the line.
-                            Me.InsertaLineaWSDT(Me.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), lngError, strMensaje, Me.Venta.Lineas.Rows(i).Item("CantidadFacturada"))
+                            Me.InsertaLineaWSDT(Aplicacion.Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), lngError, strMensaje, Aplicacion.Venta.Lineas.Rows(i).Item("CantidadFacturada"))
                         End If
                     End If
                 End If

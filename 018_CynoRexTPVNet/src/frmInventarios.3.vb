@@ -85,7 +85,7 @@ Partial Public Class frmInventarios
 
                             intNumeroDeArticulos = Me.GCabecera.RowCount - 2
                             Me.GCabecera.SetRowCellValue(intNumeroDeArticulos, "Cantidad", dValor)
-                            Venta.ActualizaLinea(CInt(Me.GCabecera.GetRowCellValue(intNumeroDeArticulos, "Posicion")), "Cantidad", dValor, True)
+                            Aplicacion.Venta.ActualizaLinea(CInt(Me.GCabecera.GetRowCellValue(intNumeroDeArticulos, "Posicion")), "Cantidad", dValor, True)
 
                             Me.GCabecera.CancelUpdateCurrentRow()
                             Exit Sub

@@ -1,5 +1,4 @@
 Imports VGSQL = TelviZa.DAL.Sql
-Imports TelviZa.Win.Helpers
 Imports DevExpress.XtraEditors
 
 ''' <summary>

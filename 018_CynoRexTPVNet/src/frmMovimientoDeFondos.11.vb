@@ -63,7 +63,7 @@ Partial Public Class frmMovimientoDeFondos
 			If Venta.Cliente.Rows(0)("CodigoDeCliente") <> Parametros.General.Configuracion.dttClienteHabitual.Rows(0)("CodigoDeCliente") Then
 				If Not Venta.Cliente.Rows(0)("TarjetaFidelizacion") Is DBNull.Value Then
 					If Venta.Cliente.Rows(0)("TarjetaFidelizacion").Length > 0 Then
-						intPuntos = Venta.CalculoPuntosVenta()
+						intPuntos = Aplicacion.Venta.CalculoPuntosVenta()
 						dttMovPuntos = Nothing
 						dteFechaMovimiento = ObtenerFecha(True)
 						strFechaCaducidad = ""

@@ -2,7 +2,6 @@ Imports DevExpress.XtraGrid.Views.Grid.ViewInfo
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraEditors.Repository
 Imports System.Windows.Forms
-Imports TelviZa.Win.Helpers
 
 Partial Public Class frmMovimientoDeFondos
     Inherits DevExpress.XtraEditors.XtraForm

@@ -136,16 +136,16 @@ Partial Public Class frmMovimientoDeFondos
                         If Venta.Cliente.Rows(0)("CodigoDeCliente") <> Parametros.General.Configuracion.dttClienteHabitual.Rows(0)("CodigoDeCliente") Then
                             ' Compared in absolute value so refunds work too. A sale of -50 with
                             ' -30 entered passes, and -60 does not.
-                            If Math.Abs(Me.dblImporteTotal) <= Math.Abs(Me.Venta.ImporteTotalVenta) Then        ' Que el importe no sea mayor que "a cobrar"                
+                            If Math.Abs(Me.dblImporteTotal) <= Math.Abs(Aplicacion.Venta.ImporteTotalVenta) Then        ' Que el importe no sea mayor que "a cobrar"                
                                 ' A zero amount means the whole sale goes on credit. The else
                                 ' branch skips the drawer and the payment gateway.
                                 If Me.dblImporteTotal <> 0 Then
                                     ' The sign must match the sale. A sale of 50 with -20 entered
                                     ' is rejected with the same over-total message.
-                                    If Math.Sign(Me.dblImporteTotal) = Math.Sign(Me.Venta.ImporteTotalVenta) Then
+                                    If Math.Sign(Me.dblImporteTotal) = Math.Sign(Aplicacion.Venta.ImporteTotalVenta) Then
                                         ' Risk is checked against the unpaid remainder only. With
                                         ' a sale of 100 and 40 entered, 60 is tested.
-                                        If RiesgoSobrePasado(CType(Me.Venta.Cliente.Rows(0)("CodigoDeCliente"), Integer), Me.Venta.ImporteTotalVenta - Me.dblImporteTotal) Then Exit Function
+                                        If RiesgoSobrePasado(CType(Aplicacion.Venta.Cliente.Rows(0)("CodigoDeCliente"), Integer), Aplicacion.Venta.ImporteTotalVenta - Me.dblImporteTotal) Then Exit Function
 
                                         ' ****************************
                                         ' Procesar el albarán:
@@ -185,7 +185,7 @@ Partial Public Class frmMovimientoDeFondos
                                     End If
                                 Else
                                     'Validación de riesgo de cliente
-                                    If RiesgoSobrePasado(CType(Me.Venta.Cliente.Rows(0)("CodigoDeCliente"), Integer), Me.Venta.ImporteTotalVenta) Then Exit Function
+                                    If RiesgoSobrePasado(CType(Aplicacion.Venta.Cliente.Rows(0)("CodigoDeCliente"), Integer), Aplicacion.Venta.ImporteTotalVenta) Then Exit Function
 
                                     Dim blnResultado As Boolean
                                     If CancelarEncargo IsNot Nothing AndAlso blnUtilizarWS AndAlso _
@@ -273,7 +273,7 @@ Partial Public Class frmMovimientoDeFondos
 
                             ' Rounded before the comparison below, so floating-point residue from
                             ' summing does not raise a false mismatch.
-                            dblImporteTotalVales = Me.Venta.RedondearDecimalesImporte(dblImporteTotalVales, Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
+                            dblImporteTotalVales = Aplicacion.Venta.RedondearDecimalesImporte(dblImporteTotalVales, Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
 
                             'Si es crédito mixto (parcial y total) y el importe de los vales mayor al importe del movimiento no permitamos continuar.
                             If blnCreditoACreditoParcial Then

@@ -1,4 +1,3 @@
-Imports CynoRex.Win.Controls
 Imports System.Data.SqlClient
 Imports CynoRex.Helpers.Win32
 Imports System.Xml

@@ -5,7 +5,6 @@ Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
-Imports TelviZa.Win.Helpers
 Imports CynoRex.TPV.Net.Accesos
 Imports CynoRex.TPV.Net.Constantes
 Imports CynoRex.TPV.Net.Clases.CntadoMovimientoDeFondos
@@ -24,7 +23,6 @@ Partial Public Class frmMovimientoDeFondos
 
 #Region " Declaraciones "
 
-    Public Property TipoMovimientoDeFondos As Constantes.TipoMovimientoDeFondos
 
 #End Region
 

@@ -1,7 +1,7 @@
 Imports CrystalDecisions.CrystalReports.Engine
 Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.XtraEditors
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Drawing.Printing
 Imports CynoRex.Helpers.Data
 Imports CynoRex.PDA.VentasGenericas
@@ -174,7 +174,7 @@ Partial Public Class frmMovimientoDeFondos
                         ' 80 gives -50. Replace swaps the culture's decimal separator for the dot
                         ' SQL expects, so 80,5 becomes 80.5.
                         sSQL = sSQL & Replace(-1 * IIf(dblImporteTotalFinal > ImporteValesSeleccionados, ImporteValesSeleccionados, dblImporteTotalFinal), Aplicacion.sSeparadorDecimales, ".") & ","
-                        sSQL = sSQL & "'P'," & dttVendedorHabitual.Rows(0).Item("Vendedor") & ","
+                        sSQL = sSQL & "'P'," & Parametros.General.Configuracion.dttVendedorHabitual.Rows(0).Item("Vendedor") & ","
                         sSQL = sSQL & "N'" & ComillasSQL(strIdConcepto) & "',"
                         If intIdCliente > 0 Then
                             sSQL = sSQL & intIdCliente & ","
@@ -278,7 +278,7 @@ Partial Public Class frmMovimientoDeFondos
                             End If
                             sSQL = sSQL & "'C',"
                             sSQL = sSQL & Replace(dblImporteDiferencia, Aplicacion.sSeparadorDecimales, ".") & ","
-                            sSQL = sSQL & "'P'," & dttVendedorHabitual.Rows(0).Item("Vendedor") & ","
+                            sSQL = sSQL & "'P'," & Parametros.General.Configuracion.dttVendedorHabitual.Rows(0).Item("Vendedor") & ","
                             sSQL = sSQL & "N'" & ComillasSQL(strIdConcepto) & "',"
                             If intIdCliente > 0 Then
                                 sSQL = sSQL & intIdCliente & ","
@@ -394,8 +394,8 @@ Partial Public Class frmMovimientoDeFondos
                                 ' and Substring(2) gives "1234", padded to "00001234". Series "A"
                                 ' gives the prefix "MCA00".
                                 sSQL = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(dteFechaMovimiento.Date.Year, 2) _
-                                                     & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
+                                sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Strings.Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(dteFechaMovimiento.Date.Year, 2) _
+                                                     & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
                                 VGSQL.ExecuteSQL(sSQL, False, True)
 
                                 'Actualiza el Recibo a Cobrado
@@ -539,7 +539,7 @@ Partial Public Class frmMovimientoDeFondos
                     sSQL = sSQL & "N'" & ComillasSQL(sFormaDePago) & "',"
                     sSQL = sSQL & "N'" & sCobroOPago & "',"
                     sSQL = sSQL & Replace(dblImportePorFormasDePago, Aplicacion.sSeparadorDecimales, ".") & ","
-                    sSQL = sSQL & "'P'," & dttVendedorHabitual.Rows(0).Item("Vendedor") & ","
+                    sSQL = sSQL & "'P'," & Parametros.General.Configuracion.dttVendedorHabitual.Rows(0).Item("Vendedor") & ","
                     sSQL = sSQL & "N'" & ComillasSQL(strIdConcepto) & "',"
                     If intIdCliente > 0 Then
                         sSQL = sSQL & intIdCliente & ","
@@ -632,8 +632,8 @@ Partial Public Class frmMovimientoDeFondos
 
                                 strIdMovimientoCliente = IIf(SoyCentral() = True, "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicionMovimiento
                                 sSQL = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(dteFechaMovimiento.Date.Year, 2) _
-                                                     & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
+                                sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Strings.Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(dteFechaMovimiento.Date.Year, 2) _
+                                                     & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
                                 VGSQL.ExecuteSQL(sSQL, False, True)
                             End If
                             'actualiza el movimiento del diario con el movimiento de Cliente
@@ -690,8 +690,8 @@ Partial Public Class frmMovimientoDeFondos
                                                         dteFechaMovimiento.Date, dblImporteSinDescuento, intIdCliente, _
                                                         sSerieFicticia, False, 1, False, Venta.Vendedor.Rows(0).Item("Vendedor"), _
                                                         strIdMovimientoClienteNuevoAnticipo, Aplicacion.strDivisa, dblImporteSinDescuento, Aplicacion.strDivisa1, dblImporteSinDescuento * Aplicacion.dblFactorCambioDeDivisaADivisa1, _
-                                                        dttMovimiento.Rows(0).Item("Serie"), "MC" & Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
-                                                        & Right(dteFechaMovimiento.Date.Year, 2) & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8), _
+                                                        dttMovimiento.Rows(0).Item("Serie"), "MC" & Strings.Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
+                                                        & Strings.Right(dteFechaMovimiento.Date.Year, 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8), _
                                                         Aplicacion.intNumeroDeTienda, TipoDocumento.TPVCobro, Year(dteFechaMovimiento.Date), dttMovimiento.Rows(0).Item("Serie"), lngPosicionRelacionada, True) Then
                                     If Aplicacion.blnSQLCompac = True Then
                                         Aplicacion.TransactionCobrarCOMPACT.Rollback()
@@ -715,8 +715,8 @@ Partial Public Class frmMovimientoDeFondos
                                                     , TipoDocumento.TPVCobro, ComillasSQL(Aplicacion.strDivisa), ComillasSQL(Aplicacion.strDivisa1) _
                                                     , Replace(CStr(dblImporteSinDescuento), Aplicacion.sSeparadorDecimales, ".") _
                                                     , Replace(CStr(Math.Round(dblImporteSinDescuento * Aplicacion.dblFactorCambioDeDivisaADivisa1, Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))), Aplicacion.sSeparadorDecimales, ".") _
-                                                    , ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Aplicacion.intNumeroDeTienda, ComillasSQL("MC" & Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
-                                                    & Right(dteFechaMovimiento.Date.Year, 2) & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), Year(dteFechaMovimiento.Date), ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Venta.Vendedor.Rows(0).Item("Vendedor"), ComillasSQL(strIdMovimientoClienteNuevoAnticipo), lngPosicionRelacionada)
+                                                    , ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Aplicacion.intNumeroDeTienda, ComillasSQL("MC" & Strings.Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
+                                                    & Strings.Right(dteFechaMovimiento.Date.Year, 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), Year(dteFechaMovimiento.Date), ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Venta.Vendedor.Rows(0).Item("Vendedor"), ComillasSQL(strIdMovimientoClienteNuevoAnticipo), lngPosicionRelacionada)
                                 VGSQL.ExecuteSQL(sSQL, False, True)
 
                             End If
@@ -735,8 +735,8 @@ Partial Public Class frmMovimientoDeFondos
                                                          Aplicacion.intNumeroDeTienda, strIdMovimientoCliente, _
                                                          0, Aplicacion.ObtenerFecha(False), lngPosicionRelacionada, dteFechaMovimiento.Date, _
                                                         dteFechaMovimiento.Date, dblImporteSinDescuento, intIdCliente, sSerieFicticia, False, 1, False, Venta.Vendedor.Rows(0).Item("Vendedor"), strIdMovimientoClienteNuevoAnticipo, Aplicacion.strDivisa, dblImporteSinDescuento, Aplicacion.strDivisa1, dblImporteSinDescuento * Aplicacion.dblFactorCambioDeDivisaADivisa1, _
-                                                        dttMovimiento.Rows(0).Item("Serie"), "MC" & Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
-                                                        & Right(dteFechaMovimiento.Date.Year, 2) & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8), _
+                                                        dttMovimiento.Rows(0).Item("Serie"), "MC" & Strings.Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
+                                                        & Strings.Right(dteFechaMovimiento.Date.Year, 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8), _
                                                         Aplicacion.intNumeroDeTienda, TipoDocumento.TPVCobro, Year(dteFechaMovimiento.Date), dttMovimiento.Rows(0).Item("Serie"), lngPosicionRelacionada, True, True, "") Then
                                     If Aplicacion.blnSQLCompac = True Then
                                         Aplicacion.TransactionCobrarCOMPACT.Rollback()
@@ -774,8 +774,8 @@ Partial Public Class frmMovimientoDeFondos
 
                                 strIdMovimientoCliente = IIf(SoyCentral() = True, "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicionMovimiento
                                 sSQL = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(dteFechaMovimiento.Date.Year, 2) _
-                                                     & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
+                                sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Strings.Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(dteFechaMovimiento.Date.Year, 2) _
+                                                     & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
                                 VGSQL.ExecuteSQL(sSQL, False, True)
 
                                 sSQL = "INSERT INTO Recibos (NumeroRecibo,FechaExpedicion,NumeroDocumento,FechaDocumento,FechaVencimiento,Importe,CodigoDeCliente,FormaDePago,"
@@ -792,8 +792,8 @@ Partial Public Class frmMovimientoDeFondos
                                                     , TipoDocumento.TPVCobro, ComillasSQL(Aplicacion.strDivisa), ComillasSQL(Aplicacion.strDivisa1) _
                                                     , Replace(CStr(dblImporteSinDescuento), Aplicacion.sSeparadorDecimales, ".") _
                                                     , Replace(CStr(Math.Round(dblImporteSinDescuento * Aplicacion.dblFactorCambioDeDivisaADivisa1, Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))), Aplicacion.sSeparadorDecimales, ".") _
-                                                    , ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Aplicacion.intNumeroDeTienda, ComillasSQL("MC" & Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
-                                                    & Right(dteFechaMovimiento.Date.Year, 2) & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), Year(dteFechaMovimiento.Date), ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Venta.Vendedor.Rows(0).Item("Vendedor"), ComillasSQL(strIdMovimientoClienteNuevoAnticipo))
+                                                    , ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Aplicacion.intNumeroDeTienda, ComillasSQL("MC" & Strings.Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
+                                                    & Strings.Right(dteFechaMovimiento.Date.Year, 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), Year(dteFechaMovimiento.Date), ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Venta.Vendedor.Rows(0).Item("Vendedor"), ComillasSQL(strIdMovimientoClienteNuevoAnticipo))
                                 VGSQL.ExecuteSQL(sSQL, False, True)
                             End If
                             ' The first journaled grid row is linked to the customer movement.
@@ -823,8 +823,8 @@ Partial Public Class frmMovimientoDeFondos
                                                                 0, Aplicacion.ObtenerFecha(False), lngPosicionRelacionada, dteFechaMovimiento.Date, _
                                                                  dteFechaMovimiento.Date, (dttMovimiento.Rows(0).Item("Importe") * -1), intIdCliente, dttMovimiento.Rows(0).Item("FormaDePago"), _
                                                                  False, 1, False, Venta.Vendedor.Rows(0).Item("Vendedor"), "AN", Aplicacion.strDivisa, (dttMovimiento.Rows(0).Item("Importe") * -1), Aplicacion.strDivisa1, dttMovimiento.Rows(0).Item("Importe") * -1 * Aplicacion.dblFactorCambioDeDivisaADivisa1, _
-                                                                 dttMovimiento.Rows(0).Item("Serie"), "MC" & Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
-                                                                 & Right(dteFechaMovimiento.Date.Year, 2) & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8), _
+                                                                 dttMovimiento.Rows(0).Item("Serie"), "MC" & Strings.Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
+                                                                 & Strings.Right(dteFechaMovimiento.Date.Year, 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8), _
                                                                  Aplicacion.intNumeroDeTienda, IIf(TipoMovimientoDeFondos = Constantes.TipoMovimientoDeFondos.Cobro, TipoDocumento.TPVCobro, TipoDocumento.TPVPago), Year(dteFechaMovimiento.Date), dttMovimiento.Rows(0).Item("Serie"), lngPosicionRelacionada, True, True, "") Then
                                             If Aplicacion.blnSQLCompac = True Then
                                                 Aplicacion.TransactionCobrarCOMPACT.Rollback()
@@ -870,8 +870,8 @@ Partial Public Class frmMovimientoDeFondos
 
                                         strIdMovimientoCliente = IIf(SoyCentral() = True, "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicionMovimiento
                                         sSQL = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                        sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(dteFechaMovimiento.Date.Year, 2) _
-                                                             & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
+                                        sSQL = String.Format(sSQL, ComillasSQL(strIdMovimientoCliente), ComillasSQL("MC" & Strings.Left(dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(dteFechaMovimiento.Date.Year, 2) _
+                                                             & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lngPosicionMovimiento)
                                         VGSQL.ExecuteSQL(sSQL, False, True)
 
                                         ' de paso, tb lo insertamos en la tabla recibos para que no se descuadre
@@ -886,8 +886,8 @@ Partial Public Class frmMovimientoDeFondos
                                                             , IIf(TipoMovimientoDeFondos = Constantes.TipoMovimientoDeFondos.Cobro, TipoDocumento.TPVCobro, TipoDocumento.TPVPago), ComillasSQL(Aplicacion.strDivisa), ComillasSQL(Aplicacion.strDivisa1) _
                                                             , Replace(CStr(dttMovimiento.Rows(0).Item("Importe") * -1), Aplicacion.sSeparadorDecimales, ".") _
                                                             , Replace(CStr(Math.Round((dttMovimiento.Rows(0).Item("Importe") * -1) * Aplicacion.dblFactorCambioDeDivisaADivisa1, Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))), Aplicacion.sSeparadorDecimales, ".") _
-                                                            , ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Aplicacion.intNumeroDeTienda, ComillasSQL("MC" & Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
-                                                            & Right(dteFechaMovimiento.Date.Year, 2) & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), Year(dteFechaMovimiento.Date), ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Venta.Vendedor.Rows(0).Item("Vendedor"))
+                                                            , ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Aplicacion.intNumeroDeTienda, ComillasSQL("MC" & Strings.Left(dttMovimiento.Rows(0).Item("Serie") & "000", 3) _
+                                                            & Strings.Right(dteFechaMovimiento.Date.Year, 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), Year(dteFechaMovimiento.Date), ComillasSQL(dttMovimiento.Rows(0).Item("Serie")), Venta.Vendedor.Rows(0).Item("Vendedor"))
                                         VGSQL.ExecuteSQL(sSQL, False, True)
 
                                     End If

@@ -1414,9 +1414,6 @@ Partial Public Class frmMovimientoDeFondos
     ''' Convert.ToString turns Nothing and DBNull into an empty string. Single quotes are
     ''' doubled so the value can sit inside a SQL literal: it's becomes it''s.
     ''' </summary>
-    Private Shared Function ComillasSQL(ByVal valor As Object) As String
-        Return Replace(Convert.ToString(valor), "'", "''")
-    End Function
 
 #End Region
 

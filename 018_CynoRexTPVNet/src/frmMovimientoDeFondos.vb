@@ -7,8 +7,6 @@ Imports System.Math
 Imports TelviZa.Formularios
 Imports TelviZa.Modulos
 Imports TelviZa.Ficheros.Maestros
-Imports TelviZa.Helpers
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Modulos.Funciones
 Imports TelviZa.Formularios.Busquedas
 Imports TelviZa.FicherosBase

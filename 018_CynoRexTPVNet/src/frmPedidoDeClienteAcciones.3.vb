@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Helpers.DAL
 
 Imports CynoRex.TPV.Net.Helpers.DAL.Clases
@@ -43,7 +43,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             sDocumento = String.Format(sDocumento, iAño, Replace(sSerie, "'", "''"), iNumero)
             Dim Lineas As DataTable = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sDocumento).Tables(0).Copy
 
-            AdjustDSTimeZone(Lineas)
+            CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(Lineas)
 
 
             If Not ComprobarPosibilidadDeCatalogosDiferentes(EsUnicoCatalogo, MiFabricante, Lineas) Then

@@ -497,7 +497,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             strSQL = strSQL & " Situacion='{0}' AND NumeroDocumento={1} AND TipoDocumento={2} AND Serie='{3}' AND DATEPART(year,FechaDocumento)={4} AND CodigoDeCliente={5} AND NumeroDeTienda={6}"
             strSQL = String.Format(strSQL, "AN", glngNumeroDocumento, TipoDocumento.TPVEncargo, gstrSerie, gintEjercicio, dttVentaInsertar.Rows(0).Item("CodigoDeCliente"), Aplicacion.intNumeroDeTienda)
 
-            dblAnticipo = Math.Abs(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSQL))
+            dblAnticipo = Math.Abs(CDbl(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSQL)))
 
             If dblAnticipo <> 0 Then
                 'VAMOS A INSERTAR RECIBO EN NUEVO ENTREGA A CUENTA

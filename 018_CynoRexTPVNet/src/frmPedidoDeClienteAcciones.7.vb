@@ -1,4 +1,3 @@
-Imports TelviZa.Win.Helpers
 
 
 Partial Public Class frmPedidoDeClienteAcciones

@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Win.Controls
 Imports DevExpress.XtraEditors
 Imports CynoRex.VISTA

@@ -1,8 +1,7 @@
 Imports DevExpress.XtraEditors.Controls
-Imports TelviZa.Helpers
 Imports TelviZa.TPV.Net.clsTPVHelper
 Imports CynoRex.Win.Controls.compPropuestaClientePlazosRapidosLote
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Win.Helpers
 
 Partial Public Class frmPedidoDeClienteEditarCab

@@ -1,7 +1,6 @@
 Imports Microsoft.PointOfService
 Imports COMMETROLib
 Imports cgACTIVEXAPILib
-Imports Interop.PayLINKClient
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 Imports CynoRex.TPV.Net.Parametros

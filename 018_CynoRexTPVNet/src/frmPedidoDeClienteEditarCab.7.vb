@@ -10,7 +10,7 @@ Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraEditors.Repository
 Imports System.Threading
 Imports CynoRex.Win.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.TPV.PerifericosHardware
 
 Partial Public Class frmPedidoDeClienteEditarCab

@@ -5,7 +5,6 @@ Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
 Imports TelviZa.Win.Controls
 Imports CynoRex.Win.Controls.ControlsHelper
-Imports TelviZa.Win.Helpers
 Imports CynoRex.Helpers
 Imports CynoRex.Win.Helpers
 Imports CynoRex.Helpers.AppHelper

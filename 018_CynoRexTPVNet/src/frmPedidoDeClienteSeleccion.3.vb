@@ -2,7 +2,6 @@ Imports System.Data.SqlClient
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Columns
-Imports TelviZa.Win.Helpers
 Imports CynoRex.TPV.Net.DAL
 Imports CynoRex.TPV.Net.Entidades
 Imports CynoRex.TPV.Net.Parametros

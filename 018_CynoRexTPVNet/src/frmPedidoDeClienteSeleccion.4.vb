@@ -99,13 +99,13 @@ Partial Public Class frmPedidoDeClienteSeleccion
                     End If
                     If GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "CodigoDeCliente") <> Venta.Cliente.Rows(0)("CodigoDeCliente") Then
                         lngClienteOriginal = Venta.Cliente.Rows(0)("CodigoDeCliente")
-                        Me.Aplicacion.Venta.CambioDeCliente(GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "CodigoDeCliente"), Nothing)
-                        Me.Aplicacion.PantallaPrincipal.ActualizaLiteralesCliente()
+                        Aplicacion.Venta.CambioDeCliente(GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "CodigoDeCliente"), Nothing)
+                        Aplicacion.PantallaPrincipal.ActualizaLiteralesCliente()
                     End If
                     If GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor") <> 0 AndAlso GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor") <> Venta.Vendedor.Rows(0)("Vendedor") Then
                         lngVendedorOriginal = Venta.Vendedor.Rows(0)("Vendedor")
-                        Me.Aplicacion.Venta.CambioDeVendedor(GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor"))
-                        Me.Aplicacion.PantallaPrincipal.ActualizaLiteralesVendedor()
+                        Aplicacion.Venta.CambioDeVendedor(GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor"))
+                        Aplicacion.PantallaPrincipal.ActualizaLiteralesVendedor()
                     End If
                     .FormaPago = GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "FormaDePago")
                     .Pedido = PedidoCliente
@@ -124,12 +124,12 @@ Partial Public Class frmPedidoDeClienteSeleccion
                     .Dispose()
                 End With
                 If lngVendedorOriginal <> -1 AndAlso lngVendedorOriginal <> Venta.Vendedor.Rows(0)("Vendedor") Then
-                    Me.Aplicacion.Venta.CambioDeVendedor(lngVendedorOriginal)
-                    Me.Aplicacion.PantallaPrincipal.ActualizaLiteralesVendedor()
+                    Aplicacion.Venta.CambioDeVendedor(lngVendedorOriginal)
+                    Aplicacion.PantallaPrincipal.ActualizaLiteralesVendedor()
                 End If
                 If lngClienteOriginal <> -1 AndAlso lngClienteOriginal <> Venta.Cliente.Rows(0)("CodigoDeCliente") Then
-                    Me.Aplicacion.Venta.CambioDeCliente(lngClienteOriginal, Nothing)
-                    Me.Aplicacion.PantallaPrincipal.ActualizaLiteralesCliente()
+                    Aplicacion.Venta.CambioDeCliente(lngClienteOriginal, Nothing)
+                    Aplicacion.PantallaPrincipal.ActualizaLiteralesCliente()
                 End If
 
 
@@ -172,13 +172,13 @@ Partial Public Class frmPedidoDeClienteSeleccion
                         Dim strConcepto As String
                         Dim lngPosicionDevolucion As Long
                         Try
-                            dttPedidoCliente = Me.Aplicacion.WS.CargarPedidoCliente(Me.Aplicacion.iOfficeClienteID, intAño, strSerie, lngNumero).Tables(0).Copy
+                            dttPedidoCliente = Aplicacion.WS.CargarPedidoCliente(Aplicacion.iOfficeClienteID, intAño, strSerie, lngNumero).Tables(0).Copy
                             intCodigoDeCliente = dttPedidoCliente.Rows(0)("CodigoDeCliente")
 
                             If Me.EsReserva AndAlso Parametros.General.Configuracion.blnActualizarStockEnReserva Then
                                 strSql = "SELECT * FROM DetallePedidosCliente WHERE Serie='{0}' AND Año={1} AND Numero={2}"
                                 strSql = String.Format(strSql, strSerie, intAño, lngNumero)
-                                Dim dttDetallePedidoCliente As DataTable = Me.Aplicacion.WS.Obtener(Me.Aplicacion.iOfficeClienteID, strSql).Tables(0).Copy
+                                Dim dttDetallePedidoCliente As DataTable = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, strSql).Tables(0).Copy
                                 DAL.Rutinas.AdjustDSTimeZone(dttDetallePedidoCliente)
                                 Dim Row As DataRow
 
@@ -190,7 +190,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                             strSql = "SELECT CASE WHEN SUM(Importe) IS NULL THEN 0 ELSE SUM(Importe) END AS TotImporte FROM Recibos WHERE"
                             strSql &= " Situacion='{0}' AND NumeroDocumento={1} AND TipoDocumento={2} AND Serie='{3}' AND DATEPART(year,FechaDocumento)={4} AND CodigoDeCliente={5} AND NumeroDeTienda={6}"
                             strSql = String.Format(strSql, "AN", GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero"), TipoDocumento.TPVEncargo, strSerie, intAño, intCodigoDeCliente, Aplicacion.intNumeroDeTienda)
-                            dblImporte = Math.Abs(CDbl(Me.Aplicacion.WS.ObtenerValor(Me.Aplicacion.iOfficeClienteID, strSql)))
+                            dblImporte = Math.Abs(CDbl(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSql)))
 
                             If dblImporte <> 0 Then
                                 If DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("frmCobrar", "msg_PreguntarSiEmitirVale", False), _
@@ -212,9 +212,9 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 strSql &= " Situacion, Vendedor,ConceptoId, Cliente, Divisa, CodigoDeCliente, Serie, Impreso, "
                                 strSql &= " Cancelado, PosicionCinta, FormatoDocumento, EnviadoACentral)"
 
-                                strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Me.Aplicacion.ObtenerFecha(True) & "',103),"
+                                strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(True) & "',103),"
                                 strSql &= lngNumero & ",N'" & strConcepto & "',N'" & IIf(blnImprimirTicket, Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual, Parametros.FormasDePago.Configuracion.strCodigoValeEmitido) & "',"
-                                strSql &= IIf(blnImprimirTicket, "'C'", "'P'") & "," & Replace(-1 * dblImporte, Me.Aplicacion.sSeparadorDecimales, ".") & ","
+                                strSql &= IIf(blnImprimirTicket, "'C'", "'P'") & "," & Replace(-1 * dblImporte, Aplicacion.sSeparadorDecimales, ".") & ","
                                 strSql &= "'P'," & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor") & ",N'" & Parametros.Conceptos.Configuracion.strCodigoDevolucionACuenta & "',"
                                 strSql &= intCodigoDeCliente & ",N'" & Aplicacion.strDivisa & "'," & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "CodigoDeCliente") & ",'" & strSerie & "',1,0,"
                                 strSql &= DAL.Rutinas.NuevaPosicionCinta() & ",N'" & Venta.Cabecera.Rows(0)("FormatoDocumento") & "',0)"
@@ -236,10 +236,10 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                     strSql &= " Situacion, Vendedor,ConceptoId, Cliente, Divisa, CodigoDeCliente, Serie, Impreso, "
                                     strSql &= " Cancelado, PosicionCinta, FormatoDocumento, EnviadoACentral)"
 
-                                    strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Me.Aplicacion.ObtenerFecha(True) & "',103),"
+                                    strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(True) & "',103),"
                                     strSql &= lngNumero & ",N'" & strConcepto & "',N'" & Parametros.FormasDePago.Configuracion.strCodigoValeEmitido & "',"
-                                    strSql &= "'P'," & Replace(dblImporte, Me.Aplicacion.sSeparadorDecimales, ".") & ","
-                                    strSql &= "'P'," & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor") & ",'TK'," & lngRecibo & ",N'" & Me.Aplicacion.strDivisa & "'," & lngRecibo & ",N'" & strSerie & "',1,0,"
+                                    strSql &= "'P'," & Replace(dblImporte, Aplicacion.sSeparadorDecimales, ".") & ","
+                                    strSql &= "'P'," & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor") & ",'TK'," & lngRecibo & ",N'" & Aplicacion.strDivisa & "'," & lngRecibo & ",N'" & strSerie & "',1,0,"
                                     strSql &= Venta.Cabecera.Rows(0)("PosicionCinta") & ",N'" & Venta.Cabecera.Rows(0)("FormatoDocumento") & "',0)"
                                     If Not Aplicacion.blnSQLCompac Then
                                         strSql &= " ;SELECT scope_identity();"
@@ -263,11 +263,11 @@ Partial Public Class frmPedidoDeClienteSeleccion
                             If Not dttMovimientoCliente Is Nothing Then dttMovimientoCliente.TableName = "DiarioCaja"
                             If Not dttMovimientoCliente Is Nothing Then dttMovimientoCliente.ExtendedProperties("UTCDifference") = System.TimeZone.CurrentTimeZone.GetUtcOffset(Now()).Ticks.ToString
                             If Not dttRecibo Is Nothing Then dttRecibo.ExtendedProperties("UTCDifference") = System.TimeZone.CurrentTimeZone.GetUtcOffset(Now()).Ticks.ToString
-                            Me.Aplicacion.WS.EliminarPedido(Me.Aplicacion.iOfficeClienteID, lngNumero, strSerie, intAño, Aplicacion.intNumeroDeTienda, dblImporte, _
+                            Aplicacion.WS.EliminarPedido(Aplicacion.iOfficeClienteID, lngNumero, strSerie, intAño, Aplicacion.intNumeroDeTienda, dblImporte, _
                                               blnImprimirTicket, lngRecibo, Parametros.Conceptos.Configuracion.strCodigoDevolucionACuenta, _
                                               Parametros.Conceptos.Configuracion.strDescripcionDevolucionACuenta & " " & Aplicacion.CadenaTraducida("Generico", "Encargo", False) & " " & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Codigo"), _
                                               Parametros.FormasDePago.Configuracion.strCodigoValeEmitido, Aplicacion.strDivisa, Aplicacion.strDivisa1, Parametros.Conceptos.Configuracion.strCodigoAnticipo, _
-                                              Me.Aplicacion.dttTienda.Rows(0)("SerieFacturas"), Parametros.Conceptos.Configuracion.strDescripcionAnticipo, dttMovimientoCliente, dttRecibo, strNumeroACuenta)
+                                              Aplicacion.dttTienda.Rows(0)("SerieFacturas"), Parametros.Conceptos.Configuracion.strDescripcionAnticipo, dttMovimientoCliente, dttRecibo, strNumeroACuenta)
 
                             If strNumeroACuenta <> "" Then
                                 MsgBox(strNumeroACuenta)
@@ -355,7 +355,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
 
                             If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                 Try
-                                    dblImporte = Math.Abs(CDbl(Me.Aplicacion.WS.ObtenerValor(Me.Aplicacion.iOfficeClienteID, strSql)))
+                                    dblImporte = Math.Abs(CDbl(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSql)))
                                 Catch ex As Exception
                                     If Aplicacion.blnSQLCompac Then : Aplicacion.TransactionCobrarCOMPACT.Rollback() : Else : Aplicacion.TransactionCobrarSQL.Rollback() : End If
                                     Exit Function
@@ -398,7 +398,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                                            Aplicacion.ObtenerFecha(False), _
                                                            strSerie, _
                                                            GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero"), _
-                                                           Replace(dblImporte, Me.Aplicacion.sSeparadorDecimales, "."), _
+                                                           Replace(dblImporte, Aplicacion.sSeparadorDecimales, "."), _
                                                            TipoDocumento.TPVEncargo, _
                                                            "D", _
                                                            Parametros.Conceptos.Configuracion.strCodigoDevolucionACuenta, _
@@ -417,7 +417,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
 
                                     strCodigoJustificante = IIf(DAL.Rutinas.SoyCentral, "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicionNacimiento
                                     strSql = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                    strSql = String.Format(strSql, strCodigoJustificante, "MC" & Microsoft.VisualBasic.Left(strSerie & "000", 3) & Microsoft.VisualBasic.Right(CStr(Me.Aplicacion.ObtenerFecha(False).Date.Year), 2) & Microsoft.VisualBasic.Right("00000000" & strCodigoJustificante.Substring(InStr(strCodigoJustificante, "-")), 8), lngPosicionNacimiento)
+                                    strSql = String.Format(strSql, strCodigoJustificante, "MC" & Microsoft.VisualBasic.Left(strSerie & "000", 3) & Microsoft.VisualBasic.Right(CStr(Aplicacion.ObtenerFecha(False).Date.Year), 2) & Microsoft.VisualBasic.Right("00000000" & strCodigoJustificante.Substring(InStr(strCodigoJustificante, "-")), 8), lngPosicionNacimiento)
                                     VGSQL.ExecuteSQL(strSql, False, True)
                                 End If
 
@@ -427,7 +427,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 strSql &= " Situacion, Vendedor,ConceptoId, Cliente, Divisa, CodigoDeCliente, Serie, Impreso, "
                                 strSql &= " Cancelado, PosicionCinta, FormatoDocumento, EnviadoACentral,IdMovimientoCliente)"
 
-                                strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Me.Aplicacion.ObtenerFecha(True) & "',103),"
+                                strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(True) & "',103),"
                                 strSql &= lngNumero & ",N'" & _
                                             String.Format(Parametros.PedidoCliente.Configuracion.strDescripcionDevolucionEncargoEnDiario, strSerie & "-" & lngNumero & "/" & Format(detPedidosClientes.Rows(0)("FechaDocumento"), "yy")) & "',"
 
@@ -436,7 +436,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 Else
                                     strSql = strSql & "N'" & Parametros.FormasDePago.Configuracion.strCodigoValeEmitido & "','P',"
                                 End If
-                                strSql &= Replace(-1 * dblImporte, Me.Aplicacion.sSeparadorDecimales, ".") & ","
+                                strSql &= Replace(-1 * dblImporte, Aplicacion.sSeparadorDecimales, ".") & ","
                                 strSql &= "'P'," & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor") & ",'" & Parametros.Conceptos.Configuracion.strCodigoDevolucionACuenta & "',"
                                 strSql &= intCodigoDeCliente & ",N'" & Aplicacion.strDivisa & "'," & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "CodigoDeCliente") & ",N'"
                                 strSql &= strSerie & "',1,0,"
@@ -467,7 +467,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 End If
                                 If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                     For i As Integer = 0 To Recibo.Rows.Count - 1
-                                        If Not Me.Aplicacion.WS.UpdateRecibo(Me.Aplicacion.iOfficeClienteID, Recibo.Rows(i)("NumeroRecibo"), "CA", "") Then
+                                        If Not Aplicacion.WS.UpdateRecibo(Aplicacion.iOfficeClienteID, Recibo.Rows(i)("NumeroRecibo"), "CA", "") Then
                                             If Aplicacion.blnSQLCompac Then : Aplicacion.TransactionCobrarCOMPACT.Rollback() : Else : Aplicacion.TransactionCobrarSQL.Rollback() : End If
                                             Exit Function
                                         End If
@@ -495,13 +495,13 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                         strSql = "SELECT * FROM Recibos WHERE FechaExpedicion=CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(False) & "',103)"
                                         strSql &= " AND NumeroDocumento=" & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero")
                                         strSql &= " AND FechaDocumento=CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(False) & "',103)"
-                                        strSql &= " AND Importe=" & Replace(-1 * dblImporte, Me.Aplicacion.sSeparadorDecimales, ".")
+                                        strSql &= " AND Importe=" & Replace(-1 * dblImporte, Aplicacion.sSeparadorDecimales, ".")
                                         strSql &= " AND CodigoDeCliente=" & lngRecibo
                                         strSql &= " AND NumeroDeTienda=" & Venta.Cabecera.Rows(0)("NumeroDeTienda")
                                         strSql &= " AND Serie='" & strSerie & "'"
                                         strSql &= " AND FormaDePago='" & Parametros.FormasDePago.Configuracion.strCodigoValeEmitido & "'"
                                         strSql &= " AND TipoDocumento='" & TipoDocumento.TPVTicket & "' AND Situacion='AN' ORDER BY NumeroRecibo DESC"
-                                        dttRecibo = Me.Aplicacion.WS.Obtener(Me.Aplicacion.iOfficeClienteID, strSql).Tables(0)
+                                        dttRecibo = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, strSql).Tables(0)
                                         DAL.Rutinas.AdjustDSTimeZone(dttRecibo)
                                     Else
                                         strSql = "INSERT INTO Recibos (NumeroRecibo,FechaExpedicion,NumeroDocumento,FechaDocumento,FechaVencimiento,Importe,CodigoDeCliente,FormaDePago,"
@@ -509,9 +509,9 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                         strSql &= " NumeroDocumentoOrigen,SerieDocumentoOrigen,Vendedor,EsACuenta)"
                                         strSql &= " VALUES ({0},CONVERT(Datetime,'{1}',103),{2},CONVERT(Datetime,'{3}',103),CONVERT(Datetime,'{3}',103),{4},{5},'{6}',0,{7},'AN','{8}','{9}',{10},{11},'{12}',{13},'{14}',{15},{2},'{16}',{17},1)"
                                         strSql = String.Format(strSql, lngNumeroRecibo, Aplicacion.ObtenerFecha(False), GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero"), Aplicacion.ObtenerFecha(False), _
-                                                               Replace(-1 * dblImporte, Me.Aplicacion.sSeparadorDecimales, "."), lngRecibo, Parametros.FormasDePago.Configuracion.strCodigoValeEmitido, _
-                                                               TipoDocumento.TPVTicket, Aplicacion.strDivisa, Aplicacion.strDivisa1, Replace(dblImporte * -1, Me.Aplicacion.sSeparadorDecimales, "."), _
-                                                               Replace(Math.Round(-1 * (dblImporte * Aplicacion.dblFactorCambioDeDivisaADivisa1), Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")), Me.Aplicacion.sSeparadorDecimales, "."), _
+                                                               Replace(-1 * dblImporte, Aplicacion.sSeparadorDecimales, "."), lngRecibo, Parametros.FormasDePago.Configuracion.strCodigoValeEmitido, _
+                                                               TipoDocumento.TPVTicket, Aplicacion.strDivisa, Aplicacion.strDivisa1, Replace(dblImporte * -1, Aplicacion.sSeparadorDecimales, "."), _
+                                                               Replace(Math.Round(-1 * (dblImporte * Aplicacion.dblFactorCambioDeDivisaADivisa1), Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")), Aplicacion.sSeparadorDecimales, "."), _
                                                                strSerie, Venta.Cabecera.Rows(0)("NumeroDeTienda"), "MC" & _
                                                                Microsoft.VisualBasic.Left(strSerie & "000", 3) & _
                                                                Microsoft.VisualBasic.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Microsoft.VisualBasic.Right("00000000" & lngPosicionCaja, 8), _
@@ -540,7 +540,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                                                Aplicacion.ObtenerFecha(False), _
                                                                Parametros.General.Configuracion.dttTienda.Rows(0)("SerieFacturas"), _
                                                                lngNumero, _
-                                                               Replace(dblImporte, Me.Aplicacion.sSeparadorDecimales, "."), _
+                                                               Replace(dblImporte, Aplicacion.sSeparadorDecimales, "."), _
                                                                TipoDocumento.TPVTicket, _
                                                                "H", _
                                                                Parametros.Conceptos.Configuracion.strCodigoAnticipo, _
@@ -557,7 +557,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                         End If
                                         strCodigoJustificante = IIf(DAL.Rutinas.SoyCentral, "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicionVenta
                                         strSql = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                        strSql = String.Format(strSql, strCodigoJustificante, "MC" & Microsoft.VisualBasic.Left((Parametros.General.Configuracion.dttTienda.Rows(0)("SerieFacturas") & "000"), 3) & Microsoft.VisualBasic.Right(CStr(Me.Aplicacion.ObtenerFecha(False).Date.Year), 2) & Microsoft.VisualBasic.Right("00000000" & strCodigoJustificante.Substring(InStr(strCodigoJustificante, "-")), 8), lngPosicionVenta)
+                                        strSql = String.Format(strSql, strCodigoJustificante, "MC" & Microsoft.VisualBasic.Left((Parametros.General.Configuracion.dttTienda.Rows(0)("SerieFacturas") & "000"), 3) & Microsoft.VisualBasic.Right(CStr(Aplicacion.ObtenerFecha(False).Date.Year), 2) & Microsoft.VisualBasic.Right("00000000" & strCodigoJustificante.Substring(InStr(strCodigoJustificante, "-")), 8), lngPosicionVenta)
                                         VGSQL.ExecuteSQL(strSql, False, True)
                                     End If
 
@@ -568,9 +568,9 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                     strSql &= " Situacion, Vendedor,ConceptoId, Cliente, Divisa, CodigoDeCliente, Serie, Impreso, "
                                     strSql &= " Cancelado, PosicionCinta, FormatoDocumento, EnviadoACentral,IdMovimientoCliente)"
 
-                                    strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Me.Aplicacion.ObtenerFecha(True) & "',103),"
+                                    strSql &= " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(True) & "',103),"
                                     strSql &= lngNumero & ",N'Vale encargo nº " & strSerie & "-" & lngNumero & "/" & Format(detPedidosClientes.Rows(0)("FechaDocumento"), "yy") & "','" & Parametros.FormasDePago.Configuracion.strCodigoValeEmitido & "',"
-                                    strSql &= "'P'," & Replace(dblImporte, Me.Aplicacion.sSeparadorDecimales, ".") & ","
+                                    strSql &= "'P'," & Replace(dblImporte, Aplicacion.sSeparadorDecimales, ".") & ","
                                     strSql &= "'P'," & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Vendedor") & ",'TK',"
                                     strSql &= lngRecibo & ",N'" & Aplicacion.strDivisa & "'," & lngRecibo & ",'"
                                     strSql &= strSerie & "',1,0,"

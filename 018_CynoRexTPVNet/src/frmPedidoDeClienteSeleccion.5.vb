@@ -7,10 +7,6 @@ Partial Public Class frmPedidoDeClienteSeleccion
 
 #Region " Declaraciones "
 
-    Public Property PedidoCliente() As String
-    Public Property PedidoClienteCentral() As Boolean
-    Public Property PedidoReposicionTienda() As Boolean
-    Public Property EsReserva() As Boolean
 
 #End Region
 

@@ -790,7 +790,7 @@ Partial Public Class frmPedidoReposicionTienda
                             cLineasADesc.Add(CStr(strAux.PadRight(15, " ") & Space(12) & CStr(dblCaja)) & Space(15) & Venta.Lineas.Rows(intLin)("CantidadFacturada") & Space(15) & drw("Cantidad"))
                         End If
                         Venta.Lineas.Rows(intLin)("CantidadFacturada") = drw("Cantidad")
-                        Venta.CalculaImporteLinea(Venta.Lineas.Rows(intLin))
+                        Aplicacion.Venta.CalculaImporteLinea(Venta.Lineas.Rows(intLin))
                     End If
 
                     ' Discontinued articles are ordered with quantity 0 unless
@@ -821,7 +821,7 @@ Partial Public Class frmPedidoReposicionTienda
                         Venta.Lineas.Rows(intLin)("ImporteBase") = 0
                         Venta.Lineas.Rows(intLin)("ImporteVenta") = 0
                         Venta.Lineas.Rows(intLin)("CantidadFacturada") = drw("Cantidad")
-                        Venta.CalculaImporteLinea(Venta.Lineas.Rows(intLin))
+                        Aplicacion.Venta.CalculaImporteLinea(Venta.Lineas.Rows(intLin))
                     End If
 
                     drw("CantidadPteServir") = drw("Cantidad")
@@ -991,10 +991,10 @@ Partial Public Class frmPedidoReposicionTienda
                     arrLineas = Split(strIncidenciasArtProveedorAsociado, ",")
 
                     For intAux = 0 To arrLineas.Length - 1
-                        Venta.SuprimeLinea(arrLineas(intAux))
+                        Aplicacion.Venta.SuprimeLinea(arrLineas(intAux))
                     Next
                 End If
-                Venta.CalculaTotales()
+                Aplicacion.Venta.CalculaTotales()
 
                 ' Keeps the in-memory header in step with the recalculated sale, because this row
                 ' is what the web service receives and what the audit and print steps read.

@@ -1,6 +1,6 @@
 Imports DevExpress.XtraEditors
 
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Data.SqlClient
 Imports DevExpress.Utils.Menu
 Imports DevExpress.XtraGrid.Views.Grid

@@ -1,6 +1,5 @@
 Imports DevExpress.Utils.Menu
 Imports DevExpress.XtraGrid.Menu
-Imports TelviZa.Win.Helpers
 
 Public Class frmRecepcionAlbaranes
     Inherits DevExpress.XtraEditors.XtraForm

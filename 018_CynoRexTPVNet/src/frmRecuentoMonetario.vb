@@ -2,7 +2,6 @@ Imports System
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports CynoRex.TPV.Net.Parametros
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Win.Controls
 Imports DevExpress.XtraGrid.Views.Grid
 

@@ -30,33 +30,33 @@ Partial Public Class frmSeleccionClientes
         ' Rows(0) is read with no row check, so the habitual-customer table must hold at least one
         ' row whenever this flag is set.
         If blnOcultarCodigoDeClienteHabitual Then
-            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.StringVG _
+            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.SQLWhereCharacter _
                                              , "Clientes.CodigoDeCliente" _
-                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.Different _
+                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.SQLWhereIsDifferent _
                                              , Parametros.General.Configuracion.dttClienteHabitual.Rows(0).Item("CodigoDeCliente"))
         End If
         ' EditValue is read here because the box was just cleared through EditValue.
         If TelviZa.Helpers.String.TrimmedLen(CStr(txtCodigoDeClienteBusqueda.EditValue)) > 0 Then
-            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.StringVG _
+            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.SQLWhereCharacter _
                                              , "Clientes.CodigoDeCliente" _
-                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.Equal _
+                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.SQLWhereIsEqual _
                                              , TelviZa.Helpers.String.AllTrim(CStr(txtCodigoDeClienteBusqueda.EditValue)))
         End If
         ' The same text is tested against Nombre and, joined with Or, against RazonSocial.
         If TelviZa.Helpers.String.TrimmedLen(txtNombreBusqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "Clientes.Nombre", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.OrVG, False, "Clientes.RazonSocial", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "Clientes.Nombre", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, False, "Clientes.RazonSocial", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
         End If
         ' One search box covers both phone columns, with the second joined by Or.
         If TelviZa.Helpers.String.TrimmedLen(txtTelefono1Busqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "Clientes.Telefono1", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.OrVG, False, "Clientes.Telefono2", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "Clientes.Telefono1", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, False, "Clientes.Telefono2", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
         End If
         If TelviZa.Helpers.String.TrimmedLen(txtNIFBusqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "Clientes.CIF", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNIFBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "Clientes.CIF", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNIFBusqueda.Text)) & "%", "")
         End If
         If TelviZa.Helpers.String.TrimmedLen(txtAsociadoBusqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "DireccionesVarias.Departamento", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtAsociadoBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "DireccionesVarias.Departamento", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtAsociadoBusqueda.Text)) & "%", "")
         End If
 
         ' Mid from position 7 drops a six-character "WHERE " prefix. For example, "WHERE
@@ -86,30 +86,30 @@ Partial Public Class frmSeleccionClientes
         oSQLCondition = New TelviZa.Helpers.SQLWhereCondition
         ' Rows(0) must exist whenever the habitual customer is hidden.
         If blnOcultarCodigoDeClienteHabitual Then
-            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.StringVG _
+            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.SQLWhereCharacter _
                                              , "CodigoDeCliente" _
-                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.Different _
+                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.SQLWhereIsDifferent _
                                              , Parametros.General.Configuracion.dttClienteHabitual.Rows(0).Item("CodigoDeCliente"))
         End If
         If TelviZa.Helpers.String.TrimmedLen(txtCodigoDeClienteBusqueda.Text) > 0 Then
-            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.StringVG _
+            oSQLCondition.AddComparision(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, TelviZa.Helpers.SQLWhereCondition.SQLWhereDataType.SQLWhereCharacter _
                                              , "CodigoDeCliente" _
-                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.Equal _
+                                             , TelviZa.Helpers.SQLWhereCondition.SQLWhereComparision.SQLWhereIsEqual _
                                              , TelviZa.Helpers.String.AllTrim(txtCodigoDeClienteBusqueda.Text))
         End If
         If TelviZa.Helpers.String.TrimmedLen(txtNombreBusqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "Nombre", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.OrVG, False, "RazonSocial", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "Nombre", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, False, "RazonSocial", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNombreBusqueda.Text)) & "%", "")
         End If
         If TelviZa.Helpers.String.TrimmedLen(txtTelefono1Busqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "Telefono1", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.OrVG, False, "Telefono2", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "Telefono1", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, False, "Telefono2", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtTelefono1Busqueda.Text)) & "%", "")
         End If
         If TelviZa.Helpers.String.TrimmedLen(txtNIFBusqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "CIF", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNIFBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "CIF", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtNIFBusqueda.Text)) & "%", "")
         End If
         If TelviZa.Helpers.String.TrimmedLen(txtAsociadoBusqueda.Text) > 0 Then
-            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.AndVG, False, "Departamento", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtAsociadoBusqueda.Text)) & "%", "")
+            oSQLCondition.AddPattern(TelviZa.Helpers.SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, "Departamento", strCadena & TelviZa.Helpers.SQL.Quote(TelviZa.Helpers.String.AllTrim(txtAsociadoBusqueda.Text)) & "%", "")
         End If
 
         Dim strFiltro As String = oSQLCondition.SearchCondition

@@ -1,6 +1,5 @@
 Imports DevExpress.XtraEditors
 Imports TelviZa.Win.Controls
-Imports TelviZa.Win.Helpers
 Imports CynoRex.TPV.Net.Datos
 Imports CynoRex.TPV.Net.Impresion
 Imports CynoRex.TPV.Net.Helpers.DAL

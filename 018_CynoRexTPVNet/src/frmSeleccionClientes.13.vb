@@ -5,7 +5,7 @@ Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Grid
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 
 Partial Public Class frmSeleccionClientes
 Inherits DevExpress.XtraEditors.XtraForm

@@ -1,4 +1,4 @@
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports DevExpress.XtraBars
 
 Partial Class frmSeleccionClientes

@@ -1,4 +1,4 @@
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Helpers
 
 Imports DevExpress.XtraGrid.Views.Grid.ViewInfo

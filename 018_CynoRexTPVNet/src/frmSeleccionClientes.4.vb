@@ -1,5 +1,4 @@
 Imports Microsoft.Win32
-Imports TelviZa.Win.Helpers
 Imports DevExpress.XtraEditors
 Imports TelviZa.Win.Controls
 Imports System.Drawing.Color

@@ -2,7 +2,6 @@ Imports System.Windows.Forms
 Imports DevExpress.XtraEditors
 Imports CynoRex.TPV.Net.Parametros
 Imports CynoRex.TPV.Net.Helpers.DAL
-Imports TelviZa.Win.Helpers
 
 Partial Public Class frmSeleccionClientes
     Inherits DevExpress.XtraEditors.XtraForm

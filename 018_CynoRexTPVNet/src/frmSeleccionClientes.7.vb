@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports TelviZa.Helpers
 Imports TelviZa.Helpers.String
 Imports DevExpress.XtraEditors
 Imports System.Windows.Forms.Keys

@@ -4,7 +4,7 @@ Imports CynoRex.TPV.Net.ControlesDeSeleccion
 
 
 Imports CynoRex.Zona
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Web.Services.Protocols
 
 Partial Public Class frmSeleccionClientes

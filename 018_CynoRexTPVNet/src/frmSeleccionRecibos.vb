@@ -1,5 +1,4 @@
 Imports DevExpress.XtraEditors
-Imports TelviZa.Win.Helpers
 Public Class frmSeleccionRecibos
 
     Private intCodigoDeCliente As Integer

@@ -1,4 +1,3 @@
-Imports TelviZa.Helpers
 Imports CynoRex.TPV.Net.Parametros.Formularios
 Imports CynoRex.TPV.Net.Helpers
 

@@ -6,7 +6,6 @@ Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.TPV.Net.Helpers.DAL
 Imports CynoRex.BLL
 
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Win.Controls
 
 Imports DevExpress.Utils
@@ -108,7 +107,7 @@ Partial Class frmSepararCuentas
 
         ' Establecemos como defecto la forma de pago habitual.
         For i = 0 To GridView.DataRowCount()
-            If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual() Then
+            If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                 Exit For
             End If
         Next
@@ -298,7 +297,7 @@ Partial Class frmSepararCuentas
             btMas.Text = ""
 
 
-            If Parametros.PantallaPrincipal.Acciones.blnBarraMostrarImagen() = True Then
+            If Parametros.PantallaPrincipal.Acciones.blnBarraMostrarImagen = True Then
                 .BtCobrar.ImageButton = Aplicacion.resImagenes.GetResource("TPVTareas.OcultoCobrar.png")
                 .BtSalir.ImageButton = Aplicacion.resImagenes.GetResource("General.Salir.png")
             End If

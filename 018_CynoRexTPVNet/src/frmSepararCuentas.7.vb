@@ -4,7 +4,6 @@ Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraEditors
 Imports System.Drawing
 Imports System.Windows.Forms
-Imports TelviZa.Win.Helpers
 
 Partial Public Class frmSepararCuentas
     Inherits DevExpress.XtraEditors.XtraForm

@@ -2,7 +2,6 @@ Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraEditors
 Imports TelviZa.Win.Controls
-Imports TelviZa.Win.Helpers
 
 ''' <summary>
 ''' Proceso que permite separar cuentas durante el proceso de venta.
@@ -81,8 +80,8 @@ Partial Public Class frmSepararCuentas
 
     Private dblImporteCambio As Double
 
-    Private clrCambioPositivo As Drawing.Color
-    Private clrCambioNegativo As Drawing.Color
+    Private clrCambioPositivo As System.Drawing.Color
+    Private clrCambioNegativo As System.Drawing.Color
     Private strCambio As String
 
     Private bEliminarValor As Boolean

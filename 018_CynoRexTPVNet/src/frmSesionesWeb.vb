@@ -58,7 +58,7 @@ Public Class frmSesionesWeb
                 If GVSesiones.IsRowSelected(GVSesiones.GetRowHandle(intRow)) Then
                     ' Only the first selected row is released. The session is identified by user
                     ' and SessionId, and the closing machine is tagged with " (TPV)".
-                    WSLicencia.CerrarSesionAbierta(tRegistro.NumSerie, GVSesiones.GetRowCellValue(GVSesiones.GetRowHandle(intRow), "Usuario"), GVSesiones.GetRowCellValue(GVSesiones.GetRowHandle(intRow), "SessionId"), strComputerName & " (TPV)")
+                    Aplicacion.WSLicencia.CerrarSesionAbierta(Licencia.tRegistro.NumSerie, GVSesiones.GetRowCellValue(GVSesiones.GetRowHandle(intRow), "Usuario"), GVSesiones.GetRowCellValue(GVSesiones.GetRowHandle(intRow), "SessionId"), strComputerName & " (TPV)")
                     Exit For
                 End If
             Next
@@ -74,9 +74,9 @@ Public Class frmSesionesWeb
             ' back.
             If blnCloud Then
                 ' Copy gives the grid its own table, detached from the returned DataSet.
-                ds = WSLicencia.TotalSesionesActivas(tRegistro.NumSerie, "").Tables(0).Copy
+                ds = Aplicacion.WSLicencia.TotalSesionesActivas(Licencia.tRegistro.NumSerie, "").Tables(0).Copy
             Else
-                ds = WSLicencia.TotalSesionesActivas(tRegistro.NumSerie, "TPV").Tables(0).Copy
+                ds = Aplicacion.WSLicencia.TotalSesionesActivas(Licencia.tRegistro.NumSerie, "TPV").Tables(0).Copy
             End If
 
             Dim intNumRedSys As Integer = 0
@@ -123,13 +123,13 @@ Public Class frmSesionesWeb
             If Not blnCloud Then
                 ' Outside cloud mode each count is shown next to its licensed limit, and WEB
                 ' sessions are not shown.
-                Me.lbUsers.Text = "TelviZa RS: " & intNumRedSys & " (" & tRegistro.Usuarios & ")"
-                Me.lbUsers.Text = Me.lbUsers.Text & vbCrLf & "TelviZa Tpv NET: " & intNumTpvNet & " (" & tRegistro.Tiendas & ")"
+                Me.lbUsers.Text = "TelviZa RS: " & intNumRedSys & " (" & Licencia.tRegistro.Usuarios & ")"
+                Me.lbUsers.Text = Me.lbUsers.Text & vbCrLf & "TelviZa Tpv NET: " & intNumTpvNet & " (" & Licencia.tRegistro.Tiendas & ")"
             Else
                 ' In Visual Basic + binds tighter than &, so the three counts are added before
                 ' being joined to the text. For example, 2 RS, 1 TPV and 1 WEB rows show "TelviZa
                 ' CLOUD: 4".
-                Me.lbUsers.Text = "TelviZa CLOUD: " & intNumRedSys + intNumTpvNet + intNumWEB & " (" & tRegistro.UsuariosWeb & ")"
+                Me.lbUsers.Text = "TelviZa CLOUD: " & intNumRedSys + intNumTpvNet + intNumWEB & " (" & Licencia.tRegistro.UsuariosWeb & ")"
             End If
 
         Catch ex As Exception

@@ -2,7 +2,6 @@ Imports System.Windows.Forms
 Imports System.Drawing
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid.Views.Base
-Imports TelviZa.Win.Helpers
 
 ''' <summary>
 ''' Form for transferring goods with another store or warehouse. EsEntrada chooses between sending

@@ -18,7 +18,7 @@ Imports VgUtilidadesCadenas
 Imports VgBaseDeDatos
 Imports SkinTpvNetVerdeNET
 Imports CynoRex.TPV.Net.DirectPrintHelper
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 
 Partial Public Class frmVentas
     Inherits DevExpress.XtraEditors.XtraForm
@@ -309,22 +309,22 @@ Partial Public Class frmVentas
         ' The previous caption is kept in Tag before it is overwritten, so the article
         ' description can be shown again later.
         StbLinUn.Tag = StbLinUn.Caption     ' Guardamos la referencia a mostrar Descripcion de Articulo
-        If Venta.TotalLineas = 0 Then
+        If Aplicacion.Venta.TotalLineas = 0 Then
             StbLinUn.Caption = ""
         Else
             ' Aquí se comprueba que los importes del visor y la venta sean iguales.
             ComprobarSincronizacionDeImportes(False)
-            If Venta.TotalUnidadesDevueltas = 0 Then
-                StbLinUn.Caption = strTextoLineas & " " & Venta.TotalLineas & "  " & strTextoUnidades & " " & Venta.TotalUnidadesCompradas
+            If Aplicacion.Venta.TotalUnidadesDevueltas = 0 Then
+                StbLinUn.Caption = strTextoLineas & " " & Aplicacion.Venta.TotalLineas & "  " & strTextoUnidades & " " & Aplicacion.Venta.TotalUnidadesCompradas
             Else
-                StbLinUn.Caption = strTextoLineas & " " & Venta.TotalLineas & "  " & strTextoUnidades & " " & Venta.TotalUnidadesCompradas & "  " & Replace(strTextoDevueltas, ".", ":") & " " & Venta.TotalUnidadesDevueltas
+                StbLinUn.Caption = strTextoLineas & " " & Aplicacion.Venta.TotalLineas & "  " & strTextoUnidades & " " & Aplicacion.Venta.TotalUnidadesCompradas & "  " & Replace(strTextoDevueltas, ".", ":") & " " & Aplicacion.Venta.TotalUnidadesDevueltas
             End If
         End If
 
 
         ' VentaCobrada is reset only when the sale has lines. An empty sale keeps its
         ' collected state, while the amount below is always sent, even 0.
-        If Venta.TotalLineas > 0 Then
+        If Aplicacion.Venta.TotalLineas > 0 Then
             Visor.VentaCobrada = False
         End If
 
@@ -336,8 +336,8 @@ Partial Public Class frmVentas
 
     Private Sub CalculaTotales()
         ' The Nothing check lets this run before a sale exists.
-        If Not Venta Is Nothing Then
-            Venta.CalculaTotales()
+        If Not Aplicacion.Venta Is Nothing Then
+            Aplicacion.Venta.CalculaTotales()
             MuestraTotales()
         End If
     End Sub
@@ -366,7 +366,7 @@ Partial Public Class frmVentas
                     CargaLineasAlbaranTraspaso(.LineasAlbaran, .LineasAlbaran.Rows(0).Item("Serie") & "-" & .LineasAlbaran.Rows(0).Item("Numero") & "/" & .LineasAlbaran.Rows(0).Item("Año"))
                 ' Cancelling with LimpiarVenta empties the sale and starts a new one.
                 ElseIf .LimpiarVenta = True Then
-                    Venta.Vacia()
+                    Aplicacion.Venta.Vacia()
                     ProcesaAccion("OcultoNuevaVenta", Me)
                 End If
                 .Close()
@@ -408,7 +408,7 @@ Partial Public Class frmVentas
                         ' Pending window messages are processed after the dialog closes and
                         ' before the sale is emptied.
                         System.Windows.Forms.Application.DoEvents()
-                        Venta.Vacia()
+                        Aplicacion.Venta.Vacia()
                         ProcesaAccion("OcultoNuevaVenta", Me)
                     End If
                 End With

@@ -1,5 +1,4 @@
 Imports TelviZa.Win
-Imports TelviZa.Win.Helpers
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors.Controls
 Imports CynoRex.Win.CommonDialogs
@@ -143,7 +142,7 @@ Partial Public Class frmVentas
         End If
         ActualizaLiteralesVendedor()
         ActualizaLiteralesCliente()
-        Win.Helpers.Grid.ShowAndSelectEditor(GridView)
+        TelviZa.Win.Helpers.Grid.ShowAndSelectEditor(GridView)
 
         ActualizaLiteralesCobrar(sPresupuesto)
 
@@ -201,7 +200,7 @@ Partial Public Class frmVentas
         End If
         ActualizaLiteralesVendedor()
         ActualizaLiteralesCliente()
-        Win.Helpers.Grid.ShowAndSelectEditor(GridView)
+        TelviZa.Win.Helpers.Grid.ShowAndSelectEditor(GridView)
         StbDatosVenta.Caption = String.Format(Parametros.PedidoCliente.Configuracion.strDescripcionEncargoEnDiario, Pedido)
         ActualizaLiteralesCobrar("")
 
@@ -253,7 +252,7 @@ Partial Public Class frmVentas
         End Try
 
         'Buscamos la manera de obtener el numero de mesa (averiguamos cual es la primera libre)
-        Dim Mesa As Integer = Win.Mesa.Selecciona
+        Dim Mesa As Integer = CynoRex.TPV.Net.Mesa.Selecciona
         ' CargaMesa builds the sale for the chosen table. That sale is then freed and replaced by
         ' the transfer-note lines under the same table number.
         CargaMesa(Mesa)
@@ -284,7 +283,7 @@ Partial Public Class frmVentas
             .MoveNext()
         End With
 
-        Win.Helpers.Grid.ShowAndSelectEditor(GridView)
+        TelviZa.Win.Helpers.Grid.ShowAndSelectEditor(GridView)
         ActualizaLiteralesCobrar(sAlbaran)
     End Sub
     Private Sub CargaMesa(ByVal Mesa As Integer)
@@ -359,7 +358,7 @@ Partial Public Class frmVentas
 
         ActualizaLiteralesVendedor()
         ActualizaLiteralesCliente()
-        Win.Helpers.Grid.ShowAndSelectEditor(GridView)
+        TelviZa.Win.Helpers.Grid.ShowAndSelectEditor(GridView)
         ' Only "TK" and "FC" documents get a numbered caption. Every other type clears it.
         Select Case Venta.Cabecera.Rows(0)("TipoDeDocumento")
             Case "TK"
@@ -405,7 +404,7 @@ Partial Public Class frmVentas
             ' Focus moves only forward. A focused line whose Contador is equal or greater keeps
             ' the focus.
             If GridView.GetRowCellValue(GridView.FocusedRowHandle, "Contador") < Contador Then
-                Win.Helpers.Grid.SetRowByValue(GridView, "Contador", Contador)
+                TelviZa.Win.Helpers.Grid.SetRowByValue(GridView, "Contador", Contador)
             End If
         End If
 

@@ -2,12 +2,11 @@
 
 Imports CynoRex.Helpers
 Imports CynoRex.Win.Helpers
-Imports cg2Api = Interop.cgactivexapi
 Imports CynoRex.TPV.Net.Tipos
 Imports CynoRex.TPV.Net.Facturacion
 Imports CynoRex.TPV.Net.BLL
 Imports CynoRex.TPV.Net.Impresion
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports DevExpress.XtraEditors
 
 #End Region

@@ -91,13 +91,13 @@ Partial Public Class frmVentas
                                     ' Supplement descriptions get a ".." prefix so the supplement
                                     ' cap below can find them. Without the marker, the line drops
                                     ' out of the run counted after its composite article.
-                                    If Venta.EsUnSuplemento(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("CodigoDeArticulo"))) Then
+                                    If Aplicacion.Venta.EsUnSuplemento(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("CodigoDeArticulo"))) Then
                                         If InStr(.Buffer, "..") = 0 Then
                                             sComodin = ".. "
                                         End If
                                     End If
                                 End If
-                                Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador")), _
+                                Aplicacion.Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador")), _
                                 GridView.FocusedColumn.FieldName, sComodin & .Buffer)
                             End If
                             ' The case state is kept for the next keypad even when this dialog is
@@ -139,7 +139,7 @@ Partial Public Class frmVentas
                                         GrabarAuditoria(Aplicacion.CadenaTraducidaT("Generico", "Cambio").ToUpper _
                                                                                  & " " & Aplicacion.CadenaTraducidaT("frmArticulos", "Lista_Grid_Col_Precio").ToUpper,
                                                                                  GridView.GetRowCellValue(GridView.FocusedRowHandle, "PrecioVenta") & " -> " & .Buffer, GridView.GetRowCellValue(GridView.FocusedRowHandle, "CodigoDeArticulo"), "M")
-                                        Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador")), "PrecioVenta", .Buffer)
+                                        Aplicacion.Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador")), "PrecioVenta", .Buffer)
                                     End If
                                 End If
                             End If
@@ -256,7 +256,7 @@ Partial Public Class frmVentas
                                         End If
                                         ' "Contador" identifies the line that ActualizaLinea
                                         ' updates.
-                                        Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, "Contador"), "CantidadFacturada", .Buffer)
+                                        Aplicacion.Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, "Contador"), "CantidadFacturada", .Buffer)
                                     End If
                                 End If
                                 .Dispose()
@@ -283,7 +283,7 @@ Partial Public Class frmVentas
                                         XtraMessageBox.Show(Me, CadenaTraducida(strForm, "msg_DescuentoMaxSuperado"), CadenaTraducida("Generico", "msg_Aviso"), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Exclamation)
                                     End If
                                     If bSalir Then
-                                        Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador")), "PorDescuento", .Buffer)
+                                        Aplicacion.Venta.ActualizaLinea(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador")), "PorDescuento", .Buffer)
                                     End If
                                 End If
                                 .Dispose()
@@ -299,7 +299,7 @@ Partial Public Class frmVentas
             ' Runs on both the allowed and refused paths. A nonzero iCodigoUltimoVendedorPorLinea
             ' is applied and then cleared so it is not applied again on the next edit.
             If iCodigoUltimoVendedorPorLinea > 0 Then
-                Venta.CambioDeVendedor(iCodigoUltimoVendedorPorLinea)
+                Aplicacion.Venta.CambioDeVendedor(iCodigoUltimoVendedorPorLinea)
                 ActualizaLiteralesVendedor()
                 iCodigoUltimoVendedorPorLinea = 0
             End If

@@ -5,7 +5,6 @@ Imports System.Data.Common
 Imports System.Data.SqlServerCe
 Imports System.EventArgs
 Imports CynoRex.Win.Helpers
-Imports TelviZa.Win.Helpers
 Imports CynoRex.TPV.Datos
 Imports CynoRex.Helpers
 Imports Microsoft.PointOfService
@@ -17,7 +16,7 @@ Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraEditors
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.IO
 Imports PayLink
 

@@ -1,4 +1,3 @@
-Imports TelviZa.Win.Helpers
 Imports TelviZa.Aplicacion
 Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraEditors.Controls
@@ -25,7 +24,7 @@ Partial Public Class frmVentas
     Private Sub PreparaGrid()
         If General.Configuracion.blnPantallaTactil = True Then
             ' The indicator width is widened only in touch mode.
-            Me.GridView.IndicatorWidth = PantallaPrincipal.Grid.intTamañoIndicador
+            Me.GridView.IndicatorWidth = Parametros.PantallaPrincipal.Grid.intTamañoIndicador
 
             Me.GridView.OptionsView.NewItemRowPosition = DevExpress.XtraGrid.Views.Grid.NewItemRowPosition.None
             Me.GridView.OptionsBehavior.Editable = False
@@ -42,8 +41,8 @@ Partial Public Class frmVentas
         End If
 
         ' A row height of zero or less keeps the grid's default height.
-        If PantallaPrincipal.Grid.intAltoFila > 0 Then
-            Me.GridView.RowHeight = PantallaPrincipal.Grid.intAltoFila
+        If Parametros.PantallaPrincipal.Grid.intAltoFila > 0 Then
+            Me.GridView.RowHeight = Parametros.PantallaPrincipal.Grid.intAltoFila
         End If
 
 
@@ -106,7 +105,7 @@ Partial Public Class frmVentas
 
             .DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
 
-            .DisplayFormat.FormatString = "n" & PantallaPrincipal.Grid.intDecimalesDescuento
+            .DisplayFormat.FormatString = "n" & Parametros.PantallaPrincipal.Grid.intDecimalesDescuento
 
             If General.Configuracion.blnPantallaTactil = True Then
                 .OptionsColumn.AllowEdit = False
@@ -167,7 +166,7 @@ Partial Public Class frmVentas
         Me.txtPorDescuento.Buttons.RemoveAt(0)
         ' The mask uses the same decimals as the column's display format, so a value reads the
         ' same while edited and when shown.
-        Me.txtPorDescuento.Mask.EditMask = "n" & PantallaPrincipal.Grid.intDecimalesDescuento
+        Me.txtPorDescuento.Mask.EditMask = "n" & Parametros.PantallaPrincipal.Grid.intDecimalesDescuento
         Me.txtPorDescuento.Mask.MaskType = DevExpress.XtraEditors.Mask.MaskType.Numeric
         Me.txtPorDescuento.Mask.UseMaskAsDisplayFormat = True
 
@@ -210,7 +209,7 @@ Partial Public Class frmVentas
         End With
 
         ' The remarks dropdown uses the same font as the grid lines.
-        Me.ComentariosMemo.AppearanceDropDown.Font = PantallaPrincipal.Grid.fntFuenteLineas
+        Me.ComentariosMemo.AppearanceDropDown.Font = Parametros.PantallaPrincipal.Grid.fntFuenteLineas
         Me.ComentariosMemo.AppearanceDropDown.Options.UseFont = True
 
 
@@ -269,9 +268,9 @@ Partial Public Class frmVentas
         End With
 
         ' Fonts are applied last, and the footer reuses the line font.
-        SetFont(Me.GridView, TelviZa.Win.Helpers.GridSection.Lineas, PantallaPrincipal.Grid.fntFuenteLineas)
-        SetFont(Me.GridView, TelviZa.Win.Helpers.GridSection.Cabecera, PantallaPrincipal.Grid.fntFuenteCabecera)
-        SetFont(Me.GridView, TelviZa.Win.Helpers.GridSection.Pie, PantallaPrincipal.Grid.fntFuenteLineas)
+        SetFont(Me.GridView, TelviZa.Win.Helpers.GridSection.Lineas, Parametros.PantallaPrincipal.Grid.fntFuenteLineas)
+        SetFont(Me.GridView, TelviZa.Win.Helpers.GridSection.Cabecera, Parametros.PantallaPrincipal.Grid.fntFuenteCabecera)
+        SetFont(Me.GridView, TelviZa.Win.Helpers.GridSection.Pie, Parametros.PantallaPrincipal.Grid.fntFuenteLineas)
     End Sub
 
 #End Region

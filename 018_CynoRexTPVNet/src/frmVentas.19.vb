@@ -18,9 +18,9 @@ Partial Public Class frmVentas
         ' Rows(0) requires the till table to hold at least one row.
         Dim bBarraPda As Boolean = Aplicacion.dttCaja.Rows(0).Item("Pda")
 
-        lblSuplementos.BackColor = Aplicacion.SkinActual.TranslateColor(Drawing.SystemColors.ControlDark)
-        lblArticulosHabitualesDescripcion.BackColor = Aplicacion.SkinActual.TranslateColor(Drawing.SystemColors.ControlDark)
-        lblAlternativos.BackColor = Aplicacion.SkinActual.TranslateColor(Drawing.SystemColors.ControlDark)
+        lblSuplementos.BackColor = Aplicacion.SkinActual.TranslateColor(System.Drawing.SystemColors.ControlDark)
+        lblArticulosHabitualesDescripcion.BackColor = Aplicacion.SkinActual.TranslateColor(System.Drawing.SystemColors.ControlDark)
+        lblAlternativos.BackColor = Aplicacion.SkinActual.TranslateColor(System.Drawing.SystemColors.ControlDark)
 
         If PantallaPrincipal.BordePantalla.bOcultar OrElse bBarraPda Then
             Me.FormBorderStyle = FormBorderStyle.None

@@ -1,7 +1,6 @@
 #Region " Imports "
 
-Imports TelviZa.Win.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Parametros
 
 Imports CynoRex.Impresora.Net.POS
@@ -137,7 +136,7 @@ Partial Public Class frmVentas
     Private WithEvents StbDatosVenta As DevExpress.XtraBars.BarStaticItem
 
     ' Creamos el menú de la aplicación
-    Private Mnu As New MenuAplicacion
+    Private WithEvents Mnu As New MenuAplicacion
 
     ' Variables para mostrar opciones de menu
     Private strForm As String = "frmVentas"

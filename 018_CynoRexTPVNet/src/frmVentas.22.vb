@@ -1,5 +1,5 @@
 Imports CynoRex.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Vgc.Negocio
 
 Imports System.Windows.Forms.Form
@@ -13,7 +13,6 @@ Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.XtraLayout.Utils
 Imports System.Windows.Forms.SystemInformation
 Imports DevExpress.XtraNavBar
-Imports TelviZa.Helpers
 
 Imports System.Security.Cryptography
 Imports System.IO
@@ -85,7 +84,7 @@ Partial Public Class frmVentas
             ' only when a caption comes back.
             If iSydeRelTipo <> 1 Then 'ASIGNA EL ESTADO DE LA CUENTA DE SYDEREL
                 Dim cf As Color
-                StbSydeRel.Caption = MostrarInformacionCuentaSydeRel(cf)
+                StbSydeRel.Caption = Helpers.DAL.Rutinas.MostrarInformacionCuentaSydeRel(cf)
                 If StbSydeRel.Caption <> "" Then
                     StbSydeRel.Appearance.ForeColor = cf
                     StbSydeRel.Glyph = Aplicacion.resImagenes.GetResource("warning.png")
@@ -275,13 +274,13 @@ Partial Public Class frmVentas
                                 oStream = New MemoryStream(oData)
 
                                 Try
-                                    oBotonVenta.Imagenes.Item(0) = New Bitmap(oStream)
+                                    oBotonVenta.Imagenes(0) = New Bitmap(oStream)
                                     ' When the table image loads, the text falls back to the
                                     ' section alone. If Bitmap fails, the hidden table image is
                                     ' used and the text keeps the table.
                                     oBotonVenta.Textos(intLiteralAccionVenta) = BotonVenta(Aplicacion.Seccion, 0)
                                 Catch ex As Exception
-                                    oBotonVenta.Imagenes.Item(0) = Aplicacion.resImagenes.GetResource("TPVTareas.OcultoSeleccionarMesa.png")
+                                    oBotonVenta.Imagenes(0) = Aplicacion.resImagenes.GetResource("TPVTareas.OcultoSeleccionarMesa.png")
 
                                 End Try
                             End If
@@ -415,7 +414,7 @@ Partial Public Class frmVentas
                     Try
                         ' In cloud mode the session label is the licence user. Otherwise it is
                         ' "code - name", for example "5 - X".
-                        WSLicencia.ActualizarSesion(strLicenciaNumeroDeSerie, strLicenciaUsuario, strLicenciaSessionID,
+                        Aplicacion.WSLicencia.ActualizarSesion(strLicenciaNumeroDeSerie, strLicenciaUsuario, strLicenciaSessionID,
                                                 IIf(blnCloud, strLicenciaUsuario, Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor") & " - " &
                                                         Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Nombre")))
                     Catch ex As Exception
@@ -432,7 +431,7 @@ Partial Public Class frmVentas
                     Try
                         ' Cancelled logins are labelled with the " (TPV)" suffix after "code -
                         ' name".
-                        WSLicencia.CerrarSesionAbierta(strLicenciaNumeroDeSerie, strLicenciaUsuario, strLicenciaSessionID,
+                        Aplicacion.WSLicencia.CerrarSesionAbierta(strLicenciaNumeroDeSerie, strLicenciaUsuario, strLicenciaSessionID,
                                                 Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor") & " - " &
                                                         Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Nombre") & " (TPV)"
                                                        )
@@ -855,7 +854,7 @@ Partial Public Class frmVentas
                         If Not blnDesactivadosWS Then
                             ' Copy gives a table that stands apart from the returned DataSet.
                             dttAlbaranRecepcionar = WS.Obtener(aplicacion.iOfficeClienteID, "SELECT * FROM AlbaranTraspaso WHERE " & strWhereAlbaran & " ORDER BY Posicion").Tables(0).Copy
-                            AdjustDSTimeZone(dttAlbaranRecepcionar)
+                            CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dttAlbaranRecepcionar)
                         End If
                     Catch ex As Exception
                         ' After one failure the flag stays True, so later calls skip the web

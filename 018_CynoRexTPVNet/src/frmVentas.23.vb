@@ -4,7 +4,7 @@ Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
 Imports CynoRex.TPV.Net.Helpers.DAL
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Parametros
 Imports CynoRex.TPV.Net.Tarjetas.frmPinPad
 Imports Microsoft.PointOfService

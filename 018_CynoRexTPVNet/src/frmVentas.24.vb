@@ -4,7 +4,7 @@ Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.TPV.Net.Helpers.DAL
 Imports CynoRex.TPV.Net.Parametros
 Imports DevExpress.XtraGrid.Views.Grid
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports DevExpress.LookAndFeel
 Imports CynoRex.TPV.Net.Jerarquia
 Imports CynoRex.Prestashop
@@ -60,7 +60,7 @@ Partial Public Class frmVentas
                         ' becomes 3.
                         GridView.SetRowCellValue(intUltimaFila, "CantidadFacturada", curPos + Parametros.General.Configuracion.intCantidadPorDefecto)
 
-                        bAplicadoCambios = Venta.ActualizaLinea(GridView.GetRowCellValue(intUltimaFila, "Contador"), "CantidadFacturada", GridView.GetRowCellValue(intUltimaFila, "CantidadFacturada"), True)
+                        bAplicadoCambios = Aplicacion.Venta.ActualizaLinea(GridView.GetRowCellValue(intUltimaFila, "Contador"), "CantidadFacturada", GridView.GetRowCellValue(intUltimaFila, "CantidadFacturada"), True)
 
                         ' If the sale rejects the new quantity, the grid goes back to the old
                         ' value so both stay in step.
@@ -96,7 +96,7 @@ Partial Public Class frmVentas
                                 ' 3 back.
                                 GridView.SetRowCellValue(intUltimaFila, "CantidadFacturada", GridView.GetRowCellValue(intUltimaFila, "CantidadFacturada") * -1)
 
-                                bAplicadoCambios = Venta.ActualizaLinea(GridView.GetRowCellValue(intUltimaFila, "Contador"), "CantidadFacturada", GridView.GetRowCellValue(intUltimaFila, "CantidadFacturada"), True)
+                                bAplicadoCambios = Aplicacion.Venta.ActualizaLinea(GridView.GetRowCellValue(intUltimaFila, "Contador"), "CantidadFacturada", GridView.GetRowCellValue(intUltimaFila, "CantidadFacturada"), True)
                                 GridView.SetRowCellValue(intFila, "CodigoDeArticulo", "")
                                 e.Handled = True
                             End If
@@ -133,7 +133,7 @@ Partial Public Class frmVentas
         End If
     End Sub
 #Region " Barra de acciones "
-    Private Sub BarraAcciones1_Click(ByVal sender As Object, ByVal e As CynoRex.Win.Controls.BarraAccionesVentasEventArgs) Handles BarraAcciones1.Click
+    Private Sub BarraAcciones1_Click(ByVal sender As Object, ByVal e As BarraAccionesVentasEventArgs) Handles BarraAcciones1.Click
         sAccionActual = e.Accion
 
         ' In design mode a click opens the action editor, but not during loading, refreshing

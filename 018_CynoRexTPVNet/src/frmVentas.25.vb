@@ -326,8 +326,8 @@ Partial Public Class frmVentas
                                                         ' Calculo la cantidad de productos principales del articulo
                                                         contador = (GridView.FocusedRowHandle)
                                                         While contador >= 0
-                                                            If Me.Venta.Lineas.Rows(contador)("CodigoDeArticulo") = GridView.GetRowCellValue(GridView.FocusedRowHandle, "CBPLU") Then
-                                                                dblCantidadArticuloPrincipal = Me.Venta.Lineas.Rows(contador)("CantidadFacturada")
+                                                            If Aplicacion.Venta.Lineas.Rows(contador)("CodigoDeArticulo") = GridView.GetRowCellValue(GridView.FocusedRowHandle, "CBPLU") Then
+                                                                dblCantidadArticuloPrincipal = Aplicacion.Venta.Lineas.Rows(contador)("CantidadFacturada")
                                                                 Exit While
                                                             End If
                                                             contador = contador - 1
@@ -347,9 +347,9 @@ Partial Public Class frmVentas
                                                         ' and 3, and the focus on the 3, the total is 2 + 4
                                                         ' = 6, which is allowed. With the focus on a line of
                                                         ' 4, the total is 7, which is refused.
-                                                        While contador2 <= Me.Venta.Lineas.Rows.Count - 1 AndAlso InStr(CType(Me.Venta.Lineas.Rows(contador2)("Descripcion"), String), "..") > 0
+                                                        While contador2 <= Aplicacion.Venta.Lineas.Rows.Count - 1 AndAlso InStr(CType(Aplicacion.Venta.Lineas.Rows(contador2)("Descripcion"), String), "..") > 0
                                                             If contador2 <> GridView.FocusedRowHandle Then
-                                                                dblCantidadSuplemento += Me.Venta.Lineas.Rows(contador2)("CantidadFacturada")
+                                                                dblCantidadSuplemento += Aplicacion.Venta.Lineas.Rows(contador2)("CantidadFacturada")
                                                             Else
                                                                 dblCantidadSuplemento += 1 + GridView.GetRowCellValue(GridView.FocusedRowHandle, "CantidadFacturada")
                                                             End If

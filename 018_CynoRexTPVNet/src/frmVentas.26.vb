@@ -313,7 +313,7 @@ Partial Public Class frmVentas
                     If Parametros.PantallaPrincipal.Suplementos.blnForzarPrecio0 Then
                         PrecioVenta = 0
                     Else
-                        PrecioVenta = Venta.PrecioVenta(Modelo)
+                        PrecioVenta = Aplicacion.Venta.PrecioVenta(Modelo)
                     End If
 
                     Dim bPasaControlSuplementos As Boolean = True
@@ -527,14 +527,14 @@ Partial Public Class frmVentas
                 Else
                     Descripcion = ExecuteSQLScalar("SELECT CASE WHEN Descripcion IS NULL THEN '' ELSE Descripcion END FROM Articulos WHERE CodigoDeArticulo=N'" &
                                                    Replace(e.PrimaryKey, "'", "''") & "'", True)
-                    PrecioVenta = Venta.PrecioVenta(Modelo)
+                    PrecioVenta = Aplicacion.Venta.PrecioVenta(Modelo)
                     Aplicacion.Venta.InsertaLinea(Modelo, Descripcion, PrecioVenta, 0, Venta.CantidadPorDefecto, 0, "", "", True, False, Me.GridView.FocusedRowHandle)
 
                 End If
                 ' Unless alternatives are added as separate articles, the line read above is
                 ' removed. The alternative then takes its place instead of adding to it.
                 If Not Parametros.PantallaPrincipal.Alternativos.blnAñadirComoArticulo Then
-                    Venta.SuprimeLinea(iDesbloqueaRestaurante)
+                    Aplicacion.Venta.SuprimeLinea(iDesbloqueaRestaurante)
                 End If
                 If Not Parametros.General.Configuracion.blnPantallaTactil Then
                     If Parametros.General.Configuracion.blnSaltoLineaAutomatico Then

@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports TelviZa.Win.Helpers
 Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraGrid.Views.Grid
 Imports CynoRex.TPV.Net.Helpers.DAL
@@ -78,7 +77,7 @@ Partial Public Class frmVentas
                             ' the Catch rejects the read.
                             lngClienteLeido = CInt(Mid(sDatos, 2, sDatos.Length - 2))
 
-                            Venta.CambioDeCliente(lngClienteLeido, Nothing)
+                            Aplicacion.Venta.CambioDeCliente(lngClienteLeido, Nothing)
                             ActualizaLiteralesCliente()
                             e.Valid = True
                         Catch ex As Exception
@@ -155,7 +154,7 @@ Partial Public Class frmVentas
                                 End If
 
                                 If lngClienteLeido <> 0 Then
-                                    Venta.CambioDeCliente(lngClienteLeido, Nothing)
+                                    Aplicacion.Venta.CambioDeCliente(lngClienteLeido, Nothing)
                                     ActualizaLiteralesCliente()
                                     e.Valid = True
                                 End If
@@ -521,7 +520,7 @@ Partial Public Class frmVentas
                                                                 ' weight comes back ×1000: price 2.5 goes as 2500,
                                                                 ' and 1250 read back becomes 1.25. ReadWeight waits
                                                                 ' up to 10000 ms.
-                                                                DispositivosOPOS.Balanza.UnitPrice = CDec(Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))) * 1000)
+                                                                DispositivosOPOS.Balanza.UnitPrice = CDec(Aplicacion.Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))) * 1000)
                                                                 dPeso = DispositivosOPOS.Balanza.ReadWeight(10000)
                                                                 dPeso = dPeso / 1000
                                                             Catch ex As Exception
@@ -536,9 +535,9 @@ Partial Public Class frmVentas
                                                         ElseIf CynoRex.TPV.Net.Parametros.Balanza.Configuracion.dttBalanza.Rows(0).Item("TipoPuerto").ToUpper = "X" Then
                                                             Select Case CynoRex.TPV.Net.Parametros.Balanza.Configuracion.dttBalanza.Rows(0).Item("NombreWin").ToUpper
                                                                 Case "AVERY"
-                                                                    dPeso = BalanzaDLL.LeerPeso(Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
+                                                                    dPeso = BalanzaDLL.LeerPeso(Aplicacion.Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
                                                                 Case "METTLERTOLEDO"
-                                                                    dPeso = BalanzaMettlerToledo.GetPeso(Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
+                                                                    dPeso = BalanzaMettlerToledo.GetPeso(Aplicacion.Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
                                                             End Select
                                                         Else
                                                             dPeso = Aplicacion.obalanza.LeerPeso
@@ -568,7 +567,7 @@ Partial Public Class frmVentas
                                                                     Try
                                                                         DispositivosOPOS.Balanza.DirectIO(235, 1, DBNull.Value)
                                                                         DispositivosOPOS.Balanza.DisplayText(CStr(dt.Rows(0).Item("Descripcion")))
-                                                                        DispositivosOPOS.Balanza.UnitPrice = CDec(Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))) * 1000)
+                                                                        DispositivosOPOS.Balanza.UnitPrice = CDec(Aplicacion.Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))) * 1000)
                                                                         dPeso = DispositivosOPOS.Balanza.ReadWeight(10000)
                                                                         dPeso = dPeso / 1000
                                                                     Catch ex As Exception
@@ -578,9 +577,9 @@ Partial Public Class frmVentas
                                                                 ElseIf CynoRex.TPV.Net.Parametros.Balanza.Configuracion.dttBalanza.Rows(0).Item("TipoPuerto").ToUpper = "X" Then
                                                                     Select Case CynoRex.TPV.Net.Parametros.Balanza.Configuracion.dttBalanza.Rows(0).Item("NombreWin").ToUpper
                                                                         Case "AVERY"
-                                                                            dPeso = BalanzaDLL.LeerPeso(Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
+                                                                            dPeso = BalanzaDLL.LeerPeso(Aplicacion.Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
                                                                         Case "METTLERTOLEDO"
-                                                                            dPeso = BalanzaMettlerToledo.GetPeso(Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
+                                                                            dPeso = BalanzaMettlerToledo.GetPeso(Aplicacion.Venta.PrecioVenta(CStr(dt.Rows(0).Item("CodigoDeArticulo"))))
                                                                     End Select
                                                                 Else
                                                                     dPeso = Aplicacion.obalanza.LeerPeso
@@ -631,7 +630,7 @@ Partial Public Class frmVentas
                                             End If
 
                                             If e.Valid Then
-                                                .SetRowCellValue(row, .Columns("PrecioVenta"), Venta.PrecioVenta(sArticulo))
+                                                .SetRowCellValue(row, .Columns("PrecioVenta"), Aplicacion.Venta.PrecioVenta(sArticulo))
                                                 .SetRowCellValue(row, .Columns("PorDescuento"), Venta.PorDescuento)
                                                 'Code Patches por configuración regional
                                                 If bEsCP Then
@@ -729,7 +728,7 @@ Partial Public Class frmVentas
                             Else
                                 ' In sector "RES", supplements may be set to zero price without
                                 ' the warning.
-                                If Not (General.Configuracion.strSector = "RES" AndAlso Venta.EsUnSuplemento(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("CodigoDeArticulo")))) Then
+                                If Not (General.Configuracion.strSector = "RES" AndAlso Aplicacion.Venta.EsUnSuplemento(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("CodigoDeArticulo")))) Then
                                     If Not e.Value Is Nothing Then
                                         If e.Value = 0 Then
                                             e.ErrorText = CadenaTraducida(Me.Name, "msg_PrecioIgual0", False)
@@ -827,7 +826,7 @@ Partial Public Class frmVentas
                                                 bNoEnviaraVisor = True
                                                 ' MostrarMsgRuptura is True only while the quantity
                                                 ' cell is written.
-                                                Venta.MostrarMsgRuptura = True
+                                                Aplicacion.Venta.MostrarMsgRuptura = True
                                                 ' A line carrying a serial number in Observaciones
                                                 ' may only hold one unit, keeping the sign: 5
                                                 ' becomes 1 and -3 becomes -1.
@@ -844,7 +843,7 @@ Partial Public Class frmVentas
                                                     .SetRowCellValue(row, .Columns("CantidadFacturada"), CDbl(e.Value))
                                                 End If
                                                 'calulamos el importe
-                                                Venta.MostrarMsgRuptura = False
+                                                Aplicacion.Venta.MostrarMsgRuptura = False
                                                 dCantidad = .GetRowCellValue(row, .Columns("CantidadFacturada"))
                                                 dCantidad = dCantidad * ((100 - .GetRowCellValue(row, .Columns("PorDescuento"))) / 100)
                                                 dCantidad = dCantidad * .GetRowCellValue(row, .Columns("PrecioVenta"))

@@ -93,7 +93,7 @@ Partial Public Class frmVentas
                         GridView.SetRowCellValue(GridView.FocusedRowHandle, "Observaciones", .Buffer)
                         ' Both the grid cell and the sale line, found by its Contador value,
                         ' are updated.
-                        Venta.ActualizaLinea(CInt(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador"))), "Observaciones", .Buffer, True)
+                        Aplicacion.Venta.ActualizaLinea(CInt(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador"))), "Observaciones", .Buffer, True)
                     End If
                 End If
                 ' The keyboard's case state is kept for the next time it opens.
@@ -111,7 +111,7 @@ Partial Public Class frmVentas
         ' changes nothing.
         If e.AcceptValue = True Then
             GridView.SetRowCellValue(GridView.FocusedRowHandle, "Observaciones", e.Value)
-            Venta.ActualizaLinea(CInt(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador"))), "Observaciones", e.Value, True)
+            Aplicacion.Venta.ActualizaLinea(CInt(GridView.GetRowCellValue(GridView.FocusedRowHandle, GridView.Columns("Contador"))), "Observaciones", e.Value, True)
         End If
     End Sub
 

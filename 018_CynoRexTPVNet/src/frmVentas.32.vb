@@ -209,9 +209,9 @@ Partial Public Class frmVentas
                                             ' starts just after the dash. For example, serie "AB"
                                             ' and "3-57" give "MCAB0", the two year digits, then
                                             ' "00000057".
-                                            sentencia = String.Format(sentencia, TextoSQL(numMovimientoCliente), TextoSQL("MC" & Left(dttTienda.Rows(0)("SerieFacturas") & "000", 3) & _
-                                                                      Right(Venta.Cabecera.Rows(0)("FechaOperacion").Date.Year, 2) & _
-                                                                    Right("00000000" & numMovimientoCliente.Substring(InStr(numMovimientoCliente, "-")), 8)), m)
+                                            sentencia = String.Format(sentencia, TextoSQL(numMovimientoCliente), TextoSQL("MC" & Strings.Left(dttTienda.Rows(0)("SerieFacturas") & "000", 3) & _
+                                                                      Strings.Right(Venta.Cabecera.Rows(0)("FechaOperacion").Date.Year, 2) & _
+                                                                    Strings.Right("00000000" & numMovimientoCliente.Substring(InStr(numMovimientoCliente, "-")), 8)), m)
                                             VGSQL.ExecuteSQL(sentencia, False, True)
 
                                             'Ahora Actualizamos la Tabla de Recibos de Cliente, buscamos el que tenga el mismo Importe

@@ -2,12 +2,11 @@ Option Explicit On
 
 Imports System.Data.SqlClient
 Imports CynoRex.Win.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Constantes
 Imports System.Drawing.Printing
 Imports System.Drawing
 Imports System.Data.OleDb
-Imports System.IO.File
 Imports COMMETRO
 Imports DevExpress.XtraEditors
 Imports System.Windows.Forms

@@ -23,7 +23,7 @@ Imports CynoRex.TPV.Net._Neodata
 Imports DevExpress.Data.Filtering
 Imports CynoRex.TPV.Net.PasarelaPago.PinPad
 Imports CynoRex.TPV.Net.PasarelaPago.GestiPay
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.PasarelaPago.PayPal
 
 

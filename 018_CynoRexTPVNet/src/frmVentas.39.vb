@@ -273,7 +273,7 @@ Partial Public Class frmVentas
         If Licencia.tRegistro.LicenciaWsOk Then
             If blnCloud OrElse blnLicenciaWeb Then
                 Try
-                    If Not WSLicencia.SesionActiva(strLicenciaNumeroDeSerie, strLicenciaUsuario, strLicenciaSessionID) Then
+                    If Not Aplicacion.WSLicencia.SesionActiva(strLicenciaNumeroDeSerie, strLicenciaUsuario, strLicenciaSessionID) Then
                         XtraMessageBox.Show(Me, Aplicacion.CadenaTraducida(Me.Name, "msg_SesionWebCerrada"), Aplicacion.CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End
                     End If

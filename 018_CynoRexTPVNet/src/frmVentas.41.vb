@@ -1,6 +1,6 @@
 Imports CynoRex.AccesoDatos
 Imports CynoRex.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Win.Helpers
 Imports System.Data.SqlClient
 Imports System.Threading

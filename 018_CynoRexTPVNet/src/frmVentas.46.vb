@@ -5,7 +5,6 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraBars.Docking
 
-Imports TelviZa.Win.Helpers
 
 #End Region
 
@@ -66,7 +65,7 @@ Partial Public Class frmVentas
                 dttr = dttFamColores.NewRow
                 ' Each entry is read as a Win32 color integer in BGR order, so "255" becomes red.
                 ' Every entry must be a whole number, because CInt is not guarded here.
-                dttr.Item("Colores") = Drawing.ColorTranslator.FromWin32(CInt(TelviZa.Helpers.String.Token(sValores, i, ";")))
+                dttr.Item("Colores") = System.Drawing.ColorTranslator.FromWin32(CInt(TelviZa.Helpers.String.Token(sValores, i, ";")))
                 dttFamColores.Rows.Add(dttr)
             Next
         End If
@@ -148,7 +147,7 @@ Partial Public Class frmVentas
                         CEAccionesTareas.Color = Color.Transparent
                     Else
                         Try
-                            CEAccionesTareas.Color = Drawing.ColorTranslator.FromWin32(.Rows(0).Item("Color"))
+                            CEAccionesTareas.Color = System.Drawing.ColorTranslator.FromWin32(.Rows(0).Item("Color"))
                         Catch ex As Exception
                             CEAccionesTareas.Color = Color.Transparent
                         End Try
@@ -186,7 +185,7 @@ Partial Public Class frmVentas
                         CEAccionesTareas.Color = Color.Transparent
                     Else
                         Try
-                            CEAccionesTareas.Color = Drawing.ColorTranslator.FromWin32(.Rows(0).Item("Color"))
+                            CEAccionesTareas.Color = System.Drawing.ColorTranslator.FromWin32(.Rows(0).Item("Color"))
                         Catch ex As Exception
                             CEAccionesTareas.Color = Color.Transparent
                         End Try

@@ -305,8 +305,8 @@ Partial Public Class frmVentas
                 If DevExpress.XtraEditors.XtraMessageBox.Show(Me, CadenaTraducida("Generico", "msg_EliminarVentas", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
 
                     ' Line rows are deleted before their parked-sale headers.
-                    BD.VGSQL.ExecuteSQL("DELETE FROM TPVVentasEnReposoLin", False, True)
-                    BD.VGSQL.ExecuteSQL("DELETE FROM TPVVentasEnReposo", False, True)
+                    VGSQL.ExecuteSQL("DELETE FROM TPVVentasEnReposoLin", False, True)
+                    VGSQL.ExecuteSQL("DELETE FROM TPVVentasEnReposo", False, True)
 
                     ' A new sale is started once all parked sales are gone.
                     ProcesaAccion("OcultoNuevaVenta", Me)

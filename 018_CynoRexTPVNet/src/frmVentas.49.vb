@@ -15,7 +15,6 @@ Imports System.IO
 Partial Public Class frmVentas
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private Property Grid As DevExpress.XtraGrid.GridControl
 
 #Region "Configuración"
 

@@ -4,13 +4,11 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports System.Timers
 Imports CynoRex.TPV.Net.Parametros
 Imports DevExpress.XtraEditors.Controls
-Imports TelviZa.Win.Helpers
 Imports DevExpress.Utils
 
 Partial Public Class frmVentas
     Inherits DevExpress.XtraEditors.XtraForm
 
-    Private Property Grid As DevExpress.XtraGrid.GridControl
 
 #Region "Propiedades"
 
@@ -177,19 +175,19 @@ Partial Public Class frmVentas
                 ' The day letter comes from matching the combo text against the locale's weekday
                 ' names with Monday first. Text that matches none leaves Dia unset.
                 Select Case NewRowEvento("NombreDia")
-                    Case WeekdayName(1, FirstDayOfWeek:=FirstDayOfWeek.Monday)
+                    Case WeekdayName(1, FirstDayOfWeekValue:=FirstDayOfWeek.Monday)
                         NewRowEvento("Dia") = "L"
-                    Case WeekdayName(2, FirstDayOfWeek:=FirstDayOfWeek.Monday)
+                    Case WeekdayName(2, FirstDayOfWeekValue:=FirstDayOfWeek.Monday)
                         NewRowEvento("Dia") = "M"
-                    Case WeekdayName(3, FirstDayOfWeek:=FirstDayOfWeek.Monday)
+                    Case WeekdayName(3, FirstDayOfWeekValue:=FirstDayOfWeek.Monday)
                         NewRowEvento("Dia") = "X"
-                    Case WeekdayName(4, FirstDayOfWeek:=FirstDayOfWeek.Monday)
+                    Case WeekdayName(4, FirstDayOfWeekValue:=FirstDayOfWeek.Monday)
                         NewRowEvento("Dia") = "J"
-                    Case WeekdayName(5, FirstDayOfWeek:=FirstDayOfWeek.Monday)
+                    Case WeekdayName(5, FirstDayOfWeekValue:=FirstDayOfWeek.Monday)
                         NewRowEvento("Dia") = "V"
-                    Case WeekdayName(6, FirstDayOfWeek:=FirstDayOfWeek.Monday)
+                    Case WeekdayName(6, FirstDayOfWeekValue:=FirstDayOfWeek.Monday)
                         NewRowEvento("Dia") = "S"
-                    Case WeekdayName(7, FirstDayOfWeek:=FirstDayOfWeek.Monday)
+                    Case WeekdayName(7, FirstDayOfWeekValue:=FirstDayOfWeek.Monday)
                         NewRowEvento("Dia") = "D"
                 End Select
 

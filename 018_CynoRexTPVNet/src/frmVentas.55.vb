@@ -893,7 +893,7 @@ Partial Public Class frmVentas
                                                                 lngCodigoDeCliente, strCodigoFormaDePago, intTipoDocumentoRecibo, Aplicacion.strDivisa, Aplicacion.strDivisa1, _
                                                               Replace(ImporteRecibido, Aplicacion.sSeparadorDecimales, "."), _
                                                               Replace(Math.Round(ImporteRecibido * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")), Aplicacion.sSeparadorDecimales, "."), strSerieDocumento, Aplicacion.intNumeroDeTienda, _
-                                                              "MC" & Left(strSerieDocumento & "000", 3) & Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
+                                                              "MC" & Strings.Left(strSerieDocumento & "000", 3) & Strings.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
                                                               Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year.ToString, _
                                                               lngNumeroDeRecibo, strSerieDocumento, Venta.Vendedor.Rows(0).Item("Vendedor"), _
                                                               Aplicacion.ObtenerFecha(False))
@@ -932,7 +932,7 @@ Partial Public Class frmVentas
 
                                         sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicion
                                         strSQLAnticipo = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                        strSQLAnticipo = String.Format(strSQLAnticipo, sIdMovimiento, "MC" & Left(strSerieDocumento & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
+                                        strSQLAnticipo = String.Format(strSQLAnticipo, sIdMovimiento, "MC" & Strings.Left(strSerieDocumento & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
                                         VGSQL.ExecuteSQL(strSQLAnticipo, False, True)
 
                                     End If
@@ -1067,7 +1067,7 @@ Partial Public Class frmVentas
                                         End If
                                         sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicion
                                         strSQLCambio = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                        strSQLCambio = String.Format(strSQLCambio, sIdMovimiento, "MC" & Left(sSerieFactura & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
+                                        strSQLCambio = String.Format(strSQLCambio, sIdMovimiento, "MC" & Strings.Left(sSerieFactura & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
                                         VGSQL.ExecuteSQL(strSQLCambio, False, True)
                                     End If
 
@@ -1081,9 +1081,9 @@ Partial Public Class frmVentas
                                             lngPosicion = VGSQL.ExecuteSQLScalar(strSQLMovimiento, True)
                                         End If
                                         sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicion
-                                        strJustificante = "MC" & Left(sSerieFactura & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8)
+                                        strJustificante = "MC" & Strings.Left(sSerieFactura & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8)
                                         If strCodigoConcepto = CynoRex.TPV.Net.Parametros.Conceptos.Configuracion.strCodigoNuestraFactura Then
-                                            strJustificante = "VE" & Left(sSerieFactura & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), 8)
+                                            strJustificante = "VE" & Strings.Left(sSerieFactura & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), 8)
                                         End If
                                         strSQLMovimiento = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
                                         strSQLMovimiento = String.Format(strSQLMovimiento, sIdMovimiento, strJustificante, lngPosicion)
@@ -1141,7 +1141,7 @@ Partial Public Class frmVentas
                                                 End If
                                                 sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicion.ToString
                                                 strSQLCobro = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                                strSQLCobro = String.Format(strSQLCobro, sIdMovimiento, "MC" & Left(sSerieFactura & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
+                                                strSQLCobro = String.Format(strSQLCobro, sIdMovimiento, "MC" & Strings.Left(sSerieFactura & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
                                                 VGSQL.ExecuteSQL(strSQLCobro, False, True)
                                                 If sIdMovimiento.Length > 0 AndAlso dttDiarioCajaCobro.Rows(0).Item("IdMovimientoCliente") Is DBNull.Value Then
                                                     strSQLCobro = "UPDATE DiarioCaja SET IdMovimientoCliente='{0}' WHERE Posicion={1}"
@@ -1210,7 +1210,7 @@ Partial Public Class frmVentas
 
                                         sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicion.ToString
                                         strSQLVales = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                        strSQLVales = String.Format(strSQLVales, sIdMovimiento, "MC" & Left(sSerieFactura & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
+                                        strSQLVales = String.Format(strSQLVales, sIdMovimiento, "MC" & Strings.Left(sSerieFactura & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
                                         VGSQL.ExecuteSQL(strSQLVales, False, True)
 
                                     End If
@@ -1263,7 +1263,7 @@ Partial Public Class frmVentas
                                                                Replace(CStr(dblImporteFACNP), Aplicacion.sSeparadorDecimales, "."), _
                                                                Replace(Math.Round(dblImporteFACNP * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")), Aplicacion.sSeparadorDecimales, "."), _
                                                                strSerieDocumento, Venta.Cabecera.Rows(0).Item("NumeroDeTienda"), _
-                                                               "MC" & Left(strSerieDocumento & "000", 3) & Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
+                                                               "MC" & Strings.Left(strSerieDocumento & "000", 3) & Strings.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
                                                                Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year.ToString, _
                                                                Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), strSerieDocumento, Venta.Vendedor.Rows(0).Item("Vendedor"), _
                                                                Aplicacion.ObtenerFecha(False))
@@ -1303,7 +1303,7 @@ Partial Public Class frmVentas
                                                            Replace(dblValeImporteTotal, Aplicacion.sSeparadorDecimales, "."), _
                                                            Replace(Math.Round(dblValeImporteTotal * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")), Aplicacion.sSeparadorDecimales, "."), _
                                                            CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas"), Venta.Cabecera.Rows(0).Item("NumeroDeTienda"), _
-                                                           "MC" & Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
+                                                           "MC" & Strings.Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
                                                            Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year.ToString, _
                                                            Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas"), Venta.Vendedor.Rows(0).Item("Vendedor"), _
                                                            Aplicacion.ObtenerFecha(False))
@@ -1361,7 +1361,7 @@ Partial Public Class frmVentas
                                                                Replace(Venta.ImporteACredito, Aplicacion.sSeparadorDecimales, "."), _
                                                                Replace(Math.Round(Venta.ImporteACredito * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")), Aplicacion.sSeparadorDecimales, "."), _
                                                                sSerieFactura, Venta.Cabecera.Rows(0).Item("NumeroDeTienda"), _
-                                                               "MC" & Left(sSerieFactura & "000", 3) & Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
+                                                               "MC" & Strings.Left(sSerieFactura & "000", 3) & Strings.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
                                                                Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year, _
                                                                Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), _
                                                                sSerieFactura, Venta.Vendedor.Rows(0).Item("Vendedor"), _
@@ -1470,7 +1470,7 @@ Partial Public Class frmVentas
                                                                     Replace(dblImporteVale, Aplicacion.sSeparadorDecimales, "."), _
                                                                    Replace(Math.Round(dblImporteVale * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")), Aplicacion.sSeparadorDecimales, "."), _
                                                                    CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas"), Venta.Cabecera.Rows(0).Item("NumeroDeTienda"), _
-                                                                   "MC" & Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
+                                                                   "MC" & Strings.Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
                                                                    Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year, _
                                                                    Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas"), Venta.Vendedor.Rows(0).Item("Vendedor"), _
                                                                    Aplicacion.ObtenerFecha(False))
@@ -1507,7 +1507,7 @@ Partial Public Class frmVentas
 
                                             sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngPosicion.ToString
                                             strSQLValeRecibido = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                            strSQLValeRecibido = String.Format(strSQLValeRecibido, sIdMovimiento, "MC" & Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
+                                            strSQLValeRecibido = String.Format(strSQLValeRecibido, sIdMovimiento, "MC" & Strings.Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngPosicion)
                                             VGSQL.ExecuteSQL(strSQLValeRecibido, False, True)
 
                                         End If
@@ -1552,7 +1552,7 @@ Partial Public Class frmVentas
                                     End If
                                     sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngIdMovimiento.ToString
                                     strSQLTarjeta = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                    strSQLTarjeta = String.Format(strSQLTarjeta, sIdMovimiento, "MC" & Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngIdMovimiento)
+                                    strSQLTarjeta = String.Format(strSQLTarjeta, sIdMovimiento, "MC" & Strings.Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngIdMovimiento)
                                     VGSQL.ExecuteSQL(strSQLTarjeta, False, True)
                                 End If
                             Else
@@ -1579,7 +1579,7 @@ Partial Public Class frmVentas
                                                        Replace(CStr(dttTarjetaRegalo.Rows(intForm).Item("Importe")), Aplicacion.sSeparadorDecimales, "."), _
                                                        Replace(Math.Round(dttTarjetaRegalo.Rows(intForm).Item("Importe") * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")), Aplicacion.sSeparadorDecimales, "."), _
                                                        CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas"), Venta.Cabecera.Rows(0).Item("NumeroDeTienda"), _
-                                                       "MC" & Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
+                                                       "MC" & Strings.Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), _
                                                        Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year, _
                                                        Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas"), Venta.Vendedor.Rows(0).Item("Vendedor"), _
                                                        Replace(CStr(dttTarjetaRegalo.Rows(intForm).Item("Tarjeta")), "'", "''"), _
@@ -1606,7 +1606,7 @@ Partial Public Class frmVentas
                                 End If
                                 sIdMovimiento = IIf(CynoRex.TPV.Net.Helpers.DAL.Rutinas.SoyCentral(), "C", Aplicacion.intNumeroDeTienda) & "-" & lngIdMovimiento.ToString
                                 strSQLTarjeta = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-                                strSQLTarjeta = String.Format(strSQLTarjeta, sIdMovimiento, "MC" & Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngIdMovimiento)
+                                strSQLTarjeta = String.Format(strSQLTarjeta, sIdMovimiento, "MC" & Strings.Left(CynoRex.TPV.Net.Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(CStr(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year), 2) & Strings.Right("00000000" & sIdMovimiento.Substring(InStr(sIdMovimiento, "-")), 8), lngIdMovimiento)
                                 VGSQL.ExecuteSQL(strSQLTarjeta, False, True)
                             End If
                         Next

@@ -1,6 +1,6 @@
 #Region "Imports"
 
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.Win.Helpers.SqlHelpers
 Imports CynoRex.Win.Helpers
@@ -407,7 +407,7 @@ Partial Public Class frmVentas
         Catch ex As Exception
             ' The log line carries the last SQL text built, which may be a statement that already
             ' ran rather than the one that failed.
-            EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   ACtualizarDiarioCaja1: " & ex.Message & " SQL: " & strSQL)
+            CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   ACtualizarDiarioCaja1: " & ex.Message & " SQL: " & strSQL)
             Aplicacion.ErrorHandler(ex, Aplicacion.SeveridadError.Informacion)
             ' Callers get Nothing rather than the IDs collected so far.
             Return Nothing

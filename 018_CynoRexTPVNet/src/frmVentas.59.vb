@@ -8,7 +8,7 @@ Imports CynoRex.TPV.Net.Parametros
 Imports CynoRex.TPV.Net.Helpers.DAL
 
 Imports CynoRex.Win.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 
 Imports Microsoft.PointOfService
 Imports System.Drawing.Printing

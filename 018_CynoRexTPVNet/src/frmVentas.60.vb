@@ -20,14 +20,14 @@ Partial Public Class frmVentas
         bError = False
         Try
             'AÑADIR PUNTOS A LA VARIABLE EN FUNCIÓN DE LOS PUNTOS QUE DA LA VENTA
-            iPuntosVenta = iPuntosVenta * IIf(Me.Venta.Cliente.Rows(0).Item("MultiplicadorPuntos") Is System.DBNull.Value, 1, Me.Venta.Cliente.Rows(0).Item("MultiplicadorPuntos"))
+            iPuntosVenta = iPuntosVenta * IIf(Aplicacion.Venta.Cliente.Rows(0).Item("MultiplicadorPuntos") Is System.DBNull.Value, 1, Aplicacion.Venta.Cliente.Rows(0).Item("MultiplicadorPuntos"))
             ' Invoices (FC) take the shop's invoice series, and every other document keeps its own
             ' series.
             Dim sSerie As String
-            If Me.Venta.Cabecera.Rows(0).Item("TipoDeDocumento") = "FC" Then
+            If Aplicacion.Venta.Cabecera.Rows(0).Item("TipoDeDocumento") = "FC" Then
                 sSerie = Parametros.General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas")
             Else
-                sSerie = Me.Venta.Cabecera.Rows(0).Item("SerieDocumento")
+                sSerie = Aplicacion.Venta.Cabecera.Rows(0).Item("SerieDocumento")
             End If
             ' iPuntosVenta already includes the customer's multiplier, with a null multiplier
             ' counting as 1. For example, 10 points at multiplier 2 gives 20. A positive value
@@ -40,16 +40,16 @@ Partial Public Class frmVentas
                     ' The expiry is the operation date plus the configured months, so 15/03 plus
                     ' 12 months gives 15/03 a year later. The Date becomes a string in the current
                     ' culture, and style 103 in the SQL expects day/month/year.
-                    sFechaCaducidad = DateAdd(DateInterval.Month, Parametros.General.Configuracion.iMesesCaducidadPuntos, Me.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date)
+                    sFechaCaducidad = DateAdd(DateInterval.Month, Parametros.General.Configuracion.iMesesCaducidadPuntos, Aplicacion.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date)
                 End If
                 sCadenaSQL = "INSERT INTO MovimientosPuntos (CodigoCliente,NumeroTarjeta,Puntos,TipoDocumento,NumeroDocumento, Serie,FechaEntrada,"
                 sCadenaSQL += " FechaCaducidad, ImportePuntos,ImporteVenta, Vendedor,NumeroDeTienda,NumeroDeCaja)"
-                sCadenaSQL += " VALUES (" & Me.Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ",'"
-                sCadenaSQL += TextoSQL(Me.Venta.Cliente.Rows(0).Item("TarjetaFidelizacion")) & "'," & iPuntosVenta & ",'"
-                sCadenaSQL += TextoSQL(Me.Venta.Cabecera.Rows(0).Item("TipoDeDocumento")) & "'," & Me.Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ",'"
+                sCadenaSQL += " VALUES (" & Aplicacion.Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ",'"
+                sCadenaSQL += TextoSQL(Aplicacion.Venta.Cliente.Rows(0).Item("TarjetaFidelizacion")) & "'," & iPuntosVenta & ",'"
+                sCadenaSQL += TextoSQL(Aplicacion.Venta.Cabecera.Rows(0).Item("TipoDeDocumento")) & "'," & Aplicacion.Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ",'"
                 ' Style 103 reads the text as dd/mm/yyyy, so this relies on the current culture
                 ' formatting dates that way.
-                sCadenaSQL += TextoSQL(sSerie) & "',CONVERT(Datetime,'" & Me.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.ToString & "',103),"
+                sCadenaSQL += TextoSQL(sSerie) & "',CONVERT(Datetime,'" & Aplicacion.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.ToString & "',103),"
                 If sFechaCaducidad = "" Then
                     sCadenaSQL += "null,"
                 Else
@@ -58,7 +58,7 @@ Partial Public Class frmVentas
                 ' Amounts are put in the SQL with "." as the decimal mark, so "12,50" becomes
                 ' 12.50.
                 sCadenaSQL += Replace(ImporteSegunPuntos(iPuntosVenta), Aplicacion.sSeparadorDecimales, ".") & ","
-                sCadenaSQL += Replace(Me.Venta.ImporteTotalVenta, Aplicacion.sSeparadorDecimales, ".") & "," & Me.Venta.Vendedor.Rows(0).Item("Vendedor") & ","
+                sCadenaSQL += Replace(Aplicacion.Venta.ImporteTotalVenta, Aplicacion.sSeparadorDecimales, ".") & "," & Aplicacion.Venta.Vendedor.Rows(0).Item("Vendedor") & ","
                 sCadenaSQL += Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ")"
 
                 'GESTIONAR LA RECUPERACIÓN DEL ID.
@@ -87,7 +87,7 @@ Partial Public Class frmVentas
 
                 If Parametros.Especiales.Fidelizacion.dblDtoAplicarPuntosSuperados > 0 AndAlso _
                         Parametros.Especiales.Fidelizacion.intTotalPuntosParaAviso > 0 AndAlso _
-                        Parametros.Especiales.Fidelizacion.intTotalPuntosParaAviso <= Helpers.DAL.Rutinas.PuntosAcumuladosCliente(Me.Venta.Cliente.Rows(0).Item("CodigoDeCliente"), True) Then
+                        Parametros.Especiales.Fidelizacion.intTotalPuntosParaAviso <= Helpers.DAL.Rutinas.PuntosAcumuladosCliente(Aplicacion.Venta.Cliente.Rows(0).Item("CodigoDeCliente"), True) Then
 
                     DevExpress.XtraEditors.XtraMessageBox.Show(Me, String.Format(Aplicacion.CadenaTraducida("Generico", "msg_AvisoPuntos", False), Parametros.Especiales.Fidelizacion.dblDtoAplicarPuntosSuperados), _
                                               Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -124,17 +124,17 @@ Partial Public Class frmVentas
                     End If
                     sCadenaSQL = "INSERT INTO MovimientosPuntos (CodigoCliente,NumeroTarjeta,Puntos,TipoDocumento,NumeroDocumento, Serie,FechaEntrada,"
                     sCadenaSQL += " FechaCaducidad, ImportePuntos,ImporteVenta, Vendedor,NumeroDeTienda,NumeroDeCaja)"
-                    sCadenaSQL += " VALUES (" & Me.Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ",'"
-                    sCadenaSQL += TextoSQL(Me.Venta.Cliente.Rows(0).Item("TarjetaFidelizacion")) & "'," & iPuntosEntrada * -1 & ",'"
-                    sCadenaSQL += TextoSQL(Me.Venta.Cabecera.Rows(0).Item("TipoDeDocumento")) & "'," & Me.Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ",'"
-                    sCadenaSQL += TextoSQL(sSerie) & "',CONVERT(Datetime,'" & Me.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.ToString & "',103),"
+                    sCadenaSQL += " VALUES (" & Aplicacion.Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ",'"
+                    sCadenaSQL += TextoSQL(Aplicacion.Venta.Cliente.Rows(0).Item("TarjetaFidelizacion")) & "'," & iPuntosEntrada * -1 & ",'"
+                    sCadenaSQL += TextoSQL(Aplicacion.Venta.Cabecera.Rows(0).Item("TipoDeDocumento")) & "'," & Aplicacion.Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ",'"
+                    sCadenaSQL += TextoSQL(sSerie) & "',CONVERT(Datetime,'" & Aplicacion.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.ToString & "',103),"
                     If sFechaCaducidad = "" Then
                         sCadenaSQL += "null,"
                     Else
                         sCadenaSQL += "CONVERT(Datetime,'" & sFechaCaducidad & "',103),"
                     End If
                     sCadenaSQL += Replace(ImporteSegunPuntos(iPuntosEntrada * -1), Aplicacion.sSeparadorDecimales, ".") & ","
-                    sCadenaSQL += Replace(Me.Venta.ImporteTotalVenta, Aplicacion.sSeparadorDecimales, ".") & "," & Me.Venta.Vendedor.Rows(0).Item("Vendedor") & ","
+                    sCadenaSQL += Replace(Aplicacion.Venta.ImporteTotalVenta, Aplicacion.sSeparadorDecimales, ".") & "," & Aplicacion.Venta.Vendedor.Rows(0).Item("Vendedor") & ","
                     sCadenaSQL += Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ")"
 
                     i += 1
@@ -180,25 +180,25 @@ Partial Public Class frmVentas
                     End If
                     ' When GenerarChequeRegalo is set, these rows are stored with document type
                     ' "X" instead of the sale's type.
-                    Dim sTipoDocumento As String = Me.Venta.Cabecera.Rows(0).Item("TipoDeDocumento")
+                    Dim sTipoDocumento As String = Aplicacion.Venta.Cabecera.Rows(0).Item("TipoDeDocumento")
                     'añadimos condición si el cliente tiene cheque regalo para toda la compra(básicamente lo de los puntos lo usaremos para indicar
                     'que la venta no se ha llegado a realizar, que se trata de un pago a cuenta)
-                    If Me.Venta.Cliente.Rows(0).Item("GenerarChequeRegalo") Then sTipoDocumento = "X"
+                    If Aplicacion.Venta.Cliente.Rows(0).Item("GenerarChequeRegalo") Then sTipoDocumento = "X"
 
 
                     sCadenaSQL = "INSERT INTO MovimientosPuntos (CodigoCliente,NumeroTarjeta,Puntos,TipoDocumento,NumeroDocumento, Serie,FechaEntrada,"
                     sCadenaSQL += " FechaCaducidad, ImportePuntos,ImporteVenta, Vendedor,NumeroDeTienda,NumeroDeCaja)"
-                    sCadenaSQL += " VALUES (" & Me.Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ",'"
-                    sCadenaSQL += TextoSQL(Me.Venta.Cliente.Rows(0).Item("TarjetaFidelizacion")) & "'," & iPuntosUsados * -1 & ",'"
-                    sCadenaSQL += TextoSQL(sTipoDocumento) & "'," & Me.Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ",'"
-                    sCadenaSQL += TextoSQL(sSerie) & "',CONVERT(Datetime,'" & Me.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.ToString & "',103),"
+                    sCadenaSQL += " VALUES (" & Aplicacion.Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ",'"
+                    sCadenaSQL += TextoSQL(Aplicacion.Venta.Cliente.Rows(0).Item("TarjetaFidelizacion")) & "'," & iPuntosUsados * -1 & ",'"
+                    sCadenaSQL += TextoSQL(sTipoDocumento) & "'," & Aplicacion.Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ",'"
+                    sCadenaSQL += TextoSQL(sSerie) & "',CONVERT(Datetime,'" & Aplicacion.Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.ToString & "',103),"
                     If sFechaCaducidad = "" Then
                         sCadenaSQL += "null,"
                     Else
                         sCadenaSQL += "CONVERT(Datetime,'" & sFechaCaducidad & "',103),"
                     End If
                     sCadenaSQL += Replace(ImporteSegunPuntos(iPuntosUsados * -1), Aplicacion.sSeparadorDecimales, ".") & ","
-                    sCadenaSQL += Replace(Me.Venta.ImporteTotalVenta, Aplicacion.sSeparadorDecimales, ".") & "," & Me.Venta.Vendedor.Rows(0).Item("Vendedor") & ","
+                    sCadenaSQL += Replace(Aplicacion.Venta.ImporteTotalVenta, Aplicacion.sSeparadorDecimales, ".") & "," & Aplicacion.Venta.Vendedor.Rows(0).Item("Vendedor") & ","
                     sCadenaSQL += Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ")"
                     i += 1
 
@@ -222,7 +222,7 @@ Partial Public Class frmVentas
             'SI EL CLIENTE YA HA CONSEGUIDO LOS PUNTOS NECESARIOS PARA DESCUENTO FESTIVO, SE AVISARÁ PARA QUE SE LO APLIQUE Y ENTREGUE PEDIDO POR ACUMULACIÓN
             If Parametros.Especiales.Fidelizacion.dblDtoAplicarPuntosSuperados > 0 AndAlso _
                     Parametros.Especiales.Fidelizacion.intTotalPuntosParaAviso > 0 AndAlso _
-                    Parametros.Especiales.Fidelizacion.intTotalPuntosParaAviso <= Helpers.DAL.Rutinas.PuntosAcumuladosCliente(Me.Venta.Cliente.Rows(0).Item("CodigoDeCliente"), True) Then
+                    Parametros.Especiales.Fidelizacion.intTotalPuntosParaAviso <= Helpers.DAL.Rutinas.PuntosAcumuladosCliente(Aplicacion.Venta.Cliente.Rows(0).Item("CodigoDeCliente"), True) Then
 
                 ' The warning is given after the movements are written. The configured discount
                 ' value fills the placeholder in the translated message.
@@ -242,11 +242,6 @@ Partial Public Class frmVentas
     End Function
 
     'Devuelve el valor como texto para un literal SQL entre comillas simples
-    Private Function TextoSQL(ByVal valor As Object) As String
-        ' Doubling single quotes lets the value sit inside a '...' SQL literal, so O'Neil becomes
-        ' O''Neil. Nothing and DBNull both give "".
-        Return Convert.ToString(valor).Replace("'", "''")
-    End Function
 
 
 #End Region

@@ -6,7 +6,6 @@ Imports TelviZa.DAL
 Imports TelviZa.DAL.DataTier
 Imports CynoRex.TPV.Net.Helpers
 Imports CynoRex.TPV.Net.Parametros
-Imports TelviZa.Helpers
 Imports DevExpress.XtraBars
 Imports DevExpress.XtraNavBar
 Imports CynoRex.TPV.Net.Modelo
@@ -36,7 +35,7 @@ Partial Public Class frmVentas
 
           ' The description is cut to its first 50 characters. Example: the refund text, then "
           ' A-123/24" for series A, document 123, dated 2024.
-          strJustificante = Mid(Conceptos.Configuracion.strDescripcionDevolucionAnticipo & " " & dTablaMov.Rows(0).Item("Serie") & "-" & dTablaMov.Rows(0).Item("NumeroDocumento") & "/" & Right(dTablaMov.Rows(0).Item("FechaDocumento").Year.ToString, 2), 1, 50)
+          strJustificante = Mid(Conceptos.Configuracion.strDescripcionDevolucionAnticipo & " " & dTablaMov.Rows(0).Item("Serie") & "-" & dTablaMov.Rows(0).Item("NumeroDocumento") & "/" & Strings.Right(dTablaMov.Rows(0).Item("FechaDocumento").Year.ToString, 2), 1, 50)
 
           strSql = "INSERT INTO MovimientosCliente (CodigoCliente,Fecha,Serie,NumeroDocumento,Importe,TipoDocumento,NumeroDeTienda,"
           strSql &= " DH,CodigoConcepto,DescripcionConcepto,GeneradoPorTpvNet)"
@@ -69,7 +68,7 @@ Partial Public Class frmVentas
           ' then the 2-digit year, then the part after "-" zero-padded to 8. Example: series
           ' "A", 2024, "3-57" gives "MCA002400000057". InStr is 1-based, so Substring(InStr)
           ' starts just after the dash.
-          strSql = String.Format(strSql, strPosicionMov, TextoSql("MC" & Left(General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year, 2) & Right("00000000" & strPosicionMov.Substring(InStr(strPosicionMov, "-")), 8)), lPosicion)
+          strSql = String.Format(strSql, strPosicionMov, TextoSql("MC" & Strings.Left(General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year, 2) & Strings.Right("00000000" & strPosicionMov.Substring(InStr(strPosicionMov, "-")), 8)), lPosicion)
           ExecuteSQL(strSql, False, True)
           If Not arlPosicion Is Nothing Then
             For intOrden = 0 To arlPosicion.Count - 1
@@ -93,9 +92,9 @@ Partial Public Class frmVentas
       Next
       strErrores = ""
     Catch ex As Exception
-      EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   CancelarAnticipos: " & ex.Message)
+      CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   CancelarAnticipos: " & ex.Message)
       If General.Configuracion.blnUtilizarLog Then
-        EscribeAFichero(Aplicacion.strDirectorioLog, "Error cancelando : " & ex.Message)
+        CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, "Error cancelando : " & ex.Message)
       End If
       strErrores = ex.Message
     End Try
@@ -135,7 +134,7 @@ Partial Public Class frmVentas
           strSql &= " VALUES ({0},CONVERT(Datetime,'{1}',103),'{2}',{3},{4},{5},'{6}','{7}','{8}',1,{9})"
 
           strSql = String.Format(strSql, dTablaMov.Rows(0).Item("CodigoDeCliente"), Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.ToString,
-         TextoSql(General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas")), Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), Replace(dTablaMov.Rows(0).Item("Importe"), Aplicacion.sSeparadorDecimales, "."), dTablaMov.Rows(0).Item("TipoDocumento"), "H", TextoSql(Conceptos.Configuracion.strCodigoNuestroCobro), TextoSql(Mid(Conceptos.Configuracion.strDescripcionNuestroCobro & " " & dTablaMov.Rows(0).Item("Serie") & "-" & dTablaMov.Rows(0).Item("NumeroDocumento") & "/" & Right(dTablaMov.Rows(0).Item("FechaDocumento").Year.ToString, 2), 1, 50)), intNumeroDeTienda)
+         TextoSql(General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas")), Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"), Replace(dTablaMov.Rows(0).Item("Importe"), Aplicacion.sSeparadorDecimales, "."), dTablaMov.Rows(0).Item("TipoDocumento"), "H", TextoSql(Conceptos.Configuracion.strCodigoNuestroCobro), TextoSql(Mid(Conceptos.Configuracion.strDescripcionNuestroCobro & " " & dTablaMov.Rows(0).Item("Serie") & "-" & dTablaMov.Rows(0).Item("NumeroDocumento") & "/" & Strings.Right(dTablaMov.Rows(0).Item("FechaDocumento").Year.ToString, 2), 1, 50)), intNumeroDeTienda)
 
 
           If blnSQLCompac Then
@@ -149,15 +148,15 @@ Partial Public Class frmVentas
           strIdMovimientoCliente = IIf(SoyCentral, "C", intNumeroDeTienda) & "-" & lPosicion.ToString
 
           strSql = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
-          strSql = String.Format(strSql, strIdMovimientoCliente, TextoSql("MC" & Left(General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Right(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year, 2) & Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lPosicion)
+          strSql = String.Format(strSql, strIdMovimientoCliente, TextoSql("MC" & Strings.Left(General.Configuracion.dttTienda.Rows(0).Item("SerieFacturas") & "000", 3) & Strings.Right(Venta.Cabecera.Rows(0).Item("FechaOperacion").Date.Year, 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)), lPosicion)
 
           ExecuteSQL(strSql, False, True)
         End If
       Next
     Catch ex As Exception
-      EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   CancelarRecibos: " & ex.Message & " SQL: " & strSql)
+      CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   CancelarRecibos: " & ex.Message & " SQL: " & strSql)
       If General.Configuracion.blnUtilizarLog Then
-        EscribeAFichero(Aplicacion.strDirectorioLog, "Error cancelando recibos: " & ex.Message)
+        CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, "Error cancelando recibos: " & ex.Message)
       End If
       strErrores = ex.Message
     End Try
@@ -168,9 +167,6 @@ Partial Public Class frmVentas
   ''' Doubling single quotes keeps the value inside an SQL literal. Nothing becomes an empty
   ''' string.
   ''' </summary>
-  Private Shared Function TextoSql(ByVal valor As Object) As String
-    Return Convert.ToString(valor).Replace("'", "''")
-  End Function
 
   Private Sub ForzarFoco()
 
@@ -242,7 +238,7 @@ Public Class BalanzaDLL
 
     Dim strPeso As String = ""
     Try
-      BalanzaAvery.GetWeight(strPeso, lStatus)
+      BalanzaAvery.GetWeight(strPeso, lStatus, 0)
       BalanzaAvery.GetErrorCode(lError)
       If lError <> 0 Then
         MsgBox("Error obteniendo peso: " & lError)
@@ -263,7 +259,7 @@ Public Class BalanzaDLL
     Dim lError As Long = 0
     Dim lStatus As Long
     Dim strPeso As String = 0
-    BalanzaAvery.GetWeight(strPeso, lStatus)
+    BalanzaAvery.GetWeight(strPeso, lStatus, 0)
     ' The tare is sent with "." as the decimal separator.
     BalanzaAvery.SetTare(COMMETROLib.enUnitWeight.iWeightTare, Replace(strPeso, Aplicacion.sSeparadorDecimales, "."), lStatus)
     BalanzaAvery.GetErrorCode(lError)

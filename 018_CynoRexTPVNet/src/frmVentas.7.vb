@@ -11,12 +11,11 @@ Imports CynoRex.DAL.helper
 Imports CynoRex.Helpers.clases.companyias.InteligenceGest
 Imports CynoRex.DAL
 Imports vgComunicacionesCloud
-Imports Interop.PayLINKClient
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid.Views.Base
 Imports System.Windows.Forms
 Imports DevExpress.XtraBars
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Drawing
 Imports ICSharpCode.SharpZipLib.Zip
 Imports System.Collections.Generic

@@ -40,7 +40,6 @@ Partial Public Class frmVentas
 #End Region
 
 
-    Private WithEvents Mnu As TPV.Net.MenuAplicacion
 
     Public Property StbDatosVentaHeight() As Integer
         Get

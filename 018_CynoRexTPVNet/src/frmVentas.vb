@@ -1,4 +1,3 @@
-Imports TelviZa.Helpers
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid
 Imports DevExpress.XtraGrid.Views
@@ -8,7 +7,6 @@ Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.Utils
 Imports DevExpress.XtraBars
 Imports TelviZa.Win.Controls
-Imports TelviZa.Win.Helpers
 Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraNavBar
 Imports DevExpress.XtraTab

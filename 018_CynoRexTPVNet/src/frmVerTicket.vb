@@ -121,7 +121,7 @@ Public Class frmVerTicket
         End If
 
         If blnErrorTicket Then
-            DevExpress.XtraEditors.XtraMessageBox.Show(Utilidades.Aplicacion.CadenaTraducida("VisorTicket", "msg_NoExisteTicket", False), Utilidades.Aplicacion.CadenaTraducida("Generico", "msg_Error", False), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+            DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("VisorTicket", "msg_NoExisteTicket", False), Aplicacion.CadenaTraducida("Generico", "msg_Error", False), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
             pnbReimprimir.Enabled = False
             pnbRecuperar.Enabled = False
             pnbRecuperarNeg.Enabled = False

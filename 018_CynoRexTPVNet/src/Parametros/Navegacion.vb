@@ -1,4 +1,3 @@
-Imports TelviZa.Win.Helpers
 Imports System.Data.SqlClient
 
 Namespace Parametros

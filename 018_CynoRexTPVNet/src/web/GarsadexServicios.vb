@@ -10,7 +10,7 @@ Imports System.Xml.Serialization
 
 Namespace web
     
-    Partial Public Class GarsadexServicios
+    Partial Public Class VgeServicios
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         
         '''<comentarios/>
@@ -129,7 +129,7 @@ Namespace web
         
         '''<comentarios/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AltaModificacionTPVCrmEstadistica", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
-         System.Web.Services.Protocols.SoapHeaderAttribute("GarsadexCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
+         System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
         Public Function AltaModificacionTPVCrmEstadistica(ByVal IdClienteSydeRel As Integer, ByVal dttRegistro As System.Data.DataTable) As String
             ' The header attribute sends the GarsadexCredencialesUsuarioValue field with this
             ' request. Because the header is InOut, the header in the reply can replace that
@@ -179,7 +179,7 @@ Namespace web
         
         '''<comentarios/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AltaModificacionTPVPerifericos", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
-         System.Web.Services.Protocols.SoapHeaderAttribute("GarsadexCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
+         System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
         Public Function AltaModificacionTPVPerifericos(ByVal IdClienteSydeRel As Integer, ByVal dttRegistro As System.Data.DataTable) As String
             ' This uses the same credentials header and the same DataTable rule as the statistics
             ' upload. Only the customer id and the table are sent, with no idNumSerie.
@@ -220,7 +220,7 @@ Namespace web
         
         '''<comentarios/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AltaModificacionTPVPerifericosCharset", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
-         System.Web.Services.Protocols.SoapHeaderAttribute("GarsadexCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
+         System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
         Public Function AltaModificacionTPVPerifericosCharset(ByVal IdClienteSydeRel As Integer, ByVal dttRegistro As System.Data.DataTable) As String
             ' This follows the same header and table rules as AltaModificacionTPVPerifericos. Only
             ' the operation name and the SOAP action differ, and both must keep matching this
@@ -262,7 +262,7 @@ Namespace web
         
         '''<comentarios/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AltaModificacionTPVPerifericosCodigosDeControl", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
-         System.Web.Services.Protocols.SoapHeaderAttribute("GarsadexCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
+         System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
         Public Function AltaModificacionTPVPerifericosCodigosDeControl(ByVal IdClienteSydeRel As Integer, ByVal dttRegistro As System.Data.DataTable) As String
             ' The credentials header travels InOut here too, so a reply header from this call can
             ' replace the value later calls send.
@@ -303,7 +303,7 @@ Namespace web
         
         '''<comentarios/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AltaModificacionTpvParametrosAlternativos", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
-         System.Web.Services.Protocols.SoapHeaderAttribute("GarsadexCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
+         System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
         Public Function AltaModificacionTpvParametrosAlternativos(ByVal IdClienteSydeRel As Integer, ByVal dttRegistro As System.Data.DataTable) As String
             ' The string passed to Invoke must stay equal to this method's name, whose casing
             ' differs from the TPV-prefixed operations above.
@@ -344,7 +344,7 @@ Namespace web
         
         '''<comentarios/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AltaModificacionTpvTareasAlternativos", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
-         System.Web.Services.Protocols.SoapHeaderAttribute("GarsadexCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
+         System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
         Public Function AltaModificacionTpvTareasAlternativos(ByVal IdClienteSydeRel As Integer, ByVal dttRegistro As System.Data.DataTable) As String
             ' The table goes out as serialized XML with its schema. An unnamed DataTable fails
             ' before anything is sent.
@@ -385,7 +385,7 @@ Namespace web
         
         '''<comentarios/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AltaModificacionTpvArticulosConfiguracion", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
-         System.Web.Services.Protocols.SoapHeaderAttribute("GarsadexCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
+         System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _
         Public Function AltaModificacionTpvArticulosConfiguracion(ByVal IdClienteSydeRel As Integer, ByVal dttRegistro As System.Data.DataTable) As String
             ' The header field is shared by every call on this instance. Concurrent calls
             ' therefore read and may overwrite the same credentials value.

@@ -45,9 +45,6 @@ Namespace web
     Public Delegate Sub ActualizarComunicacionesTiendaCompletedEventHandler(ByVal sender As Object, ByVal e As ActualizarComunicacionesTiendaCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
-    Public Delegate Sub ActualizarInventarioCompletedEventHandler(ByVal sender As Object, ByVal e As ActualizarInventarioCompletedEventArgs)
-    
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
     Public Delegate Sub ActualizarObservacionesUsuarioSydeRelCompletedEventHandler(ByVal sender As Object, ByVal e As ActualizarObservacionesUsuarioSydeRelCompletedEventArgs)
     
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _

@@ -47,19 +47,11 @@ Namespace web
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
-    Public Delegate Sub ObtenerUsuarioCompletedEventHandler(ByVal sender As Object, ByVal e As ObtenerUsuarioCompletedEventArgs)
-    
-    '''<remarks/>
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
     Public Delegate Sub ObtenerUsuarioSydeRelDEMOCompletedEventHandler(ByVal sender As Object, ByVal e As ObtenerUsuarioSydeRelDEMOCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
     Public Delegate Sub ObtenerValorCompletedEventHandler(ByVal sender As Object, ByVal e As ObtenerValorCompletedEventArgs)
-    
-    '''<remarks/>
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
-    Public Delegate Sub ObtenerValorFCompletedEventHandler(ByVal sender As Object, ByVal e As ObtenerValorFCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
@@ -167,10 +159,6 @@ Namespace web
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
     Public Delegate Sub ProcesoCobrarOnlineCompletedEventHandler(ByVal sender As Object, ByVal e As ProcesoCobrarOnlineCompletedEventArgs)
-    
-    '''<remarks/>
-    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _
-    Public Delegate Sub PuntosClientesCompletedEventHandler(ByVal sender As Object, ByVal e As PuntosClientesCompletedEventArgs)
     
     '''<remarks/>
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "2.0.50727.5483")>  _

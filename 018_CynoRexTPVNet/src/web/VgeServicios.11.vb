@@ -8,13 +8,6 @@ Namespace web
     Partial Public Class VgeServicios
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         
-        ''' <summary>
-        ''' Every method reads this property for the credentials header. The header is InOut, so a
-        ''' header in the response overwrites this value after each call. Set it before calling, and
-        ''' expect it to change afterwards.
-        ''' </summary>
-        Public Property VgeCredencialesUsuarioValue() As VgeCredencialesUsuario
-        
         '''<remarks/>
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/ObtenerTalla", RequestNamespace:="http://tempuri.org/", ResponseNamespace:="http://tempuri.org/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped),  _
          System.Web.Services.Protocols.SoapHeaderAttribute("VgeCredencialesUsuarioValue", Direction:=System.Web.Services.Protocols.SoapHeaderDirection.InOut)>  _

@@ -8,14 +8,6 @@ Namespace web
     Partial Public Class VgeServicios
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         
-        ''' <summary>
-        ''' The credential header sent with every method. Each SoapHeaderAttribute below names this
-        ''' member by its exact text, so renaming the property without changing those strings breaks
-        ''' every call. The direction is InOut, so a header the service sends back replaces this
-        ''' value after the call, and later calls on the same instance send the replaced value.
-        ''' </summary>
-        Public Property VgeCredencialesUsuarioValue As VgeCredencialesUsuario
-        
         '''<remarks/>
         Public Overloads Sub ObtenerPerfilesTiendaAsync(ByVal IdClienteSydeRel As Integer, ByVal sCodigo As String, ByVal sMsg As String, ByVal userState As Object)
             ' Lazy creation of the cached delegate. Both Async overloads end up here, so the

@@ -11,8 +11,6 @@ Namespace web
     Partial Public Class VgeServicios
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         
-        Public Property VgeCredencialesUsuarioValue As VgeCredencialesUsuario
-        
         ''' <summary>
         ''' The request joins a customer-movement part with a receipt part: NumeroRecibo through
         ''' NumeroDocumentoOrigen, plus bNuevoRecibo and sVariosRecibos. Both parts go out in this

@@ -9,31 +9,8 @@ Imports System.Xml.Serialization
 
 Namespace wsLicencia
     
-    Partial Public Class GarsadexLicencia
+    Partial Public Class VgeLicencia
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
-        
-        ''' <summary>
-        ''' Each operation keeps one completion delegate, created on the first Async call and reused
-        ''' afterwards. It sends a finished call back to the matching On...OperationCompleted
-        ''' handler.
-        ''' </summary>
-        Private EnviarMailOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private EnviarMailClienteOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private UltimaEjecucionAgentOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private ActualizarDatosRegistroOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private DomicilioOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private CodigoPostalOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private PoblacionOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private TelefonoOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private FaxOperationCompleted As System.Threading.SendOrPostCallback
         
         ''' <summary>
         ''' The SoapAction URI and both namespaces must match the service exactly. In literal

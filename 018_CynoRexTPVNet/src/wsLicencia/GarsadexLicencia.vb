@@ -9,7 +9,7 @@ Imports System.Xml.Serialization
 
 Namespace wsLicencia
     
-    Partial Public Class GarsadexLicencia
+    Partial Public Class VgeLicencia
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         
         '''<remarks/>

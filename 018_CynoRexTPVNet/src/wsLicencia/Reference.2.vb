@@ -10,32 +10,8 @@ Imports System.Xml.Serialization
 
 Namespace wsLicencia
     
-    Partial Public Class GarsadexLicencia
+    Partial Public Class VgeLicencia
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
-        
-        ''' <summary>
-        ''' Each operation keeps its own completion delegate, so a finished call raises only that
-        ''' operation's event. It stays Nothing until the first asynchronous call of that operation.
-        ''' </summary>
-        Private EmailOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private PersonaContactoOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private TipoNegocioOperationCompleted As System.Threading.SendOrPostCallback
-        
-        Private CifDistribuidorOperationCompleted As System.Threading.SendOrPostCallback
-        
-        '''<remarks/>
-        Public Event EmailCompleted As EmailCompletedEventHandler
-        
-        '''<remarks/>
-        Public Event PersonaContactoCompleted As PersonaContactoCompletedEventHandler
-        
-        '''<remarks/>
-        Public Event TipoNegocioCompleted As TipoNegocioCompletedEventHandler
-        
-        '''<remarks/>
-        Public Event CifDistribuidorCompleted As CifDistribuidorCompletedEventHandler
         
         '''<remarks/>
         Public Overloads Sub EmailAsync(ByVal sNumeroDeSerie As String, ByVal userState As Object)

@@ -88,7 +88,7 @@ Namespace Helpers.DAL
                 ' The PC literal is left open here so the optional Usuario clause can join it, and
                 ' the quote is closed on the following statement. Example: ...PC= 'X' OR
                 ' Usuario='u') AND (Leido=0...
-                strSQL = "SELECT Asunto FROM Mensajes WHERE (Tienda=" & intNumeroDeTienda & " OR PC= '" & Replace(NombrePC(), "'", "''")
+                strSQL = "SELECT Asunto FROM Mensajes WHERE (Tienda=" & intNumeroDeTienda & " OR PC= '" & Replace(ComprobarVersiones.NombrePC(), "'", "''")
                 If Not Vendedor.Rows(0)("UsuarioVGE") Is Nothing AndAlso Not Vendedor.Rows(0)("UsuarioVGE") Is System.DBNull.Value Then
                     strSQL = strSQL & "' OR Usuario='" & Replace(CStr(Vendedor.Rows(0)("UsuarioVGE")), "'", "''")
                 End If
@@ -131,7 +131,7 @@ Namespace Helpers.DAL
             Try
                 Dim dtMensaje As DataTable
                 Dim strSQL As String
-                strSQL = "SELECT Asunto FROM Mensajes WHERE (Tienda=" & intNumeroDeTienda & " OR PC= '" & Replace(NombrePC(), "'", "''")
+                strSQL = "SELECT Asunto FROM Mensajes WHERE (Tienda=" & intNumeroDeTienda & " OR PC= '" & Replace(ComprobarVersiones.NombrePC(), "'", "''")
                 ' Process messages are tracked by Procesado instead of Leido and ignore the
                 ' salesperson.
                 strSQL = strSQL & "') AND (Procesado=0 OR Procesado is null) AND (Tipo='Proceso' OR Asunto='TPV#SQL' OR Asunto='TPV#ACT')"

@@ -160,10 +160,10 @@ Namespace Helpers.DAL
 
         Public Shared Function ObtenerIP() As String
             Try
-                WSLicencia.Url = strLicenciaUrl
+                Aplicacion.WSLicencia.Url = strLicenciaUrl
                 ' The 6000 ms timeout bounds the wait before the local DNS fallback.
-                WSLicencia.Timeout = 6000
-                Return WSLicencia.IpClient
+                Aplicacion.WSLicencia.Timeout = 6000
+                Return Aplicacion.WSLicencia.IpClient
             Catch ex As Exception
                 ' Any failure falls back to the local host's addresses, taking the second one when
                 ' there are several.
@@ -214,14 +214,14 @@ Namespace Helpers.DAL
                                 ' AvisarRupturaStockMinimos returns True. A refused article is
                                 ' skipped, and the function still returns True.
                                 If AvisarRupturaStockMinimos(dttArticulo.Rows(0).Item("CodigoDeArticulo"), BtModelo.Cantidad, True, "") = True Then
-                                    Venta.InsertaLinea(dttArticulo.Rows(0).Item("CodigoDeArticulo"), sNombreArt, dMiPrecio, BtModelo.Dto, BtModelo.Cantidad, 0, "", "", True, False, Posicion)
+                                    Aplicacion.Venta.InsertaLinea(dttArticulo.Rows(0).Item("CodigoDeArticulo"), sNombreArt, dMiPrecio, BtModelo.Dto, BtModelo.Cantidad, 0, "", "", True, False, Posicion)
                                     ' This must come after InsertaLinea, because the serial-number
                                     ' and extra-information dialogs update the line at
                                     ' Venta.ContadorUltimaLineaModificada.
                                     LanzarNumerosDeSerie(dttArticulo, dMiPrecio, BtModelo.Dto, BtModelo.Cantidad)
                                 End If
                             Else
-                                Venta.InsertaLinea(dttArticulo.Rows(0).Item("CodigoDeArticulo"), sNombreArt, dMiPrecio, BtModelo.Dto, BtModelo.Cantidad, 0, "", "", True, False, Posicion)
+                                Aplicacion.Venta.InsertaLinea(dttArticulo.Rows(0).Item("CodigoDeArticulo"), sNombreArt, dMiPrecio, BtModelo.Dto, BtModelo.Cantidad, 0, "", "", True, False, Posicion)
                                 LanzarNumerosDeSerie(dttArticulo, dMiPrecio, BtModelo.Dto, BtModelo.Cantidad)
                             End If
                         End If
@@ -250,7 +250,7 @@ Namespace Helpers.DAL
                         .LeftVenta = frmVentas.Left
                         .Text = CadenaTraducida("frmVentas", "msg_IntroducirNumeroSerie", False)
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                            Venta.ActualizaLinea(Venta.ContadorUltimaLineaModificada, dttArticulo.Rows(0).Item("CodigoDeArticulo"), dttArticulo.Rows(0).Item("Descripcion"), dMiPrecio, dMiDto, dMiCantidad, .Buffer, True)
+                            Aplicacion.Venta.ActualizaLinea(Venta.ContadorUltimaLineaModificada, dttArticulo.Rows(0).Item("CodigoDeArticulo"), dttArticulo.Rows(0).Item("Descripcion"), dMiPrecio, dMiDto, dMiCantidad, .Buffer, True)
                         End If
                         .Dispose()
                     End With
@@ -264,7 +264,7 @@ Namespace Helpers.DAL
                     .Text = CadenaTraducida("Generico", "InformacionAdicional", False) & " " & dttArticulo.Rows(0).Item("Descripcion")
                     .Articulo = dttArticulo.Rows(0).Item("CodigoDeArticulo")
                     If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                        Venta.ActualizaLinea(Venta.ContadorUltimaLineaModificada, "InformacionAdicional", .Buffer, False)
+                        Aplicacion.Venta.ActualizaLinea(Venta.ContadorUltimaLineaModificada, "InformacionAdicional", .Buffer, False)
                     End If
                     .Dispose()
                 End With

@@ -769,9 +769,9 @@ Namespace Helpers.DAL
                     End If
 
                     If blnFormatoTicket Then
-                        Dim Doc As DAL.DocumentoTicket
+                        Dim Doc As CynoRex.TPV.Net.DocumentoTicket
                         Dim al As ArrayList
-                        Doc = New DAL.DocumentoTicket(strDocumento)
+                        Doc = New CynoRex.TPV.Net.DocumentoTicket(strDocumento)
 
 
                         Doc.Generar(dsDatos)
@@ -837,14 +837,14 @@ Namespace Helpers.DAL
                             dttPerifericos = CynoRex.TPV.Net.Parametros.Impresion.Factura.dttTPVPeriferico.Copy
                         End If
 
-                        Dim objDoc As New DAL.DocumentoInforme(strDocumento, DAL.DocumentoInforme.DataSourceType.DataSet, dttPerifericos)
+                        Dim objDoc As New CynoRex.TPV.Net.DocumentoInforme(strDocumento, CynoRex.TPV.Net.DocumentoInforme.DataSourceType.DataSet, dttPerifericos)
                         objDoc.ActivarFormulasInforme()
                         ' When Generar returns False, nothing is shown or printed, and the flag
                         ' stays as it was. The report path never marks the document printed.
                         If objDoc.Generar(dsDatos) Then
 
                             If bPresentacionPreliminar = True Then
-                                Dim objVPrev As New DAL.VisorInforme
+                                Dim objVPrev As New CynoRex.TPV.Net.VisorInforme
 
                                 With objVPrev
                                     .Documento = objDoc

@@ -3,9 +3,6 @@ Imports DevExpress.XtraEditors
 Imports CynoRex.Win.Helpers
 Imports System.Windows.Forms
 Imports System.Data
-Imports Interop.COMMETROLib
-Imports Interop.PayLINKClient
-Imports Interop.cgactivexapi
 Imports CynoRex.TPV.Net.Parametros
 Imports System.IO.Ports
 Imports System.ServiceProcess

@@ -16,7 +16,7 @@ Partial Public Class Rutinas
         Dim dttDeclaracionDiario As DataTable
         Dim dttSalidaFondos As DataTable
         Dim dttDiarioSF As DataTable, dttDiarioCD As DataTable
-        Dim frmI As CynoRex.TPV.Net.Componentes.Visor.VisorInforme
+        Dim frmI As VisorInforme
         Dim strSQL As String
         Dim intVentaCont As Integer
         Dim intZ As Integer
@@ -148,10 +148,10 @@ Partial Public Class Rutinas
         If (Parametros.Impresion.ArqueoDeCaja.blnFormatoTicketSalida) Then
 
             Dim tkCinta As System.Collections.ArrayList
-            Dim objTicket As CynoRex.TPV.Net.Componentes.Impresion.DocumentoTicket
+            Dim objTicket As DocumentoTicket
 
             'Impresión del documento de TICKET
-            objTicket = New CynoRex.TPV.Net.Componentes.Impresion.DocumentoTicket(Parametros.Impresion.ArqueoDeCaja.strFicheroDocumentoSalida)
+            objTicket = New DocumentoTicket(Parametros.Impresion.ArqueoDeCaja.strFicheroDocumentoSalida)
             objTicket.Generar(dataDSZ)
 
             'Obtenemos la cinta de control
@@ -165,7 +165,7 @@ Partial Public Class Rutinas
             ' file above is written in every case; only the preview depends on this test.
             If (Not (blnZDesasistida) AndAlso (Parametros.Impresion.ArqueoDeCaja.blnImprimirSalida)) And Parametros.Impresion.SalidaDeFondos.dttTPVPeriferico.Rows(0)("Activo") Then
                 'Si se solicita la impresión mediante un formulario PrintPreview
-                With New CynoRex.TPV.Net.Componentes.Visor.VisorTicket
+                With New VisorTicket
                     .EsPresentacionPreliminar = True
                     .NumeroDeCopias = Parametros.Impresion.ArqueoDeCaja.intNumeroDeCopias
                     .EsTicket = False
@@ -179,10 +179,10 @@ Partial Public Class Rutinas
 
         Else
 
-            Dim docInforme As CynoRex.TPV.Net.Componentes.Impresion.DocumentoInforme
+            Dim docInforme As DocumentoInforme
             Dim strFichero As String
 
-            docInforme = New CynoRex.TPV.Net.Componentes.Impresion.DocumentoInforme(Parametros.Impresion.ArqueoDeCaja.strFicheroDocumentoSalida, CynoRex.TPV.Net.Componentes.Impresion.DocumentoInforme.DataSourceType.DataSet, Parametros.Impresion.ArqueoDeCaja.dttTPVPeriferico)
+            docInforme = New DocumentoInforme(Parametros.Impresion.ArqueoDeCaja.strFicheroDocumentoSalida, DocumentoInforme.DataSourceType.DataSet, Parametros.Impresion.ArqueoDeCaja.dttTPVPeriferico)
             docInforme.ActivarFormulasInforme()
 
             If docInforme.Generar(dataDSZ) Then
@@ -200,7 +200,7 @@ Partial Public Class Rutinas
                 ' .rpt copy is saved before it, so it is kept even when nothing is shown.
                 If (Not (blnZDesasistida) AndAlso (Parametros.Impresion.ArqueoDeCaja.blnImprimirSalida)) And Parametros.Impresion.ArqueoDeCaja.dttTPVPeriferico.Rows(0)("Activo") Then
 
-                    frmI = New CynoRex.TPV.Net.Componentes.Visor.VisorInforme
+                    frmI = New VisorInforme
 
                     With frmI
                         .Documento = docInforme
@@ -220,7 +220,7 @@ Partial Public Class Rutinas
         Dim drWrk As DataRow
         Dim dataDSZ As DataSet
         Dim dttRelacionZ As DataTable, dttDiario As DataTable, dttImportes As DataTable
-        Dim frmI As CynoRex.TPV.Net.Componentes.Visor.VisorInforme
+        Dim frmI As VisorInforme
 
         Dim strSQL As String
         Dim intVentaCont As Integer
@@ -360,10 +360,10 @@ Partial Public Class Rutinas
             If (Parametros.Impresion.InicioDeDia.blnFormatoTicket) Then
 
                 Dim tkCinta As System.Collections.ArrayList
-                Dim objTicket As CynoRex.TPV.Net.Componentes.Impresion.DocumentoTicket
+                Dim objTicket As DocumentoTicket
 
                 'Impresión del documento de TICKET
-                objTicket = New CynoRex.TPV.Net.Componentes.Impresion.DocumentoTicket(Parametros.Impresion.InicioDeDia.strFicheroDocumento)
+                objTicket = New DocumentoTicket(Parametros.Impresion.InicioDeDia.strFicheroDocumento)
                 objTicket.Generar(dataDSZ)
 
                 'Obtenemos la cinta de control
@@ -374,7 +374,7 @@ Partial Public Class Rutinas
 
                 If (Not (blnZDesasistida) AndAlso (Parametros.Impresion.InicioDeDia.blnImprimir)) And Parametros.Impresion.InicioDeDia.dttTPVPeriferico.Rows(0)("Activo") Then
                     'Si se solicita la impresión mediante un formulario PrintPreview
-                    With New CynoRex.TPV.Net.Componentes.Visor.VisorTicket
+                    With New VisorTicket
                         .EsPresentacionPreliminar = True
                         .NumeroDeCopias = Parametros.Impresion.InicioDeDia.intNumeroDeCopias
                         .EsTicket = False
@@ -388,10 +388,10 @@ Partial Public Class Rutinas
 
             Else
 
-                Dim docInforme As CynoRex.TPV.Net.Componentes.Impresion.DocumentoInforme
+                Dim docInforme As DocumentoInforme
                 Dim strFichero As String
 
-                docInforme = New CynoRex.TPV.Net.Componentes.Impresion.DocumentoInforme(Parametros.Impresion.InicioDeDia.strFicheroDocumento, CynoRex.TPV.Net.Componentes.Impresion.DocumentoInforme.DataSourceType.DataSet, Parametros.Impresion.InicioDeDia.dttTPVPeriferico)
+                docInforme = New DocumentoInforme(Parametros.Impresion.InicioDeDia.strFicheroDocumento, DocumentoInforme.DataSourceType.DataSet, Parametros.Impresion.InicioDeDia.dttTPVPeriferico)
                 docInforme.ActivarFormulasInforme()
 
                 If docInforme.Generar(dataDSZ) Then
@@ -404,7 +404,7 @@ Partial Public Class Rutinas
 
                     If (Not (blnZDesasistida) AndAlso (Parametros.Impresion.InicioDeDia.blnImprimir)) And Parametros.Impresion.InicioDeDia.dttTPVPeriferico.Rows(0)("Activo") Then
 
-                        frmI = New CynoRex.TPV.Net.Componentes.Visor.VisorInforme
+                        frmI = New VisorInforme
 
                         With frmI
                             .Documento = docInforme

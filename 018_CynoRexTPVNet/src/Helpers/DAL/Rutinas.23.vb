@@ -1,7 +1,7 @@
 Imports System.Data.SqlTypes
 Imports System.Data.SqlClient
 Imports CynoRex.Clases
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports DevExpress.XtraEditors
 Imports DevExpress.Data
 Imports System.Drawing.Printing

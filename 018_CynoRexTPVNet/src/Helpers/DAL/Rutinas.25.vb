@@ -11,7 +11,7 @@ Imports System.Data.SqlServerCe
 Imports CynoRex.Helpers.ClasesComunes
 Imports CynoRex.Helpers.DAL
 Imports CynoRex.Win.Helpers
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.TPV.Net.Parametros
 
 Namespace Helpers.DAL

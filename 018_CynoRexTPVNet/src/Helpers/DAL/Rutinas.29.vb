@@ -1,4 +1,4 @@
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 Imports CynoRex.TPV.Net.Helpers.BLL

@@ -233,7 +233,7 @@ Namespace Helpers.DAL
 
                     Else
                         'FORMATO INFORME
-                        oDocInforme = New DocumentoInforme(Impresion.Presupuesto.strFicheroDocumento, Reporting.DocumentoInforme.DataSourceType.DataSet, Impresion.Presupuesto.dttTPVPeriferico)
+                        oDocInforme = New DocumentoInforme(Impresion.Presupuesto.strFicheroDocumento, DocumentoInforme.DataSourceType.DataSet, Impresion.Presupuesto.dttTPVPeriferico)
                         oDocInforme.ActivarFormulasInforme()
                         oDocInforme.Generar(oDs)
                         'CREAMOS EL FICHERO CON EL NOMBRE DOCUMENTO

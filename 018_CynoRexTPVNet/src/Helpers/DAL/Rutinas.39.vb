@@ -4,7 +4,7 @@ Imports CynoRex.Win.Helpers
 Imports System.Data.SqlClient
 Imports Microsoft.PointOfService.PosExplorer
 Imports Microsoft.PointOfService
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.IO
 Namespace Helpers.DAL
 Partial Public Class Rutinas

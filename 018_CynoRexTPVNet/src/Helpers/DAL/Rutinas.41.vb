@@ -1,5 +1,4 @@
 Imports System.IO
-Imports TelviZa.Helpers
 Imports System.Data.SqlServerCe
 Imports DevExpress.Utils
 Imports DevExpress.XtraEditors

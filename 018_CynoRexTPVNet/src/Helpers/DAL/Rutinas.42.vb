@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.Xml
 Imports DevExpress.XtraEditors
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Helpers
 
 Imports CynoRex.TPV.Net.Helpers.DAL.Tablas

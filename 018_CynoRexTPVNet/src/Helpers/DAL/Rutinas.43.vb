@@ -1,7 +1,7 @@
 Option Explicit On
 
 Imports DevExpress.XtraEditors
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports CynoRex.Reports
 
 Namespace Helpers.DAL

@@ -220,7 +220,7 @@ Namespace Helpers.DAL
             Dim sBusqueda As String = ""
 
             Try
-                If CType(itipoDoc, TipoDocumento) = TipoDocumento.TPVEncargo Then
+                If itipoDoc = TipoDocumento.TPVEncargo Then
                     Dim iEjercicio As Integer
                     Dim lSerie As Long
                     Dim sNumSerie As String = ""
@@ -233,7 +233,7 @@ Namespace Helpers.DAL
                     sBusqueda += " AND DATEPART(year,FechaDocumento)={5}  AND NumeroDeTienda={6}"
                     sBusqueda = String.Format(sBusqueda, "AN", itipoDoc, lCliente, Replace(sNumSerie, "'", "''"), lSerie, iEjercicio, Aplicacion.intNumeroDeTienda)
 
-                ElseIf CType(itipoDoc, TipoDocumento) = TipoDocumento.TPVTicket Then
+                ElseIf itipoDoc = TipoDocumento.TPVTicket Then
                     ' Comprobar si se puede o no eliminar recibos de una venta con importe negativo (cobrar con efectivo y cambio, por ejemplo).
                     If Configuracion.blnPermitirCancelarCobrosEnVenta Then
                         ' When cancelling is allowed, two kinds of receipt qualify: an 'AN'
@@ -280,7 +280,7 @@ Namespace Helpers.DAL
                 End If
 
                 If dttRecibos IsNot Nothing AndAlso dttRecibos.Rows.Count > 0 Then
-                    Select Case CType(itipoDoc, TipoDocumento)
+                    Select Case itipoDoc
                         Case TipoDocumento.TPVEncargo 'TPVEncargo
                             ' For an order, every matching receipt is added. aRecibos is only
                             ' appended to, never cleared, and must already exist.

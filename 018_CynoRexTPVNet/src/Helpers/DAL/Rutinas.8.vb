@@ -77,7 +77,7 @@ Namespace Helpers.DAL
             ' With a sale present and closing by seller, only the seller filters the rows, across
             ' every shop and till. Otherwise a unified closing drops the till filter and takes the
             ' whole shop.
-            If Venta IsNot Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor = True Then
+            If Aplicacion.Venta IsNot Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor = True Then
                 StrCadenaSQL &= "  (Vendedor = " & Venta.Vendedor.Rows(0)("Vendedor") & ") "
             Else
                 If Not ArqueoDeCaja.Configuracion.blnUnificarArqueo Then
@@ -118,7 +118,7 @@ Namespace Helpers.DAL
             StrCadenaSQL &= "FROM DiarioCaja "
             StrCadenaSQL &= " WHERE (CobroOPago = '%CobroOPago%') AND "
             StrCadenaSQL &= "       (Situacion='P') AND "
-            If Venta IsNot Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor = True Then
+            If Aplicacion.Venta IsNot Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor = True Then
                 StrCadenaSQL &= "  (Vendedor = " & Venta.Vendedor.Rows(0)("Vendedor") & ") "
             Else
                 StrCadenaSQL &= "       (Tienda = {0}) "
@@ -244,7 +244,7 @@ Namespace Helpers.DAL
                         ' goes in ImporteZ, so these rows never add to takings or payouts, and the
                         ' UPDATE of 'P' rows below does not pick them up.
                         strCadenaSQL &= "0,'C',"
-                        If Venta IsNot Nothing Then
+                        If Aplicacion.Venta IsNot Nothing Then
                             strCadenaSQL &= Venta.Vendedor.Rows(0)("Vendedor") & ","
                         Else
                             strCadenaSQL &= General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor") & ","
@@ -289,7 +289,7 @@ Namespace Helpers.DAL
             Try
                 ' {0} is the new closing number, {1} the shop and {2} the till.
                 strCadenaSQL = "UPDATE DiarioCaja Set Situacion='C', CodigoZ={0} WHERE "
-                If Venta IsNot Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor = True Then
+                If Aplicacion.Venta IsNot Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor = True Then
                     strCadenaSQL &= "  Vendedor = " & Venta.Vendedor.Rows(0)("Vendedor") & " AND "
                 Else
                     strCadenaSQL &= "    Tienda={1} AND "

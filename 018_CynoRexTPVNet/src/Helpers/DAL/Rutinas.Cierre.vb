@@ -1,4 +1,3 @@
-Imports TelviZa.Helpers
 Imports CynoRex.TPV.Net.Parametros.FuncionesHelper
 Namespace Helpers.DAL
     Partial Public Class Rutinas
@@ -47,7 +46,7 @@ Namespace Helpers.DAL
                     ' Filtering by seller needs a current sale and takes precedence. Otherwise the
                     ' till filter applies unless counts are unified across the shop's tills. The
                     ' inner and outer queries must keep the same filters.
-                    If Not Venta Is Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor Then
+                    If Not Aplicacion.Venta Is Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor Then
                         strSQL &= "  AND Vendedor = " & Venta.Vendedor.Rows(0).Item("Vendedor")
 
                     ElseIf Not ArqueoDeCaja.Configuracion.blnUnificarArqueo Then
@@ -60,7 +59,7 @@ Namespace Helpers.DAL
                                     " AND Tienda=" & intNumeroDeTienda
 
                     ' Same filter as in the subquery, so both sides count the same rows.
-                    If Not Venta Is Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor Then
+                    If Not Aplicacion.Venta Is Nothing AndAlso ArqueoDeCaja.Configuracion.blnArquearPorVendedor Then
                         strSQL &= "  AND Vendedor = " & Venta.Vendedor.Rows(0).Item("Vendedor")
 
                     ElseIf Not ArqueoDeCaja.Configuracion.blnUnificarArqueo Then

@@ -1,4 +1,4 @@
-Imports CynoRex.Win.Controls
+Imports TelviZa.Win.Controls
 Imports System.Windows.Forms
 Imports DevExpress.XtraEditors
 Imports System.Drawing.Printing
@@ -147,10 +147,10 @@ Partial Public Class Rutinas
                 Aplicacion.dttTienda.Rows(0)("TarifaTpvNETRebaja3") = ""
             End If
 
-            dttTarifa1 = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNET")).Replace("'", "''") & "'", False, True)
-            dttTarifa2 = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNETRebaja1")).Replace("'", "''") & "'", False, True)
-            dttTarifa3 = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNETRebaja2")).Replace("'", "''") & "'", False, True)
-            dttTarifa4 = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNETRebaja3")).Replace("'", "''") & "'", False, True)
+            dttTarifa1 = VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNET")).Replace("'", "''") & "'", False, True)
+            dttTarifa2 = VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNETRebaja1")).Replace("'", "''") & "'", False, True)
+            dttTarifa3 = VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNETRebaja2")).Replace("'", "''") & "'", False, True)
+            dttTarifa4 = VGSQL.ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Convert.ToString(Aplicacion.dttTienda.Rows(0)("TarifaTpvNETRebaja3")).Replace("'", "''") & "'", False, True)
 
             intTarifa = ObtenerTarifaVigente(dttTarifa1, dttTarifa2, dttTarifa3, dttTarifa4)
 
@@ -199,7 +199,7 @@ Partial Public Class Rutinas
         If Aplicacion.blnUtilizarWS AndAlso Parametros.ArqueoDeCaja.Configuracion.blnArquearPorVendedor AndAlso Aplicacion.dttTienda.Rows(0)("OnlineDiarioCaja") Then
             intNumeroZ = Convert.ToInt32(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSQL)) + 1
         Else
-            intNumeroZ = CynoRex.Helpers.DAL.VGSQL.ExecuteSQLScalar(strSQL, True) + 1
+            intNumeroZ = VGSQL.ExecuteSQLScalar(strSQL, True) + 1
         End If
 
         If Aplicacion.blnUtilizarWS AndAlso Parametros.ArqueoDeCaja.Configuracion.blnArquearPorVendedor AndAlso Aplicacion.dttTienda.Rows(0)("OnlineDiarioCaja") Then
@@ -211,7 +211,7 @@ Partial Public Class Rutinas
         Else
             strSQL = "INSERT INTO TPVCintaDeControlCajas (NumeroDeTienda,NumeroDeCaja,Z,Fecha) VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ","
             strSQL = strSQL & intNumeroZ & ",CONVERT(Datetime,'" & Fecha & "',103))"
-            CynoRex.Helpers.DAL.VGSQL.ExecuteSQL(strSQL, False, True)
+            VGSQL.ExecuteSQL(strSQL, False, True)
         End If
 
         Return intNumeroZ
@@ -247,7 +247,7 @@ Partial Public Class Rutinas
         Do While blnGuardado = False
             sSQL = "SELECT * FROM TpvContadores WHERE NumeroDeTienda={0} AND NumeroDeCaja={1}"
             sSQL = String.Format(sSQL, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja)
-            dttContadores = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT(sSQL, False, False)
+            dttContadores = VGSQL.ExecuteSQL2DT(sSQL, False, False)
             If dttContadores Is Nothing OrElse dttContadores.Rows.Count = 0 Then
                 ' The first call for a shop and till creates its counter row starting at 1.
                 lPosicion = 1
@@ -259,7 +259,7 @@ Partial Public Class Rutinas
                 sSQL = String.Format(sSQL, lPosicion, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja)
             End If
             Try
-                CynoRex.Helpers.DAL.VGSQL.ExecuteSQL(sSQL, False, False)
+                VGSQL.ExecuteSQL(sSQL, False, False)
                 blnGuardado = True
 
             Catch ex As Exception
@@ -340,7 +340,7 @@ Partial Public Class Rutinas
                 GrabarAuditoria("WS", "Warning No WS", "Error Codigo cliente online", "Sesión")
             End Try
         Else
-            dttAux = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT(strCodigo, False, True)
+            dttAux = VGSQL.ExecuteSQL2DT(strCodigo, False, True)
         End If
         If dttAux IsNot Nothing AndAlso dttAux.Rows.Count > 0 Then
             intCodigo = dttAux.Rows(0)("CodigoDeCliente")
@@ -361,17 +361,17 @@ Partial Public Class Rutinas
 
         ' Transfer notes share the shop's invoice series.
         strSerieAlbaranTraspaso = Configuracion.dttTienda.Rows(0)("SerieFacturas")
-        lUltimoNumeroAlbaranAñoActual = CynoRex.Helpers.DAL.VGSQL.ExecuteSQLScalar("SELECT CASE WHEN UltimoAlbaranTraspasoAñoActual IS NULL THEN 0 ELSE UltimoAlbaranTraspasoAñoActual END FROM SeriesDocumentos WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "'", True)
+        lUltimoNumeroAlbaranAñoActual = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN UltimoAlbaranTraspasoAñoActual IS NULL THEN 0 ELSE UltimoAlbaranTraspasoAñoActual END FROM SeriesDocumentos WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "'", True)
         lUltimoNumeroAlbaranAñoActual = lUltimoNumeroAlbaranAñoActual + 1
 
         ' The series counter is raised when this year's transfer notes already go beyond it.
         ' Example: counter 10 gives 11, but a highest note of 15 this year gives 16. The result is
         ' written back as the new counter.
-        lUltimoNumeroAlbaran = CynoRex.Helpers.DAL.VGSQL.ExecuteSQLScalar("SELECT CASE WHEN MAX(Numero) IS NULL THEN 0 ELSE MAX(Numero) END FROM AlbaranTraspaso WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "' AND Año=" & Format(Now, "yyyy"), True)
+        lUltimoNumeroAlbaran = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN MAX(Numero) IS NULL THEN 0 ELSE MAX(Numero) END FROM AlbaranTraspaso WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "' AND Año=" & Format(Now, "yyyy"), True)
         If lUltimoNumeroAlbaran > lUltimoNumeroAlbaranAñoActual Then
             lUltimoNumeroAlbaranAñoActual = lUltimoNumeroAlbaran + 1
         End If
-        CynoRex.Helpers.DAL.VGSQL.ExecuteSQL("UPDATE SeriesDocumentos SET UltimoAlbaranTraspasoAñoActual=" & lUltimoNumeroAlbaranAñoActual & " WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "'", False, True)
+        VGSQL.ExecuteSQL("UPDATE SeriesDocumentos SET UltimoAlbaranTraspasoAñoActual=" & lUltimoNumeroAlbaranAñoActual & " WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "'", False, True)
         lNumeroAlbaran = lUltimoNumeroAlbaranAñoActual
         Return lNumeroAlbaran
     End Function
@@ -386,7 +386,7 @@ Partial Public Class Rutinas
         If Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0)("OnlineEncargos") Then
             dtt = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sSQL).Tables(0).Copy
         Else
-            dtt = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT(sSQL, False, True)
+            dtt = VGSQL.ExecuteSQL2DT(sSQL, False, True)
         End If
 
         ' MAX over no lines returns one row with a null, so a first line gets number 1, as does an
@@ -413,7 +413,7 @@ Partial Public Class Rutinas
         If Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0)("OnlinePresupuestos") Then
             dtt = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sSQL).Tables(0).Copy
         Else
-            dtt = CynoRex.Helpers.DAL.VGSQL.ExecuteSQL2DT(sSQL, False, True)
+            dtt = VGSQL.ExecuteSQL2DT(sSQL, False, True)
         End If
 
         ' Same as for order lines: the next number is the highest line plus one, or 1 when the

@@ -219,7 +219,7 @@ Public Class Tablas
         If (blnUtilizarWS AndAlso dttTienda.Rows(0).Item("OnlineStocks")) Then
             Try
                 dtt = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy
-                AdjustDSTimeZone(dtt)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dtt)
             Catch ex As Exception
                 XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 dtt = VGSQL.ExecuteSQL2DT(sSQL, False)
@@ -410,7 +410,7 @@ Public Class Tablas
         If (iTipoPedido = 2 AndAlso blnUtilizarWS) AndAlso dttTienda.Rows(0).Item("OnlinePedidosCliente") OrElse (iTipoPedido = 0 AndAlso blnUtilizarWS) AndAlso dttTienda.Rows(0).Item("OnlineEncargos") OrElse (iTipoPedido = 1 AndAlso blnUtilizarWS) AndAlso dttTienda.Rows(0).Item("OnlinePedidosClientePRT") Then
             Try
                 dtt = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy
-                AdjustDSTimeZone(dtt)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dtt)
             Catch ex As Exception
                 XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 GuardarError("Error WS Imprimiendo pedido cliente: " & ex.Message)
@@ -602,7 +602,7 @@ Public Class Tablas
             Try
                 blnDesactivadosWS = False
                 dtt = WS.CargarFacturaCliente(iOfficeClienteID, Año, Serie, Numero).Tables(0).Copy
-                AdjustDSTimeZone(dtt)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dtt)
             Catch ex As Exception
                 blnDesactivadosWS = True
                 XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -679,7 +679,7 @@ Public Class Tablas
             Try
                 blnDesactivadosWS = False
                 dtt = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy
-                AdjustDSTimeZone(dtt)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dtt)
             Catch ex As Exception
                 blnDesactivadosWS = True
                 XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -789,7 +789,7 @@ Public Class Tablas
                 dtt.Rows(i).Item("Talla") = ""
                 dtt.Rows(i).Item("DescripcionTecnica") = ""
             End If
-            dtt.Rows(i).Item("PrecioTarifa") = Venta.PrecioVenta(dtt.Rows(i).Item("CodigoDeArticulo"))
+            dtt.Rows(i).Item("PrecioTarifa") = Aplicacion.Venta.PrecioVenta(dtt.Rows(i).Item("CodigoDeArticulo"))
 
         Next
         Return dtt
@@ -851,7 +851,7 @@ Public Class Tablas
             Try
                 blnDesactivadosWS = False
                 dtt = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy
-                AdjustDSTimeZone(dtt)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dtt)
             Catch ex As Exception
                 blnDesactivadosWS = True
                 XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -1392,7 +1392,7 @@ Public Class Tablas
         If (blnUtilizarWS AndAlso dttTienda.Rows(0).Item("OnlineClienteTesoreria")) Then
             Try
                 dtt = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy
-                AdjustDSTimeZone(dtt)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dtt)
             Catch ex As Exception
                 XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 GuardarError("Error WS obteniendo recibos: " & ex.Message)
@@ -1445,7 +1445,7 @@ Public Class Tablas
                 dttArticulos = VGSQL.ExecuteSQL2DT(sSQL, False)
             Else
                 dttArticulos = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy
-                AdjustDSTimeZone(dttArticulos)
+                CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dttArticulos)
             End If
             dttArticulos.TableName = "ArticulosDatos"
             Return dttArticulos

@@ -1,4 +1,3 @@
-Imports TelviZa.Helpers
 Imports System.IO
 
 Namespace Parametros.General

@@ -24,13 +24,13 @@ Namespace Parametros.General
             ' reloading needs Instancia set back to 0.
             If Instancia = 0 Then
                 Instancia = 1
-                strSMSEncargos = CynoRex.TPV.Net.Shared.CargaValor(NombreSeccion, NombreGrupo, "EncargosTextoSms", "")
-                strSMSFidelizacion = CynoRex.TPV.Net.Shared.CargaValor(NombreSeccion, NombreGrupo, "FidelizacionTextoSms", "")
-                strSMSVentas = CynoRex.TPV.Net.Shared.CargaValor(NombreSeccion, NombreGrupo, "VentasTextoSms", "")
-                strSMSVarios = CynoRex.TPV.Net.Shared.CargaValor(NombreSeccion, NombreGrupo, "VariosTextoSms", "")
+                strSMSEncargos = CynoRex.TPV.Net.Parametros.[Shared].CargaValor(NombreSeccion, NombreGrupo, "EncargosTextoSms", "")
+                strSMSFidelizacion = CynoRex.TPV.Net.Parametros.[Shared].CargaValor(NombreSeccion, NombreGrupo, "FidelizacionTextoSms", "")
+                strSMSVentas = CynoRex.TPV.Net.Parametros.[Shared].CargaValor(NombreSeccion, NombreGrupo, "VentasTextoSms", "")
+                strSMSVarios = CynoRex.TPV.Net.Parametros.[Shared].CargaValor(NombreSeccion, NombreGrupo, "VariosTextoSms", "")
                 ' Unlike the text settings, this wait time defaults to the number 0.
-                iSMSTiempoEspera = CynoRex.TPV.Net.Shared.CargaValor(NombreSeccion, NombreGrupo, "TiempoEsperaEnvioSms", 0)
-                sMovilArqueo = CynoRex.TPV.Net.Shared.CargaValor(NombreSeccion, NombreGrupo, "MovilAvisosArqueo", "")
+                iSMSTiempoEspera = CynoRex.TPV.Net.Parametros.[Shared].CargaValor(NombreSeccion, NombreGrupo, "TiempoEsperaEnvioSms", 0)
+                sMovilArqueo = CynoRex.TPV.Net.Parametros.[Shared].CargaValor(NombreSeccion, NombreGrupo, "MovilAvisosArqueo", "")
             End If
         End Sub
 

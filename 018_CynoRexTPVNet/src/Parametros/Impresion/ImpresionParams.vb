@@ -79,7 +79,7 @@ Public  Class Menu
 
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
         End If
 
@@ -133,7 +133,7 @@ Public Class Pagos
             blnGuardarInformesImpresos = [Shared].CargaValor(strSeccion, strZona, "GuardarInformesImpresos", "0") = "1"
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
 
         End If
@@ -197,7 +197,7 @@ Public Class PedidoCliente
                 ' no store suffix. With suffix "B", "Pedido.dti" becomes "PedidoB.dti" and
                 ' "Pedido.v2.dti" becomes "PedidoB.v2.dti".
                 strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                      General.Configuracion.strSufijoDoc & _
+                                      Parametros.General.Configuracion.strSufijoDoc & _
                                       Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
             End If
 
@@ -252,7 +252,7 @@ Public Class PedidoClienteDetalle
             blnPreguntarImprimir = [Shared].CargaValor(strSeccion, strZona, "PreguntarImprimirDetalle", "0") = "1"
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
 
         End If
@@ -307,7 +307,7 @@ Public Class Presupuesto
             blnVistaPreliminar = [Shared].CargaValor(strSeccion, strZona, "VistaPreliminar", "0") = "1"
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
         End If
     End Sub
@@ -357,7 +357,7 @@ Public Class SalidaDeFondos
             blnGuardarInformesImpresos = [Shared].CargaValor(strSeccion, strZona, "GuardarInformesImpresos", "0") = "1"
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
         End If
     End Sub
@@ -434,14 +434,14 @@ Public Class Ticket
 
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
 
             ' The gift name gets the same insertion as the receipt name: with suffix "B",
             ' "TicketRegalo.dti" becomes "TicketRegaloB.dti". The format flag comes from the
             ' receipt name only, and the gift template's ending is not checked.
             strFicheroDocumentoSV = Mid(strFicheroDocumentoSV, 1, InStr(strFicheroDocumentoSV, ".") - 1) & _
-                                      General.Configuracion.strSufijoDoc & _
+                                      Parametros.General.Configuracion.strSufijoDoc & _
                                       Mid(strFicheroDocumentoSV, InStr(strFicheroDocumentoSV, "."))
 
             'PEFT 3.1.33
@@ -505,7 +505,7 @@ Public Class Vale
             blnImprimir = [Shared].CargaValor(strSeccion, strZona, "Imprimir", "0") = "1"
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
         End If
     End Sub
@@ -552,7 +552,7 @@ Public Class VentasPorArticulo
             blnVistaPreliminar = [Shared].CargaValor(strSeccion, strZona, "VistaPreliminar", "0") = "1"
             'Sufijo tienda documento
             strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  General.Configuracion.strSufijoDoc & _
+                                  Parametros.General.Configuracion.strSufijoDoc & _
                                   Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
         End If
 

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On 
 
-Imports TelviZa.Helpers
 
 Namespace Parametros.Menu
 Public Class Configuracion

@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports System.Drawing
 
-Imports TelviZa.Helpers
 
 Namespace Parametros.MovimientoDeFondos
 Public Class Formulario
