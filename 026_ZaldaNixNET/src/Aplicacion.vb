@@ -187,7 +187,7 @@ Public Class Aplicacion
 
     Public Shared Function IniciarServicio() As Boolean
         IniciarServicio = False
-        servicios = System.ServiceProcess.ServiceController.GetServices
+        servicios = ObtenerServicios()
         For j As Integer = 0 To servicios.Length - 1
             If servicios(j).ServiceName.ToUpper = "VGEAGENTNET" Then
                 servicio = servicios(j)
@@ -219,6 +219,15 @@ Public Class Aplicacion
     Public Shared IdSeccionConfiguracionEmpresa As String
     Public Shared IdPCConfiguracionEmpresa As String
     Private Shared servicios As System.ServiceProcess.ServiceController()
+
+    ' Los servicios de la máquina; donde el sistema no da la lista (Mono fuera de Windows), ninguno
+    Public Shared Function ObtenerServicios() As System.ServiceProcess.ServiceController()
+        Try
+            Return System.ServiceProcess.ServiceController.GetServices()
+        Catch ex As NotImplementedException
+            Return New System.ServiceProcess.ServiceController() {}
+        End Try
+    End Function
     Private Shared servicio As System.ServiceProcess.ServiceController
 
     Public Shared Sub Argumentos(ByVal CmdArgs As String)
@@ -305,7 +314,7 @@ L0:
     End Function
     Public Shared Function DetenerServicio() As Boolean
         DetenerServicio = True
-        servicios = System.ServiceProcess.ServiceController.GetServices
+        servicios = ObtenerServicios()
         For j As Integer = 0 To servicios.Length - 1
             If servicios(j).ServiceName.ToUpper = "VGEAGENTNET" Then
                 servicio = servicios(j)
@@ -334,7 +343,7 @@ L0:
     End Function
     Public Shared Function ReiniciarServicio() As Boolean
         ReiniciarServicio = False
-        servicios = System.ServiceProcess.ServiceController.GetServices
+        servicios = ObtenerServicios()
         For j As Integer = 0 To servicios.Length - 1
             If servicios(j).ServiceName.ToUpper = "VGEAGENTNET" Then
                 servicio = servicios(j)
@@ -369,7 +378,7 @@ L0:
     Public Shared Function ServicioActivado() As Boolean
         Dim Activado As Boolean = False
         Try
-            servicios = System.ServiceProcess.ServiceController.GetServices
+            servicios = ObtenerServicios()
             For j As Integer = 0 To servicios.Length - 1
                 If servicios(j).ServiceName.ToUpper = "VGEAGENTNET" Then
                     servicio = servicios(j)
@@ -748,7 +757,7 @@ L0:
                     sPathExeActual = Mid(sPathExeActual, 1, InStr(sPathExeActual, ":")) + "\vge"
                 End If
             Else
-                sPathExeActual = Mid(sPathExeActual, 1, InStrRev(sPathExeActual, "\") - 1)
+                sPathExeActual = Path.GetDirectoryName(sPathExeActual)
             End If
             gsFicheroVGEIni = sPathExeActual + "\VGE.INI"
             If Not File.Exists(gsFicheroVGEIni) Then

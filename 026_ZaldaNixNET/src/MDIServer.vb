@@ -22,6 +22,8 @@ Public Class MDIServer
         Else
             InicializarRegistro()
         End If
+        ' El número de registro deja oIniIO en Options.ini: vuelve al INI de la aplicación
+        oIniIO = New IniFileIO(gsFicheroIni)
 
         CrearMenus()
         ConfigurarMenus()
@@ -84,7 +86,7 @@ Public Class MDIServer
             Dim sModo As String = sAccion
             Opcion(m, IIf(sModo = "Copia", "Copia de seguridad", sModo), ID_CONFIGURAR_EMPRESA_UTILES, Sub() AbrirBD(sModo))
         Next
-        Opcion(m, "Adjuntar bases de ejemplo", ID_CONFIGURAR_EMPRESA_UTILES, Sub() Abrir(New frmAdjuntarDemos))
+        Opcion(m, "Adjuntar bases de ejemplo", ID_CONFIGURAR_EMPRESA_UTILES, Sub() AbrirDemos())
         Opcion(m, "Eliminar datos", ID_CONFIGURAR_EMPRESA_UTILES, Sub() Abrir(New frmEliminarDatos))
 
         m = Menu("&Agente")
@@ -128,6 +130,13 @@ Public Class MDIServer
         Dim frm As New frmBD
         frm.CargarServidores()
         frm.Accion = sModo
+        Abrir(frm)
+    End Sub
+
+    ' frmAdjuntarDemos: las bases ya adjuntadas se leen antes de mostrarlo (como hace frmRegistrar)
+    Private Sub AbrirDemos()
+        Dim frm As New frmAdjuntarDemos
+        frm.MisBases()
         Abrir(frm)
     End Sub
 

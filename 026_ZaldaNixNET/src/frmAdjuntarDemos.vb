@@ -60,7 +60,7 @@ Public Class frmAdjuntarDemos
         ' Averiguar nombre del servidor de SQL
         Dim oScT As ServiceController = Nothing
         ' Obtener la relación de servicios del servidor
-        Dim oScTTotal() As ServiceController = ServiceController.GetServices()
+        Dim oScTTotal() As ServiceController = ObtenerServicios()
 
         ' Buscamos la instancia estándar de SQL
         For i = 0 To oScTTotal.Length - 1

@@ -645,7 +645,7 @@ Public Class frmAdministrarAgent
         service = Nothing
         ComprobarServicioAgentActivo = True
 
-        sv = System.ServiceProcess.ServiceController.GetServices()
+        sv = ObtenerServicios()
 
         For i = 0 To sv.Length - 1
             ' Compared in upper case so the name matches whatever case the service is registered

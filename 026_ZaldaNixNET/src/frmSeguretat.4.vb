@@ -576,6 +576,7 @@ Partial Public Class frmSeguretat
                                                         Mid(item.Tag, 1, 1), "USUARIOS")
             End If
         Next
+        daAuditoria.Update(taAuditoria)
         ' The result is not checked here; GravarEstatSistemaSeguretat shows its own error message.
         intNumReg = GravarEstatSistemaSeguretat()
 

@@ -22,6 +22,7 @@ Partial Public Class frmSeguretat
 
         ' Called outside the Try, so a connection failure is not handled here.
         ConectarBD()
+        CargarAuditoria()
 
         Try
             bPrimeraCarrega = False

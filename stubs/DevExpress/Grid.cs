@@ -17,6 +17,13 @@ using DevExpress.XtraGrid.Views.Grid;
 
 namespace DevExpress.XtraGrid
 {
+    // The grid's record navigator: the designers only name it and set its cursor.
+    public partial class GridNavigator
+    {
+        public string Name { get; set; }
+        public Cursor Cursor { get; set; }
+    }
+
     public partial class GridControl : UserControl, ISupportInitialize
     {
         internal readonly DataGridView dgv;
@@ -47,7 +54,7 @@ namespace DevExpress.XtraGrid
         public EditorContainerExternalRepository ExternalRepository { get; set; }
         public GridLevelNode LevelTree { get; } = new GridLevelNode();
         public bool UseEmbeddedNavigator { get; set; }
-        public object EmbeddedNavigator { get; } = new object();
+        public GridNavigator EmbeddedNavigator { get; } = new GridNavigator();
         public DevExpress.LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new DevExpress.LookAndFeel.UserLookAndFeel(null);
         public bool ShowOnlyPredefinedDetails { get; set; }
         public bool IsDesignMode => DesignMode;

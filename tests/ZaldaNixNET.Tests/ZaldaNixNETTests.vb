@@ -62,6 +62,8 @@ Public Class ZaldaNixNETTests
         Dim ta As DataTable = Miembro(frm, "taParametros")
         Dim ed As New frmConfigurarEmpresaParametrosEditar
         ed.InicializarForm(ta, "", "", True, False)
+        ' The program shows it with ShowDialog; a hidden form's buttons do not click
+        ed.Show()
         Miembro(ed, "TextBox1").Text = "General"
         Miembro(ed, "TextBox2").Text = "Moneda"
         Miembro(ed, "TextBox3").Text = "EUR"
