@@ -224,6 +224,8 @@ Public Class Aplicacion
         ' text that depends on the sector.
         Dim oParametros As New Parametros.[Shared]()
         CambioIdioma(IdiomaDeLaTienda())
+        ' The skin whose colours the screens translate (design mode changes it later).
+        SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aspecto.ActiveLookAndFeel)
 
         CrearServiciosWeb()
 
@@ -340,6 +342,21 @@ Public Class Aplicacion
         Parametros.General.Configuracion.dttTienda = dttTienda
         Parametros.General.Configuracion.dttCaja = dttCaja
 
+        ' The till's usual seller, customer and its tariff (or the shop's best one), as a
+        ' section's own customer replaces them in BarraMesas.
+        Try
+            Parametros.General.Configuracion.dttVendedorHabitual = VGSQL.TablaConParametros("SELECT * FROM Vendedores WHERE Vendedor=@p0", dttCaja.Rows(0)("VendedorHabitual"))
+            Parametros.General.Configuracion.dttClienteHabitual = VGSQL.TablaConParametros("SELECT * FROM Clientes WHERE CodigoDeCliente=@p0", dttCaja.Rows(0)("ClienteHabitual"))
+            If Parametros.General.Configuracion.dttClienteHabitual.Rows(0)("Tarifa") Is DBNull.Value Then
+                Parametros.General.Configuracion.dttTipoDeTarifaHabitual = VGSQL.TablaConParametros("SELECT * FROM TiposDeTarifa WHERE Tarifa=@p0", Helpers.DAL.Rutinas.ObtenerMejorTarifaTienda())
+                If Parametros.General.Configuracion.dttTipoDeTarifaHabitual.Rows.Count = 0 Then Parametros.General.Configuracion.dttTipoDeTarifaHabitual = Helpers.DAL.Rutinas.CargaTipoDeTarifa(Nothing)
+            Else
+                Parametros.General.Configuracion.dttTipoDeTarifaHabitual = Helpers.DAL.Rutinas.CargaTipoDeTarifa(Parametros.General.Configuracion.dttClienteHabitual.Rows(0)("Tarifa"))
+            End If
+        Catch ex As Exception
+            GuardarError("CargarDatosTienda ClienteHabitual: " & ex.Message, ex.StackTrace)
+        End Try
+
         Try
             Dim drwEmpresa As DataRow = Parametros.General.Empresa.dttEmpresa.Rows(0)
             strDivisa = "" & drwEmpresa("Divisa")
@@ -347,6 +364,10 @@ Public Class Aplicacion
             If dttTienda.Columns.Contains("Divisa") AndAlso Not IsDBNull(dttTienda.Rows(0)("Divisa")) AndAlso dttTienda.Rows(0)("Divisa") <> "" Then strDivisa = dttTienda.Rows(0)("Divisa")
             If strDivisa1 = "" Then strDivisa1 = strDivisa
             dblFactorCambioDeDivisaADivisa1 = FactorCambioDeDivisa(strDivisa, strDivisa1)
+            ' The company's decimals for prices, quantities and amounts, as Parametros.General.Empresa holds them.
+            If Not IsDBNull(drwEmpresa("DecimalesPrecio")) Then Parametros.General.Empresa.intDecimalesPrecio = CInt(drwEmpresa("DecimalesPrecio"))
+            If Not IsDBNull(drwEmpresa("DecimalesCantidad")) Then Parametros.General.Empresa.intDecimalesCantidad = CInt(drwEmpresa("DecimalesCantidad"))
+            If Not IsDBNull(drwEmpresa("DecimalesImporte")) Then Parametros.General.Empresa.intDecimalesImporte = CInt(drwEmpresa("DecimalesImporte"))
             intDecimalesDivisa = Parametros.General.Empresa.intDecimalesImporte
             If drwEmpresa.Table.Columns.Contains("DecimalesImporte") AndAlso Not IsDBNull(drwEmpresa("DecimalesImporte")) Then intDecimalesDivisa = CInt(drwEmpresa("DecimalesImporte"))
             Dim oDecimales As Object = VGSQL.EscalarConParametros("SELECT RedondeoImporte FROM Divisas WHERE Divisa=@p0", strDivisa)
@@ -882,17 +903,17 @@ Public Class Aplicacion
             If Not blnAnulacion AndAlso Venta.Cabecera IsNot Nothing AndAlso Venta.Cabecera.Rows.Count > 0 Then dblImporte = CDbl(Venta.Cabecera.Rows(0)("Total"))
             Select Case strPasarela
                 Case "PayLINK"
-                    blnResultado = IIf(blnAnulacion, PasarelaPago.PayLINK.EnviarAnulacion(), PasarelaPago.PayLINK.Enviar(dblImporte))
+                    blnResultado = If(blnAnulacion, PasarelaPago.PayLINK.EnviarAnulacion(), PasarelaPago.PayLINK.Enviar(dblImporte))
                 Case "PayLINK EMV"
-                    blnResultado = IIf(blnAnulacion, PasarelaPago.PayLINKEMV.EnviarAnulacion(), PasarelaPago.PayLINKEMV.Enviar(dblImporte))
+                    blnResultado = If(blnAnulacion, PasarelaPago.PayLINKEMV.EnviarAnulacion(), PasarelaPago.PayLINKEMV.Enviar(dblImporte))
                 Case "ConexFlow"
-                    blnResultado = IIf(blnAnulacion, PasarelaPago.ConexFlow.EnviarAnulacion(), PasarelaPago.ConexFlow.Enviar(dblImporte))
+                    blnResultado = If(blnAnulacion, PasarelaPago.ConexFlow.EnviarAnulacion(), PasarelaPago.ConexFlow.Enviar(dblImporte))
                 Case "Sipec"
-                    blnResultado = IIf(blnAnulacion, PasarelaPago.Sipec.EnviarAnulacion(), PasarelaPago.Sipec.Enviar(dblImporte))
+                    blnResultado = If(blnAnulacion, PasarelaPago.Sipec.EnviarAnulacion(), PasarelaPago.Sipec.Enviar(dblImporte))
                 Case "Sipay Plus"
-                    blnResultado = IIf(blnAnulacion, PasarelaPago.SipayPlus.EnviarAnulacion(), PasarelaPago.SipayPlus.Enviar(dblImporte))
+                    blnResultado = If(blnAnulacion, PasarelaPago.SipayPlus.EnviarAnulacion(), PasarelaPago.SipayPlus.Enviar(dblImporte))
                 Case "Sermepa"
-                    blnResultado = IIf(blnAnulacion, PasarelaPago.Sermepa.EnviarAnulacion(), PasarelaPago.Sermepa.Enviar(dblImporte))
+                    blnResultado = If(blnAnulacion, PasarelaPago.Sermepa.EnviarAnulacion(), PasarelaPago.Sermepa.Enviar(dblImporte))
                 Case Else
                     blnResultado = False
             End Select

@@ -18,7 +18,7 @@ Partial Public Class ServicioComunicaciones
     ''' statement is reported through sError as the exception message followed by the SQL text.
     ''' sError is only assigned on failure, so the caller should clear it before the call.
     ''' </summary>
-    Private Shared Sub AltaModificacionArticulo(ByVal bAlta As Object, _
+    Public Shared Sub AltaModificacionArticulo(ByVal bAlta As Object, _
                                               ByVal CodigoDeArticulo As Object, _
                                               ByVal Descripcion As Object, _
                                               ByVal Familia As Object, _

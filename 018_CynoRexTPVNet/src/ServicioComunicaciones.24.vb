@@ -53,7 +53,7 @@ Partial Public Class ServicioComunicaciones
     ''' <summary>
     ''' Alta o modificacion de un codigo de barras
     ''' </summary>
-    Private Shared Sub AltaModificacionCodigoBarras(ByVal bAlta As Boolean, ByVal CodigoBarras As Object, ByVal CodigoDeArticulo As Object, ByVal Modelo As Object, ByVal Color As Object, ByVal Talla As Object, ByVal Unidades As Object, ByVal lUnico As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionCodigoBarras(ByVal bAlta As Boolean, ByVal CodigoBarras As Object, ByVal CodigoDeArticulo As Object, ByVal Modelo As Object, ByVal Color As Object, ByVal Talla As Object, ByVal Unidades As Object, ByVal lUnico As Object, ByRef sError As String)
         Dim sSQL As String = ""
         Try
             If bAlta Then

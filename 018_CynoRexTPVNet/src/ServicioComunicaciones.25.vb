@@ -11,7 +11,7 @@ Partial Public Class ServicioComunicaciones
     ''' exception leaves this method: any failure is returned in sError with the statement text,
     ''' and sError is left unchanged on success.
     ''' </summary>
-    Private Shared Sub AltaModificacionVendedores(ByVal bAlta As Boolean, _
+    Public Shared Sub AltaModificacionVendedores(ByVal bAlta As Boolean, _
                     ByVal Vendedor As Object, ByVal Nombre As Object, ByVal Domicilio As Object, ByVal Poblacion As Object, ByVal CodigoPostal As Object, _
                     ByVal DniCif As Object, ByVal Telefono As Object, ByVal Fax As Object, ByVal Observaciones As Object, ByVal JefeDeVentas As Object, _
                     ByVal Obsoleto As Object, ByVal PorcentajeComisionDirecta As Object, _

@@ -15,7 +15,7 @@ Partial Class ServicioComunicaciones
 #Region " Alta/Modificacion  de Clientes y GruposClientes"
 
 
-    Private Shared Sub AltaModificacionClientes(ByVal bAlta As Object, ByVal CodigoDeCliente As Object, ByVal Nombre As Object, ByVal RazonSocial As Object, ByVal Domicilio As Object, ByVal CodigoPostal As Object, ByVal Poblacion As Object, ByVal CIF As Object, _
+    Public Shared Sub AltaModificacionClientes(ByVal bAlta As Object, ByVal CodigoDeCliente As Object, ByVal Nombre As Object, ByVal RazonSocial As Object, ByVal Domicilio As Object, ByVal CodigoPostal As Object, ByVal Poblacion As Object, ByVal CIF As Object, _
                                                  ByVal Exportacion As Object, ByVal Telefono1 As Object, ByVal Telefono2 As Object, ByVal Fax As Object, ByVal Vendedor As Object, ByVal Ruta As Object, ByVal ClienteObsoleto As Object, ByVal TipoDeCliente As Object, _
                                                  ByVal Tarifa As Object, ByVal RecargoEnElIva As Object, ByVal ExentoDeIva As Object, ByVal VentasConIvaIncluido As Object, ByVal TipoFacturacion As Object, ByVal FacturaPorAlbaran As Object, ByVal NumeroDeCopiasFactura As Object, _
                                                  ByVal FacturacionPorCentros As Object, ByVal AlbaranValorado As Object, ByVal SuministroTotal As Object, ByVal Descuento1 As Object, ByVal Descuento2 As Object, ByVal DescuentoPp As Object, ByVal NivelDeSolvencia As Object, ByVal Observaciones As Object, _

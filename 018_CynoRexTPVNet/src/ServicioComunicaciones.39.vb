@@ -137,7 +137,7 @@ Partial Public Class ServicioComunicaciones
     ''' Same scheme as the movement types, except that CodigoDeAlmacen is written as a bare number
     ''' rather than a quoted string.
     ''' </summary>
-    Private Shared Sub AltaModificacionAlmacenes(ByVal bAlta As Object, ByVal CodigoDeAlmacen As Object, ByVal NombreDelAlmacen As Object, ByVal Domicilio As Object, ByVal Poblacion As Object, ByVal CodigoPostal As Object, ByVal Telefono1 As Object, ByVal Telefono2 As Object, ByVal Fax As Object, ByVal Email As Object, ByVal TratarTransito As Object, ByVal EsTienda As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionAlmacenes(ByVal bAlta As Object, ByVal CodigoDeAlmacen As Object, ByVal NombreDelAlmacen As Object, ByVal Domicilio As Object, ByVal Poblacion As Object, ByVal CodigoPostal As Object, ByVal Telefono1 As Object, ByVal Telefono2 As Object, ByVal Fax As Object, ByVal Email As Object, ByVal TratarTransito As Object, ByVal EsTienda As Object, ByRef sError As String)
         Try
 
             Dim sSQL As String
@@ -327,7 +327,7 @@ Partial Public Class ServicioComunicaciones
         Return dValor.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
-    Private Shared Sub AltaModificacionZona(ByVal bAlta As Object, ByVal Zona As Object, ByVal NombreZona As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionZona(ByVal bAlta As Object, ByVal Zona As Object, ByVal NombreZona As Object, ByRef sError As String)
         ' Declared before Try and set to "" so that the Catch can include the statement. If the
         ' failure happens before the statement is built, the message ends with an empty "sSQL: ".
         Dim sSQL As String = ""
@@ -379,7 +379,7 @@ Partial Public Class ServicioComunicaciones
     ''' Both values are written as Unicode string literals, including OrdenDeReparto. In the update,
     ''' TipoDeReparto only selects the row.
     ''' </summary>
-    Private Shared Sub AltaModificacionTiposDeReparto(ByVal bAlta As Object, ByVal sTipo As Object, ByVal sOrden As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionTiposDeReparto(ByVal bAlta As Object, ByVal sTipo As Object, ByVal sOrden As Object, ByRef sError As String)
         Try
 
 

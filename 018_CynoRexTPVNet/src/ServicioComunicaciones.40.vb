@@ -6,7 +6,7 @@ Imports ICSharpCode.SharpZipLib
 Partial Public Class ServicioComunicaciones
 
 #Region "Funciones privadas"
-    Private Shared Sub AltaModificacionPerfilesTienda(ByVal bAlta As Object, _
+    Public Shared Sub AltaModificacionPerfilesTienda(ByVal bAlta As Object, _
                                                       ByVal Perfil As Object, _
                                                       ByVal Descripcion As Object, _
                                                       ByVal Tarifa As Object, _

@@ -16,7 +16,7 @@ Partial Public Class ServicioComunicaciones
     ''' Salon, then sets its modification date in a second statement. Errors come back only
     ''' through sError, which is left as it was on success, so callers must clear it first.
     ''' </summary>
-    Private Shared Sub AltaModificacionMesas(ByVal bAlta As Object, ByVal sMesa As Object, ByVal iTienda As Object, ByVal iCaja As Object, ByVal sSalon As Object, ByVal Nombre As Object, ByVal Capacidad As Object, ByVal Imagen As Object, ByVal CodigodeCliente As Object, ByVal Visible As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionMesas(ByVal bAlta As Object, ByVal sMesa As Object, ByVal iTienda As Object, ByVal iCaja As Object, ByVal sSalon As Object, ByVal Nombre As Object, ByVal Capacidad As Object, ByVal Imagen As Object, ByVal CodigodeCliente As Object, ByVal Visible As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
 
         Dim bImagen As Boolean
         Dim sSql, p1
@@ -140,7 +140,7 @@ Partial Public Class ServicioComunicaciones
     ''' Same pattern for Secciones, keyed only by SeccionId. Here the date is part of the same
     ''' statement, so a bad date stops the whole write before anything runs.
     ''' </summary>
-    Private Shared Sub AltaModificacionSecciones(ByVal bAlta As Object, ByVal SeccionId As Object, ByVal Filas As Object, ByVal Columnas As Object, ByVal SizeBtn As Object, ByVal ImagenFondoSalon As Object, ByVal CodigoDeCliente As Object, ByVal Fuente As Object, ByVal VerSoloImagen As Object, ByVal ColoresMesas As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionSecciones(ByVal bAlta As Object, ByVal SeccionId As Object, ByVal Filas As Object, ByVal Columnas As Object, ByVal SizeBtn As Object, ByVal ImagenFondoSalon As Object, ByVal CodigoDeCliente As Object, ByVal Fuente As Object, ByVal VerSoloImagen As Object, ByVal ColoresMesas As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
 
         Dim bImagen As Boolean
         Dim sSql, p1

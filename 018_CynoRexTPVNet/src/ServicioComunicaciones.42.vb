@@ -19,7 +19,7 @@ Partial Public Class ServicioComunicaciones
     ''' statement. DBNull arguments become SQL null. Failures are never thrown; their message
     ''' goes to sError.
     ''' </summary>
-    Private Shared Sub AltaModificacionTPVPerifericos(ByVal bAlta As Object, ByVal iTienda As Object, ByVal iCaja As Object, ByVal iPeriferico As Object, ByVal NombrePeriferico As Object, ByVal TipoPeriferico As Object, ByVal TipoPuerto As Object, ByVal NumeroDePuerto As Object, ByVal NombreWin As Object, ByVal Velocidad As Object, ByVal Paridad As Object, ByVal BitsDatos As Object, ByVal BitsStop As Object, ByVal FlowControl As Object, ByVal Activo As Object, ByVal IdCharset As Object, ByVal IdCodigoDeControl As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionTPVPerifericos(ByVal bAlta As Object, ByVal iTienda As Object, ByVal iCaja As Object, ByVal iPeriferico As Object, ByVal NombrePeriferico As Object, ByVal TipoPeriferico As Object, ByVal TipoPuerto As Object, ByVal NumeroDePuerto As Object, ByVal NombreWin As Object, ByVal Velocidad As Object, ByVal Paridad As Object, ByVal BitsDatos As Object, ByVal BitsStop As Object, ByVal FlowControl As Object, ByVal Activo As Object, ByVal IdCharset As Object, ByVal IdCodigoDeControl As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
         Try
 
             Dim sSQL As Object

@@ -546,4 +546,14 @@ Partial Public Class ServicioComunicaciones
 
 #End Region
 
+    ''' <summary>
+    ''' Sends the store's changes to central with no form (as the synchronisation service does): no
+    ''' progress bar and no question before large sends.
+    ''' </summary>
+    Public Shared Sub SincronizarTiendaConCentral()
+        ' The company row is loaded once, as the form's synchronisation does.
+        If Parametros.General.Empresa.dttEmpresa Is Nothing Then Parametros.General.Empresa.dttEmpresa = ExecuteSQL2DT("SELECT * FROM Empresa", False, False)
+        frmAvisoSincronizando.SincronizarTiendaConCentral()
+    End Sub
+
 End Class

@@ -20,7 +20,7 @@ Partial Public Class ServicioComunicaciones
     ''' column. Any exception is caught and its message is placed in sError. sError is never cleared
     ''' on success, so the caller must reset it before calling.
     ''' </summary>
-    Private Shared Sub AltaModificacionTpvTareas(ByVal bAlta As Object, ByVal IdMenu As Object, ByVal Accion As Object, ByVal Tecla As Object, ByVal Posicion As Object, ByVal DeSector As Object, ByVal Color As Object, ByVal Imagen As Object, ByVal VisibleEnMenu As Object, ByVal VisibleEnBarraAcciones As Object, ByVal Fuente As Object, ByVal Literal As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionTpvTareas(ByVal bAlta As Object, ByVal IdMenu As Object, ByVal Accion As Object, ByVal Tecla As Object, ByVal Posicion As Object, ByVal DeSector As Object, ByVal Color As Object, ByVal Imagen As Object, ByVal VisibleEnMenu As Object, ByVal VisibleEnBarraAcciones As Object, ByVal Fuente As Object, ByVal Literal As Object, ByRef sError As String)
         Try
             Dim InstruccionSQL
 
@@ -114,7 +114,7 @@ Partial Public Class ServicioComunicaciones
     ''' FechaUltimaModificacion in a second statement. The insert column list and the VALUES order
     ''' must match one to one.
     ''' </summary>
-    Private Shared Sub AltaModificacionTpvTareasAlternativos(ByVal bAlta As Object, ByVal iTienda As Object, ByVal iCaja As Object, ByVal IdMenu As Object, ByVal Accion As Object, ByVal Tecla As Object, ByVal Posicion As Object, ByVal DeSector As Object, ByVal Color As Object, ByVal Imagen As Object, ByVal VisibleEnMenu As Object, ByVal VisibleEnBarraAcciones As Object, ByVal Fuente As Object, ByVal Literal As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
+    Public Shared Sub AltaModificacionTpvTareasAlternativos(ByVal bAlta As Object, ByVal iTienda As Object, ByVal iCaja As Object, ByVal IdMenu As Object, ByVal Accion As Object, ByVal Tecla As Object, ByVal Posicion As Object, ByVal DeSector As Object, ByVal Color As Object, ByVal Imagen As Object, ByVal VisibleEnMenu As Object, ByVal VisibleEnBarraAcciones As Object, ByVal Fuente As Object, ByVal Literal As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
         Try
             Dim InstruccionSQL
             If bAlta Then
@@ -263,7 +263,7 @@ Partial Public Class ServicioComunicaciones
     ''' clause has no register condition. It changes existing rows only, never inserts, and leaves
     ''' FechaUltimaModificacion untouched.
     ''' </summary>
-    Private Shared Sub ModificacionTpvTareasAlternativosGeneral(ByVal iTienda As Object, ByVal IdMenu As Object, ByVal Accion As Object, ByVal Tecla As Object, ByVal Posicion As Object, ByVal DeSector As Object, ByVal Color As Object, ByVal Imagen As Object, ByVal VisibleEnMenu As Object, ByVal VisibleEnBarraAcciones As Object, ByVal Fuente As Object, ByVal Literal As Object, ByRef sError As String)
+    Public Shared Sub ModificacionTpvTareasAlternativosGeneral(ByVal iTienda As Object, ByVal IdMenu As Object, ByVal Accion As Object, ByVal Tecla As Object, ByVal Posicion As Object, ByVal DeSector As Object, ByVal Color As Object, ByVal Imagen As Object, ByVal VisibleEnMenu As Object, ByVal VisibleEnBarraAcciones As Object, ByVal Fuente As Object, ByVal Literal As Object, ByRef sError As String)
         Try
             Dim InstruccionSQL
 

@@ -114,7 +114,7 @@ Public Class frmAvisoSincronizando
                 If dttTienda.Rows(0).Item("Sincronizar") Then
                     ' Download runs before upload, and the upload rereads the Tiendas row itself.
                     SincronizarConLaBaseDeCentral()
-                    SincronizarTiendaConCentral()
+                    SincronizarTiendaConCentral(Me)
                 End If
 
             End If
@@ -125,7 +125,7 @@ Public Class frmAvisoSincronizando
 
     End Sub
 
-    Private Sub SincronizarTiendaConCentral()
+    Public Shared Sub SincronizarTiendaConCentral(Optional ByVal oAviso As frmAvisoSincronizando = Nothing)
         Dim dttSinc As DataTable
         Dim dFechaUltimaPreparacion As String
 
@@ -346,9 +346,9 @@ Public Class frmAvisoSincronizando
             Exit Sub
         End If
 
-        ' Only runs not started by inactivity ask before sending more than 1000 rows. Answering No
+        ' Only runs from the form not started by inactivity ask before sending more than 1000 rows. Answering No
         ' leaves FechaUltimaPreparacion untouched, so the same rows are listed again next time.
-        If Not bPorInactividad AndAlso Not dttSinc Is Nothing AndAlso dttSinc.Rows.Count > 1000 Then
+        If oAviso IsNot Nothing AndAlso Not bPorInactividad AndAlso Not dttSinc Is Nothing AndAlso dttSinc.Rows.Count > 1000 Then
             If XtraMessageBox.Show(CadenaTraducida("frmAvisoSincronizando", "msg_DemasiadosRegistros", False), CadenaTraducida("Generico", "msg_Aviso", False), Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
@@ -365,13 +365,13 @@ Public Class frmAvisoSincronizando
                     EscribeLog(Now & "   Registros a enviar: " & .Rows.Count & " (" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & ")")
                 End If
 
-                If bConInterficie Then
+                If oAviso IsNot Nothing AndAlso bConInterficie Then
                     ' The bar counts rows; EditValue is set to the count of rows sent after each
                     ' success.
-                    PBSincronizar.Properties.Maximum = .Rows.Count
-                    PBSincronizar.EditValue = 0
-                    PBSincronizar.Refresh()
-                    lbSincronizar.Refresh()
+                    oAviso.PBSincronizar.Properties.Maximum = .Rows.Count
+                    oAviso.PBSincronizar.EditValue = 0
+                    oAviso.PBSincronizar.Refresh()
+                    oAviso.lbSincronizar.Refresh()
                 End If
 
                 For iContador = 0 To .Rows.Count - 1
@@ -562,9 +562,9 @@ Public Class frmAvisoSincronizando
                         ExecuteSQL("UPDATE Tiendas SET FechaUltimaPreparacion=CONVERT(Datetime,'" & Format(CDate(dttSinc.Rows(iContador).Item("FechaUltimaModificacion")), "dd/MM/yyyy HH:mm:ss") & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
                         dttTienda.Rows(0).Item("FechaUltimaPreparacion") = dttSinc.Rows(iContador).Item("FechaUltimaModificacion")
 
-                        If bConInterficie Then
-                            PBSincronizar.EditValue = iContador + 1
-                            PBSincronizar.Refresh()
+                        If oAviso IsNot Nothing AndAlso bConInterficie Then
+                            oAviso.PBSincronizar.EditValue = iContador + 1
+                            oAviso.PBSincronizar.Refresh()
                         End If
                     End If
 

@@ -16,6 +16,7 @@ Public Class BaseDePrueba
 
     Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "tpv" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Fichero As String
+    Public ReadOnly Esquema As String = BuscarEsquema()
 
     Public Sub New()
         Directory.CreateDirectory(Carpeta)
@@ -33,7 +34,7 @@ Public Class BaseDePrueba
         Aplicacion.blnSQLCompac = True
     End Sub
 
-    Private Shared Function BuscarEsquema() As String
+    Public Shared Function BuscarEsquema() As String
         Dim oCarpeta As DirectoryInfo = New DirectoryInfo(Path.GetDirectoryName(New Uri(GetType(BaseDePrueba).Assembly.CodeBase).LocalPath))
         While oCarpeta IsNot Nothing
             Dim strFichero As String = Path.Combine(oCarpeta.FullName, "database", "schema.sql")

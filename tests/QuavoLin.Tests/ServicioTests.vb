@@ -85,6 +85,8 @@ Public Class ServicioTests
         Dim dtZona As DataTable = Servidores.Consultar(Servidores.PuertoTienda, "TIENDA", "SELECT NombreZona FROM Zonas WHERE Zona='NORTE'")
         Assert.Equal(1, dtZona.Rows.Count)
         Assert.Equal("Zona norte", dtZona.Rows(0)("NombreZona"))
+        ' The upload half (the till's SincronizarTiendaConCentral) ran too and set the store's upload mark.
+        Assert.False(IsDBNull(Servidores.Consultar(Servidores.PuertoTienda, "TIENDA", "SELECT FechaUltimaPreparacion FROM Tiendas WHERE NumeroDeTienda=1").Rows(0)(0)))
     End Sub
 
     <Fact>

@@ -38,9 +38,9 @@ Public Class Servidores
 
         ' The central accepts the till's calls with the credentials of a central user.
         Ejecutar(PuertoCentral, "VGE", "INSERT INTO Usuarios (Codigo, Clave, Credenciales) VALUES ('tienda1', 'pw', 1)")
-        Ejecutar(PuertoTienda, "TIENDA", "INSERT INTO Empresa (NumeroDeEmpresa, NumeroDeTiendaTPV, WCliente, UrlWS, UsuarioWS, PasswordWS) " &
-                 "VALUES (1, 1, 0, 'http://127.0.0.1:" & PuertoWeb & "/Central/VgeServicios.asmx', 'tienda1', 'pw')")
-        Ejecutar(PuertoTienda, "TIENDA", "INSERT INTO Tiendas (NumeroDeTienda, Sincronizar) VALUES (1, 0)")
+        Ejecutar(PuertoTienda, "TIENDA", "INSERT INTO Empresa (NumeroDeEmpresa, NumeroDeTiendaTPV, WCliente, UrlWS, UsuarioWS, PasswordWS, MasterFranquicia) " &
+                 "VALUES (1, 1, 0, 'http://127.0.0.1:" & PuertoWeb & "/Central/VgeServicios.asmx', 'tienda1', 'pw', 0)")
+        Ejecutar(PuertoTienda, "TIENDA", "INSERT INTO Tiendas (NumeroDeTienda, Sincronizar, SincronizarCatalogo, SincronizarConfTpv, SincronizarPerifericos) VALUES (1, 0, 0, 0, 0)")
     End Sub
 
     Private Sub Arrancar(ByVal exe As String, ByVal argumentos As String)
