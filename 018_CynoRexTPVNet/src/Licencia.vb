@@ -337,7 +337,7 @@ Public Class Licencia
     End Function
 
     Private Function RecursoEstaComptartido() As Boolean
-        Dim sRutaGarsadexLic As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
+        Dim sRutaGarsadexLic As String = ComprobarVersiones.RutaVgeUpdate() & "Vge.lic"
 
         If File.Exists(sRutaGarsadexLic) Then
             Return True
@@ -356,7 +356,7 @@ Public Class Licencia
 
         Try
             bRes = True
-            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
+            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Vge.lic"
 
             If File.Exists(sGarsadexLicFileName) Then
 
@@ -396,8 +396,8 @@ Public Class Licencia
         Try
             bRes = False
 
-            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
-                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic") Then
+                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic", System.Text.Encoding.Default)
                 Do While oSF.Peek > -1
                     sDatosLic = oSF.ReadLine
                     iCont = iCont + 1
@@ -728,7 +728,7 @@ Public Class Licencia
             sFechaRegistro = ""
             sSeparador = "licenciavg"
 
-            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
+            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Vge.lic"
 
             If File.Exists(sGarsadexLicFileName) Then
 
@@ -851,14 +851,14 @@ Public Class Licencia
 
         Try
 
-            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic") Then
                 Dim iCont As Integer = 0
                 Dim sVersioEncriptada As String = ""
                 Dim sLinea As String = ""
                 Dim aVersio As String()
 
                 Dim sr As StreamReader
-                sr = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+                sr = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic", System.Text.Encoding.Default)
 
                 Do While sr.Peek > -1
                     sLinea = sr.ReadLine
@@ -910,8 +910,8 @@ Public Class Licencia
             C_DataActualitzacio = "$"
             C_UltimAvis = "}"
 
-            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
-                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic") Then
+                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic", System.Text.Encoding.Default)
                 Do While oSF.Peek > -1
                     strLinea = oSF.ReadLine
                     iCont = iCont + 1
@@ -1516,7 +1516,7 @@ Public Class Licencia
 
 
         Try
-            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Garsadex.lic"
+            Dim sGarsadexLicFileName As String = ComprobarVersiones.RutaVgeUpdate() & "Vge.lic"
             If Parametros.General.Configuracion.blnMostrarMensajesError Then
                 MsgBox("21 - ArchivoLicencia: " & sGarsadexLicFileName)
             End If
@@ -1583,7 +1583,7 @@ Public Class Licencia
                 Rutinas.Encriptar(strLicenciaWeb & "0" & strLicenciaWeb & "1" & strLicenciaWeb & IIf(aModulos(0), 1, 0) & strLicenciaWeb & IIf(aModulos(1), 1, 0) & strLicenciaWeb & IIf(aModulos(2), 1, 0) & strLicenciaWeb & IIf(aModulos(3), 1, 0) & strLicenciaWeb & IIf(aModulos(4), 1, 0) & strLicenciaWeb & IIf(aModulos(5), 1, 0) & strLicenciaWeb & IIf(aModulos(6), 1, 0) & strLicenciaWeb & IIf(aModulos(7), 1, 0) & strLicenciaWeb & IIf(aModulos(8), 1, 0) & strLicenciaWeb & "L" & strLicenciaWeb & "10" & strLicenciaWeb & CLng(Mid(StrModuls, 8, 3)) & strLicenciaWeb & CLng(Mid(StrModuls, 5, 3)) & strLicenciaWeb & "0" & strLicenciaWeb & StrTipusProducte & strLicenciaWeb & IIf(Mid(StrModuls, 1, 1) = 9, 1, 0), True))
 
                 Dim sr2 As StreamReader
-                sr2 = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+                sr2 = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic", System.Text.Encoding.Default)
                 strLinea = ""
 
                 iCont = 1
@@ -1601,7 +1601,7 @@ Public Class Licencia
 
                 sr2.Close()
 
-                sw = New StreamWriter(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", False, System.Text.Encoding.Default)
+                sw = New StreamWriter(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic", False, System.Text.Encoding.Default)
                 sw.Write(strLinea)
                 sw.Close()
 
@@ -1782,8 +1782,8 @@ Public Class Licencia
 
         Try
 
-            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic") Then
-                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Garsadex.lic", System.Text.Encoding.Default)
+            If File.Exists(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic") Then
+                Dim oSF As StreamReader = New StreamReader(ComprobarVersiones.RutaVgeUpdate.ToUpper & "Vge.lic", System.Text.Encoding.Default)
                 Do While oSF.Peek > -1
                     strLinea = oSF.ReadLine
                     iCont = iCont + 1
@@ -1947,7 +1947,7 @@ Public Class Licencia
                             tRegistro.EstatActualitzacio = EstatActualitzacio.ContracteOk
 
                             'Si la versión que el cliente tiene instalado (sólo para modulo de instalaciones)
-                            'no coincide con la versión que indica el fichero Garsadex.lic entonces se notificará la discrepancia
+                            'no coincide con la versión que indica el fichero Vge.lic entonces se notificará la discrepancia
                             'para que llame al servicio técnico para regularizar su situación.
                             If Not bDerechosActivos Then
                                 If (CStr(System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMajorPart) & "." & CStr(System.Diagnostics.FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).FileMinorPart)) > tRegistro.Versio Then
