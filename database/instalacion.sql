@@ -1,6 +1,6 @@
 -- The rows a new install enters in the back office before a till can start: the company, its
 -- currency, VAT, tariff and language, shop 1 with its series, till 1 with its usual customer and
--- seller, one way of payment, a family with one article and the till's menu and action bar (TpvTareas). Run after schema.sql
+-- seller, cash and card payment, the ticket printer and drawer (OPOS devices TICKET and CAJON), a family with one article and the till's menu and action bar (TpvTareas). Run after schema.sql
 -- on the central database; the till's .sdf gets them with the rest when 019 converts it.
 INSERT INTO Divisas (Divisa, NombreDivisa, Cambio, BaseCambio, RedondeoImporte) VALUES ('EUR', N'Euro', 1, 1, 2)
 INSERT INTO Idiomas (Idioma, NombreIdioma, Siglas) VALUES ('ES', N'Español', 'ES')
@@ -17,7 +17,20 @@ VALUES (1, 1, N'Caja 1', 0, 0, 0, 1, 1, 0)
 INSERT INTO Vendedores (Vendedor, Nombre, Obsoleto, Tienda, RequierePassword) VALUES (1, N'Vendedor 1', 0, 1, 0)
 INSERT INTO FamiliasDeArticulos (CodigoDeFamilia, Descripcion) VALUES ('01', N'General')
 INSERT INTO Articulos (CodigoDeArticulo, Descripcion, Familia, TipoIva) VALUES ('1', N'Artículo 1', '01', 'G')
-INSERT INTO FormasDePago (FormaDePago, EsDeTpv, EsDeVentas, EsMoneda, NumeroDeFracciones) VALUES (N'EFECTIVO', 1, 1, 1, 1)
+INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda, NumeroDeFracciones) VALUES (N'EFECTIVO', N'Efectivo', 1, 1, 0, 1)
+INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda, NumeroDeFracciones) VALUES (N'TARJETA', N'Tarjeta', 1, 1, 1, 1)
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('FormasDePago', 'Configuracion', 'FormaDePagoHabitual', 'EFECTIVO')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('FormasDePago', 'Configuracion', 'FormaDePagoTarjetaHabitual', 'TARJETA')
+INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES (1, 1, 1, N'Impresora', 'I', 'O', 'TICKET', 1, 1, 1)
+INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES (1, 1, 2, N'Cajon', 'C', 'O', 'CAJON', 1, 1, 1)
+INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES (1, '(#LF)', '0A', 0)
+INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES (1, '(#FCUT)', NULL, 0)
+INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES (1, '(#ITicket)', NULL, 1)
+INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES (1, '(#Fin)', NULL, 1)
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'Imprimir', '1')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'NumeroDePeriferico', '1')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'NumeroDeCopias', '1')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Cajon', 'Configuracion', 'NumeroDePeriferico', '2')
 -- Menu: one letter per top entry, one more per level. Bar buttons: Tecla F1..F8 at Posicion 1..8.
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('A', 'Archivo', NULL, NULL, '0', 1, 0)
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('AA', 'ArchivoVendedores', 'F8', 8, '0', 1, 1)

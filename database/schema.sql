@@ -73,7 +73,7 @@ CREATE TABLE [AlbaranCliente] (
     [DomicilioEnvio] nvarchar(255) NULL,
     [EntregaACuenta] money NULL,
     [EntregaACuentaA] money NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [EnvioElectronico] nvarchar(255) NULL,
     [Estado] nvarchar(255) NULL,
     [FactorCambio] decimal(18, 4) NULL,
@@ -234,7 +234,7 @@ CREATE TABLE [AlbaranTraspaso] (
     [Divisa1] nvarchar(50) NULL,
     [DomicilioEnvio] nvarchar(255) NULL,
     [EntregaACuentaA] money NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [EsAlbaranOrigen] bit NULL,
     [Estado] nvarchar(255) NULL,
     [FactorCambio] decimal(18, 4) NULL,
@@ -279,7 +279,7 @@ CREATE TABLE [Almacenes] (
     [Poblacion] nvarchar(255) NULL,
     [Telefono1] nvarchar(50) NULL,
     [Telefono2] nvarchar(50) NULL,
-    [TratarTransito] int NULL,
+    [TratarTransito] bit NULL,
     PRIMARY KEY ([CodigoDeAlmacen])
 )
 GO
@@ -565,7 +565,7 @@ CREATE TABLE [Auditoria] (
     [Accion] nvarchar(4000) NULL,
     [CampoClave] nvarchar(255) NULL,
     [Codigo] nvarchar(50) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Fecha] datetime NULL,
     [lUnico] uniqueidentifier NULL,
     [PC] nvarchar(255) NULL,
@@ -1145,7 +1145,7 @@ CREATE TABLE [DiarioCaja] (
     [ConceptoId] nvarchar(255) NULL,
     [Contador] int NULL,
     [Divisa] nvarchar(50) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Fecha] datetime NULL,
     [FormaDePago] nvarchar(255) NULL,
     [FormatoDocumento] nvarchar(255) NULL,
@@ -1432,7 +1432,7 @@ CREATE TABLE [Empresa] (
     [LongitudMaxTienda] nvarchar(255) NULL,
     [Marcas] bit NULL,
     [MargenMinimo] decimal(18, 4) NULL,
-    [MasterFranquicia] nvarchar(255) NULL,
+    [MasterFranquicia] bit NULL,
     [MesesCaducidadPresupuesto] nvarchar(255) NULL,
     [MostrarSerieDocumento] bit NULL,
     [NIF] nvarchar(50) NULL,
@@ -1692,7 +1692,7 @@ CREATE TABLE [Estadisticas] (
     [Color] nvarchar(255) NULL,
     [Comensales] int NULL,
     [Divisa] nvarchar(50) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Fabricante] nvarchar(255) NULL,
     [Familia] nvarchar(255) NULL,
     [FechaFactura] datetime NULL,
@@ -1974,7 +1974,7 @@ CREATE TABLE [InformacionAdicionalDetalleVenta] (
     [CodigoParLotSerie] nvarchar(50) NULL,
     [ConceptoId] nvarchar(255) NULL,
     [Descripcion] nvarchar(255) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Fecha] datetime NULL,
     [lUnico] uniqueidentifier NULL,
     [Serie] nvarchar(50) NULL,
@@ -2127,7 +2127,7 @@ CREATE TABLE [MovimientosAlmacen] (
     [Concepto] nvarchar(255) NULL,
     [ControlInventario] int NULL,
     [EntradaOSalida] nvarchar(255) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [FechaMovimiento] datetime NULL,
     [FechaUltimaModificacion] datetime NULL,
     [lUnico] uniqueidentifier NULL,
@@ -2199,7 +2199,7 @@ GO
 CREATE TABLE [MovimientosPuntos] (
     [Posicion] int IDENTITY(1,1) NOT NULL,
     [CodigoCliente] int NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Estado] nvarchar(255) NULL,
     [FechaCaducidad] datetime NULL,
     [FechaEntrada] datetime NULL,
@@ -2371,7 +2371,7 @@ CREATE TABLE [PedidosClientes] (
     [DomicilioEnvio] nvarchar(255) NULL,
     [EntregaACuenta] money NULL,
     [EntregaACuentaA] money NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [EsPedidoTienda] bit NULL,
     [Estado] nvarchar(255) NULL,
     [FactorCambio] decimal(18, 4) NULL,
@@ -2690,7 +2690,7 @@ CREATE TABLE [Presupuestos] (
     [Divisa1] nvarchar(50) NULL,
     [DomicilioCliente] nvarchar(255) NULL,
     [DomicilioEnvio] nvarchar(255) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [EsPotencial] bit NULL,
     [Estado] nvarchar(255) NULL,
     [FactorCambio] decimal(18, 4) NULL,
@@ -3294,12 +3294,12 @@ CREATE TABLE [Tiendas] (
     [OnlineConsultaCliente] bit NULL,
     [OnlineDiarioCaja] bit NULL,
     [OnlineEncargos] bit NULL,
-    [OnlineEnviarAuditoria] bit NULL,
-    [OnlineEnviarDiarioCaja] bit NULL,
-    [OnlineEnviarEstadisticas] bit NULL,
+    [OnlineEnviarAuditoria] int NULL,
+    [OnlineEnviarDiarioCaja] int NULL,
+    [OnlineEnviarEstadisticas] int NULL,
     [OnlineEnviarMensajeria] bit NULL,
-    [OnlineEnviarMovAlmacen] bit NULL,
-    [OnlineEnviarPuntos] bit NULL,
+    [OnlineEnviarMovAlmacen] int NULL,
+    [OnlineEnviarPuntos] int NULL,
     [OnlineEstadisticas] bit NULL,
     [OnlineFacturasAlbaranes] bit NULL,
     [OnlineMensajeria] bit NULL,
@@ -3512,8 +3512,8 @@ CREATE TABLE [TpvArticulosConfiguracion] (
 GO
 
 CREATE TABLE [TpvCintaDeControlCajas] (
-    [Cinta] nvarchar(255) NULL,
-    [EnviadoACentral] bit NULL,
+    [Cinta] image NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Fecha] datetime NULL,
     [FechaUltimaModificacion] datetime NULL,
     [lUnico] uniqueidentifier NULL,
@@ -3535,13 +3535,14 @@ CREATE TABLE [TPVControlHorario] (
     [Caja] int NULL,
     [Concepto] nvarchar(255) NULL,
     [ConceptoId] nvarchar(255) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Fecha] datetime NULL,
     [FechaUltimaModificacion] datetime NULL,
     [lUnico] uniqueidentifier NULL,
-    [Posicion] int NULL,
+    [Posicion] int IDENTITY(1,1) NOT NULL,
     [Tienda] int NULL,
-    [Vendedor] int NULL
+    [Vendedor] int NULL,
+    PRIMARY KEY ([Posicion])
 )
 GO
 
@@ -3573,15 +3574,16 @@ CREATE TABLE [TpvDesgloseMonetario] (
     [CodigoZ] int NULL,
     [ConceptoId] nvarchar(255) NULL,
     [Desglose] nvarchar(255) NULL,
-    [EnviadoACentral] bit NULL,
+    [EnviadoACentral] bit NULL DEFAULT 0,
     [Fecha] datetime NULL,
     [FechaUltimaModificacion] datetime NULL,
     [FormaDePago] nvarchar(255) NULL,
     [ImporteTotal] money NULL,
     [NumeroDeCaja] int NULL,
     [NumeroDeTienda] int NULL,
-    [Posicion] int NULL,
-    [PosicionCinta] int NULL
+    [Posicion] int IDENTITY(1,1) NOT NULL,
+    [PosicionCinta] int NULL,
+    PRIMARY KEY ([Posicion])
 )
 GO
 
@@ -3688,6 +3690,9 @@ CREATE TABLE [TpvPermisosVendedores] (
 GO
 
 CREATE TABLE [TpvSectores] (
+    [Siglas] nvarchar(10) NULL,
+    [Establecimiento] nvarchar(255) NULL,
+    [EstablecimientoEN] nvarchar(255) NULL,
     [Posicion] int NULL
 )
 GO

@@ -231,8 +231,12 @@ Public Class Aplicacion
 
         If Not ControlLicencia() Then End
 
+        CargarPerifericos()
         CargaVendedoresEnTablaAplicacion()
+        ' The customers window filters the application's customer table (dtvClientes).
+        CargaClientesEnTablaAplicacion()
         Venta = New Venta(0)
+        InicializarMaquinaDeEfectivo()
     End Sub
 
     ''' <summary>
@@ -876,6 +880,9 @@ Public Class Aplicacion
     ''' </summary>
     Public Shared Function ProcesoAperturaDeCajon(ByVal strOrigen As String) As Boolean
         Try
+            Dim blnMaquina As Boolean
+            Dim blnCobradoMaquina As Boolean = CobroConMaquinaDeEfectivo(strOrigen, blnMaquina)
+            If blnMaquina Then Return blnCobradoMaquina
             Dim dttCajon As DataTable = Parametros.Cajon.Configuracion.dttCajon
             If dttCajon Is Nothing OrElse dttCajon.Rows.Count = 0 Then Return True
             If dttCajon.Columns.Contains("Activo") AndAlso Not IsDBNull(dttCajon.Rows(0)("Activo")) AndAlso Not CBool(dttCajon.Rows(0)("Activo")) Then Return True
@@ -891,16 +898,34 @@ Public Class Aplicacion
     End Function
 
     ''' <summary>
-    ''' Card payment through the shop's gateway (Tiendas.PasarelaPago). blnAnulacion cancels the
-    ''' last one. Sets blnCobradoConPasarelaPago and returns whether the gateway accepted it.
+    ''' Card payment of a collection's card part (Venta.ImportesDePago) through the shop's gateway
+    ''' (Tiendas.PasarelaPago), and of its FENVOBEX part through that service. blnAnulacion cancels
+    ''' the charge made. True when the gateway accepted it or there was nothing to charge; sets
+    ''' blnCobradoConPasarelaPago.
     ''' </summary>
     Public Shared Function PasarelaDePago(ByVal blnAnulacion As Boolean, ByVal enmTipo As Constantes.TipoMovimientoDeFondos) As Boolean
         Dim blnResultado As Boolean = False
         Dim strPasarela As String = ""
         Try
             If dttTienda.Columns.Contains("PasarelaPago") AndAlso Not IsDBNull(dttTienda.Rows(0)("PasarelaPago")) Then strPasarela = CStr(dttTienda.Rows(0)("PasarelaPago"))
+            If blnAnulacion Then
+                ' Only a charge that went through is cancelled.
+                If Not blnCobradoConPasarelaPago OrElse strPasarela = "" Then Return True
+            Else
+                blnCobradoConPasarelaPago = False
+                PasarelaPago.PayLINK.SEQRersReference = ""
+                ' The mobile payment goes through its own service, whatever the shop's gateway.
+                Dim dblFENVOBEX As Double = ImporteFENVOBEX()
+                If dblFENVOBEX <> 0 AndAlso Not PasarelaPago.FENVOBEX.Enviar(dblFENVOBEX) Then Return False
+                If strPasarela = "" Then Return True
+            End If
+            Dim dttFormaPago As DataTable = Nothing
             Dim dblImporte As Double = 0
-            If Not blnAnulacion AndAlso Venta.Cabecera IsNot Nothing AndAlso Venta.Cabecera.Rows.Count > 0 Then dblImporte = CDbl(Venta.Cabecera.Rows(0)("Total"))
+            If Not blnAnulacion Then
+                dblImporte = ImporteTarjeta(dttFormaPago)
+                ' Nothing paid by card: nothing for the gateway (the kiosk also takes cash).
+                If dblImporte = 0 AndAlso strPasarela <> "Kiosk GM Vending" Then Return True
+            End If
             Select Case strPasarela
                 Case "PayLINK"
                     blnResultado = If(blnAnulacion, PasarelaPago.PayLINK.EnviarAnulacion(), PasarelaPago.PayLINK.Enviar(dblImporte))
@@ -908,6 +933,15 @@ Public Class Aplicacion
                     blnResultado = If(blnAnulacion, PasarelaPago.PayLINKEMV.EnviarAnulacion(), PasarelaPago.PayLINKEMV.Enviar(dblImporte))
                 Case "ConexFlow"
                     blnResultado = If(blnAnulacion, PasarelaPago.ConexFlow.EnviarAnulacion(), PasarelaPago.ConexFlow.Enviar(dblImporte))
+                Case "Kiosk GM Vending"
+                    ' The kiosk has no cancellation: it takes the whole amount, cash or card.
+                    If blnAnulacion Then Return True
+                    If dttFormaPago Is Nothing Then
+                        dttFormaPago = VGSQL.TablaConParametros("SELECT * FROM FormasDePago WHERE FormaDePago=@p0", Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual)
+                        dblImporte = ImporteEfectivo()
+                    End If
+                    If dblImporte = 0 OrElse dttFormaPago.Rows.Count = 0 Then Return True
+                    blnResultado = PasarelaPago.KSS.Enviar(dblImporte, dttFormaPago)
                 Case "Sipec"
                     blnResultado = If(blnAnulacion, PasarelaPago.Sipec.EnviarAnulacion(), PasarelaPago.Sipec.Enviar(dblImporte))
                 Case "Sipay Plus"
@@ -973,6 +1007,8 @@ Public Class Aplicacion
             If TieneValor(dttCaja, "RegistrarActividad") Then CintaDeControl.EscribeAFichero(strDirectorioActividad, Now.ToString("dd/MM/yyyy HH:mm:ss") & "   Cierre del TPV")
         Catch ex As Exception
         End Try
+        ' Last: the CashGuard session's end also ends the program.
+        CerrarMaquinaDeEfectivo()
     End Sub
 
 #End Region

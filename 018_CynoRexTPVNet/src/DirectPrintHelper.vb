@@ -1053,6 +1053,9 @@ Public Class DirectPrintHelper
               Select Case dttTPVPeriferico.Rows(0)("TipoPeriferico").ToUpper
                 Case "I"
 
+                  ' A printer not opened at the start (a kitchen printer, named by the items'
+                  ' configuration) is opened here; one already open is left as it is.
+                  DispositivosOPOS.InicializaDispositivoOPOS(dttTPVPeriferico)
                   '## Recorremos los periféricos buscando el NombreWin
                   For intOpos = 0 To DispositivosOPOS.Printers.Count - 1
                     If DispositivosOPOS.Printers(intOpos).NamePrinter.ToUpper = dttTPVPeriferico.Rows(0)("NombreWin").ToUpper Then

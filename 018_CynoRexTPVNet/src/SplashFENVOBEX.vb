@@ -104,7 +104,7 @@ Public Class SplashFENVOBEX
         Dim MiInvoice As FENVOBEX.invoice
         Dim MiAmount As FENVOBEX.amount
 
-        service.Url = "https://extdev.fenvobex.com/soap/merchant/cashregister-2?wsdl"
+        service.Url = My.MySettings.Default.VgeTpvNet_FENVOBEX_ERSWSExternalClientServiceImplService
         dttCaja = VGSQL.ExecuteSQL2DT("SELECT * FROM Cajas WHERE NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, False, True)
         ' The cashier is the last seller on the header. When that is 0, the seller of the first
         ' line is used instead, which needs at least one line to exist.
@@ -197,7 +197,7 @@ Public Class SplashFENVOBEX
 
             Dim service As New FENVOBEX.ERSWSExternalClientServiceImplService
 
-            service.Url = "https://extdev.fenvobex.com/soap/merchant/cashregister-2?wsdl"
+            service.Url = My.MySettings.Default.VgeTpvNet_FENVOBEX_ERSWSExternalClientServiceImplService
 
             dttCaja = VGSQL.ExecuteSQL2DT("SELECT * FROM Cajas WHERE NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, False, True)
             If Venta.Cabecera.Rows(0).Item("CodigoDeVendedorUltimo") = 0 Then

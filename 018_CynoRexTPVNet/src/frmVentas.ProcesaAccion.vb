@@ -136,8 +136,9 @@ Partial Public Class frmVentas
                     oInventario.Dispose()
 
                 Case "StocksPedidosACentral", "StocksPropuestaDePedidoAutomatico"
-                    Dim oPedido As New frmPedidoDeClienteSeleccion
-                    oPedido.PedidoReposicionTienda = True
+                    ' Shop replenishment (from the sale's lines, or a search) or a customer order to
+                    ' the central store.
+                    Dim oPedido As New frmPedidoDeClienteAcciones
                     oPedido.ShowDialog()
                     oPedido.Dispose()
 
@@ -204,8 +205,13 @@ Partial Public Class frmVentas
                     Aplicacion.ProcesoAperturaDeCajon(accion)
 
                 Case "UtilidadesComunicaciones"
+                    ' "Sincronizar ahora" closes the settings with OK: the synchronisation runs
+                    ' with its notice, from the forced date when one was given.
                     Dim oSincronizar As New frmSincronizar
-                    oSincronizar.ShowDialog()
+                    If oSincronizar.ShowDialog() = DialogResult.OK Then
+                        Helpers.DAL.Rutinas.LanzarSincronizar(True, False, False, oSincronizar.ForzarFecha)
+                        RefrescarPantalla()
+                    End If
                     oSincronizar.Dispose()
 
                 Case "UtilidadesConfigurarINI"
@@ -218,10 +224,13 @@ Partial Public Class frmVentas
                     oIni.Dispose()
 
                 Case "UtilidadesControlHorario"
-                    Dim oHora As New frmPedirHoraControlHorario
-                    oHora.Vendedor = Venta.Vendedor.Rows(0)("Vendedor")
-                    oHora.ShowDialog()
-                    oHora.Dispose()
+                    ' The clocking screen: a seller's code, then Entrada/Salida (frmSeleccionVendedor
+                    ' asks frmPedirHoraControlHorario for a missing mark itself).
+                    Dim oControl As New frmSeleccionVendedor
+                    oControl.EsControlHorario = True
+                    oControl.RedimensionarControles()
+                    oControl.ShowDialog()
+                    oControl.Dispose()
 
                 Case "UtilidadesGestionEtiquetas"
                     Dim oEtiquetas As New frmEtiquetasImprimir
@@ -444,7 +453,26 @@ Partial Public Class frmVentas
             Exit Sub
         End If
         If Aplicacion.Venta.TotalLineas > 0 Then
-            XtraMessageBox.Show(Me, CadenaTraducida(Me.Name, "msg_VentaConLineas", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            ' The lines of the sale become a new order of a named customer (as the central order
+            ' of frmPedidoDeClienteAcciones is made), with what is paid on account.
+            If Venta.Cliente.Rows(0)("CodigoDeCliente") = General.Configuracion.dttClienteHabitual.Rows(0)("CodigoDeCliente") Then SeleccionarCliente(True, "")
+            If Venta.Cliente.Rows(0)("CodigoDeCliente") = General.Configuracion.dttClienteHabitual.Rows(0)("CodigoDeCliente") Then Exit Sub
+            Dim oNuevo As New frmPedidoDeClienteEditarCab
+            With oNuevo
+                .EsReserva = bEsReserva
+                .PedidoClienteCentral = False
+                .TotalImporte = Venta.ImporteTotalVenta
+                .FechaEntrega = DateAdd(DateInterval.Day, PedidoCliente.Configuracion.intDiasEntrega, Aplicacion.ObtenerFecha(False))
+                .HoraEntrega = Now.Hour.ToString & ":" & Now.Minute.ToString
+                .Observaciones = ""
+                .FormaPago = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual
+                .Pedido = ""
+                If .ShowDialog() = DialogResult.OK Then
+                    Aplicacion.Venta.Vacia()
+                    ProcesaAccion("OcultoNuevaVenta", Me)
+                End If
+                .Dispose()
+            End With
             Exit Sub
         End If
         Dim oPedido As New frmPedidoDeClienteSeleccion
@@ -452,6 +480,8 @@ Partial Public Class frmVentas
             .EsReserva = bEsReserva
             .CargarPedido = sCargarPedidoSB
             If .ShowDialog() = DialogResult.OK AndAlso .PedidoCliente <> "" Then
+                ' The empty sale is released first (as CargaPresupuesto does), so the order loads on it.
+                Aplicacion.Venta.Libera()
                 CargaPedidoCliente(.PedidoCliente, Venta.Cabecera.Rows(0)("Mesa"))
             End If
             .Dispose()
@@ -474,7 +504,16 @@ Partial Public Class frmVentas
             Exit Sub
         End If
         If Aplicacion.Venta.TotalLineas > 0 Then
-            XtraMessageBox.Show(Me, CadenaTraducida(Me.Name, "msg_VentaConLineas", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            ' The lines of the sale become a new quote (frmPresupuestosEditar with no code).
+            Dim oNuevo As New frmPresupuestosEditar
+            oNuevo.Presupuesto = ""
+            oNuevo.Observaciones = ""
+            oNuevo.Contacto = ""
+            If oNuevo.ShowDialog() = DialogResult.OK Then
+                Aplicacion.Venta.Vacia()
+                ProcesaAccion("OcultoNuevaVenta", Me)
+            End If
+            oNuevo.Dispose()
             Exit Sub
         End If
         Dim oPresupuesto As New frmPresupuestos

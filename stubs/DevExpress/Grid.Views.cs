@@ -426,7 +426,8 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             var row = GetRow(h); if (row == null) return null;
             var uc = Columns[fieldName];
-            if (uc != null && uc.UnboundType != DevExpress.Data.UnboundColumnType.Bound) return UnboundValue(h, uc);
+            // A field of the data source wins over an unbound column of the same name.
+            if (uc != null && uc.UnboundType != DevExpress.Data.UnboundColumnType.Bound && !(row is DataRowView rv && rv.Row.Table.Columns.Contains(fieldName))) return UnboundValue(h, uc);
             if (row is DataRowView drv) return drv.Row.Table.Columns.Contains(fieldName) ? drv[fieldName] : null;
             var p = TypeDescriptor.GetProperties(row).Find(fieldName, true); return p?.GetValue(row);
         }

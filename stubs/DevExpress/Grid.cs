@@ -149,7 +149,24 @@ namespace DevExpress.XtraGrid
         public string FieldName { get; set; } = "";
         public string DisplayFormat { get; set; } = "";
         public object Tag { get; set; }
-        public object SummaryValue { get; internal set; }
+        object summaryValue;
+        internal GridColumn column;
+        /// <summary>The value set by the grid, or for a column's Sum/Count the total over the view's rows.</summary>
+        public object SummaryValue
+        {
+            get
+            {
+                var v = column?.View;
+                if (summaryValue != null || v == null) return summaryValue;
+                string f = FieldName.Length > 0 ? FieldName : column.FieldName;
+                if (SummaryType == DevExpress.Data.SummaryItemType.Count) return v.DataRowCount;
+                if (SummaryType != DevExpress.Data.SummaryItemType.Sum) return summaryValue;
+                decimal total = 0;
+                for (int h = 0; h < v.DataRowCount; h++) { var x = v.GetRowCellValue(h, f); if (x != null && !(x is DBNull)) total += Convert.ToDecimal(x); }
+                return total;
+            }
+            internal set { summaryValue = value; }
+        }
     }
     public partial class GridSummaryItem : GridColumnSummaryItem { }
     public partial class GridGroupSummaryItem : GridColumnSummaryItem
@@ -237,7 +254,7 @@ namespace DevExpress.XtraGrid.Columns
     {
         string fieldName = "", caption = ""; bool visible; int visibleIndex = -1, width = 75;
         RepositoryItem columnEdit;
-        public GridColumn() { AppearanceCell.Changed += (s, e) => Changed(); AppearanceHeader.Changed += (s, e) => Changed(); }
+        public GridColumn() { AppearanceCell.Changed += (s, e) => Changed(); AppearanceHeader.Changed += (s, e) => Changed(); SummaryItem.column = this; }
         internal ColumnView view;
         internal DataGridViewColumn gridColumn;
         void Changed() { view?.ColumnsChanged(); }

@@ -2,6 +2,7 @@
 // 021_SynoVo registers the till with. A plain stand-in: terminals are kept in App_Data/terminales.txt
 // of the site; registerTerminal gives each new external terminal id a terminal id, assignFenvobexId
 // and unregisterTerminal act on the terminal that the context names (TERMINALID + its password).
+// The payment operations (sendInvoice, getPaymentStatus, cancelInvoice, refundPayment) are in Pagos.cs.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -57,7 +58,7 @@ namespace FENVOBEX
     [WebService(Namespace = "http://externalclientservice.cashregister.seamless.com/")]
     [WebServiceBinding(Name = "ERSWSExternalClientServiceImplServiceSoapBinding", Namespace = "http://externalclientservice.cashregister.seamless.com/")]
     [SoapDocumentService(RoutingStyle = SoapServiceRoutingStyle.RequestElement)]
-    public class ERSWSExternalClientServiceImplService : WebService
+    public partial class ERSWSExternalClientServiceImplService : WebService
     {
         private static readonly object Cerrojo = new object();
 

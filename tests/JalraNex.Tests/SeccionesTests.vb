@@ -11,10 +11,11 @@ Public Class SeccionesTests
     Implements IDisposable
 
     Private ReadOnly sCarpeta As String = Path.Combine(Path.GetTempPath(), "jalranex" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly sBase As String
 
     Public Sub New()
         Directory.CreateDirectory(sCarpeta)
-        Dim sBase As String = Path.Combine(sCarpeta, "tpv.sdf")
+        sBase = Path.Combine(sCarpeta, "tpv.sdf")
         Using oEng As New SqlCeEngine("Data Source=" & sBase)
             oEng.CreateDatabase()
         End Using
@@ -106,6 +107,30 @@ Public Class SeccionesTests
         Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM Secciones WHERE SeccionId=N'Jardín'", False)))
         Assert.Equal(0, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM Secciones WHERE SeccionId=N'Terraza'", False)))
         Assert.Equal({1}, Mesas("Jardín"))
+    End Sub
+
+    <Fact>
+    Public Sub StartedAsTheTillStartsItItOpensTheTillsDatabase()
+        ' The program and argument line of the till's "configure sections" action
+        ' (frmVentas.HiperConfSecciones_OpenLink) for a till in Compact mode on this database.
+        Dim sPrograma As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\JalraNex.exe"
+        Dim sArgumentos As String = "BD=""" & sBase & """,SQL=""127.0.0.1"",USUARIOSQL=,PWSQL=,TIENDA=1,CAJA=1,SQLCOMPACT=S,IDIOMA=ESP"
+        Dim oProceso As Process = Process.GetProcessById(TelviZa.Win.Helpers.Shell.Shell(sPrograma & " " & sArgumentos, AppWinStyle.NormalFocus))
+        Try
+            ' It holds the till's database open (its connection, Aplicacion.oConexion).
+            Dim bAbierta As Boolean = False
+            Dim t As Integer = 0
+            While Not bAbierta AndAlso t < 60 AndAlso Not oProceso.HasExited
+                Threading.Thread.Sleep(500) : t += 1
+                Dim oBusca As Process = Process.Start(New ProcessStartInfo("find", "/proc/" & oProceso.Id & "/fd -lname " & sBase) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+                bAbierta = oBusca.StandardOutput.ReadToEnd().Trim() <> ""
+                oBusca.WaitForExit()
+            End While
+            Assert.True(bAbierta)
+        Finally
+            If Not oProceso.HasExited Then oProceso.Kill()
+            oProceso.WaitForExit()
+        End Try
     End Sub
 
 End Class

@@ -50,7 +50,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8080/ERSWSExternalClientServiceImplService")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8080/FENVOBEX/ERSWSExternalClientServiceImplService.asmx")>  _
         Public ReadOnly Property VgeTpvNet_FENVOBEX_ERSWSExternalClientServiceImplService() As String
             Get
                 Return CType(Me("VgeTpvNet_FENVOBEX_ERSWSExternalClientServiceImplService"),String)

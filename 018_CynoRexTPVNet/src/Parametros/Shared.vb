@@ -166,6 +166,7 @@ Namespace Parametros
                     Dim o_18a As New Parametros.PedidoCliente.Configuracion
                     strTraza = "oNavegacion"
                     Dim o_19 As New Navegacion
+                    Navegacion.CargaValores()
                     strTraza = "oPantallaPrincipal_BarraEstado"
                     Dim o_20 As New Parametros.PantallaPrincipal.BarraEstado
                     strTraza = "oVisorCliente"

@@ -98,6 +98,20 @@ Namespace Parametros.FormasDePago
                 ' Only the exact value "1" enables it.
                 blnActivarFENVOBEX = CargaValor(strTabla, strSeccion, "ActivarFENVOBEX", 0) = "1"
 
+                ' The till's payment methods, as the payment grids show them (amounts at 0).
+                Dim strSQL As String = "SELECT FormaDePago, DocumentoDePago, EsMoneda FROM FormasDePago WHERE EsDeTPV=1"
+                If strOcultar.Length > 0 Then strSQL &= " AND FormaDePago NOT IN (" & strOcultar & ")"
+                dttFormasDePago = VGSQL.ExecuteSQL2DT(strSQL & " ORDER BY DocumentoDePago", False, True)
+                dttFormasDePago.Columns.Add("FactorCambioDivisa", GetType(Double))
+                dttFormasDePago.Columns.Add("Importe", GetType(Double))
+                dttFormasDePago.Columns.Add("ImporteDivisaOrigen", GetType(Double))
+                For Each oFila As Data.DataRow In dttFormasDePago.Rows
+                    oFila("FactorCambioDivisa") = Aplicacion.FactorCambioDeDivisa(oFila("FormaDePago").ToString, Aplicacion.strDivisa)
+                    oFila("Importe") = 0
+                    oFila("ImporteDivisaOrigen") = 0
+                Next
+                dttFormasDePago.AcceptChanges()
+
             End If
         End Sub
 

@@ -1,0 +1,290 @@
+Imports System.Collections.Generic
+Imports System.Data
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CynoRex.TPV.Net
+Imports Xunit
+
+''' <summary>
+''' Runs a till action as the sales screen does (frmVentas.ProcesaAccion on a bare instance, as
+''' ProcesaAccionTests) and works the window it opens through that window's own keys and handlers.
+''' </summary>
+Friend Module Pantalla
+
+    ''' <summary>Captions of the message boxes answered during the last action.</summary>
+    Public Avisos As New List(Of String)
+
+    ''' <summary>
+    ''' Runs the action. Each window of the program that comes up is handed once to oTrabajo, then
+    ''' closed if still open. Message boxes are answered with eRespuesta.
+    ''' </summary>
+    Public Sub Accion(ByVal sAccion As String, ByVal oTrabajo As Action(Of Form), Optional ByVal eRespuesta As DialogResult = DialogResult.Yes)
+        Avisos.Clear()
+        Dim oVentas As frmVentas = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmVentas)), frmVentas)
+        GC.SuppressFinalize(oVentas)
+        GetType(frmVentas).GetField("sPermisosVendedor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oVentas, ";")
+        Dim lstVistas As New List(Of Form)
+        Dim oError As Exception = Nothing
+        ' A timer stays busy (its Tick does not run again) while a window its Tick opened is up, so
+        ' several timers share the work: each new window of the program is worked once and then
+        ' closed if still open; message boxes are answered.
+        Dim oTick As EventHandler = Sub(o, e)
+                                        Dim lstAbiertas As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                        Dim blnAvisos As Boolean = False
+                                        For Each f As Form In lstAbiertas
+                                            If f.GetType().Assembly Is GetType(Form).Assembly Then
+                                                blnAvisos = True
+                                                If f.Visible AndAlso f.DialogResult = DialogResult.None Then
+                                                    Avisos.Add(TextoDelAviso(f))
+                                                    f.DialogResult = eRespuesta
+                                                End If
+                                            End If
+                                        Next
+                                        ' A window is worked once nothing else is asking (its Load may show a box).
+                                        If blnAvisos Then Exit Sub
+                                        For Each f As Form In lstAbiertas
+                                            If f.GetType().Assembly IsNot GetType(Form).Assembly AndAlso Not lstVistas.Contains(f) AndAlso Mostrada(f) Then
+                                                lstVistas.Add(f)
+                                                Try
+                                                    oTrabajo(f)
+                                                Catch ex As Exception
+                                                    oError = ex
+                                                End Try
+                                                If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
+                                            End If
+                                        Next
+                                    End Sub
+        Dim lstTemporizadores As New List(Of Timer)
+        For i As Integer = 0 To 3
+            Dim oTemporizador As New Timer With {.Interval = 150 + 50 * i}
+            AddHandler oTemporizador.Tick, oTick
+            oTemporizador.Start()
+            lstTemporizadores.Add(oTemporizador)
+        Next
+        ' A failure in a window's own events (Load) goes to the thread's handler, as in the program.
+        Dim oErrorVentana As Threading.ThreadExceptionEventHandler = Sub(o, e)
+                                                                         If oError Is Nothing Then oError = e.Exception
+                                                                     End Sub
+        AddHandler Application.ThreadException, oErrorVentana
+        Try
+            GetType(frmVentas).GetMethod("ProcesaAccion", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oVentas, New Object() {sAccion, Nothing})
+        Finally
+            RemoveHandler Application.ThreadException, oErrorVentana
+            For Each oTemporizador As Timer In lstTemporizadores
+                oTemporizador.Dispose()
+            Next
+        End Try
+        If oError IsNot Nothing Then Throw New Exception("Trabajo en la ventana (avisos: " & String.Join(" / ", Avisos) & "): " & oError.ToString(), oError)
+    End Sub
+
+    ''' <summary>
+    ''' Whether the window's Load has ended and it was shown (Mono keeps this in shown_raised); a
+    ''' box its Load raises lets the timers tick before that.
+    ''' </summary>
+    Private Function Mostrada(ByVal f As Form) As Boolean
+        Dim oCampo As FieldInfo = GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return oCampo Is Nothing OrElse CBool(oCampo.GetValue(f))
+    End Function
+
+    ''' <summary>The caption and text of a message box.</summary>
+    Private Function TextoDelAviso(ByVal f As Form) As String
+        Dim sTexto As String = f.Text
+        For Each oCampo As FieldInfo In f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
+            If oCampo.FieldType Is GetType(String) Then sTexto &= " | " & CStr(oCampo.GetValue(f))
+        Next
+        Dim lstControles As New List(Of Control)(f.Controls.Cast(Of Control)())
+        While lstControles.Count > 0
+            If TypeOf lstControles(0) Is TextBoxBase Then sTexto &= " | " & lstControles(0).Text
+            lstControles.AddRange(lstControles(0).Controls.Cast(Of Control)())
+            lstControles.RemoveAt(0)
+        End While
+        Return sTexto
+    End Function
+
+    ''' <summary>A control or field of the form (WithEvents controls are properties).</summary>
+    Public Function Campo(ByVal o As Object, ByVal sNombre As String) As Object
+        Dim eAcceso As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim p As PropertyInfo = o.GetType().GetProperty(sNombre, eAcceso)
+        If p IsNot Nothing Then Return p.GetValue(o, Nothing)
+        Return o.GetType().GetField(sNombre, eAcceso).GetValue(o)
+    End Function
+
+    ''' <summary>Calls a private method of the form.</summary>
+    Public Function Llamar(ByVal o As Object, ByVal sNombre As String, ByVal ParamArray aArgumentos() As Object) As Object
+        Return o.GetType().GetMethod(sNombre, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(o, aArgumentos)
+    End Function
+
+    ''' <summary>Sets the cell of the grid row whose FormaDePago is sFormaDePago.</summary>
+    Public Sub Celda(ByVal oVista As DevExpress.XtraGrid.Views.Grid.GridView, ByVal sFormaDePago As String, ByVal sColumna As String, ByVal oValor As Object)
+        ' The cell editor the screen opened is closed first, or its text would overwrite the value.
+        oVista.CloseEditor()
+        oVista.SetRowCellValue(oVista.LocateByValue(0, "FormaDePago", sFormaDePago), sColumna, oValor)
+    End Sub
+
+    Public Function Valor(ByVal sSQL As String) As Object
+        Return VGSQL.ExecuteSQLScalar(sSQL, True)
+    End Function
+
+End Module
+
+''' <summary>
+''' The cash jobs of the till on its database (Compact mode): opening the drawer, cash count and Z
+''' closing with the withdrawal, X declaration with the money count.
+''' </summary>
+Public Class CajaTests
+    Implements IClassFixture(Of BaseDePrueba), IDisposable
+
+    Private ReadOnly oBase As BaseDePrueba
+    Private ReadOnly oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+
+    Public Sub New(ByVal oBase As BaseDePrueba)
+        Me.oBase = oBase
+        Tienda.Preparar(oBase)
+        Aplicacion.resImagenes = New Helpers.ResourceManager("CynoRex.Tpv.Net.Imagenes")
+        Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(IO.Path.Combine(oBase.Carpeta, "VGETpvNet.ini"))
+        For Each strTabla As String In New String() {"ConceptosCuentas", "ConceptosCuentasAlternativas", "DesgloseMonetario", "TpvDesgloseMonetario", "Auditoria", "TPVContadores"}
+            oBase.Ejecutar("DELETE FROM " & strTabla)
+        Next
+        oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda) VALUES ('EF', 'Efectivo', 1, 1, 0)")
+        oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda) VALUES ('TA', 'Tarjeta', 1, 1, 1)")
+        For Each aConcepto() As String In New String()() {New String() {"ID", "Inicio de dia"}, New String() {"CD", "Declaracion"}, New String() {"DE", "Descuadre"}, New String() {"SU", "Sobrante"}, New String() {"X", "Declaracion X"}, New String() {"SF", "Salida de fondos"}}
+            oBase.Ejecutar("INSERT INTO ConceptosCuentas (IdConcepto, Descripcion, Cobros, Pagos, Asiento) VALUES ('" & aConcepto(0) & "', '" & aConcepto(1) & "', 0, 0, 0)")
+        Next
+        Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EF"
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.CurrentThread.CurrentCulture = oCultura
+    End Sub
+
+    ''' <summary>A day already under way: opening float 100 in cash, a cash and a card sale, a cash payment.</summary>
+    Private Sub DiaConMovimientos()
+        Dim sCampos As String = "INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, FormaDePago, CobroOPago, Importe, ImporteZ, Situacion, Vendedor, ConceptoId) VALUES (1, 1, GETDATE(), "
+        oBase.Ejecutar(sCampos & "0, 'EF', 'C', 0, 100, 'P', 1, 'ID')")
+        oBase.Ejecutar(sCampos & "1, 'EF', 'C', 50, NULL, 'P', 1, 'VE')")
+        oBase.Ejecutar(sCampos & "2, 'TA', 'C', 30, NULL, 'P', 1, 'VE')")
+        oBase.Ejecutar(sCampos & "0, 'EF', 'P', 10, NULL, 'P', 1, 'PA')")
+    End Sub
+
+    ''' <summary>A cash denomination, with its picture as the back office stores it.</summary>
+    Private Sub Billete(ByVal iValor As Integer)
+        ' A white 1x1 PNG.
+        Dim aImagen() As Byte = Convert.FromBase64String("iVBORw0KGgoAAAANSUhEUgAAAAEAAAABCAIAAACQd1PeAAAADElEQVR4nGP4//8/AAX+Av4N70a4AAAAAElFTkSuQmCC")
+        Using oCnn As New SqlServerCe.SqlCeConnection("Data Source=" & oBase.Fichero)
+            oCnn.Open()
+            Using oCmd As New SqlServerCe.SqlCeCommand("INSERT INTO DesgloseMonetario (FormaDePago, Base, Divisa, Moneda, UnidadMonetaria, Ocultar, Imagen) VALUES ('EF', @p0, 'EUR', 'EUR', @p0, 0, @p1)", oCnn)
+                oCmd.Parameters.AddWithValue("@p0", iValor)
+                oCmd.Parameters.AddWithValue("@p1", aImagen)
+                oCmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ElCajonSeAbre()
+        ' The till's drawer: peripheral 2 of TPVPerifericos, an OPOS drawer (stand-in: it notes each
+        ' opening in CAJON.txt beside the program).
+        Dim strCarpeta As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim strDispositivos As String = IO.Path.Combine(strCarpeta, "PosDevices.xml")
+        Dim strDispositivosAntes As String = If(IO.File.Exists(strDispositivos), IO.File.ReadAllText(strDispositivos), Nothing)
+        Try
+            IO.File.WriteAllText(strDispositivos, "<PosDevices><Device Type=""CashDrawer"" Name=""CAJON"" /></PosDevices>")
+            IO.File.Delete(IO.Path.Combine(strCarpeta, "CAJON.txt"))
+            DispositivosOPOS.oDispositivos = Nothing
+            DispositivosOPOS.Printers.Clear()
+            DispositivosOPOS.sNombresDispositivosCargados = ""
+            oBase.Ejecutar("INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES (1, 1, 2, 'Cajon', 'C', 'O', 'CAJON', 1, 1, 1)")
+            Parametros.Cajon.Configuracion.intNumeroDePeriferico = 2
+            Aplicacion.CargarPerifericos()
+            Accion("UtilidadesAperturaDeCajon", Sub(f)
+                                                 End Sub)
+            Assert.Contains("Cash drawer CAJON opened", IO.File.ReadAllText(IO.Path.Combine(strCarpeta, "CAJON.txt")))
+        Finally
+            Parametros.Cajon.Configuracion.dttCajon = Nothing
+            If strDispositivosAntes Is Nothing Then IO.File.Delete(strDispositivos) Else IO.File.WriteAllText(strDispositivos, strDispositivosAntes)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ElCierreZTotalizaPorFormaDePagoYGrabaLaDiferencia()
+        DiaConMovimientos()
+        Dim dSaldos As New Dictionary(Of String, Double)
+        Accion("CajaArqueoOCierreDeCaja", Sub(f)
+                                              If Not TypeOf f Is frmArqueoOCierreDeCaja Then Return
+                                              Dim oVista = Campo(f, "GridViewDeclaracion")
+                                              dSaldos("EF") = oVista.GetRowCellValue(oVista.LocateByValue(0, "FormaDePago", "EF"), "SaldoCaja")
+                                              dSaldos("TA") = oVista.GetRowCellValue(oVista.LocateByValue(0, "FormaDePago", "TA"), "SaldoCaja")
+                                              Celda(oVista, "EF", "Declaracion", 135.0)
+                                              Celda(oVista, "TA", "Declaracion", 30.0)
+                                              ' Declaration, then the withdrawal the screen proposes.
+                                              Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                              Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                          End Sub)
+        Assert.Equal(140.0, dSaldos("EF"))
+        Assert.Equal(30.0, dSaldos("TA"))
+        Dim iZ As Integer = CInt(Valor("SELECT MAX(CodigoZ) FROM DiarioCaja"))
+        Assert.True(iZ > 0)
+        Assert.Equal(135.0, CDbl(Valor("SELECT ImporteZ FROM DiarioCaja WHERE ConceptoId='CD' AND FormaDePago='EF' AND CodigoZ=" & iZ)))
+        Assert.Equal(30.0, CDbl(Valor("SELECT ImporteZ FROM DiarioCaja WHERE ConceptoId='CD' AND FormaDePago='TA' AND CodigoZ=" & iZ)))
+        ' 5 short in cash, none on card.
+        Assert.Equal(5.0, CDbl(Valor("SELECT Importe FROM DiarioCaja WHERE ConceptoId='DE' AND FormaDePago='EF' AND CodigoZ=" & iZ)))
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE ConceptoId IN ('DE','SU') AND FormaDePago='TA'")))
+        ' The day's movements are closed under the Z; the next day opens with the float kept.
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE Situacion='P' AND ConceptoId<>'ID'")))
+        Assert.Equal(100.0, CDbl(Valor("SELECT SUM(ImporteZ) FROM DiarioCaja WHERE Situacion='P' AND ConceptoId='ID' AND FormaDePago='EF'")))
+    End Sub
+
+    <Fact>
+    Public Sub UnaSalidaMayorQueElEfectivoSeRechaza()
+        DiaConMovimientos()
+        Parametros.ArqueoDeCaja.Configuracion.blnSalidaVariable = True
+        Dim blnAbierta As Boolean
+        Try
+            Accion("CajaArqueoOCierreDeCaja", Sub(f)
+                                                  If Not TypeOf f Is frmArqueoOCierreDeCaja Then Return
+                                                  Dim oVista = Campo(f, "GridViewDeclaracion")
+                                                  Celda(oVista, "EF", "Declaracion", 140.0)
+                                                  Celda(oVista, "TA", "Declaracion", 30.0)
+                                                  Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                                  Celda(Campo(f, "GridViewSalida"), "EF", "Importe", 150.0)
+                                                  Avisos.Clear()
+                                                  Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                                  blnAbierta = (f.DialogResult = DialogResult.None) AndAlso CBool(Campo(f, "btAceptarS").Enabled)
+                                              End Sub)
+        Finally
+            Parametros.ArqueoDeCaja.Configuracion.blnSalidaVariable = False
+        End Try
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE CodigoZ IS NOT NULL OR Situacion='C'")))
+        Assert.True(blnAbierta)
+        Assert.Single(Avisos)
+    End Sub
+
+    <Fact>
+    Public Sub LaDeclaracionXSeHaceConElRecuentoMonetario()
+        DiaConMovimientos()
+        Billete(10)
+        Billete(50)
+        Accion("CajaDeclaracionDeFondos", Sub(f)
+                                              If TypeOf f Is frmRecuentoMonetario Then
+                                                  ' Two 50 notes and four 10 notes.
+                                                  Dim oVista As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GridView")
+                                                  Llamar(f, "GridView_CellValueChanging", oVista, New DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs(oVista.LocateByValue(0, "Base", 50.0), oVista.Columns("Cantidad"), 2))
+                                                  Llamar(f, "GridView_CellValueChanging", oVista, New DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs(oVista.LocateByValue(0, "Base", 10.0), oVista.Columns("Cantidad"), 4))
+                                                  oVista.RefreshData()
+                                                  Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                              ElseIf TypeOf f Is frmArqueoOCierreDeCaja Then
+                                                  Dim oVista = Campo(f, "GridViewDeclaracion")
+                                                  oVista.FocusedRowHandle = oVista.LocateByValue(0, "FormaDePago", "EF")
+                                                  Llamar(f, "ProcesaTecla", f, Keys.F3)
+                                                  Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                              End If
+                                          End Sub)
+        ' The X holds what was counted; a shortage of 0 is not booked; nothing is closed.
+        Assert.True(CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE ConceptoId='X' AND FormaDePago='EF'")) = 1, String.Join(" / ", Avisos))
+        Assert.Equal(140.0, CDbl(Valor("SELECT Importe FROM DiarioCaja WHERE ConceptoId='X' AND FormaDePago='EF'")))
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE ConceptoId IN ('DE','SU') AND FormaDePago='EF'")))
+        Assert.Equal(4L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE Situacion='P'")))
+        Assert.Equal(140.0, CDbl(Valor("SELECT ImporteTotal FROM TpvDesgloseMonetario WHERE FormaDePago='EF'")))
+    End Sub
+
+End Class

@@ -1,0 +1,208 @@
+Imports System.Collections.Generic
+Imports System.Data
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CynoRex.TPV.Net
+Imports Xunit
+
+''' <summary>
+''' The restaurant on the till's database (Compact mode): tables 1 and 2 of section "1" with their
+''' parked sales (TPVVentasEnReposo), chosen in the table window, split and joined through the
+''' forms' own code.
+''' </summary>
+Public Class MesasTests
+    Implements IClassFixture(Of BaseDePrueba), IDisposable
+
+    Private ReadOnly oBase As BaseDePrueba
+    Private ReadOnly oAvisos As Timer
+    Private ReadOnly oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+    Private ReadOnly sSector As String
+    Private ReadOnly bReposo As Boolean
+    Private ReadOnly oIni As TelviZa.Helpers.IniFileIO = Aplicacion.oIniIO
+
+    Public Sub New(ByVal oBase As BaseDePrueba)
+        Me.oBase = oBase
+        Tienda.Preparar(oBase)
+        ' Warnings the till shows while these tables are used (no receipt printer on this till)
+        ' are acknowledged as the cashier would.
+        oAvisos = Avisos()
+        Aplicacion.resImagenes = New Helpers.ResourceManager("CynoRex.Tpv.Net.Imagenes")
+        Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(IO.Path.Combine(oBase.Carpeta, "VGETpvNet.ini"))
+        ' A restaurant till that keeps its sales parked (General/Configuracion Sector=RES, VentaEnEspera=1).
+        sSector = Parametros.General.Configuracion.strSector
+        bReposo = Parametros.General.Configuracion.blnVentasEnReposo
+        Parametros.General.Configuracion.strSector = "RES"
+        Parametros.General.Configuracion.blnVentasEnReposo = True
+        For Each strTabla As String In New String() {"Mesas", "Secciones", "TPVVentasEnReposo", "Auditoria"}
+            oBase.Ejecutar("DELETE FROM " & strTabla)
+        Next
+        oBase.Ejecutar("INSERT INTO Secciones (SeccionId, CodigoDeCliente, Filas, Columnas, SizeBtn, VerSoloImagen) VALUES ('1', 0, 1, 2, 80, 0)")
+        For iMesa As Integer = 1 To 2
+            oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', " & iMesa & ", '" & iMesa & "', 4, 0, 1)")
+            Assert.Equal(iMesa, Mesa.Crea(iMesa))
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        oAvisos.Dispose()
+        Parametros.General.Configuracion.strSector = sSector
+        Parametros.General.Configuracion.blnVentasEnReposo = bReposo
+        Aplicacion.oIniIO = oIni
+        Threading.Thread.CurrentThread.CurrentCulture = oCultura
+    End Sub
+
+    Private Shared Function Campo(ByVal oForm As Object, ByVal sNombre As String) As Object
+        Dim t As Type = oForm.GetType()
+        Dim p As PropertyInfo = t.GetProperty(sNombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        If p IsNot Nothing Then Return p.GetValue(oForm, Nothing)
+        Return t.GetField(sNombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(oForm)
+    End Function
+
+    Private Shared Function Llamar(ByVal oForm As Object, ByVal sMetodo As String, ParamArray args() As Object) As Object
+        Return oForm.GetType().GetMethod(sMetodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oForm, args)
+    End Function
+
+    ''' <summary>
+    ''' The cashier types the table number in the table window and presses Enter; the window
+    ''' gives back the table it chose.
+    ''' </summary>
+    Private Shared Function ElegirMesa(ByVal sMesa As String) As Integer
+        Using f As New frmSeleccionMesa
+            f.RedimensionarControles()
+            f.Show()
+            Application.DoEvents()
+            Campo(f, "txtMesa").EditValue = sMesa
+            Llamar(f, "ProcesaTecla", f, Keys.Enter)
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+            Return CInt(f.Buffer)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub UnaMesaAparcadaVuelveEntera()
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.CalculaTotales()
+
+        ' Parked; the cashier serves table 2 and then comes back to table 1.
+        Aplicacion.Venta.Libera()
+        Aplicacion.Venta = New Venta(ElegirMesa("2"))
+        Assert.Equal(0, Venta.Lineas.Rows.Count)
+        Aplicacion.Venta.Libera()
+        Aplicacion.Venta = New Venta(ElegirMesa("1"))
+        Aplicacion.Venta.CalculaTotales()
+
+        Assert.Equal(1, CInt(Venta.Cabecera.Rows(0)("Mesa")))
+        Assert.Equal({"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).ToArray())
+        Assert.Equal(3.75, Venta.ImporteTotalVenta, 2)
+    End Sub
+
+    <Fact>
+    Public Sub UnaCuentaSeparadaYLoQueQuedaSumanElTotal()
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.CalculaTotales()
+
+        ' The diner takes "Leche" (2,25) to a bill of his own and pays it.
+        Using f As New frmSepararCuentas
+            f.Show()
+            Application.DoEvents()
+            Dim GVO As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GVO")
+            GVO.ClearSelection()
+            GVO.SelectRow(1)
+            Campo(f, "btMas").PerformClick()
+            Campo(f, "BtCobrar").PerformClick()
+        End Using
+
+        ' The bill paid as a ticket of its own, and what is left parked on table 1.
+        Dim dblCobrado As Double = VGSQL.ExecuteSQLScalar("SELECT SUM(ImporteFactura + ImporteIva) FROM Estadisticas WHERE NumeroDeFactura=1", True)
+        Dim dblPendiente As Double = VGSQL.ExecuteSQLScalar("SELECT SUM(Importe) FROM TPVVentasEnReposoLin WHERE Mesa=1 AND SeccionId='1'", True)
+        Assert.Equal(2.25, dblCobrado, 2)
+        Assert.Equal(1.5, dblPendiente, 2)
+        Assert.Equal(3.75, dblCobrado + dblPendiente, 2)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the message boxes the forms show, as the cashier's OK; a question closed so is not
+    ''' answered No, so the code goes on.
+    ''' </summary>
+    Private Shared Function Avisos() As Timer
+        Dim oAvisos As New Timer With {.Interval = 300}
+        AddHandler oAvisos.Tick, Sub()
+                                     For Each oAviso As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                         oAviso.Close()
+                                     Next
+                                 End Sub
+        oAvisos.Start()
+        Return oAvisos
+    End Function
+
+    <Fact>
+    Public Sub DosMesasUnidasJuntanSusLineas()
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.Libera()
+        Aplicacion.Venta = New Venta(2)
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.Libera()
+
+        ' Table 2 and then table 1 go to the list; the last one in it (1) takes the other.
+        Using f As New frmUnirMesas
+            f.Sala = "1"
+            f.Show()
+            Application.DoEvents()
+            Dim GCabecera As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GCabecera")
+            For Each iMesa As Integer In {2, 1}
+                For i As Integer = 0 To GCabecera.RowCount - 1
+                    If CInt(GCabecera.GetRowCellValue(i, "Mesa")) = iMesa Then
+                        GCabecera.ClearSelection()
+                        GCabecera.FocusedRowHandle = i
+                        GCabecera.SelectRow(i)
+                        Exit For
+                    End If
+                Next
+                Campo(f, "btMas").PerformClick()
+            Next
+            Campo(f, "BtUnir").PerformClick()
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+
+        Assert.Equal(3, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=2 AND SeccionId='1'", True)))
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.CalculaTotales()
+        Assert.Equal({"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).OrderBy(Function(c) c).ToArray())
+        Assert.Equal(3.75, Venta.ImporteTotalVenta, 2)
+    End Sub
+
+    <Fact>
+    Public Sub UnPlatoPasadoAlMenuQuedaEnElMenu()
+        ' Menu "M1" (family MENU) and the dish "Sopa" (family PLATOS), as Menu/Configuracion names them.
+        oBase.Ejecutar("DELETE FROM FamiliasDeArticulos")
+        oBase.Ejecutar("DELETE FROM ArticulosComplementarios")
+        oBase.Ejecutar("INSERT INTO FamiliasDeArticulos (CodigoDeFamilia, Descripcion) VALUES ('PLATOS', 'Platos')")
+        oBase.Ejecutar("INSERT INTO FamiliasDeArticulos (CodigoDeFamilia, Descripcion) VALUES ('MENU', 'Menus')")
+        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, Familia) VALUES ('M1', 'Menu del dia', '1', 0, 'MENU')")
+        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, Familia) VALUES ('P1', 'Sopa', '1', 0, 'PLATOS')")
+        oBase.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES ('M1', '1', 12)")
+        oBase.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES ('P1', '1', 4)")
+        Parametros.Menu.Configuracion.strFamiliaMenu = "MENU"
+        Parametros.Menu.Configuracion.strFamiliaMenuPlatos = "PLATOS"
+        Parametros.Menu.Configuracion.strArticulosMenu = "M1"
+
+        Using f As New frmMenu
+            f.Show()
+            Application.DoEvents()
+            Dim GVO As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GVO")
+            GVO.ClearSelection()
+            GVO.SelectRow(0)
+            Campo(f, "btMas").PerformClick()
+            Assert.Equal(1, CType(Campo(f, "dttD"), DataTable).Rows.Count)
+        End Using
+
+        Assert.Equal("MENU", VGSQL.ExecuteSQLScalar("SELECT Familia FROM Articulos WHERE CodigoDeArticulo='P1'", True))
+        Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM ArticulosComplementarios WHERE Codi='M1' AND Complementario='P1'", True)))
+    End Sub
+
+End Class

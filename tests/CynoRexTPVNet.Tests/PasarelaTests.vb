@@ -1,0 +1,174 @@
+Imports System.Data
+Imports System.IO
+Imports System.Net
+Imports System.Windows.Forms
+Imports CynoRex.TPV.Net
+Imports Xunit
+
+''' <summary>
+''' The collect's payments as the collect screen leaves them (Venta.ImportesDePago): the card part
+''' through the shop's gateway (ConexFlow, a terminal on the till's IPServidor) and the cash part
+''' through the till's Cashlogy machine, both stand-ins listening on this machine.
+''' </summary>
+Public Class PasarelaTests
+    Implements IClassFixture(Of BaseDePrueba), IDisposable
+
+    Private ReadOnly oBase As BaseDePrueba
+    Private ReadOnly oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+    Private ReadOnly sSeparador As String = Aplicacion.sSeparadorDecimales
+
+    Public Sub New(ByVal oBase As BaseDePrueba)
+        Me.oBase = oBase
+        Tienda.Preparar(oBase)
+        oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda) VALUES ('EFECTIVO', 'Efectivo', 1, 1, 0)")
+        oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda) VALUES ('TARJETA', 'Tarjeta', 1, 1, 1)")
+        Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EFECTIVO"
+        Aplicacion.blnCobradoConPasarelaPago = False
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Parametros.Cajon.Configuracion.blnIntegracionCashLogyPOS = False
+        Threading.Thread.CurrentThread.CurrentCulture = oCultura
+        Aplicacion.sSeparadorDecimales = sSeparador
+    End Sub
+
+    ''' <summary>The payments of the collect screen: one row per method with its amount.</summary>
+    Private Shared Sub Pagos(ByVal ParamArray aPagos() As Object)
+        Venta.ImportesDePago = New DataTable
+        For Each strColumna As String In New String() {"FormaDePago", "DocumentoDePago"}
+            Venta.ImportesDePago.Columns.Add(strColumna, GetType(String))
+        Next
+        For Each strColumna As String In New String() {"Importe", "ImporteDivisaOrigen", "ImporteDivOrigenNuevo", "ImporteNuevo"}
+            Venta.ImportesDePago.Columns.Add(strColumna, GetType(Double))
+        Next
+        For i As Integer = 0 To aPagos.Length - 1 Step 2
+            Venta.ImportesDePago.Rows.Add(aPagos(i), aPagos(i), aPagos(i + 1), aPagos(i + 1), aPagos(i + 1), aPagos(i + 1))
+        Next
+    End Sub
+
+    ''' <summary>The shop pays by card through ConexFlow on the terminal at sIP.</summary>
+    Private Sub PasarelaConexFlow(ByVal sIP As String)
+        oBase.Ejecutar("UPDATE Tiendas SET PasarelaPago='ConexFlow'")
+        oBase.Ejecutar("UPDATE Cajas SET IPServidor='" & sIP & "', IDPinPad='7'")
+        Aplicacion.CargarDatosTienda()
+    End Sub
+
+    ''' <summary>The gateway's collect with every window it opens (its error box) closed as it comes up.</summary>
+    Private Shared Function Cobrar() As Boolean
+        Using oTemporizador As New Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                                   f.Close()
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            Return Aplicacion.PasarelaDePago(False, Constantes.TipoMovimientoDeFondos.Otros)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub UnPagoConTarjetaAprobadoDejaLosDatosDelComprobante()
+        PasarelaConexFlow("127.0.0.41")
+        Dim oTerminal As PaymentTerminal.Terminal = PaymentTerminal.Terminal.Create("conexflow", IPAddress.Parse("127.0.0.41"), -1, True)
+        oTerminal.Start()
+        Try
+            Pagos("EFECTIVO", 5.0, "TARJETA", 12.5)
+            Assert.True(Cobrar())
+        Finally
+            oTerminal.Stop()
+        End Try
+        Assert.True(Aplicacion.blnCobradoConPasarelaPago)
+        ' Only the card part went to the terminal, which answered with it and its own numbers.
+        Assert.Equal(12.5, PasarelaPago.PayLINK.Importe, 2)
+        Assert.Equal("7", PasarelaPago.PayLINK.TCOD)
+        Assert.Equal("V", PasarelaPago.PayLINK.TipoTransaccion)
+        Assert.NotEqual("", PasarelaPago.PayLINK.NOperacion)
+        Assert.NotEqual("", PasarelaPago.PayLINK.NAutorizacion)
+        Assert.Equal(Now.ToString("dd/MM/yyyy"), PasarelaPago.PayLINK.Fecha)
+    End Sub
+
+    <Fact>
+    Public Sub UnPagoConTarjetaDenegadoNoCobraLaVenta()
+        PasarelaConexFlow("127.0.0.42")
+        Dim oTerminal As PaymentTerminal.Terminal = PaymentTerminal.Terminal.Create("conexflow", IPAddress.Parse("127.0.0.42"), -1, False)
+        oTerminal.Start()
+        Try
+            Pagos("TARJETA", 30.0)
+            Assert.False(Cobrar())
+        Finally
+            oTerminal.Stop()
+        End Try
+        Assert.False(Aplicacion.blnCobradoConPasarelaPago)
+    End Sub
+
+    <Fact>
+    Public Sub UnCobroSinTarjetaNoPasaPorLaPasarela()
+        ' No terminal listens: a cash-only collect must not need one.
+        PasarelaConexFlow("127.0.0.43")
+        Pagos("EFECTIVO", 20.0)
+        Assert.True(Cobrar())
+        Assert.False(Aplicacion.blnCobradoConPasarelaPago)
+    End Sub
+
+    <Fact>
+    Public Sub UnCobroEnEfectivoLoTomaCashlogy()
+        Dim oMaquina As New Cashlogy.CashlogyConnector(8092, 10000)
+        oMaquina.Start()
+        Try
+            Parametros.Cajon.Configuracion.blnIntegracionCashLogyPOS = True
+            ' The connector is already running: the program it starts is one that does nothing.
+            Parametros.Cajon.Configuracion.strRutaConectorCashLogyPOS = "/bin/true"
+            Aplicacion.InicializarMaquinaDeEfectivo()
+            Pagos("EFECTIVO", 12.5)
+            Assert.True(Aplicacion.ProcesoAperturaDeCajon("Venta"))
+            ' The machine now holds the sale's cash.
+            Assert.Equal(12.5, Global.CynoRex.TPV.Net.CASHLOGY.ObtenerCash(), 2)
+            Global.CynoRex.TPV.Net.CASHLOGY.Cerrar()
+        Finally
+            oMaquina.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A sale paid with FENVOBEX: the invoice goes to the mobile-payment service (its stand-in,
+    ''' served from a copy of its site) for the till's registered terminal, the customer pays it and
+    ''' the payment's reference is kept for the ticket.
+    ''' </summary>
+    <Fact>
+    Public Sub UnPagoFENVOBEXEnviaLaFacturaYGuardaLaReferencia()
+        Dim sOrigen As String = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(BaseDePrueba.BuscarEsquema())), "stubs", "FENVOBEX", "site")
+        Dim sSitio As String = Path.Combine(oBase.Carpeta, "fenvobex")
+        For Each f As String In Directory.GetFiles(sOrigen, "*", SearchOption.AllDirectories)
+            Dim d As String = Path.Combine(sSitio, f.Substring(sOrigen.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(d))
+            File.Copy(f, d, True)
+        Next
+        ' The till as 021 registers it: its terminal (password of shop 1, till 1) with its FENVOBEX id.
+        Directory.CreateDirectory(Path.Combine(sSitio, "App_Data"))
+        File.WriteAllText(Path.Combine(sSitio, "App_Data", "terminales.txt"), "TRM000001|T1C1|<PASSWORD_PREFIX>1C1|Caja|F1" & vbLf)
+        oBase.Ejecutar("UPDATE Cajas SET FENVOBEXTerminalId='TRM000001', FENVOBEXId='F1'")
+        ' The service's address setting (My.Settings of the till) pointed at this test's server.
+        Dim oAjustes As Global.System.Configuration.ApplicationSettingsBase = CType(GetType(Aplicacion).Assembly.GetType("CynoRex.TPV.Net.My.MySettings").GetProperty("Default").GetValue(Nothing), Global.System.Configuration.ApplicationSettingsBase)
+        oAjustes("VgeTpvNet_FENVOBEX_ERSWSExternalClientServiceImplService") = "http://127.0.0.1:18831/FENVOBEX/ERSWSExternalClientServiceImplService.asmx"
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AspNetHost.exe") & """ 18831 /FENVOBEX=""" & sSitio & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Dim oServidor As Process = Process.Start(psi)
+        Try
+            Assert.Contains("listening", oServidor.StandardOutput.ReadLine())
+            Aplicacion.Venta.InsertaLinea("A1")
+            Pagos("FENVOBEX", 1.5)
+            Assert.True(Cobrar())
+        Finally
+            oServidor.Kill()
+        End Try
+        Assert.True(Aplicacion.blnCobradoConPasarelaPago)
+        Dim aFactura() As String = File.ReadAllText(Path.Combine(sSitio, "App_Data", "facturas.txt")).Trim().Split("|"c)
+        Assert.Equal("TRM000001", aFactura(1))
+        Assert.Equal("T1C1-1", aFactura(2))
+        Assert.Equal(1.5D, Decimal.Parse(aFactura(3), Globalization.CultureInfo.InvariantCulture))
+        Assert.Equal(aFactura(5), PasarelaPago.PayLINK.SEQRersReference)
+    End Sub
+
+End Class

@@ -1,0 +1,186 @@
+Imports System.Data
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports System.Text.RegularExpressions
+Imports CynoRex.TPV.Net
+Imports Xunit
+
+''' <summary>
+''' The central of the company: its database in the SQL Server stand-in (made from database/schema.sql)
+''' and the central web service (a copy of 001's site) on the ASP.NET host, with a central user the
+''' till logs in as.
+''' </summary>
+Public Class Central
+    Implements IDisposable
+
+    Public Const PuertoSql As Integer = 14813
+    Public Const PuertoWeb As Integer = 18813
+    Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "tpv-central-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Url As String = "http://127.0.0.1:" & PuertoWeb & "/Central/VgeServicios.asmx"
+    Private ReadOnly procesos As New List(Of Process)
+
+    Public Sub New()
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim esquema As String = BaseDePrueba.BuscarEsquema()
+        Dim raiz As String = Path.GetDirectoryName(Path.GetDirectoryName(esquema))
+        Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ sa Clave.1 VGE """ & esquema & """")
+        Dim sitio As String = Path.Combine(Carpeta, "sitio")
+        Dim origen As String = Path.Combine(raiz, "001_part", "site")
+        For Each f As String In Directory.GetFiles(origen, "*", SearchOption.AllDirectories)
+            Dim d As String = Path.Combine(sitio, f.Substring(origen.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(d))
+            File.Copy(f, d, True)
+        Next
+        File.WriteAllText(Path.Combine(sitio, "Web.config"), File.ReadAllText(Path.Combine(sitio, "Web.config")) _
+            .Replace("127.0.0.1,14452", "127.0.0.1," & PuertoSql).Replace("TpvLocal.1", "Clave.1").Replace("/tmp/tpv-data", Carpeta))
+        Arrancar(Path.Combine(bin, "AspNetHost.exe"), PuertoWeb & " /Central=""" & sitio & """")
+        Ejecutar("INSERT INTO Usuarios (Codigo, Clave, Credenciales) VALUES ('tienda1', 'pw', 1)")
+    End Sub
+
+    Private Sub Arrancar(ByVal exe As String, ByVal argumentos As String)
+        Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & argumentos)
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardError = True
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Dim p As Process = Process.Start(psi)
+        procesos.Add(p)
+        p.BeginErrorReadLine()
+        Dim linea As String = p.StandardOutput.ReadLine()
+        If linea Is Nothing OrElse Not linea.Contains("listening") Then Throw New Exception(exe & " no arranca: " & linea)
+    End Sub
+
+    Private Shared Function Conexion() As SqlConnection
+        Return New SqlConnection("Initial Catalog=VGE;Data Source=127.0.0.1," & PuertoSql & ";User Id=sa;Pwd=Clave.1;Pooling=false")
+    End Function
+
+    Public Sub Ejecutar(ByVal sSQL As String)
+        Using cn As SqlConnection = Conexion()
+            cn.Open()
+            Call New SqlCommand(sSQL, cn).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function Consultar(ByVal sSQL As String) As DataTable
+        Using cn As SqlConnection = Conexion()
+            Dim dt As New DataTable
+            Call New SqlDataAdapter(sSQL, cn).Fill(dt)
+            Return dt
+        End Using
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p As Process In procesos
+            Try
+                p.Kill()
+            Catch
+            End Try
+        Next
+        Try
+            Directory.Delete(Carpeta, True)
+        Catch
+        End Try
+    End Sub
+End Class
+
+''' <summary>
+''' Synchronisation of the till (shop 1, Compact mode, working against the central web service) with
+''' the central: the user's "synchronise now" pulls the central's changes into the till's database,
+''' and the till's sales go up to the central.
+''' </summary>
+Public Class SincronizacionTests
+    Implements IClassFixture(Of BaseDePrueba), IClassFixture(Of Central), IDisposable
+
+    Private ReadOnly oBase As BaseDePrueba
+    Private ReadOnly oCentral As Central
+    Private ReadOnly oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+    Private ReadOnly sSeparador As String = Aplicacion.sSeparadorDecimales
+
+    Public Sub New(ByVal oBase As BaseDePrueba, ByVal oCentral As Central)
+        Me.oBase = oBase
+        Me.oCentral = oCentral
+        Tienda.Preparar(oBase)
+        ' The shop works against the central (connection mode 5) and takes its changes; the company
+        ' row gives the service's address and the central user.
+        oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, Sincronizar=1, SincronizarCatalogo=1, OnlineDiarioCaja=1, OnlineEnviarDiarioCaja=1, OnlineEstadisticas=1, OnlineEnviarEstadisticas=1, OnlineMovAlmacen=1, OnlineEnviarMovAlmacen=1, FechaUltimaIncorporacion='" & Now.AddDays(-1).ToString("yyyy-MM-dd HH:mm:ss") & "'")
+        oBase.Ejecutar("UPDATE Empresa SET UrlWS='" & oCentral.Url & "', UsuarioWS='tienda1', PasswordWS='pw', NumeroDeTiendaTPV=1, WCliente=0, MasterFranquicia=0")
+        Aplicacion.CargarDatosTienda()
+        Aplicacion.CrearServiciosWeb()
+        Aplicacion.iOfficeClienteID = 0
+        ' The central's shop 1: every flag off but the catalogue, on the till's tariff.
+        oCentral.Ejecutar("DELETE FROM Tiendas")
+        Dim sBits As String = String.Join(", ", Regex.Matches(Regex.Match(File.ReadAllText(oBase.Esquema), "CREATE TABLE \[Tiendas\] \((.*?)\n\)", RegexOptions.Singleline).Groups(1).Value, "\[(\w+)\] bit ").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
+        oCentral.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, TarifaTpvNET, " & sBits & ") VALUES (1, '1', " & String.Join(", ", sBits.Split(","c).Select(Function(s) If(s.Trim = "SincronizarCatalogo", "1", "0"))) & ")")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.CurrentThread.CurrentCulture = oCultura
+        Aplicacion.sSeparadorDecimales = sSeparador
+    End Sub
+
+    <Fact>
+    Public Sub SincronizarTraeUnArticuloNuevoYUnCambioDePrecio()
+        oCentral.Ejecutar("DELETE FROM Articulos")
+        oCentral.Ejecutar("DELETE FROM Tarifas")
+        oCentral.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, FechaUltimaModificacion) VALUES ('A3', 'Queso', '1', 0, GETDATE())")
+        oCentral.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio, FechaUltimaModificacion) VALUES ('A3', '1', 4.2, GETDATE())")
+        oCentral.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio, FechaUltimaModificacion) VALUES ('A1', '1', 1.75, GETDATE())")
+
+        ' Utilidades > Comunicaciones, then "Sincronizar ahora" on its window.
+        Dim oVentas As frmVentas = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmVentas)), frmVentas)
+        GC.SuppressFinalize(oVentas)
+        GetType(frmVentas).GetField("sPermisosVendedor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oVentas, ";")
+        Using oTemporizador As New Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As frmSincronizar In Application.OpenForms.OfType(Of frmSincronizar)().ToList()
+                                                   oTemporizador.Stop()
+                                                   GetType(frmSincronizar).GetMethod("BtSincronizar_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {Nothing, EventArgs.Empty})
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            GetType(frmVentas).GetMethod("ProcesaAccion", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oVentas, New Object() {"UtilidadesComunicaciones", Nothing})
+        End Using
+
+        Assert.Equal("Queso", VGSQL.ExecuteSQLScalar("SELECT Descripcion FROM Articulos WHERE CodigoDeArticulo='A3'", True))
+        Assert.Equal(4.2, CDbl(VGSQL.ExecuteSQLScalar("SELECT Precio FROM Tarifas WHERE CodigoDeArticulo='A3' AND Tarifa='1'", True)), 2)
+        Assert.Equal(1.75, CDbl(VGSQL.ExecuteSQLScalar("SELECT Precio FROM Tarifas WHERE CodigoDeArticulo='A1' AND Tarifa='1'", True)), 2)
+    End Sub
+
+    <Fact>
+    Public Sub UnaVentaSubeALaCentral()
+        For Each sTabla As String In {"DiarioCaja", "Estadisticas", "MovimientosAlmacen"}
+            oCentral.Ejecutar("DELETE FROM " & sTabla)
+        Next
+        ' The central knows the items (it books no stock movement of an unknown one).
+        oCentral.Ejecutar("DELETE FROM Articulos")
+        oCentral.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto) VALUES ('A1', 'Pan', '1', 0)")
+        oCentral.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto) VALUES ('A2', 'Leche', '1', 0)")
+        ' Ticket T1-7: 1 x A1 and 1 x A2 paid in cash, with the columns the till's sale writes
+        ' (statistics and stock movements leave the sent flag to its default).
+        oBase.Ejecutar("INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie, Concepto, ConceptoId, FormaDePago, CobroOPago, Importe, Situacion, Vendedor, Divisa, Impreso, Cancelado, ImporteZ, CodigoZ, PosicionCinta, FormatoDocumento, EnviadoACentral) " &
+                       "VALUES (1, 1, GETDATE(), 7, 'T1', 'Venta', 'TK', 'EFECTIVO', 'C', 3.75, 'N', 1, 'EUR', 1, 0, 0, 0, 7, 'T', 0)")
+        For Each sLinea As String In {"'A1', 1.5, 0.26", "'A2', 2.25, 0.39"}
+            oBase.Ejecutar("INSERT INTO Estadisticas (FechaFactura, NumeroDeTienda, NumeroDeCaja, CodigoDeArticulo, ImporteFactura, ImporteIva, CodigoDeCliente, NumeroDeFactura, Serie, TipoDocumento, Cantidad, Vendedor, ImporteCoste, ImporteCosteTienda, PorDescuento, IvaIncluido, TipoIva, PorcentajeIva, PorcentajeRecargoEquivalencia, ImporteRecargoEquivalencia, Situacion, Divisa, Impreso) " &
+                           "VALUES (GETDATE(), 1, 1, " & sLinea & ", 0, 7, 'T1', 'TK', 1, 1, 0, 0, 0, 1, '1', 21, 0, 0, 'N', 'EUR', 1)")
+        Next
+        For Each sArticulo As String In {"A1", "A2"}
+            oBase.Ejecutar("INSERT INTO MovimientosAlmacen (CodigoDeArticulo, Almacen, FechaMovimiento, TipoDeMovimiento, EntradaOSalida, Referencia, NumeroDocumento, Cantidad, PrecioCosteMedio, PrecioCosteReal, CodigoDeCliente) " &
+                           "VALUES ('" & sArticulo & "', 1, GETDATE(), 'TK', 'S', 'Ticket', 'T1-7', 1, 0, 0, 0)")
+        Next
+
+        ServicioComunicaciones.EnviarVentas()
+
+        Dim dtCentral As DataTable = oCentral.Consultar("SELECT Tienda, Ticket, Importe FROM DiarioCaja")
+        Assert.Equal(1, dtCentral.Rows.Count)
+        Assert.Equal(7, CInt(dtCentral.Rows(0)("Ticket")))
+        Assert.Equal(3.75D, CDec(dtCentral.Rows(0)("Importe")))
+        Assert.Equal(3.75D, CDec(oCentral.Consultar("SELECT SUM(ImporteFactura) FROM Estadisticas WHERE NumeroDeTienda=1 AND NumeroDeFactura=7").Rows(0)(0)))
+        Assert.Equal(2, oCentral.Consultar("SELECT CodigoDeArticulo FROM MovimientosAlmacen WHERE Almacen=1 AND NumeroDocumento='T1-7'").Rows.Count)
+        For Each sTabla As String In {"DiarioCaja", "Estadisticas", "MovimientosAlmacen"}
+            Assert.Equal(0L, CLng(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM " & sTabla & " WHERE EnviadoACentral=0", True)))
+        Next
+    End Sub
+
+End Class

@@ -1,0 +1,101 @@
+Imports System.Collections.Generic
+Imports System.IO
+Imports CynoRex.TPV.Net
+Imports Xunit
+
+''' <summary>
+''' The ticket of a collected sale printed from its template (Ticket.dti) through the printer set
+''' in TPVPerifericos for the ticket zone, an OPOS printer (stand-in: it appends what it prints to
+''' TICKET.txt beside the program), and the OPOS drawer of the till opened for the cash.
+''' </summary>
+Public Class TicketTests
+    Implements IClassFixture(Of BaseDePrueba), IDisposable
+
+    Private ReadOnly oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+    Private ReadOnly sSeparador As String = Aplicacion.sSeparadorDecimales
+    Private ReadOnly strCarpeta As String = AppDomain.CurrentDomain.BaseDirectory
+    Private ReadOnly strDispositivos As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PosDevices.xml")
+    Private ReadOnly strDispositivosAntes As String
+
+    Public Sub New(ByVal oBase As BaseDePrueba)
+        If File.Exists(strDispositivos) Then strDispositivosAntes = File.ReadAllText(strDispositivos)
+        File.WriteAllText(strDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /><Device Type=""CashDrawer"" Name=""CAJON"" /><Device Type=""PosPrinter"" Name=""COCINA"" /></PosDevices>")
+        For Each strFichero As String In New String() {"TICKET.txt", "CAJON.txt", "COCINA.txt"}
+            File.Delete(Path.Combine(strCarpeta, strFichero))
+        Next
+        ' The devices are looked up once per process: start from none.
+        DispositivosOPOS.oDispositivos = Nothing
+        DispositivosOPOS.Printers.Clear()
+        DispositivosOPOS.sNombresDispositivosCargados = ""
+        Dim strPeriferico As String = "INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES "
+        Dim strCodigo As String = "INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES "
+        Dim strParametro As String = "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES "
+        oBase.Ejecutar("DELETE FROM TpvArticulosConfiguracion")
+        Cobro.PrepararCaja(oBase,
+                           strPeriferico & "(1, 1, 1, 'Impresora', 'I', 'O', 'TICKET', 1, 1, 1)",
+                           strPeriferico & "(1, 1, 2, 'Cajon', 'C', 'O', 'CAJON', 1, 1, 1)",
+                           strPeriferico & "(1, 1, 3, 'Cocina', 'I', 'O', 'COCINA', 1, 1, 1)",
+                           "INSERT INTO TpvArticulosConfiguracion (CodigoDeArticulo, EsFamilia, SeccionId, NumeroPeriferico1, TiendaPeriferico1, CajaPeriferico1) VALUES ('ALI', 1, '1', 3, 1, 1)",
+                           strCodigo & "(1, '(#LF)', '0A', 0)",
+                           strCodigo & "(1, '(#FCUT)', NULL, 0)",
+                           strCodigo & "(1, '(#ITicket)', NULL, 1)",
+                           strCodigo & "(1, '(#Fin)', NULL, 1)",
+                           strParametro & "('Impresion', 'Ticket', 'Imprimir', '1')",
+                           strParametro & "('Impresion', 'Ticket', 'NumeroDePeriferico', '1')",
+                           strParametro & "('Impresion', 'Ticket', 'NumeroDeCopias', '1')",
+                           strParametro & "('Cajon', 'Configuracion', 'NumeroDePeriferico', '2')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.CurrentThread.CurrentCulture = oCultura
+        Aplicacion.sSeparadorDecimales = sSeparador
+        If strDispositivosAntes Is Nothing Then File.Delete(strDispositivos) Else File.WriteAllText(strDispositivos, strDispositivosAntes)
+    End Sub
+
+    <Fact>
+    Public Sub ElTicketCobradoSaleImpresoConSusLineasYElTotal()
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Cobrar(Sub(f)
+                         Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                     End Sub, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Dim strTicket() As String = File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("Ticket      1"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("Pan") AndAlso l.EndsWith("1,50"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("Leche") AndAlso l.EndsWith("2,25"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("3,75"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("CAMBIO") AndAlso l.EndsWith("6,25"))
+        Assert.DoesNotContain(strTicket, Function(l) l.Contains("(#"))
+        ' The drawer opened for the cash.
+        Assert.Contains("Cash drawer CAJON opened", File.ReadAllText(Path.Combine(strCarpeta, "CAJON.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub ElUltimoTicketSeVuelveAImprimir()
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Cobrar(Sub(f)
+                         Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                     End Sub, lstAvisos)
+        ' The last ticket from the control tape, shown and printed again.
+        Cobro.Accion("UtilidadesVerUltimoTicket", GetType(VisorTicket), Sub(f) Cobro.Pulsar(f, "pnbReimprimir_Click", Nothing), lstAvisos)
+        Assert.Empty(lstAvisos)
+        Dim strTicket() As String = File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt"))
+        Assert.Equal(2, strTicket.Count(Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("3,75")))
+    End Sub
+
+    <Fact>
+    Public Sub ElAvisoDeCocinaSaleEnLaImpresoraDeLaFamilia()
+        ' The kitchen templates are read from Informes beside the program.
+        Aplicacion.strDirectorioInformes = Path.Combine(strCarpeta, "Informes") & "\"
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Accion("OcultoAvisoCocina", Nothing, Nothing, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Dim strAviso() As String = File.ReadAllLines(Path.Combine(strCarpeta, "COCINA.txt"))
+        Assert.Equal("AVISO Cocina", strAviso(0).TrimEnd())
+        Assert.Contains(strAviso, Function(l) l.TrimEnd().EndsWith("1 Pan"))
+        Assert.Contains(strAviso, Function(l) l.TrimEnd().EndsWith("1 Leche"))
+    End Sub
+
+End Class
