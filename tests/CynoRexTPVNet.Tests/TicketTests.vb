@@ -16,8 +16,12 @@ Public Class TicketTests
     Private ReadOnly strCarpeta As String = AppDomain.CurrentDomain.BaseDirectory
     Private ReadOnly strDispositivos As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PosDevices.xml")
     Private ReadOnly strDispositivosAntes As String
+    Private ReadOnly oBase As BaseDePrueba
 
     Public Sub New(ByVal oBase As BaseDePrueba)
+        Me.oBase = oBase
+        ' Each test's sale is ticket 1 again: a fresh control tape, so the last ticket is this test's.
+        File.Delete(Path.Combine(oBase.Carpeta, "Cinta.txt"))
         If File.Exists(strDispositivos) Then strDispositivosAntes = File.ReadAllText(strDispositivos)
         File.WriteAllText(strDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /><Device Type=""CashDrawer"" Name=""CAJON"" /><Device Type=""PosPrinter"" Name=""COCINA"" /></PosDevices>")
         For Each strFichero As String In New String() {"TICKET.txt", "CAJON.txt", "COCINA.txt"}
@@ -69,6 +73,32 @@ Public Class TicketTests
         Assert.DoesNotContain(strTicket, Function(l) l.Contains("(#"))
         ' The drawer opened for the cash.
         Assert.Contains("Cash drawer CAJON opened", File.ReadAllText(Path.Combine(strCarpeta, "CAJON.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub ElTicketPagadoConTarjetaLlevaLosDatosDelComprobante()
+        ' The shop's card gateway: ConexFlow, a terminal (stand-in) at the till's IPServidor.
+        oBase.Ejecutar("UPDATE Tiendas SET PasarelaPago='ConexFlow'")
+        oBase.Ejecutar("UPDATE Cajas SET IPServidor='127.0.0.44', IDPinPad='7'")
+        Aplicacion.CargarDatosTienda()
+        Dim oTerminal As PaymentTerminal.Terminal = PaymentTerminal.Terminal.Create("conexflow", Net.IPAddress.Parse("127.0.0.44"), -1, True)
+        oTerminal.Start()
+        Dim lstAvisos As List(Of String) = Nothing
+        Try
+            Cobro.Cobrar(Sub(f)
+                             Cobro.Fila(f, "TARJETA")
+                             Cobro.Pulsar(f, "TecladoCobros1_Click", 0, "2")
+                             Cobro.Fila(f, "EFECTIVO")
+                             Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete5"))
+                             Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                         End Sub, lstAvisos)
+        Finally
+            oTerminal.Stop()
+        End Try
+        Assert.Empty(lstAvisos)
+        Assert.Equal(2.0, PasarelaPago.PayLINK.Importe, 2)
+        Dim strTicket() As String = File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt"))
+        Assert.Contains(strTicket, Function(l) l.Contains("Aut." & PasarelaPago.PayLINK.NAutorizacion) AndAlso l.Contains("Op." & PasarelaPago.PayLINK.NOperacion))
     End Sub
 
     <Fact>
