@@ -96,7 +96,12 @@ Public Class EnviarSMS
         strResultado = ""
 
         ' Recibe la respuesta en forma asincrónica.
+        ' Mono's request goes on in the caller's synchronization context: on a window's thread,
+        ' held by the loop below, it would never go on. It starts without one.
+        Dim oContexto As SynchronizationContext = SynchronizationContext.Current
+        SynchronizationContext.SetSynchronizationContext(Nothing)
         Dim result As IAsyncResult = sSolicitud.BeginGetResponse(AddressOf RespCallback, estado)
+        SynchronizationContext.SetSynchronizationContext(oContexto)
 
         ' Deja el hilo actual bloqueado hasta que se procese
         ' la petición.

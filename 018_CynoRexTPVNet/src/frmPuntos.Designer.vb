@@ -2,6 +2,7 @@ Imports CynoRex.TPV.Net.Parametros.General
 Imports CynoRex.TPV.Net.Parametros.PantallaPrincipal
 Imports CynoRex.TPV.Net.Parametros.Navegacion
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmPuntos
     Inherits DevExpress.XtraEditors.XtraForm
 

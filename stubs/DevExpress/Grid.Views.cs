@@ -304,6 +304,8 @@ namespace DevExpress.XtraGrid.Views.Base
                 int keepRow = d.CurrentCell != null ? d.CurrentCell.RowIndex : -1;
                 var list = attached.BoundList;
                 if (Columns.Count == 0 && list != null && OptionsBehavior.AutoPopulateColumns) PopulateColumnsCore(list);
+                // Clearing the columns drops the rows before leaving the current cell, so the cell is left first.
+                if (d.CurrentCell != null) { try { d.CurrentCell = null; } catch (InvalidOperationException) { } }
                 d.Columns.Clear();
                 var vis = VisibleColumns;
                 foreach (var c in vis)
@@ -620,6 +622,8 @@ namespace DevExpress.XtraGrid.Views.Base
             {
                 e.Value = DisplayTextOf(c, e.Value, e.RowIndex); e.FormattingApplied = true;
             }
+            // A null picture shows an empty cell.
+            else if (e.Value is DBNull && Dgv.Columns[e.ColumnIndex] is DataGridViewImageColumn) { e.Value = null; e.FormattingApplied = true; }
             var app = new AppearanceObject();
             StyleCell(e.RowIndex, c, app);
             if (app.Options.UseBackColor && !app.BackColor.IsEmpty) e.CellStyle.BackColor = app.BackColor;

@@ -58,7 +58,8 @@ namespace SmsGateway
             int q = ruta.IndexOf('?');
             if (ruta.StartsWith("/xmlapi/smsgw.cgi") && q >= 0)
                 foreach (string par in ruta.Substring(q + 1).Split('&'))
-                    if (par.StartsWith("xml=")) xml = Uri.UnescapeDataString(par.Substring(4).Replace('+', ' '));
+                    // The till's URL is escaped by System.Uri (a space is %20), so '+' is itself (+34...).
+                    if (par.StartsWith("xml=")) xml = Uri.UnescapeDataString(par.Substring(4));
             string respuesta;
             try { respuesta = Atender(xml); }
             catch (Exception ex) { respuesta = Resultado("-1", "Error: " + ex.Message, null); }

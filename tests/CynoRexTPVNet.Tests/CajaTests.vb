@@ -142,6 +142,8 @@ Public Class CajaTests
         Tienda.Preparar(oBase)
         Aplicacion.resImagenes = New Helpers.ResourceManager("CynoRex.Tpv.Net.Imagenes")
         Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(IO.Path.Combine(oBase.Carpeta, "VGETpvNet.ini"))
+        ' The control tape the program keeps; the cash printouts are written to it too.
+        Aplicacion.strFicheroCintaDeControl = IO.Path.Combine(oBase.Carpeta, "Cinta.txt")
         For Each strTabla As String In New String() {"ConceptosCuentas", "ConceptosCuentasAlternativas", "DesgloseMonetario", "TpvDesgloseMonetario", "Auditoria", "TPVContadores"}
             oBase.Ejecutar("DELETE FROM " & strTabla)
         Next
@@ -285,6 +287,40 @@ Public Class CajaTests
         Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE ConceptoId IN ('DE','SU') AND FormaDePago='EF'")))
         Assert.Equal(4L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE Situacion='P'")))
         Assert.Equal(140.0, CDbl(Valor("SELECT ImporteTotal FROM TpvDesgloseMonetario WHERE FormaDePago='EF'")))
+    End Sub
+
+    <Fact>
+    Public Sub ElInicioDeDiaGrabaElFondoYSeImprime()
+        ' The start of day's printer: peripheral 1, an OPOS printer (stand-in: it appends what it
+        ' prints to TICKET.txt beside the program).
+        Dim strCarpeta As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim strDispositivos As String = IO.Path.Combine(strCarpeta, "PosDevices.xml")
+        Dim strDispositivosAntes As String = If(IO.File.Exists(strDispositivos), IO.File.ReadAllText(strDispositivos), Nothing)
+        Try
+            IO.File.WriteAllText(strDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /></PosDevices>")
+            IO.File.Delete(IO.Path.Combine(strCarpeta, "TICKET.txt"))
+            DispositivosOPOS.oDispositivos = Nothing
+            DispositivosOPOS.Printers.Clear()
+            DispositivosOPOS.sNombresDispositivosCargados = ""
+            oBase.Ejecutar("INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES (1, 1, 1, 'Impresora', 'I', 'O', 'TICKET', 1, 1, 1)")
+            Parametros.Impresion.InicioDeDia.blnImprimir = True
+            Parametros.Impresion.InicioDeDia.intNumeroDePeriferico = 1
+            Parametros.Impresion.InicioDeDia.intNumeroDeCopias = 1
+            Aplicacion.CargarPerifericos()
+            Accion("CajaInicioDiaTurno", Sub(f)
+                                             Celda(Campo(f, "GridView"), "EF", "ImporteZ", 100.0)
+                                             Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                         End Sub)
+        Finally
+            Parametros.Impresion.InicioDeDia.blnImprimir = False
+            If strDispositivosAntes Is Nothing Then IO.File.Delete(strDispositivos) Else IO.File.WriteAllText(strDispositivos, strDispositivosAntes)
+        End Try
+        Assert.Empty(Avisos)
+        ' The float is pending in DiarioCaja for the next count; nothing for the card.
+        Assert.Equal(100.0, CDbl(Valor("SELECT ImporteZ FROM DiarioCaja WHERE ConceptoId='ID' AND Situacion='P' AND FormaDePago='EF'")))
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE FormaDePago='TA'")))
+        Dim strImpreso As String = IO.File.ReadAllText(IO.Path.Combine(strCarpeta, "TICKET.txt"))
+        Assert.Contains("100,00", strImpreso)
     End Sub
 
 End Class

@@ -42,14 +42,11 @@ Public Class DocumentosTests
         oBase.Ejecutar("INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('3', 4, 0)")
         Aplicacion.Venta = New Venta(0)
         AddHandler Aplicacion.Venta.CambioEnTotales, AddressOf Aplicacion.Venta.CalculaTotales
-        ' The receipt of a payment on account (its .dti layout) goes to the control tape.
+        ' The receipt of a payment on account (the shipped Cobro.dti beside the program) goes to the control tape.
         Aplicacion.CargarPerifericos()
         Aplicacion.strFicheroCintaDeControl = IO.Path.Combine(oBase.Carpeta, "Cinta.txt")
         Aplicacion.strFicheroErrores = IO.Path.Combine(oBase.Carpeta, "Errores.log")
-        Parametros.Impresion.Cobros.strFicheroDocumento = IO.Path.Combine(oBase.Carpeta, "Cobro.dti")
-        IO.File.WriteAllText(Parametros.Impresion.Cobros.strFicheroDocumento,
-            "(#IniCampos)" & vbCrLf & "General;Descripcion;30;I" & vbCrLf & "General;ImporteTotal;10;D;2" & vbCrLf & "(#FinCampos)" & vbCrLf &
-            "%General;Descripcion%(#LF)" & vbCrLf & "A CUENTA %General;ImporteTotal%(#LF)" & vbCrLf)
+        Parametros.Impresion.Cobros.strFicheroDocumento = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Cobro.dti")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -125,7 +122,9 @@ Public Class DocumentosTests
         Assert.Equal(1.75, CDbl(dttPedido.Rows(0)("EntregaACuenta")), 2)
         Assert.Equal(2.0, CDbl(dttPedido.Rows(0)("Total")) - CDbl(dttPedido.Rows(0)("EntregaACuenta")), 2)
         Assert.Equal(1.75, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE ConceptoId='AC'")), 2)
-        Assert.Contains("A CUENTA", IO.File.ReadAllText(Aplicacion.strFicheroCintaDeControl))
+        Dim strRecibo As String = IO.File.ReadAllText(Aplicacion.strFicheroCintaDeControl)
+        Assert.Matches("Cliente: Rosa", strRecibo)
+        Assert.Matches("A CUENTA +1,75", strRecibo)
 
         ' A new sale starts (as the action does after the order is saved); the order, chosen by
         ' its code, comes back into it with its two lines.
