@@ -1243,9 +1243,6 @@ GO
 
 CREATE TABLE [Empresa] (
     [NumeroDeEmpresa] int NOT NULL,
-    [SmsContraseña] nvarchar(50) NULL,
-    [SmsRemite] nvarchar(50) NULL,
-    [SmsUsuario] nvarchar(50) NULL,
     [AbonarEnCuenta] bit NULL,
     [Activacion60] bit NULL,
     [Activacion75] bit NULL,

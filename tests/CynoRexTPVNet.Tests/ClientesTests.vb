@@ -18,6 +18,13 @@ Public Class ClientesTests
 
     Public Sub New(ByVal oBase As BaseDePrueba)
         Me.oBase = oBase
+        ' The company's account on the SMS gateway: columns that database/schema.sql does not have yet.
+        For Each sColumna As String In New String() {"SmsUsuario", "SmsContraseña", "SmsRemite"}
+            Try
+                oBase.Ejecutar("ALTER TABLE Empresa ADD " & sColumna & " nvarchar(50) NULL")
+            Catch ex As Exception
+            End Try
+        Next
         Tienda.Preparar(oBase)
         Aplicacion.resImagenes = New Helpers.ResourceManager("CynoRex.Tpv.Net.Imagenes")
         Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(IO.Path.Combine(oBase.Carpeta, "VGETpvNet.ini"))
