@@ -47,7 +47,7 @@ Partial Public Class Aplicacion
     ''' </summary>
     Private Shared Sub CargarBalanza()
         Dim dtt As DataTable = Balanza.Configuracion.dttBalanza
-        If dtt.Rows.Count = 0 OrElse IsDBNull(dtt.Rows(0)("Activo")) OrElse Not CBool(dtt.Rows(0)("Activo")) Then Exit Sub
+        If Not Activo(dtt) Then Exit Sub
         Select Case ("" & dtt.Rows(0)("TipoPuerto").ToString).ToUpper
             Case "O"
             Case "X"
@@ -67,7 +67,7 @@ Partial Public Class Aplicacion
     ''' </summary>
     Private Shared Sub CargarVisorCliente()
         Dim dtt As DataTable = VisorCliente.Configuracion.dttVisor
-        If dtt.Rows.Count = 0 OrElse IsDBNull(dtt.Rows(0)("Activo")) OrElse Not CBool(dtt.Rows(0)("Activo")) Then Exit Sub
+        If Not Activo(dtt) Then Exit Sub
         dsVisorCliente = New DataSet
         dttVisorClienteDetalle = dsVisorCliente.Tables.Add("Detalle")
         For Each strColumna As String In New String() {"Fecha", "Hora", "CodigoDeArticulo", "Descripcion", "PrecioVenta", "CantidadFacturada", "PorDescuento", "Importe"}
@@ -104,10 +104,15 @@ Partial Public Class Aplicacion
             drw("NumeroDePeriferico") = intNumero
             drw("Activo") = False
             dtt.Rows.Add(drw)
-        ElseIf "" & dtt.Rows(0)("TipoPuerto").ToString = "O" AndAlso Not IsDBNull(dtt.Rows(0)("Activo")) AndAlso CBool(dtt.Rows(0)("Activo")) Then
+        ElseIf "" & dtt.Rows(0)("TipoPuerto").ToString = "O" AndAlso Activo(dtt) Then
             DispositivosOPOS.InicializaDispositivoOPOS(dtt)
         End If
         Return dtt
+    End Function
+
+    ''' <summary>Whether the peripheral's row exists and is active.</summary>
+    Private Shared Function Activo(ByVal dtt As DataTable) As Boolean
+        Return dtt.Rows.Count > 0 AndAlso Not IsDBNull(dtt.Rows(0)("Activo")) AndAlso CBool(dtt.Rows(0)("Activo"))
     End Function
 
 End Class
