@@ -695,7 +695,7 @@ Public Class Aplicacion
         Try
             Dim intTienda, intCaja As Integer
             OrigenTiendaCaja(intTienda, intCaja)
-            Dim strValor As Object = IIf(oValor Is Nothing OrElse IsDBNull(oValor), DBNull.Value, IIf(TypeOf oValor Is Boolean, IIf(oValor, "1", "0"), CStr(oValor)))
+            Dim strValor As Object = If(oValor Is Nothing OrElse IsDBNull(oValor), DBNull.Value, If(TypeOf oValor Is Boolean, If(CBool(oValor), "1", "0"), CStr(oValor)))
             If intTienda = 0 Then
                 If Not ComandoParametros("UPDATE TpvParametros SET Valor=@p0 WHERE Ambito=@p1 AND Seccion=@p2 AND Clave=@p3", strValor, strAmbito, strSeccion, strClave) Then
                     ComandoParametros("INSERT INTO TpvParametros (Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3)", strAmbito, strSeccion, strClave, strValor)

@@ -13,6 +13,8 @@ Public Class Main
 
         System.Windows.Forms.Application.EnableVisualStyles()
         System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
+        Dim oManejadorDeErrores As New CustomErrorHandler
+        AddHandler System.Windows.Forms.Application.ThreadException, AddressOf oManejadorDeErrores.OnThreadException
 
         sArgumentosInicio = CmdArgs
         ' Dates and amounts are written and read in the Spanish form (dd/MM/yyyy, decimal comma).

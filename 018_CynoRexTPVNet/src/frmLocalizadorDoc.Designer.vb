@@ -1,5 +1,6 @@
 Imports TelviZa.Win.Controls
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmLocalizadorDoc
     Inherits DevExpress.XtraEditors.XtraForm
 

@@ -1024,6 +1024,9 @@ Partial Public Class frmVentas
             ProcesaAccion("UtilidadesTareaVGE", Me)
         End If
 
+        ' The highlighted promotions pop up for the seller once the sales screen is ready.
+        If Parametros.General.Configuracion.blnActivarPromocionesDestacadasEmergentes Then Helpers.DAL.Rutinas.ComprobarPromocionesDestacadas()
+
         ComprobarInactividadVentaActiva(True)
     End Sub
 

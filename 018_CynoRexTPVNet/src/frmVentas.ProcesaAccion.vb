@@ -111,9 +111,21 @@ Partial Public Class frmVentas
                     SeleccionarPresupuesto()
 
                 Case "VentasAlbaranesDeCliente"
+                    ' The sale becomes a customer's delivery note. An order loaded into the sale is
+                    ' saved first (as when it is collected) and the note delivers it.
+                    If Venta.Cabecera.Rows(0)("TipoDeDocumentoOrigen") = "PC" Then
+                        If Not GuardarDetallesEncargo(True) Then Exit Select
+                    End If
                     Dim oAlbaran As New frmMovimientoDeFondos
                     oAlbaran.TipoMovimientoDeFondos = Constantes.TipoMovimientoDeFondos.AlbaranCliente
-                    oAlbaran.ShowDialog()
+                    If Venta.Cabecera.Rows(0)("TipoDeDocumentoOrigen") = "PC" Then
+                        oAlbaran.CancelarEncargo = Venta.Cabecera.Rows(0)("NumeroDeDocumentoOrigen")
+                        oAlbaran.CobrarEncargoTotal = bCobrarEncargoTotalmente
+                    End If
+                    If oAlbaran.ShowDialog() = DialogResult.OK Then
+                        Aplicacion.Venta.Vacia()
+                        ProcesaAccion("OcultoNuevaVenta", sender)
+                    End If
                     oAlbaran.Dispose()
 
                 Case "VentasFacturaDeCliente"
@@ -216,6 +228,9 @@ Partial Public Class frmVentas
 
                 Case "UtilidadesConfigurarINI"
                     Dim oIni As New frmUsuarioIni
+                    ' The dialog lists the servers, shops and tills of the till's own edition and mode.
+                    oIni.EsSydeRel = blnSydeRel
+                    oIni.EsSQLCompact = Aplicacion.blnSQLCompac
                     If oIni.ShowDialog() = DialogResult.OK Then
                         Aplicacion.oIniIO.WriteString("UltimaEmpresa", "SQLCOMPACT", IIf(oIni.EsSQLCompact, "S", "N"))
                         Aplicacion.oIniIO.WriteString("Tienda", "NumeroDeTienda", oIni.TiendaPOS)
@@ -238,9 +253,10 @@ Partial Public Class frmVentas
                     oEtiquetas.Dispose()
 
                 Case "UtilidadesImprimirDocumentos"
-                    Dim oReImpresion As New frmReImpresionDoc
-                    oReImpresion.ShowDialog()
-                    oReImpresion.Dispose()
+                    ' Finding one document by its number and showing it (the form's title is this action's).
+                    Dim oLocalizador As New frmLocalizadorDoc
+                    oLocalizador.ShowDialog()
+                    oLocalizador.Dispose()
 
                 Case "UtilidadesVerUltimoTicket"
                     RecuperarTicket()
@@ -308,9 +324,10 @@ Partial Public Class frmVentas
                     oMenu.Dispose()
 
                 Case "OtrosImpresionMasiva"
-                    Dim oLocalizador As New frmLocalizadorDoc
-                    oLocalizador.ShowDialog()
-                    oLocalizador.Dispose()
+                    ' Printing again the tickets and invoices of a period (the form's title is this action's).
+                    Dim oReImpresion As New frmReImpresionDoc
+                    oReImpresion.ShowDialog()
+                    oReImpresion.Dispose()
 
                 '---------------------------------------- Ayuda
                 Case "AyudaAcercaDe"
@@ -483,6 +500,8 @@ Partial Public Class frmVentas
                 ' The empty sale is released first (as CargaPresupuesto does), so the order loads on it.
                 Aplicacion.Venta.Libera()
                 CargaPedidoCliente(.PedidoCliente, Venta.Cabecera.Rows(0)("Mesa"))
+                ' "Albarán" in the orders window: the order is delivered with a delivery note.
+                If .ConvertirAAlbaran Then ProcesaAccion("VentasAlbaranesDeCliente", Me)
             End If
             .Dispose()
         End With
@@ -594,6 +613,7 @@ Partial Public Class frmVentas
                         End Select
                     Case "METTLERTOLEDO"
                         Select Case accion
+                            Case "OtrosBalanzaACero" : BalanzaMettlerToledo.BalanzaZero()
                             Case "OtrosBalanzaDestarar" : BalanzaMettlerToledo.DesTarar()
                             Case "OtrosTaraBalanza" : BalanzaMettlerToledo.Tarar()
                         End Select

@@ -235,6 +235,10 @@ namespace DevExpress.XtraGrid.Views.Base
         protected DataGridView Dgv => attached?.dgv;
         public IList DataSource => attached?.BoundList;
 
+        /// <summary>True for a column with UnboundType set whose FieldName is no field of the data source:
+        /// a field of the data source wins over an unbound column of the same name (shown, edited and read as bound).</summary>
+        bool IsUnbound(GridColumn c) => c.UnboundType != DevExpress.Data.UnboundColumnType.Bound && FieldType(c.FieldName) == null;
+
         internal Type FieldType(string field)
         {
             var list = attached?.BoundList;
@@ -254,7 +258,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 d.CellPainting += OnCellPainting;
                 d.CellBeginEdit += OnCellBeginEdit;
                 d.CellEndEdit += (s, e) => HiddenEditor?.Invoke(this, EventArgs.Empty);
-                d.EditingControlShowing += (s, e) => ShownEditor?.Invoke(this, EventArgs.Empty);
+                d.EditingControlShowing += (s, e) => { editorStartText = e.Control?.Text; ShownEditor?.Invoke(this, EventArgs.Empty); };
                 d.CellValidating += OnCellValidating;
                 d.CellValueChanged += (s, e) => { if (!rebuilding && e.RowIndex >= 0 && e.ColumnIndex >= 0) CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(e.RowIndex, ColumnOf(d.Columns[e.ColumnIndex]), d[e.ColumnIndex, e.RowIndex].Value)); };
                 d.RowValidating += (s, e) =>
@@ -277,7 +281,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 d.DataError += (s, e) =>
                 {
                     e.ThrowException = false;
-                    var ie = new InvalidValueExceptionEventArgs(e.Exception?.Message ?? "", e.Exception, e.RowIndex >= 0 && e.ColumnIndex >= 0 ? d[e.ColumnIndex, e.RowIndex].EditedFormattedValue : null);
+                    var ie = new InvalidValueExceptionEventArgs(e.Exception?.Message ?? "", e.Exception, e.RowIndex >= 0 && e.ColumnIndex >= 0 ? EditedValueOf(d, e.ColumnIndex, e.RowIndex) : null);
                     InvalidValueException?.Invoke(this, ie);
                     if (ie.ExceptionMode == ExceptionMode.Default || ie.ExceptionMode == ExceptionMode.DisplayError) MessageBox.Show(ie.ErrorText, ie.WindowCaption);
                     if (ie.ExceptionMode == ExceptionMode.Ignore) { e.Cancel = false; d.CancelEdit(); }
@@ -313,7 +317,7 @@ namespace DevExpress.XtraGrid.Views.Base
                     DataGridViewColumn col = c.ColumnEdit is RepositoryItemCheckEdit ? new DataGridViewCheckBoxColumn()
                         : c.ColumnEdit is RepositoryItemPictureEdit ? new DataGridViewImageColumn { ImageLayout = DataGridViewImageCellLayout.Zoom }
                         : (DataGridViewColumn)new DataGridViewTextBoxColumn();
-                    if (c.UnboundType == DevExpress.Data.UnboundColumnType.Bound) col.DataPropertyName = c.FieldName; col.Name = c.Name.Length > 0 ? c.Name : c.FieldName; col.HeaderText = c.GetTextCaption();
+                    if (!IsUnbound(c)) col.DataPropertyName = c.FieldName; col.Name = c.Name.Length > 0 ? c.Name : c.FieldName; col.HeaderText = c.GetTextCaption();
                     col.Width = Math.Max(2, c.Width); col.Tag = c; col.SortMode = c.OptionsColumn.AllowSort ? DataGridViewColumnSortMode.Automatic : DataGridViewColumnSortMode.NotSortable;
                     col.ReadOnly = !c.OptionsColumn.AllowEdit || c.OptionsColumn.ReadOnly;
                     col.Visible = true;
@@ -429,7 +433,7 @@ namespace DevExpress.XtraGrid.Views.Base
             var row = GetRow(h); if (row == null) return null;
             var uc = Columns[fieldName];
             // A field of the data source wins over an unbound column of the same name.
-            if (uc != null && uc.UnboundType != DevExpress.Data.UnboundColumnType.Bound && !(row is DataRowView rv && rv.Row.Table.Columns.Contains(fieldName))) return UnboundValue(h, uc);
+            if (uc != null && IsUnbound(uc)) return UnboundValue(h, uc);
             if (row is DataRowView drv) return drv.Row.Table.Columns.Contains(fieldName) ? drv[fieldName] : null;
             var p = TypeDescriptor.GetProperties(row).Find(fieldName, true); return p?.GetValue(row);
         }
@@ -443,6 +447,7 @@ namespace DevExpress.XtraGrid.Views.Base
             if (row is DataRowView drv) { drv.Row[fieldName] = value ?? DBNull.Value; }
             else TypeDescriptor.GetProperties(row).Find(fieldName, true)?.SetValue(row, value);
             Dgv.InvalidateRow(h);
+            RefreshEditor(h, fieldName);
             CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(h, Columns[fieldName], value));
         }
         public object GetFocusedRowCellValue(GridColumn c) => GetRowCellValue(FocusedRowHandle, c);
@@ -516,8 +521,10 @@ namespace DevExpress.XtraGrid.Views.Base
         public void ShowEditor() { var d = Dgv; if (d?.CurrentCell != null && !d.CurrentCell.ReadOnly) d.BeginEdit(true); }
         public void ShowEditorByKey(KeyEventArgs e) => ShowEditor();
         public void HideEditor() => Dgv?.CancelEdit();
-        public void CloseEditor() { var d = Dgv; if (d != null && d.IsCurrentCellInEditMode) d.EndEdit(); }
-        public bool PostEditor() { var d = Dgv; if (d == null) return true; if (d.IsCurrentCellInEditMode) return d.EndEdit(); return true; }
+        // An editor whose value was not changed since it opened posts nothing: it is hidden (the DataGridView
+        // would write its text back over a value set meanwhile).
+        public void CloseEditor() { var d = Dgv; if (d != null && d.IsCurrentCellInEditMode) { if (EditingValueModified) d.EndEdit(); else d.CancelEdit(); } }
+        public bool PostEditor() { var d = Dgv; if (d == null) return true; if (d.IsCurrentCellInEditMode && EditingValueModified) return d.EndEdit(); return true; }
         public bool UpdateCurrentRow()
         {
             PostEditor();
@@ -531,7 +538,30 @@ namespace DevExpress.XtraGrid.Views.Base
             get => Dgv?.EditingControl is TextBox t ? (object)t.Text : Dgv?.CurrentCell?.EditedFormattedValue;
             set { if (Dgv?.EditingControl is TextBox t) t.Text = Convert.ToString(value); else if (Dgv?.CurrentCell != null) Dgv.CurrentCell.Value = value; }
         }
-        public bool EditingValueModified => Dgv?.IsCurrentCellDirty ?? false;
+        public bool EditingValueModified
+        {
+            get
+            {
+                var d = Dgv; if (d == null || !d.IsCurrentCellInEditMode) return false;
+                return d.EditingControl == null ? d.IsCurrentCellDirty : d.EditingControl.Text != editorStartText;
+            }
+        }
+        string editorStartText;
+
+        /// <summary>A value set in code on the cell being edited shows in its (unchanged) editor.</summary>
+        void RefreshEditor(int h, string fieldName)
+        {
+            var d = Dgv; var cell = d.CurrentCell;
+            if (cell == null || cell.RowIndex != h || !d.IsCurrentCellInEditMode || d.EditingControl == null || EditingValueModified) return;
+            if (!(d.Columns[cell.ColumnIndex].Tag is GridColumn c) || c.FieldName != fieldName) return;
+            d.EditingControl.Text = Convert.ToString(cell.FormattedValue);
+            editorStartText = d.EditingControl.Text;
+        }
+
+        static object EditedValueOf(DataGridView d, int column, int row)
+        {
+            try { return d[column, row].EditedFormattedValue; } catch (NullReferenceException) { return d[column, row].Value; }
+        }
 
         public void DeleteRow(int h)
         {
@@ -617,7 +647,7 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             if (e.RowIndex < 0 || e.ColumnIndex < 0) return;
             var c = ColumnOf(Dgv.Columns[e.ColumnIndex]); if (c == null) return;
-            if (c.UnboundType != DevExpress.Data.UnboundColumnType.Bound) e.Value = UnboundValue(e.RowIndex, c);
+            if (IsUnbound(c)) e.Value = UnboundValue(e.RowIndex, c);
             if (!(Dgv.Columns[e.ColumnIndex] is DataGridViewCheckBoxColumn) && !(Dgv.Columns[e.ColumnIndex] is DataGridViewImageColumn))
             {
                 e.Value = DisplayTextOf(c, e.Value, e.RowIndex); e.FormattingApplied = true;

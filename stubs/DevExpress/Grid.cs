@@ -47,6 +47,12 @@ namespace DevExpress.XtraGrid
         }
 
         public DataGridView InnerGrid => dgv;
+
+        // Mono raises Enter again each time a cell editor opens or closes inside the grid; focus entering
+        // the grid is one Enter until it leaves.
+        bool entered;
+        protected override void OnEnter(EventArgs e) { if (entered) return; entered = true; base.OnEnter(e); }
+        protected override void OnLeave(EventArgs e) { entered = false; base.OnLeave(e); }
         public event KeyEventHandler ProcessGridKey;
         internal void RaiseProcessGridKey(KeyEventArgs e) => ProcessGridKey?.Invoke(this, e);
         public ViewRepositoryCollection ViewCollection { get; }

@@ -158,6 +158,7 @@ namespace SqlServerStandIn
             // an error stops the batch before the SET FMTONLY OFF that FillSchema puts at its end: without
             // this, every later statement of the connection would be passed over
             if (outs.Any(o => o.Error != null)) ResetOptions();
+            if (Trace) foreach (var o in outs) if (o.Error != null) server.Log("error> " + o.Error.Message);
             return outs;
         }
 

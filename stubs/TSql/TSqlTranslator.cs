@@ -274,6 +274,7 @@ namespace TSql
             RewriteTop(t);
             first = Next(t, -1);
             if (t[first].Is("SELECT")) SelectInto(t, first);
+            if (t[first].Is("INSERT")) InsertSelect(t, first);
             if (t[first].Is("DELETE")) { DeleteTop(t, first); DeleteFrom(t, first); }
             else if (t[first].Is("UPDATE")) UpdateFrom(t, first);
 
@@ -997,6 +998,23 @@ namespace TSql
             foreach (var w in new[] { "ON", "JOIN", "INNER", "LEFT", "RIGHT", "OUTER", "CROSS", "FULL", "WHERE", "GROUP", "ORDER", "SET", "UNION" })
                 if (x.Is(w)) return true;
             return false;
+        }
+
+        /// <summary>INSERT INTO t [(...)] (SELECT ...) -> INSERT INTO t [(...)] SELECT ...: SQLite takes no parentheses round the SELECT.</summary>
+        static void InsertSelect(List<TSqlToken> t, int ins)
+        {
+            int k = Next(t, ins);
+            if (k < 0 || !t[k].Is("INTO")) return;
+            k = Next(t, k);
+            while (k >= 0 && t[k].IsWordOrQuoted && Next(t, k) >= 0 && t[Next(t, k)].Is(".")) k = Next(t, Next(t, k));
+            if (k < 0 || !t[k].IsWordOrQuoted) return;
+            int open = Next(t, k);
+            if (open >= 0 && t[open].Is("(") && !(Next(t, open) >= 0 && t[Next(t, open)].Is("SELECT"))) open = Next(t, Close(t, open));
+            if (open < 0 || !t[open].Is("(") || Next(t, open) < 0 || !t[Next(t, open)].Is("SELECT")) return;
+            int close = Close(t, open);
+            if (close >= t.Count || Next(t, close) >= 0) return;
+            t[close] = new TSqlToken(TSqlTokenKind.Space, " ");
+            t[open] = new TSqlToken(TSqlTokenKind.Space, " ");
         }
 
         /// <summary>DELETE TOP (n) [FROM] t [WHERE w] -> DELETE FROM t WHERE rowid IN (SELECT rowid FROM t [WHERE w] LIMIT n).</summary>

@@ -19,11 +19,16 @@ Public Class ServidorCentral
     Private oProceso As Process
 
     Public Sub New()
+        Me.New(BaseDePrueba.BuscarEsquema())
+    End Sub
+
+    ''' <summary>The central database made from the T-SQL script sScript.</summary>
+    Protected Sub New(ByVal sScript As String)
         Dim sExe As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(ServidorCentral).Assembly.CodeBase).LocalPath), "SqlServer.exe")
         Dim oAzar As New Random()
         For iIntento As Integer = 1 To 10
             Direccion = "127.0." & oAzar.Next(1, 250) & "." & oAzar.Next(2, 250)
-            Dim psi As New ProcessStartInfo("mono", """" & sExe & """ " & Direccion & ":1433 """ & Carpeta & """ " & Usuario & " " & Clave & " " & Base & " """ & BaseDePrueba.BuscarEsquema() & """")
+            Dim psi As New ProcessStartInfo("mono", """" & sExe & """ " & Direccion & ":1433 """ & Carpeta & """ " & Usuario & " " & Clave & " " & Base & " """ & sScript & """")
             psi.UseShellExecute = False
             psi.RedirectStandardOutput = True
             oProceso = Process.Start(psi)

@@ -16,12 +16,15 @@ Friend Module Pantalla
 
     ''' <summary>
     ''' Runs the action. Each window of the program that comes up is handed once to oTrabajo, then
-    ''' closed if still open. Message boxes are answered with eRespuesta.
+    ''' closed if still open. Message boxes are answered with eRespuesta. The action runs on oVentas when
+    ''' given (a sales screen the action loads a sale into), else on a bare one.
     ''' </summary>
-    Public Sub Accion(ByVal sAccion As String, ByVal oTrabajo As Action(Of Form), Optional ByVal eRespuesta As DialogResult = DialogResult.Yes)
+    Public Sub Accion(ByVal sAccion As String, ByVal oTrabajo As Action(Of Form), Optional ByVal eRespuesta As DialogResult = DialogResult.Yes, Optional ByVal oVentas As frmVentas = Nothing)
         Avisos.Clear()
-        Dim oVentas As frmVentas = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmVentas)), frmVentas)
-        GC.SuppressFinalize(oVentas)
+        If oVentas Is Nothing Then
+            oVentas = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmVentas)), frmVentas)
+            GC.SuppressFinalize(oVentas)
+        End If
         GetType(frmVentas).GetField("sPermisosVendedor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oVentas, ";")
         Dim lstVistas As New List(Of Form)
         Dim oError As Exception = Nothing
@@ -321,6 +324,137 @@ Public Class CajaTests
         Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE FormaDePago='TA'")))
         Dim strImpreso As String = IO.File.ReadAllText(IO.Path.Combine(strCarpeta, "TICKET.txt"))
         Assert.Contains("100,00", strImpreso)
+    End Sub
+
+    ''' <summary>Peripheral 1 of the till: the OPOS printer TICKET.</summary>
+    Private Const strImpresora As String = "INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES (1, 1, 1, 'Impresora', 'I', 'O', 'TICKET', 1, 1, 1)"
+
+    ''' <summary>
+    ''' Runs oPrueba with the OPOS printer TICKET on this machine (stand-in: it appends what it prints to
+    ''' TICKET.txt beside the program) and returns what was printed.
+    ''' </summary>
+    Private Function Impreso(ByVal oPrueba As Action) As String
+        Dim strCarpeta As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim strDispositivos As String = IO.Path.Combine(strCarpeta, "PosDevices.xml")
+        Dim strDispositivosAntes As String = If(IO.File.Exists(strDispositivos), IO.File.ReadAllText(strDispositivos), Nothing)
+        Try
+            IO.File.WriteAllText(strDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /></PosDevices>")
+            IO.File.WriteAllText(IO.Path.Combine(strCarpeta, "TICKET.txt"), "")
+            DispositivosOPOS.oDispositivos = Nothing
+            DispositivosOPOS.Printers.Clear()
+            DispositivosOPOS.sNombresDispositivosCargados = ""
+            oPrueba()
+        Finally
+            If strDispositivosAntes Is Nothing Then IO.File.Delete(strDispositivos) Else IO.File.WriteAllText(strDispositivos, strDispositivosAntes)
+        End Try
+        Return IO.File.ReadAllText(IO.Path.Combine(strCarpeta, "TICKET.txt"))
+    End Function
+
+    ''' <summary>The till's payment methods as read at start, now that the test's rows are in.</summary>
+    Private Sub FormasDePago()
+        Parametros.FormasDePago.Configuracion.Instancia = 0
+        Dim oFormasDePago As New Parametros.FormasDePago.Configuracion()
+        Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EF"
+    End Sub
+
+    ''' <summary>Taps the form's concept button, the amount on its keypad, then Aceptar.</summary>
+    Private Sub Movimiento(ByVal f As Form, ByVal ParamArray aTeclas() As String)
+        CType(CType(Campo(f, "BarraMovimientoFondos1"), Control).Controls("btnArticulo0"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+        For Each strTecla As String In aTeclas
+            CType(CType(Campo(f, "TecladoCobros1"), Control).Controls("pnb" & strTecla), DevExpress.XtraEditors.SimpleButton).PerformClick()
+        Next
+        CType(Campo(f, "BtAceptar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub UnaSalidaDeFondosTecleadaSeGrabaYSeImprime()
+        oBase.Ejecutar("INSERT INTO ConceptosCuentas (IdConcepto, Descripcion, Cobros, Pagos, Asiento) VALUES ('RB', 'Retirada al banco', 0, 0, 6)")
+        FormasDePago()
+        Dim strImpreso As String = Impreso(Sub()
+                                               oBase.Ejecutar(strImpresora)
+                                               Parametros.Impresion.SalidaDeFondos.blnImprimir = True
+                                               Parametros.Impresion.SalidaDeFondos.intNumeroDePeriferico = 1
+                                               Parametros.Impresion.SalidaDeFondos.intNumeroDeCopias = 1
+                                               Aplicacion.CargarPerifericos()
+                                               Try
+                                                   Accion("CajaSalidaDeFondos", Sub(f) If TypeOf f Is frmMovimientoDeFondos Then Movimiento(f, "5", "0"))
+                                               Finally
+                                                   Parametros.Impresion.SalidaDeFondos.blnImprimir = False
+                                               End Try
+                                           End Sub)
+        Assert.Empty(Avisos)
+        ' 50 out of the cash, pending for the next count.
+        Assert.Equal(50.0, CDbl(Valor("SELECT Importe FROM DiarioCaja WHERE CobroOPago='P' AND FormaDePago='EF' AND ConceptoId='RB' AND Situacion='P'")))
+        Assert.Equal(1L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja")))
+        Assert.Contains("Retirada al banco", strImpreso)
+        Assert.Contains("50,00", strImpreso)
+    End Sub
+
+    <Fact>
+    Public Sub UnCobroQuedaACuentaDelClienteYSeImprime()
+        oBase.Ejecutar("DELETE FROM MovimientosCliente")
+        oBase.Ejecutar("DELETE FROM Recibos")
+        oBase.Ejecutar("INSERT INTO ConceptosCuentas (IdConcepto, Descripcion, Cobros, Pagos, Asiento) VALUES ('EC', 'Entrega a cuenta', 1, 0, 0)")
+        FormasDePago()
+        Dim strImpreso As String = Impreso(Sub()
+                                               oBase.Ejecutar(strImpresora)
+                                               Parametros.Impresion.Cobros.blnImprimir = True
+                                               Parametros.Impresion.Cobros.intNumeroDePeriferico = 1
+                                               Parametros.Impresion.Cobros.intNumeroDeCopias = 1
+                                               Aplicacion.CargarPerifericos()
+                                               Try
+                                                   Accion("CajaCobros", Sub(f) If TypeOf f Is frmMovimientoDeFondos Then Movimiento(f, "2", "0"))
+                                               Finally
+                                                   Parametros.Impresion.Cobros.blnImprimir = False
+                                               End Try
+                                           End Sub)
+        Assert.Empty(Avisos)
+        ' 20 into the cash; with no receipt chosen, the customer is left 20 on account (an advance).
+        Assert.Equal(20.0, CDbl(Valor("SELECT Importe FROM DiarioCaja WHERE CobroOPago='C' AND FormaDePago='EF' AND ConceptoId='EC'")))
+        Assert.Equal(20.0, CDbl(Valor("SELECT Importe FROM MovimientosCliente WHERE DH='H'")))
+        Assert.Equal(-20.0, CDbl(Valor("SELECT Importe FROM Recibos WHERE Situacion='AN'")))
+        Assert.Contains("Entrega a cuenta", strImpreso)
+        Assert.Contains("20,00", strImpreso)
+    End Sub
+
+    <Fact>
+    Public Sub ElDiarioListaElTicketDelDiaYLoRecuperaEnLaVenta()
+        ' The day's ticket: Pan and Leche collected in cash, printed (its text goes to the control tape).
+        Dim lstAvisos As List(Of String) = Nothing
+        Impreso(Sub()
+                    Cobro.PrepararCaja(oBase, strImpresora, "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'NumeroDePeriferico', '1')")
+                    Cobro.Cobrar(Sub(f)
+                                     Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                                     Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                 End Sub, lstAvisos)
+                End Sub)
+        Dim oVentas As New frmVentas
+        For Each strPaso As String In New String() {"PreparaGrid", "PreparaLayout"}
+            Llamar(oVentas, strPaso)
+        Next
+        Dim dCobrado As Double
+        Try
+            Accion("CajaConsultaDiarioDeCaja", Sub(f)
+                                                   If TypeOf f Is frmConsultaDiarioDeCaja Then
+                                                       ' The detail of the day, the ticket's row, then the ticket itself.
+                                                       ' It loads on activation (Xvfb has no window manager to activate it).
+                                                       Llamar(f, "OnActivated", EventArgs.Empty)
+                                                       CType(Campo(f, "BtDetalle"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                       Dim oVista = Campo(f, "GridViewDetalle")
+                                                       oVista.FocusedRowHandle = oVista.LocateByValue(0, "Ticket", 1)
+                                                       dCobrado = oVista.GetFocusedRowCellValue("ImporteCobro")
+                                                       CType(Campo(f, "BtTicket"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                   ElseIf TypeOf f Is VisorTicket Then
+                                                       CType(Campo(f, "pnbRecuperar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                   End If
+                                               End Sub, oVentas:=oVentas)
+        Finally
+            oVentas.Dispose()
+        End Try
+        Assert.Empty(Avisos)
+        Assert.Equal(3.75, dCobrado, 2)
+        ' The ticket's lines are the sale's again.
+        Assert.Equal(New String() {"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).ToArray())
     End Sub
 
 End Class

@@ -1,4 +1,6 @@
+Imports System.Collections.Generic
 Imports System.Data
+Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports CynoRex.TPV.Net
@@ -8,7 +10,9 @@ Imports Xunit
 ''' The till's customers on its database (Compact mode), through the customer window's own code:
 ''' a new customer typed on the card is saved; one found by the search is edited; a customer's
 ''' points pay part of a sale (frmPuntos); an SMS to a customer goes out through the SMS gateway
-''' (its stand-in, stubs/SmsGateway).
+''' (its stand-in, stubs/SmsGateway); the CRM survey after a sale (frmCrm); a customer's receipts
+''' (frmSeleccionRecibos); the tariff chosen for a customer (frmSeleccionTarifas); the customer's
+''' last purchases (frmUltimasCompras).
 ''' </summary>
 Public Class ClientesTests
     Implements IClassFixture(Of BaseDePrueba), IDisposable
@@ -189,6 +193,217 @@ Public Class ClientesTests
         End Try
         Dim aSMS() As String = IO.File.ReadAllText(sBuzon).TrimEnd().Split(ControlChars.Tab)
         Assert.Equal({"TPV", "+34612345678", "Su encargo está listo"}, {aSMS(1), aSMS(2), aSMS(4)})
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action on a sales screen built as Cobro.Accion builds it; each window of a type in
+    ''' oPasos gets the cashier's step once it is up, any other window is closed and noted.
+    ''' </summary>
+    Private Shared Function EnLaVenta(ByVal strAccion As String, ByVal oPasos As Dictionary(Of Type, Action(Of Form))) As List(Of String)
+        Dim lstAvisos As New List(Of String)
+        Dim lstAtendidas As New List(Of Form)
+        Using oVentas As New frmVentas
+            For Each strPaso As String In New String() {"PreparaGrid", "PreparaLayout"}
+                GetType(frmVentas).GetMethod(strPaso, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oVentas, Nothing)
+            Next
+            ' A timer does not tick again while a window its tick opened is up: a second one works the windows opened from there.
+            Using oTemporizador As New Timer With {.Interval = 300}, oTemporizador2 As New Timer With {.Interval = 400}
+                Dim oTick As EventHandler = Sub()
+                                                   For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                                       If f Is oVentas OrElse lstAtendidas.Contains(f) Then Continue For
+                                                       If oPasos.ContainsKey(f.GetType()) Then
+                                                           lstAtendidas.Add(f)
+                                                           oPasos(f.GetType())(f)
+                                                       Else
+                                                           lstAvisos.Add(f.GetType().Name & ": " & f.Text & " " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)))
+                                                           f.Close()
+                                                       End If
+                                                   Next
+                                               End Sub
+                AddHandler oTemporizador.Tick, oTick
+                AddHandler oTemporizador2.Tick, oTick
+                oTemporizador.Start()
+                oTemporizador2.Start()
+                GetType(frmVentas).GetMethod("ProcesaAccion", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oVentas, New Object() {strAccion, Nothing})
+                oTemporizador.Stop()
+                oTemporizador2.Stop()
+            End Using
+        End Using
+        For Each t As Type In oPasos.Keys
+            If Not lstAtendidas.Exists(Function(f) f.GetType() Is t) Then lstAvisos.Add(t.Name & " did not come up")
+        Next
+        Return lstAvisos
+    End Function
+
+    ''' <summary>
+    ''' With the CRM on in the till, the survey comes up after a sale is collected: the cashier
+    ''' ticks one of the answers and accepts; TpvCrmEstadistica holds it with the ticket and its total.
+    ''' </summary>
+    <Fact>
+    Public Sub LaEncuestaCRMTrasElCobroQuedaGuardada()
+        Cobro.PrepararCaja(oBase)
+        oBase.Ejecutar("DELETE FROM TpvCrm")
+        oBase.Ejecutar("DELETE FROM TpvCrmEstadistica")
+        For Each sRespuesta As String In New String() {"Radio", "Prensa"}
+            oBase.Ejecutar("INSERT INTO TpvCrm (Pregunta, Respuesta, TipoRespuesta, Desactivado) VALUES ('¿Cómo nos conoció?', '" & sRespuesta & "', '1', 0)")
+        Next
+        ' The CRM shown at the till (General/Configuracion ActivarCrm, MostrarCrmEn); off again after.
+        Parametros.General.Configuracion.blnActivarCrm = True
+        Parametros.General.Configuracion.intMostrarCrmEn = Constantes.CrmVisible.TPV
+        Dim lstAvisos As List(Of String)
+        Try
+            lstAvisos = EnLaVenta("OcultoCobrar", New Dictionary(Of Type, Action(Of Form)) From {
+                {GetType(frmCobrar), Sub(f)
+                                         Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                     End Sub},
+                {GetType(frmCrm), Sub(f)
+                                      CType(f.Controls.Cast(Of Control).First(Function(c) c.Text = "Prensa"), DevExpress.XtraEditors.CheckEdit).Checked = True
+                                      Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                  End Sub}})
+        Finally
+            Parametros.General.Configuracion.blnActivarCrm = False
+        End Try
+        Assert.True(lstAvisos.Count = 0, String.Join(" | ", lstAvisos))
+        Dim dttEncuesta As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM TpvCrmEstadistica", False, True)
+        Assert.Equal(1, dttEncuesta.Rows.Count)
+        Assert.Equal({"¿Cómo nos conoció?", "Prensa"}, {dttEncuesta.Rows(0)("Pregunta"), dttEncuesta.Rows(0)("Respuesta")})
+        Assert.Equal(1, CInt(dttEncuesta.Rows(0)("NumeroDocumento")))
+        Assert.Equal(3.75, CDbl(dttEncuesta.Rows(0)("ImporteVenta")), 2)
+        Assert.Equal(Date.Today, CDate(dttEncuesta.Rows(0)("Fecha")).Date)
+    End Sub
+
+    ''' <summary>
+    ''' Customers (action ArchivoClientes): a customer allowed to change tariffs is picked, the
+    ''' tariff window offers the tariffs in force (not one that has ended) on the customer's own,
+    ''' the cashier picks the wholesale one: the sale's lines take its prices.
+    ''' </summary>
+    <Fact>
+    Public Sub LaTarifaElegidaParaElClienteCambiaLosPrecios()
+        Cobro.PrepararCaja(oBase)
+        oBase.Ejecutar("INSERT INTO TiposDeTarifa (Tarifa, Comentario, IvaIncluido, Divisa, AplicarPromocion, EsEspecial, Neto) VALUES ('2', 'Mayorista', 1, 'EUR', 0, 0, 0)")
+        oBase.Ejecutar("INSERT INTO TiposDeTarifa (Tarifa, Comentario, IvaIncluido, Divisa, AplicarPromocion, EsEspecial, Neto, FechaFin) VALUES ('3', 'Navidad', 1, 'EUR', 0, 0, 0, CONVERT(Datetime, '06/01/2000', 103))")
+        For Each sPrecio As String In New String() {"'A1', '2', 1.2", "'A2', '2', 2", "'A1', '3', 1"}
+            oBase.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES (" & sPrecio & ")")
+        Next
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, Tarifa, ClientesExtendidoBooleano2, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto) VALUES (15, 'Bar Sol', '1', 1, 1, 0, 0, 0, 0)")
+        Aplicacion.CargaClientesEnTablaAplicacion()
+        Dim lstTarifas As New List(Of String)
+        Parametros.Especiales.Clientes.blnPermitirCambiarTarifas = True
+        Dim lstAvisos As List(Of String)
+        Try
+            lstAvisos = EnLaVenta("ArchivoClientes", New Dictionary(Of Type, Action(Of Form)) From {
+                {GetType(frmSeleccionClientes), Sub(f)
+                                                    Dim oVista As Object = DocumentosTests.Campo(f, "GridView")
+                                                    For i As Integer = 0 To oVista.DataRowCount - 1
+                                                        If CInt(oVista.GetRowCellValue(i, "CodigoDeCliente")) = 15 Then oVista.FocusedRowHandle = i
+                                                    Next
+                                                    DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar)
+                                                End Sub},
+                {GetType(frmSeleccionTarifas), Sub(f)
+                                                   Dim oVista As Object = DocumentosTests.Campo(f, "GridView")
+                                                   For i As Integer = 0 To oVista.RowCount - 1
+                                                       lstTarifas.Add(oVista.GetRowCellValue(i, "Tarifa") & If(i = oVista.FocusedRowHandle, "*", ""))
+                                                   Next
+                                                   oVista.FocusedRowHandle = lstTarifas.IndexOf("2")
+                                                   DocumentosTests.Llamar(f, "frmSeleccionTarifas_KeyDown", f, New KeyEventArgs(Keys.Enter))
+                                               End Sub}})
+        Finally
+            Parametros.Especiales.Clientes.blnPermitirCambiarTarifas = False
+        End Try
+        Assert.True(lstAvisos.Count = 0, String.Join(" | ", lstAvisos))
+        Assert.Equal({"1*", "2"}, lstTarifas)
+        Assert.Equal(15, CInt(Venta.Cabecera.Rows(0)("CodigoDeCliente")))
+        Assert.Equal("2", Venta.Cabecera.Rows(0)("Tarifa"))
+        Assert.Equal({1.2, 2.0}, Venta.Lineas.Rows.Cast(Of DataRow).Select(Function(r) Math.Round(CDbl(r("PrecioVenta")), 2)))
+    End Sub
+
+    ''' <summary>
+    ''' A customer pays part of a sale of 3,75 with a voucher he was given (an open receipt, AN):
+    ''' the receipts key of the collect window lists his open receipts (not one already used), he
+    ''' picks it, cash pays the rest. The receipt is cancelled (CA), his account gets its debit and
+    ''' the cash journal the voucher and the cash.
+    ''' </summary>
+    <Fact>
+    Public Sub UnValeDelClientePagaParteDeLaVenta()
+        Cobro.PrepararCaja(oBase, "INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsMoneda) VALUES ('VE', 'Vale emitido', 0, 0)",
+                           "INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsMoneda) VALUES ('VR', 'Vale', 0, 0)",
+                           "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('FormasDePago', 'Configuracion', 'CodigoValeEmitido', 'VE')",
+                           "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('FormasDePago', 'Configuracion', 'CodigoValeRecibido', 'VR')")
+        oBase.Ejecutar("DELETE FROM Recibos")
+        oBase.Ejecutar("DELETE FROM MovimientosCliente")
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto, GenerarChequeRegalo) VALUES (9, 'Eva', 1, 0, 0, 0, 0, 0)")
+        For Each sRecibo As String In New String() {"101, -3, 'AN'", "102, -4, 'CO'"}
+            oBase.Ejecutar("INSERT INTO Recibos (NumeroRecibo, Importe, Situacion, CodigoDeCliente, FormaDePago, TipoDocumento, Serie, NumeroDocumento, FechaDocumento) VALUES (" & sRecibo & ", 9, 'VE', 58, 'T1', 7, CONVERT(Datetime, '01/12/2026', 103))")
+        Next
+        Aplicacion.Venta.CambioDeCliente(9, Nothing)
+        Dim lstRecibos As New List(Of String)
+        Dim lstAvisos As List(Of String)
+        Try
+            lstAvisos = EnLaVenta("OcultoCobrar", New Dictionary(Of Type, Action(Of Form)) From {
+                {GetType(frmCobrar), Sub(f)
+                                         Cobro.Pulsar(f, "BtRecibos_Click", Nothing)
+                                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                     End Sub},
+                {GetType(frmSeleccionRecibos), Sub(f)
+                                                   Dim oVista As Object = DocumentosTests.Campo(f, "GridView")
+                                                   For i As Integer = 0 To oVista.DataRowCount - 1
+                                                       lstRecibos.Add(oVista.GetRowCellValue(i, "NumeroRecibo") & ": " & oVista.GetRowCellValue(i, "Importe"))
+                                                   Next
+                                                   oVista.SetRowCellValue(0, "Seleccionar", True)
+                                                   Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                               End Sub}})
+        Finally
+            ' No vouchers for the tests that follow.
+            Parametros.FormasDePago.Configuracion.strCodigoValeEmitido = ""
+            Parametros.FormasDePago.Configuracion.strCodigoValeRecibido = ""
+        End Try
+        Assert.True(lstAvisos.Count = 0, String.Join(" | ", lstAvisos))
+        Assert.Equal({"101: 3"}, lstRecibos)
+        Assert.Equal("CA", Valor("SELECT Situacion FROM Recibos WHERE NumeroRecibo=101"))
+        Assert.Equal("CO", Valor("SELECT Situacion FROM Recibos WHERE NumeroRecibo=102"))
+        Assert.Equal(3.0, CDbl(Valor("SELECT Importe FROM MovimientosCliente WHERE CodigoCliente=9 AND DH='D'")), 2)
+        Assert.Equal(3.0, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE FormaDePago='VR'")), 2)
+        Assert.Equal(0.75, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE FormaDePago='EFECTIVO'")), 2)
+    End Sub
+
+    ''' <summary>
+    ''' A sale of Pan and Leche collected for a customer; then, on his card in the customer window
+    ''' (action ArchivoClientes), Last purchases lists that ticket with its total and its lines.
+    ''' </summary>
+    <Fact>
+    Public Sub LasUltimasComprasDelClienteMuestranSuTicket()
+        Cobro.PrepararCaja(oBase)
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto, GenerarChequeRegalo) VALUES (9, 'Eva', 1, 0, 0, 0, 0, 0)")
+        Aplicacion.CargaClientesEnTablaAplicacion()
+        Aplicacion.Venta.CambioDeCliente(9, Nothing)
+        Dim lstAvisos As List(Of String) = EnLaVenta("OcultoCobrar", New Dictionary(Of Type, Action(Of Form)) From {
+            {GetType(frmCobrar), Sub(f)
+                                     Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                                     Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                 End Sub}})
+        Dim lstCompras As New List(Of String)
+        lstAvisos.AddRange(EnLaVenta("ArchivoClientes", New Dictionary(Of Type, Action(Of Form)) From {
+            {GetType(frmSeleccionClientes), Sub(f)
+                                                Dim oVista As Object = DocumentosTests.Campo(f, "GridView")
+                                                For i As Integer = 0 To oVista.DataRowCount - 1
+                                                    If CInt(oVista.GetRowCellValue(i, "CodigoDeCliente")) = 9 Then oVista.FocusedRowHandle = i
+                                                Next
+                                                DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyFicha)
+                                                Cobro.Pulsar(f, "BtUltimasCompras_Click", Nothing)
+                                                DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keySalir)
+                                            End Sub},
+            {GetType(frmUltimasCompras), Sub(f)
+                                             For Each oCompra As DataRowView In CType(DocumentosTests.Campo(f, "GridCompras").DataSource, DataView)
+                                                 lstCompras.Add(oCompra("Numero") & " " & oCompra("Importe"))
+                                                 For Each oLinea As DataRow In oCompra.Row.GetChildRows("Detalles")
+                                                     lstCompras.Add(oLinea("Articulo") & " " & oLinea("Importe"))
+                                                 Next
+                                             Next
+                                             Cobro.Pulsar(f, "BtSalir_Click1", Nothing)
+                                         End Sub}}))
+        Assert.True(lstAvisos.Count = 0, String.Join(" | ", lstAvisos))
+        Assert.Equal({"1 3,75", "A1 1,5", "A2 2,25"}, lstCompras)
     End Sub
 
 End Class

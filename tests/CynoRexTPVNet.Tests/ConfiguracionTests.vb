@@ -41,6 +41,19 @@ Public Class ConfiguracionTests
         oForm.GetType().GetMethod(sMetodo, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(oForm, aArgs)
     End Sub
 
+    ''' <summary>Runs strSQL on the till's database with its values as @p0, @p1, ...</summary>
+    Private Sub Ejecutar(ByVal strSQL As String, ByVal ParamArray aValores() As Object)
+        Using oCnn As New System.Data.SqlServerCe.SqlCeConnection("Data Source=" & oBase.Fichero)
+            oCnn.Open()
+            Using oCmd As New System.Data.SqlServerCe.SqlCeCommand(strSQL, oCnn)
+                For i As Integer = 0 To aValores.Length - 1
+                    oCmd.Parameters.AddWithValue("@p" & i, aValores(i))
+                Next
+                oCmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UnCambioEnModoDisenoSeGuardaEnLasTablasAlternativasDeLaCaja()
         oBase.Ejecutar("DELETE FROM TpvSectores")
@@ -122,6 +135,110 @@ Public Class ConfiguracionTests
         Dim iTabla As Integer = Array.IndexOf(aLineas, "[Etiquetas]")
         Dim aEtiquetas = aLineas.Skip(iTabla + 2).TakeWhile(Function(s) s <> "").Select(Function(s) String.Join(" ", s.Split(ControlChars.Tab).Take(5))).ToArray()
         Assert.Equal(New String() {"1 A1 Pan  1.5", "2 A2 Leche  2.25"}, aEtiquetas)
+    End Sub
+
+    <Fact>
+    Public Sub LasPromocionesDestacadasSeMuestranConSusArticulos()
+        oBase.Ejecutar("DELETE FROM Promociones")
+        oBase.Ejecutar("DELETE FROM PromocionesEscalado")
+        Ejecutar("INSERT INTO Promociones (CodigoPromocion, Activa, Finalizada, DestacarEnTpv, Comentario) VALUES (@p0, 1, 0, 1, @p1)", "P1", "Pan del día")
+        Ejecutar("INSERT INTO PromocionesEscalado (CodigoPromocion, CodigoDeArticulo, DesdeCantidad, PorDto, PrecioNeto) VALUES (@p0, @p1, 2, 0, 1.2)", "P1", "A1")
+        Ejecutar("UPDATE Articulos SET EnOferta=1, CodigoPromocion=@p0, OcultarEnTpv=0 WHERE CodigoDeArticulo=@p1", "P1", "A1")
+        Dim aFilas()() As Object = Nothing
+        Dim sTitulo As String = ""
+        Using oTemporizador As New Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                   If TypeOf f Is frmPromocionesDestacadas Then
+                                                       aFilas = CType(CType(Miembro(f, "GridPrincipal"), DevExpress.XtraGrid.GridControl).DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) New Object() {r("CodigoDeArticulo"), r("Descripcion"), CDbl(r("Precio")), CInt(r("Cantidad")), r("Oferta")}).ToArray()
+                                                       sTitulo = CType(Miembro(f, "lbPromocion"), Control).Text
+                                                   End If
+                                                   f.Close()
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            Helpers.DAL.Rutinas.ComprobarPromocionesDestacadas()
+        End Using
+        Assert.Equal(New Object() {"A1", "Pan", 1.5, 2, "1,2 €"}, aFilas.Single())
+        Assert.EndsWith(":" & vbCrLf & "PAN DEL DÍA", sTitulo)
+    End Sub
+
+    <Fact>
+    Public Sub AlSalirLaVentaQuedaAparcadaYSeApuntaElCierre()
+        oBase.Ejecutar("UPDATE Cajas SET RegistrarActividad=1")
+        Aplicacion.CargarDatosTienda()
+        Aplicacion.strDirectorioActividad = Path.Combine(oBase.Carpeta, "Actividad.log")
+        If File.Exists(Aplicacion.strDirectorioActividad) Then File.Delete(Aplicacion.strDirectorioActividad)
+        Aplicacion.Venta.InsertaLinea("A1")
+        ' With the uncontrolled close the program ends through Application.Exit rather than End,
+        ' so the test host lives on past the point where the till would end.
+        Parametros.General.Configuracion.blnCierreNOControlado = True
+        Dim oVentas As New frmVentas
+        Try
+            oVentas.GetType().GetField("sPermisosVendedor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oVentas, ";")
+            Dim h As IntPtr = oVentas.Handle
+            Llamar(oVentas, "ProcesaAccion", "ArchivoSalir", Nothing)
+            Application.DoEvents()
+        Finally
+            Parametros.General.Configuracion.blnCierreNOControlado = False
+            oVentas.Dispose()
+        End Try
+        Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Mesa=0", True)))
+        Dim aActividad() As String = File.ReadAllLines(Aplicacion.strDirectorioActividad)
+        Assert.EndsWith("Cierre del TPV", aActividad.Last())
+    End Sub
+
+End Class
+
+''' <summary>
+''' The INI dialog (frmUsuarioIni) of a Compact till: it lists the shops and tills of the central through
+''' the cloud copy of the central web service, and the chosen ones go into the till's INI.
+''' </summary>
+Public Class ConfiguracionIniTests
+    Implements IClassFixture(Of BaseDePrueba), IClassFixture(Of Central), IDisposable
+
+    Private ReadOnly oBase As BaseDePrueba
+    Private ReadOnly sUrlCloud As String = Aplicacion.strCloudUrlWS
+    Private ReadOnly sServidor As String = ConnectionParams.Server
+
+    Public Sub New(ByVal oBase As BaseDePrueba, ByVal oCentral As Central)
+        Me.oBase = oBase
+        Tienda.Preparar(oBase)
+        Aplicacion.strCloudUrlWS = oCentral.Url
+        Aplicacion.CrearServiciosWeb()
+        Aplicacion.iOfficeClienteID = 0
+        oCentral.Ejecutar("DELETE FROM Tiendas")
+        oCentral.Ejecutar("DELETE FROM Cajas")
+        oCentral.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, Nombre) VALUES (1, 'Centro')")
+        oCentral.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, Nombre) VALUES (2, 'Playa')")
+        oCentral.Ejecutar("INSERT INTO Cajas (NumeroDeTienda, NumeroDeCaja, NombreCaja) VALUES (1, 1, 'Caja 1')")
+        oCentral.Ejecutar("INSERT INTO Cajas (NumeroDeTienda, NumeroDeCaja, NombreCaja) VALUES (2, 3, 'Terraza')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Aplicacion.strCloudUrlWS = sUrlCloud
+        ConnectionParams.Server = sServidor
+        Aplicacion.CrearServiciosWeb()
+        Aplicacion.oIniIO = Nothing
+    End Sub
+
+    <Fact>
+    Public Sub ElDialogoIniGuardaLaTiendaYLaCajaElegidasEnLaCentral()
+        Dim sIni As String = Path.Combine(oBase.Carpeta, "VGETpvNet.ini")
+        File.WriteAllText(sIni, "[UltimaEmpresa]" & vbCrLf & "SQLCOMPACT=S" & vbCrLf & "[Tienda]" & vbCrLf & "NumeroDeTienda=1" & vbCrLf & "[Caja]" & vbCrLf & "NumeroDeCaja=1" & vbCrLf)
+        Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(sIni)
+        ' The server the till's INI names (Servidor=127.0.0.1), as the start reads it.
+        ConnectionParams.Server = "127.0.0.1"
+        Dim aListas As String() = Nothing
+        Pantalla.Accion("UtilidadesConfigurarINI", Sub(f)
+                                                        Dim cbTienda As DevExpress.XtraEditors.ComboBoxEdit = f.Controls.Find("cbTienda", True)(0)
+                                                        cbTienda.SelectedIndex = 1
+                                                        Dim cbCaja As DevExpress.XtraEditors.ComboBoxEdit = f.Controls.Find("cbCaja", True)(0)
+                                                        aListas = New String() {String.Join(";", CType(f.Controls.Find("cbServidor", True)(0), DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Cast(Of Object)()), String.Join(";", cbTienda.Properties.Items.Cast(Of Object)()), String.Join(";", cbCaja.Properties.Items.Cast(Of Object)())}
+                                                        CType(f.Controls.Find("btAceptar", True)(0), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                    End Sub)
+        Assert.Equal(New String() {"SQL Server Compact", "1 - Centro;2 - Playa", "3 - Terraza"}, aListas)
+        Assert.Equal(New Object() {"S", 2, 3}, New Object() {Aplicacion.oIniIO.GetString("UltimaEmpresa", "SQLCOMPACT", ""), Aplicacion.oIniIO.GetInteger("Tienda", "NumeroDeTienda", 0), Aplicacion.oIniIO.GetInteger("Caja", "NumeroDeCaja", 0)})
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 Imports System.Collections.Generic
 Imports System.Data
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports CynoRex.TPV.Net
 Imports Xunit
@@ -26,6 +27,11 @@ Public Class DocumentosTests
         Next
         ' A customer with a name, the shop's document series and cash as the till's payment method.
         oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto) VALUES (7, 'Rosa', 1, 0, 0, 0, 0)")
+        ' Her flags as the back office saves them (0, not null).
+        Dim oClientes As Match = Regex.Match(IO.File.ReadAllText(oBase.Esquema), "CREATE TABLE \[Clientes\] \((.*?)\n\)", RegexOptions.Singleline)
+        For Each oColumna As Match In Regex.Matches(oClientes.Groups(1).Value, "\[(\w+)\] (bit|int|smallint|tinyint) ")
+            oBase.Ejecutar("UPDATE Clientes SET " & oColumna.Groups(1).Value & "=0 WHERE " & oColumna.Groups(1).Value & " IS NULL")
+        Next
         oBase.Ejecutar("UPDATE Tiendas SET SerieFacturas='T1'")
         oBase.Ejecutar("UPDATE SeriesDocumentos SET Empresa=1")
         oBase.Ejecutar("UPDATE Empresa SET Iva='1'")
@@ -177,6 +183,176 @@ Public Class DocumentosTests
         Assert.Equal("PP", Venta.Cabecera.Rows(0)("TipoDeDocumentoOrigen"))
         Assert.Equal({"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).OrderBy(Function(c) c).ToArray())
         Assert.Equal(3.75, Venta.ImporteTotalVenta, 2)
+    End Sub
+
+    ''' <summary>
+    ''' Rosa's sale made an order with 1,75 on account in cash (as in the first test), and a new
+    ''' empty sale after it.
+    ''' </summary>
+    Private Shared Sub EncargoDeRosa()
+        VentaDeRosa()
+        Using f As New frmPedidoDeClienteEditarCab
+            f.Pedido = ""
+            f.TotalImporte = Venta.ImporteTotalVenta
+            f.FechaEntrega = Today.AddDays(3).ToString("dd/MM/yyyy")
+            f.HoraEntrega = "10:00"
+            f.Observaciones = ""
+            f.FormaPago = "EF"
+            f.Show()
+            Application.DoEvents()
+            Llamar(f, "ComprobarValorCorrecto", 0L, "1,75")
+            ContestandoAvisos(Sub() Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar, ""), f)
+        End Using
+        Aplicacion.Venta.Vacia()
+        Aplicacion.Venta = New Venta(Mesa.Selecciona())
+    End Sub
+
+    ''' <summary>
+    ''' The order of 3,75 with 1,75 on account is chosen in the orders window and comes into the
+    ''' sale; collecting it delivers it: both lines served and closed, the order finished and its
+    ''' amount on account given back against the ticket, the receipt on account cancelled.
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoCobradoQuedaEntregado()
+        Dim lstAvisos As List(Of String) = Nothing
+        ' The ticket of an order lists each line's family.
+        oBase.Ejecutar("UPDATE Articulos SET Familia='ALI'")
+        EncargoDeRosa()
+
+        Cobro.Accion("VentasEncargosDeCliente", GetType(frmPedidoDeClienteSeleccion), Sub(f)
+                                                                                         Campo(f, "GCabecera").FocusedRowHandle = 0
+                                                                                         Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar, "")
+                                                                                     End Sub, lstAvisos)
+        Assert.Equal("PC", Venta.Cabecera.Rows(0)("TipoDeDocumentoOrigen"))
+        ' The 2,00 still owed is paid with a 5 euro note.
+        Dim oVisor As VisorVenta = Cobro.Accion("OcultoCobrar", GetType(frmCobrar), Sub(f)
+                                                                                       Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete5"))
+                                                                                       Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                                                                   End Sub, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Assert.Equal(3.0, oVisor.Cambio, 2)
+        Assert.Equal("F", Valor("SELECT Situacion FROM PedidosClientes"))
+        Assert.Equal(0.0, CDbl(Valor("SELECT EntregaACuenta FROM PedidosClientes")), 2)
+        Assert.Equal(2L, CLng(Valor("SELECT COUNT(*) FROM DetallePedidosCliente WHERE EstadoLin='F' AND CantidadServida=1 AND CantidadPteServir=0")))
+        Assert.Equal(3.75, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE ConceptoId='TK'")), 2)
+        Assert.Equal(-1.75, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE ConceptoId='DAC'")), 2)
+        Assert.Equal("CA", Valor("SELECT Situacion FROM Recibos WHERE EsACuenta=1"))
+    End Sub
+
+    ''' <summary>
+    ''' Rosa's sale of 3,75 made an invoice (VentasFacturaDeCliente on a sale not yet numbered
+    ''' collects it as an invoice, OcultoFacturarYCobrar, at its full amount in the usual payment
+    ''' method): invoice 1 of the shop's invoice series with both lines, the cash journal's FC row,
+    ''' and the invoice printed through its report on the invoice printer.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaVentaSeFacturaConLaSerieYElNumeroDeLaTienda()
+        Dim lstAvisos As List(Of String) = Nothing
+        ' The till's task keys (TpvTareas): the customer and the invoice actions each on a key.
+        oBase.Ejecutar("DELETE FROM TpvTareas")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, Tecla, DeSector) VALUES ('A1', 'ArchivoClientes', 'F5', '0')")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, Tecla, DeSector) VALUES ('A2', 'OcultoFacturarYCobrar', 'F9', '0')")
+        ' The invoice printer; the invoice's report is the shop's own (none ships; the stand-in does not read it).
+        oBase.Ejecutar("INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, Activo, NombrePeriferico, NombreWin, TipoPeriferico, TipoPuerto) VALUES (1, 1, 4, 1, 'Facturas', 'Facturas', 'I', 'W')")
+        oBase.Ejecutar("DELETE FROM TPVParametros WHERE Seccion='Factura'")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Factura', 'NumeroDePeriferico', '4')")
+        Parametros.Impresion.Factura.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
+        Aplicacion.CargarPerifericos()
+        Parametros.Impresion.Factura.strFicheroDocumento = IO.Path.Combine(oBase.Carpeta, "Factura.rpt")
+        IO.File.WriteAllText(Parametros.Impresion.Factura.strFicheroDocumento, "")
+        Parametros.Impresion.General.strDirectorioInformesImpresos = oBase.Carpeta & "/"
+        Dim sImpresora As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Facturas.txt")
+        If IO.File.Exists(sImpresora) Then IO.File.Delete(sImpresora)
+        VentaDeRosa()
+
+        Cobro.Accion("VentasFacturaDeCliente", GetType(frmCobrar), Sub(f)
+                                                                   End Sub, lstAvisos)
+        ' The one window the cashier sees: the invoice's observations (closed empty).
+        Assert.Equal(1, lstAvisos.Count)
+        Assert.StartsWith("frmPedidoReposicionTienda", lstAvisos(0))
+        Dim dttFactura As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM FacturasClientes", False, True)
+        Assert.Equal(1, dttFactura.Rows.Count)
+        Assert.Equal({"T1", "1", "7", "3,75"}, {CStr(dttFactura.Rows(0)("Serie")), CStr(dttFactura.Rows(0)("Numero")), CStr(dttFactura.Rows(0)("CodigoDeCliente")), CDbl(dttFactura.Rows(0)("Total")).ToString("0.00")})
+        Assert.Equal({"A1", "A2"}, VGSQL.ExecuteSQL2DT("SELECT CodigoDeArticulo FROM DetalleFacturaCliente WHERE Serie='T1' AND Numero=1 ORDER BY NumLinea", False, True).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+        Assert.Equal(1L, CLng(Valor("SELECT UltimaFacturaClienteAñoActual FROM SeriesDocumentos WHERE Serie='T1'")))
+        Assert.Equal(3.75, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE ConceptoId='FC' AND Ticket=1")), 2)
+        ' The printout holds the invoice's header (year, number, series) and lines.
+        Dim strImpresa As String = IO.File.ReadAllText(sImpresora)
+        Assert.Matches("(?s)\[Factura\].*\n" & Today.Year & "\t1\t\tT1\t", strImpresa)
+        Assert.Matches("\tLeche\t2.25\t", strImpresa)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action on a sales screen built as the program builds it (as Cobro.Accion). Each
+    ''' window of the program that comes up is handed once to oTrabajo, then closed if still open;
+    ''' message boxes are answered Yes. Several timers share the work,
+    ''' as a timer does not tick while a window its Tick opened is up.
+    ''' </summary>
+    Private Shared Sub EnLaVenta(ByVal sAccion As String, ByVal oTrabajo As Action(Of Form))
+        Dim lstVistas As New List(Of Form)
+        Dim oVentas As New frmVentas
+        Llamar(oVentas, "PreparaGrid")
+        Llamar(oVentas, "PreparaLayout")
+        Dim oTick As EventHandler = Sub(o, e)
+                                        For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                            ' A window is worked once its Load has ended and it is shown (Mono: shown_raised).
+                                            If f Is oVentas OrElse lstVistas.Contains(f) OrElse Not f.Visible OrElse Not CBool(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) Then Continue For
+                                            lstVistas.Add(f)
+                                            If f.GetType().Assembly Is GetType(Form).Assembly Then
+                                                f.DialogResult = DialogResult.Yes
+                                            Else
+                                                oTrabajo(f)
+                                                If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
+                                            End If
+                                        Next
+                                    End Sub
+        Dim lstTemporizadores As New List(Of Timer)
+        For i As Integer = 0 To 2
+            lstTemporizadores.Add(New Timer With {.Interval = 200 + 50 * i})
+            AddHandler lstTemporizadores(i).Tick, oTick
+            lstTemporizadores(i).Start()
+        Next
+        Try
+            Llamar(oVentas, "ProcesaAccion", sAccion, Nothing)
+        Finally
+            lstTemporizadores.ForEach(Sub(t) t.Dispose())
+            oVentas.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The order of 3,75 with 1,75 on account, delivered from the orders window with "Albarán":
+    ''' the order comes into the sale and becomes delivery note 1 of the shop's series with its two
+    ''' lines and the amount on account; the order is served and finished, a new sale follows.
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoSeEntregaConUnAlbaran()
+        oBase.Ejecutar("DELETE FROM ConceptosCuentas")
+        oBase.Ejecutar("INSERT INTO ConceptosCuentas (IdConcepto, Descripcion, Cobros, Pagos, Asiento) VALUES ('AB', 'Albaran', 1, 0, 0)")
+        ' The till has the delivery-note action (its button in the orders window shows then).
+        oBase.Ejecutar("DELETE FROM TpvTareas WHERE IdMenu='A3'")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, DeSector, VisibleEnBarraAcciones, VisibleEnMenu) VALUES ('A3', 'VentasAlbaranesDeCliente', '0', 1, 1)")
+        EncargoDeRosa()
+        EnLaVenta("VentasEncargosDeCliente", Sub(f)
+                                                                                  If TypeOf f Is frmPedidoDeClienteSeleccion Then
+                                                                                      Campo(f, "GCabecera").FocusedRowHandle = 0
+                                                                                      Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAlbaran, "")
+                                                                                  ElseIf TypeOf f Is frmMovimientoDeFondos Then
+                                                                                      ' Its concept, nothing paid now: Aceptar.
+                                                                                      CType(CType(Campo(f, "BarraMovimientoFondos1"), Control).Controls("btnArticulo0"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                                                      CType(Campo(f, "BtAceptar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                                                  End If
+                                                                              End Sub)
+        Dim dttAlbaran As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM AlbaranCliente", False, True)
+        Assert.Equal(1, dttAlbaran.Rows.Count)
+        Assert.Equal({"T1", "1", "7", "3,75", "1,75"}, {CStr(dttAlbaran.Rows(0)("Serie")), CStr(dttAlbaran.Rows(0)("Numero")), CStr(dttAlbaran.Rows(0)("CodigoDeCliente")), CDbl(dttAlbaran.Rows(0)("Total")).ToString("0.00"), CDbl(dttAlbaran.Rows(0)("EntregaACuenta")).ToString("0.00")})
+        Assert.Equal({"A1", "A2"}, VGSQL.ExecuteSQL2DT("SELECT CodigoDeArticulo FROM DetalleAlbaranCliente WHERE Serie='T1' AND Numero=1 ORDER BY NumLinea", False, True).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray())
+        Assert.Equal("F", Valor("SELECT Situacion FROM PedidosClientes"))
+        Assert.Equal(2L, CLng(Valor("SELECT COUNT(*) FROM DetallePedidosCliente WHERE EstadoLin='F' AND CantidadServida=1")))
+        ' A new, empty sale follows.
+        Assert.Equal(0, Venta.Lineas.Rows.Count)
     End Sub
 
 End Class

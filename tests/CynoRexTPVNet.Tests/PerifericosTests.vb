@@ -86,4 +86,19 @@ Public Class PerifericosTests
         Assert.Equal("1,000 2,25", String.Join(" ", strVisor(1).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)))
     End Sub
 
+    <Fact>
+    Public Sub LaTaraDeLaBalanzaNoSeCobraHastaQueSeQuita()
+        oBase.Ejecutar("UPDATE Articulos SET TratamientoPeso=1")
+        Periferico(5, "B", "X", "AVERY", "Balanza")
+        ' An empty 300 g tray on the plate is tared from the action bar, then 1,250 kg of bread go on it.
+        BalanzaDLL.BalanzaAvery.SetWeight(300)
+        Pantalla.Accion("OtrosTaraBalanza", Nothing)
+        BalanzaDLL.BalanzaAvery.SetWeight(1550)
+        Assert.Equal(1, Aplicacion.Venta.InsertaLinea("A1"))
+        ' With the tare released the tray weighs again (1,550 kg of milk).
+        Pantalla.Accion("OtrosBalanzaDestarar", Nothing)
+        Assert.Equal(1, Aplicacion.Venta.InsertaLinea("A2"))
+        Assert.Equal(New Double() {1.25, 1.55}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) Math.Round(CDbl(r("CantidadFacturada")), 3)).ToArray())
+    End Sub
+
 End Class

@@ -56,7 +56,7 @@ Public Class ProcesaAccionTests
     <InlineData("StocksExistencias", GetType(frmListadoExistencias))>
     <InlineData("ArchivoConfigurarTPV", GetType(frmConfTareas))>
     <InlineData("UtilidadesMensajeria", GetType(frmMensajes))>
-    <InlineData("OtrosImpresionMasiva", GetType(frmLocalizadorDoc))>
+    <InlineData("OtrosImpresionMasiva", GetType(frmReImpresionDoc))>
     <InlineData("AyudaAcercaDe", GetType(frmAbout))>
     Public Sub CadaGrupoAbreSuVentana(ByVal sAccion As String, ByVal tVentana As Type)
         Assert.Contains(tVentana, VentanasAbiertas(sAccion, ";"))

@@ -193,12 +193,8 @@ Namespace Helpers.DAL
             ' The counter is read fresh from the database, with NULL read as 0, then one is added
             ' and the result is cached in dttEmpresa. For example, a stored 120 gives 121.
             Parametros.General.Empresa.dttEmpresa.Rows(0)("UltimoNumeroReciboCliente") = Convert.ToInt32(VGSQL.ExecuteSQLScalar("SELECT CASE WHEN UltimoNumeroReciboCliente IS NULL THEN 0 ELSE UltimoNumeroReciboCliente END FROM Empresa WHERE NumeroDeEmpresa=" & Parametros.General.Empresa.dttEmpresa.Rows(0)("NumeroDeEmpresa"), True)) + 1
-            ' The new receipt number is saved only in web service mode with
-            ' OnlineClienteTesoreria. Otherwise Empresa keeps its old value, and the next call
-            ' reads and returns the same number again.
-            If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) = True Then
-                VGSQL.ExecuteSQL("UPDATE Empresa SET UltimoNumeroReciboCliente=" & Parametros.General.Empresa.dttEmpresa.Rows(0)("UltimoNumeroReciboCliente") & " WHERE NumeroDeEmpresa=" & Parametros.General.Empresa.dttEmpresa.Rows(0)("NumeroDeEmpresa"), False, True)
-            End If
+            ' The new receipt number is saved, so the next call returns the one after it.
+            VGSQL.ExecuteSQL("UPDATE Empresa SET UltimoNumeroReciboCliente=" & Parametros.General.Empresa.dttEmpresa.Rows(0)("UltimoNumeroReciboCliente") & " WHERE NumeroDeEmpresa=" & Parametros.General.Empresa.dttEmpresa.Rows(0)("NumeroDeEmpresa"), False, True)
 
             Return Parametros.General.Empresa.dttEmpresa.Rows(0)("UltimoNumeroReciboCliente")
 

@@ -133,10 +133,9 @@ Namespace Helpers.DAL
             drFila.Item("TotalIva") = ds.Tables("Estadistica").Compute("SUM(ImporteIva)", "")
             drFila.Item("TotalImporteConIva") = ds.Tables("Estadistica").Compute("SUM(ImporteConIva)", "")
             ' Drops the first character and everything from the character before "(" onwards. For
-            ' "xAB (y)", InStr gives 5, so Mid(…, 2, 2) yields "AB". Without a "(" the length is
-            ' -3 and Mid throws. This line is outside the Try, so the exception reaches the
-            ' caller.
-            drFila.Item("Titulo") = Mid(Aplicacion.CadenaTraducida("Accion", "VentasVentasPorArticulo", False), 2, InStr(Aplicacion.CadenaTraducida("Accion", "VentasVentasPorArticulo", False), "(") - 3)
+            ' "xAB (y)", InStr gives 5, so Mid(…, 2, 2) yields "AB". Without a "(" the rest after
+            ' the first character is kept.
+            drFila.Item("Titulo") = Mid(Aplicacion.CadenaTraducida("Accion", "VentasVentasPorArticulo", False), 2, IIf(InStr(Aplicacion.CadenaTraducida("Accion", "VentasVentasPorArticulo", False), "(") > 2, InStr(Aplicacion.CadenaTraducida("Accion", "VentasVentasPorArticulo", False), "(") - 3, Len(Aplicacion.CadenaTraducida("Accion", "VentasVentasPorArticulo", False))))
             drFila.Item("AgrupadoPorFamilia") = IIf(bAgrupadoPorFamilias, "S", "N")
             drFila.Item("IncluirImpuestos") = IIf(bIncluirImpuestos, "S", "N")
 

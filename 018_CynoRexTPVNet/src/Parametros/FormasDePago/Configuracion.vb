@@ -112,6 +112,13 @@ Namespace Parametros.FormasDePago
                 Next
                 dttFormasDePago.AcceptChanges()
 
+                ' The voucher and points codes are shown under their payment methods' names.
+                For Each oFila As Data.DataRow In VGSQL.ExecuteSQL2DT("SELECT FormaDePago, DocumentoDePago FROM FormasDePago", False, True).Rows
+                    If oFila("FormaDePago").ToString = strCodigoValeEmitido Then strDescripcionValeEmitido = oFila("DocumentoDePago").ToString
+                    If oFila("FormaDePago").ToString = strCodigoValeRecibido Then strDescripcionValeRecibido = oFila("DocumentoDePago").ToString
+                    If oFila("FormaDePago").ToString = strCodigoPuntos Then strDescripcionPuntos = oFila("DocumentoDePago").ToString
+                Next
+
             End If
         End Sub
 

@@ -1,0 +1,123 @@
+Imports System.Collections.Generic
+Imports System.IO
+Imports System.Windows.Forms
+Imports CynoRex.TPV.Net
+Imports Xunit
+
+''' <summary>
+''' Documents of past sales: the sales by item for a period (frmFiltroVentasPorArticulo), a past
+''' ticket found and printed again (frmLocalizadorDoc, frmReImpresionDoc) and the choice of a
+''' print template (frmPlantillasImpresion). The printer is the OPOS printer of TicketTests (stand-in:
+''' it appends what it prints to TICKET.txt beside the program).
+''' </summary>
+Public Class ReImpresionTests
+    Implements IClassFixture(Of BaseDePrueba), IDisposable
+
+    Private ReadOnly oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+    Private ReadOnly sSeparador As String = Aplicacion.sSeparadorDecimales
+    Private ReadOnly strCarpeta As String = AppDomain.CurrentDomain.BaseDirectory
+    Private ReadOnly strDispositivos As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PosDevices.xml")
+    Private ReadOnly strDispositivosAntes As String
+    Private ReadOnly oBase As BaseDePrueba
+
+    Public Sub New(ByVal oBase As BaseDePrueba)
+        Me.oBase = oBase
+        File.Delete(Path.Combine(oBase.Carpeta, "Cinta.txt"))
+        If File.Exists(strDispositivos) Then strDispositivosAntes = File.ReadAllText(strDispositivos)
+        File.WriteAllText(strDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /></PosDevices>")
+        File.Delete(Path.Combine(strCarpeta, "TICKET.txt"))
+        DispositivosOPOS.oDispositivos = Nothing
+        DispositivosOPOS.Printers.Clear()
+        DispositivosOPOS.sNombresDispositivosCargados = ""
+        Dim strParametro As String = "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES "
+        Dim strCodigo As String = "INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES "
+        Cobro.PrepararCaja(oBase,
+                           "INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES (1, 1, 1, 'Impresora', 'I', 'O', 'TICKET', 1, 1, 1)",
+                           strCodigo & "(1, '(#LF)', '0A', 0)",
+                           strCodigo & "(1, '(#FCUT)', NULL, 0)",
+                           strParametro & "('Impresion', 'Ticket', 'Imprimir', '1')",
+                           strParametro & "('Impresion', 'Ticket', 'NumeroDePeriferico', '1')",
+                           strParametro & "('Impresion', 'Ticket', 'NumeroDeCopias', '1')",
+                           strParametro & "('Impresion', 'Ticket', 'FicheroDocumento', 'Ticket.dti;TicketCorto.dti')",
+                           strParametro & "('Impresion', 'VentasXArticulo', 'Imprimir', '1')",
+                           strParametro & "('Impresion', 'VentasXArticulo', 'NumeroDePeriferico', '1')",
+                           strParametro & "('Impresion', 'VentasXArticulo', 'NumeroDeCopias', '1')")
+        ' The sales by item's settings read again with these rows, and its printer.
+        Parametros.Impresion.VentasPorArticulo.Instancia = 0
+        Dim oVentasPorArticulo As New Parametros.Impresion.VentasPorArticulo()
+        Aplicacion.CargarPerifericos()
+        ' A sale of Pan and Leche collected in cash: ticket 1, printed once.
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Cobrar(Sub(f)
+                         Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                     End Sub, lstAvisos)
+        Assert.Empty(lstAvisos)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.CurrentThread.CurrentCulture = oCultura
+        Aplicacion.sSeparadorDecimales = sSeparador
+        If strDispositivosAntes Is Nothing Then File.Delete(strDispositivos) Else File.WriteAllText(strDispositivos, strDispositivosAntes)
+    End Sub
+
+    Private Function Impreso() As String()
+        Return File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt"))
+    End Function
+
+    <Fact>
+    Public Sub LasVentasPorArticuloListanLasUnidadesVendidas()
+        File.Delete(Path.Combine(strCarpeta, "TICKET.txt"))
+        Pantalla.Accion("VentasVentasPorArticulo", Sub(f) Pantalla.Llamar(f, "pnbAceptar_Click", f, EventArgs.Empty))
+        Assert.Empty(Pantalla.Avisos)
+        ' Today's sales: one Pan and one Leche, and the totals.
+        Dim strListado() As String = Impreso()
+        Assert.Contains(strListado, Function(l) l.StartsWith("A1") AndAlso l.Contains("Pan") AndAlso l.EndsWith("1,00      1,50"))
+        Assert.Contains(strListado, Function(l) l.StartsWith("A2") AndAlso l.Contains("Leche") AndAlso l.EndsWith("1,00      2,25"))
+        Assert.Contains(strListado, Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("2,00      3,75"))
+    End Sub
+
+    <Fact>
+    Public Sub UnTicketPasadoSeBuscaYSeVuelveAImprimir()
+        ' The ticket's number typed in the locator, shown, and printed from the viewer.
+        Pantalla.Accion("UtilidadesImprimirDocumentos", Sub(f)
+                                                            If TypeOf f Is frmLocalizadorDoc Then
+                                                                CType(Pantalla.Campo(f, "txDoc"), Control).Text = "1"
+                                                                Pantalla.Llamar(f, "BtBuscar_Click", f, EventArgs.Empty)
+                                                                Pantalla.Llamar(f, "BtTicket_Click", f, EventArgs.Empty)
+                                                            ElseIf TypeOf f Is VisorTicket Then
+                                                                Pantalla.Llamar(f, "pnbReimprimir_Click", f, EventArgs.Empty)
+                                                            End If
+                                                        End Sub)
+        Assert.Empty(Pantalla.Avisos)
+        Assert.Equal(2, Impreso().Count(Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("3,75")))
+    End Sub
+
+    <Fact>
+    Public Sub LaImpresionMasivaVuelveAImprimirLosTicketsDelPeriodo()
+        Pantalla.Accion("OtrosImpresionMasiva", Sub(f)
+                                                    Pantalla.Llamar(f, "BtBuscar_Click", f, EventArgs.Empty)
+                                                    Pantalla.Llamar(f, "BtImprimir_Click", f, EventArgs.Empty)
+                                                End Sub)
+        Assert.Empty(Pantalla.Avisos)
+        Dim strTicket() As String = Impreso()
+        Assert.Equal(2, strTicket.Count(Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("3,75")))
+        Assert.Equal(2, strTicket.Count(Function(l) l.StartsWith("Pan") AndAlso l.EndsWith("1,50")))
+    End Sub
+
+    <Fact>
+    Public Sub LaPlantillaElegidaQuedaPrimeraEnLosParametros()
+        ' The ticket's templates of this till: Ticket.dti (in use) and TicketCorto.dti.
+        Pantalla.Accion("UtilidadesPlantillas", Sub(f)
+                                                    Dim cbDocumentos = Pantalla.Campo(f, "cbDocumentos")
+                                                    cbDocumentos.SelectedIndex = cbDocumentos.Properties.Items.IndexOf(Aplicacion.CadenaTraducida("Generico", "Ticket", False))
+                                                    Pantalla.Campo(f, "cbPlantilla").SelectedIndex = 1
+                                                    Pantalla.Llamar(f, "BtAceptar_Click", f, EventArgs.Empty)
+                                                End Sub)
+        Assert.Empty(Pantalla.Avisos)
+        ' The chosen template first, for this till (the parameters' origin), and in use at once.
+        Assert.Equal("TicketCorto.dti;Ticket.dti", CStr(Pantalla.Valor("SELECT Valor FROM TPVParametrosAlternativos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Ambito='Impresion' AND Seccion='Ticket' AND Clave='FicheroDocumento'")))
+        Assert.Equal(Aplicacion.strDirectorioInformes & "TicketCorto.dti", Parametros.Impresion.Ticket.strFicheroDocumento)
+    End Sub
+
+End Class
