@@ -1,11 +1,11 @@
 -- The rows a new install enters in the back office before a till can start: the company, its
 -- currency, VAT, tariff and language, shop 1 with its series, till 1 with its usual customer and
--- seller, cash and card payment, the ticket printer and drawer (OPOS devices TICKET and CAJON), a family with one article and the till's menu and action bar (TpvTareas). Run after schema.sql
+-- seller, cash and card payment, the ticket printer and drawer (OPOS devices TICKET and CAJON), a family with one article and its PVP1 price, and the till's menu and action bar (TpvTareas). Run after schema.sql
 -- on the central database; the till's .sdf gets them with the rest when 019 converts it.
 INSERT INTO Divisas (Divisa, NombreDivisa, Cambio, BaseCambio, RedondeoImporte) VALUES ('EUR', N'Euro', 1, 1, 2)
 INSERT INTO Idiomas (Idioma, NombreIdioma, Siglas) VALUES ('ES', N'Español', 'ES')
 INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('G', '21', 5.2)
-INSERT INTO TiposDeTarifa (Tarifa, Comentario, Divisa, IvaIncluido, Neto) VALUES ('PVP1', N'Precio de venta', 'EUR', 1, 0)
+INSERT INTO TiposDeTarifa (Tarifa, Comentario, Divisa, IvaIncluido, Neto, AplicarPromocion) VALUES ('PVP1', N'Precio de venta', 'EUR', 1, 0, 0)
 INSERT INTO Empresa (NumeroDeEmpresa, Nombre, NIF, Domicilio, Poblacion, Divisa, Divisa1, Idioma, DecimalesImporte, DecimalesPrecio, DecimalesCantidad, SerieHabitual, Tarifa)
 VALUES (1, N'Empresa de prueba', 'B00000000', N'Calle Mayor 1', N'Madrid', 'EUR', 'EUR', 1, 2, 2, 2, 'A', 'PVP1')
 INSERT INTO Clientes (CodigoDeCliente, Nombre, Tarifa, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva) VALUES (1, N'Cliente de contado', 'PVP1', 1, 0, 0)
@@ -16,7 +16,8 @@ INSERT INTO Cajas (NumeroDeTienda, NumeroDeCaja, NombreCaja, Pda, NumeroDeTicket
 VALUES (1, 1, N'Caja 1', 0, 0, 0, 1, 1, 0)
 INSERT INTO Vendedores (Vendedor, Nombre, Obsoleto, Tienda, RequierePassword) VALUES (1, N'Vendedor 1', 0, 1, 0)
 INSERT INTO FamiliasDeArticulos (CodigoDeFamilia, Descripcion) VALUES ('01', N'General')
-INSERT INTO Articulos (CodigoDeArticulo, Descripcion, Familia, TipoIva) VALUES ('1', N'Artículo 1', '01', 'G')
+INSERT INTO Articulos (CodigoDeArticulo, Descripcion, Familia, TipoIva, Obsoleto, OcultarEnTpv, TratamientoPeso, TratarStock, EnOferta) VALUES ('1', N'Artículo 1', '01', 'G', 0, 0, 0, 0, 0)
+INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES ('1', 'PVP1', 2.5)
 INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda, NumeroDeFracciones) VALUES (N'EFECTIVO', N'Efectivo', 1, 1, 0, 1)
 INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsDeVentas, EsMoneda, NumeroDeFracciones) VALUES (N'TARJETA', N'Tarjeta', 1, 1, 1, 1)
 INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('FormasDePago', 'Configuracion', 'FormaDePagoHabitual', 'EFECTIVO')

@@ -1,7 +1,6 @@
 Imports System.Collections.Generic
 Imports System.Data
 Imports System.IO
-Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports CynoRex.TPV.Net
 Imports Xunit
@@ -24,13 +23,6 @@ Public Class ServidorInstalado
         Dim sEsquema As String = BaseDePrueba.BuscarEsquema()
         sScript = Path.Combine(Path.GetTempPath(), "tpvinstalacion" & Guid.NewGuid().ToString("N") & ".sql")
         Dim sTexto As String = File.ReadAllText(sEsquema) & vbLf & File.ReadAllText(Path.Combine(Path.GetDirectoryName(sEsquema), "instalacion.sql"))
-        ' The back office saves every flag and number of a row as 0, not null (as Tienda.Preparar).
-        For Each sTabla As String In New String() {"Empresa", "Tiendas", "Cajas", "Clientes", "Vendedores", "TiposDeTarifa", "Articulos", "FormasDePago", "TPVPerifericos"}
-            Dim oTabla As Match = Regex.Match(sTexto, "CREATE TABLE \[" & sTabla & "\] \((.*?)\n\)", RegexOptions.Singleline)
-            For Each oColumna As Match In Regex.Matches(oTabla.Groups(1).Value, "\[(\w+)\] (bit|int|smallint|tinyint) ")
-                sTexto &= vbLf & "UPDATE " & sTabla & " SET " & oColumna.Groups(1).Value & "=0 WHERE " & oColumna.Groups(1).Value & " IS NULL"
-            Next
-        Next
         File.WriteAllText(sScript, sTexto)
         Return sScript
     End Function
