@@ -418,6 +418,32 @@ Public Class CajaTests
     End Sub
 
     <Fact>
+    Public Sub ElDiarioSeImprimeConSusTotales()
+        DiaConMovimientos()
+        Dim strImpreso As String = Impreso(Sub()
+                                               oBase.Ejecutar(strImpresora)
+                                               Parametros.Impresion.DiarioDeCaja.blnImprimir = True
+                                               Parametros.Impresion.DiarioDeCaja.intNumeroDePeriferico = 1
+                                               Parametros.Impresion.DiarioDeCaja.intNumeroDeCopias = 1
+                                               Aplicacion.CargarPerifericos()
+                                               Try
+                                                   Accion("CajaConsultaDiarioDeCaja", Sub(f)
+                                                                                          If Not TypeOf f Is frmConsultaDiarioDeCaja Then Return
+                                                                                          Llamar(f, "OnActivated", EventArgs.Empty)
+                                                                                          CType(Campo(f, "BtDetalle"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                                                          CType(Campo(f, "BtImprimirD"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                                                      End Sub)
+                                               Finally
+                                                   Parametros.Impresion.DiarioDeCaja.blnImprimir = False
+                                               End Try
+                                           End Sub)
+        Assert.Empty(Avisos)
+        ' The day's rows (float 100; 50 cash and 30 card in; 10 out) and their totals.
+        Assert.Contains("Tarjeta", strImpreso)
+        Assert.Contains("TOTAL         100,00     80,00     10,00", strImpreso)
+    End Sub
+
+    <Fact>
     Public Sub ElDiarioListaElTicketDelDiaYLoRecuperaEnLaVenta()
         ' The day's ticket: Pan and Leche collected in cash, printed (its text goes to the control tape).
         Dim lstAvisos As List(Of String) = Nothing

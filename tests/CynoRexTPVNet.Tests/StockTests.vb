@@ -115,7 +115,7 @@ Public Class StockTests
                        Llamar(f, "pnbAceptar_Click", f, EventArgs.Empty)
                        dtt = CType(Miembro(f, "GridListado").DataSource, DataTable)
                    End Sub)
-        Assert.NotNull(dtt)
+        Assert.True(dtt IsNot Nothing, String.Join(" | ", lstAvisos))
         Assert.Equal(5.0, CDbl(dtt.Select("CodigoDeArticulo='A1'")(0)("StockReal")))
     End Sub
 
