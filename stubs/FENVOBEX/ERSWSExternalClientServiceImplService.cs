@@ -63,27 +63,30 @@ namespace FENVOBEX
         private static readonly object Cerrojo = new object();
 
         // One line per terminal: terminalId|externalTerminalId|password|name|fenvobexId
-        private static string Fichero()
+        private const string Terminales = "terminales.txt";
+
+        // A file of the site's App_Data: one record per line, its fields separated by '|'.
+        private static string Fichero(string nombre)
         {
             string dir = HttpRuntime.AppDomainAppPath + "App_Data";
             Directory.CreateDirectory(dir);
-            return Path.Combine(dir, "terminales.txt");
+            return Path.Combine(dir, nombre);
         }
 
-        private static List<string[]> Leer()
+        private static List<string[]> Leer(string nombre = Terminales)
         {
             var l = new List<string[]>();
-            if (File.Exists(Fichero()))
-                foreach (var s in File.ReadAllLines(Fichero()))
+            if (File.Exists(Fichero(nombre)))
+                foreach (var s in File.ReadAllLines(Fichero(nombre)))
                     if (s.Length > 0) l.Add(s.Split('|'));
             return l;
         }
 
-        private static void Grabar(List<string[]> l)
+        private static void Grabar(List<string[]> l, string nombre = Terminales)
         {
             var lineas = new List<string>();
             foreach (var t in l) lineas.Add(string.Join("|", t));
-            File.WriteAllLines(Fichero(), lineas.ToArray());
+            File.WriteAllLines(Fichero(nombre), lineas.ToArray());
         }
 
         private static T Respuesta<T>(T r, int code, string text) where T : erswsResponse

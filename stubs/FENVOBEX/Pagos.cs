@@ -88,28 +88,7 @@ namespace FENVOBEX
 
     public partial class ERSWSExternalClientServiceImplService
     {
-        private static string FicheroFacturas()
-        {
-            string dir = HttpRuntime.AppDomainAppPath + "App_Data";
-            Directory.CreateDirectory(dir);
-            return Path.Combine(dir, "facturas.txt");
-        }
-
-        private static List<string[]> LeerFacturas()
-        {
-            var l = new List<string[]>();
-            if (File.Exists(FicheroFacturas()))
-                foreach (var s in File.ReadAllLines(FicheroFacturas()))
-                    if (s.Length > 0) l.Add(s.Split('|'));
-            return l;
-        }
-
-        private static void GrabarFacturas(List<string[]> l)
-        {
-            var lineas = new List<string>();
-            foreach (var t in l) lineas.Add(string.Join("|", t));
-            File.WriteAllLines(FicheroFacturas(), lineas.ToArray());
-        }
+        private const string Facturas = "facturas.txt";
 
         /// <summary>The invoice of that reference issued to the context's terminal, or null.</summary>
         private static string[] Factura(List<string[]> l, string[] terminal, string campo, int columna)
@@ -135,12 +114,12 @@ namespace FENVOBEX
                 var t = TerminalDelContexto(Leer(), context);
                 if (t == null) return Respuesta(r, 10, "Authentication failed");
                 if (t[4] == "") return Respuesta(r, 11, "Terminal has no FENVOBEX id");
-                var l = LeerFacturas();
+                var l = Leer(Facturas);
                 r.invoiceReference = "INV" + (l.Count + 1).ToString("000000", CultureInfo.InvariantCulture);
                 string pago = aprobar ? "PAY" + DateTime.Now.ToString("yyyyMMddHHmmssfff", CultureInfo.InvariantCulture) : "";
                 l.Add(new[] { r.invoiceReference, t[0], (invoice.clientInvoiceId ?? "").Replace("|", " "),
                     invoice.totalAmount.value.ToString(CultureInfo.InvariantCulture), (aprobar ? invoiceStatus.PAID : invoiceStatus.FAILED).ToString(), pago });
-                GrabarFacturas(l);
+                Grabar(l, Facturas);
             }
             return Respuesta(r, 0, "SUCCESS");
         }
@@ -158,7 +137,7 @@ namespace FENVOBEX
             {
                 var t = TerminalDelContexto(Leer(), context);
                 if (t == null) return Respuesta(r, 10, "Authentication failed");
-                var f = Factura(LeerFacturas(), t, invoiceReference, 0);
+                var f = Factura(Leer(Facturas), t, invoiceReference, 0);
                 if (f == null) return Respuesta(r, 40, "Invoice not found");
                 r.status = (invoiceStatus)Enum.Parse(typeof(invoiceStatus), f[4]);
                 r.statusSpecified = true;
@@ -180,12 +159,12 @@ namespace FENVOBEX
             {
                 var t = TerminalDelContexto(Leer(), context);
                 if (t == null) return Respuesta(r, 10, "Authentication failed");
-                var l = LeerFacturas();
+                var l = Leer(Facturas);
                 var f = Factura(l, t, invoiceReference, 0);
                 if (f == null) return Respuesta(r, 40, "Invoice not found");
                 if (f[4] == invoiceStatus.PAID.ToString()) return Respuesta(r, 41, "Invoice already paid");
                 f[4] = invoiceStatus.CANCELED.ToString();
-                GrabarFacturas(l);
+                Grabar(l, Facturas);
             }
             return Respuesta(r, 0, "SUCCESS");
         }
@@ -203,7 +182,7 @@ namespace FENVOBEX
             {
                 var t = TerminalDelContexto(Leer(), context);
                 if (t == null) return Respuesta(r, 10, "Authentication failed");
-                var l = LeerFacturas();
+                var l = Leer(Facturas);
                 var f = Factura(l, t, ersReference, 5);
                 if (f == null || f[5] == "") return Respuesta(r, 40, "Payment not found");
                 if (f[4] != invoiceStatus.PAID.ToString()) return Respuesta(r, 42, "Payment not refundable");
@@ -212,7 +191,7 @@ namespace FENVOBEX
                 if (devuelto > pagado) return Respuesta(r, 43, "Refund above the payment");
                 f[3] = (pagado - devuelto).ToString(CultureInfo.InvariantCulture);
                 if (pagado == devuelto) f[4] = invoiceStatus.CANCELED.ToString();
-                GrabarFacturas(l);
+                Grabar(l, Facturas);
             }
             return Respuesta(r, 0, "SUCCESS");
         }
