@@ -388,9 +388,9 @@ Module ModIni
     ''' run, and the line marked OK or FAILED.
     ''' </summary>
     Public Sub Main(ByVal CmdArgs() As String)
-        Dim sInstalldir As String = IIf(CmdArgs.Length > 0, CmdArgs(0), Application.StartupPath)
-        Dim sInstancia As String = IIf(CmdArgs.Length > 1, CmdArgs(1), "")
-        Dim sIdioma As String = IIf(CmdArgs.Length > 2, UCase(CmdArgs(2)), "ES")
+        Dim sInstalldir As String = If(CmdArgs.Length > 0, CmdArgs(0), Application.StartupPath)
+        Dim sInstancia As String = If(CmdArgs.Length > 1, CmdArgs(1), "")
+        Dim sIdioma As String = If(CmdArgs.Length > 2, UCase(CmdArgs(2)), "ES")
         Dim bCompact As Boolean = (sInstancia = "")
         Dim bInstalada As Boolean
 
