@@ -1399,6 +1399,7 @@ CREATE TABLE [Empresa] (
     [Fax] nvarchar(255) NULL,
     [FechaCierre] datetime NULL,
     [FechaUltimaModificacion] datetime NULL,
+    [Fidelizacion] bit NULL,
     [Firma] nvarchar(255) NULL,
     [FLic] nvarchar(255) NULL,
     [FormaDePago] nvarchar(255) NULL,

@@ -55,6 +55,8 @@ Public Class Aplicacion
         End If
 
         strIniFile = Application.StartupPath + "\GARSADEXTpvNet.ini"
+        ' Beside the till (which starts it with no arguments) it edits the till's own settings file.
+        If System.IO.File.Exists(Application.StartupPath + "\VGETpvNet.ini") Then strIniFile = Application.StartupPath + "\VGETpvNet.ini"
 
         If System.IO.File.Exists(strIniFile) Then
             bExisteIni = True

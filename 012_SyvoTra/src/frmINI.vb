@@ -629,9 +629,11 @@ Public Class frmINI
                 If cbTiendas.Text = "" Or cbCajas.Text = "" Then
                     XtraMessageBox.Show(Aplicacion.CadenaTraducida(Me.Name, "msg_TiendaCaja"), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Else
-                    ' The file sits next to the executable. Each key is written separately, so
-                    ' keys not listed here stay as they were.
+                    ' The file sits next to the executable (beside the till, the till's own, as
+                    ' the start reads it). Each key is written separately, so keys not listed here
+                    ' stay as they were.
                     strNomFichIni = Application.StartupPath & "\GARSADEXTpvNet.ini"
+                    If IO.File.Exists(Application.StartupPath & "\VGETpvNet.ini") Then strNomFichIni = Application.StartupPath & "\VGETpvNet.ini"
 
                     UIni = New IniFileIO(strNomFichIni)
 

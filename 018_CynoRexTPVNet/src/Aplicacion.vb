@@ -701,8 +701,15 @@ Public Class Aplicacion
                     ComandoParametros("INSERT INTO TpvParametros (Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3)", strAmbito, strSeccion, strClave, strValor)
                 End If
             Else
-                If Not ComandoParametros("UPDATE TpvParametrosAlternativos SET Valor=@p0 WHERE NumeroDeTienda=@p1 AND NumeroDeCaja=@p2 AND Ambito=@p3 AND Seccion=@p4 AND Clave=@p5", strValor, intTienda, intCaja, strAmbito, strSeccion, strClave) Then
-                    ComandoParametros("INSERT INTO TpvParametrosAlternativos (NumeroDeTienda,NumeroDeCaja,Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3,@p4,@p5)", intTienda, intCaja, strAmbito, strSeccion, strClave, strValor)
+                Dim strActualiza As String = "UPDATE TpvParametrosAlternativos SET Valor=@p0 WHERE NumeroDeTienda=@p1 AND NumeroDeCaja=@p2 AND Ambito=@p3 AND Seccion=@p4 AND Clave=@p5"
+                If Not ComandoParametros(strActualiza, strValor, intTienda, intCaja, strAmbito, strSeccion, strClave) Then
+                    ' The shop's or till's first value: its readers (024, 012, the central) take its rows as
+                    ' the whole set, so the general rows are copied first.
+                    ComandoParametros("INSERT INTO TpvParametrosAlternativos (NumeroDeTienda,NumeroDeCaja,Ambito,Seccion,Clave,Valor,Notas,Tipo,Prioridad,Posicion,Sistema) " &
+                                      "SELECT @p0,@p1,Ambito,Seccion,Clave,Valor,Notas,Tipo,Prioridad,Posicion,Sistema FROM TpvParametros WHERE NOT EXISTS (SELECT * FROM TpvParametrosAlternativos WHERE NumeroDeTienda=@p0 AND NumeroDeCaja=@p1)", intTienda, intCaja)
+                    If Not ComandoParametros(strActualiza, strValor, intTienda, intCaja, strAmbito, strSeccion, strClave) Then
+                        ComandoParametros("INSERT INTO TpvParametrosAlternativos (NumeroDeTienda,NumeroDeCaja,Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3,@p4,@p5)", intTienda, intCaja, strAmbito, strSeccion, strClave, strValor)
+                    End If
                 End If
             End If
         Catch ex As Exception

@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 ''' <summary>
 ''' Lets the user choose, for each printed document type, which of its known templates is the
 ''' default. The choice is saved as a reordered list with the default first. It is also applied at
-''' once to the in-memory Parametros.Impresion values, together with the full report file path.
+''' once to the in-memory Parametros.Impresion values, with the file name as the start loads it.
 ''' </summary>
 Public Class frmPlantillasImpresion
 
@@ -295,9 +295,8 @@ Public Class frmPlantillasImpresion
                 ' contain a dot. With "Ticket.repx" and a suffix "_2" the result is
                 ' "Ticket_2.repx"; with "a.b.repx" it is "a_2.b.repx".
                 strFichero = Mid(strFichero, 1, InStr(strFichero, ".") - 1) & Parametros.General.Configuracion.strSufijoDoc & Mid(strFichero, InStr(strFichero, "."))
-                ' Folder and name are joined by plain concatenation, so any path separator has to
-                ' be part of strDirectorioInformes already.
-                strFichero = strDirectorioInformes & strFichero
+                ' The name is kept as the parameters load it at start (the layouts beside the
+                ' program; the kitchen notice's and the labels' readers add Informes themselves).
 
                 ' Each branch first stores the ordered list in the alternative settings. It then
                 ' replaces the in-memory list with the same entries split on ";", so reopening the

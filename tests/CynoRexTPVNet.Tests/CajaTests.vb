@@ -240,6 +240,46 @@ Public Class CajaTests
     End Sub
 
     <Fact>
+    Public Sub ElCierreZImprimeLaDeclaracionYLaSalida()
+        DiaConMovimientos()
+        ' The till prints its cash counts on the OPOS printer TICKET (its Impresion/ArqueoDeCaja rows).
+        Dim strParametro As String = "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', "
+        Dim strImpreso As String = Impreso(Sub()
+                                               oBase.Ejecutar(strImpresora)
+                                               For Each strFila As String In New String() {"'ArqueoDeCaja', 'ImprimirDeclaracion', '1'", "'ArqueoDeCaja', 'ImprimirSalida', '1'", "'ArqueoDeCaja', 'NumeroDePeriferico', '1'", "'ArqueoDeCaja', 'NumeroDeCopias', '1'", "'SalidaDeFondos', 'NumeroDePeriferico', '1'"}
+                                                   oBase.Ejecutar(strParametro & strFila & ")")
+                                               Next
+                                               Parametros.Impresion.ArqueoDeCaja.Instancia = 0
+                                               Parametros.Impresion.SalidaDeFondos.Instancia = 0
+                                               Parametros.[Shared].Instancia = 0
+                                               Dim oParametros As New Parametros.[Shared]()
+                                               Aplicacion.CargarPerifericos()
+                                               Try
+                                                   Accion("CajaArqueoOCierreDeCaja", Sub(f)
+                                                                                         If Not TypeOf f Is frmArqueoOCierreDeCaja Then Return
+                                                                                         Dim oVista = Campo(f, "GridViewDeclaracion")
+                                                                                         Celda(oVista, "EF", "Declaracion", 135.0)
+                                                                                         Celda(oVista, "TA", "Declaracion", 30.0)
+                                                                                         Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                                                                         Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                                                                     End Sub)
+                                               Finally
+                                                   oBase.Ejecutar("DELETE FROM TPVParametros WHERE Ambito='Impresion'")
+                                                   Parametros.Impresion.ArqueoDeCaja.Instancia = 0
+                                                   Parametros.[Shared].Instancia = 0
+                                                   Dim oSinImpresion As New Parametros.[Shared]()
+                                               End Try
+                                           End Sub)
+        ' The count's own questions only; no missing layout.
+        Assert.DoesNotContain(Avisos, Function(a) a.Contains("Informe"))
+        Dim iZ As Integer = CInt(Valor("SELECT MAX(CodigoZ) FROM DiarioCaja"))
+        ' The declaration: balance and declared amount of each payment method; then the withdrawal.
+        Assert.Contains("ARQUEO Z " & iZ.ToString().PadLeft(6), strImpreso)
+        Assert.Contains("Efectivo               140,00     135,00", strImpreso)
+        Assert.Contains("SALIDA DE FONDOS Z " & iZ.ToString().PadLeft(6), strImpreso)
+    End Sub
+
+    <Fact>
     Public Sub UnaSalidaMayorQueElEfectivoSeRechaza()
         DiaConMovimientos()
         Parametros.ArqueoDeCaja.Configuracion.blnSalidaVariable = True

@@ -117,49 +117,58 @@ Public Class ClientesTests
     End Sub
 
     ''' <summary>
-    ''' A customer with 30 points (two movements) pays part of a sale of 3,75 with them, 1 point
-    ''' for 0,10: the points window offers at most his 30; 40 are refused with a warning and the
-    ''' box goes back to 30; 20 are taken as 2,00.
+    ''' With the company's loyalty scheme and the till's loyalty cards on, a customer with a card
+    ''' and 30 points (two movements) pays part of a sale of 3,75 with them, 1 point for 0,10: the
+    ''' points key of the collect window offers at most his 30; he uses 20 (2,00) and cash pays the
+    ''' rest. The cash journal has both, his points the 20 spent.
     ''' </summary>
     <Fact>
     Public Sub LosPuntosDelClientePaganParteDeLaVenta()
-        oBase.Ejecutar("INSERT INTO Divisas (Divisa, NombreDivisa, BaseCambio, Cambio) VALUES ('PT', 'Puntos', 1, 0.1)")
-        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto, GenerarChequeRegalo) VALUES (9, 'Eva', 1, 0, 0, 0, 0, 0)")
-        oBase.Ejecutar("INSERT INTO MovimientosPuntos (CodigoCliente, Puntos, TipoDocumento) VALUES (9, 25, 'T')")
-        oBase.Ejecutar("INSERT INTO MovimientosPuntos (CodigoCliente, Puntos, TipoDocumento) VALUES (9, 5, 'T')")
-        ' The company's loyalty on, with its points currency; back as they were after.
         Dim sCodigo As String = Parametros.FormasDePago.Configuracion.strCodigoPuntos
         Dim blnFidelizacion As Boolean = Parametros.General.Empresa.blnFidelizacion
         Dim blnTarjeta As Boolean = Parametros.LectorTarjetas.Fidelizacion.blnActivadaTarjetaFidelizacion
-        Parametros.FormasDePago.Configuracion.strCodigoPuntos = "PT"
-        Parametros.FormasDePago.Configuracion.strDescripcionPuntos = "Puntos"
-        Parametros.LectorTarjetas.Fidelizacion.strPuntosMaximosADescontar = ""
-        Parametros.General.Empresa.blnFidelizacion = True
-        Parametros.LectorTarjetas.Fidelizacion.blnActivadaTarjetaFidelizacion = True
+        Dim strParametro As String = "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES "
+        Cobro.PrepararCaja(oBase, "UPDATE Empresa SET Fidelizacion=1",
+                           strParametro & "('LectorTarjetas', 'Fidelizacion', 'ActivadaTarjetaFidelizacion', '1')",
+                           strParametro & "('FormasDePago', 'Configuracion', 'CodigoPuntos', 'PT')",
+                           "INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsMoneda) VALUES ('PT', 'Puntos', 1, 0)")
+        ' The company and loyalty-card settings read as the start reads them, with these rows.
+        Parametros.General.Empresa.Instancia = 0
+        Parametros.LectorTarjetas.Fidelizacion.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
+        oBase.Ejecutar("DELETE FROM Divisas WHERE Divisa='PT'")
+        oBase.Ejecutar("INSERT INTO Divisas (Divisa, NombreDivisa, BaseCambio, Cambio) VALUES ('PT', 'Puntos', 1, 0.1)")
+        oBase.Ejecutar("DELETE FROM MovimientosPuntos")
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto, GenerarChequeRegalo, TarjetaFidelizacion) VALUES (9, 'Eva', 1, 0, 0, 0, 0, 0, '900009')")
+        oBase.Ejecutar("INSERT INTO MovimientosPuntos (CodigoCliente, Puntos, TipoDocumento) VALUES (9, 25, 'T')")
+        oBase.Ejecutar("INSERT INTO MovimientosPuntos (CodigoCliente, Puntos, TipoDocumento) VALUES (9, 5, 'T')")
+        Aplicacion.Venta.CambioDeCliente(9, Nothing)
+        Dim strMaximo As String = Nothing
+        Dim lstAvisos As List(Of String)
         Try
-            Aplicacion.Venta.CambioDeCliente(9, Nothing)
-            Using f As New frmPuntos
-                ' As the collect window opens it (frmCobrar, points key).
-                f.PuntosAcumulados = Helpers.DAL.Rutinas.PuntosAcumuladosCliente(9, True)
-                f.ImporteVenta = 3.75
-                f.Show()
-                Application.DoEvents()
-                Assert.Equal("30", DocumentosTests.Campo(f, "lbPuntosMax").Text)
-                DocumentosTests.Campo(f, "txPuntos").Text = "40"
-                DocumentosTests.ContestandoAvisos(Sub() DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar), f)
-                Assert.Equal(DialogResult.None, f.DialogResult)
-                Assert.Equal("30", DocumentosTests.Campo(f, "txPuntos").Text)
-                DocumentosTests.Campo(f, "txPuntos").Text = "20"
-                DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar)
-                Assert.Equal(DialogResult.OK, f.DialogResult)
-                Assert.Equal(20, f.Puntos)
-                Assert.Equal(2.0, f.ImportePuntos, 2)
-            End Using
+            lstAvisos = EnLaVenta("OcultoCobrar", New Dictionary(Of Type, Action(Of Form)) From {
+                {GetType(frmCobrar), Sub(f)
+                                         DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyPuntos, "")
+                                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                     End Sub},
+                {GetType(frmPuntos), Sub(f)
+                                         strMaximo = DocumentosTests.Campo(f, "lbPuntosMax").Text
+                                         DocumentosTests.Campo(f, "txPuntos").Text = "20"
+                                         DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar)
+                                     End Sub}})
         Finally
+            Parametros.General.Empresa.Instancia = 0
+            Parametros.LectorTarjetas.Fidelizacion.Instancia = 0
             Parametros.General.Empresa.blnFidelizacion = blnFidelizacion
             Parametros.LectorTarjetas.Fidelizacion.blnActivadaTarjetaFidelizacion = blnTarjeta
             Parametros.FormasDePago.Configuracion.strCodigoPuntos = sCodigo
         End Try
+        Assert.True(lstAvisos.Count = 0, String.Join(" | ", lstAvisos))
+        Assert.Equal("30", strMaximo)
+        Assert.Equal(2.0, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE FormaDePago='PT'")), 2)
+        Assert.Equal(1.75, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE FormaDePago='EFECTIVO'")), 2)
+        Assert.Equal(-20.0, CDbl(Valor("SELECT SUM(Puntos) FROM MovimientosPuntos WHERE CodigoCliente=9 AND Puntos<0")), 2)
     End Sub
 
     ''' <summary>

@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -78,6 +79,114 @@ Public Class ConfiguracionTests
         Assert.Equal(New Object() {1, 1, "Sobre el TPV", "F9"}, New Object() {CInt(dtTarea.Rows(0)("NumeroDeTienda")), CInt(dtTarea.Rows(0)("NumeroDeCaja")), dtTarea.Rows(0)("Literal"), dtTarea.Rows(0)("Tecla")})
         Assert.Equal("Acerca", VGSQL.ExecuteSQLScalar("SELECT Literal FROM TPVTareas WHERE Accion='AyudaAcercaDe'", True))
         Assert.Equal("1", VGSQL.ExecuteSQLScalar("SELECT Valor FROM TPVParametrosAlternativos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Ambito='PantallaPrincipal' AND Seccion='Acciones' AND Clave='Filas'", True))
+    End Sub
+
+    ''' <summary>
+    ''' A program beside the till started with the line the till's action gives it (as the action
+    ''' does, through Shell; in the test host Application.StartupPath is not the till's folder).
+    ''' </summary>
+    Private Shared Function Arrancado(ByVal strLinea As String) As Process
+        Return Process.GetProcessById(TelviZa.Win.Helpers.Shell.Shell(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\" & strLinea, AppWinStyle.NormalFocus))
+    End Function
+
+    ''' <summary>
+    ''' After half a second, the names of the process's windows and controls on the display
+    ''' (xdotool); or the key pressed on its control named strEn.
+    ''' </summary>
+    Private Shared Function Ventanas(ByVal oProceso As Process, Optional ByVal strTecla As String = Nothing, Optional ByVal strEn As String = Nothing) As String
+        Threading.Thread.Sleep(500)
+        Dim strOrden As String = "for w in $(xdotool search --pid " & oProceso.Id & " --onlyvisible --name .); do echo $w $(xdotool getwindowname $w); done"
+        If strTecla IsNot Nothing Then strOrden = "xdotool key --window $(xdotool search --pid " & oProceso.Id & " --onlyvisible --name '" & strEn & "' | head -1) " & strTecla
+        Using oLista As Process = Process.Start(New ProcessStartInfo("sh", "-c """ & strOrden & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim strSalida As String = oLista.StandardOutput.ReadToEnd()
+            oLista.WaitForExit()
+            Return strSalida
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' After design mode has saved one of the till's values, the tables layout (024) started from
+    ''' the till (OtrosConfigurarSecciones) reads the till's parameters as a whole set: it finds
+    ''' the install's sector and shows its sections window.
+    ''' </summary>
+    <Fact>
+    Public Sub TrasElModoDisenoLasSeccionesSeAbrenDesdeLaCaja()
+        oBase.Ejecutar("DELETE FROM TPVParametros")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('General', 'Configuracion', 'Sector', 'GEN')")
+        Aplicacion.SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aplicacion.Aspecto.ActiveLookAndFeel)
+        Dim oVentas As New frmVentas
+        Try
+            Llamar(oVentas, "CambiarModoDiseño")
+            Llamar(oVentas, "CargarPopupAcciones", "AyudaAcercaDe")
+            oVentas.GetType().GetField("sAccionActual", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oVentas, "AyudaAcercaDe")
+            CType(Miembro(oVentas, "TxAccionesLiteral"), Control).Text = "Sobre el TPV"
+            Llamar(oVentas, "BtAccionesAceptar_Click", Nothing, EventArgs.Empty)
+        Finally
+            Aplicacion.bEstadoModoDiseño = False
+            oVentas.Dispose()
+        End Try
+        ' The line of OtrosConfigurarSecciones (frmVentas.HiperConfSecciones_OpenLink) for this till.
+        Dim oProceso As Process = Arrancado("JalraNex.exe BD=""" & ConnectionParams.Database & """,SQL=""" & ConnectionParams.Server & """,USUARIOSQL=,PWSQL=,TIENDA=1,CAJA=1,SQLCOMPACT=S,IDIOMA=" & Aplicacion.strSiglasIdioma)
+        Dim strVentanas As String = ""
+        Try
+            For t As Integer = 1 To 60
+                strVentanas = Ventanas(oProceso)
+                If strVentanas.Contains("F9 - ") OrElse oProceso.HasExited Then Exit For
+            Next
+        Finally
+            If Not oProceso.HasExited Then oProceso.Kill()
+            oProceso.WaitForExit()
+        End Try
+        ' Its sections window, whose edit button reads the sector (not a message box).
+        Assert.Contains("F9 - Ventas", strVentanas)
+    End Sub
+
+    ''' <summary>
+    ''' The till's settings program (012) started from the till (ArchivoConfiguracionAvanzada, no
+    ''' arguments) opens the till's database as VGETpvNet.ini beside them names it, and F12 saves
+    ''' the shop, till and the rest into that file, which the till's start reads.
+    ''' </summary>
+    <Fact>
+    Public Sub LaConfiguracionAvanzadaGuardaLaTiendaYLaCajaQueLeeLaCaja()
+        ' The till runs from its folder, where its TPV.sdf is.
+        Dim strIni As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VGETpvNet.ini")
+        Dim strEnviado As String = File.ReadAllText(strIni)
+        Dim strCarpeta As String = Environment.CurrentDirectory
+        Dim strVentanas As String = ""
+        ' The shop's language, as the install gives it.
+        oBase.Ejecutar("DELETE FROM Idiomas")
+        oBase.Ejecutar("INSERT INTO Idiomas (Idioma, NombreIdioma, Siglas) VALUES ('ES', 'Español', 'ES')")
+        oBase.Ejecutar("UPDATE Tiendas SET Idioma='ES'")
+        Try
+            Environment.CurrentDirectory = oBase.Carpeta
+            ' ArchivoConfiguracionAvanzada (frmVentas.HLConexionBD_OpenLink) starts it with no arguments.
+            Dim oProceso As Process = Arrancado("SyvoTra.exe")
+            Try
+                For t As Integer = 1 To 60
+                    strVentanas = Ventanas(oProceso)
+                    If strVentanas.Contains("F12 - ") OrElse oProceso.HasExited Then Exit For
+                Next
+                ' F12 saves; the notice that follows is accepted and the program ends.
+                Ventanas(oProceso, "F12", "^F12 - ")
+                For t As Integer = 1 To 20
+                    If Ventanas(oProceso).Contains(" OK") Then Ventanas(oProceso, "Return", "^OK$")
+                    If oProceso.WaitForExit(500) Then Exit For
+                Next
+            Finally
+                If Not oProceso.HasExited Then oProceso.Kill()
+                oProceso.WaitForExit()
+            End Try
+            Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(strIni)
+            ' Written by 012 (the shipped file has no Seccion), and read by the till's start.
+            Assert.Equal("1", Aplicacion.oIniIO.GetString("UltimaEmpresa", "Seccion", ""))
+            Aplicacion.LeerIni()
+            Assert.Equal(New Object() {True, "TPV.sdf", 1, 1}, New Object() {Aplicacion.blnSQLCompac, ConnectionParams.Database, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja})
+        Finally
+            File.WriteAllText(strIni, strEnviado)
+            Environment.CurrentDirectory = strCarpeta
+            Aplicacion.oIniIO = Nothing
+            Tienda.Preparar(oBase)
+        End Try
     End Sub
 
     <Fact>

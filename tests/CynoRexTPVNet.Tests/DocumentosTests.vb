@@ -257,12 +257,12 @@ Public Class DocumentosTests
         oBase.Ejecutar("DELETE FROM TPVParametros WHERE Seccion='Factura'")
         oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Factura', 'NumeroDePeriferico', '4')")
         Parametros.Impresion.Factura.Instancia = 0
+        Parametros.Impresion.General.Instancia = 0
         Parametros.[Shared].Instancia = 0
         Dim oParametros As New Parametros.[Shared]()
         Aplicacion.CargarPerifericos()
         Parametros.Impresion.Factura.strFicheroDocumento = IO.Path.Combine(oBase.Carpeta, "Factura.rpt")
         IO.File.WriteAllText(Parametros.Impresion.Factura.strFicheroDocumento, "")
-        Parametros.Impresion.General.strDirectorioInformesImpresos = oBase.Carpeta & "/"
         Dim sImpresora As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Facturas.txt")
         If IO.File.Exists(sImpresora) Then IO.File.Delete(sImpresora)
         VentaDeRosa()
@@ -282,6 +282,22 @@ Public Class DocumentosTests
         Dim strImpresa As String = IO.File.ReadAllText(sImpresora)
         Assert.Matches("(?s)\[Factura\].*\n" & Today.Year & "\t1\t\tT1\t", strImpresa)
         Assert.Matches("\tLeche\t2.25\t", strImpresa)
+
+        ' The invoice found again in the document locator and shown: the report kept when it printed.
+        Dim strMostrado As String = Nothing
+        Pantalla.Accion("UtilidadesImprimirDocumentos", Sub(f)
+                                                            If TypeOf f Is frmLocalizadorDoc Then
+                                                                CType(Pantalla.Campo(f, "txDoc"), Control).Text = "1"
+                                                                Pantalla.Llamar(f, "BtBuscar_Click", f, EventArgs.Empty)
+                                                                Dim oVista = Pantalla.Campo(f, "GCabecera")
+                                                                oVista.FocusedRowHandle = oVista.LocateByValue(0, "Doc", "FC")
+                                                                Pantalla.Llamar(f, "BtTicket_Click", f, EventArgs.Empty)
+                                                            ElseIf TypeOf f Is VisorInforme Then
+                                                                strMostrado = CType(Pantalla.Campo(f, "Documento"), DocumentoInforme).ReportDocumentFileName
+                                                            End If
+                                                        End Sub)
+        Assert.Empty(Pantalla.Avisos)
+        Assert.Matches("T1C1P\d+_\w+\.rpt$", strMostrado)
     End Sub
 
     ''' <summary>

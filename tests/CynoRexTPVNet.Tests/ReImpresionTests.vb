@@ -117,7 +117,34 @@ Public Class ReImpresionTests
         Assert.Empty(Pantalla.Avisos)
         ' The chosen template first, for this till (the parameters' origin), and in use at once.
         Assert.Equal("TicketCorto.dti;Ticket.dti", CStr(Pantalla.Valor("SELECT Valor FROM TPVParametrosAlternativos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Ambito='Impresion' AND Seccion='Ticket' AND Clave='FicheroDocumento'")))
-        Assert.Equal(Aplicacion.strDirectorioInformes & "TicketCorto.dti", Parametros.Impresion.Ticket.strFicheroDocumento)
+        Assert.Equal("TicketCorto.dti", Parametros.Impresion.Ticket.strFicheroDocumento)
+    End Sub
+
+    <Fact>
+    Public Sub ElTicketEnviadoElegidoDeNuevoSigueImprimiendose()
+        ' The reports folder as the start sets it (Informes beside the program).
+        Aplicacion.strDirectorioInformes = Path.Combine(strCarpeta, "Informes") & "\"
+        Try
+            Pantalla.Accion("UtilidadesPlantillas", Sub(f)
+                                                        Dim cbDocumentos = Pantalla.Campo(f, "cbDocumentos")
+                                                        cbDocumentos.SelectedIndex = cbDocumentos.Properties.Items.IndexOf(Aplicacion.CadenaTraducida("Generico", "Ticket", False))
+                                                        Pantalla.Campo(f, "cbPlantilla").SelectedIndex = 0
+                                                        Pantalla.Llamar(f, "BtAceptar_Click", f, EventArgs.Empty)
+                                                    End Sub)
+            Assert.Empty(Pantalla.Avisos)
+            ' The next sale's ticket, from the shipped Ticket.dti chosen again.
+            File.Delete(Path.Combine(strCarpeta, "TICKET.txt"))
+            Aplicacion.Venta.InsertaLinea("A1")
+            Dim lstAvisos As List(Of String) = Nothing
+            Cobro.Cobrar(Sub(f)
+                             Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete5"))
+                             Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                         End Sub, lstAvisos)
+            Assert.Empty(lstAvisos)
+        Finally
+            Aplicacion.strDirectorioInformes = ""
+        End Try
+        Assert.Contains(Impreso(), Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("1,50"))
     End Sub
 
 End Class

@@ -233,6 +233,8 @@ Namespace Parametros
                     Dim o_50 As New Parametros.AlbaranTraspaso.Configuracion
                     strTraza = "oPagos_Configuracion"
                     Dim o_51 As New Parametros.Pagos.Configuracion
+                    strTraza = "oGeneral_Empresa"
+                    Dim o_52 As New Parametros.General.Empresa
                 Catch ex As Exception
                     MsgBox("Error instanciando parametros: " & ex.Message & " TRAZA: " & strTraza, MsgBoxStyle.Critical)
                 End Try

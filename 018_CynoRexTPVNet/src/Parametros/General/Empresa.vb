@@ -30,10 +30,14 @@ Namespace Parametros.General
 
         Public Sub New()
 
-            ' This only marks the class as created; nothing is loaded, so the fields stay False, 0
-            ' or Nothing until something assigns them.
+            ' Loaded once, from the company row (dttEmpresa) that the start reads before the
+            ' parameters; the other fields are assigned elsewhere or keep False, 0 or Nothing.
             If Instancia = 0 Then
                 Instancia = 1
+                ' The company's loyalty scheme (points): column Fidelizacion of Empresa.
+                If dttEmpresa IsNot Nothing AndAlso dttEmpresa.Rows.Count > 0 Then
+                    blnFidelizacion = Not IsDBNull(dttEmpresa.Rows(0)("Fidelizacion")) AndAlso CBool(dttEmpresa.Rows(0)("Fidelizacion"))
+                End If
             End If
 
         End Sub

@@ -329,6 +329,9 @@ Namespace Parametros.Impresion
 		Public Sub New()
 			If Instancia = 0 Then
 				Instancia = 1
+				' The folder of the printed documents kept as .rpt (and searched when one is viewed
+				' again); by default the program's data folder, which the start creates.
+				strDirectorioInformesImpresos = CargaValor("Impresion", "General", "DirectorioInformesImpresos", Aplicacion.strDirectorioDatos)
 			End If
 		End Sub
 		'---------------------------------------------------------------------------------------

@@ -18,6 +18,7 @@ Namespace Parametros.LectorTarjetas
                 ' Set before loading, so if a load throws, later constructions do not retry it.
                 Instancia = 1
 
+                blnActivadaTarjetaFidelizacion = [Shared].CargaValor(SECCION, INFORME, "ActivadaTarjetaFidelizacion", "0") = "1"
                 strPrefijoTarjeta = [Shared].CargaValor(SECCION, INFORME, "PrefijoTarjeta", "")
                 strPrefijoTarjeta2 = [Shared].CargaValor(SECCION, INFORME, "PrefijoTarjeta2", "")
                 intLongTarjeta = [Shared].CargaValor(SECCION, INFORME, "LongitudCodigoTarjeta", "0")
