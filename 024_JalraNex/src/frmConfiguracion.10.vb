@@ -18,9 +18,8 @@ Partial Public Class frmConfiguracion
 
         Try
 
-            ' Object because the command is either SqlCommand or SqlCeCommand; the calls below are
-            ' late-bound and resolved at run time.
-            Dim sqlcmd As Object
+            ' DbCommand because the command is either SqlCommand or SqlCeCommand.
+            Dim sqlcmd As Common.DbCommand
             If Not Aplicacion.blnSQLCompac Then
                 sqlcmd = New SqlClient.SqlCommand("DELETE FROM TpvArticulosConfiguracion WHERE CodigoDeArticulo = @Articulo AND SeccionId=@Seccion", Aplicacion.oConexion)
             Else

@@ -116,9 +116,9 @@ Partial Public Class frmConfiguracion
     End Sub
     Private Sub Actualizar(ByVal dr As DataRow)
         Dim sSql As String
-        ' The command is declared As Object and bound late, so one body serves both SqlCommand and
+        ' The command is declared as their common base, so one body serves both SqlCommand and
         ' SqlCeCommand. Both parameter collections accept Add(name, SqlDbType[, size]).
-        Dim oCommand As Object
+        Dim oCommand As Common.DbCommand
         sSql = "UPDATE TpvArticulosConfiguracion SET PosicionBarra = @Posicion, Color = @Color, Fuente=@Fuente, "
         sSql = sSql & "NumeroPeriferico1= @NuP1, NombrePeriferico1= @NP1, TiendaPeriferico1= @TP1, CajaPeriferico1=@CP1,"
         sSql = sSql & "NumeroPeriferico2= @NuP2, NombrePeriferico2= @NP2, TiendaPeriferico2= @TP2, CajaPeriferico2=@CP2,"

@@ -20,7 +20,7 @@ Partial Public Class frmConfiguracion
             Exit Sub
         End If
 
-        Dim cm As Object
+        Dim cm As Common.DbCommand
 
         ' Only sTipo "A" counts as an article (EsFamilia 0). Any other value is looked up as a
         ' family.
@@ -43,7 +43,7 @@ Partial Public Class frmConfiguracion
         ' The timestamp is written day first, and style 103 reads it day first. Changing either
         ' the format string or the style alone would swap day and month or fail to convert.
         sSQL += "@Ocultar,@ColorFuente,@Seccion,@DocumentoPeriferico1,@DocumentoPeriferico2,@DocumentoPeriferico3,CONVERT(Datetime,'" + Now.ToString("dd/MM/yyyy HH:mm:ss") + "',103))"
-        ' cm is an Object so the same late-bound calls work on both the SQL Server Compact and the
+        ' cm is a DbCommand so the same calls work on both the SQL Server Compact and the
         ' SqlClient command types.
         If Aplicacion.blnSQLCompac Then
             cm = New SqlServerCe.SqlCeCommand(sSQL, Aplicacion.oConexion)

@@ -253,7 +253,7 @@ Public Class frmSeccionFicha
 
     Private Function Actualizar(ByVal dr As DataRow) As Boolean
         Dim dttResultado As DataTable
-        Dim oComm As Object
+        Dim oComm As Common.DbCommand
         Dim sSentencia As String
         sSentencia = "UPDATE Mesas SET CodigoDeCliente = @CodigoDeCliente, Nombre = @Nombre, Imagen=@Imagen,"
         sSentencia = sSentencia & " FechaUltimaModificacion=CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss") & "',103)"
@@ -351,7 +351,7 @@ Public Class frmSeccionFicha
 
     Private Function Insert(ByVal dr As DataRow) As Boolean
         Dim dttResultado As DataTable
-        Dim oComm As Object
+        Dim oComm As Common.DbCommand
         Dim sSentencia As String
         sSentencia = "INSERT INTO Mesas (Mesa,NumeroDeTienda,Caja,Salon,Nombre,Capacidad,Imagen,CodigoDeCliente,FechaUltimaModificacion) "
         sSentencia = sSentencia & " VALUES (@Mesa,@NumeroDeTienda,@Caja,@Salon,@Nombre,@Capacidad,@Imagen,@CodigoDeCliente,CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss") & "',103))"
@@ -437,7 +437,7 @@ Public Class frmSeccionFicha
     End Function
 
     Private Sub Delete(ByVal dr As DataRow)
-        Dim oComm As Object
+        Dim oComm As Common.DbCommand
         Dim sSentencia As String
         sSentencia = "DELETE FROM Mesas WHERE Mesa = @Mesa AND NumeroDeTienda=@NumeroDeTienda AND Caja=@Caja AND Salon=@Salon"
 

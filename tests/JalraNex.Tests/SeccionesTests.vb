@@ -5,7 +5,7 @@ Imports System.Reflection
 Imports JalraNex
 Imports Xunit
 
-' The tables layout on a till database (.sdf made from database/schema.sql), opened as the till
+' The tables layout on a till database (.sdf made from database/schema.sql and instalacion.sql), opened as the till
 ' starts it with SQLCOMPACT=S: a section "Terraza" of one row and one column with table 1.
 Public Class SeccionesTests
     Implements IDisposable
@@ -28,11 +28,11 @@ Public Class SeccionesTests
             For Each sLote As String In System.Text.RegularExpressions.Regex.Split(File.ReadAllText(Path.Combine(sRaiz, "database", "schema.sql")), "^GO\s*$", System.Text.RegularExpressions.RegexOptions.Multiline)
                 If sLote.Contains("CREATE TABLE") Then Ejecutar(cn, sLote)
             Next
-            Ejecutar(cn, "INSERT INTO Empresa (NumeroDeEmpresa, Nombre, Tarifa) VALUES (1, N'Bar', 'T1')")
-            Ejecutar(cn, "INSERT INTO TiposDeTarifa (Tarifa, IvaIncluido) VALUES ('T1', 1)")
-            Ejecutar(cn, "INSERT INTO Tiendas (NumeroDeTienda, Serie, Idioma) VALUES (1, 'A', N'Español')")
-            Ejecutar(cn, "INSERT INTO Cajas (NumeroDeTienda, NumeroDeCaja) VALUES (1, 1)")
-            Ejecutar(cn, "INSERT INTO Clientes (CodigoDeCliente, Nombre) VALUES (1, N'Contado')")
+            ' The rows of a new install (database/instalacion.sql), then the restaurant's set-up.
+            Dim sInstalacion As String = System.Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(sRaiz, "database", "instalacion.sql")), "^--.*$", "", System.Text.RegularExpressions.RegexOptions.Multiline)
+            For Each sSentencia As String In System.Text.RegularExpressions.Regex.Split(sInstalacion, "^(?=INSERT )", System.Text.RegularExpressions.RegexOptions.Multiline)
+                If sSentencia.Trim() <> "" Then Ejecutar(cn, sSentencia)
+            Next
             Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) VALUES (1, 1, 'Caja', 'Configuracion', 'Cliente', '1')")
             Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) VALUES (1, 1, 'Caja', 'Configuracion', 'Sector', 'RES')")
             For Each sParametro As String In {"BarraFilas;2", "BarraColumnas;3", "BarraMaxAltoBoton;80", "BarraFuente;Tahoma;10;Regular", "BarraListaColores;White;Red;Green;Blue;Gray"}
@@ -74,22 +74,37 @@ Public Class SeccionesTests
     End Function
 
     <Fact>
-    Public Sub ColumnAddedInTheDesignerAddsATableAtTheNextPosition()
-        ' As frmSeccionFicha opens the designer (F4).
-        Aplicacion.Seccion = "Terraza"
-        Using frm As New frmDiseño()
-            frm.Seccion = "Terraza"
-            frm.Cliente = 1
-            frm.RedimensionarControles()
-            frm.Show()
-            Windows.Forms.Application.DoEvents()
-
-            Control(frm, "SEColumnas").Value = 2
-
-            Assert.Equal({1, 2}, Mesas("Terraza"))
-            Assert.Equal(2, CInt(VGSQL.ExecuteSQLScalar("SELECT Columnas FROM Secciones WHERE SeccionId=N'Terraza'", False)))
-            Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TpvVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Mesa=2 AND SeccionId=N'Terraza'", False)))
+    Public Sub NewSectionIsSavedAndItsDesignerAddsATable()
+        ' The section card as frmSecciones opens it for a new section (Ins): F4 saves the section
+        ' with its first table and opens the designer, where one more column adds tables.
+        Dim lstDiseño As New List(Of Windows.Forms.Form)
+        Using oTemporizador As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToList()
+                                                   If TypeOf f Is frmDiseño AndAlso Not lstDiseño.Contains(f) Then
+                                                       lstDiseño.Add(f)
+                                                       Control(f, "SEColumnas").Value = Control(f, "SEColumnas").Value + 1
+                                                       Control(f, "pnbAceptar").PerformClick()
+                                                   End If
+                                               Next
+                                           End Sub
+            Using frm As New frmSeccionFicha()
+                frm.Modo = "N"
+                frm.Seccion = ""
+                frm.Show()
+                Windows.Forms.Application.DoEvents()
+                Control(frm, "txSeccion").Text = "Jardín"
+                oTemporizador.Start()
+                Control(frm, "btDiseño").PerformClick()
+                oTemporizador.Stop()
+            End Using
         End Using
+
+        Assert.Single(lstDiseño)
+        ' Two rows (BarraFilas) by three columns (BarraColumnas) plus the one added.
+        Assert.Equal(4, CInt(VGSQL.ExecuteSQLScalar("SELECT Columnas FROM Secciones WHERE SeccionId=N'Jardín'", False)))
+        Assert.Equal({1, 2, 3, 4, 5, 6, 7, 8}, Mesas("Jardín"))
+        Assert.Equal(8, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TpvVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND SeccionId=N'Jardín'", False)))
     End Sub
 
     <Fact>
