@@ -23,6 +23,9 @@ Partial Public Class frmPerifericos
         ' With no rows the loop does nothing. If two rows share a NumeroDePeriferico and pass the
         ' type check, the later row overwrites the earlier one on screen.
         For i = 0 To dtsPerif.Rows.Count - 1
+            ' The till's active OPOS devices are opened as the till opens them at its start, so the
+            ' test prints find them in DispositivosOPOS.
+            If dtsPerif.Rows(i)("TipoPuerto") = "O" AndAlso dtsPerif.Rows(i)("Activo") Then DispositivosOPOS.InicializaDispositivoOPOS(dtsPerif.Rows(i)("NombreWin"), dtsPerif.Rows(i)("TipoPeriferico"))
             ' A row whose NumeroDePeriferico is outside 1 to 8 is skipped without notice.
             Select Case dtsPerif.Rows(i)("NumeroDePeriferico")
                 Case 1

@@ -7,18 +7,19 @@ Imports System.Windows.Forms
 Imports SolnoVik
 Imports Xunit
 
-' The till's peripherals form on a till database (.sdf made from database/schema.sql), as the till
-' starts it with SQLCOMPACT=S.
+' The till's peripherals form on a till database (.sdf made from database/schema.sql and
+' instalacion.sql), as the till starts it with SQLCOMPACT=S. The test prints read the ticket layout
+' and write their data where the program ships them (Reports, Datos).
 Public Class PerifericosTests
     Implements IDisposable
 
     Private ReadOnly sCarpeta As String = Path.Combine(Path.GetTempPath(), "solnovik" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly sDirectorioAnterior As String = Environment.CurrentDirectory
+    Private ReadOnly sBase As String
     Private frm As frmPerifericos
 
     Public Sub New()
         Directory.CreateDirectory(sCarpeta)
-        Dim sBase As String = Path.Combine(sCarpeta, "tpv.sdf")
+        sBase = Path.Combine(sCarpeta, "tpv.sdf")
         Using oEng As New SqlCeEngine("Data Source=" & sBase)
             oEng.CreateDatabase()
         End Using
@@ -32,26 +33,16 @@ Public Class PerifericosTests
             For Each sLote As String In sLotes
                 If sLote.Contains("CREATE TABLE") Then Ejecutar(cn, sLote)
             Next
-            Ejecutar(cn, "INSERT INTO Empresa (NumeroDeEmpresa, Nombre) VALUES (1, N'Bar Peña')")
-            Ejecutar(cn, "INSERT INTO Tiendas (NumeroDeTienda, Idioma) VALUES (1, N'Español')")
-            Ejecutar(cn, "INSERT INTO Cajas (NumeroDeTienda, NumeroDeCaja) VALUES (1, 1)")
-            Ejecutar(cn, "INSERT INTO Vendedores (Vendedor) VALUES (0)")
-            Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) VALUES (1, 1, 'Caja', 'Configuracion', 'Sector', 'RES')")
-            ' Control codes 1: bold and new line go to the printer; the ticket start/end marks are the application's.
-            Ejecutar(cn, "INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES (1, '(#BOLD)', '1B4501', 0)")
-            Ejecutar(cn, "INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ValorHexPeriferico, ControlAplicacion) VALUES (1, '(#NL)', '0D0A', 0)")
-            Ejecutar(cn, "INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ControlAplicacion) VALUES (1, '(#ITicket)', 1)")
-            Ejecutar(cn, "INSERT INTO TPVPerifericosCodigosDeControl (IdCodigoDeControl, Macro, ControlAplicacion) VALUES (1, '(#Fin)', 1)")
-            ' Charset 1 turns ñ into ~.
-            Ejecutar(cn, "INSERT INTO TPVPerifericosCharset (IdCharset, Id, SecuenciaEntrada, SecuenciaSalida) VALUES (1, 1, N'ñ', '7E')")
+            ' The rows of a new install (database/instalacion.sql): till 1's ticket printer is the OPOS device TICKET.
+            Dim sInstalacion As String = System.Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(sRaiz, "database", "instalacion.sql")), "^--.*$", "", System.Text.RegularExpressions.RegexOptions.Multiline)
+            For Each sSentencia As String In System.Text.RegularExpressions.Regex.Split(sInstalacion, "^(?=INSERT )", System.Text.RegularExpressions.RegexOptions.Multiline)
+                If sSentencia.Trim() <> "" Then Ejecutar(cn, sSentencia)
+            Next
         End Using
 
-        ' The ticket template the test print reads beside the program.
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Reports"))
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "Datos"))
-        File.WriteAllText(Path.Combine(Application.StartupPath, "Reports", "Ticket.dti"),
-                          "(#BOLD)Prueba %Empresa;Nombre%(#NL)" & vbCrLf & "(#IniCampos)" & vbCrLf & "Empresa;Nombre;20;A" & vbCrLf & "(#FinCampos)" & vbCrLf,
-                          System.Text.Encoding.GetEncoding(850))
+        ' The OPOS devices beside the program, as README has the user name them.
+        File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PosDevices.xml"), "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /></PosDevices>")
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt"))
 
         Aplicacion.Database = sBase
         Aplicacion.Pwd = ""
@@ -65,8 +56,7 @@ Public Class PerifericosTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If frm IsNot Nothing Then frm.Dispose()
         VGSQL.CerrarConexion()
-        Environment.CurrentDirectory = sDirectorioAnterior
-        File.Delete(Path.Combine(Application.StartupPath, "Reports", "Ticket.dti"))
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PosDevices.xml"))
         Directory.Delete(sCarpeta, True)
     End Sub
 
@@ -80,8 +70,86 @@ Public Class PerifericosTests
         Return GetType(frmPerifericos).GetProperty(sNombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm, Nothing)
     End Function
 
-    Private Sub Llamar(ByVal sMetodo As String)
-        GetType(frmPerifericos).GetMethod(sMetodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, Nothing)
+    ''' <summary>
+    ''' The program started as the till starts it on this database, from this folder, where the build
+    ''' ships its ticket layout and data folder beside it (ImpresionDePrueba): it runs its ticket
+    ''' printer's test print and ends when told.
+    ''' </summary>
+    Private Function Programa(ByVal sDirectorio As String) As Process
+        Dim oInicio As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SolnoVik.Tests.exe") & """ ""BD=" & sBase & ",SQL=127.0.0.1,USUARIOSQL=,PWSQL=,TIENDA=1,CAJA=1,SQLCOMPACT=S""") With {.UseShellExecute = False, .RedirectStandardInput = True, .WorkingDirectory = sDirectorio}
+        ' The till's culture, which the program started by the till inherits.
+        oInicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
+        Return Process.Start(oInicio)
+    End Function
+
+    Private Shared Sub Terminar(ByVal oPrograma As Process)
+        If Not oPrograma.HasExited Then oPrograma.StandardInput.WriteLine()
+        If Not oPrograma.WaitForExit(10000) Then oPrograma.Kill()
+    End Sub
+
+    ''' <summary>What sLeer gives once it holds the whole ticket (its CAMBIO line), or after 30 s.</summary>
+    Private Shared Function Esperar(ByVal sLeer As Func(Of String)) As String
+        Dim sTexto As String = sLeer()
+        Dim t As Integer = 0
+        While Not sTexto.Contains("CAMBIO") AndAlso t < 300
+            Threading.Thread.Sleep(100) : t += 1
+            sTexto = sLeer()
+        End While
+        Return sTexto
+    End Function
+
+    <Fact>
+    Public Sub OposTicketPrinterTestPrintLandsInItsDevice()
+        ' Till 1's ticket printer as the install gives it: the OPOS device TICKET.
+        Dim sSalida As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt")
+        Dim oPrograma As Process = Programa(AppDomain.CurrentDomain.BaseDirectory)
+        Try
+            Dim sTexto As String = Esperar(Function() If(File.Exists(sSalida), File.ReadAllText(sSalida), ""))
+            Assert.Contains("           Empresa de prueba            ", sTexto)
+            Assert.Contains("TOTAL                             100,00", sTexto)
+        Finally
+            Terminar(oPrograma)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub IpTicketPrinterIsSavedAndItsTestPrintReachesThePrinter()
+        ' An Epson TM-i printer: the ticket goes as an ePOS-Print request to its address.
+        Dim oEscucha As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oEscucha.Start()
+        Try
+            frm = New frmPerifericos()
+            frm.Show()
+            Application.DoEvents()
+            Control("RDTPuertoIP").Checked = True
+            Control("txTIP").Text = "127.0.0.1:" & CType(oEscucha.LocalEndpoint, Net.IPEndPoint).Port
+            Control("btGrabarT").PerformClick()
+            Assert.Equal("I", VGSQL.ExecuteSQLScalar("SELECT TipoPuerto FROM TPVPerifericos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=1", False))
+
+            Dim oPrograma As Process = Programa(AppDomain.CurrentDomain.BaseDirectory)
+            Try
+                Dim tCliente As Threading.Tasks.Task(Of Net.Sockets.TcpClient) = oEscucha.AcceptTcpClientAsync()
+                Assert.True(tCliente.Wait(30000))
+                Using oCliente As Net.Sockets.TcpClient = tCliente.Result
+                    Dim oFlujo As Net.Sockets.NetworkStream = oCliente.GetStream()
+                    Dim oLeido As New Text.StringBuilder()
+                    Dim sTexto As String = Esperar(Function()
+                                                       While oFlujo.DataAvailable
+                                                           Dim buffer(4095) As Byte
+                                                           oLeido.Append(Text.Encoding.UTF8.GetString(buffer, 0, oFlujo.Read(buffer, 0, buffer.Length)))
+                                                       End While
+                                                       Return oLeido.ToString()
+                                                   End Function)
+                    Assert.StartsWith("POST /cgi-bin/epos/service.cgi?devid=local_printer", sTexto)
+                    Assert.Contains("           Empresa de prueba            &#10;", sTexto)
+                    Assert.Contains("TOTAL                             100,00&#10;", sTexto)
+                End Using
+            Finally
+                Terminar(oPrograma)
+            End Try
+        Finally
+            oEscucha.Stop()
+        End Try
     End Sub
 
     <Fact>
@@ -108,8 +176,7 @@ Public Class PerifericosTests
         Assert.Equal(9600, CInt(dt.Rows(0)("Velocidad")))
         Assert.Equal(1, CInt(dt.Rows(0)("IdCodigoDeControl")))
 
-        ' COM7 is a pty made by socat in the working folder; what the program writes arrives in salida.bin.
-        Environment.CurrentDirectory = sCarpeta
+        ' COM7 is a pty made by socat in the program's working folder; what it writes arrives in salida.bin.
         Dim sSalida As String = Path.Combine(sCarpeta, "salida.bin")
         Dim socat As Process = Process.Start(New ProcessStartInfo("socat", "-u PTY,link=" & Path.Combine(sCarpeta, "COM7") & ",raw,echo=0 CREATE:" & sSalida) With {.UseShellExecute = False})
         Try
@@ -117,15 +184,15 @@ Public Class PerifericosTests
             While Not File.Exists(Path.Combine(sCarpeta, "COM7")) AndAlso t < 50
                 Threading.Thread.Sleep(100) : t += 1
             End While
-            Llamar("RealizarPruebaTickets")
-
-            Dim esperado As Byte() = {&H1B, &H45, &H1, AscW("P"), AscW("r"), AscW("u"), AscW("e"), AscW("b"), AscW("a"), AscW(" "),
-                                      AscW("B"), AscW("a"), AscW("r"), AscW(" "), AscW("P"), AscW("e"), AscW("~"), AscW("a"), &HD, &HA}
-            t = 0
-            While (Not File.Exists(sSalida) OrElse New FileInfo(sSalida).Length < esperado.Length) AndAlso t < 50
-                Threading.Thread.Sleep(100) : t += 1
-            End While
-            Assert.Equal(esperado, File.ReadAllBytes(sSalida))
+            Dim oPrograma As Process = Programa(sCarpeta)
+            Try
+                ' The till's ticket layout, its new lines through control code set 1 ((#LF) = 0A).
+                Dim sTexto As String = Esperar(Function() If(File.Exists(sSalida), File.ReadAllText(sSalida), ""))
+                Assert.Contains("           Empresa de prueba            " & vbLf, sTexto)
+                Assert.Contains("TOTAL                             100,00" & vbLf, sTexto)
+            Finally
+                Terminar(oPrograma)
+            End Try
         Finally
             If Not socat.HasExited Then socat.Kill()
             socat.WaitForExit()
