@@ -1588,14 +1588,15 @@ GO
 
 CREATE TABLE [EmpresaInformes] (
     [Alternativo] nvarchar(255) NULL,
-    [Clave] nvarchar(50) NULL,
+    [Clave] nvarchar(50) NOT NULL,
     [CopiasAdicionales] int NULL,
     [Documento] nvarchar(255) NULL,
     [ModoTexto] nvarchar(4000) NULL,
     [NumeroLineasDocumento] int NULL,
     [Posicion] int NULL,
     [PresentacionPreliminar] nvarchar(255) NULL,
-    [Valor] nvarchar(4000) NULL
+    [Valor] nvarchar(4000) NULL,
+    PRIMARY KEY ([Clave])
 )
 GO
 
@@ -1648,13 +1649,14 @@ CREATE TABLE [EmpresaTiendaOnLine] (
     [Fabricante] nvarchar(255) NULL,
     [FiltroPublicarEnInternet] nvarchar(4000) NULL,
     [FormaDePago] nvarchar(255) NULL,
-    [NumeroDeTienda] int NULL,
+    [NumeroDeTienda] int NOT NULL,
     [Proveedor] nvarchar(255) NULL,
     [SerieDestinoDocumentos] nvarchar(50) NULL,
     [Stock] decimal(18, 4) NULL,
     [Tarifa] nvarchar(50) NULL,
     [TipoDeCliente] nvarchar(50) NULL,
-    [UsarIdioma] bit NULL
+    [UsarIdioma] bit NULL,
+    PRIMARY KEY ([NumeroDeTienda])
 )
 GO
 
@@ -1929,6 +1931,7 @@ CREATE TABLE [Grupos] (
     [Codigo] nvarchar(50) NOT NULL,
     [FechaAlta] datetime NULL,
     [FechaUltimaModificacion] datetime NULL,
+    [lUnico] uniqueidentifier NOT NULL DEFAULT (newid()),
     [Nivel] nvarchar(255) NULL,
     [Nombre] nvarchar(255) NULL,
     [Series] nvarchar(50) NULL,
@@ -2249,10 +2252,11 @@ CREATE TABLE [PartesConfiguracion] (
     [Editable] nvarchar(255) NULL,
     [EstadoFin] nvarchar(255) NULL,
     [Habitual] bit NULL,
-    [Id] int NULL,
+    [Id] int NOT NULL,
     [IdArea] int NULL,
     [Mail] nvarchar(255) NULL,
-    [Seccion] nvarchar(50) NULL
+    [Seccion] nvarchar(50) NOT NULL,
+    PRIMARY KEY ([Seccion], [Id])
 )
 GO
 
@@ -2607,6 +2611,7 @@ CREATE TABLE [PermisosGrupos] (
     [Escritura] int NULL,
     [FechaUltimaModificacion] datetime NULL,
     [Lectura] int NULL,
+    [lUnico] uniqueidentifier NOT NULL DEFAULT (newid()),
     PRIMARY KEY ([Codigo], [Tarea])
 )
 GO
@@ -2618,6 +2623,7 @@ CREATE TABLE [PermisosUsuarios] (
     [Escritura] int NULL,
     [FechaUltimaModificacion] datetime NULL,
     [Lectura] int NULL,
+    [lUnico] uniqueidentifier NOT NULL DEFAULT (newid()),
     PRIMARY KEY ([Codigo], [Tarea])
 )
 GO
@@ -2625,6 +2631,7 @@ GO
 CREATE TABLE [Pertenencias] (
     [Grupo] nvarchar(50) NOT NULL,
     [Usuario] nvarchar(50) NOT NULL,
+    [lUnico] uniqueidentifier NOT NULL DEFAULT (newid()),
     PRIMARY KEY ([Usuario], [Grupo])
 )
 GO
@@ -3808,7 +3815,7 @@ CREATE TABLE [Usuarios] (
     [FechaUltimaModificacion] datetime NULL,
     [Firma] nvarchar(255) NULL,
     [ForzarNivel] bit NULL,
-    [lUnico] uniqueidentifier NULL,
+    [lUnico] uniqueidentifier NOT NULL DEFAULT (newid()),
     [Nivel] nvarchar(255) NULL,
     [Nombre] nvarchar(255) NULL,
     [Outlook] int NULL,

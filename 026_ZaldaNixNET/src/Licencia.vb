@@ -1148,7 +1148,8 @@ Public Class Licencia
             Aplicacion.oIniIO.WriteString("Modo", "XIJK", "PLK")
             ObtenerSerialMAC = CLng(sDefecto)
         Catch ex As Exception
-            ObtenerSerialMAC = 0
+            ' A MAC never read leaves XIJK=ZP, which gives PASSWORD_NET from the next call on: give it now too
+            ObtenerSerialMAC = IIf(sIDRed.ToUpper = "PLK", 0, PASSWORD_NET)
         End Try
     End Function
 

@@ -795,8 +795,8 @@ __VALIDA_IMPUNTUALIDAD:
             ' Si estamos en el ultimo vendedor calculamos...
             bExiste = False
             ' After the loop, i equals the row count, so i - 1 is the last seller, flushed here.
-            ' With no TpvHorarioAnual rows, Rows(-1) raises, and the outer handler shows the
-            ' message and returns the table without totals.
+            ' With no TpvHorarioAnual rows there is no seller to flush: the table goes back without totals.
+            If i = 0 Then Exit Try
             For j = 0 To ds.Tables("VendedoresHorario").Rows.Count - 1
                 If dtt.Rows(i - 1)("Vendedor") = ds.Tables("VendedoresHorario").Rows(j)("Vendedor") Then
                     bExiste = True

@@ -177,9 +177,9 @@ Public Class frmDataG
 
         Select Case UCase(sender.name)
             Case UCase("BtAceptar")
-                ' Damos de alta el grupo y cerramos. Validamos los datos antes
+                ' Damos de alta el grupo y cerramos. Validamos los datos antes (el nivel mostrado también)
 
-                If Validar_Dades(TextBoxCodigoGrupo) Then
+                If Validar_Dades(TextBoxCodigoGrupo) AndAlso Validar_Dades(NivelSeguridad) Then
 
                     Select Case EstatForm
                         Case E_ALTA_GRUP

@@ -108,7 +108,7 @@ Partial Public Class frmEliminarDatos
             ' 600 seconds, so that MIN over a large document table does not time out.
             mycommand.CommandTimeout = 600
             mycommand.CommandText = sSQL
-            ObtenerFechaMenor = CStr(mycommand.ExecuteScalar)
+            ObtenerFechaMenor = CDate(mycommand.ExecuteScalar).ToShortDateString
         Catch ex As Exception
             ObtenerFechaMenor = Now.ToShortDateString
         End Try

@@ -49,7 +49,7 @@ Public Class frmLicencia
 
             ' An empty product name means no licence data. Only the user count is reset, and the
             ' module boxes keep their designer state.
-            If tRegistro.Producto.Length > 0 Then
+            If Len(tRegistro.Producto) > 0 Then
                 ' Shows the higher of the two versions, e.g. Versio 8 and VersioActualitzacio 9
                 ' give "v9".
                 lbProd.Text = tRegistro.Producto & " v" & IIf(tRegistro.Versio > tRegistro.VersioActualitzacio, tRegistro.Versio, tRegistro.VersioActualitzacio)

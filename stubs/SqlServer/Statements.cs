@@ -242,6 +242,10 @@ namespace SqlServerStandIn
                         return 0;
                     }
             }
+            // a linked server is this server: its databases are attached now, which a transaction begun later cannot do
+            if (name.Equals("sp_addlinkedserver", StringComparison.OrdinalIgnoreCase))
+                foreach (var d in server.Databases())
+                    if (!d.Key.Equals(Database, StringComparison.OrdinalIgnoreCase) && !d.Key.Equals("master", StringComparison.OrdinalIgnoreCase)) AttachOther(d.Key);
             if (NoOpProcedures.Contains(name)) return 0;
             var proc = LoadProcedure(name);
             if (proc == null) throw new SqlError("Could not find stored procedure '" + name + "'.", 2812);

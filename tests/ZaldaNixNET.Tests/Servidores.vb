@@ -4,16 +4,17 @@ Imports Xunit
 Imports ZaldaNix.NET
 
 ''' <summary>
-''' Starts, once for all tests, the SQL Server stand-in with a company database EMPRESA made from
-''' database/schema.sql, and the licence stand-in (which refuses) at the address 026 calls.
+''' Starts, once for all tests, the SQL Server stand-in as README starts it for 026 (login vg, the one
+''' "Sesiones abiertas" takes with no VgeSecur.ini) with a company database EMPRESA made from
+''' database/schema.sql and 026's new-company data, and the licence stand-in (which refuses) at the address 026 calls.
 ''' </summary>
 Public Class Servidores
     Implements IDisposable
 
     Public Const PuertoSql As Integer = 14726
-    Public Const Clave As String = "Z26test.1"
+    Public Const Clave As String = "CHANGE_ME"
     Public ReadOnly Carpeta As String
-    Public ReadOnly CadenaConexion As String = "Initial Catalog=EMPRESA;Data Source=127.0.0.1," & PuertoSql & ";User Id=sa;Pwd=" & Clave & ";Pooling=false"
+    Public ReadOnly CadenaConexion As String = "Initial Catalog=EMPRESA;Data Source=127.0.0.1," & PuertoSql & ";User Id=vg;Pwd=" & Clave & ";Pooling=false"
     Private ReadOnly procesos As New List(Of Process)
 
     Public Sub New()
@@ -24,7 +25,9 @@ Public Class Servidores
         End While
         Carpeta = Path.Combine(Path.GetTempPath(), "zaldanix-tests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Carpeta)
-        Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ sa " & Clave & " EMPRESA """ & Path.Combine(raiz, "database", "schema.sql") & """")
+        Dim sScript As String = Path.Combine(Carpeta, "empresa.sql")
+        File.WriteAllText(sScript, File.ReadAllText(Path.Combine(raiz, "database", "schema.sql")) & vbLf & File.ReadAllText(Path.Combine(raiz, "026_ZaldaNixNET", "prueba", "EmpresaNueva.sql")))
+        Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ vg " & Clave & " EMPRESA """ & sScript & """")
         ' 026 calls the licence service at 127.0.0.1:8080 (Aplicacion.strLicenciaUrl); a host already there is used
         Try
             Using c As New Net.Sockets.TcpClient("127.0.0.1", 8080)
@@ -35,10 +38,15 @@ Public Class Servidores
 
         Aplicacion.Servidor = "127.0.0.1," & PuertoSql
         Aplicacion.BaseDatos = "EMPRESA"
-        Aplicacion.Usuario = "sa"
+        Aplicacion.Usuario = "vg"
         Aplicacion.Password = Clave
-        Aplicacion.ObtenerZaldaNixIni()
+        ' The test host runs from the SDK's folder: the program's own files are those of this bin
+        ' (ZALDANIX.INI beside the exe, VGE.INI and reports\ above it)
+        Aplicacion.gsFicheroIni = Path.Combine(bin, "ZALDANIX.INI")
+        Aplicacion.gsFicheroVGEIni = Path.Combine(Path.GetDirectoryName(bin.TrimEnd("/"c)), "VGE.INI")
         Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(Aplicacion.gsFicheroIni)
+        ' The server of the install is this one
+        Aplicacion.oIniIO.WriteString("Seguridad", "Servidor", Aplicacion.Servidor)
     End Sub
 
     Private Sub Arrancar(ByVal exe As String, ByVal argumentos As String)
@@ -98,7 +106,9 @@ Public Class CierreDeDialogos
 
     Private Sub tmr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmr.Tick
         For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList()
-            If f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
+            If f.Modal AndAlso TypeOf f Is VisorReport Then
+                f.Close()
+            ElseIf f.Modal AndAlso f.GetType().Name.Contains("MessageBox") Then
                 Dim campo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Textos.Add(If(campo Is Nothing, f.Text, CStr(campo.GetValue(f))))
                 f.Close()

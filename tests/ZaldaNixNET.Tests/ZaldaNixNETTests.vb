@@ -25,6 +25,28 @@ Public Class ZaldaNixNETTests
         Return obj.GetType().GetField(nombre, f).GetValue(obj)
     End Function
 
+    ' A private method of a form, called as the program's own handler calls it.
+    Private Shared Function Llamar(ByVal obj As Object, ByVal nombre As String, ParamArray args As Object()) As Object
+        Return obj.GetType().GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(obj, args)
+    End Function
+
+    ' A new company made as Bases de datos > Nueva makes it: the shipped template copied and attached.
+    Private Sub NuevaEmpresa(ByVal sNombre As String)
+        Dim frm As New frmBD
+        frm.CargarServidores()
+        ' Opening it lists the server's databases with the dialog's default login, which README's server
+        ' does not take (no VgeSecur.ini): the user types the login
+        dialogos.Textos.RemoveAll(Function(t) t.StartsWith("Error abriendo empresa Login failed"))
+        frm.Accion = "Nueva"
+        frm.Show()
+        Miembro(frm, "cbServidor").Text = Aplicacion.Servidor
+        Miembro(frm, "txtUsuario").Text = "vg"
+        Miembro(frm, "txtPwd").Text = Servidores.Clave
+        Miembro(frm, "txtUbicacion").Text = srv.Carpeta
+        Miembro(frm, "txtNombre").Text = sNombre
+        Miembro(frm, "BtAceptar").PerformClick()
+    End Sub
+
     <Fact>
     Public Sub UsuarioDeUnGrupoVeLaOpcionQueElPermisoDelGrupoPermite()
         srv.Ejecutar("DELETE FROM Tareas")
@@ -82,11 +104,11 @@ Public Class ZaldaNixNETTests
         srv.Ejecutar("INSERT INTO Marcas (Fabricante, Marca, Descripcion) VALUES ('F1', 'M1', 'Marca uno')")
         Dim lFilas As Long = srv.Ejecutar("SELECT COUNT(*) FROM Marcas")
 
-        Assert.True(Aplicacion.RealizarCopiaSeguridad(sCarpeta, "EMPRESA", Aplicacion.Servidor, "sa", Servidores.Clave))
+        Assert.True(Aplicacion.RealizarCopiaSeguridad(sCarpeta, "EMPRESA", Aplicacion.Servidor, "vg", Servidores.Clave))
         srv.Ejecutar("DELETE FROM Marcas")
         Assert.Equal(0, CInt(srv.Ejecutar("SELECT COUNT(*) FROM Marcas")))
 
-        Assert.True(Aplicacion.RestaurarCopia(Path.Combine(sCarpeta, "EMPRESA.bak"), "EMPRESA", Aplicacion.Servidor, "sa", Servidores.Clave))
+        Assert.True(Aplicacion.RestaurarCopia(Path.Combine(sCarpeta, "EMPRESA.bak"), "EMPRESA", Aplicacion.Servidor, "vg", Servidores.Clave))
         Assert.Equal(lFilas, CLng(srv.Ejecutar("SELECT COUNT(*) FROM Marcas")))
     End Sub
 
@@ -96,12 +118,10 @@ Public Class ZaldaNixNETTests
         Dim sLic As String = Application.StartupPath & "\Vge.lic"
         Dim sGuardado As String = Nothing
         If File.Exists(sFecha) Then sGuardado = File.ReadAllText(sFecha, System.Text.Encoding.Default) : File.Delete(sFecha)
+        ' A new install: no Options.ini yet. The number Licencias > Registrar shows is the first one read
+        File.Delete(Application.StartupPath & "\Options.ini")
         Try
-            ' The machine id settles after its first calls (they set Options.ini [Modo])
             Dim sNumero As String = Licencia.NumeroRegistro()
-            While sNumero <> Licencia.NumeroRegistro()
-                sNumero = Licencia.NumeroRegistro()
-            End While
             Licencia.tRegistro = New Licencia.Register With {.NomEmpresa = "Prueba", .NomUsuari = "Ana", .NumSerie = "1007005003",
                                                              .NumRegistre = sNumero, .Clau = ""}
             Licencia.Registrar()
@@ -126,6 +146,165 @@ Public Class ZaldaNixNETTests
             File.Delete(sLic)
             If sGuardado IsNot Nothing Then File.WriteAllText(sFecha, sGuardado, System.Text.Encoding.Default)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CRMInternetEInformesGrabanYSeLeenDeNuevo()
+        ' CRM: a new area
+        Dim crm As New frmConfigurarEmpresaCRM
+        crm.Show()
+        Miembro(crm, "Button2").PerformClick()
+        Miembro(crm, "TextBox2").Focus()
+        Miembro(crm, "TextBox2").Text = "Reparaciones"
+        ' Leaving the box (for the button) writes it to the area
+        Miembro(crm, "BtAceptar").Focus()
+        Miembro(crm, "BtAceptar").PerformClick()
+        crm.Dispose()
+        Assert.Equal("Reparaciones", srv.Ejecutar("SELECT Descripcion FROM PartesConfiguracion WHERE Seccion='A' ORDER BY Id DESC"))
+
+        ' Internet: a new on-line shop
+        Dim net As New frmConfigurarEmpresaInternet
+        net.Show()
+        Dim ps As New frmTiendaPSEditar
+        ps.InicializarForm(Miembro(net, "MiConexion"), Miembro(net, "taPS"), 0)
+        ps.Show()
+        Miembro(ps, "pnDatos").Controls("NumeroDeTienda").Text = "7"
+        Miembro(ps, "pnDatos").Controls("Tarifa").Text = "WEB"
+        Miembro(ps, "BtAceptar").PerformClick()
+        Miembro(net, "Button1").PerformClick()
+        Assert.Equal("WEB", srv.Ejecutar("SELECT Tarifa FROM EmpresaTiendaOnLine WHERE NumeroDeTienda=7"))
+
+        ' Informes: a new report
+        Dim inf As New frmConfigurarEmpresaInformes
+        inf.Show()
+        Dim ed As New frmConfigurarEmpresaInformesEditar
+        ed.InicializarForm(Miembro(inf, "taInformes"), "FACTURA 1", True, True)
+        ed.Show()
+        Miembro(ed, "TextBox2").Text = "FacturaCliente"
+        Miembro(ed, "BtAceptar").PerformClick()
+        Miembro(inf, "Button1").PerformClick()
+        Assert.Equal("FacturaCliente", srv.Ejecutar("SELECT Valor FROM EmpresaInformes WHERE Clave='FACTURA 1'"))
+    End Sub
+
+    <Fact>
+    Public Sub TraspasoDeSeguridadCopiaUsuariosGruposYPermisosAOtraEmpresa()
+        Using cn As SqlConnection = srv.Conexion()
+            Dim grup As New cGrup With {.CodiGrup = "ALM", .Nom = "Almacén", .Nivel = 2, .MiConexion = cn,
+                                        .DataAlta = Format(Now, "dd/MM/yyyy"), .DataUltimaModificacio = Format(Now, "dd/MM/yyyy"),
+                                        .Permisos = New Collection, .UsuarisGrup = New Collection, .taAuditoria = New DataTable}
+            grup.Permisos.Add(New cPermis With {.CodiTasca = "U0603", .NomTasca = "Traspasos de seguridad", .TascaPermesa = True}, "U0603")
+            Assert.True(grup.Gravar("A"))
+            Dim usu As New CUsuari With {.CodiUsuari = "luis", .Nom = "Luis", .MiConexion = cn, .taAuditoria = New DataTable,
+                                         .DataAlta = Format(Now, "dd/MM/yyyy"), .DataUltimaModificacio = Format(Now, "dd/MM/yyyy")}
+            Assert.True(usu.AfegirAGrup(grup))
+            Assert.True(usu.Gravar("A"))
+            Assert.True(usu.GravarPertenencias())
+        End Using
+        NuevaEmpresa("EMPRESA2")
+        dialogos.Textos.Remove("La base de datos se ha creado correctamente.")
+
+        ' Luis, of the group allowed to transfer, transfers to the second company, and again once Marta is added
+        Aplicacion.Usuario_Aplicacion = "luis"
+        Dim frm As New frmSeguretat
+        frm.Show()
+        Llamar(frm, "TraspassarSSAEmpresa", "EMPRESA2", Aplicacion.Servidor)
+        Using cn As SqlConnection = srv.Conexion()
+            Assert.True(New CUsuari With {.CodiUsuari = "marta", .Nom = "Marta", .MiConexion = cn, .taAuditoria = New DataTable,
+                                          .DataAlta = Format(Now, "dd/MM/yyyy"), .DataUltimaModificacio = Format(Now, "dd/MM/yyyy")}.Gravar("A"))
+        End Using
+        Llamar(frm, "TraspassarSSAEmpresa", "EMPRESA2", Aplicacion.Servidor)
+        frm.Dispose()
+        For Each sTabla As String In New String() {"Usuarios", "Grupos", "Pertenencias", "PermisosGrupos", "PermisosUsuarios"}
+            Assert.Equal(srv.Ejecutar("SELECT COUNT(*) FROM " & sTabla), srv.Ejecutar("SELECT COUNT(*) FROM EMPRESA2.dbo." & sTabla))
+        Next
+        Assert.Equal(1, CInt(srv.Ejecutar("SELECT COUNT(*) FROM EMPRESA2.dbo.Pertenencias WHERE Usuario='luis' AND Grupo='ALM'")))
+    End Sub
+
+    <Fact>
+    Public Sub NuevaBaseDeDatosCreaUnaEmpresaQueAbre()
+        NuevaEmpresa("NUEVA")
+        Assert.Equal({"La base de datos se ha creado correctamente."}, dialogos.Textos.ToArray())
+        dialogos.Textos.Clear()
+        ' The new company opens, with the tables and columns of a company made from the schema
+        Using cn As New SqlConnection(srv.CadenaConexion.Replace("EMPRESA", "NUEVA"))
+            cn.Open()
+            Const sColumnas As String = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS"
+            Assert.Equal(srv.Ejecutar(sColumnas), New SqlCommand(sColumnas, cn).ExecuteScalar())
+            Assert.Equal(0, CInt(New SqlCommand("SELECT COUNT(*) FROM Empresa", cn).ExecuteScalar()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VentanaDeLicenciaSinLicenciaDiceNoRegistrado()
+        File.Delete(Application.StartupPath & "\Vge.lic")
+        ' The licence record as the program starts
+        Licencia.tRegistro = New Licencia.Register
+        Dim frm As New frmLicencia
+        frm.Show()
+        Assert.Equal("NO REGISTRADO", Miembro(frm, "lbNoReg").Text)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub EliminarDatosPoneLaFechaMasAntiguaConHora()
+        srv.Ejecutar("INSERT INTO DiarioCaja (Fecha, Tienda, Caja) VALUES ('2025-03-10 14:30:00', 1, 1)")
+        Dim frm As New frmEliminarDatos
+        frm.Show()
+        Miembro(frm, "cbServidor").Text = Aplicacion.Servidor
+        Miembro(frm, "txtUsuario").Text = "vg"
+        Miembro(frm, "txtPwd").Text = Servidores.Clave
+        ' Entering the list of databases fills it
+        Miembro(frm, "cbBases").Focus()
+        Miembro(frm, "cbBases").Text = "EMPRESA"
+        Miembro(frm, "btConectar").PerformClick()
+        Miembro(frm, "TbEliminar").SelectedTab = Miembro(frm, "TbVarios")
+        Miembro(frm, "ckVariosDiario").Checked = True
+        Assert.Equal(New Date(2025, 3, 10), Miembro(frm, "DTDiarioD").Value.Date)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ControlDePresenciaSinHorarioAnualSacaElInforme()
+        srv.Ejecutar("INSERT INTO Vendedores (Vendedor, Nombre, Obsoleto) VALUES (5, 'Eva', 0)")
+        srv.Ejecutar("INSERT INTO TPVControlHorario (Tienda, Caja, Vendedor, Fecha, ConceptoId) VALUES (1, 1, 5, '" & Format(Today, "yyyy-MM-dd") & " 09:00:00', 'HE')")
+        srv.Ejecutar("INSERT INTO TPVControlHorario (Tienda, Caja, Vendedor, Fecha, ConceptoId) VALUES (1, 1, 5, '" & Format(Today, "yyyy-MM-dd") & " 13:30:00', 'HS')")
+        Dim frm As New frmControlPresencia
+        frm.Show()
+        Miembro(frm, "BtAceptar").PerformClick()
+        frm.Dispose()
+        Dim ds As New DataSet
+        ds.ReadXml(Aplicacion.ObtenerDirectorioVge() & "reports\ControlHorario.xml")
+        Assert.Equal("04:30:00", ds.Tables("VendedoresHorario").Rows(0)("SumTotalTiempo").ToString.Substring(0, 8))
+    End Sub
+
+    <Fact>
+    Public Sub NivelDeGrupoGrabadoEsElMostrado()
+        ' The groups of the company, as Usuarios y grupos loads them
+        Dim grups As New cGrups With {.MiConexion = srv.Conexion()}
+        grups.ObtenirGrups()
+        Dim frm As New frmDataG With {.MiConexion = grups.MiConexion, .GrupsAplicacio = grups}
+        frm.Show()
+        Miembro(frm, "TextBoxCodigoGrupo").Text = "VEN"
+        Miembro(frm, "TextBoxNombreGrupo").Text = "Ventas"
+        Dim iNivel As Integer = Miembro(frm, "NivelSeguridad").Value
+        Miembro(frm, "btAceptar").PerformClick()
+        frm.Grup.taAuditoria = New DataTable
+        Assert.True(frm.Grup.Gravar("A"))
+        Assert.Equal(CStr(iNivel), srv.Ejecutar("SELECT Nivel FROM Grupos WHERE Codigo='VEN'"))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SesionesAbiertasListaLasSesiones()
+        ' A till connected to the company (the list shows the programs that give their name)
+        Using tpv As New SqlConnection(srv.CadenaConexion & ";Application Name=" & Aplicacion.NOM_APLICACIO_TPV)
+            tpv.Open()
+            Dim frm As New frmUsuarios
+            frm.Show()
+            Dim lv As ListView = Miembro(frm, "lvUsers")
+            Assert.Equal(1, lv.Items.Count)
+            frm.Dispose()
+        End Using
     End Sub
 
     ' A message box shown by the program is an error of the job under test
