@@ -302,7 +302,7 @@ Public Class ZaldaNixNETTests
             Dim frm As New frmUsuarios
             frm.Show()
             Dim lv As ListView = Miembro(frm, "lvUsers")
-            Assert.Equal(1, lv.Items.Count)
+            Assert.Equal("EMPRESA (" & Aplicacion.NOM_APLICACIO_TPV & ")", lv.Items(0).SubItems(1).Text)
             frm.Dispose()
         End Using
     End Sub
