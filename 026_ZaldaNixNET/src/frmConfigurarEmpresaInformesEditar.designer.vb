@@ -248,6 +248,7 @@ Partial Class frmConfigurarEmpresaInformesEditar
         '
         'BtAceptar
         '
+        Me.BtAceptar.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.BtAceptar.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.BtAceptar.Image = CType(resources.GetObject("BtAceptar.Image"), System.Drawing.Image)
         Me.BtAceptar.Location = New System.Drawing.Point(194, 206)

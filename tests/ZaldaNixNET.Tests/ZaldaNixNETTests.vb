@@ -174,16 +174,20 @@ Public Class ZaldaNixNETTests
         Miembro(net, "Button1").PerformClick()
         Assert.Equal("WEB", srv.Ejecutar("SELECT Tarifa FROM EmpresaTiendaOnLine WHERE NumeroDeTienda=7"))
 
-        ' Informes: a new report
+        ' Informes: a new report, typed in the dialog Nuevo opens, then Cerrar
         Dim inf As New frmConfigurarEmpresaInformes
         inf.Show()
-        Dim ed As New frmConfigurarEmpresaInformesEditar
-        ed.InicializarForm(Miembro(inf, "taInformes"), "FACTURA 1", True, True)
-        ed.Show()
-        Miembro(ed, "TextBox2").Text = "FacturaCliente"
-        Miembro(ed, "BtAceptar").PerformClick()
+        Dim tmr As New Windows.Forms.Timer With {.Interval = 300, .Enabled = True}
+        AddHandler tmr.Tick, Sub()
+                                 For Each ed As frmConfigurarEmpresaInformesEditar In Application.OpenForms.OfType(Of frmConfigurarEmpresaInformesEditar).ToList()
+                                     tmr.Stop()
+                                     Miembro(ed, "TextBox2").Text = "FacturaCliente"
+                                     Miembro(ed, "BtAceptar").PerformClick()
+                                 Next
+                             End Sub
+        Miembro(inf, "Button2").PerformClick()
         Miembro(inf, "Button1").PerformClick()
-        Assert.Equal("FacturaCliente", srv.Ejecutar("SELECT Valor FROM EmpresaInformes WHERE Clave='FACTURA 1'"))
+        Assert.Equal(1, CInt(srv.Ejecutar("SELECT COUNT(*) FROM EmpresaInformes WHERE Valor='FacturaCliente'")))
     End Sub
 
     <Fact>
