@@ -1,7 +1,7 @@
 -- Portal database that 001 reaches through appSettings cnsWebDB: users, web
--- sessions and the customers (Clientes, whose ClientesExtendido* columns name each
--- customer's database, URL and contract). Run it, like schema.sql, in its own
--- empty database.
+-- sessions, the customers (Clientes, whose ClientesExtendido* columns name each
+-- customer's database, URL and contract), customer types, countries and business
+-- sectors. Run it, like schema.sql, in its own empty database.
 GO
 CREATE TABLE [WCacheSession] (
     [SessionID] nvarchar(50) NOT NULL,
@@ -20,13 +20,15 @@ GO
 
 CREATE TABLE [WUsuarios] (
     [Usuario] nvarchar(50) NOT NULL,
+    [Activo] int NULL,
     [AlmacenesPermitidos] nvarchar(255) NULL,
     [Clave] nvarchar(50) NULL,
     [CodigoDeCliente] int NULL,
-    [Idioma] int NULL,
+    [Idioma] nvarchar(50) NULL,
     [InstaladoTPV] int NULL,
     [Nombre] nvarchar(255) NULL,
     [Observaciones] nvarchar(4000) NULL,
+    [PermisoPOS] bit NULL,
     [UrlImagen] nvarchar(255) NULL,
     [UrlWeb] nvarchar(255) NULL,
     PRIMARY KEY ([Usuario])
@@ -57,7 +59,7 @@ CREATE TABLE [Clientes] (
     [ClientesExtendidoAcumulado3] int NULL,
     [ClientesExtendidoBooleano1] int NULL,
     [ClientesExtendidoBooleano2] int NULL,
-    [ClientesExtendidoBooleano3] int NULL,
+    [ClientesExtendidoBooleano3] bit NULL,
     [ClientesExtendidoFecha1] datetime NULL,
     [ClientesExtendidoFecha2] datetime NULL,
     [ClientesExtendidoFecha3] datetime NULL,
@@ -155,5 +157,30 @@ CREATE TABLE [Clientes] (
     [Web] nvarchar(255) NULL,
     [Zona] nvarchar(50) NULL,
     PRIMARY KEY ([CodigoDeCliente])
+)
+GO
+
+CREATE TABLE [TiposDeCliente] (
+    [TipoDeCliente] nvarchar(50) NOT NULL,
+    [Descripcion] nvarchar(255) NULL,
+    [UrlImagen] nvarchar(255) NULL,
+    [UrlWeb] nvarchar(255) NULL,
+    PRIMARY KEY ([TipoDeCliente])
+)
+GO
+
+CREATE TABLE [Paises] (
+    [Pais] nvarchar(50) NOT NULL,
+    [CodISO2] nvarchar(255) NULL,
+    [CodISO3] nvarchar(255) NULL,
+    PRIMARY KEY ([Pais])
+)
+GO
+
+CREATE TABLE [TpvSectores] (
+    [Posicion] int NOT NULL,
+    [Establecimiento] nvarchar(255) NULL,
+    [Siglas] nvarchar(50) NULL,
+    PRIMARY KEY ([Posicion])
 )
 GO

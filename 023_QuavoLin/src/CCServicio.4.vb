@@ -46,6 +46,8 @@ Partial Public Class CCServicio
             ' Tienda is concatenated as a number. If no store row matches, Rows(0) throws, and the
             ' catch below logs it and ends the run.
             dttTienda = ExecuteSQL2DT("SELECT * FROM Tiendas WHERE NumeroDeTienda=" & Tienda)
+            ' The till's Grabar* read the till's shop, loaded as the till's start loads it.
+            CynoRex.TPV.Net.Aplicacion.CargarDatosTienda()
 
             ' A null, non-date or empty stored date falls back to the current moment, so a store
             ' with no watermark only picks up changes from now on.

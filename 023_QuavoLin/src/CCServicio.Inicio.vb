@@ -13,6 +13,8 @@ Partial Public Class CCServicio
     Private Shared RelojPuntos As System.Timers.Timer
     Private Shared RelojMensajes As System.Timers.Timer
     Private Shared RelojAuditoria As System.Timers.Timer
+    Private Shared RelojEstVen As System.Timers.Timer
+    Private Shared RelojMovAlm As System.Timers.Timer
     Private Shared RelojSincronizar As System.Timers.Timer
     Private Shared RelojGeneralCola As System.Timers.Timer
 
@@ -113,12 +115,14 @@ Partial Public Class CCServicio
         RelojPuntos = CrearReloj(dIntervalo, AddressOf RelojPuntos_Elapsed)
         RelojMensajes = CrearReloj(dIntervalo, AddressOf RelojMensajes_Elapsed)
         RelojAuditoria = CrearReloj(dIntervalo, AddressOf RelojAuditoria_Elapsed)
+        RelojEstVen = CrearReloj(dIntervalo, AddressOf RelojEstVen_Elapsed)
+        RelojMovAlm = CrearReloj(dIntervalo, AddressOf RelojMovAlm_Elapsed)
         RelojSincronizar = CrearReloj(dIntervalo, AddressOf RelojSincronizar_Elapsed)
         RelojGeneralCola = CrearReloj(15000, AddressOf RelojGeneralCola_Elapsed)
     End Sub
 
     Protected Overrides Sub OnStop()
-        For Each oReloj As System.Timers.Timer In New System.Timers.Timer() {RelojDiario, RelojPuntos, RelojMensajes, RelojAuditoria, RelojSincronizar, RelojGeneralCola, RelojIntentosConexion}
+        For Each oReloj As System.Timers.Timer In New System.Timers.Timer() {RelojDiario, RelojPuntos, RelojMensajes, RelojAuditoria, RelojEstVen, RelojMovAlm, RelojSincronizar, RelojGeneralCola, RelojIntentosConexion}
             If oReloj IsNot Nothing Then
                 oReloj.Stop()
                 oReloj.Dispose()

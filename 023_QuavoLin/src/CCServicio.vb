@@ -39,6 +39,14 @@ Partial Public Class CCServicio
         If Not aCola.Contains("ProcesaAuditoria") Then aCola.Enqueue("ProcesaAuditoria")
     End Sub
 
+    Private Shared Sub RelojEstVen_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
+        If Not aCola.Contains("ProcesaEstVen") Then aCola.Enqueue("ProcesaEstVen")
+    End Sub
+
+    Private Shared Sub RelojMovAlm_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
+        If Not aCola.Contains("ProcesaMovAlm") Then aCola.Enqueue("ProcesaMovAlm")
+    End Sub
+
     Private Shared Sub RelojSincronizar_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
         If Not aCola.Contains("SincronizarConLaBaseDeCentral") Then aCola.Enqueue("SincronizarConLaBaseDeCentral")
     End Sub

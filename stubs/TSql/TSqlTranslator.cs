@@ -115,6 +115,9 @@ namespace TSql
                         while (i < n && char.IsDigit(sql[i])) i++;
                     }
                     list.Add(new TSqlToken(TSqlTokenKind.Number, sql.Substring(start, i - start)));
+                    // SQL Server ends a number where a word begins ("=1WHERE"); 0x.. stays one binary literal
+                    if (i < n && char.IsLetter(sql[i]) && !(sql.Substring(start, i - start) == "0" && (sql[i] == 'x' || sql[i] == 'X')))
+                        list.Add(new TSqlToken(TSqlTokenKind.Space, " "));
                 }
                 else if (c == '@' || c == '#' || char.IsLetter(c) || c == '_')
                 {
@@ -289,7 +292,7 @@ namespace TSql
             return t;
         }
 
-        static readonly Regex DmyDate = new Regex(@"^\s*(\d{1,2})[/.-](\d{1,2})[/.-](\d{4})(?:\s+(\d{1,2}):(\d{2})(?::(\d{2})(?:[.,:](\d{1,3}))?)?\s*([AaPp][Mm])?)?\s*$");
+        static readonly Regex DmyDate = new Regex(@"^\s*(\d{1,2})[/.-](\d{1,2})[/.-](\d{4})(?:\s+(\d{1,2}):(\d{1,2})(?::(\d{1,2})(?:[.,:](\d{1,3}))?)?\s*([AaPp][Mm])?)?\s*$");
         static readonly Regex YmdDate = new Regex(@"^\s*(\d{4})(\d{2})(\d{2})\s+(\d{1,2}):(\d{2})(?::(\d{2}))?\s*$");
         static readonly Regex IsoDate = new Regex(@"^\s*(\d{4})-(\d{1,2})-(\d{1,2})(?:[ T](\d{1,2}):(\d{2})(?::(\d{2})(?:\.(\d{1,7}))?)?)?\s*$");
 

@@ -34,6 +34,15 @@ Public Class ServicioTests
         Return GetType(CCServicio).GetMethod(sMetodo, BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance).Invoke(o, args)
     End Function
 
+    ''' <summary>The central's row of store 1 on tariff 1: every flag off but the one given.</summary>
+    Private Shared Sub TiendaEnLaCentral(ByVal sActivo As String)
+        Dim dtBits As DataTable = Servidores.Consultar(Servidores.PuertoCentral, "VGE", "SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME='Tiendas' AND DATA_TYPE='bit'")
+        Dim sBits As String = String.Join(", ", dtBits.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
+        Dim sCeros As String = String.Join(", ", dtBits.Rows.Cast(Of DataRow).Select(Function(r) If(r(0).ToString() = sActivo, "1", "0")))
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "DELETE FROM Tiendas WHERE NumeroDeTienda=1")
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Tiendas (NumeroDeTienda, TarifaTpvNET, " & sBits & ") VALUES (1, '1', " & sCeros & ")")
+    End Sub
+
     <Fact>
     Public Sub ElDiarioDeCajaDeLaTiendaLlegaALaCentralConLaSubidaDiaria()
         For Each iTicket As Integer In {101, 102}
@@ -63,11 +72,7 @@ Public Class ServicioTests
     <Fact>
     Public Sub LaSincronizacionTraeALaTiendaUnaZonaCambiadaEnLaCentral()
         ' The central sends this store its changes of the varied tables (Zonas among them).
-        Dim dtBits As DataTable = Servidores.Consultar(Servidores.PuertoCentral, "VGE", "SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME='Tiendas' AND DATA_TYPE='bit'")
-        Dim sBits As String = String.Join(", ", dtBits.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()))
-        Dim sCeros As String = String.Join(", ", dtBits.Rows.Cast(Of DataRow).Select(Function(r) If(r(0).ToString() = "SincronizarTablasVarias", "1", "0")))
-        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "DELETE FROM Tiendas WHERE NumeroDeTienda=1")
-        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Tiendas (NumeroDeTienda, " & sBits & ") VALUES (1, " & sCeros & ")")
+        TiendaEnLaCentral("SincronizarTablasVarias")
         Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Zonas (Zona, NombreZona, FechaUltimaModificacion) VALUES ('NORTE', 'Zona norte', GETDATE())")
         ' The store last took the central's changes yesterday.
         Servidores.Ejecutar(Servidores.PuertoTienda, "TIENDA", "UPDATE Tiendas SET FechaUltimaIncorporacion=DATEADD(day, -1, GETDATE()) WHERE NumeroDeTienda=1")
@@ -87,6 +92,58 @@ Public Class ServicioTests
         Assert.Equal("Zona norte", dtZona.Rows(0)("NombreZona"))
         ' The upload half (the till's SincronizarTiendaConCentral) ran too and set the store's upload mark.
         Assert.False(IsDBNull(Servidores.Consultar(Servidores.PuertoTienda, "TIENDA", "SELECT FechaUltimaPreparacion FROM Tiendas WHERE NumeroDeTienda=1").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub LaPrimeraSincronizacionTraeUnArticuloNuevoConSuPrecio()
+        ' The central's store 1 takes the catalogue on tariff 1; a new article with its price.
+        TiendaEnLaCentral("SincronizarCatalogo")
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO TiposDeTarifa (Tarifa, Comentario, Divisa, IvaIncluido, FechaUltimaModificacion) VALUES ('1', 'General', 'EUR', 1, GETDATE())")
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, FechaUltimaModificacion) VALUES ('QUESO', 'Queso', '1', 0, GETDATE())")
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio, FechaUltimaModificacion) VALUES ('QUESO', '1', 4.2, GETDATE())")
+        Servidores.Ejecutar(Servidores.PuertoTienda, "TIENDA", "UPDATE Tiendas SET FechaUltimaIncorporacion=DATEADD(day, -1, GETDATE()) WHERE NumeroDeTienda=1")
+        GuardarConEditor("127.0.0.1," & Servidores.PuertoTienda, "TIENDA", "sa", "Clave.1")
+
+        Dim oServicio As New CCServicio
+        Llamar("OnStart", oServicio, New Object() {New String() {}})
+        Dim lInicioLog As Long = New FileInfo(Aplicacion.Filename).Length
+        Try
+            Llamar("RelojSincronizar_Elapsed", Nothing, Nothing, Nothing)
+            Llamar("ProcesaCola", Nothing)
+        Finally
+            Llamar("OnStop", oServicio)
+        End Try
+
+        Assert.Equal(4.2D, CDec(Servidores.Consultar(Servidores.PuertoTienda, "TIENDA", "SELECT Precio FROM Tarifas WHERE CodigoDeArticulo='QUESO' AND Tarifa='1'").Rows(0)(0)))
+        Assert.DoesNotContain("Error", File.ReadAllText(Aplicacion.Filename).Substring(CInt(lInicioLog)))
+    End Sub
+
+    <Fact>
+    Public Sub LaColaSubeLasEstadisticasYLosMovimientosDeUnTicket()
+        ' Ticket A-7 of store 1: one line of statistics and its stock movement, as the till's sale writes them.
+        Servidores.Ejecutar(Servidores.PuertoTienda, "TIENDA", "INSERT INTO Estadisticas (FechaFactura, NumeroDeTienda, NumeroDeCaja, CodigoDeArticulo, ImporteFactura, ImporteIva, CodigoDeCliente, NumeroDeFactura, Serie, TipoDocumento, Cantidad, Vendedor, ImporteCoste, ImporteCosteTienda, PorDescuento, IvaIncluido, TipoIva, PorcentajeIva, PorcentajeRecargoEquivalencia, ImporteRecargoEquivalencia, Situacion, Divisa, Impreso) " &
+                            "VALUES (GETDATE(), 1, 1, 'PAN', 1.5, 0.26, 0, 7, 'A', 'TK', 1, 1, 0, 0, 0, 1, '1', 21, 0, 0, 'N', 'EUR', 1)")
+        Servidores.Ejecutar(Servidores.PuertoTienda, "TIENDA", "INSERT INTO MovimientosAlmacen (CodigoDeArticulo, Almacen, FechaMovimiento, TipoDeMovimiento, EntradaOSalida, Referencia, NumeroDocumento, Cantidad, PrecioCosteMedio, PrecioCosteReal, CodigoDeCliente) " &
+                            "VALUES ('PAN', 1, GETDATE(), 'TK', 'S', 'Ticket', 'A-7', 1, 0, 0, 0)")
+        TiendaEnLaCentral("")
+        Servidores.Ejecutar(Servidores.PuertoCentral, "VGE", "INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto) VALUES ('PAN', 'Pan', '1', 0)")
+        GuardarConEditor("127.0.0.1," & Servidores.PuertoTienda, "TIENDA", "sa", "Clave.1")
+
+        Dim oServicio As New CCServicio
+        Llamar("OnStart", oServicio, New Object() {New String() {}})
+        Try
+            Llamar("RelojEstVen_Elapsed", Nothing, Nothing, Nothing)
+            Llamar("RelojMovAlm_Elapsed", Nothing, Nothing, Nothing)
+            Llamar("ProcesaCola", Nothing)
+        Finally
+            Llamar("OnStop", oServicio)
+        End Try
+
+        Assert.Equal(1.5D, CDec(Servidores.Consultar(Servidores.PuertoCentral, "VGE", "SELECT ImporteFactura FROM Estadisticas WHERE NumeroDeTienda=1 AND NumeroDeFactura=7").Rows(0)(0)))
+        Assert.Equal(1, Servidores.Consultar(Servidores.PuertoCentral, "VGE", "SELECT Cantidad FROM MovimientosAlmacen WHERE Almacen=1 AND NumeroDocumento='A-7'").Rows.Count)
+        For Each sTabla As String In {"Estadisticas", "MovimientosAlmacen"}
+            Assert.Equal(0, Servidores.Consultar(Servidores.PuertoTienda, "TIENDA", "SELECT Posicion FROM " & sTabla & " WHERE EnviadoACentral=0").Rows.Count)
+        Next
     End Sub
 
     <Fact>

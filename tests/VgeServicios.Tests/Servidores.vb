@@ -28,6 +28,15 @@ Public Class Servidores
         Carpeta = Path.Combine(Path.GetTempPath(), "vgeservicios-tests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Carpeta)
 
+        ' As README makes them: the portal database VGEWEB from portal.sql and a customer's database
+        ' TIENDA from schema.sql and instalacion.sql, each by a start of the stand-in, then VGE.
+        Dim sInstalacion As String = Path.Combine(Carpeta, "tienda.sql")
+        File.WriteAllText(sInstalacion, File.ReadAllText(Path.Combine(raiz, "database", "schema.sql")) & vbLf & File.ReadAllText(Path.Combine(raiz, "database", "instalacion.sql")))
+        For Each sBase As String In {"VGEWEB """ & Path.Combine(raiz, "database", "portal.sql") & """", "TIENDA """ & sInstalacion & """"}
+            Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ sa TpvTest.1 " & sBase)
+            procesos(procesos.Count - 1).Kill()
+            procesos(procesos.Count - 1).WaitForExit()
+        Next
         Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ sa TpvTest.1 VGE """ & Path.Combine(raiz, "database", "schema.sql") & """")
         Using cn As New SqlConnection(CadenaConexion)
             cn.Open()
@@ -52,6 +61,8 @@ Public Class Servidores
         psi.RedirectStandardOutput = True
         psi.RedirectStandardError = True
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' A Spanish central, as the till: its SQL writes dates as dd/MM/yyyy for style 103.
+        psi.EnvironmentVariables("LANG") = "es_ES.UTF-8"
         Dim p As Process = Process.Start(psi)
         procesos.Add(p)
         p.BeginErrorReadLine()
@@ -72,8 +83,8 @@ Public Class Servidores
         Return New WebAdmin.VgeCredencialesUsuario With {.Usuario = Usuario, .Password = sClave}
     End Function
 
-    Public Function Escalar(ByVal sSQL As String) As Object
-        Using cn As New SqlConnection(CadenaConexion)
+    Public Function Escalar(ByVal sSQL As String, Optional ByVal sBase As String = "VGE") As Object
+        Using cn As New SqlConnection(CadenaConexion.Replace("Catalog=VGE", "Catalog=" & sBase))
             cn.Open()
             Return New SqlCommand(sSQL, cn).ExecuteScalar()
         End Using
