@@ -350,7 +350,7 @@ CREATE TABLE [Articulos] (
     [DevolucionACentral] int NULL,
     [EnEscaparate] int NULL,
     [EnInternet] int NULL,
-    [EnOferta] bit NULL,
+    [EnOferta] bit NULL DEFAULT 0,
     [Fabricante] nvarchar(255) NULL,
     [Familia] nvarchar(255) NULL,
     [FechaAlta] datetime NULL,

@@ -110,7 +110,7 @@ Public Class DocumentosTests
             f.Pedido = ""
             f.TotalImporte = Venta.ImporteTotalVenta
             f.FechaEntrega = Today.AddDays(3).ToString("dd/MM/yyyy")
-            f.HoraEntrega = "10:00"
+            f.HoraEntrega = "10:4" ' as the order action sets it at 10:04 (Now.Hour & ":" & Now.Minute)
             f.Observaciones = ""
             f.FormaPago = "EF"
             f.Show()

@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.IO
@@ -101,7 +102,7 @@ Public Class SincronizacionTests
     Public Sub New(ByVal oBase As BaseDePrueba, ByVal oCentral As Central)
         Me.oBase = oBase
         Me.oCentral = oCentral
-        Tienda.Preparar(oBase)
+        Cobro.PrepararCaja(oBase)
         ' The shop works against the central (connection mode 5) and takes its changes; the company
         ' row gives the service's address and the central user.
         oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, Sincronizar=1, SincronizarCatalogo=1, OnlineDiarioCaja=1, OnlineEnviarDiarioCaja=1, OnlineEstadisticas=1, OnlineEnviarEstadisticas=1, OnlineMovAlmacen=1, OnlineEnviarMovAlmacen=1, FechaUltimaIncorporacion='" & Now.AddDays(-1).ToString("yyyy-MM-dd HH:mm:ss") & "'")
@@ -146,6 +147,20 @@ Public Class SincronizacionTests
         Assert.Equal("Queso", VGSQL.ExecuteSQLScalar("SELECT Descripcion FROM Articulos WHERE CodigoDeArticulo='A3'", True))
         Assert.Equal(4.2, CDbl(VGSQL.ExecuteSQLScalar("SELECT Precio FROM Tarifas WHERE CodigoDeArticulo='A3' AND Tarifa='1'", True)), 2)
         Assert.Equal(1.75, CDbl(VGSQL.ExecuteSQLScalar("SELECT Precio FROM Tarifas WHERE CodigoDeArticulo='A1' AND Tarifa='1'", True)), 2)
+
+        ' The item brought down is sold at its price and collected with a 5 euro note.
+        Aplicacion.Venta.Vacia()
+        DocumentosTests.ContestandoAvisos(Sub() Aplicacion.Venta.InsertaLinea("A3"))
+        Aplicacion.Venta.CalculaTotales()
+        Assert.Equal(4.2, Venta.ImporteTotalVenta, 2)
+        Dim lstAvisos As List(Of String) = Nothing
+        Dim oVisor As VisorVenta = Cobro.Cobrar(Sub(f)
+                                                    Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete5"))
+                                                    Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                                End Sub, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Assert.Equal(New Double() {4.2, 5, 0.8}, New Double() {oVisor.ImporteTot, oVisor.Recibido, oVisor.Cambio}.Select(Function(d) Math.Round(d, 2)))
+        Assert.Equal(4.2, CDbl(Cobro.Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE Ticket=1 AND FormaDePago='EFECTIVO'")), 2)
     End Sub
 
     <Fact>
