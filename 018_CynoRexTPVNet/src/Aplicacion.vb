@@ -212,7 +212,7 @@ Public Class Aplicacion
             End Try
         Next
 
-        If Not ComprobarConexion() Then End
+        If Not ConectarBaseDeDatos() Then End
 
         CargarDatosTienda()
         If dttTienda Is Nothing OrElse dttTienda.Rows.Count = 0 OrElse dttCaja Is Nothing OrElse dttCaja.Rows.Count = 0 Then
@@ -332,6 +332,32 @@ Public Class Aplicacion
     End Function
 
     ''' <summary>
+    ''' The start's connection. In server mode, when the main server does not answer, the till
+    ''' offers the emergency database of the [Emergencia] server (Servidor, Usuario, Password) and
+    ''' runs on it; after such a run ([Emergencia] SistemaActivado not N) the tickets made there go
+    ''' back to the main server once it answers.
+    ''' </summary>
+    Public Shared Function ConectarBaseDeDatos() As Boolean
+        SistemaEmergencia.Servidor = oIniIO.GetString("Emergencia", "Servidor", "")
+        SistemaEmergencia.Usuario = oIniIO.GetString("Emergencia", "Usuario", "")
+        SistemaEmergencia.Password = "" & Helpers.DAL.Rutinas.Encriptar(oIniIO.GetString("Emergencia", "Password", ""), False)
+        If ComprobarConexion() Then
+            If oIniIO.GetString("Emergencia", "SistemaActivado", "N") <> "N" Then
+                Dim strError As String = SistemaEmergencia.SincronizarDatosConLaBaseDeEmergencia()
+                bSistemaEmergenciaRestaurado = strError = ""
+                If bSistemaEmergenciaRestaurado Then oIniIO.WriteString("Emergencia", "SistemaActivado", "N") Else MsgBox(strError, MsgBoxStyle.Exclamation)
+            End If
+            bSistemaEmergenciaActivado = False
+            Return True
+        End If
+        If blnSQLCompac OrElse SistemaEmergencia.Servidor = "" Then Return False
+        If MsgBox(CadenaTraducida("Emergencia", "Autorizacion", False), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) <> MsgBoxResult.Yes Then Return False
+        bSistemaEmergenciaActivado = SistemaEmergencia.ActivandoSistemaEmergencia()
+        If bSistemaEmergenciaActivado Then oIniIO.WriteString("Emergencia", "SistemaActivado", "S")
+        Return bSistemaEmergenciaActivado
+    End Function
+
+    ''' <summary>
     ''' Company, shop, till, VAT and currency rows the screens read through Aplicacion and
     ''' Parametros.General.
     ''' </summary>
@@ -434,6 +460,14 @@ Public Class Aplicacion
     Private Shared Function ControlLicencia() As Boolean
         Dim oLicencia As New Licencia
         Dim blnOk As Boolean
+        ' The cloud or office user logs in first (frmUsuario fills the session and the record the web
+        ' licence check reads); leaving the login ends the program.
+        If blnCloud OrElse blnSydeRel Then
+            Dim frmLogin As New frmUsuario
+            frmLogin.EsSydeRel = blnSydeRel
+            frmLogin.Idioma = strSiglasIdioma
+            If frmLogin.ShowDialog() <> DialogResult.OK Then Return False
+        End If
         If blnCloud OrElse blnSydeRel OrElse blnLicenciaWeb Then
             blnOk = oLicencia.ControlLicenciaWS()
         Else

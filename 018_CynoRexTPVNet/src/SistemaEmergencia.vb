@@ -514,7 +514,7 @@ Public Class SistemaEmergencia
                         If .Item("PorcentajeRecargoEquivalencia") Is DBNull.Value Then
                             strSQL += "null,"
                         Else
-                            strSQL += .Item("PorcentajeRecargoEquivalencia") & ","
+                            strSQL += Replace(CStr(.Item("PorcentajeRecargoEquivalencia")), sSeparadorDecimales, ".") & ","
                         End If
                         If .Item("ImporteRecargoEquivalencia") Is DBNull.Value Then
                             strSQL += "null,"
@@ -868,7 +868,19 @@ Public Class SistemaEmergencia
         Threading.Thread.Sleep(100)
         frmSplash.lblRegistroText.Text = CadenaTraducida("Emergencia", "Servicio", False)
         frmSplash.lblRegistroText.Refresh()
-        servicios = ServiceController.GetServices()
+        Try
+            servicios = ServiceController.GetServices()
+        Catch ex As NotImplementedException
+            ' Mono lists no services: the server counts as started when it takes a connection.
+            Try
+                Using oCnn As New SqlConnection("Initial Catalog=master;Data Source=" & Servidor & ";User Id=" & Usuario & ";Pwd=" & Password)
+                    oCnn.Open()
+                End Using
+                Return True
+            Catch ex2 As Exception
+                Return False
+            End Try
+        End Try
         servidor1 = Servidor
         ' For a named instance such as "PC\INST", "INST" is searched as a substring of MSSQL$
         ' service names, so a longer name like MSSQL$INST2 can match first. A server name without

@@ -1,0 +1,79 @@
+Imports System.Collections.Generic
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports CynoRex.TPV.Net
+Imports Xunit
+
+''' <summary>
+''' The start of a cloud till ([Cloud] Activo=S) at its licence check, with the licence service
+''' stand-in (stubs/VgeLicencia, which refuses everything) served by AspNetHost on this machine.
+''' </summary>
+Public Class InicioTests
+    Implements IDisposable
+
+    Private Const Puerto As Integer = 18828
+    Private ReadOnly sCarpeta As String = Path.Combine(Path.GetTempPath(), "tpvinicio" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly oServidor As Process
+
+    Public Sub New()
+        Directory.CreateDirectory(sCarpeta)
+        Dim sSitio As String = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(BaseDePrueba.BuscarEsquema())), "stubs", "VgeLicencia", "site")
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AspNetHost.exe") & """ " & Puerto & " /=""" & sSitio & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        oServidor = Process.Start(psi)
+        Assert.Contains("listening", oServidor.StandardOutput.ReadLine())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        oServidor.Kill()
+        Aplicacion.blnCloud = False
+        Try
+            Directory.Delete(sCarpeta, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The cloud login comes up before the licence check: Aceptar with an empty password leaves it
+    ''' up without asking the service, a user and password get the service's refusal on the window,
+    ''' and leaving it fails the check (the program ends there).
+    ''' </summary>
+    <Fact>
+    Public Sub EnLaNubeElUsuarioEntraAntesDeLaLicenciaYSuRechazoTerminaElPrograma()
+        File.WriteAllText(Path.Combine(sCarpeta, "VGETpvNet.ini"), "[Cloud]" & vbCrLf & "Activo=S" & vbCrLf & "[Licencia]" & vbCrLf & "Url=http://127.0.0.1:" & Puerto & "/VgeLicencia.asmx" & vbCrLf)
+        Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(Path.Combine(sCarpeta, "VGETpvNet.ini"))
+        Aplicacion.LeerIni()
+        Aplicacion.strDirectorioLog = Path.Combine(sCarpeta, "TPV.log")
+        Aplicacion.CambioIdioma("ESP")
+        Aplicacion.CrearServiciosWeb()
+        Dim lstPasos As New List(Of String)
+        Using oTemporizador As New Timer With {.Interval = 300}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                                   If Not f.Visible OrElse f.DialogResult <> DialogResult.None Then Continue For
+                                                   If TypeOf f Is frmUsuario Then
+                                                       Dim oError As Object = Pantalla.Campo(f, "lbError")
+                                                       Pantalla.Campo(f, "txtUsuario").EditValue = "ana"
+                                                       Pantalla.Llamar(f, "btAceptar_Click", Nothing, EventArgs.Empty)
+                                                       lstPasos.Add("vacio:" & f.DialogResult.ToString & ":" & oError.Visible)
+                                                       Pantalla.Campo(f, "txtPwd").EditValue = "clave"
+                                                       Pantalla.Llamar(f, "btAceptar_Click", Nothing, EventArgs.Empty)
+                                                       lstPasos.Add(f.DialogResult.ToString & ":" & oError.Text)
+                                                       Pantalla.Llamar(f, "btSalir_Click", Nothing, EventArgs.Empty)
+                                                   Else
+                                                       lstPasos.Add("aviso:" & f.Text)
+                                                       f.DialogResult = DialogResult.OK
+                                                   End If
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            Assert.False(CBool(GetType(Aplicacion).GetMethod("ControlLicencia", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)))
+        End Using
+        Assert.Equal(New String() {"vacio:None:False", "None:Usuario no autentificado, inténtelo de nuevo"}, lstPasos.ToArray())
+    End Sub
+
+End Class
