@@ -35,6 +35,9 @@ Public Class EmergenciaTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Aplicacion.blnSQLCompac = False
         VGSQL.CerrarConexion()
+        Main.frmSplash = Nothing
+        Aplicacion.bSistemaEmergenciaActivado = False
+        Aplicacion.bSistemaEmergenciaRestaurado = False
         For Each oProceso As Process In lstServidores
             If Not oProceso.HasExited Then oProceso.Kill()
         Next

@@ -44,7 +44,7 @@ Public Class InicioTests
     ''' </summary>
     <Fact>
     Public Sub EnLaNubeElUsuarioEntraAntesDeLaLicenciaYSuRechazoTerminaElPrograma()
-        File.WriteAllText(Path.Combine(sCarpeta, "VGETpvNet.ini"), "[Cloud]" & vbCrLf & "Activo=S" & vbCrLf & "[Licencia]" & vbCrLf & "Url=http://127.0.0.1:" & Puerto & "/VgeLicencia.asmx" & vbCrLf)
+        File.WriteAllText(Path.Combine(sCarpeta, "VGETpvNet.ini"), "[Tienda]" & vbCrLf & "NumeroDeTienda=1" & vbCrLf & "[Caja]" & vbCrLf & "NumeroDeCaja=1" & vbCrLf & "[Cloud]" & vbCrLf & "Activo=S" & vbCrLf & "[Licencia]" & vbCrLf & "Url=http://127.0.0.1:" & Puerto & "/VgeLicencia.asmx" & vbCrLf)
         Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(Path.Combine(sCarpeta, "VGETpvNet.ini"))
         Aplicacion.LeerIni()
         Aplicacion.strDirectorioLog = Path.Combine(sCarpeta, "TPV.log")
