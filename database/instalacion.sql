@@ -1,13 +1,15 @@
 -- The rows a new install enters in the back office before a till can start: the company, its
--- currency, VAT, tariff and language, shop 1 with its series, till 1 with its usual customer and
+-- currency, its three VAT types (general, reduced, super-reduced), tariff and language, shop 1 with its series, till 1 with its usual customer and
 -- seller, cash and card payment, the ticket printer and drawer (OPOS devices TICKET and CAJON), a family with one article and its PVP1 price, and the till's menu and action bar (TpvTareas). Run after schema.sql
 -- on the central database; the till's .sdf gets them with the rest when 019 converts it.
 INSERT INTO Divisas (Divisa, NombreDivisa, Cambio, BaseCambio, RedondeoImporte) VALUES ('EUR', N'Euro', 1, 1, 2)
 INSERT INTO Idiomas (Idioma, NombreIdioma, Siglas) VALUES ('ES', N'Español', 'ES')
 INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('G', '21', 5.2)
+INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('R', '10', 1.4)
+INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('S', '4', 0.5)
 INSERT INTO TiposDeTarifa (Tarifa, Comentario, Divisa, IvaIncluido, Neto, AplicarPromocion) VALUES ('PVP1', N'Precio de venta', 'EUR', 1, 0, 0)
-INSERT INTO Empresa (NumeroDeEmpresa, Nombre, NIF, Domicilio, Poblacion, Divisa, Divisa1, Idioma, DecimalesImporte, DecimalesPrecio, DecimalesCantidad, SerieHabitual, Tarifa)
-VALUES (1, N'Empresa de prueba', 'B00000000', N'Calle Mayor 1', N'Madrid', 'EUR', 'EUR', 1, 2, 2, 2, 'A', 'PVP1')
+INSERT INTO Empresa (NumeroDeEmpresa, Nombre, NIF, Domicilio, Poblacion, Divisa, Divisa1, Idioma, DecimalesImporte, DecimalesPrecio, DecimalesCantidad, SerieHabitual, Tarifa, LongitudMaxTienda)
+VALUES (1, N'Empresa de prueba', 'B00000000', N'Calle Mayor 1', N'Madrid', 'EUR', 'EUR', 1, 2, 2, 2, 'A', 'PVP1', '6')
 INSERT INTO Clientes (CodigoDeCliente, Nombre, Tarifa, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva) VALUES (1, N'Cliente de contado', 'PVP1', 1, 0, 0)
 INSERT INTO SeriesDocumentos (Serie, Nombre, Empresa) VALUES ('A', N'Serie A', 1)
 INSERT INTO Tiendas (NumeroDeTienda, Nombre, Divisa, Idioma, Serie, SerieFacturas, ModoConexion, SistemaEmergencia, Bloqueado, CodigoDeCliente, TarifaTpvNET)

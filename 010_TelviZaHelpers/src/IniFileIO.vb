@@ -8,6 +8,9 @@ Imports System.Text
 Public Class IniFileIO
 
     Private ReadOnly strFichero As String
+    ' Una sola codificación sea cual sea el idioma de la máquina, como las funciones INI de Windows:
+    ' UTF-8 (sin BOM), la de los INI que se instalan junto a los programas.
+    Private Shared ReadOnly oCodificacion As Encoding = New UTF8Encoding(False)
 
     Public Sub New(ByVal Fichero As String)
         strFichero = Fichero
@@ -15,7 +18,7 @@ Public Class IniFileIO
 
     Private Function LeerLineas() As List(Of String)
         If Not File.Exists(strFichero) Then Return New List(Of String)
-        Return New List(Of String)(File.ReadAllLines(strFichero, Encoding.Default))
+        Return New List(Of String)(File.ReadAllLines(strFichero, oCodificacion))
     End Function
 
     ' Devuelve la posición de la línea de la clave (o -1) y la de la cabecera de la sección (o -1)
@@ -63,7 +66,7 @@ Public Class IniFileIO
             lineas.Add("[" & Seccion & "]")
             lineas.Add(Clave & "=" & Valor)
         End If
-        File.WriteAllLines(strFichero, lineas.ToArray(), Encoding.Default)
+        File.WriteAllLines(strFichero, lineas.ToArray(), oCodificacion)
     End Sub
 
     Public Sub WriteInteger(ByVal Seccion As String, ByVal Clave As String, ByVal Valor As Integer)
@@ -76,7 +79,7 @@ Public Class IniFileIO
         Dim i As Integer = Buscar(lineas, Seccion, Clave, iSec, iFin)
         If i < 0 Then Return
         lineas.RemoveAt(i)
-        File.WriteAllLines(strFichero, lineas.ToArray(), Encoding.Default)
+        File.WriteAllLines(strFichero, lineas.ToArray(), oCodificacion)
     End Sub
 
 End Class

@@ -222,7 +222,7 @@ Public Class Aplicacion
 
         ' The parameters (and with them General.Configuracion.strSector) before any translated
         ' text that depends on the sector.
-        Dim oParametros As New Parametros.[Shared]()
+        CargarParametros()
         CambioIdioma(IdiomaDeLaTienda())
         ' The skin whose colours the screens translate (design mode changes it later).
         SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aspecto.ActiveLookAndFeel)
@@ -387,6 +387,15 @@ Public Class Aplicacion
         Catch ex As Exception
             dttSerieTicket = New DataTable
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The parameters, then the till's section from them (the sale's rows, kitchen printers and
+    ''' bars are kept under it; the tables window changes it later).
+    ''' </summary>
+    Public Shared Sub CargarParametros()
+        Dim oParametros As New Parametros.[Shared]()
+        Seccion = Helpers.DAL.Rutinas.SeccionActual()
     End Sub
 
     Private Shared Function TieneValor(ByVal dtt As DataTable, ByVal strColumna As String) As Boolean

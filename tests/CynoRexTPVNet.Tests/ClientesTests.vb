@@ -93,8 +93,6 @@ Public Class ClientesTests
         For Each oColumna As Match In Regex.Matches(oClientes.Groups(1).Value, "\[(\w+)\] (bit|int|smallint|tinyint) ")
             oBase.Ejecutar("UPDATE Clientes SET " & oColumna.Groups(1).Value & "=0 WHERE " & oColumna.Groups(1).Value & " IS NULL")
         Next
-        ' A flag the code reads as one (GuardaRegistro) that database/schema.sql types as text.
-        oBase.Ejecutar("UPDATE Clientes SET CodigoArticuloSegunCliente='0' WHERE CodigoArticuloSegunCliente IS NULL")
         Aplicacion.CargaClientesEnTablaAplicacion()
         Using f As New frmSeleccionClientes
             f.Buffer = "0"

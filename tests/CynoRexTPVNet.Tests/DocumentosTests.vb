@@ -34,18 +34,14 @@ Public Class DocumentosTests
         Next
         oBase.Ejecutar("UPDATE Tiendas SET SerieFacturas='T1'")
         oBase.Ejecutar("UPDATE SeriesDocumentos SET Empresa=1")
-        oBase.Ejecutar("UPDATE Empresa SET Iva='1'")
-        Parametros.General.Empresa.dttEmpresa.Rows(0)("Iva") = "1"
+        oBase.Ejecutar("UPDATE Empresa SET Iva='G'")
+        Parametros.General.Empresa.dttEmpresa.Rows(0)("Iva") = "G"
         oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTPV, EsMoneda) VALUES ('EF', 'Efectivo', 1, 0)")
         Aplicacion.CargarDatosTienda()
         Parametros.General.Configuracion.dttTienda = Aplicacion.dttTienda
         Parametros.FormasDePago.Configuracion.Instancia = 0
         Dim oFormas As New Parametros.FormasDePago.Configuracion()
         Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EF"
-        ' The three Spanish VAT rates, as the documents keep three tax brackets.
-        oBase.Ejecutar("DELETE FROM IvaEmpresa WHERE Tipo<>'1'")
-        oBase.Ejecutar("INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('2', 10, 0)")
-        oBase.Ejecutar("INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('3', 4, 0)")
         Aplicacion.Venta = New Venta(0)
         AddHandler Aplicacion.Venta.CambioEnTotales, AddressOf Aplicacion.Venta.CalculaTotales
         ' The receipt of a payment on account (the shipped Cobro.dti beside the program) goes to the control tape.

@@ -32,8 +32,6 @@ Public Class StockTests
         oBase.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, Nombre, Serie, ModoConexion, SincronizarConfTpv, TarifaTpvNET) VALUES (2, 'Centro', 'T2', 1, 0, '1')")
         oBase.Ejecutar("UPDATE Tiendas SET SerieFacturas='T1', CodigoDeCliente=0, Franquicia=0, OnlineStocks=0, OnlineTraspasos=0 WHERE NumeroDeTienda=1")
         oBase.Ejecutar("UPDATE Empresa SET AlmacenTransito=9, AlmacenSalida=1, MasterFranquicia='0'")
-        oBase.Ejecutar("INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('2', 10, 0)")
-        oBase.Ejecutar("INSERT INTO IvaEmpresa (Tipo, Valor, RecargoEquivalencia) VALUES ('3', 4, 0)")
         oBase.Ejecutar("UPDATE Articulos SET TratarStock=1")
         oBase.Ejecutar("INSERT INTO Stocks (Almacen, CodigoDeArticulo, StockReal, StockReservado, PendienteRecibir, PendienteServir) VALUES (1, 'A1', 5, 0, 0, 0)")
         Aplicacion.CargarDatosTienda()
