@@ -1640,7 +1640,7 @@ Public Class Aplicacion
                 Case APLICACION_VGEComponentes.ToUpper
                     sVersion = ObtenerVersionArchivo(sPathAplicacion & "\objcom\vginterfaces.dll")
                 Case APLICACION_VGETpvNet.ToUpper, APLICACION_VGETpvNetReports.ToUpper
-                    sVersion = ObtenerVersionArchivo(sPathAplicacion & "\tpv\VGETpvNet.exe")
+                    sVersion = ObtenerVersionArchivo(sPathAplicacion & "\Tpv\VgeTpvNet.exe")
                 Case APLICACION_VGEWebServicesWEBCENTRAL.ToUpper
                     sVersion = ObtenerVersionArchivo(sPathAplicacion & "\App_Licenses.dll")
                 Case APLICACION_VGEWebServicesWINTIENDA.ToUpper
