@@ -6,9 +6,10 @@ Public Class Shell
 
     ''' <summary>
     ''' Ejecuta la línea de comandos (programa y argumentos) con el estilo de ventana indicado
-    ''' y devuelve el identificador del proceso
+    ''' y devuelve el identificador del proceso; con Esperar, espera a que termine (hasta Tiempo ms,
+    ''' -1 sin límite) y devuelve 0 si ha terminado
     ''' </summary>
-    Public Shared Function Shell(ByVal LineaComandos As String, ByVal Estilo As AppWinStyle) As Integer
+    Public Shared Function Shell(ByVal LineaComandos As String, ByVal Estilo As AppWinStyle, Optional ByVal Esperar As Boolean = False, Optional ByVal Tiempo As Integer = -1) As Integer
         Dim strLinea As String = LineaComandos.Trim()
         Dim strPrograma As String = strLinea
         Dim strArgumentos As String = ""
@@ -23,7 +24,9 @@ Public Class Shell
         If Estilo = AppWinStyle.Hide Then oInfo.WindowStyle = ProcessWindowStyle.Hidden
         If Estilo = AppWinStyle.MinimizedFocus OrElse Estilo = AppWinStyle.MinimizedNoFocus Then oInfo.WindowStyle = ProcessWindowStyle.Minimized
         If Estilo = AppWinStyle.MaximizedFocus Then oInfo.WindowStyle = ProcessWindowStyle.Maximized
-        Return Process.Start(oInfo).Id
+        Dim oProceso As Process = Process.Start(oInfo)
+        If Esperar AndAlso oProceso.WaitForExit(Tiempo) Then Return 0
+        Return oProceso.Id
     End Function
 
 End Class

@@ -24,10 +24,9 @@ Public Class CASHLOGY
         End If
 
         'Arrancamos el conector de Cashlogy
-        Shell.Shell(Parametros.Cajon.Configuracion.strRutaConectorCashLogyPOS, AppWinStyle.Hide)
+        ' The connector keeps running: it is given 5 s to start listening before it is connected.
+        Shell.Shell(Parametros.Cajon.Configuracion.strRutaConectorCashLogyPOS, AppWinStyle.Hide, True, 5000)
 
-        ' Shell returns without waiting for the connector to listen, so a refused connection here
-        ' ends in the error box below.
         IniciarCashLogy()
 
     End Function

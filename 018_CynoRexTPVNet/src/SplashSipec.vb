@@ -120,6 +120,10 @@ Public Class SplashSipec
             Me.iResultado = fnPeticion(sStringIn, sStringOut)
             Resultado = sStringOut
         Catch ex As Exception
+            ' Without the terminal's library no operation took place: the terminal is not ready.
+            Me.iResultado = -101
+            Resultado = ""
+            ErrorHandler("Sipec: " & ex.Message, SeveridadError.Informacion)
         End Try
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub

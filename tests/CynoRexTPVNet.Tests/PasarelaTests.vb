@@ -111,13 +111,25 @@ Public Class PasarelaTests
     End Sub
 
     <Fact>
+    Public Sub UnPagoSipecSinSuLibreriaNoSeCobra()
+        ' The terminal's library (libreria_unica_usb.dll) is not on this machine: no operation takes place.
+        oBase.Ejecutar("UPDATE Tiendas SET PasarelaPago='Sipec'")
+        Aplicacion.CargarDatosTienda()
+        Pagos("TARJETA", 12.5)
+        Assert.False(Cobrar())
+        Assert.False(Aplicacion.blnCobradoConPasarelaPago)
+    End Sub
+
+    <Fact>
     Public Sub UnCobroEnEfectivoLoTomaCashlogy()
-        Dim oMaquina As New Cashlogy.CashlogyConnector(8092, 10000)
-        oMaquina.Start()
+        ' The till's drawer is the Cashlogy machine, whose connector (the stand-in) the till starts itself.
+        oBase.Ejecutar("DELETE FROM TPVParametros WHERE Ambito='Cajon'")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Cajon', 'Configuracion', 'IntegracionCashLogyPOS', '1')")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Cajon', 'Configuracion', 'RutaConectorCashLogyPOS', '" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CashlogyConnector.exe") & "')")
+        Parametros.Cajon.Configuracion.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
         Try
-            Parametros.Cajon.Configuracion.blnIntegracionCashLogyPOS = True
-            ' The connector is already running: the program it starts is one that does nothing.
-            Parametros.Cajon.Configuracion.strRutaConectorCashLogyPOS = "/bin/true"
             Aplicacion.InicializarMaquinaDeEfectivo()
             Pagos("EFECTIVO", 12.5)
             Assert.True(Aplicacion.ProcesoAperturaDeCajon("Venta"))
@@ -125,7 +137,11 @@ Public Class PasarelaTests
             Assert.Equal(12.5, Global.CynoRex.TPV.Net.CASHLOGY.ObtenerCash(), 2)
             Global.CynoRex.TPV.Net.CASHLOGY.Cerrar()
         Finally
-            oMaquina.Stop()
+            For Each oConector As Process In Process.GetProcessesByName("CashlogyConnector")
+                oConector.Kill()
+            Next
+            oBase.Ejecutar("DELETE FROM TPVParametros WHERE Ambito='Cajon'")
+            Parametros.Cajon.Configuracion.Instancia = 0
         End Try
     End Sub
 
