@@ -267,7 +267,8 @@ namespace DevExpress.XtraGrid.Views.Base
                     var ve = new ValidateRowEventArgs(e.RowIndex, GetRow(e.RowIndex)); ValidateRow(this, ve);
                     if (!ve.Valid) { e.Cancel = true; if (!string.IsNullOrEmpty(ve.ErrorText)) MessageBox.Show(ve.ErrorText); }
                 };
-                d.SelectionChanged += (s, e) => SelectionChanged?.Invoke(this, EventArgs.Empty);
+                d.SelectionChanged += (s, e) => { NoteSelection(d); SelectionChanged?.Invoke(this, EventArgs.Empty); };
+                d.RowsRemoved += (s, e) => { foreach (DataGridViewRow r in d.Rows) r.Selected = selection.Contains(KeyOf(r.DataBoundItem)); };
                 d.Click += (s, e) => RaiseClick(e);
                 d.DoubleClick += (s, e) => RaiseDoubleClick(e);
                 d.KeyDown += (s, e) => RaiseKeyDown(e);
@@ -281,6 +282,8 @@ namespace DevExpress.XtraGrid.Views.Base
                 d.DataError += (s, e) =>
                 {
                     e.ThrowException = false;
+                    // An editor left open on the rows of a list that is removing one is hidden, not posted.
+                    if (d.Rows.Count != (attached?.BoundList?.Count ?? d.Rows.Count)) { d.CancelEdit(); return; }
                     var ie = new InvalidValueExceptionEventArgs(e.Exception?.Message ?? "", e.Exception, e.RowIndex >= 0 && e.ColumnIndex >= 0 ? EditedValueOf(d, e.ColumnIndex, e.RowIndex) : null);
                     InvalidValueException?.Invoke(this, ie);
                     if (ie.ExceptionMode == ExceptionMode.Default || ie.ExceptionMode == ExceptionMode.DisplayError) MessageBox.Show(ie.ErrorText, ie.WindowCaption);
@@ -294,6 +297,17 @@ namespace DevExpress.XtraGrid.Views.Base
         }
 
         GridColumn ColumnOf(DataGridViewColumn c) => c?.Tag as GridColumn;
+
+        // A row removed leaves the other rows' selection as it was (the DataGridView selects the row after it):
+        // the selection is noted while the grid holds the rows of its list, not while a row is being removed.
+        readonly HashSet<object> selection = new HashSet<object>();
+        static object KeyOf(object item) => item is DataRowView v ? v.Row : item;
+        void NoteSelection(DataGridView d)
+        {
+            if (d.Rows.Count != (attached?.BoundList?.Count ?? d.Rows.Count)) return;
+            selection.Clear();
+            foreach (DataGridViewRow r in d.SelectedRows) if (r.DataBoundItem != null) selection.Add(KeyOf(r.DataBoundItem));
+        }
 
         internal void ColumnsChanged() { if (lockUpdate == 0 && attached != null) Rebuild(); }
         public override void LayoutChanged() { if (attached != null && lockUpdate == 0) Rebuild(); }

@@ -125,6 +125,86 @@ Public Class MesasTests
     End Sub
 
     ''' <summary>
+    ''' Splitting the bill from the collect window of the sales screen (its receipts key in a
+    ''' restaurant): "Leche" is paid as a bill of its own, the cashier leaves the split window and
+    ''' the sales screen is reloaded with what is left on table 1, with no error box on the way.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaCuentaSeparadaDesdeElCobroRecargaLaPantallaDeVentas()
+        oAvisos.Stop()
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.Libera()
+        Dim lstLineas As New List(Of String)
+        Dim lstAvisos As List(Of String) = EnLaVenta(1, "OcultoCobrar", New Dictionary(Of Type, Action(Of Form)) From {
+            {GetType(frmCobrar), Sub(f) Cobro.Pulsar(f, "BtRecibos_Click", Nothing)},
+            {GetType(frmSepararCuentas), Sub(f) f.BeginInvoke(Sub()
+                                                                  Dim GVO As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GVO")
+                                                                  GVO.ClearSelection()
+                                                                  GVO.SelectRow(1)
+                                                                  Campo(f, "btMas").PerformClick()
+                                                                  Campo(f, "BtCobrar").PerformClick()
+                                                                  Campo(f, "BtSalir").PerformClick()
+                                                              End Sub)}},
+            Sub(oVentas)
+                Dim GridView As DevExpress.XtraGrid.Views.Grid.GridView = Campo(oVentas, "GridView")
+                For i As Integer = 0 To GridView.RowCount - 1
+                    lstLineas.Add(CStr(GridView.GetRowCellValue(i, "CodigoDeArticulo")))
+                Next
+            End Sub)
+        ' The split bill's ticket finds no printer on this till: that box is the only one.
+        Assert.Equal({"MessageBoxForm: VgeTpvNet Error impresión: Path is empty"}, lstAvisos.Select(Function(s) s.Trim()).ToArray())
+        Assert.Equal({"A1"}, lstLineas.ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action on a sales screen (its grid and texts set up as its Load does) showing table
+    ''' iMesa (none when 0); each window
+    ''' of a type in oPasos gets the cashier's step once it is up, any other window is closed and
+    ''' noted; oAlFinal reads the sales screen once the action is over.
+    ''' </summary>
+    Private Shared Function EnLaVenta(ByVal iMesa As Integer, ByVal strAccion As String, ByVal oPasos As Dictionary(Of Type, Action(Of Form)), Optional ByVal oAlFinal As Action(Of frmVentas) = Nothing) As List(Of String)
+        Dim lstAvisos As New List(Of String)
+        Dim lstAtendidas As New List(Of Form)
+        Using oVentas As New frmVentas
+            For Each strPaso As String In New String() {"PreparaGrid", "PreparaLayout"}
+                Llamar(oVentas, strPaso)
+            Next
+            ' The table chosen, loaded on the screen as the table window's choice loads it.
+            If iMesa > 0 Then Llamar(oVentas, "CargaMesa", iMesa)
+            Application.DoEvents()
+            ' A timer does not tick again while a window its tick opened is up: a second one works the windows opened from there.
+            Using oTemporizador As New Timer With {.Interval = 300}, oTemporizador2 As New Timer With {.Interval = 400}
+                Dim oTick As EventHandler = Sub()
+                                                For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                                    If f Is oVentas OrElse lstAtendidas.Contains(f) Then Continue For
+                                                    If oPasos.ContainsKey(f.GetType()) Then
+                                                        lstAtendidas.Add(f)
+                                                        oPasos(f.GetType())(f)
+                                                    Else
+                                                        lstAvisos.Add(f.GetType().Name & ": " & f.Text & " " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)))
+                                                        f.Close()
+                                                    End If
+                                                Next
+                                            End Sub
+                AddHandler oTemporizador.Tick, oTick
+                AddHandler oTemporizador2.Tick, oTick
+                oTemporizador.Start()
+                oTemporizador2.Start()
+                Llamar(oVentas, "ProcesaAccion", strAccion, Nothing)
+                oTemporizador.Stop()
+                oTemporizador2.Stop()
+            End Using
+            oAlFinal?.Invoke(oVentas)
+        End Using
+        For Each t As Type In oPasos.Keys
+            If Not lstAtendidas.Exists(Function(f) f.GetType() Is t) Then lstAvisos.Add(t.Name & " did not come up")
+        Next
+        Return lstAvisos
+    End Function
+
+    ''' <summary>
     ''' Closes the message boxes the forms show, as the cashier's OK; a question closed so is not
     ''' answered No, so the code goes on.
     ''' </summary>
@@ -176,31 +256,40 @@ Public Class MesasTests
         Assert.Equal(3.75, Venta.ImporteTotalVenta, 2)
     End Sub
 
+    ''' <summary>
+    ''' Building a menu from the sales screen (OtrosCreacionMenu): of the two dishes offered, the one
+    ''' the cashier passes to the menu goes there and the other stays offered, with no error box.
+    ''' </summary>
     <Fact>
     Public Sub UnPlatoPasadoAlMenuQuedaEnElMenu()
-        ' Menu "M1" (family MENU) and the dish "Sopa" (family PLATOS), as Menu/Configuracion names them.
+        oAvisos.Stop()
+        ' Menu "M1" (family MENU) and the dishes "Sopa" and "Tortilla" (family PLATOS), as Menu/Configuracion names them
+        ' (not on offer: the back office saves the flag as 0).
         oBase.Ejecutar("DELETE FROM FamiliasDeArticulos")
         oBase.Ejecutar("DELETE FROM ArticulosComplementarios")
         oBase.Ejecutar("INSERT INTO FamiliasDeArticulos (CodigoDeFamilia, Descripcion) VALUES ('PLATOS', 'Platos')")
         oBase.Ejecutar("INSERT INTO FamiliasDeArticulos (CodigoDeFamilia, Descripcion) VALUES ('MENU', 'Menus')")
-        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, Familia) VALUES ('M1', 'Menu del dia', '1', 0, 'MENU')")
-        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, Familia) VALUES ('P1', 'Sopa', '1', 0, 'PLATOS')")
+        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, Familia, EnOferta) VALUES ('M1', 'Menu del dia', '1', 0, 'MENU', 0)")
+        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, Familia, EnOferta) VALUES ('P1', 'Sopa', '1', 0, 'PLATOS', 0)")
+        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, Familia, EnOferta) VALUES ('P2', 'Tortilla', '1', 0, 'PLATOS', 0)")
         oBase.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES ('M1', '1', 12)")
         oBase.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES ('P1', '1', 4)")
         Parametros.Menu.Configuracion.strFamiliaMenu = "MENU"
         Parametros.Menu.Configuracion.strFamiliaMenuPlatos = "PLATOS"
         Parametros.Menu.Configuracion.strArticulosMenu = "M1"
 
-        Using f As New frmMenu
-            f.Show()
-            Application.DoEvents()
-            Dim GVO As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GVO")
-            GVO.ClearSelection()
-            GVO.SelectRow(0)
-            Campo(f, "btMas").PerformClick()
-            Assert.Equal(1, CType(Campo(f, "dttD"), DataTable).Rows.Count)
-        End Using
-
+        Dim aOfrecidos() As String = Nothing
+        Dim lstAvisos As List(Of String) = EnLaVenta(0, "OtrosCreacionMenu", New Dictionary(Of Type, Action(Of Form)) From {
+            {GetType(frmMenu), Sub(f) f.BeginInvoke(Sub()
+                                                        Dim GVO As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GVO")
+                                                        GVO.ClearSelection()
+                                                        GVO.SelectRow(0)
+                                                        Campo(f, "btMas").PerformClick()
+                                                        aOfrecidos = Enumerable.Range(0, GVO.RowCount).Select(Function(i) CStr(GVO.GetRowCellValue(i, "CodigoDeArticulo"))).ToArray()
+                                                        Campo(f, "BtSalir").PerformClick()
+                                                    End Sub)}})
+        Assert.Empty(lstAvisos)
+        Assert.Equal({"P2"}, aOfrecidos)
         Assert.Equal("MENU", VGSQL.ExecuteSQLScalar("SELECT Familia FROM Articulos WHERE CodigoDeArticulo='P1'", True))
         Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM ArticulosComplementarios WHERE Codi='M1' AND Complementario='P1'", True)))
     End Sub
