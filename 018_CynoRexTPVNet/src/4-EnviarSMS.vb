@@ -78,8 +78,7 @@ Public Class EnviarSMS
     ' Metodo que invoca a la llamada web para la verificación del usuario.
     '####################################################################################################
     Public Shared Function LanzarLlamadaWeb(ByVal sXML As String, Optional ByVal EsSMS As Boolean = True) As String
-        ' The SMS gateway (its stand-in, stubs/SmsGateway) on this machine.
-        Dim sSms As String = "http://127.0.0.1:8095/xmlapi/smsgw.cgi?xml="
+        Dim sSms As String = My.MySettings.Default.UrlPasarelaSMS
         Dim sRuta As Uri
         Dim sSolicitud As HttpWebRequest
         Dim estado As RequestState

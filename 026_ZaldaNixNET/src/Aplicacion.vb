@@ -1779,7 +1779,12 @@ L0:
 
     End Sub
     Public Shared WSLicencia As New ZaldaNix.NET.wsLicencia.VgeLicencia
-    Public Shared strLicenciaUrl As String = "http://127.0.0.1:8080/Licencia.asmx"
+    ' La dirección del servicio de licencias: el ajuste LicenciaUrl (ZaldaNixNET.exe.config)
+    Public Shared ReadOnly Property strLicenciaUrl As String
+        Get
+            Return My.Settings.LicenciaUrl
+        End Get
+    End Property
 
     Public Shared Sub EnviarMail(Optional ByVal sMailDe As String = "", Optional ByVal sPara As String = "", Optional ByVal sSMTP As String = "", _
             Optional ByVal sSMPTUsuario As String = "", Optional ByVal sSMTPPwd As String = "", Optional ByVal iPuertoSMTP As Integer = 0)

@@ -172,6 +172,8 @@ Public Class ClientesTests
         Parametros.General.Empresa.dttEmpresa = VGSQL.ExecuteSQL2DT("SELECT * FROM Empresa", False, True)
         oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, Telefono2) VALUES (8, 'Luis', '612 345 678')")
         Dim sBuzon As String = IO.Path.Combine(oBase.Carpeta, "sms.txt")
+        ' The gateway's address setting (UrlPasarelaSMS), as the till's VgeTpvNet.exe.config sets it.
+        CType(GetType(Aplicacion).Assembly.GetType("CynoRex.TPV.Net.My.MySettings").GetProperty("Default").GetValue(Nothing), Global.System.Configuration.ApplicationSettingsBase)("UrlPasarelaSMS") = "http://127.0.0.1:8095/xmlapi/smsgw.cgi?xml="
         Dim psi As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SmsGateway.exe") & """ 8095 tienda clave 10 """ & sBuzon & """")
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True

@@ -25,7 +25,8 @@ Public Class Servidores
         Carpeta = Path.Combine(Path.GetTempPath(), "zaldanix-tests-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Carpeta)
         Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ sa " & Clave & " EMPRESA """ & Path.Combine(raiz, "database", "schema.sql") & """")
-        ' 026 calls the licence service at 127.0.0.1:8080 (Aplicacion.strLicenciaUrl); a host already there is used
+        ' 026 calls the licence service at its setting LicenciaUrl, as its ZaldaNixNET.exe.config sets it: 127.0.0.1:8080; a host already there is used
+        CType(GetType(Aplicacion).Assembly.GetType("ZaldaNix.NET.My.MySettings").GetProperty("Default").GetValue(Nothing), Global.System.Configuration.ApplicationSettingsBase)("LicenciaUrl") = "http://127.0.0.1:8080/Licencia.asmx"
         Try
             Using c As New Net.Sockets.TcpClient("127.0.0.1", 8080)
             End Using

@@ -57,6 +57,15 @@ Namespace My
             End Get
         End Property
 
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://sms.lleida.net/xmlapi/smsgw.cgi?xml=")>  _
+        Public ReadOnly Property UrlPasarelaSMS() As String
+            Get
+                Return CType(Me("UrlPasarelaSMS"),String)
+            End Get
+        End Property
+
     End Class
 End Namespace
 
