@@ -55,6 +55,10 @@ Public Class PasarelaTests
 
     ''' <summary>The gateway's collect with every window it opens (its error box) closed as it comes up.</summary>
     Private Shared Function Cobrar() As Boolean
+        Return VentanasCerradas(Function() Aplicacion.PasarelaDePago(False, Constantes.TipoMovimientoDeFondos.Otros))
+    End Function
+
+    Private Shared Function VentanasCerradas(Of T)(ByVal oPaso As Func(Of T)) As T
         Using oTemporizador As New Timer With {.Interval = 200}
             AddHandler oTemporizador.Tick, Sub()
                                                For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
@@ -62,7 +66,7 @@ Public Class PasarelaTests
                                                Next
                                            End Sub
             oTemporizador.Start()
-            Return Aplicacion.PasarelaDePago(False, Constantes.TipoMovimientoDeFondos.Otros)
+            Return oPaso()
         End Using
     End Function
 
@@ -130,15 +134,23 @@ Public Class PasarelaTests
         Parametros.[Shared].Instancia = 0
         Dim oParametros As New Parametros.[Shared]()
         Try
-            Aplicacion.InicializarMaquinaDeEfectivo()
+            VentanasCerradas(Function()
+                                 Aplicacion.InicializarMaquinaDeEfectivo()
+                                 Return True
+                             End Function)
             Pagos("EFECTIVO", 12.5)
-            Assert.True(Aplicacion.ProcesoAperturaDeCajon("Venta"))
+            Assert.True(VentanasCerradas(Function() Aplicacion.ProcesoAperturaDeCajon("Venta")))
             ' The machine now holds the sale's cash.
             Assert.Equal(12.5, Global.CynoRex.TPV.Net.CASHLOGY.ObtenerCash(), 2)
             Global.CynoRex.TPV.Net.CASHLOGY.Cerrar()
         Finally
-            For Each oConector As Process In Process.GetProcessesByName("CashlogyConnector")
-                oConector.Kill()
+            ' The connector the till started from this folder (not another till's on this machine) is stopped.
+            Dim sConector As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CashlogyConnector.exe")
+            For Each sProceso As String In Directory.GetDirectories("/proc")
+                Try
+                    If File.ReadAllText(sProceso & "/cmdline").Contains(sConector) Then Process.GetProcessById(CInt(Path.GetFileName(sProceso))).Kill()
+                Catch ex As Exception
+                End Try
             Next
             oBase.Ejecutar("DELETE FROM TPVParametros WHERE Ambito='Cajon'")
             Parametros.Cajon.Configuracion.Instancia = 0
