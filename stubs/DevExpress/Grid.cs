@@ -36,7 +36,7 @@ namespace DevExpress.XtraGrid
 
         public GridControl()
         {
-            dgv = new GridDataGridView
+            dgv = new DataGridView
             {
                 Dock = DockStyle.Fill, AllowUserToAddRows = false, AllowUserToDeleteRows = false, AutoGenerateColumns = false,
                 RowHeadersWidth = 24, SelectionMode = DataGridViewSelectionMode.FullRowSelect, MultiSelect = false,
@@ -47,14 +47,6 @@ namespace DevExpress.XtraGrid
         }
 
         public DataGridView InnerGrid => dgv;
-
-        // Mono's DataGridView leaves the current cell again after its row has gone (rows before it removed, or the
-        // list reset), reading a row that no longer exists: a cell or row that is gone is not left again.
-        sealed class GridDataGridView : DataGridView
-        {
-            protected override void OnCellLeave(DataGridViewCellEventArgs e) { if (e.RowIndex < Rows.Count) base.OnCellLeave(e); }
-            protected override void OnRowLeave(DataGridViewCellEventArgs e) { if (e.RowIndex < Rows.Count) base.OnRowLeave(e); }
-        }
 
         // Mono raises Enter again each time a cell editor opens or closes inside the grid; focus entering
         // the grid is one Enter until it leaves.
