@@ -28,7 +28,8 @@ Public Class Servidores
         Dim sScript As String = Path.Combine(Carpeta, "empresa.sql")
         File.WriteAllText(sScript, File.ReadAllText(Path.Combine(raiz, "database", "schema.sql")) & vbLf & File.ReadAllText(Path.Combine(raiz, "026_ZaldaNixNET", "prueba", "EmpresaNueva.sql")))
         Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ vg " & Clave & " EMPRESA """ & sScript & """")
-        ' 026 calls the licence service at 127.0.0.1:8080 (Aplicacion.strLicenciaUrl); a host already there is used
+        ' 026 calls the licence service at its setting LicenciaUrl, as its ZaldaNixNET.exe.config sets it: 127.0.0.1:8080; a host already there is used
+        CType(GetType(Aplicacion).Assembly.GetType("ZaldaNix.NET.My.MySettings").GetProperty("Default").GetValue(Nothing), Global.System.Configuration.ApplicationSettingsBase)("LicenciaUrl") = "http://127.0.0.1:8080/Licencia.asmx"
         Try
             Using c As New Net.Sockets.TcpClient("127.0.0.1", 8080)
             End Using
