@@ -125,7 +125,7 @@ Public Class SincronizacionTests
     Public Sub SincronizarTraeUnArticuloNuevoYUnCambioDePrecio()
         oCentral.Ejecutar("DELETE FROM Articulos")
         oCentral.Ejecutar("DELETE FROM Tarifas")
-        oCentral.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, FechaUltimaModificacion) VALUES ('A3', 'Queso', '1', 0, GETDATE())")
+        oCentral.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, FechaUltimaModificacion) VALUES ('A3', 'Queso', 'G', 0, GETDATE())")
         oCentral.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio, FechaUltimaModificacion) VALUES ('A3', '1', 4.2, GETDATE())")
         oCentral.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio, FechaUltimaModificacion) VALUES ('A1', '1', 1.75, GETDATE())")
 
