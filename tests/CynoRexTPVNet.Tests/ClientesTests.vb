@@ -205,43 +205,10 @@ Public Class ClientesTests
     End Sub
 
     ''' <summary>
-    ''' Runs the action on a sales screen built as Cobro.Accion builds it; each window of a type in
-    ''' oPasos gets the cashier's step once it is up, any other window is closed and noted.
+    ''' Runs the action on a sales screen with no table chosen (MesasTests.EnLaVenta).
     ''' </summary>
     Private Shared Function EnLaVenta(ByVal strAccion As String, ByVal oPasos As Dictionary(Of Type, Action(Of Form))) As List(Of String)
-        Dim lstAvisos As New List(Of String)
-        Dim lstAtendidas As New List(Of Form)
-        Using oVentas As New frmVentas
-            For Each strPaso As String In New String() {"PreparaGrid", "PreparaLayout"}
-                GetType(frmVentas).GetMethod(strPaso, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oVentas, Nothing)
-            Next
-            ' A timer does not tick again while a window its tick opened is up: a second one works the windows opened from there.
-            Using oTemporizador As New Timer With {.Interval = 300}, oTemporizador2 As New Timer With {.Interval = 400}
-                Dim oTick As EventHandler = Sub()
-                                                   For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
-                                                       If f Is oVentas OrElse lstAtendidas.Contains(f) Then Continue For
-                                                       If oPasos.ContainsKey(f.GetType()) Then
-                                                           lstAtendidas.Add(f)
-                                                           oPasos(f.GetType())(f)
-                                                       Else
-                                                           lstAvisos.Add(f.GetType().Name & ": " & f.Text & " " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f)))
-                                                           f.Close()
-                                                       End If
-                                                   Next
-                                               End Sub
-                AddHandler oTemporizador.Tick, oTick
-                AddHandler oTemporizador2.Tick, oTick
-                oTemporizador.Start()
-                oTemporizador2.Start()
-                GetType(frmVentas).GetMethod("ProcesaAccion", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oVentas, New Object() {strAccion, Nothing})
-                oTemporizador.Stop()
-                oTemporizador2.Stop()
-            End Using
-        End Using
-        For Each t As Type In oPasos.Keys
-            If Not lstAtendidas.Exists(Function(f) f.GetType() Is t) Then lstAvisos.Add(t.Name & " did not come up")
-        Next
-        Return lstAvisos
+        Return MesasTests.EnLaVenta(0, strAccion, oPasos)
     End Function
 
     ''' <summary>

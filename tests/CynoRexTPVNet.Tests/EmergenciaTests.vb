@@ -91,20 +91,7 @@ Public Class EmergenciaTests
         End Using
         Main.frmSplash.Dispose()
         If Not blnConectado OrElse Not blnVender Then Return blnConectado
-        Aplicacion.CargarDatosTienda()
-        Parametros.[Shared].Instancia = 0
-        Parametros.FormasDePago.Configuracion.Instancia = 0
-        Parametros.Impresion.Ticket.Instancia = 0
-        Parametros.Cajon.Configuracion.Instancia = 0
-        Dim oParametros As New Parametros.[Shared]()
-        DispositivosOPOS.oDispositivos = Nothing
-        DispositivosOPOS.Printers.Clear()
-        DispositivosOPOS.sNombresDispositivosCargados = ""
-        Aplicacion.CargarPerifericos()
-        Aplicacion.CargaVendedoresEnTablaAplicacion()
-        Aplicacion.CargaClientesEnTablaAplicacion()
-        Aplicacion.Venta = New Venta(0)
-        AddHandler Aplicacion.Venta.CambioEnTotales, AddressOf Aplicacion.Venta.CalculaTotales
+        ServidorTests.CargarTienda()
         Aplicacion.Venta.InsertaLinea("1")
         Dim lstCobro As List(Of String) = Nothing
         Cobro.Cobrar(Sub(f)

@@ -164,7 +164,7 @@ Public Class MesasTests
     ''' of a type in oPasos gets the cashier's step once it is up, any other window is closed and
     ''' noted; oAlFinal reads the sales screen once the action is over.
     ''' </summary>
-    Private Shared Function EnLaVenta(ByVal iMesa As Integer, ByVal strAccion As String, ByVal oPasos As Dictionary(Of Type, Action(Of Form)), Optional ByVal oAlFinal As Action(Of frmVentas) = Nothing) As List(Of String)
+    Friend Shared Function EnLaVenta(ByVal iMesa As Integer, ByVal strAccion As String, ByVal oPasos As Dictionary(Of Type, Action(Of Form)), Optional ByVal oAlFinal As Action(Of frmVentas) = Nothing) As List(Of String)
         Dim lstAvisos As New List(Of String)
         Dim lstAtendidas As New List(Of Form)
         Using oVentas As New frmVentas

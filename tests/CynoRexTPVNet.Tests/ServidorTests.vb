@@ -62,18 +62,25 @@ Public Class ServidorTests
         Aplicacion.strFicheroCintaDeControl = Path.Combine(sCarpeta, "Cinta.txt")
         Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(Path.Combine(sCarpeta, "VGETpvNet.ini"))
         Aplicacion.resImagenes = New Helpers.ResourceManager("CynoRex.Tpv.Net.Imagenes")
+        ' The new install's OPOS printer and drawer (stand-in: TICKET.txt and CAJON.txt beside the program).
+        If sDispositivosAntes Is Nothing AndAlso File.Exists(sDispositivos) Then sDispositivosAntes = File.ReadAllText(sDispositivos)
+        File.WriteAllText(sDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /><Device Type=""CashDrawer"" Name=""CAJON"" /></PosDevices>")
+        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt"))
         ' Aplicacion's start from its connection on, without the licence checks.
         Aplicacion.CambioIdioma("ESP")
+        CargarTienda()
+    End Sub
+
+    ''' <summary>
+    ''' What the till's start loads once connected: shop, parameters, peripherals, sellers, customers and an empty sale.
+    ''' </summary>
+    Friend Shared Sub CargarTienda()
         Aplicacion.CargarDatosTienda()
         Parametros.[Shared].Instancia = 0
         Parametros.FormasDePago.Configuracion.Instancia = 0
         Parametros.Impresion.Ticket.Instancia = 0
         Parametros.Cajon.Configuracion.Instancia = 0
         Dim oParametros As New Parametros.[Shared]()
-        ' The new install's OPOS printer and drawer (stand-in: TICKET.txt and CAJON.txt beside the program).
-        If sDispositivosAntes Is Nothing AndAlso File.Exists(sDispositivos) Then sDispositivosAntes = File.ReadAllText(sDispositivos)
-        File.WriteAllText(sDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /><Device Type=""CashDrawer"" Name=""CAJON"" /></PosDevices>")
-        File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt"))
         DispositivosOPOS.oDispositivos = Nothing
         DispositivosOPOS.Printers.Clear()
         DispositivosOPOS.sNombresDispositivosCargados = ""
