@@ -242,7 +242,7 @@ Public Class CajaTests
     <Fact>
     Public Sub ElCierreZImprimeLaDeclaracionYLaSalida()
         DiaConMovimientos()
-        ' The till prints its cash counts on the OPOS printer TICKET (its Impresion/ArqueoDeCaja rows).
+        ' The till prints its cash counts on the OPOS printer TICKET (the Impresion rows README names).
         Dim strParametro As String = "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', "
         Dim strImpreso As String = Impreso(Sub()
                                                oBase.Ejecutar(strImpresora)
