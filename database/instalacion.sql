@@ -54,4 +54,17 @@ INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu,
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('ZD', 'OcultoDescuento', 'F4', 4, '0', 0, 1)
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('ZE', 'OcultoImprimirTicket', 'F5', 5, '0', 0, 1)
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('ZF', 'OcultoCobrarDirecto', 'F6', 6, '0', 0, 1)
+-- The till's usual customer and its tables screen (024's designer reads these with no default of its own);
+-- the colour list is free;occupied;invoiced;attached;other till.
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Caja', 'Configuracion', 'Cliente', '1')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'BarraFuente', '')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'BarraUsarColores', '0')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'BarraListaColores', 'White;Red;Green;Blue;Gray')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'MostrarVentasEnReposoVacias', '0')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'BarraFilas', '2')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'BarraColumnas', '4')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'BarraMaxAltoBoton', '45')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'MostrarSoloImagen', '0')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'BarraEspacioImagenTexto', '15')
+INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', 'PantallaCompleta', '0')
 INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('General', 'Configuracion', 'Sector', 'GEN')

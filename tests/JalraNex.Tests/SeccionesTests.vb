@@ -28,16 +28,14 @@ Public Class SeccionesTests
             For Each sLote As String In System.Text.RegularExpressions.Regex.Split(File.ReadAllText(Path.Combine(sRaiz, "database", "schema.sql")), "^GO\s*$", System.Text.RegularExpressions.RegexOptions.Multiline)
                 If sLote.Contains("CREATE TABLE") Then Ejecutar(cn, sLote)
             Next
-            ' The rows of a new install (database/instalacion.sql), then the restaurant's set-up.
+            ' The rows of a new install (database/instalacion.sql), then the restaurant sector chosen in the till's
+            ' design mode (its default origin, the till): the general parameters copied to till 1, its Sector RES.
             Dim sInstalacion As String = System.Text.RegularExpressions.Regex.Replace(File.ReadAllText(Path.Combine(sRaiz, "database", "instalacion.sql")), "^--.*$", "", System.Text.RegularExpressions.RegexOptions.Multiline)
             For Each sSentencia As String In System.Text.RegularExpressions.Regex.Split(sInstalacion, "^(?=INSERT )", System.Text.RegularExpressions.RegexOptions.Multiline)
                 If sSentencia.Trim() <> "" Then Ejecutar(cn, sSentencia)
             Next
-            Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) VALUES (1, 1, 'Caja', 'Configuracion', 'Cliente', '1')")
-            Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) VALUES (1, 1, 'Caja', 'Configuracion', 'Sector', 'RES')")
-            For Each sParametro As String In {"BarraFilas;2", "BarraColumnas;3", "BarraMaxAltoBoton;80", "BarraFuente;Tahoma;10;Regular", "BarraListaColores;White;Red;Green;Blue;Gray"}
-                Ejecutar(cn, "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('SeleccionMesa', 'Formulario', '" & sParametro.Split(";"c)(0) & "', '" & sParametro.Substring(sParametro.IndexOf(";"c) + 1) & "')")
-            Next
+            Ejecutar(cn, "INSERT INTO TPVParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor) SELECT 1, 1, Ambito, Seccion, Clave, Valor FROM TPVParametros")
+            Ejecutar(cn, "UPDATE TPVParametrosAlternativos SET Valor='RES' WHERE Ambito='General' AND Seccion='Configuracion' AND Clave='Sector'")
             Ejecutar(cn, "INSERT INTO Secciones (SeccionId, CodigoDeCliente, Filas, Columnas, SizeBtn, Fuente, VerSoloImagen) VALUES (N'Terraza', 1, 1, 1, 80, 'Tahoma;10;Regular', 0)")
             Ejecutar(cn, "INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, N'Terraza', 1, '1', 1, 1, 1)")
         End Using
@@ -76,8 +74,9 @@ Public Class SeccionesTests
     <Fact>
     Public Sub NewSectionIsSavedAndItsDesignerAddsATable()
         ' The section card as frmSecciones opens it for a new section (Ins): F4 saves the section
-        ' with its first table and opens the designer, where one more column adds tables.
+        ' with its first table and opens the designer, where one more column adds tables and Aceptar saves.
         Dim lstDiseño As New List(Of Windows.Forms.Form)
+        Dim oResultado As Windows.Forms.DialogResult
         Using oTemporizador As New Windows.Forms.Timer With {.Interval = 200}
             AddHandler oTemporizador.Tick, Sub()
                                                For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToList()
@@ -85,6 +84,7 @@ Public Class SeccionesTests
                                                        lstDiseño.Add(f)
                                                        Control(f, "SEColumnas").Value = Control(f, "SEColumnas").Value + 1
                                                        Control(f, "pnbAceptar").PerformClick()
+                                                       oResultado = f.DialogResult
                                                    End If
                                                Next
                                            End Sub
@@ -101,10 +101,11 @@ Public Class SeccionesTests
         End Using
 
         Assert.Single(lstDiseño)
-        ' Two rows (BarraFilas) by three columns (BarraColumnas) plus the one added.
-        Assert.Equal(4, CInt(VGSQL.ExecuteSQLScalar("SELECT Columnas FROM Secciones WHERE SeccionId=N'Jardín'", False)))
-        Assert.Equal({1, 2, 3, 4, 5, 6, 7, 8}, Mesas("Jardín"))
-        Assert.Equal(8, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TpvVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND SeccionId=N'Jardín'", False)))
+        Assert.Equal(Windows.Forms.DialogResult.OK, oResultado)
+        ' The install's two rows (BarraFilas) by four columns (BarraColumnas) plus the one added.
+        Assert.Equal(5, CInt(VGSQL.ExecuteSQLScalar("SELECT Columnas FROM Secciones WHERE SeccionId=N'Jardín'", False)))
+        Assert.Equal(Enumerable.Range(1, 10).ToArray(), Mesas("Jardín"))
+        Assert.Equal(10, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TpvVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND SeccionId=N'Jardín'", False)))
     End Sub
 
     <Fact>
