@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports System.Text.RegularExpressions
 Imports CynoRex.TPV.Net
 Imports Xunit
 
@@ -106,14 +105,17 @@ Public Class SincronizacionTests
         ' The shop works against the central (connection mode 5) and takes its changes; the company
         ' row gives the service's address and the central user.
         oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, Sincronizar=1, SincronizarCatalogo=1, OnlineDiarioCaja=1, OnlineEnviarDiarioCaja=1, OnlineEstadisticas=1, OnlineEnviarEstadisticas=1, OnlineMovAlmacen=1, OnlineEnviarMovAlmacen=1, FechaUltimaIncorporacion='" & Now.AddDays(-1).ToString("yyyy-MM-dd HH:mm:ss") & "'")
-        oBase.Ejecutar("UPDATE Empresa SET UrlWS='" & oCentral.Url & "', UsuarioWS='tienda1', PasswordWS='pw', NumeroDeTiendaTPV=1, WCliente=0, MasterFranquicia=0")
+        oBase.Ejecutar("UPDATE Empresa SET UrlWS='" & oCentral.Url & "', UsuarioWS='tienda1', PasswordWS='pw', NumeroDeTiendaTPV=1, WCliente=0")
+        ' The till starts in that mode: the shop, then the parameters and the section (Aplicacion.New).
         Aplicacion.CargarDatosTienda()
+        Aplicacion.Seccion = ""
+        Aplicacion.CargarParametros()
         Aplicacion.CrearServiciosWeb()
         Aplicacion.iOfficeClienteID = 0
-        ' The central's shop 1: every flag off but the catalogue, on the till's tariff.
+        ' The central's shop 1 on the till's tariff, synchronising the catalogue but not customers,
+        ' suppliers or other tables.
         oCentral.Ejecutar("DELETE FROM Tiendas")
-        Dim sBits As String = String.Join(", ", Regex.Matches(Regex.Match(File.ReadAllText(oBase.Esquema), "CREATE TABLE \[Tiendas\] \((.*?)\n\)", RegexOptions.Singleline).Groups(1).Value, "\[(\w+)\] bit ").Cast(Of Match).Select(Function(m) m.Groups(1).Value))
-        oCentral.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, TarifaTpvNET, " & sBits & ") VALUES (1, '1', " & String.Join(", ", sBits.Split(","c).Select(Function(s) If(s.Trim = "SincronizarCatalogo", "1", "0"))) & ")")
+        oCentral.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, TarifaTpvNET, SincronizarCatalogo, SincronizarClientes, SincronizarProveedores, SincronizarTablasVarias) VALUES (1, '1', 1, 0, 0, 0)")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

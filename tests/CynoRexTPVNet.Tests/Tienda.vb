@@ -26,7 +26,7 @@ Public Module Tienda
             oBase.Ejecutar("DELETE FROM " & strTabla)
         Next
         oBase.Ejecutar("INSERT INTO Empresa (NumeroDeEmpresa, Nombre, Divisa, Tarifa, DecimalesImporte, DecimalesPrecio, DecimalesCantidad) VALUES (1, 'Empresa', 'EUR', '1', 2, 2, 2)")
-        oBase.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, Nombre, Serie, ModoConexion, SincronizarConfTpv, TarifaTpvNET, SistemaEmergencia, Bloqueado) VALUES (1, 'Tienda', 'T1', 1, 0, '1', 0, 0)")
+        oBase.Ejecutar("INSERT INTO Tiendas (NumeroDeTienda, Nombre, Serie, ModoConexion, TarifaTpvNET, SistemaEmergencia, Bloqueado) VALUES (1, 'Tienda', 'T1', 1, '1', 0, 0)")
         oBase.Ejecutar("INSERT INTO Cajas (NumeroDeTienda, NumeroDeCaja, Pda, NumeroDeTicketCliente, NumeroDeFacturaCliente, ClienteHabitual, VendedorHabitual, RegistrarActividad) VALUES (1, 1, 0, 0, 0, 0, 1, 0)")
         ' The install's VAT types (database/instalacion.sql).
         For Each strFila As String In File.ReadAllLines(Path.Combine(Path.GetDirectoryName(oBase.Esquema), "instalacion.sql"))
