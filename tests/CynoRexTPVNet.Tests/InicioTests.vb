@@ -76,4 +76,41 @@ Public Class InicioTests
         Assert.Equal(New String() {"vacio:None:False", "None:Usuario no autentificado, inténtelo de nuevo"}, lstPasos.ToArray())
     End Sub
 
+    ''' <summary>
+    ''' The first start, from a folder with the program and no VGETpvNet.ini and the central down:
+    ''' the settings window (frmUsuarioIni) comes up with its Servidor, Tienda and Caja boxes empty,
+    ''' and its Aceptar ends the program without an exception.
+    ''' </summary>
+    <Fact>
+    Public Sub SinIniLaVentanaDeAjustesSaleVaciaYAceptarTerminaSinExcepcion()
+        For Each sFichero As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
+            If sFichero.EndsWith(".dll") OrElse sFichero.EndsWith(".exe") OrElse sFichero.EndsWith(".config") Then File.Copy(sFichero, Path.Combine(sCarpeta, Path.GetFileName(sFichero)))
+        Next
+        Dim psi As New ProcessStartInfo("mono", "VgeTpvNet.exe") With {.WorkingDirectory = sCarpeta, .UseShellExecute = False, .RedirectStandardError = True}
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        Dim oTpv As Process = Process.Start(psi)
+        ' The names of its windows on the display (Mono names a control's window after its text).
+        Dim fnVentanas = Function() As String()
+                             Using oX As Process = Process.Start(New ProcessStartInfo("sh", "-c ""for w in $(xdotool search --pid " & oTpv.Id & " --onlyvisible --name .); do xdotool getwindowname $w; done""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                                 Return oX.StandardOutput.ReadToEnd().Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+                             End Using
+                         End Function
+        Dim aVentanas As String() = {}
+        Try
+            For t As Integer = 1 To 60
+                Threading.Thread.Sleep(500)
+                If fnVentanas().Contains("Servidor") Then Exit For
+            Next
+            Threading.Thread.Sleep(1000)
+            aVentanas = fnVentanas()
+            Process.Start("sh", "-c ""xdotool mousemove --window $(xdotool search --pid " & oTpv.Id & " --onlyvisible --name Aceptar | head -1) 20 20 click 1""").WaitForExit()
+            Assert.True(oTpv.WaitForExit(20000))
+        Finally
+            If Not oTpv.HasExited Then oTpv.Kill()
+        End Try
+        ' The window's buttons and labels; its boxes, named after their text, have none.
+        Assert.Equal(New String() {"Aceptar", "Salir", "Tienda", "Caja", "Servidor"}, aVentanas.SkipWhile(Function(s) s <> "Aceptar").ToArray())
+        Assert.Equal("0:", oTpv.ExitCode & ":" & oTpv.StandardError.ReadToEnd())
+    End Sub
+
 End Class
