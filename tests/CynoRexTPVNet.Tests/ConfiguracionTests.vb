@@ -336,8 +336,8 @@ Public Class ConfiguracionIniTests
         Dim sIni As String = Path.Combine(oBase.Carpeta, "VGETpvNet.ini")
         File.WriteAllText(sIni, "[UltimaEmpresa]" & vbCrLf & "SQLCOMPACT=S" & vbCrLf & "[Tienda]" & vbCrLf & "NumeroDeTienda=1" & vbCrLf & "[Caja]" & vbCrLf & "NumeroDeCaja=1" & vbCrLf)
         Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(sIni)
-        ' The server the till's INI names (Servidor=127.0.0.1), as the start reads it.
-        ConnectionParams.Server = "127.0.0.1"
+        ' The server the till's INI names (Servidor=SQL Server Compact), as the start reads it.
+        ConnectionParams.Server = "SQL Server Compact"
         Dim aListas As String() = Nothing
         Pantalla.Accion("UtilidadesConfigurarINI", Sub(f)
                                                         Dim cbTienda As DevExpress.XtraEditors.ComboBoxEdit = f.Controls.Find("cbTienda", True)(0)
