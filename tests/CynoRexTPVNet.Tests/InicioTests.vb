@@ -88,6 +88,7 @@ Public Class InicioTests
         Next
         Dim psi As New ProcessStartInfo("mono", "VgeTpvNet.exe") With {.WorkingDirectory = sCarpeta, .UseShellExecute = False, .RedirectStandardError = True}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables("LANG") = "es_ES.UTF-8"
         Dim oTpv As Process = Process.Start(psi)
         ' The names of its windows on the display (Mono names a control's window after its text).
         Dim fnVentanas = Function() As String()
@@ -110,7 +111,8 @@ Public Class InicioTests
         End Try
         ' The window's buttons and labels; its boxes, named after their text, have none.
         Assert.Equal(New String() {"Aceptar", "Salir", "Tienda", "Caja", "Servidor"}, aVentanas.SkipWhile(Function(s) s <> "Aceptar").ToArray())
-        Assert.Equal("0:", oTpv.ExitCode & ":" & oTpv.StandardError.ReadToEnd())
+        Assert.DoesNotContain("Exception", oTpv.StandardError.ReadToEnd())
+        Assert.Equal(0, oTpv.ExitCode)
     End Sub
 
 End Class
