@@ -90,9 +90,10 @@ Public Class InicioTests
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         psi.EnvironmentVariables("LANG") = "es_ES.UTF-8"
         Dim oTpv As Process = Process.Start(psi)
-        ' The names of its windows on the display (Mono names a control's window after its text).
+        ' The names of its windows on the display in the order it made them (Mono names a control's window
+        ' after its text).
         Dim fnVentanas = Function() As String()
-                             Using oX As Process = Process.Start(New ProcessStartInfo("sh", "-c ""for w in $(xdotool search --pid " & oTpv.Id & " --onlyvisible --name .); do xdotool getwindowname $w; done""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                             Using oX As Process = Process.Start(New ProcessStartInfo("sh", "-c ""for w in $(xdotool search --pid " & oTpv.Id & " --onlyvisible --name . | sort -n); do xdotool getwindowname $w; done""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
                                  Return oX.StandardOutput.ReadToEnd().Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
                              End Using
                          End Function
@@ -109,8 +110,9 @@ Public Class InicioTests
         Finally
             If Not oTpv.HasExited Then oTpv.Kill()
         End Try
-        ' The window's buttons and labels; its boxes, named after their text, have none.
-        Assert.Equal(New String() {"Aceptar", "Salir", "Tienda", "Caja", "Servidor"}, aVentanas.SkipWhile(Function(s) s <> "Aceptar").ToArray())
+        ' The settings window's buttons and labels (the splash's, "TelviZa TPV Net", may be made before or after
+        ' them); its boxes, named after their text, have none.
+        Assert.Equal(New String() {"Salir", "Aceptar", "Servidor", "Caja", "Tienda"}, aVentanas.SkipWhile(Function(s) s <> "Salir").TakeWhile(Function(s) s <> "TelviZa TPV Net").ToArray())
         Assert.DoesNotContain("Exception", oTpv.StandardError.ReadToEnd())
         Assert.Equal(0, oTpv.ExitCode)
     End Sub
