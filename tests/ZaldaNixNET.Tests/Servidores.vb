@@ -41,13 +41,19 @@ Public Class Servidores
         Aplicacion.BaseDatos = "EMPRESA"
         Aplicacion.Usuario = "vg"
         Aplicacion.Password = Clave
-        ' The test host runs from the SDK's folder: the program's own files are those of this bin
-        ' (ZALDANIX.INI beside the exe, VGE.INI and reports\ above it)
+        FicherosDelPrograma()
+        ' The server of the install is this one
+        Aplicacion.oIniIO.WriteString("Seguridad", "Servidor", Aplicacion.Servidor)
+    End Sub
+
+    ' The test host runs from the SDK's folder: the program's own files are those of this bin (ZALDANIX.INI
+    ' beside the exe, VGE.INI and reports\ above it). Each test starts on them, as the program's start leaves
+    ' them; the main form (its start) and the licence's registration number move them to the host's folder.
+    Public Shared Sub FicherosDelPrograma()
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
         Aplicacion.gsFicheroIni = Path.Combine(bin, "ZALDANIX.INI")
         Aplicacion.gsFicheroVGEIni = Path.Combine(Path.GetDirectoryName(bin.TrimEnd("/"c)), "VGE.INI")
         Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(Aplicacion.gsFicheroIni)
-        ' The server of the install is this one
-        Aplicacion.oIniIO.WriteString("Seguridad", "Servidor", Aplicacion.Servidor)
     End Sub
 
     Private Sub Arrancar(ByVal exe As String, ByVal argumentos As String)

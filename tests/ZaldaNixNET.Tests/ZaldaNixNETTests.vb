@@ -13,6 +13,7 @@ Public Class ZaldaNixNETTests
 
     Public Sub New(ByVal s As Servidores)
         srv = s
+        Servidores.FicherosDelPrograma()
         ' The program works with Spanish dates (dd/MM/yyyy)
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
     End Sub
