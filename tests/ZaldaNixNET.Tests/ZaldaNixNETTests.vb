@@ -109,6 +109,9 @@ Public Class ZaldaNixNETTests
         srv.Ejecutar("DELETE FROM Marcas")
         Assert.Equal(0, CInt(srv.Ejecutar("SELECT COUNT(*) FROM Marcas")))
 
+        ' A restore needs the database to itself (SQL Server refuses it while others use it): the idle
+        ' connections earlier tests left in the pool are let go first
+        SqlConnection.ClearAllPools()
         Assert.True(Aplicacion.RestaurarCopia(Path.Combine(sCarpeta, "EMPRESA.bak"), "EMPRESA", Aplicacion.Servidor, "vg", Servidores.Clave))
         Assert.Equal(lFilas, CLng(srv.Ejecutar("SELECT COUNT(*) FROM Marcas")))
     End Sub
