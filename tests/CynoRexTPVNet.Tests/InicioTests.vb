@@ -86,34 +86,23 @@ Public Class InicioTests
         For Each sFichero As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
             If sFichero.EndsWith(".dll") OrElse sFichero.EndsWith(".exe") OrElse sFichero.EndsWith(".config") Then File.Copy(sFichero, Path.Combine(sCarpeta, Path.GetFileName(sFichero)))
         Next
-        Dim psi As New ProcessStartInfo("mono", "VgeTpvNet.exe") With {.WorkingDirectory = sCarpeta, .UseShellExecute = False, .RedirectStandardError = True}
+        ' Started as README starts it, on a display of its own (xvfb-run -a): once the settings window is up, the
+        ' names of the windows in the order they were made (Mono names a control's window after its text), then
+        ' a click on Aceptar; the till's exit code is the run's (124 if it is still up after a minute).
+        Dim sOrden As String = "timeout 60 mono VgeTpvNet.exe & p=$!; for t in $(seq 60); do sleep 0.5; xdotool search --onlyvisible --name '^Servidor$' >/dev/null && break; done; sleep 1; " &
+            "for w in $(xdotool search --onlyvisible --name . | sort -n); do xdotool getwindowname $w; done; " &
+            "xdotool mousemove --window $(xdotool search --onlyvisible --name '^Aceptar$') 20 20 click 1; wait $p"
+        Dim psi As New ProcessStartInfo("xvfb-run", "-a sh -c """ & sOrden & """") With {.WorkingDirectory = sCarpeta, .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         psi.EnvironmentVariables("LANG") = "es_ES.UTF-8"
         Dim oTpv As Process = Process.Start(psi)
-        ' The names of its windows on the display in the order it made them (Mono names a control's window
-        ' after its text).
-        Dim fnVentanas = Function() As String()
-                             Using oX As Process = Process.Start(New ProcessStartInfo("sh", "-c ""for w in $(xdotool search --pid " & oTpv.Id & " --onlyvisible --name . | sort -n); do xdotool getwindowname $w; done""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                                 Return oX.StandardOutput.ReadToEnd().Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
-                             End Using
-                         End Function
-        Dim aVentanas As String() = {}
-        Try
-            For t As Integer = 1 To 60
-                Threading.Thread.Sleep(500)
-                If fnVentanas().Contains("Servidor") Then Exit For
-            Next
-            Threading.Thread.Sleep(1000)
-            aVentanas = fnVentanas()
-            Process.Start("sh", "-c ""xdotool mousemove --window $(xdotool search --pid " & oTpv.Id & " --onlyvisible --name Aceptar | head -1) 20 20 click 1""").WaitForExit()
-            Assert.True(oTpv.WaitForExit(20000))
-        Finally
-            If Not oTpv.HasExited Then oTpv.Kill()
-        End Try
+        Dim tError = oTpv.StandardError.ReadToEndAsync()
+        Dim aVentanas As String() = oTpv.StandardOutput.ReadToEnd().Split(New Char() {ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
+        oTpv.WaitForExit()
         ' The settings window's buttons and labels (the splash's, "TelviZa TPV Net", may be made before or after
         ' them); its boxes, named after their text, have none.
         Assert.Equal(New String() {"Salir", "Aceptar", "Servidor", "Caja", "Tienda"}, aVentanas.SkipWhile(Function(s) s <> "Salir").TakeWhile(Function(s) s <> "TelviZa TPV Net").ToArray())
-        Assert.DoesNotContain("Exception", oTpv.StandardError.ReadToEnd())
+        Assert.DoesNotContain("Exception", tError.Result)
         Assert.Equal(0, oTpv.ExitCode)
     End Sub
 
