@@ -182,6 +182,37 @@ Public Class DocumentosTests
     End Sub
 
     ''' <summary>
+    ''' A dressmaking till (its parameter Sector CONF, with a dressmaker): Rosa's sale becomes an
+    ''' order through the sales screen's order action, accepted with no dressmaker chosen.
+    ''' </summary>
+    <Fact>
+    Public Sub EnConfeccionUnEncargoSinModistaSeGuarda()
+        Dim sSector As String = Parametros.General.Configuracion.strSector
+        oBase.Ejecutar("DELETE FROM Modistas")
+        oBase.Ejecutar("INSERT INTO Modistas (Codigo, Nombre, Tienda) VALUES ('1', 'Carmen', '1')")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('General', 'Configuracion', 'Sector', 'CONF')")
+        ' The parameters loaded anew, as the sales screen's restart does (frmVentas.46).
+        Parametros.[Shared].Instancia = 0
+        Parametros.General.Configuracion.Instancia = 0
+        Aplicacion.CargarParametros()
+        Dim oVentas As New frmVentas
+        Try
+            Assert.Equal("CONF", Parametros.General.Configuracion.strSector)
+            Llamar(oVentas, "PreparaGrid")
+            Llamar(oVentas, "PreparaLayout")
+            VentaDeRosa()
+            Pantalla.Accion("VentasEncargosDeCliente", Sub(f) Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar, ""), oVentas:=oVentas)
+        Finally
+            oVentas.Dispose()
+            oBase.Ejecutar("DELETE FROM TPVParametros WHERE Clave='Sector'")
+            Parametros.General.Configuracion.strSector = sSector
+        End Try
+        Assert.Empty(Pantalla.Avisos)
+        Assert.Equal(1L, CLng(Valor("SELECT COUNT(*) FROM PedidosClientes WHERE CodigoDeCliente=7 AND Modista IS NULL")))
+        Assert.Equal(2L, CLng(Valor("SELECT COUNT(*) FROM DetallePedidosCliente")))
+    End Sub
+
+    ''' <summary>
     ''' Rosa's sale made an order with 1,75 on account in cash (as in the first test), and a new
     ''' empty sale after it.
     ''' </summary>
