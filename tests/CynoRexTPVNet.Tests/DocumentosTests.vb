@@ -209,6 +209,8 @@ Public Class DocumentosTests
         End Try
         Assert.Empty(Pantalla.Avisos)
         Assert.Equal(1L, CLng(Valor("SELECT COUNT(*) FROM PedidosClientes WHERE CodigoDeCliente=7 AND Modista IS NULL")))
+        ' The base in the second currency (the same currency here) keeps its cents.
+        Assert.Equal(CDec(Valor("SELECT BaseImponible1 FROM PedidosClientes WHERE CodigoDeCliente=7")), CDec(Valor("SELECT BaseImponible1a FROM PedidosClientes WHERE CodigoDeCliente=7")))
         Assert.Equal(2L, CLng(Valor("SELECT COUNT(*) FROM DetallePedidosCliente")))
     End Sub
 
