@@ -2,7 +2,8 @@ Namespace Controls
 
 ''' <summary>
 ''' Caracteres que aceptan los editores WiC. Los nombres con que los formularios los piden
-''' (Todos, Numeros, ...) son sinónimos de los cuatro filtros que los editores aplican.
+''' (Todos, Numeros, ...) son sinónimos de los cuatro filtros que los editores aplican;
+''' UperCaseAndNumbers tiene valor propio, que ningún editor filtra.
 ''' </summary>
 Public Enum CharactersAllowed
     All = 0
@@ -21,7 +22,7 @@ Public Enum CharactersAllowed
     Numeric = Digits
     NumerosAndTab = Digits
     Alphanumeric = LettersOrDigits
-    UperCaseAndNumbers = LettersOrDigits
+    UperCaseAndNumbers = 4
 End Enum
 
 End Namespace
