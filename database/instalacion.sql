@@ -54,6 +54,21 @@ INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu,
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('ZD', 'OcultoDescuento', 'F4', 4, '0', 0, 1)
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('ZE', 'OcultoImprimirTicket', 'F5', 5, '0', 0, 1)
 INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('ZF', 'OcultoCobrarDirecto', 'F6', 6, '0', 0, 1)
+-- Further menu entries: the items file, the ones the screen addresses by name (MenuAplicacion.ConfigurarPermisos, frmVentas' load)
+-- and UtilidadesTareaVGE ("my shop" in the SydeRel edition).
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('AC', 'ArchivoArticulos', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('AD', 'ArchivoAccesoAOficina', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('BB', 'VentasAlbaranesDeCliente', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('BC', 'VentasVentasPorArticulo', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('S', 'Stocks', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('SA', 'StocksExistencias', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('SB', 'StocksInventario', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('SC', 'StocksPedidosACentral', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('SD', 'StocksPropuestaDePedidoAutomatico', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('SE', 'StocksRecepcionDeMercancias', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('SF', 'StocksTraspasoAOtraTienda', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('SG', 'StocksArticulosExtendido', NULL, NULL, '0', 1, 0)
+INSERT INTO TpvTareas (IdMenu, Accion, Tecla, Posicion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('UB', 'UtilidadesTareaVGE', NULL, NULL, '0', 1, 0)
 -- The till's usual customer and its tables screen (024's designer reads these with no default of its own);
 -- the colour list is free;occupied;invoiced;attached;other till.
 INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Caja', 'Configuracion', 'Cliente', '1')

@@ -28,7 +28,12 @@ CREATE TABLE [WUsuarios] (
     [InstaladoTPV] int NULL,
     [Nombre] nvarchar(255) NULL,
     [Observaciones] nvarchar(4000) NULL,
+    [PermisoEditar] bit NULL,
+    [PermisoEditarArticulos] bit NULL,
+    [PermisoInformes] bit NULL,
+    [PermisoMargenesBeneficios] bit NULL,
     [PermisoPOS] bit NULL,
+    [PermisoStocks] bit NULL,
     [UrlImagen] nvarchar(255) NULL,
     [UrlWeb] nvarchar(255) NULL,
     PRIMARY KEY ([Usuario])

@@ -19,27 +19,39 @@ Public Class Central
     Public Const PuertoWeb As Integer = 18813
     Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "tpv-central-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Url As String = "http://127.0.0.1:" & PuertoWeb & "/Central/VgeServicios.asmx"
+    ''' <summary>The SQL Server stand-in's address and sa password, and the database Ejecutar and Consultar work on.</summary>
+    Protected ReadOnly Servidor As String = "127.0.0.1," & PuertoSql, Clave As String = "Clave.1", Base As String = "VGE"
+    Protected ReadOnly Raiz As String = Path.GetDirectoryName(Path.GetDirectoryName(BaseDePrueba.BuscarEsquema()))
     Private ReadOnly procesos As New List(Of Process)
 
     Public Sub New()
-        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
-        Dim esquema As String = BaseDePrueba.BuscarEsquema()
-        Dim raiz As String = Path.GetDirectoryName(Path.GetDirectoryName(esquema))
-        Arrancar(Path.Combine(bin, "SqlServer.exe"), PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ sa Clave.1 VGE """ & esquema & """")
-        Dim sitio As String = Path.Combine(Carpeta, "sitio")
-        Dim origen As String = Path.Combine(raiz, "001_part", "site")
-        For Each f As String In Directory.GetFiles(origen, "*", SearchOption.AllDirectories)
-            Dim d As String = Path.Combine(sitio, f.Substring(origen.Length + 1))
-            Directory.CreateDirectory(Path.GetDirectoryName(d))
-            File.Copy(f, d, True)
-        Next
+        Arrancar("SqlServer.exe", PuertoSql & " """ & Path.Combine(Carpeta, "datos") & """ sa Clave.1 VGE """ & BaseDePrueba.BuscarEsquema() & """")
+        Dim sitio As String = Copiar(Path.Combine(Raiz, "001_part", "site"), "sitio")
         File.WriteAllText(Path.Combine(sitio, "Web.config"), File.ReadAllText(Path.Combine(sitio, "Web.config")) _
             .Replace("127.0.0.1,14452", "127.0.0.1," & PuertoSql).Replace("TpvLocal.1", "Clave.1").Replace("/tmp/tpv-data", Carpeta))
-        Arrancar(Path.Combine(bin, "AspNetHost.exe"), PuertoWeb & " /Central=""" & sitio & """")
+        Arrancar("AspNetHost.exe", PuertoWeb & " /Central=""" & sitio & """")
         Ejecutar("INSERT INTO Usuarios (Codigo, Clave, Credenciales) VALUES ('tienda1', 'pw', 1)")
     End Sub
 
-    Private Sub Arrancar(ByVal exe As String, ByVal argumentos As String)
+    ''' <summary>A central of a subclass's own, which starts its servers itself.</summary>
+    Protected Sub New(ByVal sServidor As String, ByVal sClave As String, ByVal sBase As String, ByVal sUrl As String)
+        Servidor = sServidor : Clave = sClave : Base = sBase : Url = sUrl
+    End Sub
+
+    ''' <summary>A copy of the folder sOrigen in the central's folder, under sNombre.</summary>
+    Protected Function Copiar(ByVal sOrigen As String, ByVal sNombre As String) As String
+        Dim sDestino As String = Path.Combine(Carpeta, sNombre)
+        For Each f As String In Directory.GetFiles(sOrigen, "*", SearchOption.AllDirectories)
+            Dim d As String = Path.Combine(sDestino, f.Substring(sOrigen.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(d))
+            File.Copy(f, d, True)
+        Next
+        Return sDestino
+    End Function
+
+    ''' <summary>Starts exe (beside the tests) under Mono and waits until it listens.</summary>
+    Protected Function Arrancar(ByVal exe As String, ByVal argumentos As String) As Process
+        exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, exe)
         Dim psi As New ProcessStartInfo("mono", """" & exe & """ " & argumentos)
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
@@ -50,14 +62,15 @@ Public Class Central
         p.BeginErrorReadLine()
         Dim linea As String = p.StandardOutput.ReadLine()
         If linea Is Nothing OrElse Not linea.Contains("listening") Then Throw New Exception(exe & " no arranca: " & linea)
-    End Sub
-
-    Private Shared Function Conexion() As SqlConnection
-        Return New SqlConnection("Initial Catalog=VGE;Data Source=127.0.0.1," & PuertoSql & ";User Id=sa;Pwd=Clave.1;Pooling=false")
+        Return p
     End Function
 
-    Public Sub Ejecutar(ByVal sSQL As String)
-        Using cn As SqlConnection = Conexion()
+    Private Function Conexion(Optional ByVal sBase As String = Nothing) As SqlConnection
+        Return New SqlConnection("Initial Catalog=" & If(sBase, Base) & ";Data Source=" & Servidor & ";User Id=sa;Pwd=" & Clave & ";Pooling=false")
+    End Function
+
+    Public Sub Ejecutar(ByVal sSQL As String, Optional ByVal sBase As String = Nothing)
+        Using cn As SqlConnection = Conexion(sBase)
             cn.Open()
             Call New SqlCommand(sSQL, cn).ExecuteNonQuery()
         End Using
@@ -71,7 +84,7 @@ Public Class Central
         End Using
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         For Each p As Process In procesos
             Try
                 p.Kill()
