@@ -24,11 +24,21 @@ Public Class OficinaSydeRel
     Private ReadOnly oAjustes As Global.System.Configuration.ApplicationSettingsBase = CType(GetType(Aplicacion).Assembly.GetType("CynoRex.TPV.Net.My.MySettings").GetProperty("Default").GetValue(Nothing), Global.System.Configuration.ApplicationSettingsBase)
     Private ReadOnly sAjuste As String = CStr(oAjustes(Ajuste))
     ''' <summary>The message boxes of the start (the licence check's refusal) and whether the check passed.</summary>
-    Public ReadOnly Avisos As List(Of String)
-    Public ReadOnly LicenciaAceptada As Boolean
+    Public Avisos As List(Of String)
+    Public LicenciaAceptada As Boolean
 
     Public Sub New()
         MyBase.New(Direccion, "TpvLocal.1", "TPV", Web & "VgeServicios.asmx")
+        ' xunit disposes no fixture whose making failed: its servers are stopped here.
+        Try
+            Montar()
+        Catch
+            Dispose()
+            Throw
+        End Try
+    End Sub
+
+    Private Sub Montar()
         Dim sDatos As String = """" & Path.Combine(Carpeta, "datos") & """ sa TpvLocal.1 "
         Dim sCentral As String = Path.Combine(Carpeta, "central.sql")
         Directory.CreateDirectory(Carpeta)
@@ -85,14 +95,12 @@ Public Class OficinaSydeRel
             Aplicacion.CargarParametros()
             Aplicacion.SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aplicacion.Aspecto.ActiveLookAndFeel)
             Aplicacion.CrearServiciosWeb()
-            Dim blnLicencia As Boolean
             Avisos = SydeRelTests.Atendiendo(New Dictionary(Of Type, Action(Of Form)) From {{GetType(frmUsuario), Sub(f)
                                                                                                                        Pantalla.Campo(f, "txtUsuario").EditValue = "ana@tienda.example"
                                                                                                                        Pantalla.Campo(f, "txtPwd").EditValue = "abc"
                                                                                                                        Pantalla.Llamar(f, "btAceptar_Click", Nothing, EventArgs.Empty)
                                                                                                                    End Sub}},
-                                             Sub() blnLicencia = CBool(GetType(Aplicacion).GetMethod("ControlLicencia", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)))
-            LicenciaAceptada = blnLicencia
+                                             Sub() LicenciaAceptada = CBool(GetType(Aplicacion).GetMethod("ControlLicencia", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)))
             ' Behind the check, the rest of the start: peripherals, sellers, customers and an empty sale.
             ServidorTests.CargarTienda()
         Finally
