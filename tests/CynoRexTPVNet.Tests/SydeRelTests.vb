@@ -1,4 +1,5 @@
 Imports System.Collections.Generic
+Imports System.Data
 Imports System.Diagnostics
 Imports System.IO
 Imports System.Reflection
@@ -80,6 +81,8 @@ Public Class OficinaSydeRel
         ' Aplicacion's start: settings, connection, shop and parameters, the web services, the login and the licence check.
         Dim oCultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        ' Main's Spanish culture, which the separator is read from.
+        Aplicacion.sSeparadorDecimales = ","
         Try
             Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(Path.Combine(sCaja, "VGETpvNet.ini"))
             Aplicacion.LeerIni()
@@ -201,6 +204,50 @@ Public Class SydeRelTests
             Dim oMenu As DevExpress.XtraBars.BarItems = CType(Pantalla.Campo(oVentas, "StbMenu"), DevExpress.XtraBars.Bar).Manager.Items
             Assert.Equal(New Boolean() {True, False}, New Boolean() {oMenu("StocksExistencias").Enabled, oMenu("VentasVentasPorArticulo").Enabled})
         End Using
+    End Sub
+
+    ''' <summary>Types the text into the editor's box key by key, as the keyboard sends them.</summary>
+    Private Shared Sub Teclear(ByVal oEditor As DevExpress.XtraEditors.TextEdit, ByVal sTexto As String)
+        Dim oCaja As TextBox = oEditor.MaskBox
+        oCaja.SelectAll()
+        For Each c As Char In sTexto
+            Dim m As Message = Message.Create(oCaja.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oCaja, New Object() {m})
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Archivo > Artículos: a new item (a description typed with spaces, the install's family, the company's
+    ''' VAT as offered, a price; no subfamily, manufacturer, brand or season) and a new price for the install's
+    ''' item are saved at the central and in the till, each description as typed or kept.
+    ''' </summary>
+    <Fact>
+    Public Sub UnArticuloNuevoYUnCambioDePrecioSeGuardanEnLaCentralYEnLaCaja()
+        Dim sCodigo As String = Nothing
+        Pantalla.Accion("ArchivoArticulos", Sub(f)
+                                                If TypeOf f Is frmArticulos Then
+                                                    ' New, then the install's item found in the list and Edit.
+                                                    Pantalla.Llamar(f, "BtNuevoP1_Click", f, EventArgs.Empty)
+                                                    Dim oVista = Pantalla.Campo(f, "GridViewArticulos")
+                                                    oVista.FocusedRowHandle = oVista.LocateByValue(0, "CodigoDeArticulo", "1")
+                                                    Pantalla.Llamar(f, "BtEditarP1_Click", f, EventArgs.Empty)
+                                                ElseIf CType(f, frmArticulosEditar).Nuevo Then
+                                                    sCodigo = CType(Pantalla.Campo(f, "txtId"), Control).Text
+                                                    Teclear(Pantalla.Campo(f, "txtDesc"), "Camisa de lino")
+                                                    Dim cbFamilia As DevExpress.XtraEditors.ComboBoxEdit = Pantalla.Campo(f, "cbFamilia")
+                                                    cbFamilia.SelectedIndex = cbFamilia.Properties.Items.IndexOf("01 - General")
+                                                    Teclear(Pantalla.Campo(f, "txtPrecio"), "12,5")
+                                                    Pantalla.Llamar(f, "btAceptar_Click", f, EventArgs.Empty)
+                                                Else
+                                                    Teclear(Pantalla.Campo(f, "txtPrecio"), "3,75")
+                                                    Pantalla.Llamar(f, "btAceptar_Click", f, EventArgs.Empty)
+                                                End If
+                                            End Sub)
+        Assert.Empty(Pantalla.Avisos)
+        Dim sArticulos As String = "SELECT a.CodigoDeArticulo, Descripcion, Familia, TipoIva, Precio FROM Articulos a INNER JOIN Tarifas t ON t.CodigoDeArticulo=a.CodigoDeArticulo AND t.Tarifa='PVP1' ORDER BY a.CodigoDeArticulo"
+        For Each dtt As DataTable In New DataTable() {oOficina.Consultar(sArticulos), VGSQL.ExecuteSQL2DT(sArticulos, False, True)}
+            Assert.Equal({"1|Artículo 1|01|G|3,75", sCodigo & "|Camisa de lino|01|G|12,50"}, dtt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r(0), r(1), r(2), r(3), CDec(r(4)).ToString("0.00"))).ToArray())
+        Next
     End Sub
 
     ''' <summary>
