@@ -14,10 +14,13 @@ Partial Public Class frmVentas
     Inherits DevExpress.XtraEditors.XtraForm
 
 #Region "Variables Privadas"
-
+    ' Set by the first Closing: the Application.Exit it calls raises Closing on this form again.
+    Private bCerrando As Boolean
 #End Region
 
     Private Sub frmVentas_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        If bCerrando Then Exit Sub
+        bCerrando = True
 
         Try
             ' The pending edit of the focused row is discarded before the layout is saved and the

@@ -272,31 +272,6 @@ Public Class ConfiguracionTests
         Assert.EndsWith(":" & vbCrLf & "PAN DEL DÍA", sTitulo)
     End Sub
 
-    <Fact>
-    Public Sub AlSalirLaVentaQuedaAparcadaYSeApuntaElCierre()
-        oBase.Ejecutar("UPDATE Cajas SET RegistrarActividad=1")
-        Aplicacion.CargarDatosTienda()
-        Aplicacion.strDirectorioActividad = Path.Combine(oBase.Carpeta, "Actividad.log")
-        If File.Exists(Aplicacion.strDirectorioActividad) Then File.Delete(Aplicacion.strDirectorioActividad)
-        Aplicacion.Venta.InsertaLinea("A1")
-        ' With the uncontrolled close the program ends through Application.Exit rather than End,
-        ' so the test host lives on past the point where the till would end.
-        Parametros.General.Configuracion.blnCierreNOControlado = True
-        Dim oVentas As New frmVentas
-        Try
-            oVentas.GetType().GetField("sPermisosVendedor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oVentas, ";")
-            Dim h As IntPtr = oVentas.Handle
-            Llamar(oVentas, "ProcesaAccion", "ArchivoSalir", Nothing)
-            Application.DoEvents()
-        Finally
-            Parametros.General.Configuracion.blnCierreNOControlado = False
-            oVentas.Dispose()
-        End Try
-        Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Mesa=0", True)))
-        Dim aActividad() As String = File.ReadAllLines(Aplicacion.strDirectorioActividad)
-        Assert.EndsWith("Cierre del TPV", aActividad.Last())
-    End Sub
-
 End Class
 
 ''' <summary>

@@ -68,6 +68,7 @@ Public Class ServidorTests
         File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt"))
         ' Aplicacion's start from its connection on, without the licence checks.
         Aplicacion.CambioIdioma("ESP")
+        Aplicacion.SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aplicacion.Aspecto.ActiveLookAndFeel)
         CargarTienda()
     End Sub
 
@@ -96,6 +97,44 @@ Public Class ServidorTests
         VGSQL.CerrarConexion()
         If sDispositivosAntes Is Nothing Then File.Delete(sDispositivos) Else File.WriteAllText(sDispositivos, sDispositivosAntes)
         Threading.Thread.CurrentThread.CurrentCulture = oCultura
+    End Sub
+
+    ''' <summary>
+    ''' Archivo > Salir on the sales screen run as Main runs it, with the uncontrolled close
+    ''' (CierreTpvNOControlado=1: the test host lives on where the till would end with End) and the
+    ''' till's activity log on: its Application.Run ends, the held sale is released and the close is logged.
+    ''' </summary>
+    <Fact>
+    Public Sub AlSalirLaVentaQuedaAparcadaYSeApuntaElCierre()
+        oServidor.Ejecutar("UPDATE Cajas SET RegistrarActividad=1")
+        oServidor.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('General', 'Configuracion', 'CierreTpvNOControlado', '1')")
+        ' The settings read anew, as a new start of the till reads them.
+        Parametros.General.Configuracion.Instancia = 0
+        Try
+            CargarTienda()
+            Aplicacion.strDirectorioActividad = Path.Combine(sCarpeta, "Actividad.log")
+            ' Main's splash and sales screen; seller 1 logs in on its Load, and once it is shown a line and Archivo > Salir.
+            Dim oVentas As New frmVentas
+            AddHandler oVentas.Shown, Sub() oVentas.BeginInvoke(Sub()
+                                                                    Aplicacion.Venta.InsertaLinea("1")
+                                                                    CType(Pantalla.Campo(oVentas, "StbMenu"), DevExpress.XtraBars.Bar).Manager.Items("ArchivoSalir").PerformClick()
+                                                                End Sub)
+            SydeRelTests.Atendiendo(New Dictionary(Of Type, Action(Of Form)) From {{GetType(frmSeleccionVendedor), Sub(f)
+                                                                                                                    Pantalla.Campo(f, "txtVendedor").EditValue = 1
+                                                                                                                    Pantalla.Llamar(f, "pnbAceptar_Click", Nothing, EventArgs.Empty)
+                                                                                                                End Sub}},
+                                    Sub()
+                                        Main.frmSplash = New SplashScreen
+                                        Main.frmSplash.ShowSplash()
+                                        Application.Run(oVentas)
+                                    End Sub)
+        Finally
+            oServidor.Ejecutar("DELETE FROM TPVParametros WHERE Clave='CierreTpvNOControlado'")
+            oServidor.Ejecutar("UPDATE Cajas SET RegistrarActividad=0")
+            Parametros.General.Configuracion.Instancia = 0
+        End Try
+        Assert.Equal(1, CInt(Cobro.Valor("SELECT Situacion FROM TPVVentasEnReposo WHERE NumeroDeTienda=1 AND NumeroDeCaja=1")))
+        Assert.EndsWith("Cierre del TPV", File.ReadAllLines(Aplicacion.strDirectorioActividad).Last())
     End Sub
 
     <Fact>
