@@ -46,6 +46,7 @@ Public Module Tienda
         ' The parameters are loaded anew, as the sales screen's restart does (frmVentas.46).
         Parametros.[Shared].Instancia = 0
         Parametros.Impresion.Existencias.Instancia = 0
+        Parametros.Impresion.Ticket.Instancia = 0
         Aplicacion.CargarParametros()
         Aplicacion.Venta = New Venta(0)
         ' The sales screen recomputes the totals on each change of the sale (frmVentas.CalculaTotales).
