@@ -298,10 +298,9 @@ namespace Microsoft.PointOfService.DeviceSimulators
 										boolMemorizadoTrucado = false;
 										if (daemonMenPesaje[7] == 8)
 										{
-											// This exception leaves the loop by way of the worker
-											// thread, since this read is not inside the try block
-											// around GetMensajesPesaje.
-											throw new PosControlException(AccesoMensajes.ObtenerTraduccion("ExceptionZeroCrossing"), ErrorCode.Extended);
+											// Only logged: this runs on the daemon thread, where no
+											// caller could catch an exception.
+											EscribeLog("Excepcion en escritura paso por cero" + AccesoMensajes.ObtenerTraduccion("ExceptionZeroCrossing"));
 										}
 									}
 									break;
