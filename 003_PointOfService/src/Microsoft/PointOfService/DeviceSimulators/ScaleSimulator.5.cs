@@ -625,13 +625,11 @@ namespace Microsoft.PointOfService.DeviceSimulators
             }
             set
             {
-                // Stores the tare before sending, then redraws even when the command fails. Errors
-                // are swallowed, and EstablecimientoTara puts the old tare back on failure.
-                tara = (long)value;
-
+                // Redraws even when the command fails. Errors are swallowed, and
+                // EstablecimientoTara puts the old tare back on failure.
                 try
                 {
-                    EstablecimientoTara(tara);
+                    EstablecimientoTara((long)value);
                 }
                 catch (PosControlException)
                 {
