@@ -240,7 +240,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
             byte[] result;
             try
             {
-                FileStream fs = new FileStream(nombreFichero, FileMode.Open);
+                FileStream fs = new FileStream(nombreFichero, FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
                 MD5 md5 = new MD5CryptoServiceProvider();
                 Byte[] md5Hash = md5.ComputeHash(fs);
 
