@@ -177,6 +177,14 @@ namespace Microsoft.PointOfService.DeviceSimulators
         {
                 ObtenerPaths();
                 TraducirPantalla();
+                try
+                {
+                    ObtenerVersiones();
+                }
+                catch (Exception)
+                {
+                }
+                MostrarVersiones();
         }
 
         /// <summary>
