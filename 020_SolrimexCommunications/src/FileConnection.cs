@@ -157,7 +157,7 @@ namespace Solrimex.Communications
             for(int waitTime = 0; waitTime < 10; ++waitTime)
             {
                 if( !WaitForInput(1) )
-                    return true;
+                    continue;
 
                 int handshake = Read(_LockObject);
                 if( handshake == -1 ) //-1 indicates a timeout
@@ -166,8 +166,7 @@ namespace Solrimex.Communications
                 switch(handshake)
                 {
                     case ACK:
-                        waitTime = 10;
-                        break;
+                        return true;
 
                     case NAK:
                         //Re-send data.
@@ -179,6 +178,7 @@ namespace Solrimex.Communications
                             return false;
                         }
 
+                        ++errorCount;
                         waitTime = 0;
                         break;
 
@@ -193,7 +193,7 @@ namespace Solrimex.Communications
                         break;
 
                     default:
-                        errorCount = 0;
+                        ++errorCount;
                         break;
                 }
 
@@ -210,7 +210,8 @@ namespace Solrimex.Communications
                 }
             }
 
-            return true;
+            mTransferState = TransferState.TransferFailure;
+            return false;
         }
 
         internal void AppendRawOverhead(byte[] bin, int packetLength, int sizeReceived, char flag)

@@ -169,4 +169,21 @@ Public Class FileTransferTests
     Assert.Equal("ventas.dat", receiver.FileTransferStatus.LocalFilename)
     Assert.Equal(data, received.ToArray())
   End Sub
+
+  <Fact>
+  Public Sub UploadFailsWhenTheReceiverAnswersEveryBlockWithNoise()
+    Dim toReceiver As New ByteQueue(), toSender As New ByteQueue()
+    Dim sender As New PipeConnection(toSender, toReceiver)
+    sender.Open()
+    ' The receiver asks for the file with 'C' before each part, but answers each block with a byte that is
+    ' neither ACK, NAK nor CAN; after the data it acknowledges the EOT.
+    For Each parte As String In {"C", "XXXXXXXXXX", "C", "XXXXXXXXXX"}
+      For Each c As Char In parte
+        toSender.Put(CByte(AscW(c)))
+      Next
+    Next
+    toSender.Put(6)
+
+    Assert.Equal(TransferState.TransferFailure, sender.Upload(New MemoryStream(New Byte() {1, 2, 3}), "ventas.dat"))
+  End Sub
 End Class
