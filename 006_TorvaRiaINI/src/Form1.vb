@@ -224,7 +224,7 @@ Partial Public Class Form1
         oAplicacion = New Aplicacion
 
         If File.Exists(sSettingsPath) Then
-            fs = New FileStream(sSettingsPath, FileMode.Open)
+            fs = New FileStream(sSettingsPath, FileMode.Open, FileAccess.Read)
             x = New XmlSerializer(GetType(Aplicacion))
             Try
                 ' If the file is unreadable, the error is swallowed and a fresh Aplicacion

@@ -100,7 +100,7 @@ Public Class DirectPrintHelperWindows
     ''' </summary>
     Public Function SendFileToPrinter(ByVal szFileName As String) As Boolean
         ' Abrir archivo.
-        Dim fs As New FileStream(szFileName, FileMode.Open)
+        Dim fs As New FileStream(szFileName, FileMode.Open, FileAccess.Read)
 
         Dim br As New BinaryReader(fs)
         Dim bytes() As Byte = New Byte(fs.Length) {}

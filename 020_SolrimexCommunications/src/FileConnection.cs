@@ -562,7 +562,7 @@ namespace Solrimex.Communications
         {
             mLocalFilename = localFilename;
             mRemoteFilename = destinationFilename;
-            Stream inputStream = new FileStream(localFilename, FileMode.Open);
+            Stream inputStream = new FileStream(localFilename, FileMode.Open, FileAccess.Read);
             TransferState rv = ConnectUpload(inputStream, destinationFilename);
             inputStream.Close();
             return rv;

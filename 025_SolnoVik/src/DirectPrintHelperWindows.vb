@@ -66,7 +66,7 @@ Public Class DirectPrintHelperWindows
         Dim bSuccess As Boolean
         Dim buff() As Byte
 
-        Dim fs As New FileStream(szFileName, FileMode.Open)
+        Dim fs As New FileStream(szFileName, FileMode.Open, FileAccess.Read)
         br = New BinaryReader(fs)
         ReDim buff(fs.Length)
         buff = br.ReadBytes(CInt(fs.Length))

@@ -87,7 +87,7 @@ Public Class frmSeleccionarImagen
             End If
 
             If bImageSelected Then
-                Dim fs As New System.IO.FileStream(curFileName, IO.FileMode.Open)
+                Dim fs As New System.IO.FileStream(curFileName, IO.FileMode.Open, IO.FileAccess.Read)
                 Dim fileinfo As New System.IO.FileInfo(curFileName)
                 Dim FileLength As Long = fileinfo.Length
                 Dim nFileLen As Int64 = Convert.ToInt32(FileLength)
