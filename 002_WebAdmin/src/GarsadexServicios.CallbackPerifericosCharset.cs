@@ -1,4 +1,4 @@
-// Completion callback of AltaModificacionTPVPerifericosCharset that GarsadexServicios.5.cs names and no piece held.
+// Completion callback of AltaModificacionTPVPerifericosCharset that GarsadexServicios.PrestaShopYAltas.cs names and no piece held.
 #pragma warning disable 1591
 
 namespace WebAdmin {
