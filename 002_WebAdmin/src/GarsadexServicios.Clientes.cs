@@ -235,7 +235,7 @@ namespace WebAdmin {
         /// InvokeCompletedEventArgs that the base class builds for this operation.
         /// </summary>
         private void OnUpdateCliente2OperationCompleted(object arg) {
-            // When ej is null the result is dropped. Any error from the call is then lost without
+            // When UpdateCliente2Completed is null the result is dropped. Any error from the call is then lost without
             // a trace, because it is carried only inside the event args.
             if ((this.UpdateCliente2Completed != null)) {
                 // The cast is valid because the base protocol passes InvokeCompletedEventArgs to
@@ -417,7 +417,7 @@ namespace WebAdmin {
         /// InvokeCompletedEventArgs for InsertCliente.
         /// </summary>
         private void OnInsertClienteOperationCompleted(object arg) {
-            // Nothing is raised when ek is null. The outcome, including any error, is then
+            // Nothing is raised when InsertClienteCompleted is null. The outcome, including any error, is then
             // discarded.
             if ((this.InsertClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));

@@ -185,7 +185,7 @@ namespace WebAdmin {
         /// result, the error and the cancellation flag of that one call.
         /// </summary>
         private void OnInsertCliente1OperationCompleted(object arg) {
-            // When el is null nothing is raised. The returned string, any Error and the Cancelled
+            // When InsertCliente1Completed is null nothing is raised. The returned string, any Error and the Cancelled
             // flag for that call are then not passed on anywhere.
             if ((this.InsertCliente1Completed != null)) {
                 // InvokeAsync hands this callback an InvokeCompletedEventArgs, so the cast matches
@@ -453,7 +453,7 @@ namespace WebAdmin {
         /// call's outcome.
         /// </summary>
         private void OnInsertCliente2OperationCompleted(object arg) {
-            // When em is null nothing is raised, and the call's result and any Error are not
+            // When InsertCliente2Completed is null nothing is raised, and the call's result and any Error are not
             // passed on.
             if ((this.InsertCliente2Completed != null)) {
                 // InvokeAsync supplies an InvokeCompletedEventArgs here, which this cast relies

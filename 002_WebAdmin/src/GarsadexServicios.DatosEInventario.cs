@@ -173,7 +173,7 @@ namespace WebAdmin {
         }
         
         private void OnInsertClienteFOperationCompleted(object arg) {
-            // When this.di is null, the completion is dropped, including any error the call
+            // When this.InsertClienteFCompleted is null, the completion is dropped, including any error the call
             // raised. A caller of InsertClienteFAsync gets no sign that the call failed or
             // finished.
             if ((this.InsertClienteFCompleted != null)) {
@@ -233,7 +233,7 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// A null this.dj drops the stock result and any error without notice.
+        /// A null this.ObtenerStocksFCompleted drops the stock result and any error without notice.
         /// </summary>
         private void OnObtenerStocksFOperationCompleted(object arg) {
             if ((this.ObtenerStocksFCompleted != null)) {
@@ -285,7 +285,7 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// A null this.dk drops the result and any error without notice.
+        /// A null this.ObtenerDatosFCompleted drops the result and any error without notice.
         /// </summary>
         private void OnObtenerDatosFOperationCompleted(object arg) {
             if ((this.ObtenerDatosFCompleted != null)) {
@@ -336,7 +336,7 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// A null this.dl drops the result and any error without notice.
+        /// A null this.ObtenerDatosXMLCompleted drops the result and any error without notice.
         /// </summary>
         private void OnObtenerDatosXMLOperationCompleted(object arg) {
             if ((this.ObtenerDatosXMLCompleted != null)) {
@@ -387,7 +387,7 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// A null this.dm drops the value and any error without notice.
+        /// A null this.ObtenerValorFCompleted drops the value and any error without notice.
         /// </summary>
         private void OnObtenerValorFOperationCompleted(object arg) {
             if ((this.ObtenerValorFCompleted != null)) {
@@ -438,7 +438,7 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// A null this.dn drops the command result and any error without notice.
+        /// A null this.EjecutarFCompleted drops the command result and any error without notice.
         /// </summary>
         private void OnEjecutarFOperationCompleted(object arg) {
             if ((this.EjecutarFCompleted != null)) {
@@ -500,7 +500,7 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// A null this.dp drops the result and any error without notice.
+        /// A null this.ListadoDeExistenciasEnFechaCompleted drops the result and any error without notice.
         /// </summary>
         private void OnListadoDeExistenciasEnFechaOperationCompleted(object arg) {
             if ((this.ListadoDeExistenciasEnFechaCompleted != null)) {
@@ -597,7 +597,7 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// A null this.dq drops the result, including the flag and sMensajeError, without notice.
+        /// A null this.InsertarLineaInventarioCompleted drops the result, including the flag and sMensajeError, without notice.
         /// </summary>
         private void OnInsertarLineaInventarioOperationCompleted(object arg) {
             if ((this.InsertarLineaInventarioCompleted != null)) {

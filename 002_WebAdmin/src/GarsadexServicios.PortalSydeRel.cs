@@ -72,7 +72,7 @@ namespace WebAdmin {
         /// succeeded, failed or was cancelled.
         /// </summary>
         private void OnResumenVentasOperationCompleted(object arg) {
-            // When hr holds no delegate the completion is dropped, together with any Error it
+            // When ResumenVentasCompleted holds no delegate the completion is dropped, together with any Error it
             // carries.
             if ((this.ResumenVentasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
@@ -143,7 +143,7 @@ namespace WebAdmin {
         }
         
         private void OnUltimasVentasOperationCompleted(object arg) {
-            // Completions are discarded while hs is null.
+            // Completions are discarded while UltimasVentasCompleted is null.
             if ((this.UltimasVentasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.UltimasVentasCompleted(this, new UltimasVentasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -213,7 +213,7 @@ namespace WebAdmin {
         }
         
         private void OnVentasPorFamiliasOperationCompleted(object arg) {
-            // Nothing is raised while ht is null.
+            // Nothing is raised while VentasPorFamiliasCompleted is null.
             if ((this.VentasPorFamiliasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.VentasPorFamiliasCompleted(this, new VentasPorFamiliasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -270,7 +270,7 @@ namespace WebAdmin {
         }
         
         private void OnSituacionActualTiendasOperationCompleted(object arg) {
-            // Nothing is raised while hu is null.
+            // Nothing is raised while SituacionActualTiendasCompleted is null.
             if ((this.SituacionActualTiendasCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.SituacionActualTiendasCompleted(this, new SituacionActualTiendasCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -325,7 +325,7 @@ namespace WebAdmin {
         }
         
         private void OnVentasPorMesesOperationCompleted(object arg) {
-            // Nothing is raised while hv is null.
+            // Nothing is raised while VentasPorMesesCompleted is null.
             if ((this.VentasPorMesesCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.VentasPorMesesCompleted(this, new VentasPorMesesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -379,7 +379,7 @@ namespace WebAdmin {
         }
         
         private void OnPedidosPendientesOperationCompleted(object arg) {
-            // Nothing is raised while hw is null.
+            // Nothing is raised while PedidosPendientesCompleted is null.
             if ((this.PedidosPendientesCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.PedidosPendientesCompleted(this, new PedidosPendientesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -434,7 +434,7 @@ namespace WebAdmin {
         }
         
         private void OnFichaArticuloStockOperationCompleted(object arg) {
-            // Nothing is raised while hx is null.
+            // Nothing is raised while FichaArticuloStockCompleted is null.
             if ((this.FichaArticuloStockCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.FichaArticuloStockCompleted(this, new FichaArticuloStockCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -494,7 +494,7 @@ namespace WebAdmin {
         }
         
         private void OnBuscarOperationCompleted(object arg) {
-            // Nothing is raised while hy is null.
+            // Nothing is raised while BuscarCompleted is null.
             if ((this.BuscarCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.BuscarCompleted(this, new BuscarCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -558,7 +558,7 @@ namespace WebAdmin {
         }
         
         private void OnEnviarMensajeSydeRelOperationCompleted(object arg) {
-            // Nothing is raised while hz is null.
+            // Nothing is raised while EnviarMensajeSydeRelCompleted is null.
             if ((this.EnviarMensajeSydeRelCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.EnviarMensajeSydeRelCompleted(this, new EnviarMensajeSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -613,7 +613,7 @@ namespace WebAdmin {
         }
         
         private void OnMisDatosOperationCompleted(object arg) {
-            // Nothing is raised while ia is null.
+            // Nothing is raised while MisDatosCompleted is null.
             if ((this.MisDatosCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.MisDatosCompleted(this, new MisDatosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -669,7 +669,7 @@ namespace WebAdmin {
         }
         
         private void OnEnviarPasswordPorMailOperationCompleted(object arg) {
-            // Nothing is raised while ib is null.
+            // Nothing is raised while EnviarPasswordPorMailCompleted is null.
             if ((this.EnviarPasswordPorMailCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.EnviarPasswordPorMailCompleted(this, new EnviarPasswordPorMailCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));

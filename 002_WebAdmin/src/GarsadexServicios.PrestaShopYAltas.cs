@@ -28,12 +28,12 @@ namespace WebAdmin {
         }
         
         /// <summary>
-        /// Runs on the context captured by InvokeAsync, so handlers attached through k can touch UI
+        /// Runs on the context captured by InvokeAsync, so handlers attached through GetStocksPSCompleted can touch UI
         /// state without marshalling.
         /// </summary>
         private void OnGetStocksPSOperationCompleted(object arg) {
-            // The completion is dispatched through the field k rather than a named event field;
-            // when k is null the result, including any error, is dropped silently.
+            // The completion is dispatched through the event GetStocksPSCompleted;
+            // when GetStocksPSCompleted is null the result, including any error, is dropped silently.
             if ((this.GetStocksPSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.GetStocksPSCompleted(this, new GetStocksPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -230,7 +230,7 @@ namespace WebAdmin {
         }
         
         private void OnInsertCustomerPSOperationCompleted(object arg) {
-            // Dispatches through l; with no handler attached the returned customer code and string
+            // Dispatches through InsertCustomerPSCompleted; with no handler attached the returned customer code and string
             // reply are discarded.
             if ((this.InsertCustomerPSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
@@ -276,7 +276,7 @@ namespace WebAdmin {
         }
         
         private void OnExecutePSOperationCompleted(object arg) {
-            // Dispatches through m; if m is null the outcome of the remote command, including
+            // Dispatches through ExecutePSCompleted; if ExecutePSCompleted is null the outcome of the remote command, including
             // faults, is not observed.
             if ((this.ExecutePSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
@@ -330,7 +330,7 @@ namespace WebAdmin {
         }
         
         private void OnInsertOrderXMLPSOperationCompleted(object arg) {
-            // Dispatches through n; when n is null the order import result is lost.
+            // Dispatches through InsertOrderXMLPSCompleted; when InsertOrderXMLPSCompleted is null the order import result is lost.
             if ((this.InsertOrderXMLPSCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.InsertOrderXMLPSCompleted(this, new InsertOrderXMLPSCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -382,7 +382,7 @@ namespace WebAdmin {
         }
         
         private void OnAltaInventarioFisicoOperationCompleted(object arg) {
-            // Dispatches through o; with no handler attached the string reply for the inventory
+            // Dispatches through AltaInventarioFisicoCompleted; with no handler attached the string reply for the inventory
             // upload is dropped.
             if ((this.AltaInventarioFisicoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
@@ -428,7 +428,7 @@ namespace WebAdmin {
         }
         
         private void OnAltaModificacionSeccionesOperationCompleted(object arg) {
-            // Dispatches through p; if p is null the sections upload result is not reported.
+            // Dispatches through AltaModificacionSeccionesCompleted; if AltaModificacionSeccionesCompleted is null the sections upload result is not reported.
             if ((this.AltaModificacionSeccionesCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.AltaModificacionSeccionesCompleted(this, new AltaModificacionSeccionesCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -473,7 +473,7 @@ namespace WebAdmin {
         }
         
         private void OnAltaModificacionTPVCrmEstadisticaOperationCompleted(object arg) {
-            // Dispatches through q; with no handler the statistics upload outcome is discarded.
+            // Dispatches through AltaModificacionTPVCrmEstadisticaCompleted; with no handler the statistics upload outcome is discarded.
             if ((this.AltaModificacionTPVCrmEstadisticaCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.AltaModificacionTPVCrmEstadisticaCompleted(this, new AltaModificacionTPVCrmEstadisticaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -518,7 +518,7 @@ namespace WebAdmin {
         }
         
         private void OnAltaModificacionTPVPerifericosOperationCompleted(object arg) {
-            // Dispatches through r; if r is null the peripherals upload result is lost.
+            // Dispatches through AltaModificacionTPVPerifericosCompleted; if AltaModificacionTPVPerifericosCompleted is null the peripherals upload result is lost.
             if ((this.AltaModificacionTPVPerifericosCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.AltaModificacionTPVPerifericosCompleted(this, new AltaModificacionTPVPerifericosCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));

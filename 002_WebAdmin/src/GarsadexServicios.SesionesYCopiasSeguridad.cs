@@ -65,7 +65,7 @@ namespace WebAdmin
         }
 
         /// <summary>
-        /// InvokeAsync calls this through the captured SendOrPostCallback. When gv is null nothing
+        /// InvokeAsync calls this through the captured SendOrPostCallback. When ObtenerTipoClienteSydeRelCompleted is null nothing
         /// is passed on, and the outcome, including any error, goes nowhere.
         /// </summary>
         private void OnObtenerTipoClienteSydeRelOperationCompleted(object arg) {
@@ -205,7 +205,7 @@ namespace WebAdmin
         }
 
         /// <summary>
-        /// When gw is null the reply, with its 13 returned values, is not passed on.
+        /// When AutentificacionSydeRelCompleted is null the reply, with its 13 returned values, is not passed on.
         /// </summary>
         private void OnAutentificacionSydeRelOperationCompleted(object arg) {
             if ((this.AutentificacionSydeRelCompleted != null)) {
@@ -265,7 +265,7 @@ namespace WebAdmin
         }
 
         private void OnCerrarSesionesAbiertasSydeRelOperationCompleted(object arg) {
-            // When gx is null the completion result is not passed on.
+            // When CerrarSesionesAbiertasSydeRelCompleted is null the completion result is not passed on.
             if ((this.CerrarSesionesAbiertasSydeRelCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.CerrarSesionesAbiertasSydeRelCompleted(this, new CerrarSesionesAbiertasSydeRelCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -319,7 +319,7 @@ namespace WebAdmin
         }
 
         private void OnSesionActivaOperationCompleted(object arg) {
-            // When gy is null the completion result is not passed on.
+            // When SesionActivaCompleted is null the completion result is not passed on.
             if ((this.SesionActivaCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.SesionActivaCompleted(this, new SesionActivaCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -374,7 +374,7 @@ namespace WebAdmin
         }
 
         private void OnRealizarCopiaSeguridadOperationCompleted(object arg) {
-            // When gz is null the completion result is not passed on.
+            // When RealizarCopiaSeguridadCompleted is null the completion result is not passed on.
             if ((this.RealizarCopiaSeguridadCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.RealizarCopiaSeguridadCompleted(this, new RealizarCopiaSeguridadCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -429,7 +429,7 @@ namespace WebAdmin
         }
 
         private void OnCrearBaseDatosCompactOperationCompleted(object arg) {
-            // When ha is null the completion result is not passed on.
+            // When CrearBaseDatosCompactCompleted is null the completion result is not passed on.
             if ((this.CrearBaseDatosCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.CrearBaseDatosCompactCompleted(this, new CrearBaseDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -487,7 +487,7 @@ namespace WebAdmin
         }
 
         private void OnCumplimentarDatosCompactOperationCompleted(object arg) {
-            // When hb is null the completion result is not passed on.
+            // When CumplimentarDatosCompactCompleted is null the completion result is not passed on.
             if ((this.CumplimentarDatosCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.CumplimentarDatosCompactCompleted(this, new CumplimentarDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -538,7 +538,7 @@ namespace WebAdmin
         }
 
         private void OnCompactarDatosCompactOperationCompleted(object arg) {
-            // When hc is null the completion result is not passed on.
+            // When CompactarDatosCompactCompleted is null the completion result is not passed on.
             if ((this.CompactarDatosCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.CompactarDatosCompactCompleted(this, new CompactarDatosCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -591,7 +591,7 @@ namespace WebAdmin
         }
 
         private void OnRealizarCopiaSeguridadCompactOperationCompleted(object arg) {
-            // When hd is null the completion result is not passed on.
+            // When RealizarCopiaSeguridadCompactCompleted is null the completion result is not passed on.
             if ((this.RealizarCopiaSeguridadCompactCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.RealizarCopiaSeguridadCompactCompleted(this, new RealizarCopiaSeguridadCompactCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -646,7 +646,7 @@ namespace WebAdmin
         }
 
         private void OnRealizarCopiaSeguridadCompactStandardOperationCompleted(object arg) {
-            // When he is null the completion result is not passed on.
+            // When RealizarCopiaSeguridadCompactStandardCompleted is null the completion result is not passed on.
             if ((this.RealizarCopiaSeguridadCompactStandardCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.RealizarCopiaSeguridadCompactStandardCompleted(this, new RealizarCopiaSeguridadCompactStandardCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));

@@ -54,7 +54,7 @@ namespace WebAdmin {
         /// and not thrown here, so the receiver has to check them before using the results.
         /// </summary>
         private void OnCargarReciboOperationCompleted(object arg) {
-            // If eu is null, the completion is discarded, and that includes any error it carries.
+            // If CargarReciboCompleted is null, the completion is discarded, and that includes any error it carries.
             if ((this.CargarReciboCompleted != null)) {
                 // InvokeAsync always hands this callback an InvokeCompletedEventArgs, so the cast
                 // matches what is passed in.
@@ -197,7 +197,7 @@ namespace WebAdmin {
         }
         
         private void OnInsertReciboOperationCompleted(object arg) {
-            // If ev is null, the outcome of the insert is discarded, including any error.
+            // If InsertReciboCompleted is null, the outcome of the insert is discarded, including any error.
             if ((this.InsertReciboCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.InsertReciboCompleted(this, new InsertReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -256,7 +256,7 @@ namespace WebAdmin {
         }
         
         private void OnUpdateReciboOperationCompleted(object arg) {
-            // If ew is null, the completion and any error in it are discarded.
+            // If UpdateReciboCompleted is null, the completion and any error in it are discarded.
             if ((this.UpdateReciboCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.UpdateReciboCompleted(this, new UpdateReciboCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -335,7 +335,7 @@ namespace WebAdmin {
         }
         
         private void OnInsertAlbaranTraspasoOperationCompleted(object arg) {
-            // If ex is null, the completion and any error are discarded.
+            // If InsertAlbaranTraspasoCompleted is null, the completion and any error are discarded.
             if ((this.InsertAlbaranTraspasoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.InsertAlbaranTraspasoCompleted(this, new InsertAlbaranTraspasoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -400,7 +400,7 @@ namespace WebAdmin {
         }
         
         private void OnCancelarAlbaranTraspasoOperationCompleted(object arg) {
-            // If ey is null, the completion and any error are discarded.
+            // If CancelarAlbaranTraspasoCompleted is null, the completion and any error are discarded.
             if ((this.CancelarAlbaranTraspasoCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.CancelarAlbaranTraspasoCompleted(this, new CancelarAlbaranTraspasoCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -457,7 +457,7 @@ namespace WebAdmin {
         }
         
         private void OnCargarAlbaranClienteOperationCompleted(object arg) {
-            // If ez is null, the loaded DataSet and any error are discarded.
+            // If CargarAlbaranClienteCompleted is null, the loaded DataSet and any error are discarded.
             if ((this.CargarAlbaranClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.CargarAlbaranClienteCompleted(this, new CargarAlbaranClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -528,7 +528,7 @@ namespace WebAdmin {
         }
         
         private void OnInsertAlbaranClienteOperationCompleted(object arg) {
-            // If fa is null, the insert result and any error are discarded.
+            // If InsertAlbaranClienteCompleted is null, the insert result and any error are discarded.
             if ((this.InsertAlbaranClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.InsertAlbaranClienteCompleted(this, new InsertAlbaranClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
@@ -581,7 +581,7 @@ namespace WebAdmin {
         }
         
         private void OnCargarFacturaClienteOperationCompleted(object arg) {
-            // If fb is null, the loaded invoice and any error are discarded.
+            // If CargarFacturaClienteCompleted is null, the loaded invoice and any error are discarded.
             if ((this.CargarFacturaClienteCompleted != null)) {
                 System.Web.Services.Protocols.InvokeCompletedEventArgs invokeArgs = ((System.Web.Services.Protocols.InvokeCompletedEventArgs)(arg));
                 this.CargarFacturaClienteCompleted(this, new CargarFacturaClienteCompletedEventArgs(invokeArgs.Results, invokeArgs.Error, invokeArgs.Cancelled, invokeArgs.UserState));
