@@ -147,7 +147,7 @@ namespace WebAdmin {
             object[] results = this.Invoke("ObtenerDatoUsuarioSydeRel", new object[] {
                         strUsuario,
                         sCampo});
-            return ((object)(results[0]));
+            return results[0];
         }
 
         [System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/PermisoAlmacenesRestringidos", RequestNamespace="http://tempuri.org/", ResponseNamespace="http://tempuri.org/", Use=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)]
