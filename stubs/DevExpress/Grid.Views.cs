@@ -330,7 +330,7 @@ namespace DevExpress.XtraGrid.Views.Base
                 {
                     DataGridViewColumn col = c.ColumnEdit is RepositoryItemCheckEdit ? new DataGridViewCheckBoxColumn()
                         : c.ColumnEdit is RepositoryItemPictureEdit ? new DataGridViewImageColumn { ImageLayout = DataGridViewImageCellLayout.Zoom }
-                        : (DataGridViewColumn)new DataGridViewTextBoxColumn();
+                        : new DataGridViewTextBoxColumn();
                     if (!IsUnbound(c)) col.DataPropertyName = c.FieldName; col.Name = c.Name.Length > 0 ? c.Name : c.FieldName; col.HeaderText = c.GetTextCaption();
                     col.Width = Math.Max(2, c.Width); col.Tag = c; col.SortMode = c.OptionsColumn.AllowSort ? DataGridViewColumnSortMode.Automatic : DataGridViewColumnSortMode.NotSortable;
                     col.ReadOnly = !c.OptionsColumn.AllowEdit || c.OptionsColumn.ReadOnly;
@@ -549,7 +549,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public BaseEdit ActiveEditor => IsEditing ? new GridActiveEditor(Dgv) : null;
         public object EditingValue
         {
-            get => Dgv?.EditingControl is TextBox t ? (object)t.Text : Dgv?.CurrentCell?.EditedFormattedValue;
+            get => Dgv?.EditingControl is TextBox t ? t.Text : Dgv?.CurrentCell?.EditedFormattedValue;
             set { if (Dgv?.EditingControl is TextBox t) t.Text = Convert.ToString(value); else if (Dgv?.CurrentCell != null) Dgv.CurrentCell.Value = value; }
         }
         public bool EditingValueModified
@@ -710,7 +710,7 @@ namespace DevExpress.XtraGrid.Views.Base
         readonly DataGridView d;
         internal GridActiveEditor(DataGridView d) { this.d = d; }
         TextBox Box => d.EditingControl as TextBox;
-        public override object EditValue { get => Box != null ? (object)Box.Text : d.CurrentCell?.EditedFormattedValue; set { if (Box != null) Box.Text = Convert.ToString(value); else if (d.CurrentCell != null) d.CurrentCell.Value = value; } }
+        public override object EditValue { get => Box != null ? Box.Text : d.CurrentCell?.EditedFormattedValue; set { if (Box != null) Box.Text = Convert.ToString(value); else if (d.CurrentCell != null) d.CurrentCell.Value = value; } }
         public override string Text { get => Box?.Text ?? ""; set { if (Box != null) Box.Text = value; } }
         public override void SelectAll() => Box?.SelectAll();
         public override void DeselectAll() => Box?.DeselectAll();

@@ -298,9 +298,9 @@ namespace TSql
                 case "month": return (long)((b.Year * 12 + b.Month) - (a.Year * 12 + a.Month));
                 case "dayofyear": case "day": case "weekday": return (long)(b.Date - a.Date).TotalDays;
                 case "week": return (long)((b.Date.AddDays(-(int)b.DayOfWeek) - a.Date.AddDays(-(int)a.DayOfWeek)).TotalDays / 7);
-                case "hour": return (long)(Trunc(b, TimeSpan.TicksPerHour) - Trunc(a, TimeSpan.TicksPerHour)) / TimeSpan.TicksPerHour;
-                case "minute": return (long)(Trunc(b, TimeSpan.TicksPerMinute) - Trunc(a, TimeSpan.TicksPerMinute)) / TimeSpan.TicksPerMinute;
-                case "second": return (long)(Trunc(b, TimeSpan.TicksPerSecond) - Trunc(a, TimeSpan.TicksPerSecond)) / TimeSpan.TicksPerSecond;
+                case "hour": return (Trunc(b, TimeSpan.TicksPerHour) - Trunc(a, TimeSpan.TicksPerHour)) / TimeSpan.TicksPerHour;
+                case "minute": return (Trunc(b, TimeSpan.TicksPerMinute) - Trunc(a, TimeSpan.TicksPerMinute)) / TimeSpan.TicksPerMinute;
+                case "second": return (Trunc(b, TimeSpan.TicksPerSecond) - Trunc(a, TimeSpan.TicksPerSecond)) / TimeSpan.TicksPerSecond;
                 case "millisecond": return (long)(b - a).TotalMilliseconds;
             }
             throw new ArgumentException("DATEDIFF: '" + args[0] + "' is not a recognized datepart option.");
@@ -413,7 +413,7 @@ namespace TSql
             foreach (char c in p.Trim('%')) rx.Append(c == '_' ? "." : c == '%' ? ".*?" : System.Text.RegularExpressions.Regex.Escape(c.ToString()));
             if (!p.EndsWith("%")) rx.Append("$");
             var m = System.Text.RegularExpressions.Regex.Match(s, (p.StartsWith("%") ? "" : "^") + rx, System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Singleline);
-            return m.Success ? (long)(m.Index + 1) : 0L;
+            return m.Success ? m.Index + 1 : 0L;
         }
     }
 
@@ -445,13 +445,13 @@ namespace TSql
     [SqliteFunction(Name = "TSQL_FLOOR", Arguments = 1, FuncType = FunctionType.Scalar)]
     public class TSqlFloorFunction : SqliteFunction
     {
-        public override object Invoke(object[] args) { return args[0] is DBNull ? (object)DBNull.Value : (object)Math.Floor(Convert.ToDouble(args[0], CultureInfo.InvariantCulture)); }
+        public override object Invoke(object[] args) { return args[0] is DBNull ? (object)DBNull.Value : Math.Floor(Convert.ToDouble(args[0], CultureInfo.InvariantCulture)); }
     }
 
     [SqliteFunction(Name = "TSQL_CEILING", Arguments = 1, FuncType = FunctionType.Scalar)]
     public class TSqlCeilingFunction : SqliteFunction
     {
-        public override object Invoke(object[] args) { return args[0] is DBNull ? (object)DBNull.Value : (object)Math.Ceiling(Convert.ToDouble(args[0], CultureInfo.InvariantCulture)); }
+        public override object Invoke(object[] args) { return args[0] is DBNull ? (object)DBNull.Value : Math.Ceiling(Convert.ToDouble(args[0], CultureInfo.InvariantCulture)); }
     }
 
     [SqliteFunction(Name = "TSQL_POWER", Arguments = 2, FuncType = FunctionType.Scalar)]
