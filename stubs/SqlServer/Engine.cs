@@ -304,7 +304,6 @@ namespace SqlServerStandIn
                 pos = isTry ? nx + 1 : pos + 1;
                 if (isTry && run)
                 {
-                    int errCount = outs.Count;
                     try
                     {
                         Block(t, ref pos, true);

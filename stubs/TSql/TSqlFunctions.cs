@@ -484,8 +484,7 @@ namespace TSql
         {
             if (args[0] is DBNull) return 0L;
             if (args[0] is long || args[0] is double) return 1L;
-            double d;
-            return double.TryParse(Convert.ToString(args[0], CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, out d) ? 1L : 0L;
+            return double.TryParse(Convert.ToString(args[0], CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, out _) ? 1L : 0L;
         }
     }
 }

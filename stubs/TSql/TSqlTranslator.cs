@@ -285,7 +285,6 @@ namespace TSql
             second = Next(t, first);
             if (t[first].Is("CREATE") && second >= 0)
             {
-                int third = Next(t, second);
                 if (t[second].Is("TABLE")) CreateTable(t, second);
                 else if (t[second].Is("INDEX") || t[second].Is("UNIQUE")) CreateIndex(t);
             }
