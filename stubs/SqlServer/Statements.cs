@@ -250,7 +250,7 @@ namespace SqlServerStandIn
             var proc = LoadProcedure(name);
             if (proc == null) throw new SqlError("Could not find stored procedure '" + name + "'.", 2812);
             // parameters: @name type [= default] [OUTPUT]
-            var scope2 = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
+            var procScope = new Dictionary<string, object>(StringComparer.OrdinalIgnoreCase);
             var pt = TSqlTranslator.Tokenize(proc.Item1);
             int idx = 0;
             var declared = new List<string>();
@@ -275,12 +275,12 @@ namespace SqlServerStandIn
                     }
                     int ty = TSqlTranslator.Next(pt, v);
                     if (ty >= 0 && pt[ty].Is("AS")) ty = TSqlTranslator.Next(pt, ty);
-                    scope2[pname] = ty >= 0 ? ConvertTo(Text(pt, ty, a[1]), val) : val;
+                    procScope[pname] = ty >= 0 ? ConvertTo(Text(pt, ty, a[1]), val) : val;
                     declared.Add(pname);
                     idx++;
                 }
-            RunNested(proc.Item2, scope2);
-            for (int i = 0; i < declared.Count; i++) { back[declared[i]] = scope2[declared[i]]; back["#" + i] = scope2[declared[i]]; }
+            RunNested(proc.Item2, procScope);
+            for (int i = 0; i < declared.Count; i++) { back[declared[i]] = procScope[declared[i]]; back["#" + i] = procScope[declared[i]]; }
             return 0;
         }
 

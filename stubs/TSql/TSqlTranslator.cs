@@ -704,20 +704,20 @@ namespace TSql
         {
             int name = Next(t, tableKw);
             if (name < 0) return t;
-            int nm2 = Next(t, name);
-            if (nm2 >= 0 && t[nm2].Is(".")) { name = Next(t, nm2); nm2 = Next(t, name); }
-            if (nm2 < 0) return t;
-            if (t[nm2].Is("ALTER") || t[nm2].Is("CHECK") || t[nm2].Is("NOCHECK") || t[nm2].Is("WITH") || t[nm2].Is("ENABLE") || t[nm2].Is("DISABLE")) return null;
-            if (t[nm2].Is("ADD"))
+            int afterName = Next(t, name);
+            if (afterName >= 0 && t[afterName].Is(".")) { name = Next(t, afterName); afterName = Next(t, name); }
+            if (afterName < 0) return t;
+            if (t[afterName].Is("ALTER") || t[afterName].Is("CHECK") || t[afterName].Is("NOCHECK") || t[afterName].Is("WITH") || t[afterName].Is("ENABLE") || t[afterName].Is("DISABLE")) return null;
+            if (t[afterName].Is("ADD"))
             {
-                int w = Next(t, nm2);
+                int w = Next(t, afterName);
                 if (w >= 0 && (t[w].Is("CONSTRAINT") || t[w].Is("FOREIGN") || t[w].Is("PRIMARY") || t[w].Is("UNIQUE") || t[w].Is("CHECK"))) return null;
                 if (w >= 0 && !t[w].Is("COLUMN")) { t.Insert(w, new TSqlToken(TSqlTokenKind.Space, " ")); t.Insert(w, new TSqlToken(TSqlTokenKind.Word, "COLUMN")); }
                 AddTextCollation(t, w, t.Count);
             }
-            if (t[nm2].Is("DROP"))
+            if (t[afterName].Is("DROP"))
             {
-                int w = Next(t, nm2);
+                int w = Next(t, afterName);
                 if (w >= 0 && t[w].Is("CONSTRAINT")) return null;
             }
             return t;
