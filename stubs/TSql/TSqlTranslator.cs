@@ -1,5 +1,5 @@
 // Stand-in piece: turns the T-SQL that the parts send to SQL Server / SQL Server Compact into SQLite SQL.
-// Shared by stubs/SqlServerCe and the SQL Server stand-in; server-only pieces live in TSqlTranslator.*.Server.cs.
+// Shared by stubs/SqlServerCe and the SQL Server stand-in; server-only pieces live in TSqlTranslator.Server.cs.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
