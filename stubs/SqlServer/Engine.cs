@@ -186,8 +186,6 @@ namespace SqlServerStandIn
         { "SELECT", "INSERT", "UPDATE", "DELETE", "DECLARE", "SET", "IF", "ELSE", "BEGIN", "END", "WHILE", "CREATE", "ALTER", "DROP",
           "EXEC", "EXECUTE", "USE", "PRINT", "TRUNCATE", "BACKUP", "RESTORE", "RETURN", "COMMIT", "ROLLBACK", "RAISERROR", "DBCC", "GRANT", "SAVE", "WITH" };
 
-        bool IsWordAt(List<TSqlToken> t, int i, string w) { return i >= 0 && i < t.Count && t[i].Is(w); }
-
         /// <summary>End (exclusive) of the simple statement starting at start.</summary>
         int StatementEnd(List<TSqlToken> t, int start)
         {
@@ -537,7 +535,6 @@ namespace SqlServerStandIn
         }
 
         static readonly Regex CatalogRx = new Regex(@"\bsys\.|\bmaster\.|\bsys(objects|columns|types|indexes|processes|databases)\b", RegexOptions.IgnoreCase);
-        static readonly Regex ParamRx = new Regex(@"@[A-Za-z_#$@][\w#$@]*");
 
         SqliteCommand Command(string sql)
         {

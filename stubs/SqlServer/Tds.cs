@@ -108,7 +108,6 @@ namespace SqlServerStandIn
         public byte[] ToArray() { return Ms.ToArray(); }
 
         void BVarChar(string v) { v = v ?? ""; if (v.Length > 255) v = v.Substring(0, 255); w.Write((byte)v.Length); w.Write(Encoding.Unicode.GetBytes(v)); }
-        void UsVarChar(string v) { v = v ?? ""; w.Write((ushort)v.Length); w.Write(Encoding.Unicode.GetBytes(v)); }
 
         byte[] Sub(Action<BinaryWriter> a)
         {
