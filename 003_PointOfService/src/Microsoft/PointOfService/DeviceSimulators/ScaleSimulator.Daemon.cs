@@ -56,10 +56,10 @@ namespace Microsoft.PointOfService.DeviceSimulators
 						EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleDemonioDeteccionMnsjPesada") + " " + daemonMenPesada[5]);
 						// Only messages whose two-byte identifier equals 50 are weight reports.
 						// Byte 5 then selects normal mode (192) or division mode (193).
-						if (Utilidades.ConvertirDosBytesAInt(daemonMenPesada[2], daemonMenPesada[1]) == 50)
+						if (Utilidades.ConvertirDosBytesAInt(daemonMenPesada[2], daemonMenPesada[1]) == ScaleConst.CLAVE_MENSAJE_ASINCRONO_PESAJE)
 						{
 							BoolApagada = false;
-							if (daemonMenPesada[5] == 192)
+							if (daemonMenPesada[5] == ScaleConst.CLAVE_PESO_GRAMOS)
 							{
 
 								esperandoPesadaModoNormal = false;
@@ -164,7 +164,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
 								
 							}
-							else if (daemonMenPesada[5] == 193)
+							else if (daemonMenPesada[5] == ScaleConst.CLAVE_PESO_DIVISIONES)
 							{
 								esperandoPesadaModoDivisiones = false;
 
@@ -227,11 +227,11 @@ namespace Microsoft.PointOfService.DeviceSimulators
 						// Identifier 51 marks replies to weighing commands. Byte 5 names the
 						// command answered, and byte 6 is 1 for acknowledge or 5 for rejection,
 						// with byte 7 giving the reason.
-						if (Utilidades.ConvertirDosBytesAInt(daemonMenPesaje[2], daemonMenPesaje[1]) == 51)
+						if (Utilidades.ConvertirDosBytesAInt(daemonMenPesaje[2], daemonMenPesaje[1]) == ScaleConst.CLAVE_MENSAJE_SINCRONO_PESAJE)
 						{
 							switch (daemonMenPesaje[5])
 							{
-								case 16:
+								case ScaleConst.CLAVE_MODO_TRABAJO_NORMAL:
 									primerMensajeScale = false;
 									esperaFuncionamientoModoNormal = false;
 									// A rejection with a checksum or software-version reason
@@ -239,25 +239,25 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									// zero error is only logged.
 									switch (daemonMenPesaje[6])
 									{
-										case 1:
+										case ScaleConst.RPTA_MODO_TRABAJO_NORMAL_ACK:
 											modoNormalEstablecido = true;
 											EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleModNormalAck"));
 											break;
-										case 5:
+										case ScaleConst.RPTA_MODO_TRABAJO_NORMAL_NACK:
 											EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleModNormalNAck"));
 											modoNormalEstablecido = false;
-											if (daemonMenPesaje[7] == 11)
+											if (daemonMenPesaje[7] == ScaleConst.RPTA_MODO_TRABAJO_NORMAL_ERROR_CERO)
 											{
 												EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleModNormalErrorCero"));
 											}
-											else if (daemonMenPesaje[7] == 9)
+											else if (daemonMenPesaje[7] == ScaleConst.RPTA_MODO_TRABAJO_NORMAL_ERROR_CHECKSUM_E2PROM)
 											{
 												EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleModNormalErrorCheksumE2PORM"));
 												EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClose6"));
 												Close();
 												OnErrorEvent(ErrorCode.Offline, 2002, ErrorLocus.Output, ErrorResponse.Clear);
 											}
-											else if (daemonMenPesaje[7] == 7)
+											else if (daemonMenPesaje[7] == ScaleConst.RPTA_MODO_TRABAJO_NORMAL_ERROR_VERSION_SW_PESAJE)
 											{
 												EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleModNormalErrorVerSWPesaje"));
 												EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClose7"));
@@ -275,10 +275,10 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
 									}
 									break;
-								case 49:
+								case ScaleConst.CLAVE_ESCRITURA_PASO_POR_CERO_PESO_MINIMO:
 									primerMensajeScale = false;
 									esperaEscrituraPasoCeroPesoMinimo = false;
-									if (daemonMenPesaje[6] == 1)
+									if (daemonMenPesaje[6] == ScaleConst.RPTA_ESCRITURA_PASO_POR_CERO_PESO_MINIMO_ACK)
 									{
 
 										EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClaveEscrituraPasoPorCero"));
@@ -293,10 +293,10 @@ namespace Microsoft.PointOfService.DeviceSimulators
 											EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleBoolMemorizadoTrucadoFalse"));
 										}
 									}
-									else if (daemonMenPesaje[6] == 5)
+									else if (daemonMenPesaje[6] == ScaleConst.RPTA_ESCRITURA_PASO_POR_CERO_PESO_MINIMO_NACK)
 									{
 										boolMemorizadoTrucado = false;
-										if (daemonMenPesaje[7] == 8)
+										if (daemonMenPesaje[7] == ScaleConst.RPTA_ESCRITURA_PASO_POR_CERO_PESO_MINIMO_ERROR_NO_REAL_NO_MODO_AJUSTE)
 										{
 											// Only logged: this runs on the daemon thread, where no
 											// caller could catch an exception.
@@ -304,7 +304,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 										}
 									}
 									break;
-								case 211:
+								case ScaleConst.RPTA_LECTURA_PASO_POR_CERO_PESO_MINIMO:
 									primerMensajeScale = false;
 									EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleRptaLecturaPasoPorCero"));
 									if (Utilidades.GetBitDeByte(0, daemonMenPesaje[7]))
@@ -317,7 +317,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									}
 									esperaLecturaPasoCeroPesoMinimo = false;
 									break;
-								case 209:
+								case ScaleConst.CLAVE_PARAM_PESAJE:
 									primerMensajeScale = false;
 									esperaLecturaParametrosPesaje = false;
 									EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClaveParamPesaje"));
@@ -334,27 +334,27 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									Versiones.VersionEpromPlacaPesaje = VersionPesajeEEPROM;
 
 									break;
-								case 17:
+								case ScaleConst.CLAVE_MODO_TRABAJO_AJUSTE:
 									primerMensajeScale = false;
 									esperaFuncionamientoModoAjuste = false;
-									if (daemonMenPesaje[6] == 1)
+									if (daemonMenPesaje[6] == ScaleConst.RPTA_MODO_TRABAJO_AJUSTE_ACK)
 									{
 										EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClaveModTrabajo"));
 									}
 									break;
-								case 38:
+								case ScaleConst.CLAVE_TARAR:
 									primerMensajeScale = false;
 									if (esperaActivarDesactivarTaras)
 									{
 										esperaActivarDesactivarTaras = false;
-										if (daemonMenPesaje[6] == 1)
+										if (daemonMenPesaje[6] == ScaleConst.RPTA_TARAR_ACK)
 										{
 											EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClaveTarar"));
 											FlagTaraAplicada = false;
 										}
-										else if (daemonMenPesaje[6] == 5)
+										else if (daemonMenPesaje[6] == ScaleConst.RPTA_TARAR_NACK)
 										{
-											if (daemonMenPesaje[7] == 13)
+											if (daemonMenPesaje[7] == ScaleConst.RPTA_TARAR_ERROR_TARA)
 											{
 												ErrorActivarDesactivarTaras = true;
 											}
@@ -362,23 +362,23 @@ namespace Microsoft.PointOfService.DeviceSimulators
 										break;
 									}
 									break;
-								case 39:
+								case ScaleConst.CLAVE_FIJAR_TARA:
 									primerMensajeScale = false;
 									esperaFijarTaras = false;
-									if (daemonMenPesaje[6] == 1)
+									if (daemonMenPesaje[6] == ScaleConst.RPTA_FIJAR_TARA_ACK)
 									{
 										EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClaveFijarTara"));
 									}
 									break;
-								case 40:
+								case ScaleConst.CLAVE_MEMORIZAR_PESO:
 									primerMensajeScale = false;
 									esperaMemorizado = false;
-									if (daemonMenPesaje[6] == 1)
+									if (daemonMenPesaje[6] == ScaleConst.RPTA_MEMORIZAR_PESO_ACK)
 									{
 										EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogDisplayClaveMemorizarPeso"));
 									}
 									break;
-								case 214:
+								case ScaleConst.RPTA_PETICION_DIVISIONES_ESCALONES:
 									primerMensajeScale = false;
 									long div;
 									// The minimum and maximum weights are the division size
@@ -392,15 +392,15 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleRptaPeticionDivEscalones"));
 									esperaPeticionDivisionesEscalones = false;
 									break;
-								case 41:
+								case ScaleConst.CLAVE_AUTO_TARA:
 									primerMensajeScale = false;
-									if (daemonMenPesaje[6] == 1)
+									if (daemonMenPesaje[6] == ScaleConst.RPTA_AUTO_TARA_ACK)
 									{
 										EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClaveAutoTara"));
 									}
-									else if (daemonMenPesaje[6] == 5)
+									else if (daemonMenPesaje[6] == ScaleConst.RPTA_AUTO_TARA_NACK)
 									{
-										if (daemonMenPesaje[7] == 12)
+										if (daemonMenPesaje[7] == ScaleConst.RPTA_AUTO_TARA_ERROR_AUTOCERO)
 										{
 											EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClaveAutoTara"));
 											AutotaraError = true;
@@ -408,7 +408,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									}
 									esperaAutotara = false;
 									break;
-								case 64:
+								case ScaleConst.CLAVE_PETICION_PESADA:
 									primerMensajeScale = false;
 									esperaClavePeticionPesada = false;
 									if (daemonMenPesaje[6] == 1)
@@ -416,7 +416,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 										EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClavePeticionPesada"));
 									}
 									break;
-								case 244:
+								case ScaleConst.RPTA_PETICION_HASH_GRABADO:
 									primerMensajeScale = false;
 									bytesHashDePlaca[0] = daemonMenPesaje[6];
 									bytesHashDePlaca[1] = daemonMenPesaje[7];
@@ -428,7 +428,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 								// A reset notice is expected once, as the very first weighing
 								// message after opening. Any later one means the board restarted,
 								// so the device closes with error 2001.
-								case 224:
+								case ScaleConst.CLAVE_PASO_RESET:
 									EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleClavePasoReset"));
 									if (primerMensajeScale)
 									{
@@ -477,14 +477,14 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
 				else if (daemonLongitudMensajeDisplay[0] != 0)
 				{
-					if (Utilidades.ConvertirDosBytesAInt(daemonMenDisplay[2], daemonMenDisplay[1]) == 250)
+					if (Utilidades.ConvertirDosBytesAInt(daemonMenDisplay[2], daemonMenDisplay[1]) == ScaleConst.CLAVE_MENSAJE_ASINCRONO_DISPLAY)
 					{
 						switch (daemonMenDisplay[4])
 						{
 							// As with the weighing board, only the first display reset is
 							// accepted. A later one closes the device with error 2007 and ends the
 							// loop.
-							case 87:
+							case ScaleConst.CLAVE_PASO_POR_RESET_PLACA_DISPLAY:
 								if (primerMensajeDisplay)
 								{
 									primerMensajeDisplay = false;
@@ -499,7 +499,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									EscribeLog("Error 2007");
 								}
 								break;
-							case 84:
+							case ScaleConst.CLAVE_RESPUESTA_VERSION_VISUALIZACION_DISPLAY:
 								if (primerMensajeDisplay)
 								{
 									primerMensajeDisplay = false;
@@ -512,7 +512,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									Versiones.VersionPlacaGrafica[i] = daemonMenDisplay[i + 5];
 								}
 								break;
-							case 89:
+							case ScaleConst.CLAVE_RESPUESTA_VERSION_HARDWARE_DISPLAY:
 								if (primerMensajeDisplay)
 								{
 									primerMensajeDisplay = false;
@@ -523,7 +523,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 									Versiones.VersionHardwarePlacaGrafica[i] = daemonMenDisplay[i + 5];
 								}
 								break;
-							case 88:
+							case ScaleConst.CLAVE_RESPUESTA_VERSION_FICHERO_FONTS_LOGOS_DISPLAY:
 								if (primerMensajeDisplay)
 								{
 									primerMensajeDisplay = false;

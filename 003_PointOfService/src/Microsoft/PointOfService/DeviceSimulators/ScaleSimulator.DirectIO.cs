@@ -33,22 +33,22 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     // not, returns 201.
                     switch (data)
                     {
-                        case 204:
+                        case ScaleConst.DATA_SCALE_DIO_ESTABLECE_MONEDA_DOLAR:
                             UnidadMonetaria = "$";
-                            returnValue = 201;
+                            returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ESTABLECE_MONEDA_OK;
                             break;
-                        case 205:
+                        case ScaleConst.DATA_SCALE_DIO_ESTABLECE_MONEDA_YEN:
                             UnidadMonetaria = "¥";
-                            returnValue = 201;
+                            returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ESTABLECE_MONEDA_OK;
                             break;
-                        case 206:
+                        case ScaleConst.DATA_SCALE_DIO_ESTABLECE_MONEDA_LIBRA:
                             UnidadMonetaria = "£";
-                            returnValue = 201;
+                            returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ESTABLECE_MONEDA_OK;
                             break;
-                        case 203:
+                        case ScaleConst.DATA_SCALE_DIO_ESTABLECE_MONEDA_EURO:
                         default:
                             UnidadMonetaria = "€";
-                            returnValue = 201;
+                            returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ESTABLECE_MONEDA_OK;
                             break;
                     }
                     DibujaUnidadesDisplay();
@@ -128,7 +128,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         {
                             case 0:
                                 LimpiarAlPasarPorCero = false;
-                                returnValue = 131;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_FIJAR_ARTICULO_OK;
                                 BoolArticuloFijado = true;
                                 RefrescarLeds();
                                 // Turning zero-clearing off fixes the current tare through a
@@ -139,7 +139,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 break;
                             case 1:
                                 LimpiarAlPasarPorCero = true;
-                                returnValue = 131;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_FIJAR_ARTICULO_OK;
                                 BoolArticuloFijado = false;
                                 RefrescarLeds();
                                 // Turning zero-clearing on resets the tare by sending an absolute
@@ -148,7 +148,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 DirectIO((int)ScaleDirectIO.AssignTareAbsoluteWeight, 0, null);
                                 break;
                             default:
-                                returnValue = 132;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_FIJAR_ARTICULO_ERR;
                                 break;
                         }
                     }
@@ -163,14 +163,14 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         if (!mensajeBloqueanteEstado && (modoVentaUnitario == false))
                         {
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleDirectIOCmdFijarTara"));
-                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)39, 2500);
+                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_FIJAR_TARA, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                             if (rt == 0)
                             {
-                                returnValue = 141;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_FIJAR_TARA_OK;
                             }
                             else
                             {
-                                returnValue = 142;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_FIJAR_TARA_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare Fix", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -189,15 +189,15 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             // Command 38 carries the tare type in its third argument. Here 1 to 5
                             // select the preset tares T1 to T5, and 255 is used for the percentage
                             // and absolute variants. Each call waits up to 2500 ms for the reply.
-                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, 0, 1, 0, 2500);
+                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, 0, 1, 0, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                             if (rt == 0)
                             {
-                                returnValue = 151;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T1_OK;
                                 esperaPesadaTaraAplicada();
                             }
                             else
                             {
-                                returnValue = 152;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T1_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare T1", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -213,15 +213,15 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         if (!mensajeBloqueanteEstado && (modoVentaUnitario == false))
                         {
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleCmdIOenvioTipoTaraT2"));
-                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, 0, 2, 0, 2500);
+                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, 0, 2, 0, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                             if (rt == 0)
                             {
-                                returnValue = 156;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T2_OK;
                                 esperaPesadaTaraAplicada();
                             }
                             else
                             {
-                                returnValue = 157;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T2_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare T2", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -237,15 +237,15 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         if (!mensajeBloqueanteEstado && (modoVentaUnitario == false))
                         {
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleCmdIOenvioTipoTaraT3"));
-                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, 0, 3, 0, 2500);
+                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, 0, 3, 0, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                             if (rt == 0)
                             {
-                                returnValue = 161;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T3_OK;
                                 esperaPesadaTaraAplicada();
                             }
                             else
                             {
-                                returnValue = 162;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T3_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare T3", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -261,15 +261,15 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         if (!mensajeBloqueanteEstado && (modoVentaUnitario == false))
                         {
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleCmdIOenvioTipoTaraT4"));
-                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, 0, 4, 0, 2500);
+                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, 0, 4, 0, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                             if (rt == 0)
                             {
-                                returnValue = 166;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T4_OK;
                                 esperaPesadaTaraAplicada();
                             }
                             else
                             {
-                                returnValue = 167;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T4_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare T4", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -285,15 +285,15 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         if (!mensajeBloqueanteEstado && (modoVentaUnitario == false))
                         {
                             EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleCmdIOenvioTipoTaraT5"));
-                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, 0, 5, 0, 2500);
+                            int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, 0, 5, 0, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                             if (rt == 0)
                             {
-                                returnValue = 171;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T5_OK;
                                 esperaPesadaTaraAplicada();
                             }
                             else
                             {
-                                returnValue = 172;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_T5_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare T5", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -312,16 +312,16 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             int rt = 0;
                             // The normal-value tare passes data as the weight and is the only tare
                             // command given a 10000 ms reply timeout instead of 2500.
-                            rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, data,
+                            rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, data,
                                         0, 0, 10000);
                             if (rt == 0)
                             {
-                                returnValue = 176;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_NV_OK;
                                 esperaPesadaTaraAplicada();
                             }
                             else
                             {
-                                returnValue = 177;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_NV_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare - Normal Value", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -340,16 +340,16 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             int rt = 0;
                             // The normal-weight tare sends the all-ones 32-bit value in the weight
                             // field instead of a caller-supplied weight.
-                            rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, 4294967295L,
-                                        0, 0, 2500);
+                            rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, 4294967295L,
+                                        0, 0, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                             if (rt == 0)
                             {
-                                returnValue = 181;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_NP_OK;
                                 esperaPesadaTaraAplicada();
                             }
                             else
                             {
-                                returnValue = 182;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_NP_ERR;
                                 EvaluarCodigoRetorno(rt, "Tare - Normal Weight", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                             }
                         }
@@ -372,21 +372,21 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             {
                                 // The percentage is truncated to a byte, so for example a data
                                 // value of 300 is sent as 44.
-                                rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, 0, 255, (byte)data, 2500);
+                                rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, 0, 255, (byte)data, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                                 if (rt == 0)
                                 {
-                                    returnValue = 186;
+                                    returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_TPP_OK;
                                     esperaPesadaTaraAplicada();
                                 }
                                 else
                                 {
-                                    returnValue = 187;
+                                    returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_TPP_ERR;
                                     EvaluarCodigoRetorno(rt, "Tare - Percentage", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                                 }
                             }
                             else
                             {
-                                returnValue = 186;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_TPP_OK;
                             }
                         }
                         else
@@ -406,22 +406,22 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             // tare is reported as success without a device call.
                             if ((data != 0) || (FlagTara))
                             {
-                                rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)38, data,
-                                        255, 0, 2500);
+                                rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_ACTIVAR_DESACTIVAR_TARAM, data,
+                                        255, 0, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                                 if (rt == 0)
                                 {
-                                    returnValue = 191;
+                                    returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_TPA_OK;
                                     esperaPesadaTaraAplicada();
                                 }
                                 else
                                 {
-                                    returnValue = 192;
+                                    returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_TPA_ERR;
                                     EvaluarCodigoRetorno(rt, "Tare - Absolute", daemonMenPesaje[5].ToString("X"), daemonMenPesaje[6].ToString("X"));
                                 }
                             }
                             else
                             {
-                                returnValue = 191;
+                                returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_ENVIO_TIPO_TARA_TPA_OK;
                             }
                         }
                         else
@@ -497,7 +497,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                         // data 1 leaves unit-sale mode and data 0 enters it; other values are
                         // ignored. Both branches are idempotent for the mode flags, but only a
                         // real change of mode reformats and redraws the display.
-                        if (data == 1)
+                        if (data == ScaleConst.DATA_SCALE_DIO_VENTA_UNITARIOS_MODO_PESO)
                         {
                             if (modoVentaUnitario)
                             {
@@ -524,7 +524,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                                 flagActivacionUnitario = false;
                             }
                         }
-                        else if (data == 0)
+                        else if (data == ScaleConst.DATA_SCALE_DIO_VENTA_UNITARIOS_MODO_UNITARIO)
                         {
                             if (!modoVentaUnitario)
                             {
@@ -578,7 +578,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     }
                     break;
                 case (int)ScaleDirectIO.MessageBlock:
-                    if (data == 1)
+                    if (data == ScaleConst.DATA_SCALE_DIO_MODO_BLOQUEANTE_BLOQUEO)
                     {
                         EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleMnsjBloqueanteBloqueo"));
                         // BloquearPantallas must succeed, or the call throws Illegal. An empty or
@@ -605,7 +605,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             throw new PosControlException(AccesoMensajes.ObtenerTraduccion("ExceptionOperacionNoValida"), ErrorCode.Illegal);
                         }
                     }
-                    else if (data == 0)
+                    else if (data == ScaleConst.DATA_SCALE_DIO_MODO_BLOQUEANTE_DESBLOQUEO)
                     {
                         EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleMnsjBloqueanteDesbloqueo"));
                         if (modoVentaUnitario)
@@ -663,25 +663,25 @@ namespace Microsoft.PointOfService.DeviceSimulators
                 case (int)ScaleDirectIO.MessageBlockWindowSettings:
                     switch (data)
                     {
-                        case 0:
+                        case ScaleConst.DATA_SCALE_DIO_PARAMETROS_MENSAJE_BLOQUEANTE_DISPLAY:
                             // Each setting is chosen by data, and obj must be a boxed int or the
                             // cast throws. Indexes 4 and 6, and any others not listed, are
                             // ignored.
                             mensajeBloqueanteDisplay = (int)obj;
                             break;
-                        case 1:
+                        case ScaleConst.DATA_SCALE_DIO_PARAMETROS_MENSAJE_BLOQUEANTE_POSX:
                             mensajeBloqueantePosX = (int)obj;
                             break;
-                        case 2:
+                        case ScaleConst.DATA_SCALE_DIO_PARAMETROS_MENSAJE_BLOQUEANTE_POSY:
                             mensajeBloqueantePosY = (int)obj;
                             break;
-                        case 3:
+                        case ScaleConst.DATA_SCALE_DIO_PARAMETROS_MENSAJE_BLOQUEANTE_TIPOLETRA:
                             mensajeBloqueanteTipoLetra = (int)obj;
                             break;
-                        case 5:
+                        case ScaleConst.DATA_SCALE_DIO_PARAMETROS_MENSAJE_BLOQUEANTE_EFECTO:
                             mensajeBloqueanteEfecto = (int)obj;
                             break;
-                        case 7:
+                        case ScaleConst.DATA_SCALE_DIO_PARAMETROS_MENSAJE_BLOQUEANTE_TAMANYO_EN_VENTANA:
                             mensajeBloqueanteTamanoLetraVentana = (int)obj;
                             break;
                     }
@@ -689,11 +689,11 @@ namespace Microsoft.PointOfService.DeviceSimulators
                 case (int)ScaleDirectIO.MessageBlockWindowVisible:
                     if (BloquearPantallas())
                     {
-                        if (data == 0)
+                        if (data == ScaleConst.DATA_SCALE_DIO_MENSAJE_BLOQUEANTE_VENTANA_PC_VISIBLE_NO)
                         {
                             mensajeBloqueanteVentanaVisible = false;
                         }
-                        else if (data == 1)
+                        else if (data == ScaleConst.DATA_SCALE_DIO_MENSAJE_BLOQUEANTE_VENTANA_PC_VISIBLE_SI)
                         {
                             mensajeBloqueanteVentanaVisible = true;
                         }
@@ -732,7 +732,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     RefrescarVentanasPC();
                     break;
                 case (int)ScaleDirectIO.DisplayMessageBlockSoundDIP1:
-                    if (data == 1)
+                    if (data == ScaleConst.DATA_SCALE_DIO_MEMORIZADO_INFERIOR_PESO_MINIMO_ACTIVAR)
                     {
                         // Both activation and deactivation require obj to match this exact string.
                         // Any other value throws InvalidPassword. A null obj fails on ToString
@@ -746,8 +746,8 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             if ((modoFuncionamientoPesoMinimo == 0) && (peticionPesoMinimo == false))
                             {
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleCmdIOMemorizadoInferiorPesoMin"));
-                                int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)50,
-                                            2500);
+                                int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.CLAVE_ESCRITURA_PASO_POR_CERO_PESO_MINIMO_ACTIVAR,
+                                            ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
 
                                 // The flag is raised only after the command has been sent, and the
                                 // return code rt is not checked here. Success is judged only by
@@ -793,8 +793,8 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             if ((modoFuncionamientoPesoMinimo == 0) && (peticionPesoMinimo == true))
                             {
                                 EscribeLog(AccesoMensajes.ObtenerTraduccionLog("LogScaleDIOInferiorPesoMin"));
-                                int rt = EnviarComandoPesajeEsperandoRespuestaEspera((byte)51,
-                                            2500);
+                                int rt = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.CLAVE_ESCRITURA_PASO_POR_CERO_PESO_MINIMO_DESACTIVAR,
+                                            ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
 
 
                                 esperandoPesada = true;
@@ -839,17 +839,17 @@ namespace Microsoft.PointOfService.DeviceSimulators
                             // other command stops it through QuitarPublicidad.
                             publicidad = new Thread(new ThreadStart(ActivarPublicidad));
                             publicidad.Start();
-                            returnValue = 246;
+                            returnValue = ScaleConst.RPTA_CMD_SCALE_DIO_PUBLICIDAD_OK;
                         }
                     }
                     break;
                 case (int)ScaleDirectIO.EnableMemorizePTWeighing:
-                    if (data == 1)
+                    if (data == ScaleConst.DATA_SCALE_DIO_ACTIVA_EVENTO_PERMISO_MEMORIZAR)
                     {
                         // Values other than 0 and 1 leave the setting unchanged.
                         boolLanzarEventoPermisoMemorizar = true;
                     }
-                    else if (data == 0)
+                    else if (data == ScaleConst.DATA_SCALE_DIO_DESACTIVA_EVENTO_PERMISO_MEMORIZAR)
                     {
                         boolLanzarEventoPermisoMemorizar = false;
                     }

@@ -549,9 +549,9 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     parar = EnviarComandoBalanzaPorTipo((byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 0);
 
                     break;
-                case 64:
-                case 97:
-                case 105:
+                case ScaleConst.MEN_PESAJE_PESO_GROSS_NET_TARET:
+                case ScaleConst.MEN_PESAJE_RD_PARAMETROS_PESAJE:
+                case ScaleConst.MEN_PESAJE_PETICION_DIV_ESCALONES:
 
                     parar = EnviarComandoBalanzaPorTipo(clave);
 

@@ -48,7 +48,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
                 // The base zero runs before the board command, so it takes effect even if the
                 // board gives no reply.
                 base.ZeroScale();
-                int result = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_AUTOTARAR, 2500);
+                int result = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_AUTOTARAR, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
                 if (result != 0)
                 {
                     Utilidades.PitidoError();
@@ -706,7 +706,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
             long taraAnterior = this.tara;
             this.tara = tara;
             int result = 0;
-            result = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_TARAR, 2500);
+            result = EnviarComandoPesajeEsperandoRespuestaEspera(ScaleConst.MEN_PESAJE_TARAR, ScaleConst.TIEMPO_TOTAL_ENVIO_MENSAJES);
             if (result != 0)
             {
                 this.tara = taraAnterior;
