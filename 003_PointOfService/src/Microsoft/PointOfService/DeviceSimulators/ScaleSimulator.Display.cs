@@ -500,70 +500,70 @@ namespace Microsoft.PointOfService.DeviceSimulators
 
         /// <summary>
         /// Returns true only if a command was sent and accepted; an unknown key sends nothing and
-        /// returns true, the value parar starts with.
+        /// returns true, the value enviado starts with.
         /// </summary>
         private bool EnviarComandoBalanza(byte clave)
         {
-            bool parar = true;
+            bool enviado = true;
 
             switch (clave)
             {
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.PesajeZeroBRT:
 
-                    parar = EnviarComandoBalanzaPorTipo(clave);
+                    enviado = EnviarComandoBalanzaPorTipo(clave);
 
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.PesajeZeroNULL:
 
-                    parar = EnviarComandoBalanzaPorTipo(clave);
+                    enviado = EnviarComandoBalanzaPorTipo(clave);
 
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.Tara:
 
                     // Sends the tara field as the tare value, followed by the fixed trailer bytes
                     // 0xFF and 0x00.
-                    parar = EnviarComandoBalanzaPorTipo(clave, tara, 0xFF, 0x00);
+                    enviado = EnviarComandoBalanzaPorTipo(clave, tara, 0xFF, 0x00);
 
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.CapturaTara:
 
-                    parar = EnviarComandoBalanzaPorTipo(clave);
+                    enviado = EnviarComandoBalanzaPorTipo(clave);
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.CapturaTaraMostrar:
 
-                    parar = EnviarComandoBalanzaPorTipo(clave);
+                    enviado = EnviarComandoBalanzaPorTipo(clave);
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.CapturaTaraMostrarObtenerPT:
 
-                    parar = EnviarComandoBalanzaPorTipo(clave);
+                    enviado = EnviarComandoBalanzaPorTipo(clave);
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ConsultarPA:
 
                     // Querying and removing PA both send the ITPrecioVenta command, with argument
                     // 1 and 0 respectively.
-                    parar = EnviarComandoBalanzaPorTipo((byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 1);
+                    enviado = EnviarComandoBalanzaPorTipo((byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 1);
 
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.QuitarPA:
 
-                    parar = EnviarComandoBalanzaPorTipo((byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 0);
+                    enviado = EnviarComandoBalanzaPorTipo((byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ITPrecioVenta, 0);
 
                     break;
                 case ScaleConst.MEN_PESAJE_PESO_GROSS_NET_TARET:
                 case ScaleConst.MEN_PESAJE_RD_PARAMETROS_PESAJE:
                 case ScaleConst.MEN_PESAJE_PETICION_DIV_ESCALONES:
 
-                    parar = EnviarComandoBalanzaPorTipo(clave);
+                    enviado = EnviarComandoBalanzaPorTipo(clave);
 
                     break;
                 case (byte)DeviceSimulators.DirectIO.ComandoBalanzaTipo.ComandoDirecto:
 
-                    parar = EnviarComandoBalanzaPorTipo(clave);
+                    enviado = EnviarComandoBalanzaPorTipo(clave);
 
                     break;
             }
 
-            return parar;
+            return enviado;
         }
 
         /// <summary>
