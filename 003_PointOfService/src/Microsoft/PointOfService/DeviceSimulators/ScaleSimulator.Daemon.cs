@@ -608,7 +608,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
 			{
 				parametrosCompradorVendedor[0] = tipoDisplay;
 
-				MandarComandoDisplay(Convert.ToByte(71), parametrosCompradorVendedor, Convert.ToByte(91));
+				MandarComandoDisplay(71, parametrosCompradorVendedor, 91);
 				BoolApagada = true;
 				OnErrorEvent(ErrorCode.Offline, 2008, ErrorLocus.Output, ErrorResponse.Clear);
 			}

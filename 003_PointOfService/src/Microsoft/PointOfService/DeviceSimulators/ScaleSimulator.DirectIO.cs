@@ -856,7 +856,6 @@ namespace Microsoft.PointOfService.DeviceSimulators
                     break;
                 case (int)ScaleDirectIO.GetWeightUnitText:
                     // The weight unit text is returned through the obj slot of DirectIOData.
-                    obj = new object();
                     obj = UnidadPeso;
                     break;
             }
