@@ -33,7 +33,7 @@ namespace Solrimex.Communications
                 char flag = WaitForStart();
                 if( flag == NUL )
                     return mTransferState;
-                mScc16 = (flag == 'C') ? new Crc16() : null;
+                mCrc16 = (flag == 'C') ? new Crc16() : null;
                 mTransferState = TransferState.TransferOK;
 
                 int overhead = (flag == 'C') ? 2 : 1;
@@ -111,7 +111,7 @@ namespace Solrimex.Communications
             mTransferState = TransferState.TransferOK;
             mTotalFileSize = 0;
             char flag = 'C';
-            mScc16 = new Crc16();
+            mCrc16 = new Crc16();
             _LockObject = new ConnectionKey();
             BeginLock(_LockObject);
             try

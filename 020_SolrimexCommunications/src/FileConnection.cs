@@ -73,7 +73,7 @@ namespace Solrimex.Communications
         DateTime mTransferTimeTotal;
         
         TransferProtocol mTransferProtocol;
-        Crc16 mScc16;
+        Crc16 mCrc16;
         ConnectionKey _LockObject;
 
         BeginFileTransferEventHandler BeginFileTransferEvent;
@@ -109,7 +109,7 @@ namespace Solrimex.Communications
             mLocalFilename = null;
             mRemoteFilename = null;
 
-            mScc16 = null;
+            mCrc16 = null;
         
             InitializeInternal();
         }
@@ -226,7 +226,7 @@ namespace Solrimex.Communications
             
             if( flag == 'C' )
             {
-                short checksum = mScc16.Calculate(bin,3,packetSize);
+                short checksum = mCrc16.Calculate(bin,3,packetSize);
                 bin[3+packetSize]   = (byte)((checksum>>8) & 0xFF);
                 bin[3+packetSize+1] = (byte)((checksum   ) & 0xFF);
             }
@@ -414,7 +414,7 @@ namespace Solrimex.Communications
                 try
                 {
                     short receivedCRC = ReadShortValue(_LockObject);
-                    short calculatedCRC = mScc16.Calculate(bin, 0, dataSize);
+                    short calculatedCRC = mCrc16.Calculate(bin, 0, dataSize);
 
                     if (receivedCRC != calculatedCRC)
                     {
