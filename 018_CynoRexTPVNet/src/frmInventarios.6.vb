@@ -140,7 +140,7 @@ Partial Public Class frmInventarios
                     dicPrimera.Add(strCodigo, drw)
                 Else
                     Dim drwPrimera As DataRow = dicPrimera(strCodigo)
-                    drwPrimera("Cantidad") = CDbl(Val("" & drwPrimera("Cantidad"))) + CDbl(Val("" & drw("Cantidad")))
+                    drwPrimera("Cantidad") = Val("" & drwPrimera("Cantidad")) + Val("" & drw("Cantidad"))
                     ActualizaLinea(drwPrimera("Posicion"), drwPrimera("Cantidad"))
                     EjecutarInventario("DELETE FROM InventarioFisico WHERE Posicion=@p0 AND IdInventario=@p1", CLng(drw("Posicion")), cbInventarios.Text)
                 End If

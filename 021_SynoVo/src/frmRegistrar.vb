@@ -18,12 +18,12 @@ Public Class frmRegistrar
 
     ''' <summary>The till's own id at the service, "T&lt;tienda&gt;C&lt;caja&gt;" as the till prefixes its references.</summary>
     Private Function ReferenciaTerminal() As String
-        Return "T" & CStr(Aplicacion.intNumeroDeTienda) & "C" & CStr(Aplicacion.intNumeroDeCaja)
+        Return "T" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja
     End Function
 
     ''' <summary>The terminal password the till sends in its payment context.</summary>
     Private Function PasswordTerminal() As String
-        Return "<PASSWORD_PREFIX>" & CStr(Aplicacion.intNumeroDeTienda) & "C" & CStr(Aplicacion.intNumeroDeCaja)
+        Return "<PASSWORD_PREFIX>" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja
     End Function
 
     Private Function Contexto(ByVal sTipo As String, ByVal sId As String, ByVal sPassword As String) As FENVOBEX.clientContext

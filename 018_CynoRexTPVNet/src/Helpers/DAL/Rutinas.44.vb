@@ -10,7 +10,7 @@ Namespace Helpers.DAL
             Dim dblPorcentaje As Double = 100 * FuenteBoton.Size / iAltoBotonEnBase
             Dim intAltoFuente As Integer = Fix(Math.Round(iAltoBoton * dblPorcentaje / 100, 2))
             If intAltoFuente <= 0 Then Return FuenteBoton
-            Return Parametros.[Shared].StrFont2Font(FuenteBoton.Name & ";" & CStr(intAltoFuente) & ";" & IIf(FuenteBoton.Bold, "Bold", "Regular"))
+            Return Parametros.[Shared].StrFont2Font(FuenteBoton.Name & ";" & intAltoFuente & ";" & IIf(FuenteBoton.Bold, "Bold", "Regular"))
         End Function
 
 
