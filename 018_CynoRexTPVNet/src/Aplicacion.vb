@@ -738,20 +738,20 @@ Public Class Aplicacion
         Try
             Dim intTienda, intCaja As Integer
             OrigenTiendaCaja(intTienda, intCaja)
-            Dim strValor As Object = If(oValor Is Nothing OrElse IsDBNull(oValor), DBNull.Value, If(TypeOf oValor Is Boolean, If(CBool(oValor), "1", "0"), CStr(oValor)))
+            Dim oDato As Object = If(oValor Is Nothing OrElse IsDBNull(oValor), DBNull.Value, If(TypeOf oValor Is Boolean, If(CBool(oValor), "1", "0"), CStr(oValor)))
             If intTienda = 0 Then
-                If Not ComandoParametros("UPDATE TpvParametros SET Valor=@p0 WHERE Ambito=@p1 AND Seccion=@p2 AND Clave=@p3", strValor, strAmbito, strSeccion, strClave) Then
-                    ComandoParametros("INSERT INTO TpvParametros (Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3)", strAmbito, strSeccion, strClave, strValor)
+                If Not ComandoParametros("UPDATE TpvParametros SET Valor=@p0 WHERE Ambito=@p1 AND Seccion=@p2 AND Clave=@p3", oDato, strAmbito, strSeccion, strClave) Then
+                    ComandoParametros("INSERT INTO TpvParametros (Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3)", strAmbito, strSeccion, strClave, oDato)
                 End If
             Else
                 Dim strActualiza As String = "UPDATE TpvParametrosAlternativos SET Valor=@p0 WHERE NumeroDeTienda=@p1 AND NumeroDeCaja=@p2 AND Ambito=@p3 AND Seccion=@p4 AND Clave=@p5"
-                If Not ComandoParametros(strActualiza, strValor, intTienda, intCaja, strAmbito, strSeccion, strClave) Then
+                If Not ComandoParametros(strActualiza, oDato, intTienda, intCaja, strAmbito, strSeccion, strClave) Then
                     ' The shop's or till's first value: its readers (024, 012, the central) take its rows as
                     ' the whole set, so the general rows are copied first.
                     ComandoParametros("INSERT INTO TpvParametrosAlternativos (NumeroDeTienda,NumeroDeCaja,Ambito,Seccion,Clave,Valor,Notas,Tipo,Prioridad,Posicion,Sistema) " &
                                       "SELECT @p0,@p1,Ambito,Seccion,Clave,Valor,Notas,Tipo,Prioridad,Posicion,Sistema FROM TpvParametros WHERE NOT EXISTS (SELECT * FROM TpvParametrosAlternativos WHERE NumeroDeTienda=@p0 AND NumeroDeCaja=@p1)", intTienda, intCaja)
-                    If Not ComandoParametros(strActualiza, strValor, intTienda, intCaja, strAmbito, strSeccion, strClave) Then
-                        ComandoParametros("INSERT INTO TpvParametrosAlternativos (NumeroDeTienda,NumeroDeCaja,Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3,@p4,@p5)", intTienda, intCaja, strAmbito, strSeccion, strClave, strValor)
+                    If Not ComandoParametros(strActualiza, oDato, intTienda, intCaja, strAmbito, strSeccion, strClave) Then
+                        ComandoParametros("INSERT INTO TpvParametrosAlternativos (NumeroDeTienda,NumeroDeCaja,Ambito,Seccion,Clave,Valor) VALUES (@p0,@p1,@p2,@p3,@p4,@p5)", intTienda, intCaja, strAmbito, strSeccion, strClave, oDato)
                     End If
                 End If
             End If

@@ -241,11 +241,11 @@ Partial Public Class frmVentas
                 Case "UtilidadesControlHorario"
                     ' The clocking screen: a seller's code, then Entrada/Salida (frmSeleccionVendedor
                     ' asks frmPedirHoraControlHorario for a missing mark itself).
-                    Dim oControl As New frmSeleccionVendedor
-                    oControl.EsControlHorario = True
-                    oControl.RedimensionarControles()
-                    oControl.ShowDialog()
-                    oControl.Dispose()
+                    Dim oControlHorario As New frmSeleccionVendedor
+                    oControlHorario.EsControlHorario = True
+                    oControlHorario.RedimensionarControles()
+                    oControlHorario.ShowDialog()
+                    oControlHorario.Dispose()
 
                 Case "UtilidadesGestionEtiquetas"
                     Dim oEtiquetas As New frmEtiquetasImprimir
@@ -423,8 +423,8 @@ Partial Public Class frmVentas
         With ofrmSeleccionMesa
             .Buffer = iMesaActual
             .RedimensionarControles()
-            Dim r As DialogResult = .ShowDialog()
-            If (r = DialogResult.OK OrElse r = DialogResult.Yes) AndAlso .Buffer <> "" Then
+            Dim resp As DialogResult = .ShowDialog()
+            If (resp = DialogResult.OK OrElse resp = DialogResult.Yes) AndAlso .Buffer <> "" Then
                 CargaMesa(CInt(.Buffer))
             Else
                 CargaMesa(iMesaActual)
