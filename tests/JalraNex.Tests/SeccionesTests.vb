@@ -135,9 +135,9 @@ Public Class SeccionesTests
         Try
             ' It holds the till's database open (its connection, Aplicacion.oConexion).
             Dim bAbierta As Boolean = False
-            Dim t As Integer = 0
-            While Not bAbierta AndAlso t < 60 AndAlso Not oProceso.HasExited
-                Threading.Thread.Sleep(500) : t += 1
+            Dim iIntentos As Integer = 0
+            While Not bAbierta AndAlso iIntentos < 60 AndAlso Not oProceso.HasExited
+                Threading.Thread.Sleep(500) : iIntentos += 1
                 Dim oBusca As Process = Process.Start(New ProcessStartInfo("find", "/proc/" & oProceso.Id & "/fd -lname " & sBase) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
                 bAbierta = oBusca.StandardOutput.ReadToEnd().Trim() <> ""
                 oBusca.WaitForExit()

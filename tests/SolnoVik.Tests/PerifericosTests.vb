@@ -90,9 +90,9 @@ Public Class PerifericosTests
     ''' <summary>What sLeer gives once it holds the whole ticket (its CAMBIO line), or after 30 s.</summary>
     Private Shared Function Esperar(ByVal sLeer As Func(Of String)) As String
         Dim sTexto As String = sLeer()
-        Dim t As Integer = 0
-        While Not sTexto.Contains("CAMBIO") AndAlso t < 300
-            Threading.Thread.Sleep(100) : t += 1
+        Dim iIntentos As Integer = 0
+        While Not sTexto.Contains("CAMBIO") AndAlso iIntentos < 300
+            Threading.Thread.Sleep(100) : iIntentos += 1
             sTexto = sLeer()
         End While
         Return sTexto
@@ -180,9 +180,9 @@ Public Class PerifericosTests
         Dim sSalida As String = Path.Combine(sCarpeta, "salida.bin")
         Dim socat As Process = Process.Start(New ProcessStartInfo("socat", "-u PTY,link=" & Path.Combine(sCarpeta, "COM7") & ",raw,echo=0 CREATE:" & sSalida) With {.UseShellExecute = False})
         Try
-            Dim t As Integer = 0
-            While Not File.Exists(Path.Combine(sCarpeta, "COM7")) AndAlso t < 50
-                Threading.Thread.Sleep(100) : t += 1
+            Dim iIntentos As Integer = 0
+            While Not File.Exists(Path.Combine(sCarpeta, "COM7")) AndAlso iIntentos < 50
+                Threading.Thread.Sleep(100) : iIntentos += 1
             End While
             Dim oPrograma As Process = Programa(sCarpeta)
             Try
