@@ -5,7 +5,7 @@ Imports CynoRex.TPV.Net
 Imports Xunit
 
 ''' <summary>
-''' frmVentas.ProcesaAccion: an action of each menu group opens the window of the first commit
+''' frmVentas.ProcesaAccion: an action of each menu group opens the program's own window
 ''' that does the work, and an action the seller may not use opens nothing but the refusal.
 ''' </summary>
 Public Class ProcesaAccionTests
