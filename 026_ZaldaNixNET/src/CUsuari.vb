@@ -589,8 +589,8 @@ error_handler:
         Dim substr As Integer
         Dim FilaIteracio As Integer
         Dim FilaCodiTasca As Integer
-        Dim FzQ1 As Integer
-        Dim Cq2 As Integer
+        Dim IndexPermis As Integer
+        Dim LongitudAvantpassat As Integer
         Dim ActivitatFilaFillActual As Boolean
         Dim LongitudBasicCodiTasca As Integer
         ActivitatFilaFillActual = Permis.TascaPermesa
@@ -599,9 +599,9 @@ error_handler:
         Permisos(Permis.CodiTasca).TascaPermesaSoloLectura = Permis.TascaPermesaSoloLectura
         FilaIteracio = 0
         'Calculem la Fila de recorregut del Decrement
-        For FzQ1 = 1 To Permisos.Count
+        For IndexPermis = 1 To Permisos.Count
             FilaCodiTasca = FilaCodiTasca + 1
-            If Permisos(FzQ1).CodiTasca = Permis.CodiTasca Then
+            If Permisos(IndexPermis).CodiTasca = Permis.CodiTasca Then
                 Exit For
             End If
         Next
@@ -633,22 +633,22 @@ error_handler:
         End If
 
         ' Upward pass: walking backwards, each row whose code is shorter than the last ancestor
-        ' found is the next ancestor. Cq2 tracks that length and the walk ends once it reaches 1.
+        ' found is the next ancestor. LongitudAvantpassat tracks that length and the walk ends once it reaches 1.
         ' Example with the order 1, 11, 111, 12 and 111 switched off: 11 is switched off because
         ' 111 was its only child. 1 stays on if 12 is still on.
-        Cq2 = LongitudBasicCodiTasca
+        LongitudAvantpassat = LongitudBasicCodiTasca
         substr = Len(Permisos(FilaIteracio).CodiTasca)
         ' Switching on always switches every ancestor on. Switching off clears an ancestor only
         ' when TotsFillsDesactivats finds none of its children still allowed.
         If ActivitatFilaFillActual = True Then
             GoTo BuscarSenseEstatActiu
         End If
-        While Cq2 > 1
-            If substr < Cq2 Then
+        While LongitudAvantpassat > 1
+            If substr < LongitudAvantpassat Then
                 If TotsFillsDesactivats(Permisos, FilaIteracio) Then
                     Permisos(FilaIteracio).TascaPermesa = ActivitatFilaFillActual
                 End If
-                Cq2 = substr
+                LongitudAvantpassat = substr
             End If
             FilaIteracio = FilaIteracio - 1
             If FilaIteracio < 1 Then GoTo Sortir
@@ -657,10 +657,10 @@ error_handler:
 
         GoTo Sortir
 BuscarSenseEstatActiu:
-        While Cq2 > 1
-            If substr < Cq2 Then
+        While LongitudAvantpassat > 1
+            If substr < LongitudAvantpassat Then
                 Permisos(FilaIteracio).TascaPermesa = ActivitatFilaFillActual
-                Cq2 = substr
+                LongitudAvantpassat = substr
             End If
             FilaIteracio = FilaIteracio - 1
             If FilaIteracio < 1 Then GoTo Sortir
