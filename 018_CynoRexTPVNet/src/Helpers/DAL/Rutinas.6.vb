@@ -381,8 +381,8 @@ Partial Public Class Rutinas
                     If Not Impresion.ControlHorario.blnVistaPreliminar Then
                         tdtoDocumento.Imprimir(Impresion.ControlHorario.intNumeroDeCopias, Impresion.ControlHorario.dttTPVPeriferico)
                     Else
-                        Dim tfrmv2t As New VisorTicket
-                        With tfrmv2t
+                        Dim tfrmVisorTicket As New VisorTicket
+                        With tfrmVisorTicket
                             .EsTicket = False
                             .EsPresentacionPreliminar = True
                             .NumeroDeCopias = Impresion.ControlHorario.intNumeroDeCopias
@@ -403,14 +403,14 @@ Partial Public Class Rutinas
                     If Not Impresion.ControlHorario.blnVistaPreliminar Then
                         tdtoDocumento.Imprimir(Impresion.ControlHorario.intNumeroDeCopias)
                     Else
-                        Dim tfrmv2e As New VisorInforme
-                        With tfrmv2e
+                        Dim tfrmVisorInforme As New VisorInforme
+                        With tfrmVisorInforme
                             .Documento = tdtoDocumento
                             If Impresion.ControlHorario.blnVistaPreliminar Then
                                 .ShowDialog()
                             End If
                         End With
-                        tfrmv2e.Dispose()
+                        tfrmVisorInforme.Dispose()
                     End If
                 End If
             End If
