@@ -151,8 +151,8 @@ Partial Public Class VgeServicios
                     Aplicacion.ExecuteSQL(cn, sSql, Nothing)
                 Catch ex As Exception
                     '' Control de error ejecución del backup si no lanzo el script de restauración.
-                    Dim luz As String = "C:\Inetpub\www.tpvweb.example\VgeTpvNetServices_SYDEREL\VGECC.log"
-                    Dim flujo As New IO.StreamWriter(luz, True)
+                    Dim sRutaLog As String = "C:\Inetpub\www.tpvweb.example\VgeTpvNetServices_SYDEREL\VGECC.log"
+                    Dim flujo As New IO.StreamWriter(sRutaLog, True)
                     flujo.WriteLine("IdClienteSydeRel: " & CType(IdClienteSydeRel, String) & " ERROR: " & Now & "  CrearBaseDeDatos Error" & ex.Message & " ex.GetHashCode:" & ex.GetHashCode)
                     flujo.Flush()
                     flujo.Close()
