@@ -334,7 +334,7 @@ Partial Public Class frmCobrar
     ''' </summary>
     ''' <remarks>
     ''' Existencia de errores provocados si se cobra y factura un ticket a la vez (sin más pagos posteriores)
-    ''' y se imprime modificando el pago a cuenta en el ticket (IODIGGGPA-63)
+    ''' y se imprime modificando el pago a cuenta en el ticket
     ''' </remarks>
     Private Function ComprobarFacturacionTicketCorrecto() As Boolean
         ' Only sales that come from a ticket are checked; every other origin returns True.
