@@ -253,8 +253,7 @@ namespace Microsoft.PointOfService.DeviceSimulators
             }
             catch (System.IO.FileNotFoundException)
             {
-                byte[] resuul = new byte[4] { 0x00, 0x00, 0x00, 0x00 };
-                result = resuul;
+                result = new byte[4] { 0x00, 0x00, 0x00, 0x00 };
             }
 
             return result;
