@@ -149,10 +149,13 @@ Public Class Aplicacion
         oCommand.CommandTimeout = 300
         oCommand.CommandText = sSQL
         Dim oAdaptador As New SqlDataAdapter(oCommand)
-        oAdaptador.Fill(oTable)
-        oAdaptador.Dispose()
-        oConexion.Close()
-        SqlConnection.ClearPool(oConexion)
+        Try
+            oAdaptador.Fill(oTable)
+            oAdaptador.Dispose()
+        Finally
+            oConexion.Close()
+            SqlConnection.ClearPool(oConexion)
+        End Try
         Return oTable
     End Function
     Public Shared Function ExecuteSQL2DS(ByVal strConnectionString As String, ByVal sSQL As String) As DataSet
@@ -172,10 +175,13 @@ Public Class Aplicacion
         oCommand.CommandText = sSQL
         oCommand.CommandTimeout = 300
         Dim oAdaptador As New SqlDataAdapter(oCommand)
-        oAdaptador.Fill(ods)
-        oAdaptador.Dispose()
-        oConexion.Close()
-        SqlConnection.ClearPool(oConexion)
+        Try
+            oAdaptador.Fill(ods)
+            oAdaptador.Dispose()
+        Finally
+            oConexion.Close()
+            SqlConnection.ClearPool(oConexion)
+        End Try
         Return ods
     End Function
     Public Shared Function ExecuteSQL2DS(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing) As DataSet
@@ -213,9 +219,12 @@ Public Class Aplicacion
         oCommand.Connection = oConexion
         oCommand.CommandText = sSQL
         oCommand.CommandTimeout = 300
-        ret = oCommand.ExecuteScalar
-        oConexion.Close()
-        SqlConnection.ClearPool(oConexion)
+        Try
+            ret = oCommand.ExecuteScalar
+        Finally
+            oConexion.Close()
+            SqlConnection.ClearPool(oConexion)
+        End Try
         Return ret
     End Function
     Public Shared Function ExecuteScalar(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing) As Object
@@ -252,9 +261,12 @@ Public Class Aplicacion
         If param1 IsNot Nothing Then
             oCommand.Parameters.Add(param1)
         End If
-        oCommand.ExecuteNonQuery()
-        oConexion.Close()
-        SqlConnection.ClearPool(oConexion)
+        Try
+            oCommand.ExecuteNonQuery()
+        Finally
+            oConexion.Close()
+            SqlConnection.ClearPool(oConexion)
+        End Try
         Return True
     End Function
     Public Shared Function ExecuteSQL(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing) As Boolean
@@ -289,9 +301,12 @@ Public Class Aplicacion
         oCommand.Connection = oConexion
         oCommand.CommandTimeout = 300
         oCommand.CommandText = sSQL
-        iFilas = oCommand.ExecuteNonQuery()
-        oConexion.Close()
-        SqlConnection.ClearPool(oConexion)
+        Try
+            iFilas = oCommand.ExecuteNonQuery()
+        Finally
+            oConexion.Close()
+            SqlConnection.ClearPool(oConexion)
+        End Try
         Return iFilas
     End Function
 
