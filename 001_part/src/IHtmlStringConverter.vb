@@ -27,7 +27,7 @@ Public Class IHtmlStringConverter
 
         ' The already-encoded text is written as is, so entities such as &amp; stay in the JSON
         ' value.
-        writer.WriteValue(html.ToString())
+        writer.WriteValue(html.ToHtmlString())
     End Sub
 
     Public Overrides Function ReadJson(reader As JsonReader, objectType As Type, existingValue As Object, serializer As JsonSerializer) As Object
