@@ -42,10 +42,11 @@ Public Class MdfToSdf
             ' Released before the file swap so nothing holds the engine open while the files
             ' change.
             engine.Dispose()
-            ' File.Move cannot overwrite an existing file, so the old one is deleted first.
-            System.IO.File.Delete(sDbFullpath)
-            System.IO.File.Move(sDbFullpathTmp, sDbFullpath)
+            ' File.Replace swaps the files and leaves the original in place if the swap fails.
+            System.IO.File.Replace(sDbFullpathTmp, sDbFullpath, Nothing)
+            Return True
         Catch ex As Exception
+            Return False
         Finally
             engine.Dispose()
         End Try
@@ -431,10 +432,10 @@ Public Class MdfToSdf
         sSQLObtenerTablas &= "            END +"
         sSQLObtenerTablas &= "          CASE WHEN c.is_nullable = 1 THEN ' NULL' ELSE ' NOT NULL' END +"
         sSQLObtenerTablas &= "          CASE WHEN dc.[definition] IS NOT NULL THEN ' DEFAULT' + dc.[definition] ELSE '' END + "
-        ' Seed and increment are cast to CHAR(1), keeping only their first character (a seed of
-        ' 1000 becomes 1). TraspasarTodosLosDatos reseeds after copying rows.
-        sSQLObtenerTablas &= "          CASE WHEN ic.is_identity = 1 THEN ' IDENTITY(' + CAST(ISNULL(ic.seed_value, '0') AS CHAR(1)) + ',' "
-        sSQLObtenerTablas &= "             + CAST(ISNULL(ic.increment_value, '1') AS CHAR(1)) + ')' ELSE '' END "
+        ' Seed and increment are cast to VARCHAR(40), keeping their full value. TraspasarTodosLosDatos
+        ' reseeds after copying rows.
+        sSQLObtenerTablas &= "          CASE WHEN ic.is_identity = 1 THEN ' IDENTITY(' + CAST(ISNULL(ic.seed_value, '0') AS VARCHAR(40)) + ',' "
+        sSQLObtenerTablas &= "             + CAST(ISNULL(ic.increment_value, '1') AS VARCHAR(40)) + ')' ELSE '' END "
         sSQLObtenerTablas &= "          END + CHAR(13)"
         sSQLObtenerTablas &= "   FROM sys.columns c WITH (NOWAIT)"
         sSQLObtenerTablas &= "   JOIN sys.types tp WITH (NOWAIT) ON c.user_type_id = tp.user_type_id"
@@ -501,6 +502,8 @@ Public Class MdfToSdf
             Return ""
         Catch ex As Exception
             Return ex.Message
+        Finally
+            engine.Dispose()
         End Try
     End Function
 End Class
