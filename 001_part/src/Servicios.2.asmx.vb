@@ -27,60 +27,60 @@ Partial Public Class VgeServicios
                     Dim Sql As String
 
                     Sql = "UPDATE Clientes SET "
-                    If Nombre Is DBNull.Value Then
+                    If Nombre Is Nothing Then
                         Sql = Sql & "Nombre=null,"
                     Else
                         Sql = Sql & "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                     End If
-                    If RazonSocial Is DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         Sql = Sql & "RazonSocial=null,"
                     Else
                         Sql = Sql & "RazonSocial=N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
-                    If Domicilio Is DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         Sql = Sql & "Domicilio=null,"
                     Else
                         Sql = Sql & "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
-                    If CP Is DBNull.Value Then
+                    If CP Is Nothing Then
                         Sql = Sql & "CodigoPostal=null,"
                     Else
                         Sql = Sql & "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                     End If
-                    If Poblacion Is DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         Sql = Sql & "Poblacion=null,"
                     Else
                         Sql = Sql & "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
-                    If CIF Is DBNull.Value Then
+                    If CIF Is Nothing Then
                         Sql = Sql & "CIF=null,"
                     Else
                         Sql = Sql & "CIF=N'" & Replace(CIF, "'", "''") & "',"
                     End If
                     Sql = Sql & "Exportacion=" & IIf(Exportacion <> 0, 1, 0) & ","
-                    If Telf1 Is DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         Sql = Sql & "Telefono1=null,"
                     Else
                         Sql = Sql & "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                     End If
-                    If Telf2 Is DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         Sql = Sql & "Telefono2=null,"
                     Else
                         Sql = Sql & "Telefono2=N'" & Replace(Telf2, "'", "''") & "',"
                     End If
-                    If Fax Is DBNull.Value Then
+                    If Fax Is Nothing Then
                         Sql = Sql & "Fax=null,"
                     Else
                         Sql = Sql & "Fax=N'" & Replace(Fax, "'", "''") & "',"
                     End If
-                    If Tarifa Is DBNull.Value Then
+                    If Tarifa Is Nothing Then
                         Sql = Sql & "Tarifa=null,"
                     Else
                         Sql = Sql & "Tarifa=N'" & Replace(Tarifa, "'", "''") & "',"
                     End If
                     Sql = Sql & "RecargoEnElIva=" & IIf(RecargoEnIva <> 0, 1, 0) & ",ExentoDeIva=" & IIf(ExentoDeIva <> 0, 1, 0) & ",VentasConIvaIncluido=" & IIf(VentasConIva <> 0, 1, 0) & ","
                     Sql = Sql & "Descuento1=" & Replace(Descuento1, ",", ".") & ","
-                    If Pais Is DBNull.Value Then
+                    If Pais Is Nothing Then
                         Sql = Sql & "Pais=null,"
                     Else
                         Sql = Sql & "Pais=N'" & Replace(Pais, "'", "''") & "',"
@@ -89,32 +89,32 @@ Partial Public Class VgeServicios
                     Sql = Sql & "FacturacionPorCentros=" & Replace(FacturacionPorCentros, ",", ".") & ", SuministroTotal=" & IIf(SuministroTotal <> 0, 1, 0) & ","
                     Sql = Sql & "CodigoArticuloSegunCliente=N'" & Replace(CodArtSegunCli, "'", "''") & "',"
                     Sql = Sql & "Intracomunitario=" & IIf(Intracomunitario <> 0, 1, 0) & ",Nacional=" & IIf(Nacional <> 0, 1, 0) & ",EsGrupo=" & IIf(EsGrupo <> 0, 1, 0) & ","
-                    If FormaDePago Is DBNull.Value Then
+                    If FormaDePago Is Nothing Then
                         Sql = Sql & "FormaDePago=null,"
                     Else
                         Sql = Sql & "FormaDePago=N'" & Replace(FormaDePago, "'", "''") & "',"
                     End If
-                    If Serie Is DBNull.Value Then
+                    If Serie Is Nothing Then
                         Sql = Sql & "Serie=null,"
                     Else
                         Sql = Sql & "Serie=N'" & Replace(Serie, "'", "''") & "',"
                     End If
-                    If Email1 Is DBNull.Value Then
+                    If Email1 Is Nothing Then
                         Sql = Sql & "Email1=null,"
                     Else
                         Sql = Sql & "Email1=N'" & Replace(Email1, "'", "''") & "',"
                     End If
-                    If Email2 Is DBNull.Value Then
+                    If Email2 Is Nothing Then
                         Sql = Sql & "Email2=null,"
                     Else
                         Sql = Sql & "Email2=N'" & Replace(Email2, "'", "''") & "',"
                     End If
-                    If Observaciones Is DBNull.Value Then
+                    If Observaciones Is Nothing Then
                         Sql = Sql & "Observaciones=null,"
                     Else
                         Sql = Sql & "Observaciones=N'" & Replace(Observaciones, "'", "''") & "',"
                     End If
-                    If TarjetaFidelizacion Is DBNull.Value Then
+                    If TarjetaFidelizacion Is Nothing Then
                         Sql = Sql & "TarjetaFidelizacion=null,"
                     Else
                         Sql = Sql & "TarjetaFidelizacion=N'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
@@ -199,52 +199,52 @@ Partial Public Class VgeServicios
                     Aplicacion.ExecuteSQL(CadenaConexion, Sql, Nothing)
 
                     Sql = "UPDATE DireccionesVarias SET "
-                    If Nombre Is DBNull.Value Then
+                    If Nombre Is Nothing Then
                         Sql = Sql & "Nombre=null,"
                     Else
                         Sql = Sql & "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                     End If
-                    If Domicilio Is DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         Sql = Sql & "Domicilio=null,"
                     Else
                         Sql = Sql & "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
-                    If CP Is DBNull.Value Then
+                    If CP Is Nothing Then
                         Sql = Sql & "CodigoPostal=null,"
                     Else
                         Sql = Sql & "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                     End If
-                    If Poblacion Is DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         Sql = Sql & "Poblacion=null,"
                     Else
                         Sql = Sql & "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
-                    If Telf1 Is DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         Sql = Sql & "Telefono1=null,"
                     Else
                         Sql = Sql & "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                     End If
-                    If Telf2 Is DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         Sql = Sql & "Movil=null,"
                     Else
                         Sql = Sql & "Movil=N'" & Replace(Telf2, "'", "''") & "',"
                     End If
-                    If Fax Is DBNull.Value Then
+                    If Fax Is Nothing Then
                         Sql = Sql & "Fax=null,"
                     Else
                         Sql = Sql & "Fax=N'" & Replace(Fax, "'", "''") & "',"
                     End If
-                    If RazonSocial Is DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         Sql = Sql & "Empresa=null,"
                     Else
                         Sql = Sql & "Empresa=N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
-                    If Email1 Is DBNull.Value Then
+                    If Email1 Is Nothing Then
                         Sql = Sql & "Email=null,"
                     Else
                         Sql = Sql & "Email=N'" & Replace(Email1, "'", "''") & "',"
                     End If
-                    If Pais Is DBNull.Value Then
+                    If Pais Is Nothing Then
                         Sql = Sql & "Pais=null"
                     Else
                         Sql = Sql & "Pais=N'" & Replace(Pais, "'", "''") & "'"
