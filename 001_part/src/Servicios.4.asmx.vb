@@ -43,16 +43,16 @@ Partial Public Class VgeServicios
                         sSQL = sSQL & " Cancelado, ImporteZ, CodigoZ,"
                         sSQL = sSQL & " PosicionCinta, FormatoDocumento, EnviadoACentral, lUnico,"
                         sSQL = sSQL & " IdMovimientoCliente, CobradoACredito)"
-                        sSQL = sSQL & " VALUES (" & .Rows(0).Item("Tienda") & "," & .Rows(0).Item("Caja") & ",'" & .Rows(0).Item("Fecha") & "'," & .Rows(0).Item("Ticket") & ","
+                        sSQL = sSQL & " VALUES (" & ValorNumericoSQL(.Rows(0).Item("Tienda")) & "," & ValorNumericoSQL(.Rows(0).Item("Caja")) & ",'" & FechaSQL(.Rows(0).Item("Fecha")) & "'," & ValorNumericoSQL(.Rows(0).Item("Ticket")) & ","
                         If .Rows(0).Item("Concepto") Is System.DBNull.Value Then
                             sSQL = sSQL & "null,"
                         Else
                             sSQL = sSQL & "N'" & Replace(.Rows(0).Item("Concepto"), "'", "''") & "',"
                         End If
                         sSQL = sSQL & "'" & .Rows(0).Item("FormaDePago").ToString.Replace("'", "''") & "','" & .Rows(0).Item("CobroOPago").ToString.Replace("'", "''") & "'," & Replace(.Rows(0).Item("Importe"), ",", ".") & ",'"
-                        sSQL = sSQL & .Rows(0).Item("Situacion").ToString.Replace("'", "''") & "'," & .Rows(0).Item("Vendedor") & ",N'" & .Rows(0).Item("ConceptoId").ToString.Replace("'", "''") & "',"
-                        sSQL = sSQL & IIf(.Rows(0).Item("Cliente") Is System.DBNull.Value, "null", .Rows(0).Item("Cliente")) & ",N'" & .Rows(0).Item("Divisa").ToString.Replace("'", "''") & "',"
-                        sSQL = sSQL & IIf(.Rows(0).Item("CodigoDeCliente") Is System.DBNull.Value, "null", .Rows(0).Item("CodigoDeCliente")) & ",'"
+                        sSQL = sSQL & .Rows(0).Item("Situacion").ToString.Replace("'", "''") & "'," & ValorNumericoSQL(.Rows(0).Item("Vendedor")) & ",N'" & .Rows(0).Item("ConceptoId").ToString.Replace("'", "''") & "',"
+                        sSQL = sSQL & If(.Rows(0).Item("Cliente") Is System.DBNull.Value, "null", ValorNumericoSQL(.Rows(0).Item("Cliente"))) & ",N'" & .Rows(0).Item("Divisa").ToString.Replace("'", "''") & "',"
+                        sSQL = sSQL & If(.Rows(0).Item("CodigoDeCliente") Is System.DBNull.Value, "null", ValorNumericoSQL(.Rows(0).Item("CodigoDeCliente"))) & ",'"
                         sSQL = sSQL & .Rows(0).Item("Serie").ToString.Replace("'", "''") & "'," & IIf(.Rows(0).Item("Impreso"), 1, 0) & ","
                         If .Rows(0).Item("Cancelado") Is System.DBNull.Value Then
                             sSQL = sSQL & "null,"
@@ -71,7 +71,7 @@ Partial Public Class VgeServicios
                             sSQL = sSQL & Replace(.Rows(0).Item("CodigoZ"), ",", ".") & ","
                         End If
 
-                        sSQL = sSQL & .Rows(0).Item("PosicionCinta") & ",'" & .Rows(0).Item("FormatoDocumento").ToString.Replace("'", "''") & "'," & IIf(.Rows(0).Item("EnviadoACentral"), 1, 0) & ",'" & .Rows(0).Item("lUnico").ToString.Replace("'", "''") & "',"
+                        sSQL = sSQL & If(.Rows(0).Item("PosicionCinta") Is System.DBNull.Value, "null", ValorNumericoSQL(.Rows(0).Item("PosicionCinta"))) & ",'" & .Rows(0).Item("FormatoDocumento").ToString.Replace("'", "''") & "'," & IIf(.Rows(0).Item("EnviadoACentral"), 1, 0) & ",'" & .Rows(0).Item("lUnico").ToString.Replace("'", "''") & "',"
                         sSQL = sSQL & IIf(.Rows(0).Item("IdMovimientoCliente") Is System.DBNull.Value, "null", "'" & .Rows(0).Item("IdMovimientoCliente").ToString.Replace("'", "''") & "'") & ","
                         sSQL = sSQL & IIf(.Rows(0).Item("CobradoACredito") Is System.DBNull.Value, "null", "'" & .Rows(0).Item("CobradoACredito").ToString.Replace("'", "''") & "'") & ")"
 
@@ -84,19 +84,19 @@ Partial Public Class VgeServicios
                         End If
 
                         If .Rows(0).Item("ConceptoId") = "TK" Then
-                            sSQL = "UPDATE Cajas SET NumeroDeTicketCliente=" & .Rows(0).Item("Ticket") & " WHERE NumeroDeTienda=" & .Rows(0).Item("Tienda") & " AND NumeroDeCaja=" & .Rows(0).Item("Caja")
+                            sSQL = "UPDATE Cajas SET NumeroDeTicketCliente=" & ValorNumericoSQL(.Rows(0).Item("Ticket")) & " WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0).Item("Tienda")) & " AND NumeroDeCaja=" & ValorNumericoSQL(.Rows(0).Item("Caja"))
                             Aplicacion.ExecuteSQL(oConn, sSQL, oTrans)
                         End If
 
                         If Not .Rows(0).Item("PosicionCinta") Is System.DBNull.Value AndAlso .Rows(0).Item("PosicionCinta") > 0 Then
                             Dim oDtContadores As DataTable
 
-                            oDtContadores = Aplicacion.ExecuteSQL2DT(oConn, "SELECT * FROM TPVContadores WHERE NumeroDeTienda=" & .Rows(0).Item("Tienda") & " AND NumeroDeCaja=" & .Rows(0).Item("Caja"), oTrans)
+                            oDtContadores = Aplicacion.ExecuteSQL2DT(oConn, "SELECT * FROM TPVContadores WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0).Item("Tienda")) & " AND NumeroDeCaja=" & ValorNumericoSQL(.Rows(0).Item("Caja")), oTrans)
 
                             If Not oDtContadores Is Nothing AndAlso oDtContadores.Rows.Count > 0 Then
-                                sSQL = "UPDATE TPVContadores SET UltimaPosicionCinta=" & .Rows(0).Item("PosicionCinta") & " WHERE NumeroDeTienda=" & .Rows(0).Item("Tienda") & " AND NumeroDeCaja=" & .Rows(0).Item("Caja")
+                                sSQL = "UPDATE TPVContadores SET UltimaPosicionCinta=" & ValorNumericoSQL(.Rows(0).Item("PosicionCinta")) & " WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0).Item("Tienda")) & " AND NumeroDeCaja=" & ValorNumericoSQL(.Rows(0).Item("Caja"))
                             Else
-                                sSQL = "INSERT INTO TPVContadores (NumeroDeTienda,NumeroDeCaja, UltimaPosicionCinta) VALUES (" & .Rows(0).Item("Tienda") & "," & .Rows(0).Item("Caja") & "," & .Rows(0).Item("PosicionCinta") & ")"
+                                sSQL = "INSERT INTO TPVContadores (NumeroDeTienda,NumeroDeCaja, UltimaPosicionCinta) VALUES (" & ValorNumericoSQL(.Rows(0).Item("Tienda")) & "," & ValorNumericoSQL(.Rows(0).Item("Caja")) & "," & ValorNumericoSQL(.Rows(0).Item("PosicionCinta")) & ")"
                             End If
 
                             Aplicacion.ExecuteSQL(oConn, sSQL, oTrans)
@@ -116,6 +116,10 @@ Partial Public Class VgeServicios
             End If
         Catch ex As Exception
             sRes = "Error conectar base"
+        Finally
+            If oConn IsNot Nothing AndAlso oConn.State <> ConnectionState.Closed Then
+                CerrarConexion(oConn)
+            End If
         End Try
 
         Return sRes
