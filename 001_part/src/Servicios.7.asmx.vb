@@ -164,6 +164,8 @@ Partial Public Class VgeServicios
                     Consulta &= " GROUP BY Articulos.CodigoDeArticulo, Articulos.Descripcion,Precio,Articulos.Modelo,TpvArticulosConfiguracion.Color,Articulos.TipoIva"
                     Consulta &= " ORDER BY Articulos.Descripcion"
                     dtArticulos = Aplicacion.ExecuteSQL2DT(cn, Consulta)
+                Else
+                    dtArticulos = dtArticulosTotal.Clone
                 End If
             End If
 
@@ -202,7 +204,7 @@ Partial Public Class VgeServicios
                     valorIva = configuracioIva.Rows(0)("Valor")
 
                     If (configuracionEmpresa.Rows(0)("WTratarSegundoImpuesto") AndAlso configuracionEmpresa.Rows(0)("WIncluirVentaConImpuesto2") AndAlso InfoCliente.Rows(0)("RecargoEnElIva")) Then
-                        dtArticulos.Rows(i)("Precio") = ((100 * dtArticulos.Rows(i)("Precio")) / (100 + valorIva)) + valorIvaRecargoEquivalencia
+                        dtArticulos.Rows(i)("Precio") = ((100 * dtArticulos.Rows(i)("Precio")) / (100 + valorIva)) * (100 + valorIvaRecargoEquivalencia) / 100
                     Else
                         dtArticulos.Rows(i)("Precio") = (100 * dtArticulos.Rows(i)("Precio")) / (100 + valorIva)
                     End If
@@ -265,6 +267,8 @@ Partial Public Class VgeServicios
             Context.Response.Write(jsonReturn)
 
         Catch ex As Exception
+            Context.Response.Clear()
+            Context.Response.Write(ex.Message)
         End Try
     End Sub
 
