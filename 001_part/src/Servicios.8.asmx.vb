@@ -123,9 +123,9 @@ Partial Public Class VgeServicios
 
             '--Vamos a ver si aplicamos iva
             If Not dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value AndAlso dtCliente.Rows(0).Item("ExentoDeIva") Then
-                sSQL = "SELECT SUM(Importe) as ImporteBase,0 as PorImpuestos,0 as ImporteImpuestos "
+                sSQL = "SELECT SUM(Importe) as ImporteBase,0 as PorImpuestos,0 as ImporteImpuestos,0 as RecargoEquivalencia,0 as ImporteRecargoImpuestos "
             Else
-                sSQL = "SELECT SUM(ImporteBase) as ImporteBase,PorImpuestos,SUM(ImporteImpuestos) as ImporteImpuestos "
+                sSQL = "SELECT SUM(ImporteBase) as ImporteBase,PorImpuestos,SUM(ImporteImpuestos) as ImporteImpuestos,ISNULL(MAX(PorRecargoImpuestos),0) as RecargoEquivalencia,ISNULL(SUM(ImporteRecargoImpuestos),0) as ImporteRecargoImpuestos "
             End If
             sSQL = sSQL & " FROM TpvVentasEnReposoLin"
             sSQL = sSQL & " WHERE Mesa=" & nNumeroVenta & " AND NumeroDeTienda=" & dtVentasEnReposo.Rows(0).Item("NumeroDeTienda") & " AND SeccionId='" & dtVentasEnReposo.Rows(0).Item("SeccionId") & "'"
@@ -524,7 +524,7 @@ Partial Public Class VgeServicios
 
                 sTicketEpsonTMi = sTicketEpsonTMi & "<text>&#10;</text>"
 
-                dTotalNeto = dTotalNeto + dtVentasEnReposoLin.Rows(n).Item("ImporteVenta")
+                dTotalNeto = dTotalNeto + dtVentasEnReposoLin.Rows(n).Item("Importe")
                 dImporteImpuestos1 = dImporteImpuestos1 + dtVentasEnReposoLin.Rows(n).Item("ImporteImpuestos")
             Next
 
@@ -719,7 +719,7 @@ Partial Public Class VgeServicios
                 dImporteRecargoImpuestos1Linea = dtVentasEnReposoLin.Rows(n).Item("ImporteRecargoImpuestos")
 
                 'Si el cliente es exento de iva forzamos a que no se muestre el iva
-                If dtCliente.Rows(0).Item("ExentoDeIva") Then
+                If Not dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value AndAlso dtCliente.Rows(0).Item("ExentoDeIva") Then
                     dImporteImpuestos1Linea = 0
                 End If
 
@@ -816,7 +816,7 @@ Partial Public Class VgeServicios
                 Else
                     sSQL = sSQL & "'" & dtCliente.Rows(0).Item("Provincia") & "',"
                 End If
-                sSQL = sSQL & IIf(dtVentasEnReposo.Rows(0).Item("TarifaImpuestosIncluidos") AndAlso Not dtCliente.Rows(0).Item("ExentoDeIva"), 1, 0) & ",'" & dt.Rows(0).Item("TipoIva") & "',"
+                sSQL = sSQL & IIf(dtVentasEnReposo.Rows(0).Item("TarifaImpuestosIncluidos") AndAlso (dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value OrElse Not dtCliente.Rows(0).Item("ExentoDeIva")), 1, 0) & ",'" & dt.Rows(0).Item("TipoIva") & "',"
                 sSQL = sSQL & Replace(dtVentasEnReposoLin.Rows(n).Item("PorImpuestos"), sSeparadorDecimales, ".") & ","
                 If dtVentasEnReposoLin.Rows(n).Item("PorRecargoImpuestos") Is DBNull.Value Then
                     sSQL = sSQL & "0,"
@@ -922,14 +922,14 @@ Partial Public Class VgeServicios
                             dImporteDto1 = dImporteDto1 + dtVentasEnReposoLin.Rows(j).Item("PrecioVenta") * dtVentasEnReposoLin.Rows(j).Item("CantidadFacturada")
                         Next
                     Else
-                        dImporteDto1 = dTotalNeto / (100 - dPorDescuento1) - dTotalNeto
+                        dImporteDto1 = dTotalNeto * 100 / (100 - dPorDescuento1) - dTotalNeto
                     End If
                 End If
 
                 If dtImportesDePago.Rows.Count > 0 AndAlso dtImportesDePago.Rows(0).Item("ImporteBase") <> 0 Then
                     dBaseImponible1 = dtImportesDePago.Rows(0).Item("ImporteBase")
 
-                    If Not dtCliente.Rows(0).Item("ExentoDeIva") Then
+                    If dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value OrElse Not dtCliente.Rows(0).Item("ExentoDeIva") Then
                         dPorIva1 = dtImportesDePago.Rows(0).Item("PorImpuestos")
                         dCuotaIva1 = dtImportesDePago.Rows(0).Item("ImporteImpuestos")
                     End If
@@ -941,7 +941,7 @@ Partial Public Class VgeServicios
                 If dtImportesDePago.Rows.Count > 1 AndAlso dtImportesDePago.Rows(1).Item("ImporteBase") <> 0 Then
                     dBaseImponible2 = dtImportesDePago.Rows(1).Item("ImporteBase")
 
-                    If Not dtCliente.Rows(0).Item("ExentoDeIva") Then
+                    If dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value OrElse Not dtCliente.Rows(0).Item("ExentoDeIva") Then
                         dPorIva2 = dtImportesDePago.Rows(1).Item("PorImpuestos")
                         dCuotaIva2 = dtImportesDePago.Rows(1).Item("ImporteImpuestos")
                     End If
@@ -953,7 +953,7 @@ Partial Public Class VgeServicios
                 If dtImportesDePago.Rows.Count > 2 AndAlso dtImportesDePago.Rows(2).Item("ImporteBase") <> 0 Then
                     dBaseImponible3 = dtImportesDePago.Rows(2).Item("ImporteBase")
 
-                    If Not dtCliente.Rows(0).Item("ExentoDeIva") Then
+                    If dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value OrElse Not dtCliente.Rows(0).Item("ExentoDeIva") Then
                         dPorIva3 = dtImportesDePago.Rows(2).Item("PorImpuestos")
                         dCuotaIva3 = dtImportesDePago.Rows(2).Item("ImporteImpuestos")
                     End If
@@ -985,7 +985,7 @@ Partial Public Class VgeServicios
                 End If
                 sSQL = sSQL & "CONVERT(Datetime,'" & sFechaHora & "',103)," & dtVentasEnReposo.Rows(0).Item("CodigoDeVendedorUltimo") & ","
                 sSQL = sSQL & dtVentasEnReposo.Rows(0).Item("NumeroDeTienda") & ","
-                sSQL = sSQL & IIf(dtCliente.Rows(0).Item("ExentoDeIva"), 1, 0) & ","
+                sSQL = sSQL & IIf(Not dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value AndAlso dtCliente.Rows(0).Item("ExentoDeIva"), 1, 0) & ","
                 sSQL = sSQL & IIf(dtCliente.Rows(0).Item("VentasConIvaIncluido"), 1, 0) & "," & IIf(dtCliente.Rows(0).Item("RecargoEnElIva"), 1, 0) & ","
                 sSQL = sSQL & "'" & "P" & "',"
                 If dtCliente.Rows(0).Item("Domicilio") Is DBNull.Value Then
@@ -1096,7 +1096,7 @@ Partial Public Class VgeServicios
                     End If
 
                     'Si la tarifa incluye impuestos y el cliente no vende con iva incluido recalculamos el precio y su importe.
-                    If (dtCliente.Rows(0).Item("ExentoDeIva") OrElse Not dtCliente.Rows(0).Item("VentasConIvaIncluido")) AndAlso dtVentasEnReposo.Rows(0).Item("TarifaImpuestosIncluidos") Then
+                    If ((Not dtCliente.Rows(0).Item("ExentoDeIva") Is DBNull.Value AndAlso dtCliente.Rows(0).Item("ExentoDeIva")) OrElse Not dtCliente.Rows(0).Item("VentasConIvaIncluido")) AndAlso dtVentasEnReposo.Rows(0).Item("TarifaImpuestosIncluidos") Then
                         dPrecioVentaLinea = Math.Round((dPrecioVentaLinea * 100) / (100 + dtVentasEnReposoLin.Rows(n).Item("PorImpuestos")), dtEmpresa.Rows(0).Item("DecimalesPrecio"))
                         dImporteLineaDeFactura = Math.Round((dImporteLineaDeFactura * 100) / (100 + dtVentasEnReposoLin.Rows(n).Item("PorImpuestos")), dtEmpresa.Rows(0).Item("DecimalesImporte"))
                     End If
@@ -1214,27 +1214,29 @@ Partial Public Class VgeServicios
             If bEReceipt AndAlso sEmail <> "" Then
                 Try
                     Dim credenciales As New System.Net.NetworkCredential
-                    Dim emailMessage As New System.Net.Mail.MailMessage
-                    Dim emailClient As New System.Net.Mail.SmtpClient(dtEmpresa.Rows(0).Item("SMSRemite"))
-                    emailMessage.From = New System.Net.Mail.MailAddress(dtEmpresa.Rows(0).Item("SMSUsuario"), dtEmpresa.Rows(0).Item("Nombre"))
-                    emailMessage.To.Add(sEmail)
-                    If bFactura Then
-                        emailMessage.Subject = dtTienda.Rows(0).Item("Nombre") & " " & sLabelFactura & " "
-                    Else
-                        emailMessage.Subject = dtTienda.Rows(0).Item("Nombre") & " " & sLabelTicket & " "
-                    End If
-                    emailMessage.Subject = emailMessage.Subject & nNumeroTicket
-                    emailMessage.Body = sHtml
-                    emailMessage.IsBodyHtml = True
-                    emailMessage.Priority = System.Net.Mail.MailPriority.Normal
-                    credenciales.UserName = dtEmpresa.Rows(0).Item("SMSUsuario")
-                    credenciales.Password = dtEmpresa.Rows(0).Item("SMSContraseña")
-                    emailClient.Port = dtEmpresa.Rows(0).Item("SMSSufijo")
-                    emailClient.EnableSsl = True
-                    emailClient.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
-                    emailClient.UseDefaultCredentials = False
-                    emailClient.Credentials = credenciales
-                    emailClient.Send(emailMessage)
+                    Using emailMessage As New System.Net.Mail.MailMessage
+                        Using emailClient As New System.Net.Mail.SmtpClient(dtEmpresa.Rows(0).Item("SMSRemite"))
+                            emailMessage.From = New System.Net.Mail.MailAddress(dtEmpresa.Rows(0).Item("SMSUsuario"), dtEmpresa.Rows(0).Item("Nombre"))
+                            emailMessage.To.Add(sEmail)
+                            If bFactura Then
+                                emailMessage.Subject = dtTienda.Rows(0).Item("Nombre") & " " & sLabelFactura & " "
+                            Else
+                                emailMessage.Subject = dtTienda.Rows(0).Item("Nombre") & " " & sLabelTicket & " "
+                            End If
+                            emailMessage.Subject = emailMessage.Subject & nNumeroTicket
+                            emailMessage.Body = sHtml
+                            emailMessage.IsBodyHtml = True
+                            emailMessage.Priority = System.Net.Mail.MailPriority.Normal
+                            credenciales.UserName = dtEmpresa.Rows(0).Item("SMSUsuario")
+                            credenciales.Password = dtEmpresa.Rows(0).Item("SMSContraseña")
+                            emailClient.Port = dtEmpresa.Rows(0).Item("SMSSufijo")
+                            emailClient.EnableSsl = True
+                            emailClient.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
+                            emailClient.UseDefaultCredentials = False
+                            emailClient.Credentials = credenciales
+                            emailClient.Send(emailMessage)
+                        End Using
+                    End Using
                 Catch ex As Exception
 
                 End Try
