@@ -335,13 +335,14 @@ Partial Public Class VgeServicios
                                     sInstruccionSQL = "SELECT Posicion FROM DiarioCaja WHERE Tienda= {0} AND Ticket={1} AND FormaDePago='{2}' AND Situacion='C'"
                                     sInstruccionSQL = String.Format(sInstruccionSQL, dt.Rows(j)("Tienda"), s, Replace(CStr(dt.Rows(j)("FormaDePago").ToString()), "'", "''"))
                                     lPosicion = Aplicacion.ExecuteScalar(strConn, sInstruccionSQL)
-                                    ' The credit note amount is applied once for every listed
-                                    ' ticket that has a matching entry with Situacion 'C'. A note
-                                    ' naming two such tickets is therefore applied twice.
+                                    ' The credit note amount is applied once, for the first listed
+                                    ' ticket that has a matching entry with Situacion 'C'.
                                     If lPosicion > 0 Then
-                                        ' cobrosTot was added before this step, so this adjustment
-                                        ' reaches SaldoCaja and saldoCajaTot but not CobrosTot.
+                                        ' cobrosTot was added before this step, so it is adjusted
+                                        ' here as well, alongside SaldoCaja and saldoCajaTot.
                                         dtSitActualTiendas.Rows(i)("Cobros") -= dt.Rows(j)("Importe")
+                                        cobrosTot -= dt.Rows(j)("Importe")
+                                        Exit For
                                     End If
                                 Next
                             End If
@@ -349,6 +350,7 @@ Partial Public Class VgeServicios
 
                     End If
                 Catch ex As Exception
+                    Throw
                 End Try
 
                 dtSitActualTiendas.Rows(i)("SaldoCaja") = Math.Round(dtSitActualTiendas.Rows(i)("Cobros") - dtSitActualTiendas.Rows(i)("Pagos"), iDecimales)
