@@ -175,6 +175,7 @@ Partial Public Class VgeServicios
 
         Catch ex As Exception
             sMsg = ex.Message
+            CerrarConexion(cn)
             Return -1
         End Try
     End Function
@@ -271,6 +272,7 @@ Partial Public Class VgeServicios
         End If
 
         sMsg = ""
+        Dim Sqlcn As New SqlConnection
         Try
             If Not System.IO.Directory.Exists(PathAplicacion & "backup") Then
                 System.IO.Directory.CreateDirectory(PathAplicacion & "backup")
@@ -278,7 +280,6 @@ Partial Public Class VgeServicios
 
 
             Dim slqsbC As New SqlConnectionStringBuilder
-            Dim Sqlcn As New SqlConnection
             Dim SqlCmd As New SqlCommand
             Dim t As Integer
             Dim lTimeOut As Long
@@ -299,6 +300,7 @@ Partial Public Class VgeServicios
             Sqlcn.Open()
             SqlCmd = New SqlCommand(strSQL, Sqlcn)
             t = 600
+            lTimeOut = t
             SqlCmd.CommandTimeout = CInt(lTimeOut)
             SqlCmd.ExecuteNonQuery()
             If Not bCompleta Then
@@ -316,9 +318,9 @@ Partial Public Class VgeServicios
                     Try
                         iCt = SqlCmd.ExecuteNonQuery()
                     Catch ex As Exception
-                        Select Case ex.GetHashCode
-                            Case 59109011
-                                If iCtEsp >= 10 Then
+                        Select Case True
+                            Case TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 3101
+                                If iCtEsp >= 9 Then
                                     sMsg = "Error restaurando copia: " + ex.Message
                                     Return False
                                 Else
@@ -326,9 +328,10 @@ Partial Public Class VgeServicios
                                     lTimeOut = lTimeOut + 30
                                     SqlCmd.CommandTimeout = CInt(lTimeOut)
                                 End If
-                            Case 42659827
+                            Case Sqlcn.State <> ConnectionState.Open AndAlso iCtEsp < 9
+                                iCtEsp = iCtEsp + 1
                                 Sqlcn.Open()
-                            Case 40644060
+                            Case ex.GetHashCode = 40644060
                                 iCt = 1
                             Case Else
                                 sMsg = "Error restaurando copia: " + ex.Message
@@ -351,8 +354,10 @@ Partial Public Class VgeServicios
                     Dim iCtTabla As Integer
                     Dim i As Integer
                     Dim continuar As Boolean = False
+                    Dim iPasada As Integer = 0
                     aTablas = Split(sTablas, ";")
-                    Do Until continuar
+                    Do Until continuar OrElse iPasada > UBound(aTablas)
+                        iPasada = iPasada + 1
                         continuar = True
                         For iCtTabla = 0 To UBound(aTablas)
                             Try
@@ -369,12 +374,16 @@ Partial Public Class VgeServicios
                                         i = SqlCmd.ExecuteNonQuery()
                                     Catch ex2 As Exception
                                         i = 0
-                                        continuar = False
+                                        If Not (TypeOf ex2 Is SqlException AndAlso CType(ex2, SqlException).Number = 208) Then continuar = False
                                     End Try
                                 Loop
                             End Try
                         Next
                     Loop
+                    If Not continuar Then
+                        sMsg = "Error vaciando tablas en la copia de seguridad"
+                        Return False
+                    End If
                 End If
 
                 Sqlcn.Close()
@@ -419,6 +428,8 @@ Partial Public Class VgeServicios
             sMsg = "Error realizando copia de seguridad: " & ex.Message
             Return False
 
+        Finally
+            Sqlcn.Close()
         End Try
 
     End Function
@@ -496,6 +507,9 @@ Partial Public Class VgeServicios
             sMsg = "CrearBaseDatosCompact: " & ex.Message
             Return False
 
+        Finally
+            If Not CnOrigen Is Nothing Then CnOrigen.Close()
+            If Not cnCompact Is Nothing Then cnCompact.Close()
         End Try
 
     End Function
