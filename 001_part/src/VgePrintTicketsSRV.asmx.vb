@@ -257,7 +257,7 @@ Partial Class VgeServicios
         drFila("ImporteSuperavit") = 0
         drFila("ImporteDeficit") = 0
         If Not (dttInformeDeclaracion Is Nothing) Then
-            If dttInformeDeclaracion.Rows.Count > 1 Then
+            If dttInformeDeclaracion.Rows.Count > 0 Then
                 For i As Integer = 0 To dttInformeDeclaracion.Rows.Count - 1
                     If dttInformeDeclaracion.Rows(i)("ConceptoId") = "SU" Then
                         drFila("ImporteSuperavit") += dttInformeDeclaracion.Rows(i)("Importe")
@@ -348,7 +348,7 @@ Partial Class VgeServicios
         With dttOperacionesFamilias
             .Columns.Add("PorcentajeSobreVentas", GetType(Double))
             For intContador3 = 0 To .Rows.Count - 1
-                .Rows(intContador3)("PorcentajeSobreVentas") = Math.Round(100 / dblImporteVenta * .Rows(intContador3)("Importe"), DecimalesImporte)
+                .Rows(intContador3)("PorcentajeSobreVentas") = If(dblImporteVenta = 0, 0, Math.Round(100 / dblImporteVenta * .Rows(intContador3)("Importe"), DecimalesImporte))
             Next
         End With
 
@@ -1021,7 +1021,7 @@ Partial Class VgeServicios
 
             strHTML = strHTML & "        <tr>"
             strHTML = strHTML & "           <td colspan='18' style='TEXT-ALIGN: center'>"
-            strHTML = strHTML & "               <img src=" & strUrlLogo & " alt=" & dttTIENDA.Rows(0)("Nombre") & "/>"
+            strHTML = strHTML & "               <img src='" & System.Web.HttpUtility.HtmlAttributeEncode(strUrlLogo) & "' alt='" & System.Web.HttpUtility.HtmlAttributeEncode(dttTIENDA.Rows(0)("Nombre").ToString()) & "'/>"
             strHTML = strHTML & "           </td>"
             strHTML = strHTML & "        </tr>"
         End If
