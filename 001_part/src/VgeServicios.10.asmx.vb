@@ -52,7 +52,7 @@ Partial Class VgeServicios
         Try
             sSQL = "SELECT * FROM PedidosClientes WHERE Año=" & Año & " AND Serie='" & Serie & "' AND Numero=" & Numero
             dttPedido = Aplicacion.ExecuteSQL2DT(Cnn, sSQL, Tran)
-            If dttPedido.Rows(0)("Divisa1") <> "" Then
+            If dttPedido.Rows(0)("Divisa1").ToString <> "" Then
                 FactorConversionDivisa = FactorCambioDeDivisa(IdClienteSydeRel, dttPedido.Rows(0)("Divisa"), dttPedido.Rows(0)("Divisa1"))
             Else
                 FactorConversionDivisa = 1
@@ -118,7 +118,7 @@ Partial Class VgeServicios
                                                  Replace(dttLineas.Rows(Fila)("Descripcion"), "'", "''"),
                                                  Replace(Pendiente, ",", "."),
                                                  Replace(CantidadServida, ",", "."),
-                                                 IIf(dttPedido.Rows(0)("Situacion") = "RE", Pendiente, 0),
+                                                 ValorNumericoSQL(IIf(dttPedido.Rows(0)("Situacion") = "RE", Pendiente, 0)),
                                                  Replace(CDbl(dttLineas.Rows(Fila)("PorDescuento")), ",", "."),
                                                  Replace(CDbl(dttLineas.Rows(Fila)("PrecioVenta")), ",", "."),
                                                  IIf(dttLineas.Rows(Fila)("Observaciones") Is System.DBNull.Value, "null", Replace(dttLineas.Rows(Fila)("Observaciones"), "'", "''")),
@@ -223,6 +223,7 @@ Partial Class VgeServicios
             sSQL = String.Format(sSQL, Año, Serie, Numero, "D")
             Call Aplicacion.ExecuteSQL(Cnn, sSQL, Tran)
 
+            If dttPedido.Rows(0)("Situacion") Is System.DBNull.Value Then dttPedido.Rows(0)("Situacion") = ""
             Situacion = dttPedido.Rows(0)("Situacion")
             sSQL = "SELECT * FROM DetallePedidosCliente WHERE Año=" & Año & " AND Serie='" & Serie & "' AND Numero=" & Numero
             dttPedidoLinea = Aplicacion.ExecuteSQL2DT(Cnn, sSQL, Tran)
@@ -481,7 +482,7 @@ Partial Class VgeServicios
                 If .Rows(0)("FechaEntrega") Is System.DBNull.Value Then
                     sSQL = sSQL & "FechaEntrega=null,"
                 Else
-                    sSQL = sSQL & "FechaEntrega='" & .Rows(0)("FechaEntrega") & "',"
+                    sSQL = sSQL & "FechaEntrega='" & FechaSQL(.Rows(0)("FechaEntrega")) & "',"
                 End If
                 If .Rows(0)("Situacion") Is System.DBNull.Value Then
                     sSQL = sSQL & "Situacion=null"
@@ -489,7 +490,7 @@ Partial Class VgeServicios
                     sSQL = sSQL & "Situacion='" & .Rows(0)("Situacion") & "',Descuento1=0"
                 End If
                 sSQL = sSQL & " WHERE Numero=" & .Rows(0)("Numero") & " AND Serie='" & .Rows(0)("Serie") & "' AND Año=" & .Rows(0)("Año")
-                Call Aplicacion.ExecuteSQL(sCadenaDeConexion, sSQL, Nothing)
+                Call Aplicacion.ExecuteSQL(Cnn, sSQL, Tran)
             End With
 
             Tran.Commit()
@@ -498,7 +499,11 @@ Partial Class VgeServicios
             Return True
         Catch ex As Exception
             sMensajeError = sMensajeError & " " & ex.Message & " sSQL= " & sSQL
-            Tran.Rollback()
+            Try
+                Tran.Rollback()
+            Catch exRollback As Exception
+                sMensajeError &= " " & exRollback.Message
+            End Try
             Call Aplicacion.CerrarConexion(Cnn)
             Return False
         End Try
