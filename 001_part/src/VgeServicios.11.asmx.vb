@@ -247,12 +247,7 @@ Partial Public Class VgeServicios
                     & " AND Año=" & ParametroSQL(oValores, .Rows(0)("Año"))
 
                 ' Actualizamos la cabecera
-                Dim cnPedido As SqlConnection = Aplicacion.AbrirConexion(sCnOffice)
-                Try
-                    EjecutarConParametros(cnPedido, Nothing, sSQL, oValores.ToArray())
-                Finally
-                    Aplicacion.CerrarConexion(cnPedido)
-                End Try
+                EjecutarConParametros(cnOffice, trOffice, sSQL, oValores.ToArray())
             End With
 
             ' --------------------------------------------------------------------------------------------------------------
@@ -322,7 +317,7 @@ Partial Public Class VgeServicios
                         dttDiarioCaja.Rows(i)("IdMovimientoCliente") = iPosicionMovimiento
 
                         ' Obtenemos el número para numerar el recibo a generar
-                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                         ' The receipt counter is read and stored inside trOffice, so a rollback
                         ' also undoes the increment. ISNULL makes the first receipt number 1.
                         iNumeroRecibo = Aplicacion.ExecuteScalar(cnOffice, sSQL, trOffice)
@@ -334,7 +329,7 @@ Partial Public Class VgeServicios
                         Dim dFactorCambio As Double
 
                         ' With no second currency the factor is 1, so Importe2 equals Importe.
-                        If .Rows(0)("Divisa1") <> "" Then
+                        If .Rows(0)("Divisa1").ToString <> "" Then
                             dFactorCambio = FactorCambioDeDivisa(IdClienteSydeRel, .Rows(0)("Divisa"), .Rows(0)("Divisa1"))
                         Else
                             dFactorCambio = 1
@@ -391,7 +386,11 @@ Partial Public Class VgeServicios
         Catch ex As Exception
             ' Appends to the caller's text and includes the SQL statement that was running.
             sMensajeError &= " " & ex.Message & " sSQL= " & sSQL
-            trOffice.Rollback()
+            Try
+                trOffice.Rollback()
+            Catch exRollback As Exception
+                sMensajeError &= " " & exRollback.Message
+            End Try
             Aplicacion.CerrarConexion(cnOffice)
             Return False
         End Try
