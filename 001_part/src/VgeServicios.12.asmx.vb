@@ -49,7 +49,7 @@ Partial Public Class VgeServicios
                 Try
                     ' Only the first header row is ever read; the series text has its single
                     ' quotes doubled so it stays inside the literal.
-                    sSQL = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(dsPresupuesto.Tables("CabeceraPresupuesto").Rows(0).Item("Serie").ToString, "'", "''") & "'"
+                    sSQL = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='" & Replace(dsPresupuesto.Tables("CabeceraPresupuesto").Rows(0).Item("Serie").ToString, "'", "''") & "'"
                     dt = Aplicacion.ExecuteSQL2DT(cn, sSQL, tran)
                 Catch ex As Exception
                     sMensajeError = "La serie " & dsPresupuesto.Tables("CabeceraPresupuesto").Rows(0).Item("Serie") & " no existe en central: " & ex.Message
@@ -419,7 +419,7 @@ Partial Public Class VgeServicios
                     If .Rows(0).Item("FechaCaducidad") Is DBNull.Value Then
                         sSQL += "null,"
                     Else
-                        sSQL += "'" & Replace(.Rows(0).Item("FechaCaducidad"), "'", "''") & "',"
+                        sSQL += "'" & FechaSQL(.Rows(0).Item("FechaCaducidad")) & "',"
                     End If
                     If .Rows(0).Item("Nombre") Is DBNull.Value Then
                         sSQL += "null,"
@@ -632,7 +632,11 @@ Partial Public Class VgeServicios
                 ' the error happened.
                 sMensajeError = sMensajeError & " " & ex.Message & " sSQL= " & sSQL
                 ' Rolls back the counter update, the header and any lines already inserted.
-                tran.Rollback()
+                Try
+                    tran.Rollback()
+                Catch exRollback As Exception
+                    sMensajeError &= " " & exRollback.Message
+                End Try
                 Aplicacion.CerrarConexion(cn)
                 Return False
             End Try
