@@ -331,7 +331,11 @@ Partial Public Class VgeServicios
                 sMensajeError &= " " & ex.Message & " sSQL= " & sSQL
                 ' Rollback runs before the connection is closed because it needs the open
                 ' connection.
-                tran.Rollback()
+                Try
+                    tran.Rollback()
+                Catch exRollback As Exception
+                    sMensajeError &= " " & exRollback.Message
+                End Try
                 Aplicacion.CerrarConexion(cnn)
                 bOK = False
             End Try
@@ -395,7 +399,11 @@ Partial Public Class VgeServicios
 
             Catch ex As Exception
                 sMensajeError &= " " & ex.Message & " sSQL= " & sSQL
-                tran.Rollback()
+                Try
+                    tran.Rollback()
+                Catch exRollback As Exception
+                    sMensajeError &= " " & exRollback.Message
+                End Try
                 Aplicacion.CerrarConexion(cnn)
                 bOK = False
             End Try
