@@ -241,7 +241,7 @@ Partial Public Class VgeServicios
                             sTrazaError = "ImporteVales + PagadoACuenta) < dblImporteTotalDeRecibos"
                             'Generamos el recibo Anticipo por el descuadre con la caja 
                             'Buscamos el último recibo del cliente
-                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             Dim lngNumRecibo As Long = ExecuteScalar(oC, sSQL, ocT)
                             lngNumRecibo = lngNumRecibo + 1
                             sSQL = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
@@ -508,7 +508,7 @@ Partial Public Class VgeServicios
                             'Generamos el recibo Anticipo por el descuadre con la caja 
                             'Buscamos el último recibo del cliente
 
-                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             Dim lngNumRecibo As Long = ExecuteScalar(oC, sSQL, ocT)
                             lngNumRecibo = lngNumRecibo + 1
 
@@ -532,7 +532,7 @@ Partial Public Class VgeServicios
                         sTrazaError = "7"
                         'Generamos un anticipo por el vale emitido (Sólo en TPV Net)
                         'Buscamos el último recibo del cliente
-                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                         Dim lngNumRecibo As Long = ExecuteScalar(oC, sSQL, ocT)
                         lngNumRecibo = lngNumRecibo + 1
 
@@ -581,7 +581,7 @@ Partial Public Class VgeServicios
 
                         If bGenerarRecibo Then
                             'Buscamos el último recibo del cliente
-                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             Dim lngNumRecibo As Long = ExecuteScalar(oC, sSQL, ocT)
                             lngNumRecibo = lngNumRecibo + 1
 
@@ -778,7 +778,7 @@ Partial Public Class VgeServicios
                             If dblImporteVale <> 0 Then 'Anticipo recibido
                                 sTrazaError = "20"
                                 'Creamos un anticipo al cliente
-                                sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                                sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                                 Dim lngNumRecibo As Long = ExecuteScalar(oC, sSQL, ocT)
                                 lngNumRecibo = lngNumRecibo + 1
 
@@ -871,7 +871,7 @@ Partial Public Class VgeServicios
                             End If
                         Else
                             'Buscamos el último recibo del cliente
-                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             Dim lngNumRecibo As Long = ExecuteScalar(oC, sSQL, ocT)
                             lngNumRecibo = lngNumRecibo + 1
 
@@ -916,7 +916,7 @@ Partial Public Class VgeServicios
                 ProcesoCobrarOnline = True
 
             Catch ex As Exception
-                ocT.Rollback()
+                If ocT.Connection IsNot Nothing Then ocT.Rollback()
                 Aplicacion.CerrarConexion(oC)
                 sMensajeError = ex.Message & " straza: " & sTrazaError
                 Call EscribeLog(sMensajeError)
