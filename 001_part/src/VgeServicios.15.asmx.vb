@@ -141,8 +141,8 @@ Partial Public Class VgeServicios
                 Else
                     SQL = SQL & "'" & Replace(dtMensaje.Rows(0).Item("Propietario"), "'", "''") & "',"
                 End If
-                SQL = SQL & "'" & dtMensaje.Rows(0).Item("Fecha") & "','" & dtMensaje.Rows(0).Item("FechaMensajeAnterior") & "'," & dtMensaje.Rows(0).Item("Tienda") & ","
-                SQL = SQL & IIf(dtMensaje.Rows(0).Item("Caja") Is DBNull.Value, "null", dtMensaje.Rows(0).Item("Caja")) & ","
+                SQL = SQL & "'" & FechaSQL(dtMensaje.Rows(0).Item("Fecha")) & "','" & FechaSQL(dtMensaje.Rows(0).Item("FechaMensajeAnterior")) & "'," & ValorNumericoSQL(dtMensaje.Rows(0).Item("Tienda")) & ","
+                SQL = SQL & If(dtMensaje.Rows(0).Item("Caja") Is DBNull.Value, "null", ValorNumericoSQL(dtMensaje.Rows(0).Item("Caja"))) & ","
                 SQL = SQL & IIf(dtMensaje.Rows(0).Item("Usuario") Is DBNull.Value, "null", "'" & Replace(dtMensaje.Rows(0).Item("Usuario").ToString, "'", "''") & "'") & ","
                 SQL = SQL & IIf(dtMensaje.Rows(0).Item("PC") Is DBNull.Value, "null", "'" & Replace(dtMensaje.Rows(0).Item("PC").ToString, "'", "''") & "'") & ","
                 If dtMensaje.Rows(0).Item("Enviado") Is DBNull.Value Then
@@ -170,21 +170,21 @@ Partial Public Class VgeServicios
                 If dtMensaje.Rows(0).Item("FechaDesde") Is DBNull.Value Then
                     SQL = SQL & "null,"
                 Else
-                    SQL = SQL & "'" & dtMensaje.Rows(0).Item("FechaDesde") & "',"
+                    SQL = SQL & "'" & FechaSQL(dtMensaje.Rows(0).Item("FechaDesde")) & "',"
                 End If
 
                 If dtMensaje.Rows(0).Item("FechaHasta") Is DBNull.Value Then
                     SQL = SQL & "null,"
                 Else
-                    SQL = SQL & "'" & dtMensaje.Rows(0).Item("FechaHasta") & "',"
+                    SQL = SQL & "'" & FechaSQL(dtMensaje.Rows(0).Item("FechaHasta")) & "',"
                 End If
 
-                SQL = SQL & "'" & dtMensaje.Rows(0).Item("lUnico").ToString & "')"
+                SQL = SQL & "'" & Replace(dtMensaje.Rows(0).Item("lUnico").ToString, "'", "''") & "')"
                 Aplicacion.ExecuteSQL(cn, SQL, oTrans)
 
                 'Actualizamos la fecha de la última incorporación (solo para tiendas, no para master franquicia)
                 If Not Aplicacion.ExecuteScalar(cn, "SELECT ISNULL(MasterFranquicia,0) FROM Empresa", oTrans) Then
-                    SQL = "UPDATE Tiendas SET FechaUltimaIncorporacion='" & Ahora(IdClienteSydeRel) & "'" & " WHERE NumeroDeTienda=" & dtMensaje.Rows(0).Item("Tienda")
+                    SQL = "UPDATE Tiendas SET FechaUltimaIncorporacion='" & Ahora(IdClienteSydeRel) & "'" & " WHERE NumeroDeTienda=" & ValorNumericoSQL(dtMensaje.Rows(0).Item("Tienda"))
                     Aplicacion.ExecuteSQL(cn, SQL, oTrans)
                 End If
 
@@ -193,7 +193,7 @@ Partial Public Class VgeServicios
                 Aplicacion.CerrarConexion(cn)
                 Return "0"
             Catch ex As Exception
-                oTrans.Rollback()
+                If oTrans.Connection IsNot Nothing Then oTrans.Rollback()
                 Aplicacion.CerrarConexion(cn)
                 Return "-1" & ex.Message & " " & SQL
             End Try
