@@ -66,7 +66,7 @@ Partial Public Class VgeServicios
                         SSQL = SSQL & " NumeroDocumento,Cantidad,CodigoParLotSerie,PLS,Modelo,Color,Talla,CodigoDeAlmacen,PrecioCosteMedio,"
                         SSQL = SSQL & " PrecioCosteReal,CodigoDeCliente,lUnico,NumeroDetalleDocumento,EnviadoACentral,ActivadoNumeroDetalle) "
                         SSQL &= " VALUES ('" & Replace(Articulo, "'", "''") & "'," & CLng(.Rows(0)("Almacen")) & ",'" & _
-                                                Replace(CStr(.Rows(0)("FechaMovimiento")), "'", "''") & "','" & Replace(.Rows(0)("TipoDeMovimiento").ToString, "'", "''") & "','"
+                                                FechaSQL(.Rows(0)("FechaMovimiento")) & "','" & Replace(.Rows(0)("TipoDeMovimiento").ToString, "'", "''") & "','"
 
                         SSQL &= Replace(.Rows(0)("EntradaOSalida").ToString, "'", "''") & "',"
                         If .Rows(0)("Referencia") Is DBNull.Value Then
@@ -160,12 +160,12 @@ Partial Public Class VgeServicios
                             A_IdMovAlmacen = Replace(Mid(dsMov.Tables(0).Rows(0)("NumeroDocumento"), InStr(dsMov.Tables(0).Rows(0)("NumeroDocumento"), "-") + 1), "(Eliminado)", "")
                             Dim NumDoc As String = Mid(dsMov.Tables(0).Rows(0)("NumeroDocumento"), 1, InStr(dsMov.Tables(0).Rows(0)("NumeroDocumento"), "-") - 1)
                             If .Rows(0)("EntradaOSalida") = "S" Then
-                                cantidadArticulo = -1 * Replace(.Rows(0)("Cantidad"), ",", ".")
+                                cantidadArticulo = -1 * Double.Parse(LiteralNumerico(.Rows(0)("Cantidad")), Globalization.CultureInfo.InvariantCulture)
                             Else
-                                cantidadArticulo = Replace(.Rows(0)("Cantidad"), ",", ".")
+                                cantidadArticulo = Double.Parse(LiteralNumerico(.Rows(0)("Cantidad")), Globalization.CultureInfo.InvariantCulture)
                             End If
 
-                            preciocoste = cantidadArticulo * Replace(.Rows(0)("PrecioCosteReal"), ",", ".")
+                            preciocoste = cantidadArticulo * Double.Parse(LiteralNumerico(.Rows(0)("PrecioCosteReal")), Globalization.CultureInfo.InvariantCulture)
 
 
                             Dim Divisa As String = ExecuteScalar(cn, "SELECT ISNULL(Divisa,'') FROM Empresa", trans)
@@ -173,7 +173,7 @@ Partial Public Class VgeServicios
                             SSQL = "INSERT INTO EstadisticasCompras (FechaFactura,NumeroDeTienda,CodigoDeArticulo,Serie,NumeroDeFactura,Cantidad,"
                             SSQL = SSQL & " ImporteCoste,TipoDocumento,Divisa) VALUES ('{0}',{1},'{2}','{3}',{4},{5},{6},'{7}','{8}')"
 
-                            SSQL = String.Format(SSQL, .Rows(0)("FechaMovimiento").Date, CLng(.Rows(0)("Almacen")), Replace(.Rows(0)("CodigoDeArticulo"), "'", "''"), Replace(NumDoc, "'", "''"), A_IdMovAlmacen, Replace(cantidadArticulo, ",", "."), Replace(preciocoste, ",", "."), "AT", Replace(Divisa, "'", "''"))
+                            SSQL = String.Format(SSQL, FechaSQL(.Rows(0)("FechaMovimiento").Date), CLng(.Rows(0)("Almacen")), Replace(.Rows(0)("CodigoDeArticulo"), "'", "''"), Replace(NumDoc, "'", "''"), A_IdMovAlmacen, Replace(cantidadArticulo, ",", "."), Replace(preciocoste, ",", "."), "AT", Replace(Divisa, "'", "''"))
                             ExecuteSQL(cn, SSQL, trans)
                         End If
 
@@ -201,6 +201,8 @@ Partial Public Class VgeServicios
 
         Catch ex As Exception
             Return "Error conectar base: " & ex.Message
+        Finally
+            CerrarConexion(cn)
         End Try
 
     End Function
