@@ -36,7 +36,7 @@ Partial Public Class VgeServicios
                 ADO_tran = scn.BeginTransaction
                 Try
 
-                    ssql = "SELECT CatalogoArticulosTratamientoExclusivo,ArticuloVarios,Franquicia FROM Tiendas WHERE NumeroDeTienda=" & dsEsta.Tables(0).Rows(0).Item("NumeroDeTienda")
+                    ssql = "SELECT CatalogoArticulosTratamientoExclusivo,ArticuloVarios,Franquicia FROM Tiendas WHERE NumeroDeTienda=" & ValorNumericoSQL(dsEsta.Tables(0).Rows(0).Item("NumeroDeTienda"))
                     dt = Aplicacion.ExecuteSQL2DT(scn, ssql, ADO_tran)
                     If dsEsta.Tables(0).Rows(0).Item("CodigoDeArticulo") Is DBNull.Value Then
                         sCatalago = ""
@@ -61,7 +61,7 @@ Partial Public Class VgeServicios
                             ssql = ssql & " CodigoDeProvincia,IvaIncluido,TipoIva,PorcentajeIva,PorcentajeRecargoEquivalencia,ImporteFactura,ImporteIva,ImporteRecargoEquivalencia,"
                             ssql = ssql & " NumDoc2,Situacion,Pais, Zona, Color, Talla, Divisa, Impreso,CodigoBarrasBalanza, CobradoACredito,CodigoDeAlmacen,Sala,Modista,Comensales,"
                             ssql = ssql & " lUnico,CodigoParLotSerie) "
-                            ssql = ssql & " VALUES ('" & .Rows(0).Item("FechaFactura") & "'," & .Rows(0).Item("NumeroDeTienda") & "," & .Rows(0).Item("NumeroDeCaja") & ","
+                            ssql = ssql & " VALUES ('" & FechaSQL(.Rows(0).Item("FechaFactura")) & "'," & ValorNumericoSQL(.Rows(0).Item("NumeroDeTienda")) & "," & ValorNumericoSQL(.Rows(0).Item("NumeroDeCaja")) & ","
                             If sCatalago Is DBNull.Value OrElse sCatalago = "" Then
                                 ssql = ssql & "null,"
                             Else
@@ -97,31 +97,31 @@ Partial Public Class VgeServicios
                             Else
                                 ssql = ssql & "N'" & Replace(CStr(.Rows(0).Item("Modelo")), "'", "''") & "',"
                             End If
-                            ssql = ssql & .Rows(0).Item("CodigoDeCliente") & "," & .Rows(0).Item("NumeroDeFactura") & ",N'" & Replace(CStr(.Rows(0).Item("Serie")), "'", "''") & "',"
+                            ssql = ssql & ValorNumericoSQL(.Rows(0).Item("CodigoDeCliente")) & "," & ValorNumericoSQL(.Rows(0).Item("NumeroDeFactura")) & ",N'" & Replace(CStr(.Rows(0).Item("Serie")), "'", "''") & "',"
                             If .Rows(0).Item("TipoDocumento") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
                                 ssql = ssql & "'" & Replace(CStr(.Rows(0).Item("TipoDocumento")), "'", "''") & "',"
                             End If
-                            ssql = ssql & Replace(CStr(.Rows(0).Item("Cantidad")), ",", ".") & ","
+                            ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Cantidad")) & ","
                             If .Rows(0).Item("ImporteCoste") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteCoste")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteCoste")) & ","
                             End If
                             If .Rows(0).Item("ImporteCosteTienda") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteCosteTienda")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteCosteTienda")) & ","
                             End If
 
                             If .Rows(0).Item("PorDescuento") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("PorDescuento")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("PorDescuento")) & ","
                             End If
 
-                            ssql = ssql & .Rows(0).Item("Vendedor") & ","
+                            ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Vendedor")) & ","
                             If .Rows(0).Item("TipoDeCliente") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
@@ -141,32 +141,32 @@ Partial Public Class VgeServicios
                             If .Rows(0).Item("PorcentajeIva") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("PorcentajeIva")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("PorcentajeIva")) & ","
                             End If
                             If .Rows(0).Item("PorcentajeRecargoEquivalencia") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("PorcentajeRecargoEquivalencia")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("PorcentajeRecargoEquivalencia")) & ","
                             End If
                             If .Rows(0).Item("ImporteFactura") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteFactura")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteFactura")) & ","
                             End If
                             If .Rows(0).Item("ImporteIva") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteIva")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteIva")) & ","
                             End If
                             If .Rows(0).Item("ImporteRecargoEquivalencia") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteRecargoEquivalencia")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteRecargoEquivalencia")) & ","
                             End If
                             If .Rows(0).Item("NumDoc2") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("NumDoc2") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("NumDoc2")) & ","
                             End If
                             If .Rows(0).Item("Situacion") Is DBNull.Value Then
                                 ssql = ssql & "null,"
@@ -207,13 +207,13 @@ Partial Public Class VgeServicios
                             If .Rows(0).Item("CobradoACredito") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("CobradoACredito") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("CobradoACredito")) & ","
                             End If
 
                             If .Rows(0).Item("CodigoDeAlmacen") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("CodigoDeAlmacen") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("CodigoDeAlmacen")) & ","
                             End If
 
                             If .Rows(0).Item("Sala") Is DBNull.Value Then
@@ -225,16 +225,16 @@ Partial Public Class VgeServicios
                             If .Rows(0).Item("Modista") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("Modista") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Modista")) & ","
                             End If
 
                             If .Rows(0).Item("Comensales") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("Comensales") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Comensales")) & ","
                             End If
 
-                            ssql = ssql & "'" & .Rows(0).Item("lUnico").ToString & "',"
+                            ssql = ssql & "'" & Replace(.Rows(0).Item("lUnico").ToString, "'", "''") & "',"
 
                             If .Rows(0).Item("CodigoParLotSerie") Is DBNull.Value Then
                                 ssql = ssql & "null)"
@@ -250,7 +250,7 @@ Partial Public Class VgeServicios
                             ssql = ssql & " CodigoDeProvincia,IvaIncluido,TipoIva,PorcentajeIva,PorcentajeRecargoEquivalencia,ImporteFactura,ImporteIva,ImporteRecargoEquivalencia,"
                             ssql = ssql & " NumDoc2,Situacion,Pais, Zona, Color, Talla, Divisa, Impreso,CodigoBarrasBalanza, CobradoACredito,CodigoDeAlmacen,Sala,Modista,Comensales,"
                             ssql = ssql & " lUnico) "
-                            ssql = ssql & " VALUES ('" & .Rows(0).Item("FechaFactura") & "'," & .Rows(0).Item("NumeroDeTienda") & "," & .Rows(0).Item("NumeroDeCaja") & ","
+                            ssql = ssql & " VALUES ('" & FechaSQL(.Rows(0).Item("FechaFactura")) & "'," & ValorNumericoSQL(.Rows(0).Item("NumeroDeTienda")) & "," & ValorNumericoSQL(.Rows(0).Item("NumeroDeCaja")) & ","
                             If sCatalago Is DBNull.Value OrElse sCatalago = "" Then
                                 ssql = ssql & "null,"
                             Else
@@ -286,31 +286,31 @@ Partial Public Class VgeServicios
                             Else
                                 ssql = ssql & "N'" & Replace(CStr(.Rows(0).Item("Modelo")), "'", "''") & "',"
                             End If
-                            ssql = ssql & .Rows(0).Item("CodigoDeCliente") & "," & .Rows(0).Item("NumeroDeFactura") & ",N'" & Replace(CStr(.Rows(0).Item("Serie")), "'", "''") & "',"
+                            ssql = ssql & ValorNumericoSQL(.Rows(0).Item("CodigoDeCliente")) & "," & ValorNumericoSQL(.Rows(0).Item("NumeroDeFactura")) & ",N'" & Replace(CStr(.Rows(0).Item("Serie")), "'", "''") & "',"
                             If .Rows(0).Item("TipoDocumento") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
                                 ssql = ssql & "'" & Replace(CStr(.Rows(0).Item("TipoDocumento")), "'", "''") & "',"
                             End If
-                            ssql = ssql & Replace(CStr(.Rows(0).Item("Cantidad")), ",", ".") & ","
+                            ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Cantidad")) & ","
                             If .Rows(0).Item("ImporteCoste") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteCoste")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteCoste")) & ","
                             End If
                             If .Rows(0).Item("ImporteCosteTienda") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteCosteTienda")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteCosteTienda")) & ","
                             End If
 
                             If .Rows(0).Item("PorDescuento") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("PorDescuento")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("PorDescuento")) & ","
                             End If
 
-                            ssql = ssql & .Rows(0).Item("Vendedor") & ","
+                            ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Vendedor")) & ","
                             If .Rows(0).Item("TipoDeCliente") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
@@ -330,32 +330,32 @@ Partial Public Class VgeServicios
                             If .Rows(0).Item("PorcentajeIva") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("PorcentajeIva")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("PorcentajeIva")) & ","
                             End If
                             If .Rows(0).Item("PorcentajeRecargoEquivalencia") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("PorcentajeRecargoEquivalencia")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("PorcentajeRecargoEquivalencia")) & ","
                             End If
                             If .Rows(0).Item("ImporteFactura") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteFactura")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteFactura")) & ","
                             End If
                             If .Rows(0).Item("ImporteIva") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteIva")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteIva")) & ","
                             End If
                             If .Rows(0).Item("ImporteRecargoEquivalencia") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & Replace(CStr(.Rows(0).Item("ImporteRecargoEquivalencia")), ",", ".") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("ImporteRecargoEquivalencia")) & ","
                             End If
                             If .Rows(0).Item("NumDoc2") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("NumDoc2") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("NumDoc2")) & ","
                             End If
                             If .Rows(0).Item("Situacion") Is DBNull.Value Then
                                 ssql = ssql & "null,"
@@ -396,13 +396,13 @@ Partial Public Class VgeServicios
                             If .Rows(0).Item("CobradoACredito") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("CobradoACredito") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("CobradoACredito")) & ","
                             End If
 
                             If .Rows(0).Item("CodigoDeAlmacen") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("CodigoDeAlmacen") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("CodigoDeAlmacen")) & ","
                             End If
 
                             If .Rows(0).Item("Sala") Is DBNull.Value Then
@@ -414,16 +414,16 @@ Partial Public Class VgeServicios
                             If .Rows(0).Item("Modista") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("Modista") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Modista")) & ","
                             End If
 
                             If .Rows(0).Item("Comensales") Is DBNull.Value Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & .Rows(0).Item("Comensales") & ","
+                                ssql = ssql & ValorNumericoSQL(.Rows(0).Item("Comensales")) & ","
                             End If
 
-                            ssql = ssql & "'" & .Rows(0).Item("lUnico").ToString & "')"
+                            ssql = ssql & "'" & Replace(.Rows(0).Item("lUnico").ToString, "'", "''") & "')"
 
                             Aplicacion.ExecuteSQL(scn, ssql, ADO_tran)
 
@@ -431,7 +431,7 @@ Partial Public Class VgeServicios
 
 
                         If Not Aplicacion.ExecuteScalar(scn, "SELECT ISNULL(MasterFranquicia,0) FROM Empresa", ADO_tran) Then
-                            ssql = "UPDATE Tiendas SET FechaUltimaIncorporacion='" & Ahora(IdClienteSydeRel) & "' WHERE NumeroDeTienda=" & .Rows(0).Item("NumeroDeTienda")
+                            ssql = "UPDATE Tiendas SET FechaUltimaIncorporacion='" & Ahora(IdClienteSydeRel) & "' WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0).Item("NumeroDeTienda"))
                             Aplicacion.ExecuteSQL(scn, ssql, ADO_tran)
                         End If
 
@@ -450,7 +450,9 @@ Partial Public Class VgeServicios
                 Return "-2"
             End If
         Catch Exception As Exception
-            Return "Error conectar base: " & sCadenaConexion
+            Return "Error conectar base"
+        Finally
+            Aplicacion.CerrarConexion(scn)
         End Try
 
     End Function
