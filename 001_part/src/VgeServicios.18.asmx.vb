@@ -51,12 +51,12 @@ Partial Class VgeServicios
                 SSQL &= " ArticulosExtendidoAcumulado3,ArticulosExtendidoBooleano1,ArticulosExtendidoBooleano2,ArticulosExtendidoBooleano3,"
                 SSQL &= " lUnico,EnviadoACentral)"
 
-                SSQL &= " VALUES (" & dt.Rows(0).Item("Tienda") & "," & dt.Rows(0).Item("Caja") & ",'" & Replace(dt.Rows(0).Item("Fecha"), "'", "''") & "'," & dt.Rows(0).Item("Ticket") & ","
+                SSQL &= " VALUES (" & ValorNumericoSQL(dt.Rows(0).Item("Tienda")) & "," & ValorNumericoSQL(dt.Rows(0).Item("Caja")) & ",'" & FechaSQL(dt.Rows(0).Item("Fecha")) & "'," & ValorNumericoSQL(dt.Rows(0).Item("Ticket")) & ","
                 SSQL &= "'" & Replace(dt.Rows(0).Item("ConceptoId"), "'", "''") & "',"
                 If dt.Rows(0).Item("CodigoDeCliente") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= dt.Rows(0).Item("CodigoDeCliente") & ","
+                    SSQL &= ValorNumericoSQL(dt.Rows(0).Item("CodigoDeCliente")) & ","
                 End If
                 If dt.Rows(0).Item("Serie") Is DBNull.Value Then
                     SSQL &= "null,"
@@ -79,19 +79,19 @@ Partial Class VgeServicios
                 If dt.Rows(0).Item("ArticulosExtendidoFecha1") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= "'" & Replace(dt.Rows(0).Item("ArticulosExtendidoFecha1"), "'", "''") & "',"
+                    SSQL &= "'" & FechaSQL(dt.Rows(0).Item("ArticulosExtendidoFecha1")) & "',"
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoFecha2") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= "'" & Replace(dt.Rows(0).Item("ArticulosExtendidoFecha2"), "'", "''") & "',"
+                    SSQL &= "'" & FechaSQL(dt.Rows(0).Item("ArticulosExtendidoFecha2")) & "',"
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoFecha3") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= "'" & Replace(dt.Rows(0).Item("ArticulosExtendidoFecha3"), "'", "''") & "',"
+                    SSQL &= "'" & FechaSQL(dt.Rows(0).Item("ArticulosExtendidoFecha3")) & "',"
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoObservaciones1") Is DBNull.Value Then
@@ -145,37 +145,37 @@ Partial Class VgeServicios
                 If dt.Rows(0).Item("ArticulosExtendidoNumerador1") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= Replace(dt.Rows(0).Item("ArticulosExtendidoNumerador1"), ",", ".") & ","
+                    SSQL &= ValorNumericoSQL(dt.Rows(0).Item("ArticulosExtendidoNumerador1")) & ","
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoNumerador2") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= Replace(dt.Rows(0).Item("ArticulosExtendidoNumerador2"), ",", ".") & ","
+                    SSQL &= ValorNumericoSQL(dt.Rows(0).Item("ArticulosExtendidoNumerador2")) & ","
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoNumerador3") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= Replace(dt.Rows(0).Item("ArticulosExtendidoNumerador3"), ",", ".") & ","
+                    SSQL &= ValorNumericoSQL(dt.Rows(0).Item("ArticulosExtendidoNumerador3")) & ","
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoAcumulado1") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= Replace(dt.Rows(0).Item("ArticulosExtendidoAcumulado1"), ",", ".") & ","
+                    SSQL &= ValorNumericoSQL(dt.Rows(0).Item("ArticulosExtendidoAcumulado1")) & ","
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoAcumulado2") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= Replace(dt.Rows(0).Item("ArticulosExtendidoAcumulado2"), ",", ".") & ","
+                    SSQL &= ValorNumericoSQL(dt.Rows(0).Item("ArticulosExtendidoAcumulado2")) & ","
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoAcumulado3") Is DBNull.Value Then
                     SSQL &= "null,"
                 Else
-                    SSQL &= Replace(dt.Rows(0).Item("ArticulosExtendidoAcumulado3"), ",", ".") & ","
+                    SSQL &= ValorNumericoSQL(dt.Rows(0).Item("ArticulosExtendidoAcumulado3")) & ","
                 End If
 
                 If dt.Rows(0).Item("ArticulosExtendidoBooleano1") Is DBNull.Value Then
@@ -222,6 +222,8 @@ Partial Class VgeServicios
 
         Catch ex As Exception
             Return "Error conectar base: " & ex.Message
+        Finally
+            Aplicacion.CerrarConexion(cnn)
         End Try
 
     End Function
