@@ -113,7 +113,7 @@ Partial Public Class VgeServicios
                     Return "0"
 
                 Catch ex As Exception
-                    tSQL.Rollback()
+                    If tSQL.Connection IsNot Nothing Then tSQL.Rollback()
                     CerrarConexion(cnAviso)
                     Return ex.Message & " SSQL: " & sSQL
                 End Try
@@ -124,7 +124,7 @@ Partial Public Class VgeServicios
             End If
 
         Catch ex As Exception
-            Return "Error conectar base: " & sCadenaDeConexion
+            Return "Error conectar base"
 
         End Try
     End Function
@@ -232,7 +232,7 @@ Partial Public Class VgeServicios
                     Return "0"
 
                 Catch ex As Exception
-                    tSQL.Rollback()
+                    If tSQL.Connection IsNot Nothing Then tSQL.Rollback()
                     CerrarConexion(cnAviso)
                     Return ex.Message & " SSQL: " & sSQL
                 End Try
@@ -243,7 +243,7 @@ Partial Public Class VgeServicios
             End If
 
         Catch ex As Exception
-            Return "Error conectar base: " & sCadenaDeConexion
+            Return "Error conectar base"
 
         End Try
     End Function
@@ -302,7 +302,7 @@ Partial Public Class VgeServicios
                     Return "0"
 
                 Catch ex As Exception
-                    tSQL.Rollback()
+                    If tSQL.Connection IsNot Nothing Then tSQL.Rollback()
                     CerrarConexion(cnAviso)
                     Return ex.Message & " SSQL: " & sSQL
                 End Try
@@ -313,7 +313,7 @@ Partial Public Class VgeServicios
             End If
 
         Catch ex As Exception
-            Return "Error conectar base: " & sCadenaDeConexion
+            Return "Error conectar base"
 
         End Try
     End Function
@@ -366,7 +366,7 @@ Partial Public Class VgeServicios
                     Return "0"
 
                 Catch ex As Exception
-                    tSQL.Rollback()
+                    If tSQL.Connection IsNot Nothing Then tSQL.Rollback()
                     CerrarConexion(cnAviso)
                     Return ex.Message & " SSQL: " & sSQL
                 End Try
@@ -377,7 +377,7 @@ Partial Public Class VgeServicios
             End If
 
         Catch ex As Exception
-            Return "Error conectar base: " & sCadenaDeConexion
+            Return "Error conectar base"
 
         End Try
     End Function
