@@ -41,7 +41,7 @@ Partial Public Class VgeServicios
 
             Try
 
-                sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                 UltimoNumeroRecibo = ExecuteScalar(cn, sSQL, tr)
 
                 UltimoNumeroRecibo = UltimoNumeroRecibo + 1
@@ -56,12 +56,12 @@ Partial Public Class VgeServicios
                 sSQL = sSQL & " NumeroDocumentoOrigen,EsACuenta, Impreso, UltimaImpresion, Contabilizado,Vendedor) "
                 sSQL = sSQL & " VALUES ({0},'{1}',{2},'{3}','{4}',{5},"
                 sSQL = sSQL & " '{6}',{7},{8},'{9}','{10}','{11}','{12}',"
-                sSQL = sSQL & " {13},'{14}',{15},'{16}',{17},'{18}',"
+                sSQL = sSQL & " {13},'{14}',{15},{16},{17},'{18}',"
                 sSQL = sSQL & " {19},{20},{21},{22},{23},{24})"
                 sSQL = String.Format(sSQL, UltimoNumeroRecibo, Replace(FechaExpedicion, "'", "''"), NumeroDocumento, Replace(FechaDocumento, "'", "''"), Replace(FechaVencimiento, "'", "''"), NumeroDeTienda, _
                                     Replace(TipoDocumento, "'", "''"), Replace(Importe, ",", "."), CodigoDeCliente, Replace(FormaDePago, "'", "''"), Replace(Situacion, "'", "''"), Replace(Serie, "'", "''"), Replace(Divisa1, "'", "''"), _
-                                    Replace(Importe1, ",", "."), Replace(Divisa2, "'", "''"), Replace(Importe2, ",", "."), IIf(Justificante Is Nothing, DBNull.Value, Replace(Justificante, "'", "''")), AñoDocumentoOrigen, Replace(SerieDocumentoOrigen, "'", "''"), _
-                                    NumeroDocumentoOrigen, IIf(EsAcuenta, 1, 0), IIf(Impreso, 1, 0), IIf(UltimaImpresion, 1, 0), IIf(Contabilizado, 1, 0), IIf(Vendedor = 0, DBNull.Value, Vendedor))
+                                    Replace(Importe1, ",", "."), Replace(Divisa2, "'", "''"), Replace(Importe2, ",", "."), IIf(Justificante Is Nothing, "NULL", "'" & Replace(Justificante, "'", "''") & "'"), AñoDocumentoOrigen, Replace(SerieDocumentoOrigen, "'", "''"), _
+                                    NumeroDocumentoOrigen, IIf(EsAcuenta, 1, 0), IIf(Impreso, 1, 0), IIf(UltimaImpresion, 1, 0), IIf(Contabilizado, 1, 0), IIf(Vendedor = 0, "NULL", Vendedor))
 
                 ExecuteSQL(cn, sSQL, tr)
 
@@ -75,7 +75,7 @@ Partial Public Class VgeServicios
 
                 EscribeLog("InsertRecibo: " & sSQL)
                 sMensajeError = exc.Message & "  sSQL -> " & sSQL
-                tr.Rollback()
+                If tr.Connection IsNot Nothing Then tr.Rollback()
                 CerrarConexion(cn)
                 Return False
             End Try
@@ -109,7 +109,7 @@ Partial Public Class VgeServicios
                 Return True
             Catch exc As Exception
                 sMensajeError = exc.Message
-                tr.Rollback()
+                If tr.Connection IsNot Nothing Then tr.Rollback()
                 CerrarConexion(cn)
                 Return False
             End Try
