@@ -32,14 +32,16 @@ Partial Class VgeServicios
                 sFiltro = ""
 
                 CnxWeb = AbrirConexion(cnsWebDB)
-                sSQL = "SELECT ISNULL(TipoFiltro,'') as TipoFiltro, ISNULL(Filtro,'') as Filtro FROM WCacheSession WHERE SessionID ='" & Replace(strSessionID, "'", "''") & "' AND Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
-                dtrDatos = ExecuteSQL2DT(CnxWeb, sSQL)
-                If dtrDatos.Rows.Count > 0 Then
-                    sTipoFiltro = dtrDatos.Rows(0).Item("TipoFiltro")
-                    sFiltro = dtrDatos.Rows(0).Item("Filtro")
-                End If
-
-                CerrarConexion(CnxWeb)
+                Try
+                    sSQL = "SELECT ISNULL(TipoFiltro,'') as TipoFiltro, ISNULL(Filtro,'') as Filtro FROM WCacheSession WHERE SessionID ='" & Replace(strSessionID, "'", "''") & "' AND Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
+                    dtrDatos = ExecuteSQL2DT(CnxWeb, sSQL)
+                    If dtrDatos.Rows.Count > 0 Then
+                        sTipoFiltro = dtrDatos.Rows(0).Item("TipoFiltro")
+                        sFiltro = dtrDatos.Rows(0).Item("Filtro")
+                    End If
+                Finally
+                    CerrarConexion(CnxWeb)
+                End Try
                 dtrDatos = Nothing
                 CnxWeb = Nothing
             End If
@@ -71,8 +73,11 @@ Partial Class VgeServicios
                 Dim CnxWeb As New SqlConnection
 
                 CnxWeb = AbrirConexion(cnsWebDB)
-                retVal = ExecuteScalar(CnxWeb, sSQL)
-                CerrarConexion(CnxWeb)
+                Try
+                    retVal = ExecuteScalar(CnxWeb, sSQL)
+                Finally
+                    CerrarConexion(CnxWeb)
+                End Try
             End If
         Catch ex As Exception
 
@@ -94,10 +99,12 @@ Partial Class VgeServicios
 
         Try
             CnxWeb = AbrirConexion(cnsWebDB)
-            sSQL = "UPDATE WCacheSession SET TipoFiltro='" & Replace(TipoFiltro, "'", "''") & "', Filtro=N'" & Replace(Filtro, "'", "''") & "' WHERE SessionID='" & Replace(strSessionID, "'", "''") & "' AND Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
-            ExecuteSQL(CnxWeb, sSQL)
-
-            CerrarConexion(CnxWeb)
+            Try
+                sSQL = "UPDATE WCacheSession SET TipoFiltro='" & Replace(TipoFiltro, "'", "''") & "', Filtro=N'" & Replace(Filtro, "'", "''") & "' WHERE SessionID='" & Replace(strSessionID, "'", "''") & "' AND Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
+                ExecuteSQL(CnxWeb, sSQL)
+            Finally
+                CerrarConexion(CnxWeb)
+            End Try
 
             Return True
         Catch ex As Exception
@@ -119,10 +126,12 @@ Partial Class VgeServicios
 
         Try
             CnxWeb = AbrirConexion(cnsWebDB)
-            sSQL = "UPDATE WCacheSession SET TipoFiltro=null, Filtro=null WHERE SessionID='" & Replace(strSessionID, "'", "''") & "' AND Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
-            ExecuteSQL(CnxWeb, sSQL)
-
-            CerrarConexion(CnxWeb)
+            Try
+                sSQL = "UPDATE WCacheSession SET TipoFiltro=null, Filtro=null WHERE SessionID='" & Replace(strSessionID, "'", "''") & "' AND Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
+                ExecuteSQL(CnxWeb, sSQL)
+            Finally
+                CerrarConexion(CnxWeb)
+            End Try
 
             Return True
         Catch ex As Exception
@@ -234,11 +243,13 @@ Partial Class VgeServicios
 
                 Sql = "SELECT ISNULL(AlmacenesPermitidos,'') FROM WUsuarios WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
                 CnxWeb = AbrirConexion(cnsWebDB)
-                strResultado = ExecuteScalar(CnxWeb, Sql)
+                Try
+                    strResultado = ExecuteScalar(CnxWeb, Sql)
 
-                If strResultado.Length > 0 Then retVal = True
-
-                CerrarConexion(CnxWeb)
+                    If strResultado.Length > 0 Then retVal = True
+                Finally
+                    CerrarConexion(CnxWeb)
+                End Try
             End If
         Catch ex As Exception
             retVal = False
@@ -265,8 +276,11 @@ Partial Class VgeServicios
 
                 Sql = "SELECT ISNULL(AlmacenesPermitidos,'') FROM WUsuarios WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
                 CnxWeb = AbrirConexion(cnsWebDB)
-                retVal = ExecuteScalar(CnxWeb, Sql)
-                CerrarConexion(CnxWeb)
+                Try
+                    retVal = ExecuteScalar(CnxWeb, Sql)
+                Finally
+                    CerrarConexion(CnxWeb)
+                End Try
             End If
         Catch ex As Exception
             Return ""
