@@ -120,9 +120,9 @@ Partial Public Class VgeServicios
         Dim oConn As SqlConnection = Aplicacion.AbrirConexion(strConn)
 
         Dim dtCambio As DataTable = Aplicacion.ExecuteSQL2DT(oConn, "SELECT * FROM Divisas WHERE Divisa='" + Replace(DivisaOrigen, "'", "''") + "'", Nothing)
-        If dtCambio Is Nothing Then Return 1
+        If dtCambio Is Nothing Then Aplicacion.CerrarConexion(oConn) : Return 1
         Dim dtCambio2 As DataTable = Aplicacion.ExecuteSQL2DT(oConn, "SELECT * FROM Divisas WHERE Divisa='" + Replace(DivisaDestino, "'", "''") + "'", Nothing)
-        If dtCambio2 Is Nothing Then Return 1
+        If dtCambio2 Is Nothing Then Aplicacion.CerrarConexion(oConn) : Return 1
 
         Try
             FactorCambioDeDivisa = CDbl(((dtCambio.Rows(0)("Cambio") * dtCambio2.Rows(0)("BaseCambio")) / (dtCambio2.Rows(0)("Cambio") * dtCambio.Rows(0)("BaseCambio"))))
@@ -366,10 +366,12 @@ Partial Public Class VgeServicios
                     ' Actualizo la empresa
                     sSQL = "UPDATE Empresa SET EjercicioActual=" & Now.Year
                     Aplicacion.ExecuteSQL(oConn, sSQL, oTrans)
-                    oTrans.Commit() : Aplicacion.CerrarConexion(oConn)
                 End If
+                oTrans.Commit() : Aplicacion.CerrarConexion(oConn)
             Catch ex As Exception
-                sMsg = ex.Message : oTrans.Rollback() : Aplicacion.CerrarConexion(oConn) : CambioDeAño = False
+                sMsg = ex.Message
+                If oTrans.Connection IsNot Nothing Then oTrans.Rollback()
+                Aplicacion.CerrarConexion(oConn) : CambioDeAño = False
             End Try
         End If
     End Function
