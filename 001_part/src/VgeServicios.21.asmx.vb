@@ -29,10 +29,16 @@ Partial Public Class VgeServicios
             Catch ex As Exception
             End Try
             sSQL = "UPDATE Cajas SET SydeRelActiva=1,FechaUltimaModificacion='" & Ahora(IdClienteSydeRel) & "' WHERE NumeroDeTienda=" & idTienda & " AND NumeroDeCaja=" & IdCaja & "AND SydeRelActiva=0"
-            Aplicacion.ExecuteSQL(DBConnString, sSQL, Nothing)
             Try
-                Aplicacion.ExecuteSQL(DBConnString, "ALTER TABLE [Cajas] ENABLE TRIGGER Cajas_DateTrig", Nothing)
-            Catch ex As Exception
+                If Aplicacion.ExecuteSQLFiles(DBConnString, sSQL) = 0 Then
+                    sMsg = "La caja ya está activa o no existe"
+                    OK = False
+                End If
+            Finally
+                Try
+                    Aplicacion.ExecuteSQL(DBConnString, "ALTER TABLE [Cajas] ENABLE TRIGGER Cajas_DateTrig", Nothing)
+                Catch ex As Exception
+                End Try
             End Try
         Catch ex As Exception
             sMsg = ex.Message
@@ -87,131 +93,135 @@ Partial Public Class VgeServicios
         SessionID = ""
         'Abrimos la conexion con la base de datos web
         DBWeb_Conn = Aplicacion.AbrirConexion(DBWebConnString)
-
-        'Cerramos las sesiones abiertas hace más de 12 horas
-        sSQL = "UPDATE WCacheSession SET FechaCierre='" & Now.ToString & "' WHERE FechaCierre IS NULL AND Fecha <= DATEADD(hh, -12, GETDATE())"
-        Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
-
-        'Login a la web de OPOS
-        sSQL = "SELECT * FROM WUsuarios WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & _
-               "' AND Clave=N'" & Replace(Encriptar(strClave, False), "'", "''") & "'"
-        dt = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
-        '-- Usuario OK --
-        If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
-            'Comprobamos que el estado del usuario sea el correcto
-            If dt.Rows(0).Item("Activo") = 2 Then
-                'Si es así comprobamos que tenga permiso de OPOS
-                If CBool(dt.Rows(0).Item("PermisoPOS")) Then
-
-                    If Not VigentePorFechas(dt.Rows(0).Item("CodigoDeCliente")) Then
-                        Aplicacion.CerrarConexion(DBWeb_Conn)
-                        Return 5
-                    End If
-
-                    'Obtenemos el idioma del usuario
-                    'CA->CAT,DE->DEU,EN->ING,ES->ESP,FR->FRA,IT->ITA,NL->NLD,PT->PTG,ZH->CHI
-                    Select Case dt.Rows(0).Item("Idioma")
-                        Case "ES"
-                            sMsg = "ESP"
-                        Case "EN"
-                            sMsg = "ING"
-                        Case "CA"
-                            sMsg = "CAT"
-                        Case "FR"
-                            sMsg = "FRA"
-                        Case "PT"
-                            sMsg = "PTG"
-                        Case "ZH"
-                            sMsg = "CHI"
-                        Case "IT"
-                            sMsg = "ITA"
-                        Case "DE"
-                            sMsg = "DEU"
-                        Case "NL"
-                            sMsg = "NLD"
-                        Case Else
-                            sMsg = "ING" 'Por defecto el idioma de OPOS es Inglés
-                    End Select
-                    iCliente = dt.Rows(0).Item("CodigoDeCliente")
-
-                    sNombreUsuario = dt.Rows(0).Item("Nombre")
-
-                    '-- Usuario sin permiso OPOS --
-                Else
-                    Aplicacion.CerrarConexion(DBWeb_Conn)
-                    Return 4
-                End If
-                '-- Usuario bloqueado --
-            Else
-                Aplicacion.CerrarConexion(DBWeb_Conn)
-                Return 2
-            End If
-            '-- Login incorrecto --
-        Else
-            sSQL = "SELECT * FROM WUsuarios WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
-            dt = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
-            '-- Usuario inexistente --
-            If dt Is Nothing OrElse dt.Rows.Count = 0 Then
-                Aplicacion.CerrarConexion(DBWeb_Conn)
-                Return 6
-                '-- Usuario existente. Clave incorrecta --
-            Else
-                Aplicacion.CerrarConexion(DBWeb_Conn)
-                Return 1
-            End If
-        End If
-
-        ''SI HA LLEGADO AQUÍ ES PORQ HA HECHO EL LOGIN CORRECTO
-        'Comprobamos si la cache de sesiones tiene sessionid
-
         Try
-            sSQL = "Select * from WCacheSession where SessionID='" & Session.SessionID & "'"
-            dtCahe = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
-        Catch ex As Exception
 
-        End Try
-        If dtCahe IsNot Nothing AndAlso dtCahe.Rows.Count > 0 Then
-            sSQL = "UPDATE WCacheSession SET Fecha = '" & Now.ToString & "' WHERE SessionID ='" & Session.SessionID & "'"
-        Else
-            sSQL = "Select * FROM WCacheSession where Usuario=N'" & Replace(strUsuario, "'", "''") & "' AND FechaCierre IS NULL"
-            dtCahe = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
-            If dtCahe IsNot Nothing AndAlso dtCahe.Rows.Count > 0 Then
-                'Comprobamos que la entrada de la cache no es de un tpv.
-                If Not dtCahe.Rows(0).Item("Tpv") Then
-                    'Cerramos la sesión anterior
-                    sSQL = "UPDATE WCacheSession SET FechaCierre='" & Now.ToString & "' WHERE SessionID ='" & dtCahe.Rows(0).Item("SessionID") & "'"
-                    Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
-                    '-- Usuario Logeado --
+            'Cerramos las sesiones abiertas hace más de 12 horas
+            sSQL = "UPDATE WCacheSession SET FechaCierre='" & Now.ToString & "' WHERE FechaCierre IS NULL AND Fecha <= DATEADD(hh, -12, GETDATE())"
+            Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
+
+            'Login a la web de OPOS
+            sSQL = "SELECT * FROM WUsuarios WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & _
+                   "' AND Clave=N'" & Replace(Encriptar(strClave, False), "'", "''") & "'"
+            dt = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
+            '-- Usuario OK --
+            If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
+                'Comprobamos que el estado del usuario sea el correcto
+                If dt.Rows(0).Item("Activo") = 2 Then
+                    'Si es así comprobamos que tenga permiso de OPOS
+                    If CBool(dt.Rows(0).Item("PermisoPOS")) Then
+
+                        If Not VigentePorFechas(dt.Rows(0).Item("CodigoDeCliente")) Then
+                            Aplicacion.CerrarConexion(DBWeb_Conn)
+                            Return 5
+                        End If
+
+                        'Obtenemos el idioma del usuario
+                        'CA->CAT,DE->DEU,EN->ING,ES->ESP,FR->FRA,IT->ITA,NL->NLD,PT->PTG,ZH->CHI
+                        Select Case dt.Rows(0).Item("Idioma")
+                            Case "ES"
+                                sMsg = "ESP"
+                            Case "EN"
+                                sMsg = "ING"
+                            Case "CA"
+                                sMsg = "CAT"
+                            Case "FR"
+                                sMsg = "FRA"
+                            Case "PT"
+                                sMsg = "PTG"
+                            Case "ZH"
+                                sMsg = "CHI"
+                            Case "IT"
+                                sMsg = "ITA"
+                            Case "DE"
+                                sMsg = "DEU"
+                            Case "NL"
+                                sMsg = "NLD"
+                            Case Else
+                                sMsg = "ING" 'Por defecto el idioma de OPOS es Inglés
+                        End Select
+                        iCliente = dt.Rows(0).Item("CodigoDeCliente")
+
+                        sNombreUsuario = dt.Rows(0).Item("Nombre")
+
+                        '-- Usuario sin permiso OPOS --
+                    Else
+                        Aplicacion.CerrarConexion(DBWeb_Conn)
+                        Return 4
+                    End If
+                    '-- Usuario bloqueado --
                 Else
                     Aplicacion.CerrarConexion(DBWeb_Conn)
-                    Return 3
+                    Return 2
+                End If
+                '-- Login incorrecto --
+            Else
+                sSQL = "SELECT * FROM WUsuarios WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & "'"
+                dt = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
+                '-- Usuario inexistente --
+                If dt Is Nothing OrElse dt.Rows.Count = 0 Then
+                    Aplicacion.CerrarConexion(DBWeb_Conn)
+                    Return 6
+                    '-- Usuario existente. Clave incorrecta --
+                Else
+                    Aplicacion.CerrarConexion(DBWeb_Conn)
+                    Return 1
                 End If
             End If
 
-            sSQL = "INSERT into WCacheSession (SessionID,  CodigoCliente, Usuario, Fecha, Tpv, IP ) "
-            sSQL = sSQL & "values ("
-            sSQL = sSQL & " '" & Session.SessionID & "', "
-            sSQL = sSQL & " '" & iCliente & "', "
-            sSQL = sSQL & " '" & Replace(strUsuario, "'", "''") & "', "
-            sSQL = sSQL & " '" & Now.ToString & "', "
-            sSQL = sSQL & " 1 ,"
-            sSQL = sSQL & " '" & Replace(IP, "'", "''") & "' )"
-        End If
+            ''SI HA LLEGADO AQUÍ ES PORQ HA HECHO EL LOGIN CORRECTO
+            'Comprobamos si la cache de sesiones tiene sessionid
 
-        Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
+            Try
+                sSQL = "Select * from WCacheSession where SessionID='" & Session.SessionID & "'"
+                dtCahe = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
+            Catch ex As Exception
 
-        'ACTUALIZAMOS EL USUARIO LOGGEADO (WUsuarios)
-        'InstaladoTPV se almacenará si el usuario ha hecho login via TPV ó Web
-        sSQL = "UPDATE WUsuarios SET InstaladoTPV=1 WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & _
-               "' AND Clave=N'" & Replace(Encriptar(strClave, False), "'", "''") & "'"
-        Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
+            End Try
+            If dtCahe IsNot Nothing AndAlso dtCahe.Rows.Count > 0 Then
+                sSQL = "UPDATE WCacheSession SET Fecha = '" & Now.ToString & "' WHERE SessionID ='" & Session.SessionID & "'"
+            Else
+                sSQL = "Select * FROM WCacheSession where Usuario=N'" & Replace(strUsuario, "'", "''") & "' AND FechaCierre IS NULL"
+                dtCahe = Aplicacion.ExecuteSQL2DT(DBWeb_Conn, sSQL, Nothing)
+                If dtCahe IsNot Nothing AndAlso dtCahe.Rows.Count > 0 Then
+                    'Comprobamos que la entrada de la cache no es de un tpv.
+                    If Not dtCahe.Rows(0).Item("Tpv") Then
+                        'Cerramos la sesión anterior
+                        sSQL = "UPDATE WCacheSession SET FechaCierre='" & Now.ToString & "' WHERE SessionID ='" & dtCahe.Rows(0).Item("SessionID") & "'"
+                        Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
+                        '-- Usuario Logeado --
+                    Else
+                        Aplicacion.CerrarConexion(DBWeb_Conn)
+                        Return 3
+                    End If
+                End If
 
-        'Cerramos la conexión con la BD web
-        Aplicacion.CerrarConexion(DBWeb_Conn)
+                sSQL = "INSERT into WCacheSession (SessionID,  CodigoCliente, Usuario, Fecha, Tpv, IP ) "
+                sSQL = sSQL & "values ("
+                sSQL = sSQL & " '" & Session.SessionID & "', "
+                sSQL = sSQL & " '" & iCliente & "', "
+                sSQL = sSQL & " '" & Replace(strUsuario, "'", "''") & "', "
+                sSQL = sSQL & " '" & Now.ToString & "', "
+                sSQL = sSQL & " 1 ,"
+                sSQL = sSQL & " '" & Replace(IP, "'", "''") & "' )"
+            End If
 
-        'Devolvemos el SessionID, para quede guardado en los datos de usuario
-        SessionID = Session.SessionID
-        Return 0
+            Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
+
+            'ACTUALIZAMOS EL USUARIO LOGGEADO (WUsuarios)
+            'InstaladoTPV se almacenará si el usuario ha hecho login via TPV ó Web
+            sSQL = "UPDATE WUsuarios SET InstaladoTPV=1 WHERE Usuario=N'" & Replace(strUsuario, "'", "''") & _
+                   "' AND Clave=N'" & Replace(Encriptar(strClave, False), "'", "''") & "'"
+            Aplicacion.ExecuteSQL(DBWeb_Conn, sSQL, Nothing)
+
+            'Cerramos la conexión con la BD web
+            Aplicacion.CerrarConexion(DBWeb_Conn)
+
+            'Devolvemos el SessionID, para quede guardado en los datos de usuario
+            SessionID = Session.SessionID
+            Return 0
+        Finally
+            Aplicacion.CerrarConexion(DBWeb_Conn)
+        End Try
     End Function
 
     <WebMethod()> _
