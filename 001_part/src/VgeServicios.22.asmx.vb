@@ -31,8 +31,8 @@ Partial Public Class VgeServicios
             If Not DT Is Nothing AndAlso DT.Rows.Count > 0 Then
                 Dim SQL As String = ""
                 Dim DTCliente As DataTable = DT
-                SQL &= " WCliente=" & IdClienteSydeRel & ","
-                If DTCliente.Rows(0).Item("Nombre") IsNot DBNull.Value Then SQL &= " Nombre=N'" & Replace(DTCliente.Rows(0).Item("Nombre"), "'", "''") & "'"
+                SQL &= " WCliente=" & IdClienteSydeRel
+                If DTCliente.Rows(0).Item("Nombre") IsNot DBNull.Value Then SQL &= ", Nombre=N'" & Replace(DTCliente.Rows(0).Item("Nombre"), "'", "''") & "'"
                 If DTCliente.Rows(0).Item("ClientesExtendidoNombre3") IsNot DBNull.Value Then
                     If SQL.Length > 0 Then SQL &= ","
                     SQL &= " Divisa=N'" & Replace(DTCliente.Rows(0).Item("ClientesExtendidoNombre3"), "'", "''") & "'"
@@ -72,7 +72,8 @@ Partial Public Class VgeServicios
                 If SQL.Length > 0 Then SQL &= ","
                 SQL &= " ZonaHoraria='" & TimeZoneInfo.Local.DisplayName & "',"
                 SQL &= "DiferenciaHoraria=" & 60
-                Dim DTPais As DataTable = Aplicacion.ExecuteSQL2DT(CnCentralSQL, "SELECT * FROM Paises WHERE Pais=N'" & Replace(DTCliente.Rows(0).Item("Pais"), "'", "''") & "'")
+                Dim DTPais As DataTable = Aplicacion.ExecuteSQL2DT(CnCentralSQL, "SELECT * FROM Paises WHERE Pais=N'" & Replace(DTCliente.Rows(0).Item("Pais").ToString, "'", "''") & "'")
+                If DTPais Is Nothing OrElse DTPais.Rows.Count = 0 Then Throw New Exception("País no encontrado")
 
                 If Not DTPais Is Nothing AndAlso DTPais.Rows.Count > 0 Then
                     If DTPais.Rows(0).Item("CodISO2") IsNot DBNull.Value Then
@@ -160,8 +161,10 @@ Partial Public Class VgeServicios
                     Aplicacion.ExecuteSQL(CnTelvizaSQL, SQL)
                 End If
 
-                SQL = "UPDATE Tiendas SET ZonaHoraria='" & Replace(DTCliente.Rows(0).Item("ClientesExtendidoNombreEx1"), "'", "''") & "', DiferenciaHoraria=" & ObtenerDiferenciaHoraria(DTCliente.Rows(0).Item("ClientesExtendidoNombreEx1"))
-                Aplicacion.ExecuteSQL(CnTelvizaSQL, SQL)
+                If DTCliente.Rows(0).Item("ClientesExtendidoNombreEx1") IsNot DBNull.Value Then
+                    SQL = "UPDATE Tiendas SET ZonaHoraria='" & Replace(DTCliente.Rows(0).Item("ClientesExtendidoNombreEx1"), "'", "''") & "', DiferenciaHoraria=" & ObtenerDiferenciaHoraria(DTCliente.Rows(0).Item("ClientesExtendidoNombreEx1"))
+                    Aplicacion.ExecuteSQL(CnTelvizaSQL, SQL)
+                End If
 
                 If DTPais.Rows(0).Item("CodISO2") IsNot DBNull.Value Then
                     Select Case DTPais.Rows(0).Item("CodISO2")
