@@ -340,20 +340,19 @@ Partial Public Class VgeServicios
                 Aplicacion.ExecuteSQL(cnCentralAlternativo, sSQL, Nothing)
                 sSQL = "INSERT INTO TPVTareasAlternativos (NumeroDeTienda, NumeroDeCaja,IdMenu,Accion,Tecla,DeSector,Posicion,Color,Imagen,VisibleEnMenu,VisibleEnBarraAcciones,Fuente, Literal)"
                 sSQL = sSQL & " (SELECT 1,1,IdMenu,Accion,Tecla,DeSector,Posicion,Color,Imagen,VisibleEnMenu,VisibleEnBarraAcciones,Fuente, Literal FROM TpvTareas)"
-                Aplicacion.ExecuteSQL(cnCentral, sSQL, Nothing)
+                Aplicacion.ExecuteSQL(cnCentralAlternativo, sSQL, Nothing)
             Catch ex As Exception
                 'No hacer nada
             End Try
 
         Catch ex As Exception
             'No hacer nada
+        Finally
+            ' No transaction is opened in this method, so updates applied before a failure stay in
+            ' place.
+            cnCentral.Close()
+            cnCentralAlternativo.Close()
         End Try
-
-        ' Both exception handlers swallow errors, so execution reaches here after a failure too.
-        ' No transaction is opened in this method, so updates applied before a failure stay in
-        ' place.
-        cnCentral.Close()
-        cnCentralAlternativo.Close()
 
     End Sub
 
