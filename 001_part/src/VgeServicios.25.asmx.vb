@@ -43,7 +43,7 @@ Partial Public Class VgeServicios
             DT.TableName = "VentaMeses"
             ObtenerFiltroUsuarioSydeRel(strUsuario, strSessionID, sTipoFiltro, sCorreo)
             sMsg = ""
-            sWhere = " CONVERT(nvarchar(10),FechaFactura,103) >= CONVERT(datetime,'" & dtDesde & "',103) AND " & " CONVERT(nvarchar(10),FechaFactura,103) <=CONVERT(datetime,'" & dtHasta & "' ,103)"
+            sWhere = " FechaFactura >= CONVERT(datetime,'" & dtDesde & "',103) AND " & " FechaFactura < DATEADD(day,1,CONVERT(datetime,'" & dtHasta & "' ,103))"
 
             If sTipoFiltro <> "" AndAlso sCorreo <> "" Then
                 Select Case sTipoFiltro
@@ -200,7 +200,7 @@ Partial Public Class VgeServicios
             End If
             Dim DT As DataTable = Aplicacion.ExecuteSQL2DT(strCnx, strSQL)
             DT.TableName = "Articulo"
-            If sTipofiltro = "A" AndAlso SCorreo <> "" Then
+            If sTipofiltro = "A" AndAlso SCorreo <> "" AndAlso DT.Rows.Count > 0 Then
 
                 DT.Rows(0)("Imagen") = ImagenUrlArticulo(IdClienteSydeRel, strUsuario, strSessionID, SCorreo, sMsg)
             End If
@@ -284,12 +284,12 @@ Partial Public Class VgeServicios
                 d = Aplicacion.ExecuteSQL2DT(strCnx, "SELECT NumeroDeTienda FROM Tiendas")
                 For i = 0 To d.Rows.Count - 1
                     strSQL = " INSERT INTO Mensajes (Tipo ,Mensaje, Asunto, Fecha ,Tienda)"
-                    strSQL = strSQL & " VALUES('Mensaje',N'" & Replace(strMensaje, "'", "''") & "','SYDEREL','" & Now & "'," & d.Rows(i)("NumeroDeTienda") & ")"
+                    strSQL = strSQL & " VALUES('Mensaje',N'" & Replace(strMensaje, "'", "''") & "','SYDEREL','" & FechaSQL(Now) & "'," & d.Rows(i)("NumeroDeTienda") & ")"
                     Aplicacion.ExecuteSQL(strCnx, strSQL)
                 Next
             Else
                 strSQL = " INSERT INTO Mensajes (Tipo ,Mensaje, Asunto, Fecha ,Tienda)"
-                strSQL = strSQL & " VALUES('Mensaje',N'" & Replace(strMensaje, "'", "''") & "','SYDEREL','" & Now & "'," & iTienda & ")"
+                strSQL = strSQL & " VALUES('Mensaje',N'" & Replace(strMensaje, "'", "''") & "','SYDEREL','" & FechaSQL(Now) & "'," & iTienda & ")"
                 Aplicacion.ExecuteSQL(strCnx, strSQL)
 
             End If
@@ -331,12 +331,13 @@ Partial Public Class VgeServicios
             sUrl = Aplicacion.ExecuteScalar(strCnx, "SELECT ISNULL(ClientesExtendidoObservaciones2,'') FROM Clientes WHERE CodigoDeCliente=" & IdClienteSydeRel)
             Dim DT2 As DataTable
 
-            If sUrl.ToUpper <> "http://www.pos-hosting.example/VgeTpvNetServices/VgeServicios.asmx".ToUpper Then
+            If sUrl <> "" AndAlso sUrl.ToUpper <> "http://www.pos-hosting.example/VgeTpvNetServices/VgeServicios.asmx".ToUpper Then
 
                 Dim ws As New WebAdmin.VgeServicios
                 ws.Url = sUrl
                 sMsg = ws.Url
                 DT2 = ws.ObtenerDatosF(0, "SELECT Nombre as NombreEmpresa,Divisa FROM Empresa").Tables(0).Copy()
+                sMsg = ""
                 ws.Dispose()
             Else
                 Dim strCnx2 As String
@@ -380,22 +381,22 @@ Partial Public Class VgeServicios
             strDatos = strDatos & " Password: " & strPws
 
             Dim objNC As New Net.NetworkCredential
-            Dim oMsg As New MailMessage()
-            Dim smtp As New SmtpClient(System.Configuration.ConfigurationManager.AppSettings("ServidorSMTP"))
-            oMsg.From = New MailAddress(System.Configuration.ConfigurationManager.AppSettings("MailDe"), "SydeRel Software Online")
-            oMsg.To.Add(strUsuario)
-            oMsg.Subject = "Password SydeRel"
-            oMsg.Body = strDatos
-            oMsg.IsBodyHtml = True 'Por defecto es Falso
-            oMsg.Priority = MailPriority.Normal
-            objNC.UserName = System.Configuration.ConfigurationManager.AppSettings("MailDe")
-            objNC.Password = System.Configuration.ConfigurationManager.AppSettings("PwdSMTP")
-            smtp.Port = 587
-            smtp.EnableSsl = True
-            smtp.DeliveryMethod = SmtpDeliveryMethod.Network 'Si no es así, nos da error al enviar el mail
-            smtp.UseDefaultCredentials = False
-            smtp.Credentials = objNC
-            smtp.Send(oMsg)
+            Using oMsg As New MailMessage(), smtp As New SmtpClient(System.Configuration.ConfigurationManager.AppSettings("ServidorSMTP"))
+                oMsg.From = New MailAddress(System.Configuration.ConfigurationManager.AppSettings("MailDe"), "SydeRel Software Online")
+                oMsg.To.Add(strUsuario)
+                oMsg.Subject = "Password SydeRel"
+                oMsg.Body = strDatos
+                oMsg.IsBodyHtml = True 'Por defecto es Falso
+                oMsg.Priority = MailPriority.Normal
+                objNC.UserName = System.Configuration.ConfigurationManager.AppSettings("MailDe")
+                objNC.Password = System.Configuration.ConfigurationManager.AppSettings("PwdSMTP")
+                smtp.Port = 587
+                smtp.EnableSsl = True
+                smtp.DeliveryMethod = SmtpDeliveryMethod.Network 'Si no es así, nos da error al enviar el mail
+                smtp.UseDefaultCredentials = False
+                smtp.Credentials = objNC
+                smtp.Send(oMsg)
+            End Using
 
             Return True
         Catch ex As Exception
