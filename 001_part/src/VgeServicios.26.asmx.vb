@@ -97,7 +97,7 @@ Partial Public Class VgeServicios
                     If .Rows(0)("FechaUltimaModificacion") Is DBNull.Value Then
                         sSQL = sSQL & "null"
                     Else
-                        sSQL = sSQL & "'" & Replace(.Rows(0)("FechaUltimaModificacion"), "'", "''") & "'"
+                        sSQL = sSQL & "'" & FechaSQL(.Rows(0)("FechaUltimaModificacion")) & "'"
                     End If
                     sSQL = sSQL & ")"
                 Else
@@ -150,12 +150,13 @@ Partial Public Class VgeServicios
             Else
                 Aplicacion.ExecuteSQL(cnnOrigen, sSQL)
             End If
+        Catch ex As Exception
+            sError = ex.Message
+        Finally
             Try
                 Aplicacion.ExecuteSQL(cnnOrigen, "ALTER TABLE [Mesas] ENABLE TRIGGER Mesas_DateTrig")
             Catch ex As Exception
             End Try
-        Catch ex As Exception
-            sError = ex.Message
         End Try
         'Cerrar Conexión al Origen
         Aplicacion.CerrarConexion(cnnOrigen)
@@ -203,7 +204,7 @@ Partial Public Class VgeServicios
                         sSQL = sSQL & " VALUES ("
 
                         'Concatenamos del dttDocumentos
-                        sSQL = sSQL & "N'" & Replace(.Rows(0)("IdInventario").ToString, "'", "''") & "',0,'" & Replace(.Rows(0)("Fecha").ToString, "'", "''") & "'," & ValorNumericoSQL(.Rows(0)("Almacen")) & ","
+                        sSQL = sSQL & "N'" & Replace(.Rows(0)("IdInventario").ToString, "'", "''") & "',0,'" & FechaSQL(.Rows(0)("Fecha")) & "'," & ValorNumericoSQL(.Rows(0)("Almacen")) & ","
                         'Referencia
                         If .Rows(0)("Referencia") Is DBNull.Value Then
                             sSQL = sSQL & "null,"
@@ -304,7 +305,7 @@ Partial Public Class VgeServicios
                         If .Rows(0)("FechaUltimaModificacion") Is DBNull.Value Then
                             sSQL = sSQL & "null"
                         Else
-                            sSQL = sSQL & "'" & Replace(.Rows(0)("FechaUltimaModificacion"), "'", "''") & "'"
+                            sSQL = sSQL & "'" & FechaSQL(.Rows(0)("FechaUltimaModificacion")) & "'"
                         End If
                         sSQL = sSQL & ")"
                         Aplicacion.ExecuteSQL(cnnOrigen, sSQL)
@@ -329,6 +330,13 @@ Partial Public Class VgeServicios
             dValor = Convert.ToDecimal(valor)
         End If
         Return dValor.ToString(System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    Private Shared Function FechaSQL(ByVal valor As Object) As String
+        If TypeOf valor Is DateTime Then
+            Return CDate(valor).ToString("yyyy-MM-ddTHH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
+        End If
+        Return Replace(valor.ToString, "'", "''")
     End Function
 
 #End Region
