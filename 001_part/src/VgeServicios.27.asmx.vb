@@ -186,7 +186,7 @@ Partial Public Class VgeServicios
                 If .Rows(0).Item("Fecha") Is DBNull.Value Then
                     sSql &= "null,"
                 Else
-                    sSql &= "'" & Replace(.Rows(0).Item("Fecha"), "'", "''") & "',"
+                    sSql &= "'" & FechaSQL(.Rows(0).Item("Fecha")) & "',"
                 End If
                 If .Rows(0).Item("Serie") Is DBNull.Value Then
                     sSql &= "null,"
@@ -206,7 +206,7 @@ Partial Public Class VgeServicios
                 If .Rows(0).Item("FechaUltimaModificacion") Is DBNull.Value Then
                     sSql &= "null"
                 Else
-                    sSql &= "'" & Replace(.Rows(0).Item("FechaUltimaModificacion"), "'", "''") & "'"
+                    sSql &= "'" & FechaSQL(.Rows(0).Item("FechaUltimaModificacion")) & "'"
                 End If
                 sSql &= ")"
                 Aplicacion.ExecuteSQL(cnLocal, sSql, tnLocal)
