@@ -138,7 +138,7 @@ Partial Public Class VgeServicios
                     If .Rows(0)("FechaUltimaModificacion") Is DBNull.Value Then
                         sSQL = sSQL & "null"
                     Else
-                        sSQL = sSQL & "'" & Replace(.Rows(0)("FechaUltimaModificacion"), "'", "''") & "'"
+                        sSQL = sSQL & "'" & FechaSQL(.Rows(0)("FechaUltimaModificacion")) & "'"
                     End If
                     ' The column list and value list must stay in the same order. Every branch
                     ' above ends in a comma except the last.
@@ -244,12 +244,15 @@ Partial Public Class VgeServicios
                 End If
             End With
             Aplicacion.ExecuteSQL(oCnx, sSQL, trnPv)
-
-            Aplicacion.ExecuteSQL(oCnx, "ALTER TABLE [TPVPerifericos] ENABLE TRIGGER TPVPerifericos_DateTrig", trnPv)
         Catch ex As Exception
             ' Any failure in the lookup, trigger or write is reported by its message. An empty
             ' string is returned on success.
             sRes = ex.Message
+        Finally
+            Try
+                Aplicacion.ExecuteSQL(oCnx, "ALTER TABLE [TPVPerifericos] ENABLE TRIGGER TPVPerifericos_DateTrig", trnPv)
+            Catch
+            End Try
         End Try
 
         ' This runs after both the success path and the catch, so the connection is closed either
@@ -321,7 +324,7 @@ Partial Public Class VgeServicios
                     If .Rows(0)("FechaUltimaModificacion") Is DBNull.Value Then
                         sSQL = sSQL & "null)"
                     Else
-                        sSQL = sSQL & "'" & Replace(.Rows(0)("FechaUltimaModificacion"), "'", "''") & "')"
+                        sSQL = sSQL & "'" & FechaSQL(.Rows(0)("FechaUltimaModificacion")) & "')"
                     End If
                 Else
                     ' Only Id and SecuenciaSalida change. IdCharset and SecuenciaEntrada form the
@@ -344,12 +347,15 @@ Partial Public Class VgeServicios
             End With
             Aplicacion.ExecuteSQL(oCnx, sSQL, trnPv)
 
-            Aplicacion.ExecuteSQL(oCnx, "ALTER TABLE [TPVPerifericosCharset] ENABLE TRIGGER TPVPerifericosCharset_DateTrig", trnPv)
-
         Catch ex As Exception
             ' Any failure in the lookup, trigger or write is reported by its message. An empty
             ' string is returned on success.
             sRes = ex.Message
+        Finally
+            Try
+                Aplicacion.ExecuteSQL(oCnx, "ALTER TABLE [TPVPerifericosCharset] ENABLE TRIGGER TPVPerifericosCharset_DateTrig", trnPv)
+            Catch
+            End Try
         End Try
 
         ' This runs after both the success path and the catch, so the connection is closed either
