@@ -62,21 +62,21 @@ Partial Public Class VgeServicios
                     If .Rows(0)("Macro") Is System.DBNull.Value Then
                         sSql = sSql & "null,"
                     Else
-                        sSql = sSql & "'" & Replace(.Rows(0)("Macro"), "'", "''") & "',"
+                        sSql = sSql & "N'" & Replace(.Rows(0)("Macro"), "'", "''") & "',"
                     End If
 
                     'ValorHexPeriferico nvarchar(150)  null
                     If .Rows(0)("ValorHexPeriferico") Is System.DBNull.Value Then
                         sSql = sSql & "null,"
                     Else
-                        sSql = sSql & "'" & Replace(.Rows(0)("ValorHexPeriferico"), "'", "''") & "',"
+                        sSql = sSql & "N'" & Replace(.Rows(0)("ValorHexPeriferico"), "'", "''") & "',"
                     End If
 
                     'ValorStringPantalla nvarchar(150)  null
                     If .Rows(0)("ValorStringPantalla") Is System.DBNull.Value Then
                         sSql = sSql & "null,"
                     Else
-                        sSql = sSql & "'" & Replace(.Rows(0)("ValorStringPantalla"), "'", "''") & "',"
+                        sSql = sSql & "N'" & Replace(.Rows(0)("ValorStringPantalla"), "'", "''") & "',"
                     End If
 
                     'ControlAplicacion bit  null
@@ -90,14 +90,14 @@ Partial Public Class VgeServicios
                     If .Rows(0)("Descripcion") Is System.DBNull.Value Then
                         sSql = sSql & "null,"
                     Else
-                        sSql = sSql & "'" & Replace(.Rows(0)("Descripcion"), "'", "''") & "',"
+                        sSql = sSql & "N'" & Replace(.Rows(0)("Descripcion"), "'", "''") & "',"
                     End If
 
                     'FechaUltimaModificacion datetime  null
                     If .Rows(0)("FechaUltimaModificacion") Is System.DBNull.Value Then
                         sSql = sSql & "null)"
                     Else
-                        sSql = sSql & "'" & Replace(.Rows(0)("FechaUltimaModificacion"), "'", "''") & "')"
+                        sSql = sSql & "'" & FechaSQL(.Rows(0)("FechaUltimaModificacion")) & "')"
                     End If
 
                 Else
@@ -134,9 +134,14 @@ Partial Public Class VgeServicios
                 End If
             End With
             Aplicacion.ExecuteSQL(dbCnn, sSql)
-            Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TPVPerifericosCodigosDeControl] ENABLE TRIGGER TPVPerifericosCodigosDeControl_DateTrig")
         Catch ex As Exception
             sMsg = ex.Message
+        Finally
+            Try
+                Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TPVPerifericosCodigosDeControl] ENABLE TRIGGER TPVPerifericosCodigosDeControl_DateTrig")
+            Catch ex As Exception
+                If sMsg = "" Then sMsg = ex.Message
+            End Try
         End Try
         Aplicacion.CerrarConexion(dbCnn)
 
@@ -179,9 +184,8 @@ Partial Public Class VgeServicios
                     sSql = "INSERT INTO TpvParametrosAlternativos (NumeroDeTienda, NumeroDeCaja, Ambito, Seccion, Clave, Valor, Notas, Tipo, Prioridad, Sistema,FechaUltimaModificacion)"
                     sSql = sSql & " (SELECT  " & ValorEntero(dttRegistro.Rows(0)("NumeroDeTienda")) & "," & ValorEntero(dttRegistro.Rows(0)("NumeroDeCaja")) & ",Ambito, Seccion, Clave, Valor, Notas, Tipo, Prioridad, Sistema,FechaUltimaModificacion FROM TpvParametros)"
                     Aplicacion.ExecuteSQL(dbCnn, sSql)
+                Finally
                     Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TpvParametrosAlternativos] ENABLE TRIGGER TpvParametrosAlternativos_DateTrig")
-                Catch ex As Exception
-                    'Sin datos en la tabla de origen
                 End Try
             End If
 
@@ -193,7 +197,6 @@ Partial Public Class VgeServicios
             If MyDt IsNot Nothing AndAlso MyDt.Rows.Count > 0 Then
                 'actualizamos
                 With dttRegistro
-                    Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TpvParametrosAlternativos] DISABLE TRIGGER TpvParametrosAlternativos_DateTrig")
                     sSql = "UPDATE TpvParametrosAlternativos SET Valor="
                     If .Rows(0)("Valor") Is System.DBNull.Value Then
                         sSql = sSql & "null"
@@ -203,8 +206,12 @@ Partial Public Class VgeServicios
                     sSql = sSql & " WHERE NumeroDeTienda=" & ValorEntero(.Rows(0)("NumeroDeTienda")) & " AND NumeroDeCaja=" & ValorEntero(.Rows(0)("NumeroDeCaja"))
                     sSql = sSql & " AND Ambito='" & Replace(.Rows(0)("Ambito"), "'", "''") & "' AND Seccion='" & Replace(.Rows(0)("Seccion"), "'", "''") & "' AND Clave='" & Replace(.Rows(0)("Clave"), "'", "''") & "'"
                 End With
-                Aplicacion.ExecuteSQL(dbCnn, sSql)
-                Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TpvParametrosAlternativos] ENABLE TRIGGER TpvParametrosAlternativos_DateTrig")
+                Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TpvParametrosAlternativos] DISABLE TRIGGER TpvParametrosAlternativos_DateTrig")
+                Try
+                    Aplicacion.ExecuteSQL(dbCnn, sSql)
+                Finally
+                    Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TpvParametrosAlternativos] ENABLE TRIGGER TpvParametrosAlternativos_DateTrig")
+                End Try
             End If
         Catch ex As Exception
             sMsg = ex.Message
@@ -250,9 +257,8 @@ Partial Public Class VgeServicios
                     sSql = "INSERT INTO TPVTareasAlternativos (NumeroDeTienda, NumeroDeCaja,IdMenu,Accion,Tecla,Posicion,DeSector,Color,Imagen,VisibleEnMenu,VisibleEnBarraAcciones,Fuente, Literal)"
                     sSql = sSql & " (SELECT  " & ValorEntero(dttRegistro.Rows(0)("NumeroDeTienda")) & "," & ValorEntero(dttRegistro.Rows(0)("NumeroDeCaja")) & ",IdMenu,Accion,Tecla,Posicion,DeSector,Color,Imagen,VisibleEnMenu,VisibleEnBarraAcciones,Fuente, Literal FROM TpvTareas)"
                     Aplicacion.ExecuteSQL(dbCnn, sSql)
+                Finally
                     Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TPVTareasAlternativos] ENABLE TRIGGER TPVTareasAlternativos_DateTrig")
-                Catch ex As Exception
-                    'Sin datos en la tabla de origen
                 End Try
             End If
 
@@ -261,14 +267,13 @@ Partial Public Class VgeServicios
 
                 If MyDt IsNot Nothing AndAlso MyDt.Rows.Count > 0 Then
                     '   actualizamos
-                    Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TPVTareasAlternativos] DISABLE TRIGGER TPVTareasAlternativos_DateTrig")
                     sSql = "UPDATE TPVTareasAlternativos SET Accion="
 
                     'Accion nvarchar(50)  null
                     If .Rows(0)("Accion") Is System.DBNull.Value Then
                         sSql += "null,"
                     Else
-                        sSql += "'" & Replace(.Rows(0)("Accion"), "'", "''") & "',"
+                        sSql += "N'" & Replace(.Rows(0)("Accion"), "'", "''") & "',"
                     End If
 
                     'Tecla nvarchar(50)  null
@@ -276,7 +281,7 @@ Partial Public Class VgeServicios
                     If .Rows(0)("Tecla") Is System.DBNull.Value Then
                         sSql += "null,"
                     Else
-                        sSql += "'" & Replace(.Rows(0)("Tecla"), "'", "''") & "',"
+                        sSql += "N'" & Replace(.Rows(0)("Tecla"), "'", "''") & "',"
                     End If
 
                     'Posicion int  null
@@ -332,7 +337,7 @@ Partial Public Class VgeServicios
                     If .Rows(0)("Fuente") Is System.DBNull.Value Then
                         sSql += "null,"
                     Else
-                        sSql += "'" & Replace(.Rows(0)("Fuente"), "'", "''") & "',"
+                        sSql += "N'" & Replace(.Rows(0)("Fuente"), "'", "''") & "',"
                     End If
 
                     'Literal nvarchar(50)  null
@@ -340,12 +345,16 @@ Partial Public Class VgeServicios
                     If .Rows(0)("Literal") Is System.DBNull.Value Then
                         sSql += "null"
                     Else
-                        sSql += "'" & Replace(.Rows(0)("Literal"), "'", "''") & "'"
+                        sSql += "N'" & Replace(.Rows(0)("Literal"), "'", "''") & "'"
                     End If
 
                     sSql += " WHERE NumeroDeTienda=" & ValorEntero(.Rows(0)("NumeroDeTienda")) & " AND NumeroDeCaja=" & ValorEntero(.Rows(0)("NumeroDeCaja")) & " AND IdMenu='" & Replace(.Rows(0)("IdMenu"), "'", "''") & "'"
-                    Aplicacion.ExecuteSQL(dbCnn, sSql)
-                    Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TPVTareasAlternativos] ENABLE TRIGGER TPVTareasAlternativos_DateTrig")
+                    Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TPVTareasAlternativos] DISABLE TRIGGER TPVTareasAlternativos_DateTrig")
+                    Try
+                        Aplicacion.ExecuteSQL(dbCnn, sSql)
+                    Finally
+                        Aplicacion.ExecuteSQL(dbCnn, "ALTER TABLE [TPVTareasAlternativos] ENABLE TRIGGER TPVTareasAlternativos_DateTrig")
+                    End Try
                 End If
             End With
         Catch ex As Exception
