@@ -85,7 +85,7 @@ Partial Public Class VgeServicios
                     ' invoice series. Because the table is passed ByRef, the caller sees the
                     ' change, and the MAX query below reads it.
                     dttCabecera.Rows(0).Item("Serie") = dsAlmacen.Tables(0).Rows(0).Item("SerieFacturas")
-                    sSQL = "SELECT ISNULL(UltimoAlbaranTraspasoAñoActual,0) FROM SeriesDocumentos WHERE Serie='{0}'"
+                    sSQL = "SELECT ISNULL(UltimoAlbaranTraspasoAñoActual,0) FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='{0}'"
                     sSQL = String.Format(sSQL, dsAlmacen.Tables(0).Rows(0).Item("SerieFacturas"))
                     Numero = Aplicacion.ExecuteScalar(CnVGENext, sSQL, Tran)
                     sSQL = "SELECT ISNULL(MAX(Numero),0) FROM AlbaranTraspaso WHERE Año=" & LiteralNumericoSQL(dttCabecera.Rows(0).Item("Año")) & " AND Serie='" & Replace(dttCabecera.Rows(0).Item("Serie").ToString, "'", "''") & "'"
@@ -149,17 +149,17 @@ Partial Public Class VgeServicios
                 If dttCabecera.Rows(0).Item("FechaDocumento") Is DBNull.Value Then
                     sSQL &= "null,"
                 Else
-                    sSQL = sSQL & "'" & Replace(dttCabecera.Rows(0).Item("FechaDocumento"), "'", "''") & "',"
+                    sSQL = sSQL & "'" & FechaSQL(dttCabecera.Rows(0).Item("FechaDocumento")) & "',"
                 End If
                 If dttCabecera.Rows(0).Item("FechaUltimaModificacion") Is DBNull.Value Then
                     sSQL &= "null,"
                 Else
-                    sSQL = sSQL & "'" & Replace(dttCabecera.Rows(0).Item("FechaUltimaModificacion"), "'", "''") & "',"
+                    sSQL = sSQL & "'" & FechaSQL(dttCabecera.Rows(0).Item("FechaUltimaModificacion")) & "',"
                 End If
-                If dttCabecera.Rows(0).Item("CodigoDeAlmacenDestino") Is DBNull.Value Then
+                If dttCabecera.Rows(0).Item("Vendedor") Is DBNull.Value Then
                     sSQL &= "null,"
                 Else
-                    sSQL = sSQL & LiteralNumericoSQL(dttCabecera.Rows(0).Item("CodigoDeAlmacenDestino")) & ","
+                    sSQL = sSQL & ValorNumericoSQL(dttCabecera.Rows(0).Item("Vendedor")) & ","
                 End If
                 If dttCabecera.Rows(0).Item("CodigoDeAlmacen") Is DBNull.Value Then
                     sSQL &= "null,"
@@ -566,8 +566,8 @@ Partial Public Class VgeServicios
                                     sSQL = sSQL & " VALUES ('" & Replace(dttArticuloHijoStr.Rows(0).Item("CodigoDeArticulo").ToString, "'", "''") & "'," & LiteralNumericoSQL(dttCabecera.Rows(0).Item("CodigoDeAlmacenDestino")) & ","
                                     ' FechaMovimiento takes its date from the note and its time of
                                     ' day from the server clock, cut to hh:mm:ss. The date part
-                                    ' uses the server's current culture format.
-                                    sSQL = sSQL & "'" & CDate(dttCabecera.Rows(0).Item("FechaDocumento")).ToShortDateString & " " & Mid(Now.TimeOfDay.ToString, 1, 8) & "',"
+                                    ' is written as yyyyMMdd.
+                                    sSQL = sSQL & "'" & CDate(dttCabecera.Rows(0).Item("FechaDocumento")).ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture) & " " & Mid(Now.TimeOfDay.ToString, 1, 8) & "',"
                                     ' Referencia holds the origin warehouse code. NumeroDocumento
                                     ' is the series, a hyphen and the central number, for example
                                     ' "S1-42".
@@ -604,7 +604,7 @@ Partial Public Class VgeServicios
                                     End If
                                     ' ActivadoNumeroDetalle is set to 1 so that
                                     ' NumeroDetalleDocumento is taken into account.
-                                    sSQL = sSQL & LiteralNumericoSQL(dttCabecera.Rows(0).Item("CodigoDeCliente")) & "," & idLineaDetalles & ",1)"
+                                    sSQL = sSQL & If(dttCabecera.Rows(0).Item("CodigoDeCliente") Is DBNull.Value, "null", LiteralNumericoSQL(dttCabecera.Rows(0).Item("CodigoDeCliente"))) & "," & idLineaDetalles & ",1)"
                                     Aplicacion.ExecuteSQL(CnVGENext, sSQL, Tran)
                                     ' One summary line is added per booked component, showing the
                                     ' converted quantity.
@@ -618,7 +618,7 @@ Partial Public Class VgeServicios
                             sSQL = sSQL & " NumeroDocumento,Cantidad,CodigoParLotSerie,PLS,Modelo,Color,Talla,CodigoDeAlmacen,PrecioCosteMedio,"
                             sSQL = sSQL & " PrecioCosteReal,CodigoDeCliente,NumeroDetalleDocumento,ActivadoNumeroDetalle) "
                             sSQL = sSQL & " VALUES ('" & Replace(dttArticulo.Rows(0).Item("CodigoDeArticulo").ToString, "'", "''") & "'," & LiteralNumericoSQL(dttCabecera.Rows(0).Item("CodigoDeAlmacenDestino")) & ","
-                            sSQL = sSQL & "'" & CDate(dttCabecera.Rows(0).Item("FechaDocumento")).ToShortDateString & " " & Mid(Now.TimeOfDay.ToString, 1, 8) & "',"
+                            sSQL = sSQL & "'" & CDate(dttCabecera.Rows(0).Item("FechaDocumento")).ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture) & " " & Mid(Now.TimeOfDay.ToString, 1, 8) & "',"
                             sSQL = sSQL & "'ET','E','" & Replace(dttCabecera.Rows(0).Item("CodigoDeAlmacen").ToString, "'", "''") & "','" & dsAlmacen.Tables(0).Rows(0).Item("SerieFacturas") & "-" & Numero.ToString & "',"
                             sSQL = sSQL & LiteralNumericoSQL(dttDetalles.Rows(iPosicionFila).Item("Cantidad")) & ",'',0,"
                             If dttArticulo.Rows(0).Item("Modelo") Is DBNull.Value Then
@@ -647,7 +647,7 @@ Partial Public Class VgeServicios
                             Else
                                 sSQL = sSQL & Replace(dttArticulo.Rows(0).Item("PrecioCosteReal"), ",", ".") & ","
                             End If
-                            sSQL = sSQL & LiteralNumericoSQL(dttCabecera.Rows(0).Item("CodigoDeCliente")) & "," & idLineaDetalles & ",1)"
+                            sSQL = sSQL & If(dttCabecera.Rows(0).Item("CodigoDeCliente") Is DBNull.Value, "null", LiteralNumericoSQL(dttCabecera.Rows(0).Item("CodigoDeCliente"))) & "," & idLineaDetalles & ",1)"
                             Aplicacion.ExecuteSQL(CnVGENext, sSQL, Tran)
                             CadenaParaMensaje = CadenaParaMensaje & dttArticulo.Rows(0).Item("CodigoDeArticulo") & Space(5) & dttDetalles.Rows(iPosicionFila).Item("Cantidad") & vbCrLf
                         End If
