@@ -274,7 +274,7 @@ Partial Public Class VgeServicios
                 If bSincronizarCatalogoTienda Then
                     sSQL = sSQL & " INNER JOIN ArticulosModelo ON ArticulosModeloComplementarios.Codi=ArticulosModelo.CodigoDeArticulo"
                     sSQL = sSQL & " INNER JOIN Articulos ON Articulos.Modelo=ArticulosModelo.CodigoDeArticulo"
-                    sSQL = sSQL & " INNER JOIN ArticulosTienda ON ArticulosModeloComplementarios.Codi=ArticulosTienda.CodigoDeArticulo AND (ArticulosTienda.NumeroDeTienda=" & iTienda
+                    sSQL = sSQL & " INNER JOIN ArticulosTienda ON Articulos.CodigoDeArticulo=ArticulosTienda.CodigoDeArticulo AND (ArticulosTienda.NumeroDeTienda=" & iTienda
                     If bEsSubcentral Then
                         For iFila = 0 To dtTiendasDependientes.Rows.Count - 1
                             sSQL = sSQL & " OR ArticulosTienda.NumeroDeTienda=" & dtTiendasDependientes.Rows(iFila)("NumeroDeTienda")
@@ -1116,7 +1116,7 @@ Partial Public Class VgeServicios
                 sSQL = sSQL & ")"
             End If
             'EN ALBARANES DEL CLIENTE DE FACTURACION DE LA FRANQUICIA
-            If DtTienda.Rows(0)("Franquicia") AndAlso Not (DtTienda.Rows(0)("ClienteFacturacionFranquicias") Is DBNull.Value) Then
+            If DtTienda.Rows(0)("Franquicia") IsNot DBNull.Value AndAlso DtTienda.Rows(0)("Franquicia") AndAlso Not (DtTienda.Rows(0)("ClienteFacturacionFranquicias") Is DBNull.Value) Then
 
                 ' A NULL supplier code is read as 0, so the Integer assignment receives a number.
                 ' 0 means the billing customer has no supplier code, and no delivery notes are
@@ -1145,7 +1145,7 @@ Partial Public Class VgeServicios
                 Dim DTt As DataTable
                 For iFila = 0 To dtTiendasDependientes.Rows.Count - 1
                     DTt = Aplicacion.ExecuteSQL2DT(sConexion, "SELECT * FROM Tiendas WHERE NumeroDeTienda=" & dtTiendasDependientes.Rows(iFila)("NumeroDeTienda"))
-                    If DTt.Rows(0)("Franquicia") AndAlso Not (DTt.Rows(0)("ClienteFacturacionFranquicias") Is DBNull.Value) Then
+                    If DTt.Rows(0)("Franquicia") IsNot DBNull.Value AndAlso DTt.Rows(0)("Franquicia") AndAlso Not (DTt.Rows(0)("ClienteFacturacionFranquicias") Is DBNull.Value) Then
                         Dim iCodigoProveedor As Integer = Aplicacion.ExecuteScalar(sConexion, "SELECT CASE WHEN CodigoProveedorSegunCliente IS NULL THEN 0 ELSE CodigoProveedorSegunCliente END FROM Clientes WHERE CodigoDeCliente=" & DTt.Rows(0)("ClienteFacturacionFranquicias"))
                         If iCodigoProveedor > 0 Then
                             Dim dtProveedorCentralAux As DataTable
