@@ -1791,13 +1791,17 @@ Partial Class VgeServicios
             End With
             ' Ejecutamos la sentencia para insertar o actualizar la tienda.
             Aplicacion.ExecuteSQL(db, sSql, Nothing)
-            ' Runs on the same connection, right after the insert or update, turning
-            ' Tiendas_DateTrig back on for the table.
-            Aplicacion.ExecuteSQL(db, "ALTER TABLE [Tiendas] ENABLE TRIGGER Tiendas_DateTrig", Nothing)
         Catch ex As Exception
             ' Any exception from reading the row, building the SQL, the numeric check or running
             ' the statements ends up here. Its message becomes the return value.
             sError = ex.Message
+        Finally
+            ' Runs on the same connection, after the insert or update or after an error, turning
+            ' Tiendas_DateTrig back on for the table.
+            Try
+                Aplicacion.ExecuteSQL(db, "ALTER TABLE [Tiendas] ENABLE TRIGGER Tiendas_DateTrig", Nothing)
+            Catch
+            End Try
         End Try
         ' Reached on both the success and the error path once the connection has been opened.
         Aplicacion.CerrarConexion(db)
