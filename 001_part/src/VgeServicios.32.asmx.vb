@@ -46,7 +46,7 @@ Partial Public Class VgeServicios
             ' ******** Obtenemos el numero para el nuevo albaran   
             Dim dttCabeceraAlbaran As DataTable = dsAlbaran.Tables("CabeceraAlbaran")
 
-            sSQL = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(dttCabeceraAlbaran.Rows(0)("Serie").ToString, "'", "''") & "'"
+            sSQL = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='" & Replace(dttCabeceraAlbaran.Rows(0)("Serie").ToString, "'", "''") & "'"
             dttNumeroDeAlbaranes = Aplicacion.ExecuteSQL2DT(cnn, sSQL, tr)
             If (dttNumeroDeAlbaranes Is Nothing OrElse dttNumeroDeAlbaranes.Rows.Count = 0) Then
                 sMensajeError = "La serie " & dttCabeceraAlbaran.Rows(0)("Serie") & " no existe en central"
@@ -78,8 +78,8 @@ Partial Public Class VgeServicios
             sSQL &= " CuotaRecargo2,CuotaRecargo2a, PorRecargo3,CuotaRecargo3,CuotaRecargo3a, "
             sSQL &= " DomicilioCliente,PoblacionCliente,CodigoPostalCliente,ProvinciaCliente,PaisCliente)"
 
-            sSQL &= " VALUES (" & dttCabeceraAlbaran.Rows(0)("Año") & "," & NumeroDeAlbaran & ",'" & Replace(dttCabeceraAlbaran.Rows(0)("Serie").ToString, "'", "''") & "'," & dttCabeceraAlbaran.Rows(0)("CodigoDeCliente") & ",'"
-            sSQL &= dttCabeceraAlbaran.Rows(0)("FechaDocumento") & "'," & dttCabeceraAlbaran.Rows(0)("Vendedor") & "," & dttCabeceraAlbaran.Rows(0)("CodigoDeAlmacen") & ","
+            sSQL &= " VALUES (" & CLng(dttCabeceraAlbaran.Rows(0)("Año")) & "," & NumeroDeAlbaran & ",'" & Replace(dttCabeceraAlbaran.Rows(0)("Serie").ToString, "'", "''") & "'," & CLng(dttCabeceraAlbaran.Rows(0)("CodigoDeCliente")) & ",'"
+            sSQL &= FechaSQL(dttCabeceraAlbaran.Rows(0)("FechaDocumento")) & "'," & CLng(dttCabeceraAlbaran.Rows(0)("Vendedor")) & "," & CLng(dttCabeceraAlbaran.Rows(0)("CodigoDeAlmacen")) & ","
 
             If IsDBNull(dttCabeceraAlbaran.Rows(0)("ClienteExentoDeIva")) Then
                 sSQL &= "0,"
@@ -96,7 +96,7 @@ Partial Public Class VgeServicios
             Else
                 sSQL &= IIf(dttCabeceraAlbaran.Rows(0)("ClienteConRecargoDeEquivalencia"), 1, 0) & ","
             End If
-            sSQL &= dttCabeceraAlbaran.Rows(0)("Tienda") & ",'" & Replace(dttCabeceraAlbaran.Rows(0)("FormaDePago").ToString, "'", "''") & "'," & dttCabeceraAlbaran.Rows(0)("NumeroDeEmpresa") & ","
+            sSQL &= CLng(dttCabeceraAlbaran.Rows(0)("Tienda")) & ",'" & Replace(dttCabeceraAlbaran.Rows(0)("FormaDePago").ToString, "'", "''") & "'," & dttCabeceraAlbaran.Rows(0)("NumeroDeEmpresa") & ","
             If IsDBNull(dttCabeceraAlbaran.Rows(0)("Situacion")) Then
                 sSQL &= "null,"
             Else
@@ -512,6 +512,9 @@ Partial Public Class VgeServicios
                         sIdArticulo = dttTiendas.Rows(0)("ArticuloVarios")
                     Else
                         sMensajeError = " Articulo: " & dsAlbaran.Tables("DetalleAlbaran").Rows(i)("CodigoDeArticulo") & " no existe en central. "
+                        tr.Rollback()
+                        Aplicacion.CerrarConexion(cnn)
+                        Return False
                     End If
                 End If
                 With dsAlbaran.Tables("DetalleAlbaran")
@@ -614,8 +617,8 @@ Partial Public Class VgeServicios
                             sSQL = "INSERT INTO MovimientosCliente (CodigoCliente,Fecha,CodigoConcepto,Serie,NumeroDocumento,NumeroDeTienda,"
                             sSQL &= " Importe, DescripcionConcepto, TipoDocumento, DH, GeneradoPorTpvNet)"
 
-                            sSQL &= " VALUES (" & .Rows(0)("CodigoDeCliente") & ",'" & .Rows(0)("FechaDocumento") & "','AN','" & Replace(.Rows(0)("Serie").ToString, "'", "''") & "',"
-                            sSQL &= CStr(NumeroDeAlbaran) & "," & .Rows(0)("Tienda") & ","
+                            sSQL &= " VALUES (" & CLng(.Rows(0)("CodigoDeCliente")) & ",'" & FechaSQL(.Rows(0)("FechaDocumento")) & "','AN','" & Replace(.Rows(0)("Serie").ToString, "'", "''") & "',"
+                            sSQL &= CStr(NumeroDeAlbaran) & "," & CLng(.Rows(0)("Tienda")) & ","
                             sSQL &= Replace(CStr(dttDiarioCaja.Rows(i)("Importe")), ",", ".") & ",'" & Replace(DescripcionConcepto, "'", "''") & "',"
                             sSQL &= "54,'H',1)"
                             sSQL &= " ;SELECT scope_identity();"
@@ -630,7 +633,7 @@ Partial Public Class VgeServicios
 
                             ' Insertamos en recibos
                             ' Obtenemos el numero del recibo
-                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             NumeroDeReciboSimple = Aplicacion.ExecuteScalar(cnn, sSQL, tr)
                             NumeroDeReciboSimple += 1
 
@@ -638,7 +641,7 @@ Partial Public Class VgeServicios
                             sSQL = String.Format(sSQL, NumeroDeReciboSimple)
                             Aplicacion.ExecuteSQL(cnn, sSQL, tr)
 
-                            If .Rows(0)("Divisa1") <> "" Then
+                            If Not IsDBNull(.Rows(0)("Divisa1")) AndAlso .Rows(0)("Divisa1") <> "" Then
                                 Cambio = FactorCambioDeDivisa(IdClienteSydeRel, .Rows(0)("Divisa"), .Rows(0)("Divisa1"))
                             Else
                                 Cambio = 1
@@ -648,18 +651,18 @@ Partial Public Class VgeServicios
                             sSQL &= " TipoDocumento,Importe,CodigoDeCliente,FormaDePago, Situacion, Serie, Divisa1, Importe1, Divisa2, Importe2, Justificante, "
                             sSQL &= " AñoDocumentoOrigen,NumeroDocumentoOrigen,SerieDocumentoOrigen,EsACuenta) "
                             sSQL &= " VALUES ( " & CStr(NumeroDeReciboSimple) & ",'"
-                            sSQL &= .Rows(0)("FechaDocumento") & "'," & CStr(NumeroDeAlbaran) & ",'"
-                            sSQL &= .Rows(0)("FechaDocumento") & "','" & .Rows(0)("FechaDocumento") & "',"
-                            sSQL &= .Rows(0)("Tienda") & "," & .Rows(0)("Vendedor") & ",54,"
+                            sSQL &= FechaSQL(.Rows(0)("FechaDocumento")) & "'," & CStr(NumeroDeAlbaran) & ",'"
+                            sSQL &= FechaSQL(.Rows(0)("FechaDocumento")) & "','" & FechaSQL(.Rows(0)("FechaDocumento")) & "',"
+                            sSQL &= CLng(.Rows(0)("Tienda")) & "," & CLng(.Rows(0)("Vendedor")) & ",54,"
                             sSQL &= Replace(CStr(-1 * dttDiarioCaja.Rows(i)("Importe")), ",", ".") & ","
-                            sSQL &= .Rows(0)("CodigoDeCliente") & ",'" & Replace(dttDiarioCaja.Rows(i)("FormaDePago").ToString, "'", "''") & "','AN','" & Replace(.Rows(0)("Serie").ToString, "'", "''") & "','"
+                            sSQL &= CLng(.Rows(0)("CodigoDeCliente")) & ",'" & Replace(dttDiarioCaja.Rows(i)("FormaDePago").ToString, "'", "''") & "','AN','" & Replace(.Rows(0)("Serie").ToString, "'", "''") & "','"
                             sSQL &= Replace(.Rows(0)("Divisa").ToString, "'", "''") & "',"
                             sSQL &= Replace(CStr(-1 * dttDiarioCaja.Rows(i)("Importe")), ",", ".") & ","
 
                             sSQL &= IIf(.Rows(0)("Divisa1") Is DBNull.Value, "null", "'" & Replace(.Rows(0)("Divisa1").ToString, "'", "''") & "'") & ","
                             sSQL &= Replace(CStr(-1 * (dttDiarioCaja.Rows(i)("Importe") * Cambio)), ",", ".") & ",'"
                             sSQL &= "MC" & Replace(Left(.Rows(0)("Serie") & "000", 3), "'", "''") & Right(CStr(.Rows(0)("FechaDocumento").Year), 2) & Right("00000000" & IdMovimientoCliente.ToString, 8) & "',"
-                            sSQL &= .Rows(0)("FechaDocumento").year & "," & .Rows(0)("Numero") & ",'" & Replace(.Rows(0)("Serie").ToString, "'", "''") & "',1)"
+                            sSQL &= .Rows(0)("FechaDocumento").year & "," & CLng(.Rows(0)("Numero")) & ",'" & Replace(.Rows(0)("Serie").ToString, "'", "''") & "',1)"
                             Aplicacion.ExecuteSQL(cnn, sSQL, tr)
                         End If
                     Next
@@ -674,7 +677,7 @@ Partial Public Class VgeServicios
 
         Catch ex As Exception
             sMensajeError &= ex.Message
-            tr.Rollback()
+            If tr.Connection IsNot Nothing Then tr.Rollback()
 
             Aplicacion.CerrarConexion(cnn)
             Return False
