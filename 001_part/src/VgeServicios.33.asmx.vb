@@ -51,7 +51,7 @@ Partial Public Class VgeServicios
             iCodigoDeAlmacen = 0
             Try
                 sTraza = "Obteniendo serie"
-                sSQL = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(dsPedido.Tables("CabeceraPedidos").Rows(0)("Serie").ToString, "'", "''") & "'"
+                sSQL = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='" & Replace(dsPedido.Tables("CabeceraPedidos").Rows(0)("Serie").ToString, "'", "''") & "'"
                 dttCentral = Aplicacion.ExecuteSQL2DT(cn, sSQL, tran)
                 sTraza = "serie OK"
             Catch ex As Exception
@@ -123,11 +123,11 @@ Partial Public Class VgeServicios
                 sSQL = sSQL & " Provincia,  Nombre,  Tienda, NumeroDeEmpresa, NotasPie, ImportePortes,EnviadoACentral)"
 
                 sSQL = sSQL & " VALUES ( " & CLng(.Rows(0)("Año")) & ",'" & Replace(.Rows(0)("Serie").ToString, "'", "''") & "'," & lNumero & "," & CLng(.Rows(0)("CodigoDeCliente")) & ",'"
-                sSQL = sSQL & Replace(CStr(.Rows(0)("FechaDocumento")), "'", "''") & "',"
+                sSQL = sSQL & FechaSQL(.Rows(0)("FechaDocumento")) & "',"
                 If .Rows(0)("FechaEntrega") Is System.DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & "'" & Replace(.Rows(0)("FechaEntrega"), "'", "''") & "',"
+                    sSQL = sSQL & "'" & FechaSQL(.Rows(0)("FechaEntrega")) & "',"
                 End If
 
 
@@ -469,6 +469,9 @@ Partial Public Class VgeServicios
                     Else
                         sMensajeError = " Articulo: " & dsPedido.Tables("DetallePedidos").Rows(i)("CodigoDeArticulo") & " no existe en central. "
                         sTraza = "Articulo: " & dsPedido.Tables("DetallePedidos").Rows(i)("CodigoDeArticulo") & " no existe en central."
+                        tran.Rollback()
+                        Aplicacion.CerrarConexion(cn)
+                        Return False
                     End If
                 End If
 
@@ -623,7 +626,7 @@ Partial Public Class VgeServicios
 
                     sConcepto = Aplicacion.ExecuteScalar(cn, "SELECT Descripcion FROM Conceptos WHERE CodigoConcepto='AN'", tran)
 
-                    sConcepto = sConcepto & IIf(.Rows(0)("TipoPedidoTienda") Is System.DBNull.Value OrElse .Rows(0)("TipoPedidoTienda") = "", " Encargo ", " Pedido ") & .Rows(0)("Serie") & "-" & .Rows(0)("Numero") & "/" & Mid(.Rows(0)("Año").ToString, 3)
+                    sConcepto = sConcepto & IIf(.Rows(0)("TipoPedidoTienda") Is System.DBNull.Value OrElse .Rows(0)("TipoPedidoTienda") = "", " Encargo ", " Pedido ") & .Rows(0)("Serie") & "-" & lNumero & "/" & Mid(.Rows(0)("Año").ToString, 3)
 
                     For i = 0 To dttDiarioCaja.Rows.Count - 1
                         sSQL = "INSERT INTO MovimientosCliente (CodigoCliente,Fecha,CodigoConcepto,Serie,NumeroDocumento,NumeroDeTienda,"
@@ -640,9 +643,9 @@ Partial Public Class VgeServicios
 
                         sSQL = String.Format(sSQL, _
                             CLng(.Rows(0)("CodigoDeCliente")), _
-                            Replace(.Rows(0)("FechaDocumento").ToString, "'", "''"), _
+                            FechaSQL(.Rows(0)("FechaDocumento")), _
                             Replace(.Rows(0)("Serie").ToString, "'", "''"), _
-                            CLng(.Rows(0)("Numero")), _
+                            lNumero, _
                             CLng(.Rows(0)("Tienda")), _
                             Replace(CDec(dttDiarioCaja.Rows(i)("Importe")), ",", "."), _
                             Replace(sConcepto, "'", "''"))
@@ -659,7 +662,7 @@ Partial Public Class VgeServicios
                         dttDiarioCaja.Rows(i)("IdMovimientoCliente") = lNumeroMovimiento
 
                         'Insertamos recibo
-                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                         lNumeroRecibo = Aplicacion.ExecuteScalar(cn, sSQL, tran)
                         lNumeroRecibo = lNumeroRecibo + 1
 
@@ -669,7 +672,7 @@ Partial Public Class VgeServicios
                         Aplicacion.ExecuteSQL(cn, sSQL, tran)
 
                         Dim dbFactorCambio As Double
-                        If Not .Rows(0)("Divisa1") = "" Then
+                        If Not IsDBNull(.Rows(0)("Divisa1")) AndAlso .Rows(0)("Divisa1") <> "" Then
                             dbFactorCambio = FactorCambioDeDivisa(IdClienteSydeRel, .Rows(0)("Divisa"), .Rows(0)("Divisa1"))
                         Else
                             dbFactorCambio = 1
@@ -695,8 +698,8 @@ Partial Public Class VgeServicios
 
                         sSQL = String.Format(sSQL, _
                             lNumeroRecibo, _
-                            Replace(.Rows(0)("FechaDocumento").ToString, "'", "''"), _
-                            CLng(.Rows(0)("Numero")), _
+                            FechaSQL(.Rows(0)("FechaDocumento")), _
+                            lNumero, _
                             CLng(.Rows(0)("Tienda")), _
                             CLng(.Rows(0)("Vendedor")), _
                             Replace(-1 * dttDiarioCaja.Rows(i)("Importe"), ",", "."), _
@@ -726,7 +729,7 @@ Partial Public Class VgeServicios
 
         Catch ex As Exception
             sMensajeError = sMensajeError & " " & ex.Message & " sSQL= " & sSQL & " sTraza: " & sTraza
-            tran.Rollback()
+            If tran.Connection IsNot Nothing Then tran.Rollback()
             Aplicacion.CerrarConexion(cn)
             Return False
         End Try
