@@ -66,7 +66,7 @@ Partial Public Class VgeServicios
 
                 sTraza = "Obteniendo serie"
                 ' Any failure while reading the series rolls the transaction back and returns 0.
-                sSql = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("Serie"), "'", "''") & "'"
+                sSql = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("Serie"), "'", "''") & "'"
                 dtSerie = Aplicacion.ExecuteSQL2DT(bdTransaccion, sSql, trans)
                 sTraza = "serie OK"
             Catch ex As Exception
@@ -156,7 +156,7 @@ Partial Public Class VgeServicios
                 sSql = sSql & " VALUES ( " & LiteralNumerico(.Rows(0).Item("Año")) & ",'"
                 sSql = sSql & Replace(.Rows(0).Item("Serie"), "'", "''") & "'," & iNumeroPedido & "," & LiteralNumerico(.Rows(0).Item("CodigoDeCliente")) & ",'"
 
-                sSql = sSql & Replace(.Rows(0).Item("FechaDocumento"), "'", "''") & "',"
+                sSql = sSql & FechaSQL(.Rows(0).Item("FechaDocumento")) & "',"
 
                 If .Rows(0).Item("FechaEntrega") Is System.DBNull.Value Then
                     sSql = sSql & "null,"
@@ -166,7 +166,7 @@ Partial Public Class VgeServicios
                     If IsDate(.Rows(0).Item("FechaEntrega")) AndAlso .Rows(0).Item("FechaEntrega") < CDate("01/01/1901") Then
                         sSql = sSql & "null,"
                     Else
-                        sSql = sSql & "'" & Replace(.Rows(0).Item("FechaEntrega"), "'", "''") & "',"
+                        sSql = sSql & "'" & FechaSQL(.Rows(0).Item("FechaEntrega")) & "',"
                     End If
                 End If
 
@@ -473,6 +473,9 @@ Partial Public Class VgeServicios
                             sMensajeError = " Articulo: " & ds.Tables("DetallePedidos").Rows(i).Item("CodigoDeArticulo") & " no existe en central. "
 
                             sTraza = "Articulo: " & ds.Tables("DetallePedidos").Rows(i).Item("CodigoDeArticulo") & " no existe en central."
+                            trans.Rollback()
+                            Aplicacion.CerrarConexion(bdTransaccion)
+                            Return 0
                         End If
 
                     End If
@@ -494,7 +497,7 @@ Partial Public Class VgeServicios
                     End If
                     ' sNumero is written here, either the code found in Articulos or the generic
                     ' article, not the code from the XML.
-                    sSql = sSql & whileCountNumRegs & ",'" & sNumero & "',"
+                    sSql = sSql & whileCountNumRegs & ",'" & Replace(sNumero, "'", "''") & "',"
 
                     If .Rows(i).Item("Modelo") Is System.DBNull.Value OrElse .Rows(i).Item("Modelo") = "" Then
                         sSql = sSql & "null,"
@@ -626,7 +629,7 @@ Partial Public Class VgeServicios
                     sDescripcionConcepto = Aplicacion.ExecuteScalar(bdTransaccion, "SELECT Descripcion FROM Conceptos WHERE CodigoConcepto='AN'", trans)
                     ' The year keeps only its last two digits, taken by Mid from position 3 of a
                     ' four-digit year.
-                    sDescripcionConcepto = sDescripcionConcepto & " Pedido " & .Rows(0).Item("Serie") & "-" & .Rows(0).Item("Numero") & "/" & Mid(.Rows(0).Item("Año").ToString, 3)
+                    sDescripcionConcepto = sDescripcionConcepto & " Pedido " & .Rows(0).Item("Serie") & "-" & iNumeroPedido & "/" & Mid(.Rows(0).Item("Año").ToString, 3)
 
 
                     sSql = "INSERT INTO MovimientosCliente (CodigoCliente,Fecha,CodigoConcepto,Serie,NumeroDocumento,NumeroDeTienda,"
@@ -636,7 +639,7 @@ Partial Public Class VgeServicios
                     ' The UPDATE below uses that value as Posicion.
                     sSql = sSql & " ;SELECT scope_identity();"
                     ' The argument order must match the placeholders {0} to {6}.
-                    sSql = String.Format(sSql, LiteralNumerico(.Rows(0).Item("CodigoDeCliente")), .Rows(0).Item("FechaDocumento").ToString().Replace("'", "''"), Replace(.Rows(0).Item("Serie"), "'", "''"), iNumeroPedido, LiteralNumerico(.Rows(0).Item("Tienda")), LiteralNumerico(Replace(.Rows(0).Item("EntregaACuenta"), ",", ".")), Replace(sDescripcionConcepto, "'", "''"))
+                    sSql = String.Format(sSql, LiteralNumerico(.Rows(0).Item("CodigoDeCliente")), FechaSQL(.Rows(0).Item("FechaDocumento")), Replace(.Rows(0).Item("Serie"), "'", "''"), iNumeroPedido, LiteralNumerico(.Rows(0).Item("Tienda")), LiteralNumerico(Replace(.Rows(0).Item("EntregaACuenta"), ",", ".")), Replace(sDescripcionConcepto, "'", "''"))
 
                     Dim lId As Long = Aplicacion.ExecuteScalar(bdTransaccion, sSql, trans)
 
@@ -653,7 +656,7 @@ Partial Public Class VgeServicios
 
                     ' Receipt numbers come from a single counter in Empresa. A null counter is
                     ' read as 0, so the first receipt is 1.
-                    sSql = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                    sSql = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                     iNumReciboCliente = Aplicacion.ExecuteScalar(bdTransaccion, sSql, trans)
 
                     iNumReciboCliente = iNumReciboCliente + 1
@@ -666,7 +669,7 @@ Partial Public Class VgeServicios
                     Dim dblFactorDivisas As Double
 
                     ' With no second currency the factor is 1, so Importe2 equals Importe.
-                    If .Rows(0).Item("Divisa1") <> "" Then
+                    If Not IsDBNull(.Rows(0).Item("Divisa1")) AndAlso .Rows(0).Item("Divisa1") <> "" Then
                         dblFactorDivisas = FactorCambioDeDivisa(IdClienteSydeRel, .Rows(0).Item("Divisa"), .Rows(0).Item("Divisa1"))
                     Else
                         dblFactorDivisas = 1
@@ -692,7 +695,7 @@ Partial Public Class VgeServicios
                     ' Amounts are negated: a deposit of 50 is stored as -50 in Importe and
                     ' Importe1, and with a factor of 1.2 as -60 in Importe2. The numbers are
                     ' turned into text and any comma becomes a point.
-                    sSql = String.Format(sSql, iNumReciboCliente, .Rows(0).Item("FechaDocumento").ToString().Replace("'", "''"), iNumeroPedido, LiteralNumerico(.Rows(0).Item("Tienda")), LiteralNumerico(.Rows(0).Item("Vendedor")), Replace(-1 * .Rows(0).Item("EntregaACuenta"), ",", "."), LiteralNumerico(.Rows(0).Item("CodigoDeCliente")), Replace(.Rows(0).Item("FormaDePago"), "'", "''"), Replace(.Rows(0).Item("Serie"), "'", "''"), Replace(.Rows(0).Item("Divisa"), "'", "''"), Replace(.Rows(0).Item("Divisa1"), "'", "''"), Replace(-1 * (.Rows(0).Item("EntregaACuenta") * dblFactorDivisas), ",", "."), "MC" & Replace(Left(.Rows(0).Item("Serie") & "000", 3), "'", "''") & Right(.Rows(0).Item("FechaDocumento").Year, 2) & Right("00000000" & lId.ToString, 8), .Rows(0).Item("FechaDocumento").Year.ToString)
+                    sSql = String.Format(sSql, iNumReciboCliente, FechaSQL(.Rows(0).Item("FechaDocumento")), iNumeroPedido, LiteralNumerico(.Rows(0).Item("Tienda")), LiteralNumerico(.Rows(0).Item("Vendedor")), Replace(-1 * .Rows(0).Item("EntregaACuenta"), ",", "."), LiteralNumerico(.Rows(0).Item("CodigoDeCliente")), Replace(.Rows(0).Item("FormaDePago"), "'", "''"), Replace(.Rows(0).Item("Serie"), "'", "''"), Replace(.Rows(0).Item("Divisa"), "'", "''"), Replace(.Rows(0).Item("Divisa1"), "'", "''"), Replace(-1 * (.Rows(0).Item("EntregaACuenta") * dblFactorDivisas), ",", "."), "MC" & Replace(Left(.Rows(0).Item("Serie") & "000", 3), "'", "''") & Right(.Rows(0).Item("FechaDocumento").Year, 2) & Right("00000000" & lId.ToString, 8), .Rows(0).Item("FechaDocumento").Year.ToString)
                     Aplicacion.ExecuteSQL(bdTransaccion, sSql, trans)
 
                 End If
@@ -713,7 +716,7 @@ Partial Public Class VgeServicios
             sMensajeError = sMensajeError & " " & ex.Message
             EscribeLog("INSERTPEDIDOCLIENTEXML: " & sMensajeError & " sTraza: " & sTraza & " SQL: " & sSql)
 
-            trans.Rollback()
+            If trans.Connection IsNot Nothing Then trans.Rollback()
             Aplicacion.CerrarConexion(bdTransaccion)
 
             ' 0 always means failure, since order numbers start at 1.
