@@ -65,69 +65,69 @@ Partial Public Class VgeServicios
                 strSQL &= " FechaMandato,Mandato,Juridica,UsarIban)"
 
                 strSQL &= " VALUES ( " & CodigoDeCliente & ","
-                If Nombre Is System.DBNull.Value Then
+                If Nombre Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
 
-                If RazonSocial Is System.DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
 
-                If Domicilio Is System.DBNull.Value Then
+                If Domicilio Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Domicilio, "'", "''") & "',"
                 End If
 
-                If CP Is System.DBNull.Value Then
+                If CP Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(CP, "'", "''") & "',"
                 End If
 
-                If Poblacion Is System.DBNull.Value Then
+                If Poblacion Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Poblacion, "'", "''") & "',"
                 End If
 
-                If CIF Is System.DBNull.Value Then
+                If CIF Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(CIF, "'", "''") & "',"
                 End If
                 strSQL &= IIf(Exportacion <> False, 1, 0) & ","
 
-                If Telf1 Is System.DBNull.Value Then
+                If Telf1 Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Telf1, "'", "''") & "',"
                 End If
 
-                If Telf2 Is System.DBNull.Value Then
+                If Telf2 Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Telf2, "'", "''") & "',"
                 End If
 
-                If Fax Is System.DBNull.Value Then
+                If Fax Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Fax, "'", "''") & "',"
                 End If
 
-                If Tarifa Is System.DBNull.Value Then
+                If Tarifa Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Tarifa, "'", "''") & "',"
                 End If
                 strSQL &= IIf(RecargoEnIva <> False, 1, 0) & "," & IIf(ExentoDeIva <> False, 1, 0) & "," & IIf(VentasConIva <> False, 1, 0) & "," & Replace(Descuento1, ",", ".") & ","
 
-                If Pais Is System.DBNull.Value Then
+                If Pais Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Pais, "'", "''") & "',"
@@ -139,68 +139,68 @@ Partial Public Class VgeServicios
 
                 strSQL &= IIf(Intracomunitario <> False, 1, 0) & "," & IIf(Nacional <> False, 1, 0) & "," & IIf(EsGrupo <> False, 1, 0) & ","
 
-                If FormaDePago Is System.DBNull.Value Then
+                If FormaDePago Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(FormaDePago, "'", "''") & "',"
                 End If
 
 
-                If Serie Is System.DBNull.Value Then
+                If Serie Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Serie, "'", "''") & "',"
                 End If
 
-                If Email1 Is System.DBNull.Value Then
+                If Email1 Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Email1, "'", "''") & "',"
                 End If
 
-                If Email2 Is System.DBNull.Value Then
+                If Email2 Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Email2, "'", "''") & "',"
                 End If
 
-                If Observaciones Is System.DBNull.Value Then
+                If Observaciones Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Observaciones, "'", "''") & "',"
                 End If
-                If CuentaContable Is System.DBNull.Value Then
+                If CuentaContable Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(CuentaContable, "'", "''") & "',"
                 End If
-                If TarjetaFidelizacion Is System.DBNull.Value Then
+                If TarjetaFidelizacion Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
                 End If
 
-                strSQL &= "1,0,'" & tc & "'," & Tienda & ","
+                strSQL &= "1,0,'" & Replace(tc, "'", "''") & "'," & Tienda & ","
 
-                If CuentaContableVentas Is System.DBNull.Value Then
+                If CuentaContableVentas Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(CuentaContableVentas, "'", "''") & "',"
                 End If
 
-                If CentroCoste Is System.DBNull.Value Then
+                If CentroCoste Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(CentroCoste, "'", "''") & "',"
                 End If
 
-                If Portes Is System.DBNull.Value Then
+                If Portes Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Portes, "'", "''") & "',"
                 End If
 
-                If Idioma Is System.DBNull.Value Then
+                If Idioma Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Idioma, "'", "''") & "',"
@@ -208,116 +208,116 @@ Partial Public Class VgeServicios
 
                 strSQL &= "'31/10/2014',"
 
-                If CuentaContable Is System.DBNull.Value Then
+                If CuentaContable Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(CuentaContable, "'", "''") & "',"
                 End If
 
                 strSQL &= "1,1)"
-                Aplicacion.ExecuteSQL(cadena, strSQL, Nothing)
+                Dim sSQLCliente As String = strSQL
 
                 ' Insertamos la dirección en direcciones varias con los datos insertados
                 ' Fecha: 10/02/2015
                 strSQL = "INSERT INTO DireccionesVarias (Nombre,Domicilio,CodigoPostal,Poblacion,Telefono1,Movil,Fax,Empresa,Email,Pais,Tipo,ValorTipo,EsBase)"
                 strSQL &= " VALUES ( "
-                If Nombre Is System.DBNull.Value Then
+                If Nombre Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
 
-                If Domicilio Is System.DBNull.Value Then
+                If Domicilio Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Domicilio, "'", "''") & "',"
                 End If
 
-                If CP Is System.DBNull.Value Then
+                If CP Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(CP, "'", "''") & "',"
                 End If
 
-                If Poblacion Is System.DBNull.Value Then
+                If Poblacion Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Poblacion, "'", "''") & "',"
                 End If
 
-                If Telf1 Is System.DBNull.Value Then
+                If Telf1 Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Telf1, "'", "''") & "',"
                 End If
 
-                If Telf2 Is System.DBNull.Value Then   ' Como no tenemos Móvil en clientes pues sustituimos por Telf2
+                If Telf2 Is Nothing Then   ' Como no tenemos Móvil en clientes pues sustituimos por Telf2
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Telf2, "'", "''") & "',"
                 End If
 
-                If Fax Is System.DBNull.Value Then
+                If Fax Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Fax, "'", "''") & "',"
                 End If
 
-                If RazonSocial Is System.DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
 
-                If Email1 Is System.DBNull.Value Then
+                If Email1 Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "N'" & Replace(Email1, "'", "''") & "',"
                 End If
 
-                If Pais Is System.DBNull.Value Then
+                If Pais Is Nothing Then
                     strSQL &= "null,"
                 Else
                     strSQL &= "'" & Replace(Pais, "'", "''") & "',"
                 End If
 
                 strSQL &= "'Cliente'," & CodigoDeCliente & ",1)"
-                Aplicacion.ExecuteSQL(cadena, strSQL, Nothing)
+                Aplicacion.ExecuteSQL(cadena, "SET XACT_ABORT ON; BEGIN TRANSACTION; " & sSQLCliente & "; " & strSQL & "; COMMIT TRANSACTION;", Nothing)
             Else
                 ' Como no lo insertamos hacemos la modificación del cliente.
                 strSQL = "UPDATE Clientes SET "
 
-                If Nombre Is System.DBNull.Value Then
+                If Nombre Is Nothing Then
                     strSQL &= "Nombre=null,"
                 Else
                     strSQL &= "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                 End If
 
-                If RazonSocial Is System.DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     strSQL &= "RazonSocial=null,"
                 Else
                     strSQL &= "RazonSocial=N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
 
-                If Domicilio Is System.DBNull.Value Then
+                If Domicilio Is Nothing Then
                     strSQL &= "Domicilio=null,"
                 Else
                     strSQL &= "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                 End If
 
-                If CP Is System.DBNull.Value Then
+                If CP Is Nothing Then
                     strSQL &= "CodigoPostal=null,"
                 Else
                     strSQL &= "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                 End If
 
-                If Poblacion Is System.DBNull.Value Then
+                If Poblacion Is Nothing Then
                     strSQL &= "Poblacion=null,"
                 Else
                     strSQL &= "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                 End If
 
-                If CIF Is System.DBNull.Value Then
+                If CIF Is Nothing Then
                     strSQL &= "CIF=null,"
                 Else
                     strSQL &= "CIF=N'" & Replace(CIF, "'", "''") & "',"
@@ -325,25 +325,25 @@ Partial Public Class VgeServicios
 
                 strSQL &= "Exportacion=" & IIf(Exportacion <> False, 1, 0) & ","
 
-                If Telf1 Is System.DBNull.Value Then
+                If Telf1 Is Nothing Then
                     strSQL &= "Telefono1=null,"
                 Else
                     strSQL &= "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                 End If
 
-                If Telf2 Is System.DBNull.Value Then
+                If Telf2 Is Nothing Then
                     strSQL &= "Telefono2=null,"
                 Else
                     strSQL &= "Telefono2=N'" & Replace(Telf2, "'", "''") & "',"
                 End If
 
-                If Fax Is System.DBNull.Value Then
+                If Fax Is Nothing Then
                     strSQL &= "Fax=null,"
                 Else
                     strSQL &= "Fax=N'" & Replace(Fax, "'", "''") & "',"
                 End If
 
-                If Tarifa Is System.DBNull.Value Then
+                If Tarifa Is Nothing Then
                     strSQL &= "Tarifa=null,"
                 Else
                     strSQL &= "Tarifa=N'" & Replace(Tarifa, "'", "''") & "',"
@@ -352,7 +352,7 @@ Partial Public Class VgeServicios
 
                 strSQL &= "Descuento1=" & Replace(Descuento1, ",", ".") & ","
 
-                If Pais Is System.DBNull.Value Then
+                If Pais Is Nothing Then
                     strSQL &= "Pais=null,"
                 Else
                     strSQL &= "Pais=N'" & Replace(Pais, "'", "''") & "',"
@@ -366,70 +366,70 @@ Partial Public Class VgeServicios
 
                 strSQL &= "Intracomunitario=" & IIf(Intracomunitario <> False, 1, 0) & ",Nacional=" & IIf(Nacional <> False, 1, 0) & ",EsGrupo=" & IIf(EsGrupo <> False, 1, 0) & ","
 
-                If FormaDePago Is System.DBNull.Value Then
+                If FormaDePago Is Nothing Then
                     strSQL &= "FormaDePago=null,"
                 Else
                     strSQL &= "FormaDePago=N'" & Replace(FormaDePago, "'", "''") & "',"
                 End If
 
-                If Serie Is System.DBNull.Value Then
+                If Serie Is Nothing Then
                     strSQL &= "Serie=null,"
                 Else
                     strSQL &= "Serie=N'" & Replace(Serie, "'", "''") & "',"
                 End If
 
-                If Email1 Is System.DBNull.Value Then
+                If Email1 Is Nothing Then
                     strSQL &= "Email1=null,"
                 Else
                     strSQL &= "Email1=N'" & Replace(Email1, "'", "''") & "',"
                 End If
 
-                If Email2 Is System.DBNull.Value Then
+                If Email2 Is Nothing Then
                     strSQL &= "Email2=null,"
                 Else
                     strSQL &= "Email2=N'" & Replace(Email2, "'", "''") & "',"
                 End If
 
-                If Observaciones Is System.DBNull.Value Then
+                If Observaciones Is Nothing Then
                     strSQL &= "Observaciones=null,"
                 Else
                     strSQL &= "Observaciones=N'" & Replace(Observaciones, "'", "''") & "',"
                 End If
 
-                If TarjetaFidelizacion Is System.DBNull.Value Then
+                If TarjetaFidelizacion Is Nothing Then
                     strSQL &= "TarjetaFidelizacion=null,"
                 Else
                     strSQL &= "TarjetaFidelizacion=N'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
                 End If
 
 
-                strSQL &= "TipoDeCliente='" & tc & "',"
+                strSQL &= "TipoDeCliente='" & Replace(tc, "'", "''") & "',"
                 strSQL &= "Tienda=" & Tienda & ","
 
-                If CuentaContableVentas Is System.DBNull.Value Then
+                If CuentaContableVentas Is Nothing Then
                     strSQL &= "CuentaContableVentas=null,"
                 Else
                     strSQL &= "CuentaContableVentas=N'" & Replace(CuentaContableVentas, "'", "''") & "',"
                 End If
 
-                If CentroCoste Is System.DBNull.Value Then
+                If CentroCoste Is Nothing Then
                     strSQL &= "CentroCoste=null,"
                 Else
                     strSQL &= "CentroCoste=N'" & Replace(CentroCoste, "'", "''") & "',"
                 End If
 
-                If Portes Is System.DBNull.Value Then
+                If Portes Is Nothing Then
                     strSQL &= "Portes=null,"
                 Else
                     strSQL &= "Portes=N'" & Replace(Portes, "'", "''") & "',"
                 End If
 
-                If Idioma Is System.DBNull.Value Then
+                If Idioma Is Nothing Then
                     strSQL &= "Idioma=null,"
                 Else
                     strSQL &= "Idioma=N'" & Replace(Idioma, "'", "''") & "',"
                 End If
-                strSQL &= "FechaUltimaModificacion='" & Now() & "'"
+                strSQL &= "FechaUltimaModificacion='" & FechaSQL(Now()) & "'"
                 strSQL &= " WHERE CodigoDeCliente=" & CodigoDeCliente
                 Aplicacion.ExecuteSQL(cadena, strSQL, Nothing)
 
