@@ -101,6 +101,7 @@ Partial Public Class VgeServicios
                             'Obtengo los precios de coste medio y real
                             ObtenerPreciosCoste(oConexion, Tran, Registros2.Rows(i).Item("CodigoDeArticulo"), dPrecioCosteMedio, dPrecioCostereaL)
                             If bError Then
+                                Tran.Rollback()
                                 Iniciar_ActualizacionInventario = False
                                 Exit Function
                             End If
@@ -177,6 +178,7 @@ Partial Public Class VgeServicios
                     'Obtengo los precios de coste medio y real
                     ObtenerPreciosCoste(oConexion, Tran, Row.Item("Articulo"), dPrecioCosteMedio, dPrecioCostereaL)
                     If bError Then
+                        Tran.Rollback()
                         Iniciar_ActualizacionInventario = False
                         Exit Function
                     End If
