@@ -18,7 +18,7 @@ Partial Class VgeServicios
 
 #Region "Clases Generales"
 
-    Private Function ObtenerStockEnFecha(oConexion As SqlConnection, Transaccion As SqlTransaction, Codart As String, tFecha As Date, Optional lAlmacen As Long = 0, Optional sHoras As String = "23:59:59", Optional bError As Boolean = False) As Double
+    Private Function ObtenerStockEnFecha(oConexion As SqlConnection, Transaccion As SqlTransaction, Codart As String, tFecha As Date, Optional lAlmacen As Long = 0, Optional sHoras As String = "23:59:59", Optional ByRef bError As Boolean = False) As Double
         ' Obtenemos desde MovimientosAlmacen Stock del día y luego vamos restando...
         Dim oRs As DataTable, Sql As String
         Dim cDia As String = Format(tFecha, "dd/MM/yyyy") + " " + sHoras
@@ -121,15 +121,20 @@ Partial Class VgeServicios
         oRs.Dispose()
     End Function
 
+    Private Shared ReadOnly oBloqueoLog As New Object()
+
     Private Sub EscribeLog(ByVal sMsj As String)
         ' Nothing is logged when RutaLog is missing or empty. Otherwise each message is appended
         ' to VGECC.log in that folder.
         If System.Configuration.ConfigurationManager.AppSettings("RutaLog") <> "" Then
             Dim sPath As String = System.Configuration.ConfigurationManager.AppSettings("RutaLog") & "\VGECC.log"
-            Dim out As StreamWriter = New StreamWriter(sPath, True)
-            out.WriteLine(sMsj)
-            out.Flush()
-            out.Close()
+            SyncLock oBloqueoLog
+                Using out As StreamWriter = New StreamWriter(sPath, True)
+                    out.WriteLine(sMsj)
+                    out.Flush()
+                    out.Close()
+                End Using
+            End SyncLock
         End If
     End Sub
 
