@@ -792,15 +792,15 @@ LoadData:
                     Cadenas.Refrescar = "Vernieuwen"
             End Select
 
-            Cadenas.LiteralModelo = Empresa.Rows(0)("LiteralModelo")
-            Cadenas.LiteralFamilia = Empresa.Rows(0)("LiteralFamilia")
-            Cadenas.LiteralSubFamilia = Empresa.Rows(0)("LiteralSubFamilia")
-            Cadenas.LiteralTemporada = Empresa.Rows(0)("LiteralTemporada")
-            Cadenas.LiteralFabricante = Empresa.Rows(0)("LiteralFabricante")
-            Cadenas.LiteralMarca = Empresa.Rows(0)("LiteralMarca")
-            Cadenas.LiteralColor = Empresa.Rows(0)("LiteralColor")
-            Cadenas.LiteralTalla = Empresa.Rows(0)("LiteralTalla")
-            Cadenas.LiteralTienda = Empresa.Rows(0)("LiteralTienda")
+            Cadenas.LiteralModelo = Empresa.Rows(0)("LiteralModelo").ToString()
+            Cadenas.LiteralFamilia = Empresa.Rows(0)("LiteralFamilia").ToString()
+            Cadenas.LiteralSubFamilia = Empresa.Rows(0)("LiteralSubFamilia").ToString()
+            Cadenas.LiteralTemporada = Empresa.Rows(0)("LiteralTemporada").ToString()
+            Cadenas.LiteralFabricante = Empresa.Rows(0)("LiteralFabricante").ToString()
+            Cadenas.LiteralMarca = Empresa.Rows(0)("LiteralMarca").ToString()
+            Cadenas.LiteralColor = Empresa.Rows(0)("LiteralColor").ToString()
+            Cadenas.LiteralTalla = Empresa.Rows(0)("LiteralTalla").ToString()
+            Cadenas.LiteralTienda = Empresa.Rows(0)("LiteralTienda").ToString()
 
             resultado &= """Cadenas"": " & JsonConvert.SerializeObject(Cadenas) & ","
 
@@ -833,7 +833,7 @@ LoadData:
             End If
 
             FamiliasAux = Aplicacion.ExecuteSQL2DT(CadenaConexión, Consulta)
-            Familias = FamiliasAux.Select("", "CodigoDeFamilia").CopyToDataTable
+            Familias = If(FamiliasAux.Rows.Count > 0, FamiliasAux.Select("", "CodigoDeFamilia").CopyToDataTable, FamiliasAux.Clone())
             'Ahora resolvemos los colores
             For n = 0 To Familias.Rows.Count - 1
                 If Familias.Rows(n)("ColorId") Is DBNull.Value OrElse Familias.Rows(n)("ColorId") = 0 Then
