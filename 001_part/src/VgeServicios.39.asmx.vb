@@ -142,7 +142,7 @@ Partial Public Class VgeServicios
             End If
 
             TablaFamiliasAColor = Aplicacion.ExecuteSQL2DT(CadenaConexion, strSql)
-            TablaFamiliasFinal = TablaFamiliasAColor.Select("", "CodigoDeFamilia").CopyToDataTable
+            TablaFamiliasFinal = If(TablaFamiliasAColor.Rows.Count > 0, TablaFamiliasAColor.Select("", "CodigoDeFamilia").CopyToDataTable, TablaFamiliasAColor.Clone())
             For ind As Integer = 0 To TablaFamiliasFinal.Rows.Count - 1
                 Dim clr As Color
                 If TablaFamiliasFinal.Rows(ind)("ColorId") Is DBNull.Value OrElse TablaFamiliasFinal.Rows(ind)("ColorId") = 0 Then
