@@ -431,10 +431,10 @@ Partial Public Class VgeServicios
 
                                 Dim lPosicionActualMovimiento As Int64 = 0
                                 ' A movement is inserted only when the lookup of an 'ST' movement
-                                ' for this detail line in the transit warehouse gives 0.
+                                ' for this component and detail line in the transit warehouse gives 0.
                                 If dtsTemp.Tables(0).Rows(0)("Contador") > 0 Then
-                                    sSql = "SELECT Posicion FROM MovimientosAlmacen WHERE TipoDeMovimiento='ST' AND Almacen={0} AND NumeroDetalleDocumento={1}"
-                                    sSql = String.Format(sSql, lAlmacenTransito, dtsTemp.Tables(0).Rows(0)("Contador"))
+                                    sSql = "SELECT Posicion FROM MovimientosAlmacen WHERE TipoDeMovimiento='ST' AND Almacen={0} AND NumeroDetalleDocumento={1} AND CodigoDeArticulo='{2}'"
+                                    sSql = String.Format(sSql, lAlmacenTransito, dtsTemp.Tables(0).Rows(0)("Contador"), Replace(dtArticuloEscandallo.Rows(0)("CodigoDeArticulo").ToString, "'", "''"))
                                     lPosicionActualMovimiento = Aplicacion.ExecuteScalar(oConexion, sSql, oTrans)
                                 End If
                                 If lPosicionActualMovimiento = 0 Then  ''Solo creo el MovimientoAlmacen si no estaba creado
@@ -445,7 +445,7 @@ Partial Public Class VgeServicios
                                     ' transit warehouse. Referencia is the store number and
                                     ' NumeroDocumento is Serie-Numero, so series A, number 125
                                     ' gives "A-125".
-                                    sSql = sSql & " VALUES ('" & Replace(dtArticuloEscandallo.Rows(0)("CodigoDeArticulo").ToString, "'", "''") & "'," & lAlmacenTransito & ",'" & Now.ToString() & "',"
+                                    sSql = sSql & " VALUES ('" & Replace(dtArticuloEscandallo.Rows(0)("CodigoDeArticulo").ToString, "'", "''") & "'," & lAlmacenTransito & ",'" & FechaSQL(Now) & "',"
                                     sSql = sSql & "'ST','S','" & NumeroDeTienda.ToString() & "','" & Replace(dtsDeAlbaran.Tables(0).Rows(0)("Serie").ToString, "'", "''") & "-" & dtsDeAlbaran.Tables(0).Rows(0)("Numero").ToString() & "',"
                                     sSql = sSql + LiteralNumericoSql(dCantidadMovimientoAlmacen) & ","
 
@@ -508,7 +508,7 @@ Partial Public Class VgeServicios
                             sSql = "INSERT INTO MovimientosAlmacen (CodigoDeArticulo,Almacen,FechaMovimiento,TipoDeMovimiento,EntradaOSalida,Referencia,"
                             sSql = sSql + " NumeroDocumento,Cantidad,CodigoParLotSerie,PLS,Modelo,Color,Talla,CodigoDeAlmacen,PrecioCosteMedio,"
                             sSql = sSql + " PrecioCosteReal,CodigoDeCliente,NumeroDetalleDocumento,ActivadoNumeroDetalle) "
-                            sSql = sSql & " VALUES ('" & Replace(dtArticulo.Rows(0)("CodigoDeArticulo").ToString, "'", "''") & "'," & lAlmacenTransito & ",'" & Now.ToString() & "',"
+                            sSql = sSql & " VALUES ('" & Replace(dtArticulo.Rows(0)("CodigoDeArticulo").ToString, "'", "''") & "'," & lAlmacenTransito & ",'" & FechaSQL(Now) & "',"
                             sSql = sSql & "'ST','S','" & NumeroDeTienda.ToString() & "','" & Replace(dtsDeAlbaran.Tables(0).Rows(0)("Serie").ToString, "'", "''") & "-" & dtsDeAlbaran.Tables(0).Rows(0)("Numero").ToString() & "',"
                             sSql = sSql + LiteralNumericoSql(dtsTemp.Tables(0).Rows(0)("CantidadRecepcionada")) & ","
 
@@ -585,7 +585,7 @@ Partial Public Class VgeServicios
             EscribeLog("Error cancelando traspaso: " & ex.Message & " --> " & sSql)
             sMensajeError = ex.Message
             ''Hago rollback de la transaccion
-            oTrans.Rollback()
+            If oTrans.Connection IsNot Nothing Then oTrans.Rollback()
 
             ''Cierro conexiones
             Aplicacion.CerrarConexion(oConexion)
