@@ -46,7 +46,7 @@ Partial Class VgeServicios
 
                 Try
                     sPasoActual = "Obteniendo serie"
-                    cSQL = "SELECT * FROM SeriesDocumentos WHERE Serie=N'" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("Serie").ToString, "'", "''") & "'"
+                    cSQL = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie=N'" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("Serie").ToString, "'", "''") & "'"
 
                     dtSerie = Aplicacion.ExecuteSQL2DT(cnn, cSQL, TR)
                     sPasoActual = "serie OK"
@@ -63,9 +63,9 @@ Partial Class VgeServicios
                     Aplicacion.CerrarConexion(cnn)
                     Return 0
                 End If
-                cSQL = "SELECT * FROM PedidosClientes WHERE SuPedido like N'%" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("SuPedido").ToString, "'", "''") & "%'"
+                cSQL = "SELECT * FROM PedidosClientes WHERE SuPedido=N'" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("SuPedido").ToString, "'", "''") & "'"
                 dtArticulo = Aplicacion.ExecuteSQL2DT(cnn, cSQL, TR)
-                If Not dtArticulo Is Nothing AndAlso dtArticulo.Rows.Count > 0 Then
+                If ds.Tables("CabeceraPedidos").Rows(0).Item("SuPedido").ToString <> "" AndAlso Not dtArticulo Is Nothing AndAlso dtArticulo.Rows.Count > 0 Then
 
                     cSQL = "DELETE FROM DetallePedidosCliente WHERE Año=" & NumeroSQLPedido(dtArticulo.Rows(0).Item("Año")) & " AND Serie=N'" & Replace(dtArticulo.Rows(0).Item("Serie").ToString, "'", "''") & "'"
                     cSQL = cSQL & " AND Numero=" & dtArticulo.Rows(0).Item("Numero")
@@ -136,7 +136,7 @@ Partial Class VgeServicios
                     cSQL = cSQL & " VALUES ( " & NumeroSQLPedido(.Rows(0).Item("Año")) & ",N'" & Replace(.Rows(0).Item("Serie").ToString, "'", "''") & "'," & iNumPedido & "," & NumeroSQLPedido(.Rows(0).Item("CodigoDeCliente")) & ",'"
 
 
-                    cSQL = cSQL & Replace(.Rows(0).Item("FechaDocumento"), "'", "''") & "',"
+                    cSQL = cSQL & FechaSQL(.Rows(0).Item("FechaDocumento")) & "',"
                     '-- en el caso de que la fecha entrega sea nula o menor que 01-01-1901 no setea nada
                     If .Rows(0).Item("FechaEntrega") Is DBNull.Value Then
                         cSQL = cSQL & "null,"
@@ -144,7 +144,7 @@ Partial Class VgeServicios
                         If IsDate(.Rows(0).Item("FechaEntrega")) AndAlso .Rows(0).Item("FechaEntrega") < CDate("01/01/1901") Then
                             cSQL = cSQL & "null,"
                         Else
-                            cSQL = cSQL & "'" & Replace(.Rows(0).Item("FechaEntrega"), "'", "''") & "',"
+                            cSQL = cSQL & "'" & FechaSQL(.Rows(0).Item("FechaEntrega")) & "',"
                         End If
                     End If
 
@@ -468,6 +468,10 @@ Partial Class VgeServicios
                         Else
                             sMensajeError = " Articulo: " & ds.Tables("DetallePedidos").Rows(iNumLinea).Item("CodigoDeArticulo") & " no existe en central. "
                             sPasoActual = "Articulo: " & ds.Tables("DetallePedidos").Rows(iNumLinea).Item("CodigoDeArticulo") & " no existe en central."
+                            EscribeLog("INSERTORDERXMLPS: " & sMensajeError)
+                            TR.Rollback()
+                            Aplicacion.CerrarConexion(cnn)
+                            Return 0
                         End If
                     End If
 
@@ -618,14 +622,14 @@ Partial Class VgeServicios
                         End If
 
                         cSDH = Aplicacion.ExecuteScalar(cnn, "SELECT Descripcion FROM Conceptos WHERE CodigoConcepto='AN'", TR)
-                        cSDH = cSDH & " Pedido " & .Rows(0).Item("Serie") & "-" & .Rows(0).Item("Numero") & "/" & Mid(.Rows(0).Item("Año").ToString, 3)
+                        cSDH = cSDH & " Pedido " & .Rows(0).Item("Serie") & "-" & iNumPedido & "/" & Mid(.Rows(0).Item("Año").ToString, 3)
                         'TP6.5 en ficha movimientos clientes
                         cSQL = "INSERT INTO MovimientosCliente (CodigoCliente,Fecha,CodigoConcepto,Serie,NumeroDocumento,NumeroDeTienda,"
                         cSQL = cSQL & " Importe, DescripcionConcepto, TipoDocumento, DH, GeneradoPorTpvNet)"
                         cSQL = cSQL & " VALUES ({0},'{1}','AN','{2}',{3},{4},{5},'{6}',63,'H',1)"
                         cSQL = cSQL & " ;SELECT scope_identity();"
 
-                        cSQL = String.Format(cSQL, NumeroSQLPedido(.Rows(0).Item("CodigoDeCliente")), Replace(.Rows(0).Item("FechaDocumento").ToString, "'", "''"), Replace(.Rows(0).Item("Serie").ToString, "'", "''"), iNumPedido, NumeroSQLPedido(.Rows(0).Item("Tienda")), _
+                        cSQL = String.Format(cSQL, NumeroSQLPedido(.Rows(0).Item("CodigoDeCliente")), FechaSQL(.Rows(0).Item("FechaDocumento")), Replace(.Rows(0).Item("Serie").ToString, "'", "''"), iNumPedido, NumeroSQLPedido(.Rows(0).Item("Tienda")), _
                         NumeroSQLPedido(.Rows(0).Item("EntregaACuenta")), Replace(cSDH, "'", "''"))
 
                         iPosicionMovimiento = Aplicacion.ExecuteScalar(cnn, cSQL, TR)
@@ -634,14 +638,14 @@ Partial Class VgeServicios
                         Aplicacion.ExecuteSQL(cnn, cSQL, TR)
 
                         ' -- Ahora Insertamos los recibos para pasarlos al módulo de Fidelización y en el caso de que quede ACuenta podamos consumirlo.
-                        cSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                        cSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                         NumeroRecibo = Aplicacion.ExecuteScalar(cnn, cSQL, TR)
                         NumeroRecibo = NumeroRecibo + 1
                         cSQL = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
                         cSQL = String.Format(cSQL, NumeroRecibo)
                         Aplicacion.ExecuteSQL(cnn, cSQL, TR)
 
-                        If .Rows(0).Item("Divisa1") <> "" Then
+                        If Not IsDBNull(.Rows(0).Item("Divisa1")) AndAlso .Rows(0).Item("Divisa1") <> "" Then
                             fImporte = FactorCambioDeDivisa(IdClienteSydeRel, .Rows(0).Item("Divisa"), .Rows(0).Item("Divisa1"))
                         Else
                             fImporte = 1
@@ -660,7 +664,7 @@ Partial Class VgeServicios
                         cSQL = cSQL & " '{12}',"   'JustificanteCobro'
                         cSQL = cSQL & " {13},{2},'{8}',1)"
 
-                        cSQL = String.Format(cSQL, NumeroRecibo, Replace(.Rows(0).Item("FechaDocumento").ToString, "'", "''"), iNumPedido, NumeroSQLPedido(.Rows(0).Item("Tienda")), NumeroSQLPedido(.Rows(0).Item("Vendedor")), _
+                        cSQL = String.Format(cSQL, NumeroRecibo, FechaSQL(.Rows(0).Item("FechaDocumento")), iNumPedido, NumeroSQLPedido(.Rows(0).Item("Tienda")), NumeroSQLPedido(.Rows(0).Item("Vendedor")), _
                         Replace(-1 * .Rows(0).Item("EntregaACuenta"), ",", "."), NumeroSQLPedido(.Rows(0).Item("CodigoDeCliente")), Replace(.Rows(0).Item("FormaDePago").ToString, "'", "''"), Replace(.Rows(0).Item("Serie").ToString, "'", "''"), Replace(.Rows(0).Item("Divisa").ToString, "'", "''"), Replace(.Rows(0).Item("Divisa1").ToString, "'", "''"), _
                         Replace(-1 * (.Rows(0).Item("EntregaACuenta") * fImporte), ",", "."), Replace("MC" & Left(.Rows(0).Item("Serie") & "000", 3) & Right(.Rows(0).Item("FechaDocumento").Year, 2) & Right("00000000" & iPosicionMovimiento.ToString, 8), "'", "''"), .Rows(0).Item("FechaDocumento").Year.ToString)
 
@@ -678,7 +682,7 @@ Partial Class VgeServicios
             Catch ex As Exception
                 sMensajeError = sMensajeError & " " & ex.Message
                 EscribeLog("INSERTPEDIDOCLIENTEXML: " & sMensajeError & " sTraza: " & sPasoActual & " SQL: " & cSQL)
-                TR.Rollback()
+                If TR.Connection IsNot Nothing Then TR.Rollback()
                 Aplicacion.CerrarConexion(cnn)
                 Return 0
             End Try
