@@ -47,7 +47,7 @@ Partial Public Class VgeServicios
                 SQL = SQL & " WHERE CodigoDeCliente like '%" & Where & "%' OR Nombre like '%" & Where & "%' OR CIF like '%" & Where & "%'"
             End If
 
-            Dim dtTotales As DataTable = Aplicacion.ExecuteSQL2DT(CadenaConexion, SQL)
+            Dim dtTotales As DataTable = Aplicacion.ExecuteSQL2DT(CadenaConexion, SQL & " ORDER BY CodigoDeCliente")
             cTotal = CInt(Fix(dtTotales.Rows.Count / Capacidad))
             If dtTotales.Rows.Count Mod Capacidad > 0 Then
                 cTotal += 1
@@ -59,6 +59,7 @@ Partial Public Class VgeServicios
                     If Where.Length > 0 Then
                         SQL = SQL & " WHERE CodigoDeCliente like '%" & Where & "%' OR Nombre like '%" & Where & "%' OR CIF like '%" & Where & "%'"
                     End If
+                    SQL = SQL & " ORDER BY CodigoDeCliente"
                     dt = Aplicacion.ExecuteSQL2DT(CadenaConexion, SQL)
                 Else
                     dt = dtTotales.Copy()
@@ -72,6 +73,7 @@ Partial Public Class VgeServicios
                     If Where.Length > 0 Then
                         SQL = SQL & " AND (CodigoDeCliente like '%" & Where & "%' OR Nombre like '%" & Where & "%' OR CIF like '%" & Where & "%')"
                     End If
+                    SQL = SQL & " ORDER BY CodigoDeCliente"
                     dt = Aplicacion.ExecuteSQL2DT(CadenaConexion, SQL)
                 End If
 
