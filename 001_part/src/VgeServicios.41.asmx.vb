@@ -142,7 +142,7 @@ Partial Public Class VgeServicios
         Dim srcImageLogo As String = ObtenerUrlImagen(IdClienteSydeRel, "Logo", "Empresa", "")
         Cabecera += "        <tr>"
         Cabecera += "           <td colspan='18' style='TEXT-ALIGN: center'>"
-        Cabecera += "               <img src=" & srcImageLogo & " alt=" & dtCajas.Rows(0)("Nombre") & "/>"
+        Cabecera += "               <img src='" & HttpUtility.HtmlEncode(srcImageLogo) & "' alt='" & HttpUtility.HtmlEncode(dtCajas.Rows(0)("Nombre").ToString) & "'/>"
         Cabecera += "           </td>"
         Cabecera += "        </tr>"
       End If
@@ -175,10 +175,10 @@ Partial Public Class VgeServicios
       Dim DetalleTicketXML As String = "<s:Envelope xmlns:s='http://schemas.xmlsoap.org/soap/envelope/'>"
       DetalleTicketXML += "  <s:Body>"
       DetalleTicketXML += "   <epos-print xmlns='http://www.epson-pos.com/schemas/2011/03/epos-print'>"
-      DetalleTicketXML += "    <text em='true' dh='true' align='center'>" & dtCajas.Rows(0)("Nombre") & "</text><text>&#10;</text><text>&#10;</text>"
+      DetalleTicketXML += "    <text em='true' dh='true' align='center'>" & HttpUtility.HtmlEncode(dtCajas.Rows(0)("Nombre").ToString) & "</text><text>&#10;</text><text>&#10;</text>"
       DetalleTicketXML += "    <text align='left'></text>"
       DetalleTicketXML += "    <command>1B4D01</command>"
-      DetalleTicketXML += "    <text em='false' dh='false'>" & dtEmpresa.Rows(0)("Nombre") & " (" & dtEmpresa.Rows(0)("Nif") & ")" & "</text><text>&#10;</text>"
+      DetalleTicketXML += "    <text em='false' dh='false'>" & HttpUtility.HtmlEncode(dtEmpresa.Rows(0)("Nombre").ToString) & " (" & HttpUtility.HtmlEncode(dtEmpresa.Rows(0)("Nif").ToString) & ")" & "</text><text>&#10;</text>"
       DetalleTicketXML += "    <text em='false' dh='false'>" & dtCajas.Rows(0)("Domicilio") & "</text><text>&#10;</text>"
       DetalleTicketXML += "    <text em='false' dh='false'>" & dtCajas.Rows(0)("CodigoPostal") & "</text><text>&#10;</text>"
       DetalleTicketXML += "    <text em='false' dh='false'>" & dtCajas.Rows(0)("Poblacion") & "</text><text>&#10;</text>"
@@ -212,12 +212,12 @@ Partial Public Class VgeServicios
           Aplicacion.ExecuteSQL(CadenaDeConexionEmpresa, sInsert, Nothing)
 
           Cabecera += "     <tr>"
-          Cabecera += "        <td colspan='4' style='font-size: 10pt'>" & idformadepago & "</td>"
-          Cabecera += "        <td colspan='6' style='font-size: 10pt'>" & nombre & "</td>"
+          Cabecera += "        <td colspan='4' style='font-size: 10pt'>" & HttpUtility.HtmlEncode(idformadepago) & "</td>"
+          Cabecera += "        <td colspan='6' style='font-size: 10pt'>" & HttpUtility.HtmlEncode(nombre) & "</td>"
           Cabecera += "        <td colspan='8' style='font-size: 10pt'>" & importe & "</td>"
           Cabecera += "     </tr>"
 
-          DetalleTicketXML += "    <text>" & idformadepago & " " & nombre & "</text>"
+          DetalleTicketXML += "    <text>" & HttpUtility.HtmlEncode(idformadepago) & " " & HttpUtility.HtmlEncode(nombre) & "</text>"
           DetalleTicketXML += "    <text>&#9;" & importe & "</text>"
           DetalleTicketXML += "    <text>&#10;</text>"
         End If
@@ -231,7 +231,7 @@ Partial Public Class VgeServicios
       Cabecera += "        <tr><td colspan='18' style='HEIGHT: 20px'></td></tr>"
       Cabecera += "        <tr >"
       Cabecera += "           <td colspan='3' style='font-size: 10pt'>" & TituloEmpleado & ":</td>"
-      Cabecera += "           <td colspan='15' style='font-size: 10pt'>" & vend.Nombre & "</td>"
+      Cabecera += "           <td colspan='15' style='font-size: 10pt'>" & HttpUtility.HtmlEncode(vend.Nombre) & "</td>"
       Cabecera += "        </tr>"
       Cabecera += "     </tbody>"
       Cabecera += "  </table>"
@@ -243,7 +243,7 @@ Partial Public Class VgeServicios
       DetalleTicketXML += "    <text em='false'>&#10;</text>"
       DetalleTicketXML += "    <text align='left'>&#10;</text>"
       DetalleTicketXML += "    <text>" & TituloEmpleado & ":</text>"
-      DetalleTicketXML += "    <text>&#9;" & vend.Nombre & "</text>"
+      DetalleTicketXML += "    <text>&#9;" & HttpUtility.HtmlEncode(vend.Nombre) & "</text>"
       DetalleTicketXML += "    <text>&#10;</text>"
       DetalleTicketXML += "    <text>&#10;</text>"
       DetalleTicketXML += "    <text>&#10;</text><text>&#10;</text><text>&#10;</text><text>&#10;</text>"
