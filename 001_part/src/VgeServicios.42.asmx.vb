@@ -130,7 +130,7 @@ Partial Public Class VgeServicios
                     query &= " FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId, Cliente, Divisa,"
                     query &= " CodigoDeCliente, Serie, Impreso, Cancelado, PosicionCinta, FormatoDocumento, EnviadoACentral,CobradoACredito)"
                     query &= " VALUES (" & TiendaCaja.NumeroDeTienda & "," & TiendaCaja.NumeroDeCaja & ",CONVERT(Datetime,'" & FechaHora & "',103),0,"
-                    query &= "'" & ConceptoPago & "','" & forma_pago & "','" & TipoConcepto & "'," & Replace(amount, coma, punto) & ",'P',"
+                    query &= "'" & Replace(ConceptoPago, "'", "''") & "','" & forma_pago & "','" & TipoConcepto & "'," & Replace(amount, coma, punto) & ",'P',"
 
                     If CodigoDeClienteDeLaTienda = Cliente.CodigoDeCliente Then
                         query &= Vendedor.Vendedor & ",'" & ConceptoId & "',null,'" & DivisaTienda & "',null,"
@@ -158,7 +158,7 @@ Partial Public Class VgeServicios
                         query = "INSERT INTO MovimientosCliente (CodigoCliente,Fecha,Serie,NumeroDocumento,Importe,TipoDocumento,DH,CodigoConcepto,"
                         query &= " DescripcionConcepto,GeneradoPorTpvNet, NumeroDeTienda,Cuenta)"
                         query &= " VALUES (" & Cliente.CodigoDeCliente & ",CONVERT(Datetime,'" & FechaHora & "',103),'" & SerieFacturas & "'," & TicketCobroPago & ","
-                        query &= Replace(amount, coma, punto) & ",60,'H','NC','" & ConceptoFactura & "',"
+                        query &= Replace(amount, coma, punto) & ",60,'H','NC','" & Replace(ConceptoFactura, "'", "''") & "',"
                         query &= "1," & TiendaCaja.NumeroDeTienda & ","
                         If tablaClientes.Rows(0)("CuentaContable") IsNot DBNull.Value Then
                             query &= "'" & tablaClientes.Rows(0)("CuentaContable") & "')"
@@ -297,7 +297,7 @@ Partial Public Class VgeServicios
                         lblTexto = "Sammlungen"
                     Else
 
-                        lblTexto = "Lungen"
+                        lblTexto = "Zahlungen"
                     End If
                     cabecera_vendedor = "Mitarbeiter"
                     cabecera_metodo_pago = "Zahlungsmethode"
