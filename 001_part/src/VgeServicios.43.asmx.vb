@@ -70,7 +70,7 @@ Partial Class VgeServicios
                 sSQL = "SELECT * FROM DiarioCaja WHERE Tienda=@Tienda AND Caja=@Caja AND Ticket=@Ticket AND ConceptoID=@Concepto"
                 dt = ConsultaCaja(cn, sSQL, tiendaCaja.NumeroDeTienda, tiendaCaja.NumeroDeCaja, dt.Rows(0).Item("Ticket"), dt.Rows(0).Item("ConceptoId"))
 
-                sSQL = "SELECT Estadisticas.CodigoDeArticulo,Descripcion,PorDescuento,ImporteFactura,ImporteIva,ImporteRecargoEquivalencia,Cantidad,"
+                sSQL = "SELECT Estadisticas.CodigoDeArticulo,Descripcion,ISNULL(PorDescuento, 0) AS PorDescuento,ImporteFactura,ImporteIva,ImporteRecargoEquivalencia,Cantidad,"
                 sSQL &= " (CASE ISNULL(PorDescuento, 0) WHEN 100 THEN 0 ELSE (((ImporteFactura + ImporteIva + ImporteRecargoEquivalencia) * 100)/(100 - ISNULL(PorDescuento, 0))) / Cantidad END) AS Precio,"
                 sSQL &= " CodigoDeCliente,TipoDocumento,Divisa, "
                 sSQL &= "ImporteFactura+ImporteIva+ImporteRecargoEquivalencia AS Total,NumeroDeTienda,NumeroDeCaja,NumeroDeFactura,FechaFactura,Vendedor "
@@ -251,7 +251,7 @@ Partial Class VgeServicios
                     img = ObtenerUrlImagen(IdClienteSydeRel, "Logo", "Empresa", "")
                     Html &= "        <tr>"
                     Html &= "           <td colspan='18' style='TEXT-ALIGN: center'>"
-                    Html &= "               <img src=" & img & " alt=" & dta.Rows(0).Item("Nombre") & "/>"
+                    Html &= "               <img src=""" & HttpUtility.HtmlAttributeEncode(img) & """ alt=""" & HttpUtility.HtmlAttributeEncode(dta.Rows(0).Item("Nombre").ToString()) & """/>"
                     Html &= "           </td>"
                     Html &= "        </tr>"
                 End If
@@ -312,7 +312,7 @@ Partial Class VgeServicios
                 For i As Integer = 0 To dt.Rows.Count - 1
                     If dt.Rows(i).Item("Importe") <> 0 Then
                         Html &= "     <tr>"
-                        Html &= "        <td colspan='5'</td>"
+                        Html &= "        <td colspan='5'></td>"
                         Html &= "        <td colspan='5'><span style='font-size: 10pt;'>" & _
                             ExecuteScalar(cn, "SELECT ISNULL(DocumentoDePago,FormaDePago) FROM FormasDePago WHERE FormaDePago='" & Replace(dt.Rows(i).Item("FormaDePago").ToString(), "'", "''") & "'") & "</span></td>"
                         Html &= "        <td colspan='8' style='TEXT-ALIGN: left;font-size: 10pt'>" & Format(Math.Round(dt.Rows(i).Item("Importe"), dtb.Rows(0).Item("DecimalesImporte")), "n" & dtb.Rows(0).Item("DecimalesImporte")) & "</td>"
@@ -323,7 +323,7 @@ Partial Class VgeServicios
 
                 If TotalEntregado > Total Then
                     Html &= "     <tr>"
-                    Html &= "        <td colspan='5'</td>"
+                    Html &= "        <td colspan='5'></td>"
                     Html &= "        <td colspan='5'><span style='font-size: 10pt;'>" & cCambio & "</span></td>"
                     Html &= "        <td colspan='8' style='TEXT-ALIGN: left; font-size: 10pt'>" & Format(Math.Round(TotalEntregado - Total, dtb.Rows(0).Item("DecimalesImporte")), "n" & dtb.Rows(0).Item("DecimalesImporte")) & "</td>"
                     Html &= "     </tr>"
@@ -347,7 +347,7 @@ Partial Class VgeServicios
                 Html &= "        </tr>"
                 Html &= "        <tr >"
                 Html &= "           <td colspan='4'><span style='font-size: 10pt;'>" & cAtendido & ":</td>"
-                Html &= "           <td colspan='14'><span style='font-size: 10pt;'>" & Vendedor.Nombre & "</span></td>"
+                Html &= "           <td colspan='14'><span style='font-size: 10pt;'>" & HttpUtility.HtmlEncode(Vendedor.Nombre) & "</span></td>"
                 Html &= "        </tr>"
                 Html &= "        <tr><td colspan='18' style='HEIGHT: 20px'></td></tr>"
                 Html &= "        <tr>"
@@ -361,16 +361,16 @@ Partial Class VgeServicios
                 Envelope = "<s:Envelope xmlns:s='http://schemas.xmlsoap.org/soap/envelope/'>"
                 Envelope &= "  <s:Body>"
                 Envelope &= "   <epos-print xmlns='http://www.epson-pos.com/schemas/2011/03/epos-print'>"
-                Envelope &= "    <text em='true' dh='true' align='center'>" & dta.Rows(0).Item("Nombre") & "</text><text>&#10;</text><text>&#10;</text>"
+                Envelope &= "    <text em='true' dh='true' align='center'>" & System.Security.SecurityElement.Escape(dta.Rows(0).Item("Nombre").ToString()) & "</text><text>&#10;</text><text>&#10;</text>"
                 Envelope &= "    <text align='left'></text>"
 
                 Envelope &= "    <command>1B4D01</command>"
 
-                Envelope &= "    <text em='false' dh='false'>" & dtb.Rows(0).Item("Nombre") & " (" & dtb.Rows(0).Item("Nif") & ")" & "</text><text>&#10;</text>"
-                Envelope &= "    <text em='false' dh='false'>" & dta.Rows(0).Item("Domicilio") & "</text><text>&#10;</text>"
-                Envelope &= "    <text em='false' dh='false'>" & dta.Rows(0).Item("CodigoPostal") & "</text><text>&#10;</text>"
-                Envelope &= "    <text em='false' dh='false'>" & dta.Rows(0).Item("Poblacion") & "</text><text>&#10;</text>"
-                Envelope &= "    <text em='false' dh='false'>" & dta.Rows(0).Item("Telefono1") & "</text><text>&#10;</text><text>&#10;</text>"
+                Envelope &= "    <text em='false' dh='false'>" & System.Security.SecurityElement.Escape(dtb.Rows(0).Item("Nombre").ToString()) & " (" & System.Security.SecurityElement.Escape(dtb.Rows(0).Item("Nif").ToString()) & ")" & "</text><text>&#10;</text>"
+                Envelope &= "    <text em='false' dh='false'>" & System.Security.SecurityElement.Escape(dta.Rows(0).Item("Domicilio").ToString()) & "</text><text>&#10;</text>"
+                Envelope &= "    <text em='false' dh='false'>" & System.Security.SecurityElement.Escape(dta.Rows(0).Item("CodigoPostal").ToString()) & "</text><text>&#10;</text>"
+                Envelope &= "    <text em='false' dh='false'>" & System.Security.SecurityElement.Escape(dta.Rows(0).Item("Poblacion").ToString()) & "</text><text>&#10;</text>"
+                Envelope &= "    <text em='false' dh='false'>" & System.Security.SecurityElement.Escape(dta.Rows(0).Item("Telefono1").ToString()) & "</text><text>&#10;</text><text>&#10;</text>"
 
 
                 If dt.Rows(0).Item("ConceptoId") = "FC" Then
@@ -448,7 +448,7 @@ Partial Class VgeServicios
                 Envelope &= "    <text>&#9;" & dtCliente.Rows(0).Item("Nombre") & "</text>"
                 Envelope &= "    <text>&#10;</text>"
                 Envelope &= "    <text>" & cAtendido & ":</text>"
-                Envelope &= "    <text>&#9;" & Vendedor.Nombre & "</text>"
+                Envelope &= "    <text>&#9;" & System.Security.SecurityElement.Escape(Vendedor.Nombre) & "</text>"
                 Envelope &= "    <text>&#10;</text>"
 
 
