@@ -56,7 +56,7 @@ Partial Public Class VgeServicios
             Dim lUltimoNumeroCliente As Long
 
             dttDatosCliente = dsAlbaran.Tables("CabeceraAlbaran")
-            sSQL = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "'"
+            sSQL = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "'"
             dttAlbaran = Aplicacion.ExecuteSQL2DT(con, sSQL, tr)
             If dttAlbaran Is Nothing OrElse dttAlbaran.Rows.Count = 0 Then
                 sMensajeError = "La serie " & dttDatosCliente.Rows(0).Item("Serie") & " no existe en central"
@@ -88,8 +88,8 @@ Partial Public Class VgeServicios
                 sSQL += " Pais,Provincia,Divisa1,Descuento1,ImporteDto1,ImporteDto1a,PorRecargo1, CuotaRecargo1,CuotaRecargo1a,PorRecargo2,"
                 sSQL += " CuotaRecargo2,CuotaRecargo2a, PorRecargo3,CuotaRecargo3,CuotaRecargo3a, "
                 sSQL += " DomicilioCliente,PoblacionCliente,CodigoPostalCliente,ProvinciaCliente,PaisCliente,ImportePortes,AgenciaDeTransporte)"
-                sSQL += " VALUES (" & dttDatosCliente.Rows(0).Item("Año") & "," & lUltimoAlbaranClienteNueva & ",'" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "'," & dttDatosCliente.Rows(0).Item("CodigoDeCliente") & ",'"
-                sSQL += dttDatosCliente.Rows(0).Item("FechaDocumento") & "'," & dttDatosCliente.Rows(0).Item("Vendedor") & "," & dttDatosCliente.Rows(0).Item("CodigoDeAlmacen") & ","
+                sSQL += " VALUES (" & ValorNumericoSQL(dttDatosCliente.Rows(0).Item("Año")) & "," & lUltimoAlbaranClienteNueva & ",'" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "'," & ValorNumericoSQL(dttDatosCliente.Rows(0).Item("CodigoDeCliente")) & ",'"
+                sSQL += FechaSQL(dttDatosCliente.Rows(0).Item("FechaDocumento")) & "'," & ValorNumericoSQL(dttDatosCliente.Rows(0).Item("Vendedor")) & "," & ValorNumericoSQL(dttDatosCliente.Rows(0).Item("CodigoDeAlmacen")) & ","
                 If dttDatosCliente.Rows(0).Item("ClienteExentoDeIva") Is System.DBNull.Value Then
                     sSQL += "0,"
                 Else
@@ -603,6 +603,9 @@ Partial Public Class VgeServicios
                             sCodigoArticulo = dttTienda.Rows(0).Item("ArticuloVarios")
                         Else
                             sMensajeError = " Articulo: " & dsAlbaran.Tables("DetalleAlbaran").Rows(i).Item("CodigoDeArticulo") & " no existe en central. "
+                            tr.Rollback()
+                            Aplicacion.CerrarConexion(con)
+                            Return False
                         End If
                     End If
                     dttDetalleAlbaran = dsAlbaran.Tables("DetalleAlbaran")
@@ -724,7 +727,7 @@ Partial Public Class VgeServicios
                             'Insert a MovimientosCliente
                             sSQL = "INSERT INTO MovimientosCliente (CodigoCliente,Fecha,CodigoConcepto,Serie,NumeroDocumento,NumeroDeTienda,"
                             sSQL += " Importe, DescripcionConcepto, TipoDocumento, DH, GeneradoPorTpvNet)"
-                            sSQL += " VALUES (" & dttDatosCliente.Rows(0).Item("CodigoDeCliente") & ",'" & dttDatosCliente.Rows(0).Item("FechaDocumento") & "','AN','" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "',"
+                            sSQL += " VALUES (" & ValorNumericoSQL(dttDatosCliente.Rows(0).Item("CodigoDeCliente")) & ",'" & FechaSQL(dttDatosCliente.Rows(0).Item("FechaDocumento")) & "','AN','" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "',"
                             sSQL += lUltimoAlbaranClienteNueva & "," & dttDatosCliente.Rows(0).Item("Tienda") & "," & Replace(dttDiarioCaja.Rows(i).Item("Importe"), ",", ".") & ",'" & Replace(sConcepto, "'", "''") & "',"
                             sSQL += "54,'H',1)"
                             sSQL += " ;SELECT scope_identity();"
@@ -738,14 +741,14 @@ Partial Public Class VgeServicios
                             dttDiarioCaja.Rows(i).Item("IdMovimientoCliente") = lIdMovimientoCliente.ToString
 
                             'Insert Recibos para cobros. Con nª recibo=Ultimo recibo Cliente + 1
-                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             lUltimoNumeroCliente = Aplicacion.ExecuteScalar(con, sSQL, tr)
                             lUltimoNumeroCliente = lUltimoNumeroCliente + 1
                             sSQL = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
                             sSQL = String.Format(sSQL, lUltimoNumeroCliente)
                             Aplicacion.ExecuteSQL(con, sSQL, tr)
 
-                            If dttDatosCliente.Rows(0).Item("Divisa1") <> "" Then
+                            If dttDatosCliente.Rows(0).Item("Divisa1").ToString <> "" Then
                                 ImporteIAux = FactorCambioDeDivisa(IdClienteSydeRel, dttDatosCliente.Rows(0).Item("Divisa"), dttDatosCliente.Rows(0).Item("Divisa1"))
                             Else
                                 ImporteIAux = 1
@@ -754,10 +757,10 @@ Partial Public Class VgeServicios
                             sSQL = "INSERT Recibos (NumeroRecibo,FechaExpedicion,NumeroDocumento,FechaDocumento,FechaVencimiento,NumeroDeTienda,Vendedor,"
                             sSQL += " TipoDocumento,Importe,CodigoDeCliente,FormaDePago, Situacion, Serie, Divisa1, Importe1, Divisa2, Importe2, Justificante, "
                             sSQL += " AñoDocumentoOrigen,NumeroDocumentoOrigen,SerieDocumentoOrigen,EsACuenta) "
-                            sSQL += " VALUES ( " & lUltimoNumeroCliente & ",'" & dttDatosCliente.Rows(0).Item("FechaDocumento") & "'," & lUltimoAlbaranClienteNueva & ",'"
-                            sSQL += dttDatosCliente.Rows(0).Item("FechaDocumento") & "','" & dttDatosCliente.Rows(0).Item("FechaDocumento") & "',"
-                            sSQL += dttDatosCliente.Rows(0).Item("Tienda") & "," & dttDatosCliente.Rows(0).Item("Vendedor") & ",54," & Replace(-1 * dttDiarioCaja.Rows(i).Item("Importe"), ",", ".") & ","
-                            sSQL += dttDatosCliente.Rows(0).Item("CodigoDeCliente") & ",'" & Replace(dttDiarioCaja.Rows(i).Item("FormaDePago").ToString, "'", "''") & "','" & "AN" & "','" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "','"
+                            sSQL += " VALUES ( " & lUltimoNumeroCliente & ",'" & FechaSQL(dttDatosCliente.Rows(0).Item("FechaDocumento")) & "'," & lUltimoAlbaranClienteNueva & ",'"
+                            sSQL += FechaSQL(dttDatosCliente.Rows(0).Item("FechaDocumento")) & "','" & FechaSQL(dttDatosCliente.Rows(0).Item("FechaDocumento")) & "',"
+                            sSQL += ValorNumericoSQL(dttDatosCliente.Rows(0).Item("Tienda")) & "," & ValorNumericoSQL(dttDatosCliente.Rows(0).Item("Vendedor")) & ",54," & Replace(-1 * dttDiarioCaja.Rows(i).Item("Importe"), ",", ".") & ","
+                            sSQL += ValorNumericoSQL(dttDatosCliente.Rows(0).Item("CodigoDeCliente")) & ",'" & Replace(dttDiarioCaja.Rows(i).Item("FormaDePago").ToString, "'", "''") & "','" & "AN" & "','" & Replace(dttDatosCliente.Rows(0).Item("Serie").ToString, "'", "''") & "','"
                             sSQL += Replace(dttDatosCliente.Rows(0).Item("Divisa").ToString, "'", "''") & "'," & Replace(-1 * dttDiarioCaja.Rows(i).Item("Importe"), ",", ".") & ","
                             sSQL += IIf(dttDatosCliente.Rows(0).Item("Divisa1") Is System.DBNull.Value, "null", "'" & Replace(dttDatosCliente.Rows(0).Item("Divisa1").ToString, "'", "''") & "'") & ","
                             sSQL += Replace(-1 * (dttDiarioCaja.Rows(i).Item("Importe") * ImporteIAux), ",", ".") & ",'" & "MC" & Left(dttDatosCliente.Rows(0).Item("Serie") & "000", 3) &
@@ -778,7 +781,10 @@ Partial Public Class VgeServicios
 
         Catch ex As Exception
             sMensajeError = sMensajeError & ex.Message
-            tr.Rollback()
+            Try
+                tr.Rollback()
+            Catch
+            End Try
             Aplicacion.CerrarConexion(con)
             Return False
         End Try
