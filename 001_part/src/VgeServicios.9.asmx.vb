@@ -131,7 +131,7 @@ Partial Public Class VgeServicios
 
         If Not bDevolverEfectivo Then
 
-          sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+          sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
           iNumeroReciboCliente = Aplicacion.ExecuteScalar(oConn, sSQL, oTrans)
           iNumeroReciboCliente = iNumeroReciboCliente + 1
           If strDivisa1 <> "" Then
@@ -148,10 +148,10 @@ Partial Public Class VgeServicios
           sSQL = sSQL & " Importe2, Justificante, AñoDocumentoOrigen,NumeroDocumentoOrigen,SerieDocumentoOrigen,EsACuenta) "
           sSQL = sSQL & " VALUES ({0},'{1}',{2},'{1}','{1}',{3},{4},61,{5},{6},'{7}',"
           sSQL = sSQL & " 'AN','{8}','{9}',{5},'{10}',{11},'{12}',{13},{2},'{8}',1)"
-          sSQL = String.Format(sSQL, iNumeroReciboCliente, Now.Date, Numero, intNumeroDeTienda, "@Vendedor", Replace(-1 * dACuentaACancelar, ",", "."), iClienteNuevoVale, strCodigoValeEmitido, Serie, strDivisa, strDivisa1, Replace(-1 * (dACuentaACancelar * dFactorCambioDeDivisa), ",", "."), "MC" & Left(Serie & "000", 3) & Right(Now.Date.Year, 2) & Right("00000000" & PosicionMovimientoCliente, 8), Now.Date.Year.ToString)
+          sSQL = String.Format(sSQL, iNumeroReciboCliente, Now.Date, Numero, intNumeroDeTienda, "@Vendedor", Replace(-1 * dACuentaACancelar, ",", "."), iClienteNuevoVale, strCodigoValeEmitido, Serie, strDivisa, strDivisa1, Replace(-1 * (dACuentaACancelar * dFactorCambioDeDivisa), ",", "."), "MC" & Left(Serie & "000", 3) & Right(Now.Date.Year, 2) & Right("00000000" & PosicionMovimientoCliente, 8), Año.ToString)
 
           Using oCmd As New SqlCommand(sSQL, oConn, oTrans)
-            oCmd.Parameters.AddWithValue("@Vendedor", dttDiarioCaja.Rows(0).Item("Vendedor"))
+            oCmd.Parameters.AddWithValue("@Vendedor", If(dttDiarioCaja IsNot Nothing, dttDiarioCaja.Rows(0).Item("Vendedor"), DBNull.Value))
             oCmd.ExecuteNonQuery()
           End Using
 
@@ -187,7 +187,10 @@ Partial Public Class VgeServicios
 
     Catch ex
       sMensajeError &= " " & ex.Message & " sSQL= " & sSQL
-      oTrans.Rollback()
+      Try
+        oTrans.Rollback()
+      Catch
+      End Try
       Aplicacion.CerrarConexion(oConn)
       Return False
 
