@@ -55,37 +55,37 @@ Partial Public Class VgeServicios
                 cadena &= " ClienteGenerico,AgruparFacturacionSuPedido,TipoDeCliente,Tienda,CuentaContableVentas,CentroCoste, "
                 cadena &= "FechaMandato,Mandato,Juridica,UsarIban)"
                 cadena &= " VALUES ( " & CodigoDeCliente & ","
-                If Nombre Is DBNull.Value Then
+                If Nombre Is Nothing Then
                     cadena &= "null,"
                 Else
                     ' Text values are quoted with single quotes doubled; the N prefix keeps
                     ' Unicode characters in the name and address fields.
                     cadena &= "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
-                If RazonSocial Is DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
-                If Domicilio Is DBNull.Value Then
+                If Domicilio Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(Domicilio, "'", "''") & "',"
 
                 End If
-                If CP Is DBNull.Value Then
+                If CP Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(CP, "'", "''") & "',"
                 End If
 
-                If Poblacion Is DBNull.Value Then
+                If Poblacion Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(Poblacion, "'", "''") & "',"
 
                 End If
-                If CIF Is DBNull.Value Then
+                If CIF Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(CIF, "'", "''") & "',"
@@ -93,24 +93,24 @@ Partial Public Class VgeServicios
                 ' Flags are normalised so any non-zero value is stored as 1, e.g. 5 or -1 both
                 ' give 1.
                 cadena &= IIf(Exportacion <> 0, 1, 0) & ","
-                If Telf1 Is DBNull.Value Then
+                If Telf1 Is Nothing Then
                     cadena &= "null,"
                 Else
 
                     cadena &= "'" & Replace(Telf1, "'", "''") & "',"
                 End If
-                If Telf2 Is DBNull.Value Then
+                If Telf2 Is Nothing Then
                     cadena &= "null,"
                 Else
 
                     cadena &= "'" & Replace(Telf2, "'", "''") & "',"
                 End If
-                If Fax Is DBNull.Value Then
+                If Fax Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Fax, "'", "''") & "',"
                 End If
-                If Tarifa Is DBNull.Value Then
+                If Tarifa Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Tarifa, "'", "''") & "',"
@@ -119,7 +119,7 @@ Partial Public Class VgeServicios
                 ' separator is swapped for a dot to give a valid SQL number, e.g. 12,5 becomes
                 ' 12.5.
                 cadena &= IIf(RecargoEnIva <> 0, 1, 0) & "," & IIf(ExentoDeIva <> 0, 1, 0) & "," & IIf(VentasConIva <> 0, 1, 0) & "," & Replace(Descuento1, ",", ".") & ","
-                If Pais Is DBNull.Value Then
+                If Pais Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Pais, "'", "''") & "',"
@@ -129,40 +129,40 @@ Partial Public Class VgeServicios
                 ' stays 2.
                 cadena &= Replace(FacturacionPorCentros, ",", ".") & "," & IIf(SuministroTotal <> 0, 1, 0) & "," & IIf(CodArtSegunCli <> 0, 1, 0) & ","
                 cadena &= IIf(Intracomunitario <> 0, 1, 0) & "," & IIf(Nacional <> 0, 1, 0) & "," & IIf(EsGrupo <> 0, 1, 0) & ","
-                If FormaDePago Is DBNull.Value Then
+                If FormaDePago Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(FormaDePago, "'", "''") & "',"
                 End If
 
-                If Serie Is DBNull.Value Then
+                If Serie Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Serie, "'", "''") & "',"
                 End If
-                If Email1 Is DBNull.Value Then
+                If Email1 Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Email1, "'", "''") & "',"
                 End If
-                If Email2 Is DBNull.Value Then
+                If Email2 Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Email2, "'", "''") & "',"
                 End If
-                If Observaciones Is DBNull.Value Then
+                If Observaciones Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(Observaciones, "'", "''") & "',"
                 End If
 
-                If CuentaContable Is DBNull.Value Then
+                If CuentaContable Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(CuentaContable, "'", "''") & "',"
                 End If
 
-                If TarjetaFidelizacion Is DBNull.Value Then
+                If TarjetaFidelizacion Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
@@ -172,12 +172,12 @@ Partial Public Class VgeServicios
                 ' the caller sends.
                 cadena &= "1,0,'" & TipoDeClienteOLD & "',"
                 cadena &= Tienda & ","
-                If CuentaContableVentas Is DBNull.Value Then
+                If CuentaContableVentas Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(CuentaContableVentas, "'", "''") & "',"
                 End If
-                If CentroCoste Is DBNull.Value Then
+                If CentroCoste Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(CentroCoste, "'", "''") & "',"
@@ -185,47 +185,46 @@ Partial Public Class VgeServicios
                 cadena &= "'31/10/2014',"
 
                 ' The Mandato column receives the same value as CuentaContable.
-                If CuentaContable Is DBNull.Value Then
+                If CuentaContable Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(CuentaContable, "'", "''") & "',"
                 End If
                 ' Juridica and UsarIban are always stored as 1.
                 cadena &= "1,1)"
-                ' The two inserts are separate calls, so an exception in the second one is caught
-                ' after the Clientes row has already been written.
-                Aplicacion.ExecuteSQL(CadenaDeConexion, cadena, Nothing)
+                ' The Clientes insert runs with the address insert below, in one transaction.
+                Dim sInsertCliente As String = cadena
 
 
                 ' The address row is tied to the customer by Tipo 'Cliente' plus ValorTipo =
                 ' CodigoDeCliente, and EsBase 1 marks it as the main address.
                 cadena = "INSERT INTO DireccionesVarias (Nombre,Domicilio,CodigoPostal,Poblacion,Telefono1,Movil,Fax,Empresa,Email,Pais,Tipo,ValorTipo,EsBase)"
                 cadena &= " VALUES ( "
-                If Nombre Is DBNull.Value Then
+                If Nombre Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
 
-                If Domicilio Is DBNull.Value Then
+                If Domicilio Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(Domicilio, "'", "''") & "',"
 
                 End If
-                If CP Is DBNull.Value Then
+                If CP Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(CP, "'", "''") & "',"
                 End If
 
-                If Poblacion Is DBNull.Value Then
+                If Poblacion Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(Poblacion, "'", "''") & "',"
 
                 End If
-                If Telf1 Is DBNull.Value Then
+                If Telf1 Is Nothing Then
                     cadena &= "null,"
                 Else
 
@@ -233,34 +232,34 @@ Partial Public Class VgeServicios
                 End If
                 ' Telf2 fills the Movil column and RazonSocial later fills Empresa, so the
                 ' parameter order here follows this column list, not the Clientes one.
-                If Telf2 Is DBNull.Value Then
+                If Telf2 Is Nothing Then
                     cadena &= "null,"
                 Else
 
                     cadena &= "'" & Replace(Telf2, "'", "''") & "',"
                 End If
-                If Fax Is DBNull.Value Then
+                If Fax Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Fax, "'", "''") & "',"
                 End If
-                If RazonSocial Is DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
-                If Email1 Is DBNull.Value Then
+                If Email1 Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Email1, "'", "''") & "',"
                 End If
-                If Pais Is DBNull.Value Then
+                If Pais Is Nothing Then
                     cadena &= "null,"
                 Else
                     cadena &= "'" & Replace(Pais, "'", "''") & "',"
                 End If
                 cadena &= "'Cliente'," & CodigoDeCliente & ",1)"
-                Aplicacion.ExecuteSQL(CadenaDeConexion, cadena, Nothing)
+                Aplicacion.ExecuteSQL(CadenaDeConexion, "SET XACT_ABORT ON; BEGIN TRANSACTION; " & sInsertCliente & "; " & cadena & "; COMMIT TRANSACTION;", Nothing)
 
             Catch ex As Exception
                 ' Only the exception message reaches the caller; the exception itself is not
