@@ -140,60 +140,60 @@ Partial Public Class VgeServicios
                 EstaCliente = ExisteCliente(IdClienteSydeRel, CodigoDeCliente)
                 If EstaCliente Then
                     Dim sSQL As String = "UPDATE Clientes SET "
-                    If Nombre Is System.DBNull.Value Then
+                    If Nombre Is Nothing Then
                         sSQL &= "Nombre=null,"
                     Else
                         sSQL &= "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                     End If
-                    If RazonSocial Is System.DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         sSQL &= "RazonSocial=null,"
                     Else
                         sSQL &= "RazonSocial=N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
-                    If Domicilio Is System.DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         sSQL &= "Domicilio=null,"
                     Else
                         sSQL &= "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
-                    If CP Is System.DBNull.Value Then
+                    If CP Is Nothing Then
                         sSQL &= "CodigoPostal=null,"
                     Else
                         sSQL &= "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                     End If
-                    If Poblacion Is System.DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         sSQL &= "Poblacion=null,"
                     Else
                         sSQL &= "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
-                    If CIF Is System.DBNull.Value Then
+                    If CIF Is Nothing Then
                         sSQL &= "CIF=null,"
                     Else
                         sSQL &= "CIF=N'" & Replace(CIF, "'", "''") & "',"
                     End If
                     sSQL &= "Exportacion=" & IIf(Exportacion, 1, 0) & ","
-                    If Telf1 Is System.DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         sSQL &= "Telefono1=null,"
                     Else
                         sSQL &= "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                     End If
-                    If Telf2 Is System.DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         sSQL &= "Telefono2=null,"
                     Else
                         sSQL &= "Telefono2=N'" & Replace(Telf2, "'", "''") & "',"
                     End If
-                    If Fax Is System.DBNull.Value Then
+                    If Fax Is Nothing Then
                         sSQL &= "Fax=null,"
                     Else
                         sSQL &= "Fax=N'" & Replace(Fax, "'", "''") & "',"
                     End If
-                    If Tarifa Is System.DBNull.Value Then
+                    If Tarifa Is Nothing Then
                         sSQL &= "Tarifa=null,"
                     Else
                         sSQL &= "Tarifa=N'" & Replace(Tarifa, "'", "''") & "',"
                     End If
                     sSQL &= "RecargoEnElIva=" & IIf(RecargoEnIva, 1, 0) & ",ExentoDeIva=" & IIf(ExentoDeIva, 1, 0) & ",VentasConIvaIncluido=" & IIf(VentasConIva, 1, 0) & ","
                     sSQL &= "Descuento1=" & Replace(Descuento1, ",", ".") & ","
-                    If Pais Is System.DBNull.Value Then
+                    If Pais Is Nothing Then
                         sSQL &= "Pais=null,"
                     Else
                         sSQL &= "Pais=N'" & Replace(Pais, "'", "''") & "',"
@@ -202,89 +202,89 @@ Partial Public Class VgeServicios
                     sSQL &= "FacturacionPorCentros=" & Replace(FacturacionPorCentros, ",", ".") & ", SuministroTotal=" & IIf(SuministroTotal, 1, 0) & ","
                     sSQL &= "CodigoArticuloSegunCliente=N'" & Replace(CodArtSegunCli, "'", "''") & "',"
                     sSQL &= "Intracomunitario=" & IIf(Intracomunitario, 1, 0) & ",Nacional=" & IIf(Nacional, 1, 0) & ",EsGrupo=" & IIf(EsGrupo, 1, 0) & ","
-                    If FormaDePago Is System.DBNull.Value Then
+                    If FormaDePago Is Nothing Then
                         sSQL &= "FormaDePago=null,"
                     Else
                         sSQL &= "FormaDePago=N'" & Replace(FormaDePago, "'", "''") & "',"
                     End If
-                    If Serie Is System.DBNull.Value Then
+                    If Serie Is Nothing Then
                         sSQL &= "Serie=null,"
                     Else
                         sSQL &= "Serie=N'" & Replace(Serie, "'", "''") & "',"
                     End If
-                    If Email1 Is System.DBNull.Value Then
+                    If Email1 Is Nothing Then
                         sSQL &= "Email1=null,"
                     Else
                         sSQL &= "Email1=N'" & Replace(Email1, "'", "''") & "',"
                     End If
-                    If Email2 Is System.DBNull.Value Then
+                    If Email2 Is Nothing Then
                         sSQL &= "Email2=null,"
                     Else
                         sSQL &= "Email2=N'" & Replace(Email2, "'", "''") & "',"
                     End If
-                    If Observaciones Is System.DBNull.Value Then
+                    If Observaciones Is Nothing Then
                         sSQL &= "Observaciones=null,"
                     Else
                         sSQL &= "Observaciones=N'" & Replace(Observaciones, "'", "''") & "',"
                     End If
-                    If TarjetaFidelizacion Is System.DBNull.Value Then
+                    If TarjetaFidelizacion Is Nothing Then
                         sSQL &= "TarjetaFidelizacion=null,"
                     Else
                         sSQL &= "TarjetaFidelizacion=N'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
                     End If
                     sSQL &= "TipoDeCliente='" & Replace(TipoDeCliente, "'", "''") & "',"
-                    sSQL &= "FechaUltimaModificacion='" & Now() & "'"
+                    sSQL &= "FechaUltimaModificacion='" & FechaSQL(Now()) & "'"
                     sSQL &= " WHERE CodigoDeCliente=" & CodigoDeCliente
                     Aplicacion.ExecuteSQL(CnxPOS, sSQL, Nothing)
                     'Comprobamos si existen direcciones Varias
                     sSQL = "UPDATE DireccionesVarias SET "
-                    If Nombre Is System.DBNull.Value Then
+                    If Nombre Is Nothing Then
                         sSQL &= "Nombre=null,"
                     Else
                         sSQL &= "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                     End If
-                    If Domicilio Is System.DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         sSQL &= "Domicilio=null,"
                     Else
                         sSQL &= "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
-                    If CP Is System.DBNull.Value Then
+                    If CP Is Nothing Then
                         sSQL &= "CodigoPostal=null,"
                     Else
                         sSQL &= "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                     End If
-                    If Poblacion Is System.DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         sSQL &= "Poblacion=null,"
                     Else
                         sSQL &= "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
-                    If Telf1 Is System.DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         sSQL &= "Telefono1=null,"
                     Else
                         sSQL &= "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                     End If
-                    If Telf2 Is System.DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         sSQL &= "Movil=null,"
                     Else
                         sSQL &= "Movil=N'" & Replace(Telf2, "'", "''") & "',"
                     End If
-                    If Fax Is System.DBNull.Value Then
+                    If Fax Is Nothing Then
                         sSQL &= "Fax=null,"
                     Else
                         sSQL &= "Fax=N'" & Replace(Fax, "'", "''") & "',"
                     End If
-                    If RazonSocial Is System.DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         sSQL &= "Empresa=null,"
                     Else
                         sSQL &= "Empresa=N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
-                    If Email1 Is System.DBNull.Value Then
+                    If Email1 Is Nothing Then
                         sSQL &= "Email=null,"
                     Else
                         sSQL &= "Email=N'" & Replace(Email1, "'", "''") & "',"
                     End If
 
-                    If Pais Is System.DBNull.Value Then
+                    If Pais Is Nothing Then
                         sSQL &= "Pais=null"
                     Else
                         sSQL &= "Pais=N'" & Replace(Pais, "'", "''") & "'"
