@@ -77,6 +77,9 @@ Partial Class VgeServicios
         Catch ex As Exception
             sMsg = "CumplimentarDatosCompact: " & ex.Message
             Return False
+        Finally
+            If sqlConn IsNot Nothing Then sqlConn.Close()
+            If sqlce IsNot Nothing Then sqlce.Close()
         End Try
     End Function
     <WebMethod()> _
@@ -187,6 +190,9 @@ Partial Class VgeServicios
         Catch ex As Exception
             sMsg = "Error realizando copia de seguridad: " & ex.Message
             Return False
+        Finally
+            If sqlConn IsNot Nothing Then sqlConn.Close()
+            If sqlce IsNot Nothing Then sqlce.Close()
         End Try
     End Function
     <WebMethod()> _
@@ -283,6 +289,9 @@ Partial Class VgeServicios
         Catch ex As Exception
             sMsg = "Error realizando copia de seguridad: " & ex.Message
             Return False
+        Finally
+            If sqlConn IsNot Nothing Then sqlConn.Close()
+            If sqlce IsNot Nothing Then sqlce.Close()
         End Try
     End Function
     <WebMethod()> _
@@ -297,13 +306,13 @@ Partial Class VgeServicios
             sMsg = "Error realizando copia de seguridad: número de serie no válido"
             Return False
         End If
+        Dim cnEliminar As New SqlConnection()
         Try
             If Not Directory.Exists(sPath) Then
                 Directory.CreateDirectory(PathAplicacion & "backup")
             End If
 
             Dim sql As SqlCommand
-            Dim cnEliminar As New SqlConnection()
 
             s = "BACKUP DATABASE [" & sNombreBase & "] TO DISK ='" & PathAplicacion & "backup\" & afilename & ".bak'"
             s = s & " WITH INIT, NAME = '" & sNombreBase & " -Full Database Backup',SKIP, STATS = 10 "
@@ -318,6 +327,7 @@ Partial Class VgeServicios
             cnEliminar.Open()
             sql = New SqlCommand(s, cnEliminar)
             Dim iSegundosIniciales As Integer = 600
+            imilisegondos = iSegundosIniciales
             sql.CommandTimeout = imilisegondos
             sql.ExecuteNonQuery()
 
@@ -331,15 +341,16 @@ Partial Class VgeServicios
                     Try
                         iResul = sql.ExecuteNonQuery
                     Catch ex As Exception
-                        If ex.GetHashCode = 59109011 Then   'excepcion por bloqueada la base
-                            If iIntentos >= 10 Then
+                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 3101 Then   'excepcion por bloqueada la base
+                            If iIntentos >= 9 Then
                                 sMsg = "Error restaurando copia: " & ex.Message
                                 Return False
                             End If
                             iIntentos = iIntentos + 1
                             imilisegondos = imilisegondos + 30
                             sql.CommandTimeout = imilisegondos
-                        ElseIf ex.GetHashCode = 42659827 Then   'El ExecuteQuery da error pero posteriormente se cierra 
+                        ElseIf cnEliminar.State <> ConnectionState.Open AndAlso iIntentos < 9 Then   'El ExecuteQuery da error pero posteriormente se cierra 
+                            iIntentos = iIntentos + 1
                             cnEliminar.Open()
                         ElseIf ex.GetHashCode = 40644060 Then   'no hay excepcion pero la funcion devuelve un retorno de cierre de conexion  
                             iResul = 1
@@ -363,8 +374,10 @@ Partial Class VgeServicios
                     Dim vTablas As String() = Split(sListadoTablasAEliminar, ";")
                     Dim Count As Integer = 0
                     Dim iverificado As Boolean = False
-                    While Not iverificado AndAlso Count < vTablas.Length
+                    Dim iVueltas As Integer = 0
+                    While Not iverificado AndAlso iVueltas < vTablas.Length
                         iverificado = True
+                        iVueltas = iVueltas + 1
                         For Count = 0 To vTablas.Length - 1
                             Try
                                 s = "TRUNCATE TABLE " & vTablas(Count)
@@ -380,12 +393,16 @@ Partial Class VgeServicios
                                         iFilas = sql.ExecuteNonQuery
                                     Catch ex1 As Exception
                                         iFilas = 0
-                                        iverificado = False
+                                        If Not (TypeOf ex1 Is SqlException AndAlso CType(ex1, SqlException).Number = 208) Then iverificado = False
                                     End Try
                                 End While
                             End Try
                         Next
                     End While
+                    If Not iverificado Then
+                        sMsg = "Error vaciando tablas en la copia de seguridad"
+                        Return False
+                    End If
                 End If
                 '********************** Realizamos shrink a la base
                 cnEliminar.Close()
@@ -422,6 +439,8 @@ Partial Class VgeServicios
         Catch ex As Exception
             sMsg = "Error realizando copia de seguridad: " & ex.Message
             Return False
+        Finally
+            cnEliminar.Close()
         End Try
     End Function
     Private Function ComprimirBaseDeDatos(ByVal iCliente As Integer, ByRef sMsg As String) As Boolean
