@@ -113,6 +113,10 @@ Partial Public Class VgeServicios
             dtDeclaraciones = CargaGridDeclaracion(idCliente, tiendacaja)
             dtDeclaraciones.Columns.Add("Diferencia", GetType(Boolean))
             dtDeclaraciones.Columns.Add("Declaracion", GetType(Double))
+            For Each filaDeclaracion As DataRow In dtDeclaraciones.Rows
+                filaDeclaracion("Diferencia") = False
+                filaDeclaracion("Declaracion") = 0
+            Next
             declaracionImportes = New POSDeclaracionImportes()
             For js = 0 To jsonDeclaracionLineas - 1
                 declaracionImportes.FormaDePago.Id = jsonDeclaraciones.SelectToken("[" & js & "].formaDePago.Id").ToString()
@@ -150,7 +154,7 @@ Partial Public Class VgeServicios
                         'X)      Cuadramos en DiarioCajas solo la declaración igual al Cuadre
                         strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId,"
                         strSQL = strSQL & "Divisa,ImporteZ,PosicionCinta,FormatoDocumento)"
-                        strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & TextoCuadre & "','" & dtDeclaraciones.Rows(d)("Id") & "',"
+                        strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoCuadre, "'", "''") & "','" & dtDeclaraciones.Rows(d)("Id") & "',"
                         strSQL = strSQL & "'C'," & Replace(dtDeclaraciones.Rows(d)("Declaracion"), CSeparador, ".") & ",'C'," & vendedorNumero & ",'X','" & Divisa & "',"
                         strSQL = strSQL & Replace(dtDeclaraciones.Rows(d)("Declaracion"), CSeparador, ".") & "," & PosicionEnCinta & ",'T')"
                         Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
@@ -158,7 +162,7 @@ Partial Public Class VgeServicios
                         If dtDeclaraciones.Rows(d)("Importe") > dtDeclaraciones.Rows(d)("Declaracion") Then
                             strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId,"
                             strSQL = strSQL & "Divisa,PosicionCinta,FormatoDocumento)"
-                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & TextoSobrante & " (X)','" & dtDeclaraciones.Rows(d)("Id") & "',"
+                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoSobrante, "'", "''") & " (X)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'P'," & Replace((dtDeclaraciones.Rows(d)("Importe") - dtDeclaraciones.Rows(d)("Declaracion")), CSeparador, ".") & ",'C'," & vendedorNumero & ",'DE','" & Divisa & "',"
                             strSQL = strSQL & PosicionEnCinta & ",'T')"
                             Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
@@ -168,7 +172,7 @@ Partial Public Class VgeServicios
                         If dtDeclaraciones.Rows(d)("Importe") < dtDeclaraciones.Rows(d)("Declaracion") Then
                             strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId,"
                             strSQL = strSQL & "Divisa,PosicionCinta,FormatoDocumento)"
-                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & TextoFalta & " (X)','" & dtDeclaraciones.Rows(d)("Id") & "',"
+                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoFalta, "'", "''") & " (X)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'C'," & Replace((dtDeclaraciones.Rows(d)("Declaracion") - dtDeclaraciones.Rows(d)("Importe")), CSeparador, ".") & ",'C'," & vendedorNumero & ",'SU','" & Divisa & "',"
                             strSQL = strSQL & PosicionEnCinta & ",'T')"
                             Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
@@ -179,7 +183,7 @@ Partial Public Class VgeServicios
                         strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId, "
                         strSQL = strSQL & "Divisa,ImporteZ,CodigoZ,PosicionCinta,FormatoDocumento)"
 
-                        strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & TextoIngreso & "','" & dtDeclaraciones.Rows(d)("Id") & "','P',0,'C'," & vendedorNumero & ",'CD','" & Divisa & "',"
+                        strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoIngreso, "'", "''") & "','" & dtDeclaraciones.Rows(d)("Id") & "','P',0,'C'," & vendedorNumero & ",'CD','" & Divisa & "',"
                         strSQL = strSQL & Replace(dtDeclaraciones.Rows(d)("Declaracion"), CSeparador, ".") & ","
                         strSQL = strSQL & ZCodigo & "," & PosicionEnCinta & ",'T')"
                         Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
@@ -188,7 +192,7 @@ Partial Public Class VgeServicios
                         If dtDeclaraciones.Rows(d)("Importe") > dtDeclaraciones.Rows(d)("Declaracion") Then
                             strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId, Divisa,"
                             strSQL = strSQL & "CodigoZ,PosicionCinta,FormatoDocumento)"
-                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & TextoSobrante & " (Z)','" & dtDeclaraciones.Rows(d)("Id") & "',"
+                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoSobrante, "'", "''") & " (Z)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'P'," & Replace((dtDeclaraciones.Rows(d)("Importe") - dtDeclaraciones.Rows(d)("Declaracion")), CSeparador, ".") & ",'C'," & vendedorNumero & ","
                             strSQL = strSQL & "'DE','" & Divisa & "'," & ZCodigo & "," & PosicionEnCinta & ",'T')"
                             Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
@@ -198,7 +202,7 @@ Partial Public Class VgeServicios
                         If dtDeclaraciones.Rows(d)("Importe") < dtDeclaraciones.Rows(d)("Declaracion") Then
                             strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId, Divisa,"
                             strSQL = strSQL & "CodigoZ,PosicionCinta,FormatoDocumento)"
-                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & TextoFalta & " (Z)','" & dtDeclaraciones.Rows(d)("Id") & "',"
+                            strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoFalta, "'", "''") & " (Z)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'C'," & Replace((dtDeclaraciones.Rows(d)("Declaracion") - dtDeclaraciones.Rows(d)("Importe")), CSeparador, ".") & ",'C'," & vendedorNumero & ","
                             strSQL = strSQL & "'SU','" & Divisa & "'," & ZCodigo & "," & PosicionEnCinta & ",'T')"
                             Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
@@ -240,7 +244,7 @@ Partial Public Class VgeServicios
                     If dtDeclaraciones.Rows(f)("Declaracion") <> 0 Then
                         strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, ConceptoId,FormaDePago, CobroOPago, Importe, Situacion, Vendedor,Divisa,"
                         strSQL = strSQL & "CodigoZ,PosicionCinta,FormatoDocumento)"
-                        strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & TextoSF & "','SF',"
+                        strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoSF, "'", "''") & "','SF',"
                         strSQL = strSQL & "'" & dtDeclaraciones.Rows(f)("Id") & "','P'," & Replace(dtDeclaraciones.Rows(f)("Declaracion"), CSeparador, ".") & ",'C'," & vendedorNumero & ",'" & Divisa & "',"
                         strSQL = strSQL & ZCodigo & "," & n & ",'T')"
                         Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
