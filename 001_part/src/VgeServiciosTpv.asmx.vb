@@ -148,7 +148,7 @@ Partial Public Class VgeServicios
             SerieDocumento = TextoSql(SerieDocumento)
             dtNumero = Aplicacion.ExecuteSQL2DT(sCadenaPOS, "SELECT * FROM SeriesDocumentos WHERE Serie='" & SerieDocumento & "'")
             ' A series with no row ends up in the Catch, and like any other failure in this block
-            ' it makes the function return 0.
+            ' it is passed on to the caller.
             If dtNumero.Rows(0).Item("UltimaFacturaClienteAñoActual") Is DBNull.Value Then
                 dtNumero.Rows(0).Item("UltimaFacturaClienteAñoActual") = 1
             Else
@@ -171,7 +171,7 @@ Partial Public Class VgeServicios
             Return dtNumero.Rows(0).Item("UltimaFacturaClienteAñoActual")
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
