@@ -82,6 +82,11 @@ Partial Public Class VgeServicios
 
         Aplicacion.CerrarConexion(cn)
 
+        If dt.Rows.Count = 0 Then
+            sMsg = "Cliente no encontrado: " & IdClienteSydeRel
+            Return False
+        End If
+
         If Not dt.Rows(0)("ClientesExtendidoBooleano1") Then
 
             Dim cmd As New SqlCommand
@@ -132,53 +137,60 @@ Partial Public Class VgeServicios
             cnStringBuilder.Password = System.Configuration.ConfigurationManager.AppSettings("PWD")
 
             cn2 = New SqlClient.SqlConnection(cnStringBuilder.ConnectionString)
-            cn2.Open()
+            Try
+                cn2.Open()
 
-            cmd = New SqlClient.SqlCommand(sRestore, cn2)
+                cmd = New SqlClient.SqlCommand(sRestore, cn2)
 
-            If nTimeout > cmd.CommandTimeout Then
-                cmd.CommandTimeout = nTimeout
-            Else
-                cmd.CommandTimeout = 60
-            End If
+                If nTimeout > cmd.CommandTimeout Then
+                    cmd.CommandTimeout = nTimeout
+                Else
+                    cmd.CommandTimeout = 60
+                End If
 
-            nResult = 0
+                nResult = 0
 
-            While nResult = 0 And iRecord < 10
-                Try
-                    nResult = cmd.ExecuteNonQuery()
-                    sSql = "UPDATE Clientes SET ClientesExtendidoBooleano1=1 WHERE CodigoDeCliente=" & IdClienteSydeRel
-                    Aplicacion.ExecuteSQL(cn, sSql, Nothing)
-                Catch ex As Exception
-                    '' Control de error ejecución del backup si no lanzo el script de restauración.
-                    Dim sRutaLog As String = "C:\Inetpub\www.tpvweb.example\VgeTpvNetServices_SYDEREL\VGECC.log"
-                    Dim flujo As New IO.StreamWriter(sRutaLog, True)
-                    flujo.WriteLine("IdClienteSydeRel: " & CType(IdClienteSydeRel, String) & " ERROR: " & Now & "  CrearBaseDeDatos Error" & ex.Message & " ex.GetHashCode:" & ex.GetHashCode)
-                    flujo.Flush()
-                    flujo.Close()
-                    '' Fin control de error                    
+                While nResult = 0 And iRecord < 10
+                    Try
+                        nResult = cmd.ExecuteNonQuery()
+                        sSql = "UPDATE Clientes SET ClientesExtendidoBooleano1=1 WHERE CodigoDeCliente=" & IdClienteSydeRel
+                        Aplicacion.ExecuteSQL(cn, sSql, Nothing)
+                    Catch ex As Exception
+                        '' Control de error ejecución del backup si no lanzo el script de restauración.
+                        Dim sRutaLog As String = "C:\Inetpub\www.tpvweb.example\VgeTpvNetServices_SYDEREL\VGECC.log"
+                        Dim flujo As New IO.StreamWriter(sRutaLog, True)
+                        flujo.WriteLine("IdClienteSydeRel: " & CType(IdClienteSydeRel, String) & " ERROR: " & Now & "  CrearBaseDeDatos Error" & ex.Message & " ex.GetHashCode:" & ex.GetHashCode)
+                        flujo.Flush()
+                        flujo.Close()
+                        '' Fin control de error                    
 
-                    If ex.GetHashCode = 59109011 Then
-                        '' Hay ua sesión con la bse de datos utilizándolo durante restauración
-                        If iRecord >= 10 Then
-                            sMsg = "Error restaurando copia: " & ex.Message
-                            bResul = False
-                        Else
+                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 3101 Then
+                            '' Hay ua sesión con la bse de datos utilizándolo durante restauración
+                            If iRecord >= 9 Then
+                                sMsg = "Error restaurando copia: " & ex.Message
+                                bResul = False
+                                Exit While
+                            Else
+                                iRecord += 1
+                                nTimeout = nTimeout + 30
+                                cmd.CommandTimeout = nTimeout
+                            End If
+                        ElseIf cn2.State <> ConnectionState.Open AndAlso iRecord < 9 Then
                             iRecord += 1
-                            nTimeout = nTimeout + 30
-                            cmd.CommandTimeout = nTimeout
+                            cn2.Open()
+                        ElseIf ex.GetHashCode = 40644060 Then
+                            nResult = 1
+                        Else
+                            sMsg = "Error restaurando copia: " & ex.Message & " RESTORE: " & sRestore
+                            bResul = False
+                            Exit While
                         End If
-                    ElseIf ex.GetHashCode = 42659827 Then
-                        cn2.Open()
-                    ElseIf ex.GetHashCode = 40644060 Then
-                        nResult = 1
-                    Else
-                        sMsg = "Error restaurando copia: " & ex.Message & " RESTORE: " & sRestore
-                        bResul = False
-                        Exit While
-                    End If
-                End Try
-            End While
+                    End Try
+                End While
+            Finally
+                cn2.Close()
+                Aplicacion.CerrarConexion(cn)
+            End Try
 
         End If
 
@@ -216,7 +228,7 @@ Partial Public Class VgeServicios
             Try
                 cn.Open()
             Catch ex2 As Exception
-
+                Throw
             End Try
         End Try
 
