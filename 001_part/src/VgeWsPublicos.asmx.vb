@@ -45,7 +45,7 @@ Partial Public Class VgeServicios
                 Dim NumeroDePedidoCentralTienda As Long
 
                 Try
-                    sSQL = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(dsPedido.Tables("CabeceraPedidos").Rows(0)("Serie").ToString, "'", "''") & "'"
+                    sSQL = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='" & Replace(dsPedido.Tables("CabeceraPedidos").Rows(0)("Serie").ToString, "'", "''") & "'"
                     dttSerie = Aplicacion.ExecuteSQL2DT(cnEnlaceCentral, sSQL, tran)
                 Catch Exc As Exception
                     sMensajeError = "La serie " & dsPedido.Tables("CabeceraPedidos").Rows(0)("Serie") & " no existe en central: " & Exc.Message
@@ -489,8 +489,8 @@ Partial Public Class VgeServicios
 
                     ' An article missing from central is replaced by the store's generic
                     ' ArticuloVarios. This only happens when the store has no exclusive catalogue
-                    ' and has a non-empty generic article. Otherwise the code is kept in
-                    ' sMensajeError, and each missing article overwrites the previous one.
+                    ' and has a non-empty generic article. Otherwise the whole order is rolled
+                    ' back and False is returned with the article named in sMensajeError.
                     If Articulo Is Nothing OrElse Articulo = "" Then
                         'Articulo varios
                         sSQL = "SELECT CatalogoArticulosTratamientoExclusivo,ArticuloVarios,Franquicia FROM Tiendas WHERE NumeroDeTienda=" & currentTienda
@@ -501,6 +501,9 @@ Partial Public Class VgeServicios
                             Articulo = dttArticulosVarios.Rows(0)("ArticuloVarios")
                         Else
                             sMensajeError = " Articulo: " & dsPedido.Tables("DetallePedidos").Rows(fila)("CodigoDeArticulo") & " no existe en central. "
+                            tran.Rollback()
+                            Aplicacion.CerrarConexion(cnEnlaceCentral)
+                            Return False
                         End If
                     End If
 
@@ -720,7 +723,7 @@ Partial Public Class VgeServicios
 
 
                         'Insercion del recibo que se hará presente en el POS de cliente.
-                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                        sSQL = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                         ' Each diary row gets its own receipt. The Empresa counter starts from 0
                         ' when null and is written back before the insert that uses it.
                         numeroRecibo = Aplicacion.ExecuteScalar(cnEnlaceCentral, sSQL, tran)
@@ -731,7 +734,7 @@ Partial Public Class VgeServicios
                         Aplicacion.ExecuteSQL(cnEnlaceCentral, sSQL, tran)
 
                         '************* Calculo de cambio de divisa ***********************
-                        If rPedido("Divisa1") <> "" Then
+                        If rPedido("Divisa1").ToString <> "" Then
                             cambioDivisa = FactorCambioDeDivisa(IdClienteSydeRel, rPedido("Divisa"), rPedido("Divisa1"))
                         Else
                             cambioDivisa = 1
@@ -784,10 +787,13 @@ Partial Public Class VgeServicios
                 Return True
 
             Catch ex As Exception
-                ' The message is appended rather than replaced, so a missing-article note written
-                ' earlier stays in front of the exception text and the last SQL tried.
+                ' The message is appended rather than replaced, so text the caller passed in
+                ' stays in front of the exception text and the last SQL tried.
                 sMensajeError &= " " & ex.Message & " sSQL= " & sSQL
-                tran.Rollback()
+                Try
+                    tran.Rollback()
+                Catch
+                End Try
                 Aplicacion.CerrarConexion(cnEnlaceCentral)
                 Return False
             End Try
