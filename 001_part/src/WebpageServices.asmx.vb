@@ -60,6 +60,7 @@ Partial Public Class VgeServicios
             Context.Response.ContentType = "application/json"
             Context.Response.Write(sRet)
         Catch ex As Exception
+            Throw
         End Try
     End Sub
     <WebMethod(), _
@@ -342,7 +343,9 @@ Partial Public Class VgeServicios
 
                     ' Esto lo sustituyo porque tarda mas, con GetThumbnailImage, ya que primero obtiene todos los pixels en un vector y luego lo rescala!!
                     ' El metodo que hay a continuacion funciona muy rapido en general menos en imagenes grandes de ~ 3000 * 2000 => de 2 segundos se pasa a 250 milisegundos
-                    MiImagen = New Bitmap(MiImagen, w, h)
+                    Dim MiOriginal As Image = MiImagen
+                    MiImagen = New Bitmap(MiOriginal, w, h)
+                    MiOriginal.Dispose()
                 Catch ex As Exception
                     ' No hace nada, y por tanto se queda salvada la imagen original desde la base de datos
                     sError = ex.Message
@@ -356,6 +359,7 @@ Partial Public Class VgeServicios
                     sError = ex.Message
                     b = False
                 End Try
+                MiImagen.Dispose()
             Else
                 b = False
             End If
