@@ -80,37 +80,37 @@ Partial Public Class VgeServicios
                     Dim cadSQL As String
                     cadSQL = "UPDATE Clientes SET "
 
-                    If Nombre Is DBNull.Value Then
+                    If Nombre Is Nothing Then
                         cadSQL = cadSQL & "Nombre=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                     End If
 
-                    If RazonSocial Is DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         cadSQL = cadSQL & "RazonSocial=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "RazonSocial=N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
 
-                    If Domicilio Is DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         cadSQL = cadSQL & "Domicilio=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
 
-                    If CP Is DBNull.Value Then
+                    If CP Is Nothing Then
                         cadSQL = cadSQL & "CodigoPostal=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                     End If
 
-                    If Poblacion Is DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         cadSQL = cadSQL & "Poblacion=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
 
-                    If CIF Is DBNull.Value Then
+                    If CIF Is Nothing Then
                         cadSQL = cadSQL & "CIF=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "CIF=N'" & Replace(CIF, "'", "''") & "',"
@@ -119,25 +119,25 @@ Partial Public Class VgeServicios
                     cadSQL = cadSQL & ("Exportacion=" & IIf(Exportacion <> 0, 1, 0)) & ","
 
 
-                    If Telf1 Is DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         cadSQL = cadSQL & "Telefono1=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                     End If
 
-                    If Telf2 Is DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         cadSQL = cadSQL & "Telefono2=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Telefono2=N'" & Replace(Telf2, "'", "''") & "',"
                     End If
 
-                    If Fax Is DBNull.Value Then
+                    If Fax Is Nothing Then
                         cadSQL = cadSQL & "Fax=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Fax=N'" & Replace(Fax, "'", "''") & "',"
                     End If
 
-                    If Tarifa Is DBNull.Value Then
+                    If Tarifa Is Nothing Then
                         cadSQL = cadSQL & "Tarifa=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Tarifa=N'" & Replace(Tarifa, "'", "''") & "',"
@@ -147,7 +147,7 @@ Partial Public Class VgeServicios
 
                     cadSQL = cadSQL & "Descuento1=" & Replace(Descuento1, ",", ".") & ","
 
-                    If Pais Is DBNull.Value Then
+                    If Pais Is Nothing Then
                         cadSQL = cadSQL & "Pais=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Pais=N'" & Replace(Pais, "'", "''") & "',"
@@ -161,37 +161,37 @@ Partial Public Class VgeServicios
 
                     cadSQL = cadSQL & ("Intracomunitario=" & IIf(Intracomunitario <> 0, 1, 0)) & ",Nacional=" & IIf(Nacional <> 0, 1, 0) & ",EsGrupo=" & IIf(EsGrupo <> 0, 1, 0) & ","
 
-                    If FormaDePago Is DBNull.Value Then
+                    If FormaDePago Is Nothing Then
                         cadSQL = cadSQL & "FormaDePago=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "FormaDePago=N'" & Replace(FormaDePago, "'", "''") & "',"
                     End If
 
-                    If Serie Is DBNull.Value Then
+                    If Serie Is Nothing Then
                         cadSQL = cadSQL & "Serie=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Serie=N'" & Replace(Serie, "'", "''") & "',"
                     End If
 
-                    If Email1 Is DBNull.Value Then
+                    If Email1 Is Nothing Then
                         cadSQL = cadSQL & "Email1=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Email1=N'" & Replace(Email1, "'", "''") & "',"
                     End If
 
-                    If Email2 Is DBNull.Value Then
+                    If Email2 Is Nothing Then
                         cadSQL = cadSQL & "Email2=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Email2=N'" & Replace(Email2, "'", "''") & "',"
                     End If
 
-                    If Observaciones Is DBNull.Value Then
+                    If Observaciones Is Nothing Then
                         cadSQL = cadSQL & "Observaciones=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Observaciones=N'" & Replace(Observaciones, "'", "''") & "',"
                     End If
 
-                    If TarjetaFidelizacion Is DBNull.Value Then
+                    If TarjetaFidelizacion Is Nothing Then
                         cadSQL = cadSQL & "TarjetaFidelizacion=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "TarjetaFidelizacion=N'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
@@ -279,61 +279,61 @@ Partial Public Class VgeServicios
 
                     cadSQL = "UPDATE DireccionesVarias SET "
 
-                    If Nombre Is DBNull.Value Then
+                    If Nombre Is Nothing Then
                         cadSQL = cadSQL & "Nombre=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                     End If
 
-                    If Domicilio Is DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         cadSQL = cadSQL & "Domicilio=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
 
-                    If CP Is DBNull.Value Then
+                    If CP Is Nothing Then
                         cadSQL = cadSQL & "CodigoPostal=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                     End If
 
-                    If Poblacion Is DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         cadSQL = cadSQL & "Poblacion=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
 
-                    If Telf1 Is DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         cadSQL = cadSQL & "Telefono1=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                     End If
 
-                    If Telf2 Is DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         cadSQL = cadSQL & "Movil=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Movil=N'" & Replace(Telf2, "'", "''") & "',"
                     End If
 
-                    If Fax Is DBNull.Value Then
+                    If Fax Is Nothing Then
                         cadSQL = cadSQL & "Fax=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Fax=N'" & Replace(Fax, "'", "''") & "',"
                     End If
 
-                    If RazonSocial Is DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         cadSQL = cadSQL & "Empresa=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Empresa=N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
 
-                    If Email1 Is DBNull.Value Then
+                    If Email1 Is Nothing Then
                         cadSQL = cadSQL & "Email=" & "null" & ","
                     Else
                         cadSQL = cadSQL & "Email=N'" & Replace(Email1, "'", "''") & "',"
                     End If
 
-                    If Pais Is DBNull.Value Then
+                    If Pais Is Nothing Then
                         cadSQL = cadSQL & "Pais=" & "null"
                     Else
                         cadSQL = cadSQL & "Pais=N'" & Replace(Pais, "'", "''") & "'"
