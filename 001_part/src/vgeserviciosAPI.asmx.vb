@@ -53,59 +53,59 @@ Partial Public Class VgeServicios
                 RegistroClientes += "ClientesExtendidoObservaciones1,ClientesExtendidoObservaciones2,ClientesExtendidoObservaciones3, ClientesExtendidoBooleano1, "
                 RegistroClientes += "ClientesExtendidoBooleano2, ClientesExtendidoBooleano3,ClientesExtendidoRelacionado1,ClientesExtendidoRelacionado2)"
                 RegistroClientes = RegistroClientes & " VALUES ( " & CodigoDeCliente & ","
-                If Nombre Is DBNull.Value Then
+                If Nombre Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
-                If RazonSocial Is DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
-                If Domicilio Is DBNull.Value Then
+                If Domicilio Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Domicilio, "'", "''") & "',"
                 End If
-                If CP Is DBNull.Value Then
+                If CP Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(CP, "'", "''") & "',"
                 End If
-                If Poblacion Is DBNull.Value Then
+                If Poblacion Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Poblacion, "'", "''") & "',"
                 End If
-                If CIF Is DBNull.Value Then
+                If CIF Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(CIF, "'", "''") & "',"
                 End If
                 RegistroClientes = RegistroClientes & IIf(Exportacion <> 0, 1, 0) & ","
-                If Telf1 Is DBNull.Value Then
+                If Telf1 Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Telf1, "'", "''") & "',"
                 End If
-                If Telf2 Is DBNull.Value Then
+                If Telf2 Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Telf2, "'", "''") & "',"
                 End If
-                If Fax Is DBNull.Value Then
+                If Fax Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Fax, "'", "''") & "',"
                 End If
-                If Tarifa Is DBNull.Value Then
+                If Tarifa Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Tarifa, "'", "''") & "',"
                 End If
                 RegistroClientes = RegistroClientes & IIf(RecargoEnIva <> 0, 1, 0) & "," & IIf(ExentoDeIva <> 0, 1, 0) & "," & IIf(VentasConIva <> 0, 1, 0) & "," & Replace(Descuento1, ",", ".") & ","
-                If Pais Is DBNull.Value Then
+                If Pais Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Pais, "'", "''") & "',"
@@ -113,56 +113,60 @@ Partial Public Class VgeServicios
                 RegistroClientes = RegistroClientes & IIf(ClienteObsoleto <> 0, 1, 0) & "," & IIf(AlbaranValorado <> 0, 1, 0) & "," & IIf(FacturaPorAlbaran <> 0, 1, 0) & ","
                 RegistroClientes = RegistroClientes & Replace(FacturacionPorCentros, ",", ".") & "," & IIf(SuministroTotal <> 0, 1, 0) & "," & IIf(CodArtSegunCli <> 0, 1, 0) & ","
                 RegistroClientes = RegistroClientes & IIf(Intracomunitario <> 0, 1, 0) & "," & IIf(Nacional <> 0, 1, 0) & "," & IIf(EsGrupo <> 0, 1, 0) & ","
-                If FormaDePago Is DBNull.Value Then
+                If FormaDePago Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(FormaDePago, "'", "''") & "',"
                 End If
-                If Serie Is DBNull.Value Then
+                If Serie Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Serie, "'", "''") & "',"
                 End If
-                If Email1 Is DBNull.Value Then
+                If Email1 Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Email1, "'", "''") & "',"
                 End If
-                If Email2 Is DBNull.Value Then
+                If Email2 Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Email2, "'", "''") & "',"
                 End If
-                If Observaciones Is DBNull.Value Then
+                If Observaciones Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Observaciones, "'", "''") & "',"
                 End If
-                If CuentaContable Is DBNull.Value Then
+                If CuentaContable Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(CuentaContable, "'", "''") & "',"
                 End If
 
-                If TarjetaFidelizacion Is DBNull.Value Then
+                If TarjetaFidelizacion Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
                 End If
                 RegistroClientes = RegistroClientes + "1,0,'" + Replace(sTipoCliente, "'", "''") + "'," & Tienda & ","
 
-                If CuentaContableVentas Is DBNull.Value Then
+                If CuentaContableVentas Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(CuentaContableVentas, "'", "''") & "',"
                 End If
-                If CentroCoste Is DBNull.Value Then
+                If CentroCoste Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(CentroCoste, "'", "''") & "',"
                 End If
-                RegistroClientes = RegistroClientes & "'31/10/2014',"
-                If Mandato Is DBNull.Value Then
+                If FechaMandato Is DBNull.Value OrElse FechaMandato = "" Then
+                    RegistroClientes += "null,"
+                Else
+                    RegistroClientes = RegistroClientes & "'" & FechaSQL(FechaMandato) & "',"
+                End If
+                If Mandato Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Mandato, "'", "''") & "',"
@@ -252,64 +256,64 @@ Partial Public Class VgeServicios
                 End If
 
 
-                Aplicacion.ExecuteSQL(sCad, RegistroClientes, Nothing)
+                Dim sInsertCliente As String = RegistroClientes
 
 
                 RegistroClientes = "INSERT INTO DireccionesVarias (Nombre,Domicilio,CodigoPostal,Poblacion,Telefono1,Movil,Fax,Empresa,Email,Pais,Tipo,ValorTipo,EsBase)"
                 RegistroClientes += " VALUES ( "
-                If Nombre Is DBNull.Value Then
+                If Nombre Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
-                If Domicilio Is DBNull.Value Then
+                If Domicilio Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Domicilio, "'", "''") & "',"
                 End If
-                If CP Is DBNull.Value Then
+                If CP Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(CP, "'", "''") & "',"
                 End If
-                If Poblacion Is DBNull.Value Then
+                If Poblacion Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(Poblacion, "'", "''") & "',"
                 End If
-                If Telf1 Is DBNull.Value Then
+                If Telf1 Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Telf1, "'", "''") & "',"
                 End If
-                If Telf2 Is DBNull.Value Then
+                If Telf2 Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Telf2, "'", "''") & "',"
                 End If
-                If Fax Is DBNull.Value Then
+                If Fax Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Fax, "'", "''") & "',"
                 End If
-                If RazonSocial Is DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
-                If Email1 Is DBNull.Value Then
+                If Email1 Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Email1, "'", "''") & "',"
                 End If
-                If Pais Is DBNull.Value Then
+                If Pais Is Nothing Then
                     RegistroClientes += "null,"
                 Else
                     RegistroClientes = RegistroClientes & "'" & Replace(Pais, "'", "''") & "',"
                 End If
                 RegistroClientes += "'Cliente'," & CodigoDeCliente & ",1)"
 
-                Aplicacion.ExecuteSQL(sCad, RegistroClientes, Nothing)
+                Aplicacion.ExecuteSQL(sCad, "SET XACT_ABORT ON; BEGIN TRANSACTION; " & sInsertCliente & "; " & RegistroClientes & "; COMMIT TRANSACTION;", Nothing)
 
             Catch exc As Exception
                 sMsgError = exc.Message
