@@ -92,59 +92,59 @@ Partial Public Class VgeServicios
                 sSQL = sSQL & "ClientesExtendidoObservaciones1,ClientesExtendidoObservaciones2,ClientesExtendidoObservaciones3, ClientesExtendidoBooleano1, "
                 sSQL = sSQL & "ClientesExtendidoBooleano2, ClientesExtendidoBooleano3)"
                 sSQL = sSQL & " VALUES ( " & CodigoDeCliente & ","
-                If Nombre Is DBNull.Value Then
+                If Nombre Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
-                If RazonSocial Is DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
-                If Domicilio Is DBNull.Value Then
+                If Domicilio Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Domicilio, "'", "''") & "',"
                 End If
-                If CP Is DBNull.Value Then
+                If CP Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(CP, "'", "''") & "',"
                 End If
-                If Poblacion Is DBNull.Value Then
+                If Poblacion Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Poblacion, "'", "''") & "',"
                 End If
-                If CIF Is DBNull.Value Then
+                If CIF Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(CIF, "'", "''") & "',"
                 End If
                 sSQL = sSQL & IIf(Exportacion <> 0, 1, 0) & ","
-                If Telf1 Is DBNull.Value Then
+                If Telf1 Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Telf1, "'", "''") & "',"
                 End If
-                If Telf2 Is DBNull.Value Then
+                If Telf2 Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Telf2, "'", "''") & "',"
                 End If
-                If Fax Is DBNull.Value Then
+                If Fax Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Fax, "'", "''") & "',"
                 End If
-                If Tarifa Is DBNull.Value Then
+                If Tarifa Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Tarifa, "'", "''") & "',"
                 End If
                 sSQL = sSQL & IIf(RecargoEnIva <> 0, 1, 0) & "," & IIf(ExentoDeIva <> 0, 1, 0) & "," & IIf(VentasConIva <> 0, 1, 0) & "," & Replace(Descuento1, ",", ".") & ","
-                If Pais Is DBNull.Value Then
+                If Pais Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Pais, "'", "''") & "',"
@@ -152,58 +152,62 @@ Partial Public Class VgeServicios
                 sSQL = sSQL & IIf(ClienteObsoleto <> 0, 1, 0) & "," & IIf(AlbaranValorado <> 0, 1, 0) & "," & IIf(FacturaPorAlbaran <> 0, 1, 0) & ","
                 sSQL = sSQL & Replace(FacturacionPorCentros, ",", ".") & "," & IIf(SuministroTotal <> 0, 1, 0) & "," & IIf(CodArtSegunCli <> 0, 1, 0) & ","
                 sSQL = sSQL & IIf(Intracomunitario <> 0, 1, 0) & "," & IIf(Nacional <> 0, 1, 0) & "," & IIf(EsGrupo <> 0, 1, 0) & ","
-                If FormaDePago Is DBNull.Value Then
+                If FormaDePago Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(FormaDePago, "'", "''") & "',"
                 End If
-                If Serie Is DBNull.Value Then
+                If Serie Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Serie, "'", "''") & "',"
                 End If
-                If Email1 Is DBNull.Value Then
+                If Email1 Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Email1, "'", "''") & "',"
                 End If
-                If Email2 Is DBNull.Value Then
+                If Email2 Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Email2, "'", "''") & "',"
                 End If
-                If Observaciones Is DBNull.Value Then
+                If Observaciones Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Observaciones, "'", "''") & "',"
                 End If
-                If CuentaContable Is DBNull.Value Then
+                If CuentaContable Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(CuentaContable, "'", "''") & "',"
                 End If
-                If TarjetaFidelizacion Is DBNull.Value Then
+                If TarjetaFidelizacion Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
                 End If
                 sSQL = sSQL & "1,0,'" & Replace(sTipoCli, "'", "''") & "'," & Tienda & ","
 
-                If CuentaContableVentas Is DBNull.Value Then
+                If CuentaContableVentas Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(CuentaContableVentas, "'", "''") & "',"
 
                 End If
-                If CentroCoste Is DBNull.Value Then
+                If CentroCoste Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(CentroCoste, "'", "''") & "',"
                 End If
 
-                sSQL = sSQL & "'31/10/2014',"
+                If FechaMandato Is DBNull.Value OrElse FechaMandato = "" Then
+                    sSQL = sSQL & "null,"
+                Else
+                    sSQL = sSQL & "'" & FechaSQL(FechaMandato) & "',"
+                End If
 
-                If Mandato Is DBNull.Value Then
+                If Mandato Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Mandato, "'", "''") & "',"
@@ -277,63 +281,63 @@ Partial Public Class VgeServicios
                 sSQL = sSQL & IIf(ClientesExtendidoBooleano2 <> 0, 1, 0) & ","
                 sSQL = sSQL & IIf(ClientesExtendidoBooleano3 <> 0, 1, 0) & ")"
 
-                Aplicacion.ExecuteSQL(sCon, sSQL, Nothing)
+                Dim sSQLCliente As String = sSQL
 
                 sSQL = "INSERT INTO DireccionesVarias (Nombre,Domicilio,CodigoPostal,Poblacion,Telefono1,Movil,Fax,Empresa,Email,Pais,Tipo,ValorTipo,EsBase)"
                 sSQL = sSQL & " VALUES ( "
-                If Nombre Is DBNull.Value Then
+                If Nombre Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Nombre, "'", "''") & "',"
                 End If
-                If Domicilio Is DBNull.Value Then
+                If Domicilio Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Domicilio, "'", "''") & "',"
                 End If
-                If CP Is DBNull.Value Then
+                If CP Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(CP, "'", "''") & "',"
                 End If
-                If Poblacion Is DBNull.Value Then
+                If Poblacion Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(Poblacion, "'", "''") & "',"
                 End If
-                If Telf1 Is DBNull.Value Then
+                If Telf1 Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Telf1, "'", "''") & "',"
                 End If
-                If Telf2 Is DBNull.Value Then
+                If Telf2 Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Telf2, "'", "''") & "',"
                 End If
-                If Fax Is DBNull.Value Then
+                If Fax Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Fax, "'", "''") & "',"
                 End If
-                If RazonSocial Is DBNull.Value Then
+                If RazonSocial Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "N'" & Replace(RazonSocial, "'", "''") & "',"
                 End If
-                If Email1 Is DBNull.Value Then
+                If Email1 Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Email1, "'", "''") & "',"
                 End If
-                If Pais Is DBNull.Value Then
+                If Pais Is Nothing Then
                     sSQL = sSQL & "null,"
                 Else
                     sSQL = sSQL & "'" & Replace(Pais, "'", "''") & "',"
                 End If
                 sSQL = sSQL & "'Cliente'," & CodigoDeCliente & ",1)"
 
-                Aplicacion.ExecuteSQL(sCon, sSQL, Nothing)
+                Aplicacion.ExecuteSQL(sCon, "SET XACT_ABORT ON; BEGIN TRANSACTION; " & sSQLCliente & "; " & sSQL & "; COMMIT TRANSACTION;", Nothing)
 
 
             Catch ex As Exception
