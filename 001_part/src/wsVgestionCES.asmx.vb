@@ -210,7 +210,7 @@ Partial Public Class VgeServicios
                         'No se produce ninguna devolución de importes.
                         If ImporteVales + PagadoACuenta < dblImporteTotalDeRecibos Then
                             strMsgTemp = "ImporteVales + PagadoACuenta) < dblImporteTotalDeRecibos"
-                            strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             NumRecibo = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
                             NumRecibo += 1
                             strPosicionMov = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
@@ -247,7 +247,10 @@ Partial Public Class VgeServicios
 
                     Catch ex As Exception
                         sMensajeError = ex.Message & " straza: " & strMsgTemp
-                        trn.Rollback()
+                        Try
+                            trn.Rollback()
+                        Catch
+                        End Try
                         Aplicacion.CerrarConexion(cn)
                         EscribeLog(sMensajeError)
                         Return False
@@ -320,6 +323,7 @@ Partial Public Class VgeServicios
                         strPosicionMov = FormatearSQL(strPosicionMov, CodigoDeCliente, FechaOperacion.Date.ToString, strSerieDocumento, NumeroDocumento, Replace(dblImporteMovimiento, ",", "."), tipoDcto, strDebeCobrar, strCodigoConceptoMovimiento, strDescripcionMovimiento, NumeroDeTienda)
 
                         strMsgTemp = "ValeEmitido"
+                        Dim strCodigoConceptoVenta As String = strCodigoConceptoMovimiento
 
                         'Segundo Movimiento de Cliente por el cambio o por la parte no imputada
                         If ImporteTotalVenta > 0 OrElse (ValeEmitido AndAlso ACredito) OrElse (ACredito AndAlso ImporteImputado = 0 AndAlso Math.Abs(ImporteTotalVenta - ImporteACredito) > 0) Then
@@ -367,7 +371,7 @@ Partial Public Class VgeServicios
                             lngPosMovDiarioCaja = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
                             strTextoNumSerieDocOrigen = sTipoTienda & "-" & lngPosMovDiarioCaja.ToString
                             strJustificante = "MC" & Left(strSerieDocumento & "000", 3) & Right(FechaOperacion.Date.Year, 2) & Right("00000000" & strTextoNumSerieDocOrigen.Substring(InStr(strTextoNumSerieDocOrigen, "-")), 8)
-                            If strCodigoConceptoMovimiento = strCodigoNuestraFactura Then
+                            If strCodigoConceptoVenta = strCodigoNuestraFactura Then
                                 strJustificante = "VE" & Left(strSerieDocumento & "000", 3) & Right(FechaOperacion.Date.Year, 2) & Right("00000000" & NumeroDocumento, 8)
                             End If
                             strPosicionMov = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
@@ -479,7 +483,7 @@ Partial Public Class VgeServicios
                     'GENERAR NUEVO RECIBO CO
                     If ImporteImputado <> 0 AndAlso (TipoDeDocumento <> "FC" OrElse Not bIgnorarCartera) Then
                         strMsgTemp = "5"
-                        strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                        strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                         numeroRecibo = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
                         numeroRecibo += 1
                         strPosicionMov = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
@@ -500,7 +504,7 @@ Partial Public Class VgeServicios
                     'GENERAR EL RECIBO AN DEL VALE EMITIDO
                     If ValeEmitido Then
                         strMsgTemp = "7"
-                        strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                        strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                         numeroVale = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
                         strPosicionMov = "SELECT ISNULL(MAX(NumeroRecibo), 0) FROM Recibos"
                         maxNumeroRecibo = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
@@ -539,7 +543,7 @@ Partial Public Class VgeServicios
                             End If
                         End If
                         If bCrearReciboCredito Then
-                            strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             numeroRecibo = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
                             numeroRecibo += 1
                             strPosicionMov = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
@@ -589,8 +593,11 @@ Partial Public Class VgeServicios
                                 Next
                                 strMsgTemp = "13"
                             Catch Ex As Exception
-                                sMensajeError = strMsgError & " straza: " & strMsgTemp
-                                trn.Rollback()
+                                sMensajeError = Ex.Message & " straza: " & strMsgTemp
+                                Try
+                                    trn.Rollback()
+                                Catch
+                                End Try
                                 Aplicacion.CerrarConexion(cn)
                                 EscribeLog(sMensajeError)
                                 Return False
@@ -674,8 +681,11 @@ Partial Public Class VgeServicios
 
                                     strMsgTemp = "17"
                                 Catch ex As Exception
-                                    sMensajeError = strMsgError & " straza:" & strMsgTemp
-                                    trn.Rollback()
+                                    sMensajeError = ex.Message & " straza:" & strMsgTemp
+                                    Try
+                                        trn.Rollback()
+                                    Catch
+                                    End Try
                                     Aplicacion.CerrarConexion(cn)
                                     EscribeLog(sMensajeError)
                                     Return False
@@ -708,8 +718,11 @@ Partial Public Class VgeServicios
                                     Next
                                     strMsgTemp = "19"
                                 Catch ex As Exception
-                                    sMensajeError = strMsgError & " straza: " & strMsgTemp
-                                    trn.Rollback()
+                                    sMensajeError = ex.Message & " straza: " & strMsgTemp
+                                    Try
+                                        trn.Rollback()
+                                    Catch
+                                    End Try
                                     Aplicacion.CerrarConexion(cn)
                                     EscribeLog(sMensajeError)
                                     Return False
@@ -719,7 +732,7 @@ Partial Public Class VgeServicios
                             If EntregarACuenta <> 0 Then    'Hay importe de Anticipo=Cambio de Vale Devolución
                                 strMsgTemp = "20"
                                 'crear un recibo por el importe de las devoluciones de anticipos
-                                strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                                strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                                 numeroRecibo = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
                                 numeroRecibo += 1
                                 strPosicionMov = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
@@ -809,7 +822,7 @@ Partial Public Class VgeServicios
                             End If
                         Else
                             'Venta de tarjeta: se genera un recibo AN de anticipo y su movimiento
-                            strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa"
+                            strPosicionMov = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
                             numeroRecibo = Aplicacion.ExecuteScalar(cn, strPosicionMov, trn)
                             numeroRecibo += 1
                             strPosicionMov = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
@@ -851,7 +864,10 @@ Partial Public Class VgeServicios
                 Return True
 
             Catch ex As Exception
-                trn.Rollback()
+                Try
+                    trn.Rollback()
+                Catch
+                End Try
                 Aplicacion.CerrarConexion(cn)
                 sMensajeError = ex.Message & " straza: " & strMsgTemp
                 EscribeLog(sMensajeError)
