@@ -98,35 +98,35 @@ Partial Public Class VgeServicios
                     ' The VALUES list must follow the column list above position by position.
                     ' Adding or removing a column means changing both in the same place.
                     sSQL += " VALUES ( " & CodigoDeCliente & ","
-                    If Nombre Is DBNull.Value Then
+                    If Nombre Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Nombre, "'", "''") & "',"
                     End If
-                    If RazonSocial Is DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
-                    If Domicilio Is DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
 
-                    If CP Is DBNull.Value Then
+                    If CP Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(CP, "'", "''") & "',"
                     End If
 
-                    If Poblacion Is DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
 
-                    If CIF Is DBNull.Value Then
+                    If CIF Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(CIF, "'", "''") & "',"
@@ -136,25 +136,25 @@ Partial Public Class VgeServicios
                     ' gives 0 and any other value gives 1 (for example 5 or -1 give 1).
                     sSQL += IIf(Exportacion <> Nothing, 1, 0) & ","
 
-                    If Telf1 Is DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Telf1, "'", "''") & "',"
                     End If
 
-                    If Telf2 Is DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Telf2, "'", "''") & "',"
                     End If
 
-                    If Fax Is DBNull.Value Then
+                    If Fax Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Fax, "'", "''") & "',"
                     End If
 
-                    If Tarifa Is DBNull.Value Then
+                    If Tarifa Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Tarifa, "'", "''") & "',"
@@ -165,7 +165,7 @@ Partial Public Class VgeServicios
                     ' place would split the value and shift every following column.
                     sSQL += IIf(RecargoEnIva <> Nothing, 1, 0) & "," & IIf(ExentoDeIva <> Nothing, 1, 0) & "," & IIf(VentasConIva <> Nothing, 1, 0) & "," & Replace(Descuento1, ",", ".") & ","
 
-                    If Pais Is DBNull.Value Then
+                    If Pais Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Pais, "'", "''") & "',"
@@ -176,43 +176,43 @@ Partial Public Class VgeServicios
 
                     sSQL += IIf(Intracomunitario <> Nothing, 1, 0) & "," & IIf(Nacional <> Nothing, 1, 0) & "," & IIf(EsGrupo <> Nothing, 1, 0) & ","
 
-                    If FormaDePago Is DBNull.Value Then
+                    If FormaDePago Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(FormaDePago, "'", "''") & "',"
                     End If
 
-                    If Serie Is DBNull.Value Then
+                    If Serie Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Serie, "'", "''") & "',"
                     End If
 
-                    If Email1 Is DBNull.Value Then
+                    If Email1 Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Email1, "'", "''") & "',"
                     End If
 
-                    If Email2 Is DBNull.Value Then
+                    If Email2 Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Email2, "'", "''") & "',"
                     End If
 
-                    If Observaciones Is DBNull.Value Then
+                    If Observaciones Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Observaciones, "'", "''") & "',"
                     End If
 
-                    If CuentaContable Is DBNull.Value Then
+                    If CuentaContable Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(CuentaContable, "'", "''") & "',"
                     End If
 
-                    If TarjetaFidelizacion Is DBNull.Value Then
+                    If TarjetaFidelizacion Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
@@ -222,32 +222,32 @@ Partial Public Class VgeServicios
                     ' insert), TipoDeCliente (the resolved type, not the parameter) and Tienda.
                     sSQL += IIf(ClienteGenerico, 1, 0) & "," & "0," & "'" & Replace(sTipoCliente, "'", "''") & "'," & Tienda & ","
 
-                    If CuentaContableVentas Is DBNull.Value Then
+                    If CuentaContableVentas Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(CuentaContableVentas, "'", "''") & "',"
                     End If
 
-                    If CentroCoste Is DBNull.Value Then
+                    If CentroCoste Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(CentroCoste, "'", "''") & "',"
                     End If
 
-                    If Portes Is DBNull.Value Then
+                    If Portes Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Portes, "'", "''") & "',"
                     End If
 
-                    If Idioma Is DBNull.Value Then
+                    If Idioma Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Idioma, "'", "''") & "',"
                     End If
                     sSQL += "'31/10/2014',"
 
-                    If CuentaContable Is DBNull.Value Then
+                    If CuentaContable Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(CuentaContable, "'", "''") & "',"
@@ -255,13 +255,13 @@ Partial Public Class VgeServicios
 
                     ' Juridica and UsarIban are always 1 for new customers.
                     sSQL += "1,1,"
-                    If TipoFacturacion Is DBNull.Value Then
+                    If TipoFacturacion Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(TipoFacturacion, "'", "''") & "',"
                     End If
 
-                    If Divisa Is DBNull.Value Then
+                    If Divisa Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Divisa, "'", "''") & "',"
@@ -271,7 +271,7 @@ Partial Public Class VgeServicios
                     sSQL += Vendedor & ","
 
 
-                    If Provincia Is DBNull.Value Then
+                    If Provincia Is Nothing Then
                         ' Provincia is the last value, so it closes the VALUES list instead of
                         ' adding a comma.
                         sSQL += "null)"
@@ -282,7 +282,7 @@ Partial Public Class VgeServicios
                     ' The statement is logged before it runs, so it is still recorded if execution
                     ' throws.
                     EscribeLog("SQL INSERTCUSTOMER: " & sSQL)
-                    Aplicacion.ExecuteSQL(cn, sSQL)
+                    Dim sSQLCliente As String = sSQL
 
                     'insertar en la direccion varias (Cliente base)
                     sSQL = "INSERT INTO DireccionesVarias (Nombre,Domicilio,CodigoPostal,Poblacion,Telefono1,Movil,Fax,Empresa,Email,Pais,Tipo,ValorTipo,EsBase)"
@@ -290,111 +290,110 @@ Partial Public Class VgeServicios
                     ' and Email1 fills Email.
                     sSQL += " VALUES ( "
 
-                    If Nombre Is DBNull.Value Then
+                    If Nombre Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Nombre, "'", "''") & "',"
                     End If
 
-                    If Domicilio Is DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
 
-                    If CP Is DBNull.Value Then
+                    If CP Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(CP, "'", "''") & "',"
                     End If
 
-                    If Poblacion Is DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
 
-                    If Telf1 Is DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Telf1, "'", "''") & "',"
                     End If
 
                     ' Telf2 goes into the Movil column of the address.
-                    If Telf2 Is DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Telf2, "'", "''") & "',"
                     End If
 
-                    If Fax Is DBNull.Value Then
+                    If Fax Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Fax, "'", "''") & "',"
                     End If
 
                     ' RazonSocial goes into the Empresa column of the address.
-                    If RazonSocial Is DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
 
-                    If Email1 Is DBNull.Value Then
+                    If Email1 Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Email1, "'", "''") & "',"
                     End If
 
-                    If Pais Is DBNull.Value Then
+                    If Pais Is Nothing Then
                         sSQL += "null,"
                     Else
                         sSQL += "N'" & Replace(Pais, "'", "''") & "',"
                     End If
 
                     ' Tipo 'Cliente' plus ValorTipo = CodigoDeCliente ties the address to this
-                    ' customer, and EsBase = 1 marks it as the base address. This insert runs
-                    ' after the Clientes insert. If it fails, the Clientes row stays and the error
-                    ' text is returned.
+                    ' customer, and EsBase = 1 marks it as the base address. If it fails, the
+                    ' Clientes row is not kept either and the error text is returned.
                     sSQL += "'Cliente'," & CodigoDeCliente & ",1)"
-                    ' Because this is a separate call from the Clientes insert, a failure here
-                    ' cannot roll that insert back.
-                    Aplicacion.ExecuteSQL(cn, sSQL)
+                    ' Both inserts run in one transaction, so a failure here also undoes the
+                    ' Clientes insert.
+                    Aplicacion.ExecuteSQL(cn, "SET XACT_ABORT ON; BEGIN TRANSACTION; " & sSQLCliente & "; " & sSQL & "; COMMIT TRANSACTION;")
 
                 Else
                     'Update a la tabla Clientes
                     sSQL = "UPDATE Clientes SET "
-                    If Nombre Is DBNull.Value Then
+                    If Nombre Is Nothing Then
                         sSQL += "Nombre=null,"
                     Else
                         sSQL += "Nombre=N'" & Replace(Nombre, "'", "''") & "',"
                     End If
 
-                    If RazonSocial Is DBNull.Value Then
+                    If RazonSocial Is Nothing Then
                         sSQL += "RazonSocial=null,"
                     Else
                         sSQL += "RazonSocial=N'" & Replace(RazonSocial, "'", "''") & "',"
                     End If
 
-                    If Domicilio Is DBNull.Value Then
+                    If Domicilio Is Nothing Then
                         sSQL += "Domicilio=null,"
                     Else
                         sSQL += "Domicilio=N'" & Replace(Domicilio, "'", "''") & "',"
                     End If
 
-                    If CP Is DBNull.Value Then
+                    If CP Is Nothing Then
                         sSQL += "CodigoPostal=null,"
                     Else
                         sSQL += "CodigoPostal=N'" & Replace(CP, "'", "''") & "',"
                     End If
 
-                    If Poblacion Is DBNull.Value Then
+                    If Poblacion Is Nothing Then
                         sSQL += "Poblacion=null,"
                     Else
                         sSQL += "Poblacion=N'" & Replace(Poblacion, "'", "''") & "',"
                     End If
 
-                    If CIF Is DBNull.Value Then
+                    If CIF Is Nothing Then
                         sSQL += "CIF=null,"
                     Else
                         sSQL += "CIF=N'" & Replace(CIF, "'", "''") & "',"
@@ -402,25 +401,25 @@ Partial Public Class VgeServicios
 
                     sSQL += "Exportacion=" & IIf(Exportacion <> Nothing, 1, 0) & ","
 
-                    If Telf1 Is DBNull.Value Then
+                    If Telf1 Is Nothing Then
                         sSQL += "Telefono1=null,"
                     Else
                         sSQL += "Telefono1=N'" & Replace(Telf1, "'", "''") & "',"
                     End If
 
-                    If Telf2 Is DBNull.Value Then
+                    If Telf2 Is Nothing Then
                         sSQL += "Telefono2=null,"
                     Else
                         sSQL += "Telefono2=N'" & Replace(Telf2, "'", "''") & "',"
                     End If
 
-                    If Fax Is DBNull.Value Then
+                    If Fax Is Nothing Then
                         sSQL += "Fax=null,"
                     Else
                         sSQL += "Fax=N'" & Replace(Fax, "'", "''") & "',"
                     End If
 
-                    If Tarifa Is DBNull.Value Then
+                    If Tarifa Is Nothing Then
                         sSQL += "Tarifa=null,"
                     Else
                         sSQL += "Tarifa=N'" & Replace(Tarifa, "'", "''") & "',"
@@ -431,7 +430,7 @@ Partial Public Class VgeServicios
                     ' becomes Descuento1=12.25.
                     sSQL += "Descuento1=" & Replace(Descuento1, ",", ".") & ","
 
-                    If Pais Is DBNull.Value Then
+                    If Pais Is Nothing Then
                         sSQL += "Pais=null,"
                     Else
                         sSQL += "Pais=N'" & Replace(Pais, "'", "''") & "',"
@@ -443,43 +442,43 @@ Partial Public Class VgeServicios
 
                     sSQL += "Intracomunitario=" & IIf(Intracomunitario <> Nothing, 1, 0) & ",Nacional=" & IIf(Nacional <> Nothing, 1, 0) & ",EsGrupo=" & IIf(EsGrupo <> Nothing, 1, 0) & ","
 
-                    If FormaDePago Is DBNull.Value Then
+                    If FormaDePago Is Nothing Then
                         sSQL += "FormaDePago=null,"
                     Else
                         sSQL += "FormaDePago=N'" & Replace(FormaDePago, "'", "''") & "',"
                     End If
 
-                    If Serie Is DBNull.Value Then
+                    If Serie Is Nothing Then
                         sSQL += "Serie=null,"
                     Else
                         sSQL += "Serie=N'" & Replace(Serie, "'", "''") & "',"
                     End If
 
-                    If Email1 Is DBNull.Value Then
+                    If Email1 Is Nothing Then
                         sSQL += "Email1=null,"
                     Else
                         sSQL += "Email1=N'" & Replace(Email1, "'", "''") & "',"
                     End If
 
-                    If Email2 Is DBNull.Value Then
+                    If Email2 Is Nothing Then
                         sSQL += "Email2=null,"
                     Else
                         sSQL += "Email2=N'" & Replace(Email2, "'", "''") & "',"
                     End If
 
-                    If Observaciones Is DBNull.Value Then
+                    If Observaciones Is Nothing Then
                         sSQL += "Observaciones=null,"
                     Else
                         sSQL += "Observaciones=N'" & Replace(Observaciones, "'", "''") & "',"
                     End If
 
-                    If CuentaContable Is DBNull.Value Then
+                    If CuentaContable Is Nothing Then
                         sSQL += "CuentaContable=null,"
                     Else
                         sSQL += "CuentaContable=N'" & Replace(CuentaContable, "'", "''") & "',"
                     End If
 
-                    If TarjetaFidelizacion Is DBNull.Value Then
+                    If TarjetaFidelizacion Is Nothing Then
                         sSQL += "TarjetaFidelizacion=null,"
                     Else
                         sSQL += "TarjetaFidelizacion=N'" & Replace(TarjetaFidelizacion, "'", "''") & "',"
@@ -490,37 +489,37 @@ Partial Public Class VgeServicios
                     sSQL += "TipoDeCliente='" & Replace(sTipoCliente, "'", "''") & "',"
                     sSQL += "Tienda=" & Tienda & ","
 
-                    If CuentaContableVentas Is DBNull.Value Then
+                    If CuentaContableVentas Is Nothing Then
                         sSQL += "CuentaContableVentas=null,"
                     Else
                         sSQL += "CuentaContableVentas=N'" & Replace(CuentaContableVentas, "'", "''") & "',"
                     End If
 
-                    If CentroCoste Is DBNull.Value Then
+                    If CentroCoste Is Nothing Then
                         sSQL += "CentroCoste=null,"
                     Else
                         sSQL += "CentroCoste=N'" & Replace(CentroCoste, "'", "''") & "',"
                     End If
 
-                    If Portes Is DBNull.Value Then
+                    If Portes Is Nothing Then
                         sSQL += "Portes=null,"
                     Else
                         sSQL += "Portes=N'" & Replace(Portes, "'", "''") & "',"
                     End If
 
-                    If Idioma Is DBNull.Value Then
+                    If Idioma Is Nothing Then
                         sSQL += "Idioma=null,"
                     Else
                         sSQL += "Idioma=N'" & Replace(Idioma, "'", "''") & "',"
                     End If
 
-                    If TipoFacturacion Is DBNull.Value Then
+                    If TipoFacturacion Is Nothing Then
                         sSQL += "TipoFacturacion=null,"
                     Else
                         sSQL += "TipoFacturacion=N'" & Replace(TipoFacturacion, "'", "''") & "',"
                     End If
 
-                    If Divisa Is DBNull.Value Then
+                    If Divisa Is Nothing Then
                         sSQL += "Divisa=null,"
                     Else
                         sSQL += "Divisa=N'" & Replace(Divisa, "'", "''") & "',"
@@ -530,7 +529,7 @@ Partial Public Class VgeServicios
                     sSQL += "Vendedor=" & Vendedor & ","
                     sSQL += "ClienteGenerico=" & IIf(ClienteGenerico, 1, 0) & ","
 
-                    If Provincia Is DBNull.Value Then
+                    If Provincia Is Nothing Then
                         sSQL += "Provincia=null,"
                     Else
                         sSQL += "Provincia=N'" & Replace(Provincia, "'", "''") & "',"
