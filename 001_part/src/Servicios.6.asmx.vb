@@ -57,7 +57,6 @@ Partial Public Class VgeServicios
                     dtt = Aplicacion.ExecuteSQL2DT(CnContabilidad, "SELECT * FROM Tiendas WHERE NumeroDeTienda=" & LiteralNumerico(.Rows(0).Item("NumeroDeTienda")), Nothing)
                     If dtt Is Nothing OrElse dtt.Rows.Count = 0 Then
                         'error
-                        Aplicacion.ExecuteSQL(CnContabilidad, "ALTER TABLE [Cajas] ENABLE TRIGGER Cajas_DateTrig", Nothing)
                         Exit Try
                     End If
 
@@ -130,7 +129,7 @@ Partial Public Class VgeServicios
                     If (.Rows(0).Item("IPFecha") Is DBNull.Value) Then
                         sInsert &= "null,"
                     Else
-                        sInsert &= "'" & Replace(.Rows(0).Item("IPFecha"), "'", "''") & "',"
+                        sInsert &= "'" & FechaSQL(.Rows(0).Item("IPFecha")) & "',"
                     End If
 
                     If (.Rows(0).Item("Pda") Is DBNull.Value) Then
@@ -160,7 +159,7 @@ Partial Public Class VgeServicios
                     If (.Rows(0).Item("FechaUltimaModificacion") Is DBNull.Value) Then
                         sInsert &= "null)"
                     Else
-                        sInsert &= "'" & Replace(.Rows(0).Item("FechaUltimaModificacion"), "'", "''") & "')"
+                        sInsert &= "'" & FechaSQL(.Rows(0).Item("FechaUltimaModificacion")) & "')"
                     End If
 
                 Else
@@ -184,7 +183,7 @@ Partial Public Class VgeServicios
                     If (.Rows(0).Item("IPFecha") Is DBNull.Value) Then
                         sInsert &= "null,"
                     Else
-                        sInsert &= "'" & Replace(.Rows(0).Item("IPFecha"), "'", "''") & "',"
+                        sInsert &= "'" & FechaSQL(.Rows(0).Item("IPFecha")) & "',"
                     End If
 
                     sInsert &= "Pda="
@@ -215,10 +214,14 @@ Partial Public Class VgeServicios
 
             End With
             Aplicacion.ExecuteSQL(CnContabilidad, sInsert, Nothing)
-            Aplicacion.ExecuteSQL(CnContabilidad, "ALTER TABLE [Cajas] ENABLE TRIGGER Cajas_DateTrig", Nothing)
 
         Catch exx As Exception
             sMensajeError = exx.Message
+        Finally
+            Try
+                Aplicacion.ExecuteSQL(CnContabilidad, "ALTER TABLE [Cajas] ENABLE TRIGGER Cajas_DateTrig", Nothing)
+            Catch
+            End Try
         End Try
 
 
