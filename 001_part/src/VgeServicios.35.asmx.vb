@@ -42,7 +42,7 @@ Partial Public Class VgeServicios
             Dim tc As String = Aplicacion.ExecuteScalar(cadena, "SELECT TipoDeCliente FROM TiposDeCliente WHERE TipoDeCliente='" & Replace(TipoDeCliente, "'", "''") & "'")
             If tc Is Nothing OrElse tc = "" Then 'No existe el tipo de cliente por parametro.
                 'Se utilizara el tipo de cliente de la empresa.
-                tc = Aplicacion.ExecuteScalar(cadena, "Select TipoCliente FROM Empresa")
+                tc = Convert.ToString(Aplicacion.ExecuteScalar(cadena, "Select TipoCliente FROM Empresa"))
             End If
 
             ' Si he pasado el codigo de cliente lo busco, si no inserto el cliente.

@@ -61,7 +61,7 @@ Partial Public Class VgeServicios
                 ' parameter value itself is never written.
                 If rsTipos Is Nothing OrElse rsTipos = "" Then
                     'Si el TipoDeCliente que nos escriben no está creado, recuperamos el de la Empresa
-                    rsTipos = Aplicacion.ExecuteScalar(cn, "Select TipoCliente FROM Empresa")
+                    rsTipos = Convert.ToString(Aplicacion.ExecuteScalar(cn, "Select TipoCliente FROM Empresa"))
                 End If
                 ' sTipoCliente is used by both the INSERT and the UPDATE. The two paths therefore
                 ' store the same resolved type.

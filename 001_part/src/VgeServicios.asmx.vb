@@ -43,7 +43,7 @@ Partial Public Class VgeServicios
                 ' otherwise the company's default type from Empresa is used.
                 Dim TipoDeClienteOLD As String = Aplicacion.ExecuteScalar(CadenaDeConexion, "SELECT TipoDeCliente FROM TiposDeCliente WHERE TipoDeCliente=N'" & Replace(TipoDeCliente, "'", "''") & "'")
                 If TipoDeClienteOLD Is Nothing OrElse TipoDeClienteOLD = "" Then
-                    TipoDeClienteOLD = Aplicacion.ExecuteScalar(CadenaDeConexion, "Select TipoCliente FROM Empresa")
+                    TipoDeClienteOLD = Convert.ToString(Aplicacion.ExecuteScalar(CadenaDeConexion, "Select TipoCliente FROM Empresa"))
                 End If
                 ' The column list and the values appended below must stay in the same order; every
                 ' value ends with a comma except the last.

@@ -37,7 +37,7 @@ Partial Public Class VgeServicios
                 Dim sTipoCliente As String
                 sTipoCliente = Aplicacion.ExecuteScalar(sCad, "SELECT TipoDeCliente FROM TiposDeCliente WHERE TipoDeCliente=N'" & Replace(TipoDeCliente, "'", "''") & "'")
                 If sTipoCliente Is Nothing OrElse sTipoCliente = "" Then
-                    sTipoCliente = Aplicacion.ExecuteScalar(sCad, "Select TipoCliente FROM Empresa")
+                    sTipoCliente = Convert.ToString(Aplicacion.ExecuteScalar(sCad, "Select TipoCliente FROM Empresa"))
                 End If
 
                 RegistroClientes = "INSERT INTO Clientes (CodigoDeCliente,Nombre,RazonSocial,Domicilio,CodigoPostal,Poblacion, CIF,"

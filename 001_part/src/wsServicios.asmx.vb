@@ -76,7 +76,7 @@ Partial Public Class VgeServicios
                 sTipoCli = Aplicacion.ExecuteScalar(sCon, "SELECT TipoDeCliente FROM TiposDeCliente WHERE TipoDeCliente=N'" & Replace(TipoDeCliente, "'", "''") & "'")
 
                 If sTipoCli Is Nothing OrElse sTipoCli = "" Then
-                    sTipoCli = Aplicacion.ExecuteScalar(sCon, "Select TipoCliente FROM Empresa")
+                    sTipoCli = Convert.ToString(Aplicacion.ExecuteScalar(sCon, "Select TipoCliente FROM Empresa"))
                 End If
 
                 sSQL = "INSERT INTO Clientes (CodigoDeCliente,Nombre,RazonSocial,Domicilio,CodigoPostal,Poblacion, CIF,"
