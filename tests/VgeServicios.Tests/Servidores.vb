@@ -44,6 +44,10 @@ Public Class Servidores
             cmd.Parameters.AddWithValue("@u", Usuario)
             cmd.Parameters.AddWithValue("@c", Clave)
             cmd.ExecuteNonQuery()
+            ' The company row the install makes: the document and receipt counters live in it.
+            cmd = New SqlCommand("INSERT INTO Empresa (NumeroDeEmpresa, Nombre, NIF, Domicilio, Poblacion, Divisa, Divisa1, Idioma, DecimalesImporte, DecimalesPrecio, DecimalesCantidad, SerieHabitual, Tarifa, LongitudMaxTienda, Iva) " &
+                                 "VALUES (1, N'Empresa de prueba', 'B00000000', N'Calle Mayor 1', N'Madrid', 'EUR', 'EUR', 1, 2, 2, 2, 'A', 'PVP1', '6', 'G')", cn)
+            cmd.ExecuteNonQuery()
         End Using
 
         Dim sitio As String = Path.Combine(Carpeta, "sitio")
