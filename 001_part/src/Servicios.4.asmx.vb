@@ -117,9 +117,7 @@ Partial Public Class VgeServicios
         Catch ex As Exception
             sRes = "Error conectar base"
         Finally
-            If oConn IsNot Nothing AndAlso oConn.State <> ConnectionState.Closed Then
-                CerrarConexion(oConn)
-            End If
+            CerrarConexion(oConn)
         End Try
 
         Return sRes
