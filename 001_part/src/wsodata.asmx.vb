@@ -32,7 +32,7 @@ Partial Public Class VgeServicios
             Dim intDecimales As Int32
 
             sSQL = "SELECT * FROM TpvParametrosAlternativos WHERE Clave='Sector' AND NumeroDeTienda=" & oTiendaPOS.NumeroDeTienda & " AND NumeroDeCaja=" & oTiendaPOS.NumeroDeCaja
-            sSector = Aplicacion.ExecuteScalar(sCadenaDeConexion, sSQL)
+            sSector = If(Convert.ToString(Aplicacion.ExecuteScalar(sCadenaDeConexion, sSQL)), "")
 
             sSeparadorDecimales = Aplicacion.ExecuteScalar(sCadenaDeConexion, "SELECT ISNULL(WSeparadorDecimales,',') FROM Empresa")
             intDecimales = Aplicacion.ExecuteScalar(sCadenaDeConexion, "SELECT DecimalesImporte FROM Empresa")
