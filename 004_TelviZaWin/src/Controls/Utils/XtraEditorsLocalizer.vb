@@ -846,9 +846,9 @@ Namespace Controls.Utils
                         Case StringId.NavigatorPreviousButtonHint : Return "前"
                         Case StringId.NavigatorPreviousPageButtonHint : Return "上一页"
                         Case StringId.NavigatorRemoveButtonHint : Return "压制"
-                        ' There is no text between the placeholders, so with 3 and 10 this reads
-                        ' "记录310". Both placeholders must stay.
-                        Case StringId.NavigatorTextStringFormat : Return "记录{0}{1}"
+                        ' A slash separates the placeholders, so with 3 and 10 this reads
+                        ' "记录3/10". Both placeholders must stay.
+                        Case StringId.NavigatorTextStringFormat : Return "记录{0}/{1}"
                         Case StringId.None : Return "无"
                         Case StringId.NotValidArrayLength : Return "无效的数组长度"
                         ' Unlike the other cultures, the OK caption here has no "&" either.
