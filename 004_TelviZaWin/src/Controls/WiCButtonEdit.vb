@@ -243,6 +243,8 @@ Public Class WiCButtonEdit
                 ' Enter goes to whichever control has focus, so the form reacts as if the user had
                 ' confirmed the entry from the keyboard.
                 SendKeys.Send("{ENTER}")
+            Else
+                TecladoPantalla.Dispose()
             End If
         Else
             MyBase.OnClick(e)
