@@ -243,6 +243,8 @@ Namespace Controls
                         ' A cancelled keypad falls back to the standard click behaviour.
                         MyBase.OnClick(e)
                     End If
+
+                    frm.Dispose()
                 End If
             Else
                 MyBase.OnClick(e)
