@@ -100,13 +100,14 @@ Namespace Controls
                     If Enabled Then
                         Dim brush As System.Drawing.Brush = New SolidBrush(Me.ForeColor)
                         e.Graphics.DrawString(Text, Font, brush, textRect, sf)
+                        brush.Dispose()
                     Else
                         ' Disabled captions are drawn greyed against BackColor.
                         ControlPaint.DrawStringDisabled(e.Graphics, Text, Font, BackColor, textRect, sf)
                     End If
                     mgr.CloseThemeData()
                 Catch ex As Exception
-                    System.Windows.Forms.MessageBox.Show(ex.ToString())
+                    System.Diagnostics.Debug.WriteLine(ex.ToString())
                     MyBase.OnPaint(e)
                 End Try
             Else
