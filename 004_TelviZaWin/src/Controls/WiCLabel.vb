@@ -51,25 +51,27 @@ Namespace Controls
                 ' If the custom drawing throws, the base label paints instead, so the text still
                 ' appears.
                 Try
-                    Dim oStringFormat As StringFormat = GetStringFormat()
-                    Dim sb As Brush = New SolidBrush(Me.ForeColor)
-                    If Me.Enabled Then
-                        pe.Graphics.DrawString(Me.Text, Me.Font, sb, Me.ClientRectangle, oStringFormat)
-                    Else
-                        ' Disabled text uses the system disabled style derived from BackColor;
-                        ' ForeColor is not used.
-                        ControlPaint.DrawStringDisabled(pe.Graphics, Me.Text, Me.Font, Me.BackColor, Me.ClientRectangle, oStringFormat)
+                    Using oStringFormat As StringFormat = GetStringFormat(), sb As Brush = New SolidBrush(Me.ForeColor)
+                        If Me.Enabled Then
+                            pe.Graphics.DrawString(Me.Text, Me.Font, sb, Me.ClientRectangle, oStringFormat)
+                        Else
+                            ' Disabled text uses the system disabled style derived from BackColor;
+                            ' ForeColor is not used.
+                            ControlPaint.DrawStringDisabled(pe.Graphics, Me.Text, Me.Font, Me.BackColor, Me.ClientRectangle, oStringFormat)
 
-                    End If
+                        End If
+                    End Using
                 Catch ex As Exception
                     MyBase.OnPaint(pe)
                 End Try
             Else
                 ' An infinite region clears any clip region, so base painting covers the whole
                 ' control.
-                Dim oRegion As New Region()
-                oRegion.MakeInfinite()
-                MyBase.Region = oRegion
+                If Not (MyBase.Region Is Nothing OrElse MyBase.Region.IsInfinite(pe.Graphics)) Then
+                    Dim oRegion As New Region()
+                    oRegion.MakeInfinite()
+                    MyBase.Region = oRegion
+                End If
                 MyBase.OnPaint(pe)
             End If
 
