@@ -47,7 +47,7 @@ Namespace Controls
             Dim startPoint As New Point(0, 0)
             ' Both points share y = 0, so the colour changes only from left to right across the
             ' full width.
-            Dim endPoint As New Point(Me.Width, 0)
+            Dim endPoint As New Point(Math.Max(Me.Width, 1), 0)
 
             Dim br As New Drawing2D.LinearGradientBrush(startPoint, endPoint, Me.clrColorLeft, Me.clrColorRight)
 
@@ -66,6 +66,10 @@ Namespace Controls
             Dim rectf As New RectangleF(0.0F, Me.Height / 2 - (Me.Font.Height / 2), Me.Width, Me.Height)
 
             e.Graphics.DrawString(Me.Text, Me.Font, sb, rectf, sf)
+
+            sf.Dispose()
+            sb.Dispose()
+            br.Dispose()
 
         End Sub
 
