@@ -164,7 +164,7 @@ Namespace Controls
                         RuleLeftEndX = Me.Width / 2 - TextPadding - (WiCLabel.Width / 2)
                         RuleRightStartX = Me.Width / 2 + TextPadding + (WiCLabel.Width / 2) + 1
                     Case Alignment.Right
-                        RuleLeftEndX = Me.Width - TextMarginSpace * 2 - Me.WiCLabel.Width
+                        RuleLeftEndX = Me.Width - TextMarginSpace - TextPadding * 2 - Me.WiCLabel.Width
                         RuleRightStartX = Me.Width - TextMarginSpace
                     Case Else
                         RuleLeftEndX = TextMarginSpace
