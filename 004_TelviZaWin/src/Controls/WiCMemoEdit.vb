@@ -48,7 +48,7 @@ Namespace Controls
             ' Uses the standard memo view info and painter, so the editor looks like a plain
             ' MemoEdit.
             EditorRegistrationInfo.Default.Editors.Add(New EditorClassInfo("WiCMemoEdit", _
-                GetType(MemoEdit), _
+                GetType(WiCMemoEdit), _
                 GetType(RepositoryItemWiCMemoEdit), _
                 GetType(DevExpress.XtraEditors.ViewInfo.MemoEditViewInfo), _
                 New DevExpress.XtraEditors.Drawing.MemoEditPainter, _
@@ -273,7 +273,7 @@ Namespace Controls
                 If Me.Properties.CharactersAllowed = CharactersAllowed.Digits Then
                     'Mostramos el formulario de Digitos
 
-                    Dim TouchScreenKeyboard As New TelviZa.Win.Forms.TouchScreenNumeric(CType(Me.Text, Double))
+                    Dim TouchScreenKeyboard As New TelviZa.Win.Forms.TouchScreenNumeric(If(String.IsNullOrEmpty(Me.Text), 0.0, CType(Me.Text, Double)))
                     TouchScreenKeyboard.AllowNegatives = False
                     TouchScreenKeyboard.ShowDialog()
                     ' Cancelling the dialog leaves the value unchanged.
@@ -286,7 +286,6 @@ Namespace Controls
                         Me.EditValue = TouchScreenKeyboard.Buffer
                         Me.EndAcceptEditValue()
                         Me.EndInternalTextChange()
-                        TouchScreenKeyboard.Dispose()
 
                         If Me.Properties.HighlightText Then
                             Me.SelectAll()
@@ -295,6 +294,7 @@ Namespace Controls
                         End If
 
                     End If
+                    TouchScreenKeyboard.Dispose()
                 Else
                     'Mostramos el teclado de la pantalla
                     Dim TouchScreenKeyboard As New TelviZa.Win.Forms.TouchScreenKeyboard(Me.Text)
@@ -311,7 +311,6 @@ Namespace Controls
                         Me.EditValue = TouchScreenKeyboard.Buffer
                         Me.EndAcceptEditValue()
                         Me.EndInternalTextChange()
-                        TouchScreenKeyboard.Dispose()
 
                         If Me.Properties.HighlightText Then
                             Me.SelectAll()
@@ -320,6 +319,7 @@ Namespace Controls
                         End If
 
                     End If
+                    TouchScreenKeyboard.Dispose()
                 End If
             Else
 
