@@ -25,6 +25,7 @@ Public Class WiCMichaelBar
         mposition = 0
         mstep = 5
         Me.TabStop = False
+        AddHandler Me.Disposed, AddressOf ReleaseTimer
     End Sub
 
 #End Region
@@ -74,6 +75,15 @@ Public Class WiCMichaelBar
         ' wrap.
         If mposition > Width Then mposition = Width * -1
         Invalidate()
+    End Sub
+
+    Private Sub ReleaseTimer(ByVal sender As Object, ByVal e As EventArgs)
+        If Not IsNothing(mtimer) Then
+            mtimer.Stop()
+            RemoveHandler mtimer.Tick, AddressOf OnTick
+            mtimer.Dispose()
+            mtimer = Nothing
+        End If
     End Sub
 
 #End Region
