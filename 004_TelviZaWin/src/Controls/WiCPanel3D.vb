@@ -36,11 +36,13 @@ Public Class WiCPanel3D
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
         mBorder3DActual = mBorder3DStylePressed
         Invalidate()
+        MyBase.OnMouseDown(e)
     End Sub
 
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         mBorder3DActual = mBorder3DStyle
         Invalidate()
+        MyBase.OnMouseUp(e)
     End Sub
 
     ''' <summary>
