@@ -54,7 +54,6 @@ Public Class WiCTextEdit : Inherits DevExpress.XtraEditors.TextEdit
                     Me.EditValue = frmTouchScreenNumeric.Buffer
                     Me.EndAcceptEditValue()
                     Me.EndInternalTextChange()
-                    frmTouchScreenNumeric.Dispose()
                     ' After the keyboard closes, selection follows HighlightText, just as on a
                     ' plain click.
                     If Properties.HighlightText = True Then
@@ -63,6 +62,7 @@ Public Class WiCTextEdit : Inherits DevExpress.XtraEditors.TextEdit
                         Me.DeselectAll()
                     End If
                 End If
+                frmTouchScreenNumeric.Dispose()
             Else
                 Dim frmTouchScreenKeyboard As New Forms.TouchScreenKeyboard(Text)
                 frmTouchScreenKeyboard.PasswordChar = Properties.PasswordChar
@@ -79,13 +79,13 @@ Public Class WiCTextEdit : Inherits DevExpress.XtraEditors.TextEdit
                     Me.EditValue = frmTouchScreenKeyboard.Buffer
                     Me.EndAcceptEditValue()
                     Me.EndInternalTextChange()
-                    frmTouchScreenKeyboard.Dispose()
                     If Properties.HighlightText = True Then
                         Me.SelectAll()
                     Else
                         Me.DeselectAll()
                     End If
                 End If
+                frmTouchScreenKeyboard.Dispose()
             End If
         Else 'Sin Teclado de Pantalla
             If Properties.HighlightText = True Then
