@@ -126,7 +126,9 @@ Namespace Forms
                        Tag.Substring(enmEstadoTeclado, 1) = ")" OrElse _
                        Tag.Substring(enmEstadoTeclado, 1) = "%" OrElse _
                        Tag.Substring(enmEstadoTeclado, 1) = "[" OrElse _
-                       Tag.Substring(enmEstadoTeclado, 1) = "]" Then
+                       Tag.Substring(enmEstadoTeclado, 1) = "]" OrElse _
+                       Tag.Substring(enmEstadoTeclado, 1) = "^" OrElse _
+                       Tag.Substring(enmEstadoTeclado, 1) = "~" Then
                         SendKeys.Send("{" & Tag.Substring(enmEstadoTeclado, 1) & "}")
                     Else
                         SendKeys.Send(Tag.Substring(enmEstadoTeclado, 1))
