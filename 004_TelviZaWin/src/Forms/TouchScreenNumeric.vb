@@ -93,6 +93,7 @@ Public Class TouchScreenNumeric
 
         ' Mask, PasswordChar and AllowNegatives are applied only at Load, so set them before
         ' showing the form.
+        If oMask IsNot Nothing Then
         With txtBuffer.Properties.Mask
             .EditMask = oMask.EditMask
             .Culture = oMask.Culture
@@ -102,6 +103,7 @@ Public Class TouchScreenNumeric
             .ShowPlaceHolders = oMask.ShowPlaceHolders
             .UseMaskAsDisplayFormat = oMask.UseMaskAsDisplayFormat
         End With
+        End If
         If AllowNegatives = False Then pbMinus.Enabled = False
 
         For Each Ctrl As Control In Me.Controls
