@@ -217,6 +217,8 @@ Public Class Aplicacion
         End If
 
         If Not (File.Exists(sFichero)) Then
+            Dim sDirectorio As String = Path.GetDirectoryName(sFichero)
+            If sDirectorio <> "" Then Directory.CreateDirectory(sDirectorio)
             Archivo = File.Create(sFichero)
             Archivo.Close()
         End If
