@@ -75,6 +75,7 @@ Partial Public Class Form1
 
     Private Sub CargarBDDSQL()
         If cbServidor.Text = "" Then Exit Sub
+        Dim dConexion As SqlConnection = Nothing
         Try
 
 
@@ -83,7 +84,6 @@ Partial Public Class Form1
             Dim tbTables As DataTable
             Dim sSQL As String
             Dim cmdSQL As SqlCommand
-            Dim dConexion As SqlConnection
             Dim i As Integer
 
             Dim sConnetionString As String = "Initial Catalog=Master;" & _
@@ -122,6 +122,8 @@ Partial Public Class Form1
             End If
         Catch ex As Exception
             MsgBox("Error abriendo empresa " & ex.Message, MsgBoxStyle.Critical)
+        Finally
+            If dConexion IsNot Nothing Then dConexion.Close()
         End Try
     End Sub
 
@@ -156,6 +158,7 @@ Partial Public Class Form1
                 SaveSettings()
                 End
             Catch ex As Exception
+                oConnection.Close()
                 MsgBox("No se puede acceder a la base de datos:" & vbCrLf & ex.Message)
             End Try
 
@@ -189,6 +192,7 @@ Partial Public Class Form1
                 SaveSettings()
                 End
             Catch ex As Exception
+                oConnection.Close()
                 MsgBox("No se puede acceder a la base de datos:" & vbCrLf & ex.Message)
             End Try
         End If
@@ -292,7 +296,7 @@ Partial Public Class Form1
         ' The dialog opens in "Server\Data" beside the startup folder. For example
         ' "C:\Svc\Ini" gives "C:\Svc\Server\Data".
         OFD.InitialDirectory = Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, "\")) & "Server\Data"
-        OFD.ShowDialog()
+        If OFD.ShowDialog() <> DialogResult.OK Then Exit Sub
         sArchivo = OFD.FileName
         cbBases.Text = sArchivo
     End Sub
