@@ -21,7 +21,7 @@ Public Class Color
         ' values are stored as BGR and not RGB. Thus the swapping of
         ' red and blue here.
         If lngColor < 0 Then
-            lngColor = 2162026194.0 + lngColor
+            lngColor = 4294967296L + lngColor
         End If
 
         ' Bytes run blue, green, red from high to low, so 65535 gives blue 0, green 255, red
