@@ -129,7 +129,7 @@ Public Class Graphics
         If PictureToCopy Is Nothing Then
             Return Nothing
         End If
-        CopyPicture = New System.Windows.Forms.Cursor(PictureToCopy.Handle)
+        CopyPicture = New System.Windows.Forms.Cursor(PictureToCopy.CopyHandle)
         Err.Clear()
     End Function
     ''' <summary>
@@ -146,11 +146,8 @@ Public Class Graphics
         If PictureToCopy Is Nothing Then
             Return Nothing
         End If
-        ' Getting the handle passes the enhanced metafile to the new Metafile, which is told to
-        ' delete it on dispose. Once GetHenhmetafile has been called, the source Metafile is in an
-        ' invalid state and must not be used again, so this call moves the picture rather than
-        ' copying it.
-        CopyPicture = New System.Drawing.Imaging.Metafile(PictureToCopy.GetHenhmetafile, True)
+        ' Clone makes an independent copy, so the source Metafile stays usable.
+        CopyPicture = CType(PictureToCopy.Clone, System.Drawing.Imaging.Metafile)
         Err.Clear()
     End Function
 
@@ -215,7 +212,9 @@ Public Class Graphics
         If objBitmap Is Nothing Then
             Return Nothing
         End If
-        CreateIconFromBitmap = Icon.FromHandle(objBitmap.GetHicon)
+        Dim hIcon As IntPtr = objBitmap.GetHicon
+        CreateIconFromBitmap = CType(Icon.FromHandle(hIcon).Clone, Icon)
+        DestroyIcon(hIcon)
         Err.Clear()
     End Function
     ''' <summary>
@@ -238,7 +237,9 @@ Public Class Graphics
         Dim TmpBmp As New Bitmap(objBitmap)
         TmpBmp.MakeTransparent(TransparentColor)
 
-        CreateIconFromBitmap = Icon.FromHandle(TmpBmp.GetHicon)
+        Dim hIcon As IntPtr = TmpBmp.GetHicon
+        CreateIconFromBitmap = CType(Icon.FromHandle(hIcon).Clone, Icon)
+        DestroyIcon(hIcon)
         Err.Clear()
     End Function
 
@@ -274,7 +275,9 @@ Public Class Graphics
         End If
         ' The new Image is built from a GDI bitmap handle, so it shares no pixel data with
         ' objBitamp.
-        CreateBitmapFromImage = Image.FromHbitmap(objBitamp.GetHbitmap)
+        Dim hBmp As IntPtr = objBitamp.GetHbitmap
+        CreateBitmapFromImage = Image.FromHbitmap(hBmp)
+        DeleteObject(hBmp)
         Err.Clear()
     End Function
 
@@ -373,8 +376,12 @@ Public Class Graphics
                 Return_BitsPerPixel = 8
                 Return_Size = -1
 
+            Case Imaging.PixelFormat.Format1bppIndexed 'Palette 2 colors
+                Return_BitsPerPixel = 1
+                Return_Size = -1
+
             Case Imaging.PixelFormat.Format16bppArgb1555, _
-                    Imaging.PixelFormat.Format16bppRgb555, Imaging.PixelFormat.Format1bppIndexed, _
+                    Imaging.PixelFormat.Format16bppRgb555, _
                     Imaging.PixelFormat.Format16bppGrayScale, Imaging.PixelFormat.Format16bppRgb565
                 'Format16bppRgb555 -> 15 bit based colors ( red, green, blue )
                 'Format16bppRgb565 -> red:5bit , green:6 + 5bit, blue:5bit
@@ -463,7 +470,7 @@ Public Class Graphics
     ''' <param name="objBitmap"></param>
     ''' <returns>Boolean</returns>
     ''' <remarks></remarks>
-    Public Shared Overloads Function RenderBitmap(DestinationGraphics As Graphics, ByVal objBitmap As Bitmap) As Boolean
+    Public Shared Overloads Function RenderBitmap(DestinationGraphics As System.Drawing.Graphics, ByVal objBitmap As Bitmap) As Boolean
         Return RenderBitmap(DestinationGraphics, objBitmap, 0, 0, -1, -1, 0, 0, -1, -1)
     End Function
 
@@ -479,7 +486,12 @@ Public Class Graphics
         If objBitmap Is Nothing Then
             Exit Function
         End If
-        objImg = Image.FromHbitmap(objBitmap.GetHbitmap)
+        Dim hBmp As IntPtr = objBitmap.GetHbitmap
+        objImg = Image.FromHbitmap(hBmp)
+        ' Under Mono gdi32 is libgdiplus, which has no DeleteObject; the call then fails and is skipped.
+        On Error Resume Next
+        DeleteObject(hBmp)
+        On Error GoTo ErrLabel
 
         If objImg Is Nothing Then
             Exit Function
@@ -499,6 +511,7 @@ Public Class Graphics
                                     New Rectangle(Srce_X, Srce_Y, Srce_Width, Srce_Height), GraphicsUnit.Pixel)
 
         End With
+        objImg.Dispose()
 
         ' Return True leaves before ErrLabel, so the label only runs after an error. The function
         ' then falls out with its default value of False.
@@ -525,7 +538,12 @@ ErrLabel:
         ' CreateGraphics is resolved late, so any object that exposes it is accepted. Anything
         ' else jumps to ErrLabel and the function returns False.
         Dim DestinationGraphics As Drawing.Graphics = DestinationControl.CreateGraphics
-        Dim objImg As Image = Image.FromHbitmap(objBitmap.GetHbitmap)
+        Dim hBmp As IntPtr = objBitmap.GetHbitmap
+        Dim objImg As Image = Image.FromHbitmap(hBmp)
+        ' Under Mono gdi32 is libgdiplus, which has no DeleteObject; the call then fails and is skipped.
+        On Error Resume Next
+        DeleteObject(hBmp)
+        On Error GoTo ErrLabel
 
         If DestinationGraphics Is Nothing Then
             Exit Function
@@ -547,6 +565,8 @@ ErrLabel:
 
         End With
 
+        objImg.Dispose()
+        DestinationGraphics.Dispose()
         Return True
 ErrLabel:
         Err.Clear()
@@ -632,6 +652,8 @@ ErrLabel:
 
         End With
 
+        attributes.Dispose()
+        objNewBitmap.Dispose()
         Return True
     End Function
 
@@ -699,6 +721,9 @@ ErrLabel:
 
         End With
 
+        attributes.Dispose()
+        objNewBitmap.Dispose()
+        DestinationGraphics.Dispose()
         Return True
     End Function
 
@@ -736,7 +761,7 @@ ErrLabel:
         ' Transparency is applied to a copy, so objBitmap is left untouched.
         Dim objTransparentBitmap As New Bitmap(objBitmap)
         objTransparentBitmap.MakeTransparent(TransparentColor)
-        Dim objTransparent As Image = Image.FromHbitmap(objTransparentBitmap.GetHbitmap)
+        Dim objTransparent As Image = objTransparentBitmap
         If objTransparent Is Nothing Then
             Exit Function
         End If
@@ -754,6 +779,7 @@ ErrLabel:
 
         End With
 
+        objTransparentBitmap.Dispose()
         Return True
 ErrLabel:
         Err.Clear()
@@ -778,7 +804,7 @@ ErrLabel:
         Dim DestinationGraphics As Drawing.Graphics = DestinationControl.CreateGraphics
         Dim objTransparentBitmap As New Bitmap(objBitmap)
         objTransparentBitmap.MakeTransparent(TransparentColor)
-        Dim objTransparent As Image = Image.FromHbitmap(objTransparentBitmap.GetHbitmap)
+        Dim objTransparent As Image = objTransparentBitmap
         If DestinationGraphics Is Nothing Then
             Exit Function
         End If
@@ -798,6 +824,8 @@ ErrLabel:
 
         End With
 
+        objTransparentBitmap.Dispose()
+        DestinationGraphics.Dispose()
         Return True
 ErrLabel:
         Err.Clear()
@@ -823,6 +851,8 @@ ErrLabel:
         BitBlt(imgDC, 0, 0, frm.ClientSize.Width, frm.ClientSize.Height, scrDC, 0, 0, SRCCOPY)
         ug.ReleaseHdc(scrDC)
         g.ReleaseHdc(imgDC)
+        g.Dispose()
+        ug.Dispose()
 
         Return bmp
     End Function
@@ -840,6 +870,10 @@ ErrLabel:
         ByVal nXDest As Integer, ByVal nYDest As Integer, ByVal nWidth As Int32, _
         ByVal nHeight As Int32, ByVal hdcSrc As IntPtr, ByVal nXSrc As Integer, _
         ByVal nYSrc As Integer, ByVal dwRop As Integer) As Boolean
+
+    Private Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
 #End Region
 
