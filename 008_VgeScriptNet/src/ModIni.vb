@@ -291,6 +291,10 @@ Module ModIni
 
         End If
 
+        For i = 0 To scList.Length - 1
+            scList(i).Dispose()
+        Next
+
         Return bDeteneServicio
 
     End Function
@@ -337,6 +341,10 @@ Module ModIni
             End If
 
         End If
+
+        For i = 0 To scList.Length - 1
+            scList(i).Dispose()
+        Next
 
         Return bIniciaServicio
 
