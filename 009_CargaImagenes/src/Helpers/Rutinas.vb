@@ -12,7 +12,7 @@ Public Class Rutinas
     ''' <summary>
     ''' Returns "" when the key is missing or empty.
     ''' </summary>
-    Public Shared Function Leer_Ini(ByVal Seccion As String, ByVal Clave As String, ByVal FicheroINI As String, Optional ByVal bExiste As Boolean = True) As String
+    Public Shared Function Leer_Ini(ByVal Seccion As String, ByVal Clave As String, ByVal FicheroINI As String, Optional ByRef bExiste As Boolean = True) As String
         Dim IniFile As IniFileIO
         Dim ValorClave As String = ""
 
