@@ -154,10 +154,14 @@ Public Class frmBuscadoraArticulos
             oDataAdapter = New SqlDataAdapter(oCommand)
         End If
         dttArticulos = New DataTable
-        oDataAdapter.Fill(dttArticulos)
-        GC.DataSource = dttArticulos
-        oDataAdapter.Dispose()
-        oConexion.Close()
+        Try
+            oDataAdapter.Fill(dttArticulos)
+            GC.DataSource = dttArticulos
+        Finally
+            oDataAdapter.Dispose()
+            oCommand.Dispose()
+            oConexion.Close()
+        End Try
         CodigoArticulo = ""
     End Sub
 
