@@ -196,14 +196,14 @@ Partial Public Class frmPrincipal
                     End If
 
                 Catch ex As Exception
-                    slog.WriteLine("Se ha producido un error extrayendo el artículo: " & oDtt.Rows(i).Item(cbCampos.Text), ex.Message)
+                    slog.WriteLine("Se ha producido un error extrayendo el artículo: {0}  {1}", oDtt.Rows(i).Item(cbCampos.Text), ex.Message)
                 End Try
 
                 ' DoEvents keeps the form responsive so the stop button can set bParar between
                 ' rows.
                 Application.DoEvents()
                 pBar.Position = i + 1
-                If bParar = True Then Exit For
+                If bParar = True Then i = i + 1 : Exit For
             Next
             ' Reset so the next export is not stopped at once.
             bParar = False
@@ -220,7 +220,17 @@ Partial Public Class frmPrincipal
             pBar.Visible = False
 
         Catch ex As Exception
-            slog.WriteLine("Se ha producido un error leyendo las imagenes a exportar: {0}  {1}", oDtt.Rows(i).Item(cbCampos.Text), ex.Message)
+            If oDtt IsNot Nothing AndAlso i < oDtt.Rows.Count Then
+                slog.WriteLine("Se ha producido un error leyendo las imagenes a exportar: {0}  {1}", oDtt.Rows(i).Item(cbCampos.Text), ex.Message)
+            Else
+                slog.WriteLine("Se ha producido un error leyendo las imagenes a exportar: {0}", ex.Message)
+            End If
+            bParar = False
+            Me.Cursor = Windows.Forms.Cursors.Default
+            pBar.Visible = False
+            BtSalir.Text = "Salir" : BtSalir.ImageButton = ImageList1.Images(2)
+            btnCargarDatos.Enabled = True
+            MsgBox("Se ha producido un error leyendo las imagenes a exportar: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub GrabaImagenADirectorio(ByVal oImagen As Byte(), ByVal index As Integer)
@@ -257,10 +267,12 @@ Partial Public Class frmPrincipal
                         End If
                     Else
                         ' Example, 800x600 with a limit of 200: height = (200/800)*600 = 150 and
-                        ' width = 200. A landscape picture is always scaled to the limit width, so
-                        ' a narrower one is enlarged.
-                        alto = (Val(txtPixeles.Text) / ancho) * alto
-                        ancho = Val(txtPixeles.Text)
+                        ' width = 200. A landscape picture is only changed when it is wider than
+                        ' the limit.
+                        If ancho > Val(txtPixeles.Text) Then
+                            alto = (Val(txtPixeles.Text) / ancho) * alto
+                            ancho = Val(txtPixeles.Text)
+                        End If
                     End If
                 Else ' Proporcion a los Tantos por ciento
                     ' Example at 50%: 600/(100/50) = 300 and 800/2 = 400. The Double results are
@@ -269,7 +281,9 @@ Partial Public Class frmPrincipal
                     ancho = ancho / (100 / Val(txtPixeles.Text))
                 End If
 
-                oImagennew = New Bitmap(oImagennew, ancho, alto)
+                Dim oOriginal As System.Drawing.Image = oImagennew
+                oImagennew = New Bitmap(oOriginal, ancho, alto)
+                oOriginal.Dispose()
             End If
 
         Catch ex As Exception
@@ -278,7 +292,9 @@ Partial Public Class frmPrincipal
             MsgBox("Error redimensionando la imagen")
         End Try
 
+        Dim oAnterior As System.Drawing.Image = PB.Image
         PB.Image = oImagennew
+        If oAnterior IsNot Nothing Then oAnterior.Dispose()
         ' Grabamos la imagen a fichero
         Try
             ' The file is named after the key column. Characters Windows forbids in file names are
