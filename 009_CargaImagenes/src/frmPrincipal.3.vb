@@ -13,8 +13,8 @@ Partial Public Class frmPrincipal
     ''' <summary>
     ''' Fills cbTablas with the table names of the chosen database. Items are appended and never
     ''' cleared here, so the caller must clear the list first or names repeat. If the open fails it
-    ''' returns without any change. If the read fails the text is cleared, but names already added
-    ''' stay.
+    ''' shows the error and returns without any change. If the read fails the text is cleared, but
+    ''' names already added stay.
     ''' </summary>
     Private Sub CargarTablas()
         Dim Sql As String
@@ -40,6 +40,7 @@ Partial Public Class frmPrincipal
             Try
                 CONEXION.Open()
             Catch ex As Exception
+                XtraMessageBox.Show(ex.Message)
                 Exit Sub
             End Try
 
@@ -78,6 +79,7 @@ Partial Public Class frmPrincipal
             Try
                 CONEXION.Open()
             Catch ex As Exception
+                XtraMessageBox.Show(ex.Message)
                 Exit Sub
             End Try
 
@@ -271,8 +273,8 @@ Partial Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Lists ntext or nvarchar columns, which are offered as path columns. The same catalog query
-    ''' is sent to both providers.
+    ''' Lists ntext or nvarchar columns, which are offered as path columns. Compact is queried
+    ''' through INFORMATION_SCHEMA instead of the server catalog tables.
     ''' </summary>
     Private Sub CargarCamposRuta()
         Dim Sql As String
@@ -285,6 +287,7 @@ Partial Public Class frmPrincipal
         Sql += "systypes ON syscolumns.xtype = systypes.xtype WHERE (sysobjects.name = @Tabla) AND (systypes.name = 'ntext' OR systypes.name = 'nvarchar')"
 
         If cbServidor.Text = "SQL Server Compact" Then
+            Sql = "select Column_name from information_schema.columns where table_name=@Tabla AND (Data_type='ntext' OR Data_type='nvarchar')"
             Dim SQLCOM As SqlServerCe.SqlCeCommand
             Dim SQLREADER As SqlServerCe.SqlCeDataReader
             Dim CONEXION As SqlServerCe.SqlCeConnection
@@ -306,7 +309,7 @@ Partial Public Class frmPrincipal
                 End While
                 SQLREADER.Close()
             Catch ex As Exception
-                cbRuta.Text = "" : Exit Sub
+                CONEXION.Close() : cbRuta.Text = "" : Exit Sub
             End Try
             CONEXION.Close()
         Else
@@ -381,6 +384,8 @@ Partial Public Class frmPrincipal
                 Cursor = Cursors.Default
             Catch ex As Exception
                 Cursor = Cursors.Default
+                If SQLREADER IsNot Nothing Then SQLREADER.Close()
+                CONEXION.Close()
                 cbHasta.Text = "" : cbDesde.Text = "" : Exit Sub
             End Try
             CONEXION.Close()
@@ -412,6 +417,8 @@ Partial Public Class frmPrincipal
                 Cursor = Cursors.Default
             Catch ex As Exception
                 Cursor = Cursors.Default
+                If SQLREADER IsNot Nothing Then SQLREADER.Close()
+                CONEXION.Close()
                 cbHasta.Text = "" : cbDesde.Text = "" : Exit Sub
             End Try
             CONEXION.Close()
@@ -431,6 +438,7 @@ Partial Public Class frmPrincipal
         Sql += " systypes ON syscolumns.xtype = systypes.xtype WHERE  (sysobjects.name = @Tabla AND syscolumns.name= @Campo AND systypes.name <> 'sysname')"
 
         If cbServidor.Text = "SQL Server Compact" Then
+            Sql = "SELECT DATA_TYPE FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME=@Tabla AND COLUMN_NAME=@Campo"
             Dim SQLCOM As SqlServerCe.SqlCeCommand
             Dim SQLREADER As SqlServerCe.SqlCeDataReader
             Dim CONEXION As SqlServerCe.SqlCeConnection
@@ -458,6 +466,7 @@ Partial Public Class frmPrincipal
                 End While
                 SQLREADER.Close()
             Catch ex As Exception
+                CONEXION.Close()
                 Exit Function
             End Try
             CONEXION.Close()
