@@ -59,6 +59,8 @@ Partial Public Class frmPrincipal
                 If XtraMessageBox.Show("Se va a iniciar la importación de imágenes," & _
                     " esto puede llevar algunos minutos ¿desea continuar?", "Aviso", _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                    oCnn.Close()
+                    slog.Close()
                     Exit Sub
                 End If
                 Application.DoEvents()
@@ -152,11 +154,14 @@ Partial Public Class frmPrincipal
                 btnCargarDatos.Enabled = False
 
                 LeerDirectorio()
+                oCnn.Close()
 
             Case TbExportar.Name
                 If XtraMessageBox.Show("Se va a iniciar la exportación de imágenes," & _
                     " esto puede llevar algunos minutos ¿desea continuar?", "Aviso", _
                     MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                    oCnn.Close()
+                    slog.Close()
                     Exit Sub
                 End If
 
@@ -234,6 +239,7 @@ Partial Public Class frmPrincipal
                 btnCargarDatos.Enabled = False
 
                 LeerDirectorioExportar()
+                oCnn.Close()
 
 
             Case TbArticulos.Name
@@ -270,6 +276,8 @@ Partial Public Class frmPrincipal
 
                         If oDtt.Rows.Count = 0 Then
                             XtraMessageBox.Show("Código de artículo incorrecto.", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            oCnn.Close()
+                            slog.Close()
                             Exit Sub
                         End If
 
@@ -283,13 +291,13 @@ Partial Public Class frmPrincipal
                         Dim fila As Integer = 0
                         While fila <= (oDtt.Rows.Count - 1)
                             If ckIma1.Checked Then
-                                hayImagenes = GuardarImagenesArticulo("Imagen", "FechaUltimaModificacionImagen1", lbIma1.Text, oDtt.Rows(fila).Item("CodigoDeArticulo"))
+                                hayImagenes = GuardarImagenesArticulo("Imagen", "FechaUltimaModificacionImagen1", lbIma1.Text, oDtt.Rows(fila).Item("CodigoDeArticulo")) OrElse hayImagenes
                             End If
                             If ckIma2.Checked Then
-                                hayImagenes = GuardarImagenesArticulo("Imagen1", "FechaUltimaModificacionImagen2", lbIma2.Text, oDtt.Rows(fila).Item("CodigoDeArticulo"))
+                                hayImagenes = GuardarImagenesArticulo("Imagen1", "FechaUltimaModificacionImagen2", lbIma2.Text, oDtt.Rows(fila).Item("CodigoDeArticulo")) OrElse hayImagenes
                             End If
                             If ckIma3.Checked Then
-                                hayImagenes = GuardarImagenesArticulo("Imagen2", "FechaUltimaModificacionImagen3", lbIma3.Text, oDtt.Rows(fila).Item("CodigoDeArticulo"))
+                                hayImagenes = GuardarImagenesArticulo("Imagen2", "FechaUltimaModificacionImagen3", lbIma3.Text, oDtt.Rows(fila).Item("CodigoDeArticulo")) OrElse hayImagenes
                             End If
                             Application.DoEvents()
                             pBar.Position = fila + 1
@@ -324,7 +332,9 @@ Partial Public Class frmPrincipal
                         End If
 
                     Catch ex As Exception
-
+                        hayImagenes = True
+                        MessageBox.Show(ex.Message, "Error al actualizar artículos", _
+                            MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
 
                     BtSalir.Text = "Salir"
@@ -337,6 +347,8 @@ Partial Public Class frmPrincipal
                     pBar.Properties.Minimum = 0
                     pBar.Visible = False
                     btnCargarDatos.Enabled = True
+                    oCnn.Close()
+                    slog.Close()
 
                     If hayImagenes Then
                         lbProceso.ForeColor = System.Drawing.Color.Red
