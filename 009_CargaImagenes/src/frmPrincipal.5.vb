@@ -183,7 +183,7 @@ Partial Public Class frmPrincipal
         ' "Server\Data" = C:\VG\Server\Data.
         Me.PFD.InitialDirectory = Mid(System.Windows.Forms.Application.StartupPath, 1, InStrRev(System.Windows.Forms.Application.StartupPath, "\")) & "Server\Data"
 
-        Me.PFD.ShowDialog()
+        If Me.PFD.ShowDialog() <> DialogResult.OK Then Exit Sub
         Ruta = Me.PFD.FileName
 
         Me.cbBases.Text = Ruta
@@ -495,7 +495,9 @@ Partial Public Class frmPrincipal
             Dim imagen As Image = Image.FromFile(Me.PFD.FileName)
             ' The Bitmap copy doesn't hold the file open; the image returned by FromFile does
             ' until it is disposed.
-            imagen = New Bitmap(imagen)
+            Dim archivo As Image = imagen
+            imagen = New Bitmap(archivo)
+            archivo.Dispose()
 
             Me.PB.Image = imagen
             ' A new picture invalidates sizes shown for the previous one.
