@@ -123,7 +123,7 @@ Partial Public Class frmPrincipal
                 ancho = ImagenDentro.Width
                 alto = ImagenDentro.Height
                 ' Pixel mode caps the longer side: 800x600 at 200 gives 200x150, 600x800 at 200
-                ' gives 150x200. A portrait image already within the limit keeps its size.
+                ' gives 150x200. An image already within the limit keeps its size.
                 If Op1.Checked = True Then
                     If alto >= ancho Then
                         If alto > Val(txtPixeles.Text) Then
@@ -131,8 +131,10 @@ Partial Public Class frmPrincipal
                             alto = Val(txtPixeles.Text)
                         End If
                     Else
-                        alto = Val(txtPixeles.Text) / ancho * alto
-                        ancho = Val(txtPixeles.Text)
+                        If ancho > Val(txtPixeles.Text) Then
+                            alto = Val(txtPixeles.Text) / ancho * alto
+                            ancho = Val(txtPixeles.Text)
+                        End If
                     End If
                 Else
                     ' Percentage mode divides by 100/p: 1024x768 at 50 gives 512x384.
@@ -143,17 +145,23 @@ Partial Public Class frmPrincipal
                 ' deleted after being read.
                 strFichero = strFichero & ".t.jpg"
 
-                ImagenDentro = New System.Drawing.Bitmap(ImagenDentro, ancho, alto)
+                Dim ImagenOriginal As System.Drawing.Image = ImagenDentro
+                ImagenDentro = New System.Drawing.Bitmap(ImagenOriginal, ancho, alto)
+                ImagenOriginal.Dispose()
                 ImagenDentro.Save(strFichero, Imaging.ImageFormat.Jpeg)
 
             End If
 
         Catch ex As Exception
             MsgBox("Error redimensionando la imagen")
+            ImagenDentro.Dispose()
+            Exit Sub
         End Try
 
 
+        Dim ImagenAnterior As System.Drawing.Image = PB.Image
         PB.Image = ImagenDentro
+        If ImagenAnterior IsNot Nothing Then ImagenAnterior.Dispose()
         Try
             Dim oAdp
             Dim oCmd
@@ -227,7 +235,7 @@ Partial Public Class frmPrincipal
             Dim oFst As New FileStream(strFichero, FileMode.OpenOrCreate, FileAccess.Read)
             ' The buffer holds the whole file, which is either the original or the resized
             ' ".t.jpg" copy.
-            Dim byData(oFst.Length) As Byte
+            Dim byData(oFst.Length - 1) As Byte
             oFst.Read(byData, 0, oFst.Length)
             oFst.Close()
 
@@ -300,8 +308,10 @@ Partial Public Class frmPrincipal
                             alto = resolucion
                         End If
                     Else
-                        alto = resolucion / ancho * alto
-                        ancho = resolucion
+                        If ancho > resolucion Then
+                            alto = resolucion / ancho * alto
+                            ancho = resolucion
+                        End If
                     End If
                 Else
                     alto = alto / (100 / resolucion)
@@ -311,6 +321,7 @@ Partial Public Class frmPrincipal
                 sImagen = txtImagen.Text & ".t.jpg"
                 ImagenDentro = New System.Drawing.Bitmap(ImagenDentro, ancho, alto)
                 ImagenDentro.Save(sImagen, Imaging.ImageFormat.Jpeg)
+                ImagenDentro.Dispose()
             End If
 
             Dim sSql As String
@@ -334,7 +345,7 @@ Partial Public Class frmPrincipal
             oAdp.MissingSchemaAction = MissingSchemaAction.AddWithKey
 
             Dim oFst As New FileStream(sImagen, FileMode.OpenOrCreate, FileAccess.Read)
-            Dim byData(oFst.Length) As Byte
+            Dim byData(oFst.Length - 1) As Byte
             oFst.Read(byData, 0, oFst.Length)
 
             'Informamos del tamaño
@@ -453,6 +464,10 @@ Partial Public Class frmPrincipal
 
         Catch se As Exception
             MsgBox("Error abriendo empresa " & se.Message, MsgBoxStyle.Critical)
+        Finally
+            If cnx IsNot Nothing Then
+                cnx.Dispose()
+            End If
         End Try
     End Sub
 
