@@ -9,6 +9,7 @@ Public Class Serialization
         Dim memStream As MemoryStream
         memStream = New MemoryStream
         objFormat.Serialize(memStream, Request)
+        memStream.Position = 0
         Return memStream
     End Function
 
