@@ -86,6 +86,7 @@ Public Class Aplicacion
             If CBool(ComprobarConexion()) Then
                 'Obtenemos los parámetros generales del programa
                 ObtenerParametros()
+                Sector = "" & myIni.GetString("UltimaEmpresa", "Sector", SectorBase)
                 ObtenerSistemaEmergencia()
 
                 AplicarSkin()
@@ -144,7 +145,7 @@ Public Class Aplicacion
                     SIdioma = cmd.ExecuteScalar
                 Catch ex As Exception
                 End Try
-                If SIdioma.Length = 0 Then
+                If String.IsNullOrEmpty(SIdioma) Then
                     SIdioma = "ES"
                 End If
             End If
@@ -152,6 +153,7 @@ Public Class Aplicacion
             If SIdioma <> "ES" Then
                 Aplicacion.CambioIdioma(SIdioma)
             End If
+            Cn.Close()
         Else
             Dim stConnection As String = "Initial Catalog=" & Database & _
                     ";Data Source=" & Server & ";User Id=" & User & _
@@ -193,7 +195,7 @@ Public Class Aplicacion
                     SIdioma_ = cmdSql.ExecuteScalar
                 Catch ex As Exception
                 End Try
-                If SIdioma_.Length = 0 Then
+                If String.IsNullOrEmpty(SIdioma_) Then
                     SIdioma_ = "ES"
                 End If
             End If
@@ -201,6 +203,7 @@ Public Class Aplicacion
             If SIdioma_ <> "ES" Then
                 Aplicacion.CambioIdioma(SIdioma_)
             End If
+            ConnectionSQL.Close()
         End If
     End Sub
 
@@ -282,6 +285,8 @@ Public Class Aplicacion
                 SectorBase = cmd.ExecuteScalar()
             Catch Ex As Exception
                 MsgBox(Ex.Message)
+                If Rs IsNot Nothing Then Rs.Close()
+                Cn.Close()
                 Exit Sub
             End Try
             Rs.Close()
@@ -323,6 +328,7 @@ Public Class Aplicacion
                 SectorBase = cmdSql.ExecuteScalar
             Catch Ex As Exception
                 MsgBox(Ex.Message)
+                ConnectionSQL.Close()
                 Exit Sub
             End Try
             RsSql.Close()
@@ -382,6 +388,7 @@ Public Class Aplicacion
             bActivadoSistemaE = CBool(cmd.ExecuteScalar)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Cn.Close()
             Exit Sub
         End Try
 
