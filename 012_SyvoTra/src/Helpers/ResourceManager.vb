@@ -5,10 +5,10 @@ Namespace Helpers
 Public Class ResourceManager
 
     ''' <summary>
-    ''' Shared, so each New replaces the manager for every instance; the last file opened wins.
+    ''' Held per instance, so each instance reads from the file it was created with.
     ''' </summary>
-    Private Shared rmgResourceManager As System.Resources.ResourceManager
-    Private Shared strResourceFileName As String = ""
+    Private rmgResourceManager As System.Resources.ResourceManager
+    Private strResourceFileName As String = ""
 
     Public Sub New(ByVal ResourceFileName As String)
         strResourceFileName = ResourceFileName
