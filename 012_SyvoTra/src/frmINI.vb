@@ -102,7 +102,7 @@ Public Class frmINI
 
         Dim dtTemp As System.Data.DataTable
         Dim i As Integer
-        Dim SQLConexion As SqlConnection
+        Dim SQLConexion As SqlConnection = Nothing
         Dim strSQL As String
         Dim cadena As String
 
@@ -146,6 +146,8 @@ Public Class frmINI
             End If
         Catch ex As Exception
             MsgBox("Error abriendo empresa " & ex.Message, MsgBoxStyle.Critical)
+        Finally
+            If SQLConexion IsNot Nothing Then SQLConexion.Close()
         End Try
 
     End Sub
@@ -255,6 +257,7 @@ Public Class frmINI
                 SQl.Close()
             Catch ex As Exception
                 cbTiendas.Text = ""
+                conexionBDD.Close()
                 Exit Sub
             End Try
 
@@ -284,6 +287,7 @@ Public Class frmINI
                 SQl.Close()
             Catch ex As Exception
                 cbTiendas.Text = ""
+                conexionBDD.Close()
                 Exit Sub
             End Try
 
@@ -320,6 +324,7 @@ Public Class frmINI
 
                 Return cNombreCaja
             Catch ex As Exception
+                conexionBDD.Close()
                 Return ""
             End Try
         Else
@@ -341,6 +346,7 @@ Public Class frmINI
 
                 Return cNombreCaja
             Catch ex As Exception
+                conexionBDD.Close()
                 Return ""
             End Try
         End If
@@ -371,6 +377,7 @@ Public Class frmINI
 
                 Return cNombreTienda
             Catch ex As Exception
+                conexionBDD.Close()
                 Return ""
             End Try
         Else
@@ -392,6 +399,7 @@ Public Class frmINI
 
                 Return cNombreTienda
             Catch ex As Exception
+                conexionBDD.Close()
                 Return ""
             End Try
         End If
@@ -401,9 +409,9 @@ Public Class frmINI
         Dim strSQL As String
         Dim intTienda As Integer
         strSQL = "SELECT NumeroDeCaja,NombreCaja FROM Cajas WHERE NumeroDeTienda=@NumeroDeTienda"
-        ' Parses the store number before "-", so "3 - Norte" gives 3. A non-numeric prefix clears
-        ' the till and stops.
-        If Not Integer.TryParse(Trim(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text, "-") - 1)), intTienda) Then
+        ' Parses the store number before "-" (or the whole text when it has none), so "3 - Norte"
+        ' and "3" give 3. A non-numeric prefix clears the till and stops.
+        If Not Integer.TryParse(Trim(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text & "-", "-") - 1)), intTienda) Then
             cbCajas.Text = ""
             Exit Sub
         End If
@@ -436,6 +444,7 @@ Public Class frmINI
                 SQl.Close()
             Catch ex As Exception
                 cbCajas.Text = ""
+                conexionBDD.Close()
                 Exit Sub
             End Try
 
@@ -467,6 +476,7 @@ Public Class frmINI
                 SQl.Close()
             Catch ex As Exception
                 cbCajas.Text = ""
+                conexionBDD.Close()
                 Exit Sub
             End Try
 
@@ -505,6 +515,7 @@ Public Class frmINI
                 SQl.Close()
             Catch ex As Exception
                 cbSecciones.Text = ""
+                conexionBDD.Close()
                 Exit Sub
             End Try
 
@@ -535,6 +546,7 @@ Public Class frmINI
                 SQl.Close()
             Catch ex As Exception
                 cbSecciones.Text = ""
+                conexionBDD.Close()
                 Exit Sub
             End Try
 
@@ -643,11 +655,10 @@ Public Class frmINI
                     UIni.WriteString("UltimaEmpresa", "Password", Aplicacion.Encriptar(txPassword.Text, True))
                     UIni.WriteString("UltimaEmpresa", "BaseDeDatos", cbBases.Text)
                     ' Takes the text before the first "-". For "12 - Centro", InStr gives 4,
-                    ' Mid(…,1,3) gives "12 " and CInt gives 12. Text with no "-" makes the length
-                    ' -1, which Mid rejects with an exception, so these combos must keep the
-                    ' "number - name" form.
-                    UIni.WriteInteger("Tienda", "NumeroDeTienda", CInt(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text, "-") - 1)))
-                    UIni.WriteInteger("Caja", "NumeroDeCaja", CInt(Mid(cbCajas.Text, 1, InStr(cbCajas.Text, "-") - 1)))
+                    ' Mid(…,1,3) gives "12 " and CInt gives 12. Text typed with no "-", such as
+                    ' "12", is taken whole.
+                    UIni.WriteInteger("Tienda", "NumeroDeTienda", CInt(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text & "-", "-") - 1)))
+                    UIni.WriteInteger("Caja", "NumeroDeCaja", CInt(Mid(cbCajas.Text, 1, InStr(cbCajas.Text & "-", "-") - 1)))
                     UIni.WriteString("UltimaEmpresa", "Seccion", cbSecciones.Text)
                     If InStr(cbSector.Text, "-") > 0 Then
                         ' Keeps everything before "-", including the space, so "GEN - Genérico" is
@@ -783,7 +794,8 @@ Public Class frmINI
 
 
             'comprobar si esta activado el sistema de emergencia
-            Aplicacion.ObtenerSistemaEmergencia(cbBases.Text, cbServidor.Text, txUsuario.Text, txPassword.Text, CInt(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text, "-") - 1)))
+            Dim intTienda As Integer
+            If Integer.TryParse(Trim(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text & "-", "-") - 1)), intTienda) Then Aplicacion.ObtenerSistemaEmergencia(cbBases.Text, cbServidor.Text, txUsuario.Text, txPassword.Text, intTienda)
             PnEmergencia.Enabled = Aplicacion.bActivadoSistemaE
             If Not (Aplicacion.bActivadoSistemaE) Then
                 cbServidorE.Text = ""
@@ -871,11 +883,11 @@ Public Class frmINI
         ' "C:\Tpv\Server\Data".
         OFD.InitialDirectory = Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, "\", Len(Application.StartupPath))) & "Server\Data"
 
-        OFD.ShowDialog()
-        ' The dialog result is not checked. After Cancel, FileName keeps its previous value (empty
-        ' the first time), and cbBases receives that value.
-        strRutaBDD = OFD.FileName
-        cbBases.Text = strRutaBDD
+        ' cbBases only changes when a file is chosen, so Cancel keeps the path already entered.
+        If OFD.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            strRutaBDD = OFD.FileName
+            cbBases.Text = strRutaBDD
+        End If
 
     End Sub
     Private Sub cbTiendas_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTiendas.Enter
@@ -929,7 +941,7 @@ Public Class frmINI
         seServicios = ServiceController.GetServices()
 
         For i = 0 To seServicios.Length - 1
-            If seServicios(i).ServiceName.ToUpper = servidor Then
+            If seServicios(i).ServiceName.ToUpper = servidor.ToUpper Then
                 seServicio = seServicios(i)
                 Exit For
             End If
@@ -950,14 +962,14 @@ Public Class frmINI
                 End Try
 
             ElseIf seServicio.Status = ServiceControllerStatus.Running Then
-                ' Any other state, such as StartPending or Paused, leaves bOK False and skips the
-                ' connection test.
+                ' Any other state, such as StartPending or Paused, leaves bOK False, but the
+                ' connection test below still runs.
                 bOK = True
             End If
 
         End If
 
-        If bOK Then
+        If bOK OrElse strResultado = "" Then
             strResultado = ComprobandoConexion()
         End If
         If strResultado = "" Then
@@ -997,8 +1009,8 @@ Public Class frmINI
         lbPassword.Width = lbServidor.Width
         lbPasswordE.Width = lbServidor.Width
         lbBase.Width = lbServidor.Width
-        lbCaja.Width = lbTienda.Width
         lbTienda.Width = CInt(txPassword.Width / 100 * 25.7)
+        lbCaja.Width = lbTienda.Width
         lbSeccion.Width = lbTienda.Width
         lbSector.Width = lbTienda.Width
         lbServidorE.Width = lbServidor.Width
