@@ -8,7 +8,7 @@ Public Class ConnectionParams
     Public Shared User As String = ""
     Public Shared Pwd As String = ""
 
-    Dim Instancia As Integer = 0
+    Private Shared Instancia As Integer = 0
 
     Public Sub New()
         If Instancia = 0 Then
