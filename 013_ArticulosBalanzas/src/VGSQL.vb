@@ -65,7 +65,9 @@ Public Class VGSQL
 
         Catch ex As Exception
             ' Callers receive Nothing on failure and must check for it.
-            MsgBox("Error ExecuteSQL2DT: " & ex.Message & " QUERY: " & strSQL)
+            If bMostrarMsg Then
+                MsgBox("Error ExecuteSQL2DT: " & ex.Message & " QUERY: " & strSQL)
+            End If
             ExecuteSQL2DT = Nothing
         End Try
 
@@ -83,7 +85,9 @@ Public Class VGSQL
             oCmd.ExecuteNonQuery()
             oCmd.Dispose()
         Catch ex As Exception
-            MsgBox("Error ExecuteSQL: " & ex.Message & " QUERY: " & sQuery)
+            If bMostrarMsg Then
+                MsgBox("Error ExecuteSQL: " & ex.Message & " QUERY: " & sQuery)
+            End If
         End Try
 
     End Function
@@ -116,7 +120,9 @@ Public Class VGSQL
             ExecuteSQLScalar = oCmd.ExecuteScalar()
             oCmd.Dispose()
         Catch ex As Exception
-            MsgBox("Error ExecuteSQLScalar: " & ex.Message & " QUERY: " & sQuery)
+            If bMostrarMsg Then
+                MsgBox("Error ExecuteSQLScalar: " & ex.Message & " QUERY: " & sQuery)
+            End If
         End Try
 
     End Function
