@@ -6,6 +6,7 @@ Public Class frmSincronizar
     Public Shared dttTipoTarifa As DataTable
     Public Shared sRuta As String
     Public Shared nDecimales As Integer
+    Private bErrorSincronizacion As Boolean
 
     Public Sub New()
         MyBase.New()
@@ -53,11 +54,16 @@ Public Class frmSincronizar
 
         PB.Visible = True
 
+        bErrorSincronizacion = False
         SincronizarArticulosL2()
-        SincronizarArticulosL3()
-        SincronizarArticulosL5()
+        If Not bErrorSincronizacion Then SincronizarArticulosL3()
+        If Not bErrorSincronizacion Then SincronizarArticulosL5()
 
-        SincronizarArticulosX4()
+        If Not bErrorSincronizacion Then SincronizarArticulosX4()
+        If bErrorSincronizacion Then
+            If IO.File.Exists(sRuta & "BalanzasTMP.txt") Then IO.File.Delete(sRuta & "BalanzasTMP.txt")
+            Exit Sub
+        End If
 
 
         Try
@@ -67,16 +73,19 @@ Public Class frmSincronizar
                 System.Threading.Thread.Sleep(5000)
                 System.IO.File.Copy(sRuta & "BalanzasTMP.txt", lbRuta.Text)
             Catch ex2 As Exception
-                System.Threading.Thread.Sleep(5000)
-                System.IO.File.Copy(sRuta & "BalanzasTMP.txt", lbRuta.Text)
                 Try
                     System.Threading.Thread.Sleep(5000)
                     System.IO.File.Copy(sRuta & "BalanzasTMP.txt", lbRuta.Text)
-                Catch exx As Exception
+                Catch ex3 As Exception
                     Try
-                        If MsgBox("Error grabando fichero: " & exx.Message & " ¿Desea un último reintento?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then System.IO.File.Copy(sRuta & "BalanzasTMP.txt", lbRuta.Text)
-                    Catch exz As Exception
-                        MsgBox("No se ha podido grabar el fichero")
+                        System.Threading.Thread.Sleep(5000)
+                        System.IO.File.Copy(sRuta & "BalanzasTMP.txt", lbRuta.Text)
+                    Catch exx As Exception
+                        Try
+                            If MsgBox("Error grabando fichero: " & exx.Message & " ¿Desea un último reintento?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then System.IO.File.Copy(sRuta & "BalanzasTMP.txt", lbRuta.Text)
+                        Catch exz As Exception
+                            MsgBox("No se ha podido grabar el fichero")
+                        End Try
                     End Try
                 End Try
             End Try
@@ -193,6 +202,7 @@ Public Class frmSincronizar
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            bErrorSincronizacion = True
             MsgBox("Error: " & ex.Message)
         End Try
 
@@ -259,6 +269,7 @@ Public Class frmSincronizar
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            bErrorSincronizacion = True
             MsgBox("Error: " & ex.Message)
         End Try
 
@@ -335,6 +346,8 @@ Public Class frmSincronizar
                                             Precio = CStr(CDbl(Precio) * (10 ^ nDecimales))
                                             Balanza = Balanza & Precio.PadLeft(8, "0")
                                             Numerador2 = "000001"
+                                        Else
+                                            Balanza = Balanza & sticketoLibre.PadRight(8, "0")
                                         End If
 
                                     Case "AXB"
@@ -373,6 +386,7 @@ Public Class frmSincronizar
 
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            bErrorSincronizacion = True
             MsgBox("Error: " & ex.Message)
         End Try
 
@@ -440,14 +454,15 @@ Public Class frmSincronizar
                         EscribeAFichero(Balanza)
                         Application.DoEvents()
                     End While
+                    PB.Increment(1)
                 Next w
-                PB.Increment(1)
             Next
             Me.Cursor = Cursors.Default
             DevExpress.XtraEditors.XtraMessageBox.Show("Proceso  terminado correctamente", "Aviso", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Application.Exit()
         Catch ex As Exception
             Me.Cursor = Cursors.Default
+            bErrorSincronizacion = True
             MsgBox("Error: " & ex.Message)
         End Try
     End Sub
@@ -473,7 +488,7 @@ Public Class frmSincronizar
         If Not dr("Marca") Is System.DBNull.Value AndAlso dr("Marca") <> "" Then
             texto = texto & " OR (Marca='" & TelviZa.Helpers.SQL.Quote(CStr(dr("Marca"))) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
         End If
-        If Not dr("Temporada") Is System.DBNull.Value Then texto = texto & (" OR (Temporada='" & Replace(CStr(dr("Temporada")), "'", "''") & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))")
+        If Not dr("Temporada") Is System.DBNull.Value AndAlso dr("Temporada") <> "" Then texto = texto & (" OR (Temporada='" & Replace(CStr(dr("Temporada")), "'", "''") & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))")
         texto = texto + ") ORDER BY FechaFin DESC"
         dtt = VGSQL.ExecuteSQL2DT(texto, False, True)
         If dtt.Rows.Count > 0 Then
@@ -664,6 +679,8 @@ Public Class frmSincronizar
         Dim dttPromo As DataTable
         Dim SalidaPrecio As Double = 0
 
+        dttTipoTarifa = Nothing
+        PrecioTarifa(sCodigoDeArticulo)
         dttPrecio = VGSQL.ExecuteSQL2DT("SELECT * FROM Articulos WHERE CodigoDeArticulo='" & Replace(sCodigoDeArticulo, "'", "''") & "'", False, True)
 
         If Not dttPrecio Is Nothing AndAlso dttPrecio.Rows.Count > 0 AndAlso CBool(dttPrecio.Rows(0)("EnOferta")) AndAlso dttPrecio.Rows(0)("TipoPromocion") = "AP" AndAlso Not (dttTipoTarifa Is Nothing) AndAlso dttTipoTarifa.Rows.Count > 0 AndAlso CBool(VGSQL.ExecuteSQLScalar("SELECT ISNULL(AplicarPromocion,0) FROM TiposDeTarifa WHERE Tarifa='" & Replace(dttTipoTarifa.Rows(0)("Tarifa").ToString, "'", "''") & "'", True)) Then
