@@ -139,6 +139,7 @@ Public Class Aplicacion
             ' process of that name remains or Kill throws.
             Do While garsadexProcesos.Length > 0
                 garsadexProcesos(0).Kill()
+                garsadexProcesos(0).WaitForExit()
                 garsadexProcesos = Process.GetProcessesByName(sTipoAplicacion)
             Loop
         Catch ex As Exception
