@@ -189,7 +189,7 @@ Public Class EditorTestForm
         Dim aValoresCamposWHERE() As String, Ex1 As Exception, Ex As Exception
 
         aCamposWHERE = Split(Me.cbCampos.Text, ",")
-        aValoresCamposWHERE = Split(Me.cbPk.Text, "-")
+        aValoresCamposWHERE = Split(Me.cbPk.Text, "-", aCamposWHERE.Length)
 
         Me.htmlEditorControl.InnerText = ""
         sCmd = "SELECT " & NombreSql(Me.cbCamposTexto.Text) & " FROM " & NombreSql(Me.cbTablas.Text) & " WHERE "
@@ -199,6 +199,7 @@ Public Class EditorTestForm
             sCmd = sCmd & NombreSql(aCamposWHERE(iCnt)) & "=@p" & iCnt
         Next
 
+        If aValoresCamposWHERE.Length < aCamposWHERE.Length Then Exit Sub
         Conn = New SqlConnection(sConn)
         Cmd = New SqlCommand(sCmd, Conn)
         For iCnt = 0 To aCamposWHERE.Length - 1
@@ -208,6 +209,7 @@ Public Class EditorTestForm
         Try
             Conn.Open()
         Catch Ex1
+            MsgBox("Error conectando con la base de datos: " & Ex1.Message, MsgBoxStyle.Critical)
             Exit Sub
         End Try
         Try
@@ -223,6 +225,7 @@ Public Class EditorTestForm
             Reader.Close()
         Catch Ex
             Conn.Close()
+            MsgBox("Error leyendo el contenido del campo: " & Ex.Message, MsgBoxStyle.Critical)
             Exit Sub
         End Try
         Conn.Close()
@@ -279,6 +282,7 @@ Public Class EditorTestForm
             Loop
             Reader.Close()
         Catch Ex As Exception
+            Conn.Close()
             Exit Function
         End Try
         Conn.Close()
@@ -463,6 +467,8 @@ Public Class EditorTestForm
 
         Catch Ex
             MsgBox("Error abriendo empresa " & Ex.Message, MsgBoxStyle.Critical)
+        Finally
+            If Conn IsNot Nothing Then Conn.Close()
         End Try
 
     End Sub
@@ -500,6 +506,7 @@ Public Class EditorTestForm
             Reader.Close()
         Catch Ex2
             Me.cbTablas.Text = ""
+            Conn.Close()
             Exit Sub
         End Try
 
@@ -548,6 +555,7 @@ Public Class EditorTestForm
             Reader.Close()
         Catch Ex2
             Me.cbCampos.Text = ""
+            Conn.Close()
             Exit Sub
         End Try
 
@@ -605,6 +613,7 @@ Public Class EditorTestForm
             Reader.Close()
         Catch Ex2
             Me.cbCamposTexto.Text = ""
+            Conn.Close()
             Exit Sub
         End Try
 
@@ -660,6 +669,8 @@ Public Class EditorTestForm
             Me.Cursor = System.Windows.Forms.Cursors.Default()
         Catch Ex2
             Me.cbPk.Text = ""
+            Me.Cursor = System.Windows.Forms.Cursors.Default()
+            Conn.Close()
             Exit Sub
         End Try
 
