@@ -61,9 +61,9 @@ Public Class EnviarSMS
             sXMl &= "<src>" & Parametros.General.Empresa.dttEmpresa.Rows(0)("SmsRemite") & "</src>"
         End If
         sXMl += "<dst>"
-        sXMl += "<num>" & sTelefono & "</num>"
+        sXMl += "<num>" & System.Security.SecurityElement.Escape(sTelefono) & "</num>"
         sXMl += "</dst>"
-        sXMl += "<txt>" & sMensaje & "</txt>"
+        sXMl += "<txt>" & System.Security.SecurityElement.Escape(sMensaje) & "</txt>"
         If sHoraEntrega <> "" Then
             sXMl += "<schedule>" & sHoraEntrega & "</schedule>"
         End If
@@ -83,7 +83,7 @@ Public Class EnviarSMS
         Dim sSolicitud As HttpWebRequest
         Dim estado As RequestState
 
-        sRuta = New Uri(sSms & sXML)
+        sRuta = New Uri(sSms & Uri.EscapeDataString(sXML))
         sSolicitud = HttpWebRequest.Create(sRuta)
         sSolicitud.Method = "POST"
 
@@ -143,7 +143,13 @@ Public Class EnviarSMS
         Dim estado As RequestState = CType(ar.AsyncState, RequestState)
         Dim sRespuesta As HttpWebRequest = estado.Request
         Dim httpRespuesta As HttpWebResponse
-        httpRespuesta = CType(sRespuesta.EndGetResponse(ar), HttpWebResponse)
+        Try
+            httpRespuesta = CType(sRespuesta.EndGetResponse(ar), HttpWebResponse)
+        Catch ex As Exception
+            strResultado = "<result><status></status><msg>" & System.Security.SecurityElement.Escape(ex.Message) & "</msg></result>"
+            allDone.Set()
+            Return
+        End Try
 
         ' Comienza a leer los datos de resultado de la línea
         ' respondida
@@ -161,17 +167,27 @@ Public Class EnviarSMS
     Public Shared Sub ReadCallBack(ByVal asyncResult As IAsyncResult)
         Dim estado As RequestState = CType(asyncResult.AsyncState, RequestState)
         Dim flujoRespuesta As Stream = estado.ResponseStream
-        Dim lectura As Integer = flujoRespuesta.EndRead(asyncResult)
+        Dim lectura As Integer
+        Try
+            lectura = flujoRespuesta.EndRead(asyncResult)
+        Catch ex As Exception
+            strResultado = "<result><status></status><msg>" & System.Security.SecurityElement.Escape(ex.Message) & "</msg></result>"
+            flujoRespuesta.Close()
+            allDone.Set()
+            Return
+        End Try
         ' Lee los datos de resultado de la línea respondida.
         If lectura > 0 Then
             Dim charBuffer(BUFFER_SIZE) As Char
             Dim r As Integer = estado.StreamDecode.GetChars(estado.BufferRead, 0, lectura, charBuffer, 0)
             Dim strTempString As New String(charBuffer, 0, r)
-            estado.RequestData.Append(Encoding.ASCII.GetString(estado.BufferRead, 0, lectura))
+            estado.RequestData.Append(strTempString)
             Dim asyncRead As IAsyncResult = flujoRespuesta.BeginRead(estado.BufferRead, 0, BUFFER_SIZE, AddressOf ReadCallBack, estado)
         Else
             If estado.RequestData.Length > 1 Then
                 strResultado = estado.RequestData.ToString
+            Else
+                strResultado = "<result><status></status><msg>Respuesta vacía del servidor</msg></result>"
             End If
 
             ' Cerrar la respuesta de Internet aquí
