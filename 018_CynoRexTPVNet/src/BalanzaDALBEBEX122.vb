@@ -225,7 +225,7 @@ Public Class BalanzaDalbebex122
     End Function
 
     ''' <summary>
-    ''' There is no timeout: it loops until at least 15 characters arrive. It may return more,
+    ''' Waits up to 800 ms for at least 15 characters and returns "" if fewer arrive. It may return more,
     ''' because each pass drains the whole buffer.
     ''' </summary>
     Public Function RecibirTrama2() As String
@@ -234,10 +234,12 @@ Public Class BalanzaDalbebex122
         Dim strRx As String
         Try
             strRx = ""
+            blnAbortarPorGranDesesperacion = False
+            tmrGranDesesperacion.Start()
             If Not (Aplicacion.oBalanzaSerialTPVPeriferico Is Nothing) Then
 
 
-                Do While (strRx.Length < 15)
+                Do While (strRx.Length < 15) AndAlso Not blnAbortarPorGranDesesperacion
 
                     arrRx(0) = 0
                     Application.DoEvents()
@@ -250,7 +252,7 @@ Public Class BalanzaDalbebex122
                 Loop
             Else
 
-                Do While (strRx.Length < 15)
+                Do While (strRx.Length < 15) AndAlso Not blnAbortarPorGranDesesperacion
 
                     arrRx(0) = 0
                     Application.DoEvents()
@@ -262,7 +264,12 @@ Public Class BalanzaDalbebex122
                 Loop
 
             End If
-            RecibirTrama2 = strRx
+            tmrGranDesesperacion.Stop()
+            If strRx.Length < 15 Then
+                RecibirTrama2 = ""
+            Else
+                RecibirTrama2 = strRx
+            End If
         Catch ex As Exception
             MsgBox("Error obteniendo peso de balanza: " & ex.Message)
             RecibirTrama2 = ""
@@ -336,8 +343,8 @@ Public Class BalanzaDalbebex122
     End Function
 
     ''' <summary>
-    ''' Drops the first two characters, spaces and "kg", then parses with CDbl in the current
-    ''' culture. For example, "ST 1.234 kg" becomes "1.234".
+    ''' Drops the first two characters, spaces and "kg", then parses with the dot as decimal
+    ''' separator. For example, "ST 1.234 kg" becomes "1.234".
     ''' </summary>
     Public Function ProcesarTrama4(ByVal strTrama As String, ByVal oMensaje As MensajesABalanza) As Double
         Try
@@ -346,7 +353,7 @@ Public Class BalanzaDalbebex122
             strTrama = Mid(strTrama, 3)
             strTrama = Replace(strTrama, " ", "")
             strTrama = Replace(strTrama, "kg", "")
-            ProcesarTrama4 = CDbl(strTrama)
+            ProcesarTrama4 = Double.Parse(strTrama, Globalization.CultureInfo.InvariantCulture)
             Exit Function
 
         Catch ex As Exception
