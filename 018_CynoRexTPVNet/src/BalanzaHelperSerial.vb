@@ -89,6 +89,7 @@ Public Class BalanzaHelperSerial
             'El mensajes ya lleva los bytes de fin
 
             'Añadimos los mensajes abecedario a la cola
+            aColaPreguntas.Clear()
             aColaPreguntas.Enqueue(New MensajesABalanza("q" & Chr(&H22), ""))
 
             Dim oMensajeActual As MensajesABalanza = DirectCast(aColaPreguntas.Dequeue, MensajesABalanza)
@@ -104,6 +105,7 @@ Public Class BalanzaHelperSerial
             'El mensajes ya lleva los bytes de fin
 
             'Añadimos los mensajes abecedario a la cola
+            aColaPreguntas.Clear()
             aColaPreguntas.Enqueue(New MensajesABalanza("q" & Chr(&H23), ""))
 
             Dim oMensajeActual As MensajesABalanza = DirectCast(aColaPreguntas.Dequeue, MensajesABalanza)
@@ -119,6 +121,7 @@ Public Class BalanzaHelperSerial
             'El mensajes ya lleva los bytes de fin
 
             'Añadimos los mensajes abecedario a la cola
+            aColaPreguntas.Clear()
             aColaPreguntas.Enqueue(New MensajesABalanza("q" & Chr(&H21), ""))
 
             Dim oMensajeActual As MensajesABalanza = DirectCast(aColaPreguntas.Dequeue, MensajesABalanza)
