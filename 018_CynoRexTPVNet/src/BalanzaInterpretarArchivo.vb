@@ -77,8 +77,8 @@ Public Class BalanzaInterpretarArchivo
     End Function
 
     ''' <summary>
-    ''' Any other series, and any exception caught in the interpreters, leaves the default 0, which
-    ''' LeerArchivo treats as ticket not found.
+    ''' Any other series, and any exception caught in the interpreters before a line is inserted,
+    ''' leaves the default 0, which LeerArchivo treats as ticket not found.
     ''' </summary>
     Private Shared Function InterpretarFichero(ByVal sCB As String, ByVal sArticuloDefecto As String) As Integer
 
@@ -115,7 +115,8 @@ Public Class BalanzaInterpretarArchivo
                 sPatronFichero = "??" & Parametros.Balanza.Configuracion.sCodigoLecturaArchivo & "??B00"
         End Select
         Try
-            With New StreamReader(Parametros.Balanza.Configuracion.sArchivoLectura)
+            Using lector As New StreamReader(Parametros.Balanza.Configuracion.sArchivoLectura)
+            With lector
                 Do While .Peek > -1
                     Dim fstring As String = .ReadLine
 
@@ -152,6 +153,7 @@ Public Class BalanzaInterpretarArchivo
                 Loop
                 .Close()
             End With
+            End Using
             Return dttDevolver
         Catch ex As Exception
             ' Any read or parse error returns the rows gathered so far, or an empty table when the
@@ -184,7 +186,8 @@ Public Class BalanzaInterpretarArchivo
             Try
                 Dim lst As New ArrayList
 
-                With New StreamReader(Parametros.Balanza.Configuracion.sArchivoLectura)
+                Using lector As New StreamReader(Parametros.Balanza.Configuracion.sArchivoLectura)
+                With lector
                     Do While .Peek > -1
                         Dim fstring As String = .ReadLine
 
@@ -201,12 +204,15 @@ Public Class BalanzaInterpretarArchivo
                     Loop
                     .Close()
                 End With
-                With New StreamWriter(Parametros.Balanza.Configuracion.sArchivoLectura, False)
+                End Using
+                Using escritor As New StreamWriter(Parametros.Balanza.Configuracion.sArchivoLectura, False)
+                With escritor
                     For Each sLinea As String In lst
                         .Write(sLinea & vbCrLf)
                     Next
                     .Close()
                 End With
+                End Using
             Catch ex As Exception
             End Try
         Next
@@ -228,6 +234,7 @@ Public Class BalanzaInterpretarArchivo
         Dim iContadorLineas As Integer
         Dim sCodigoBarrasExt As String
 
+        Dim blnLineaInsertada As Boolean
         Dim iNumeroLineasProducto As String
 
         Dim sPatronFichero As String = ""
@@ -334,12 +341,13 @@ Public Class BalanzaInterpretarArchivo
                 ' Both branches insert the same line; only the warning differs.
                 If blnArtEspecial Then
                     DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("frmVentas", "msg_ArticuloNoExiste", False) & " " & sCodigoBarrasExt, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    queInsertaLinea = Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, dblCodigoDepartamento, dblPeso, 0, sCB, "", True, False, -1)
+                    queInsertaLinea = Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, Venta.PorDescuento, dblPeso, 0, sCB, "", True, False, -1)
                 Else
-                    queInsertaLinea = Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, dblCodigoDepartamento, dblPeso, 0, sCB, "", True, False, -1)
+                    queInsertaLinea = Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, Venta.PorDescuento, dblPeso, 0, sCB, "", True, False, -1)
                 End If
 
                 If queInsertaLinea Then
+                    blnLineaInsertada = True
                     If dttArticulo.Rows.Item(0).Item("UnidadDeMedida") IsNot DBNull.Value AndAlso dttArticulo.Rows.Item(0).Item("UnidadDeMedida").ToUpper = "KG" Then
                         ' Only inserted 'KG' lines count toward the total shown below; negative
                         ' weights subtract.
@@ -365,6 +373,7 @@ Public Class BalanzaInterpretarArchivo
             Return 1
         Catch ex As Exception
             MsgBox(ex.Message)
+            If blnLineaInsertada Then Return 1
         End Try
     End Function
 
@@ -380,6 +389,7 @@ Public Class BalanzaInterpretarArchivo
         Dim iContadorLineas As Integer
         Dim sCodigoBarrasExt As String
 
+        Dim blnLineaInsertada As Boolean
         Dim sNumeroLineasProducto As String
 
         Try
@@ -458,9 +468,9 @@ Public Class BalanzaInterpretarArchivo
                 If dttArticulo Is Nothing OrElse dttArticulo.Rows.Count = 0 Then
                     DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("frmVentas", "msg_ArticuloNoExiste", False) & " " & sCodigoBarrasExt, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     dttArticulo = VGSQL.ExecuteSQL2DT("SELECT * FROM Articulos WHERE CodigoDeArticulo=N'" & Replace(sArticuloDefecto, "'", "''") & "'", False, True)
-                    Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, Venta.PorDescuento, dblPeso, 0, sCB, "", True, False, -1)
+                    If Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, Venta.PorDescuento, dblPeso, 0, sCB, "", True, False, -1) Then blnLineaInsertada = True
                 Else
-                    Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, Venta.PorDescuento, dblPeso, 0, sCB, "", True, False, -1)
+                    If Aplicacion.Venta.InsertaLinea(CStr(dttArticulo.Rows(0).Item("CodigoDeArticulo")), CStr(dttArticulo.Rows(0).Item("Descripcion")), dblPrecio, Venta.PorDescuento, dblPeso, 0, sCB, "", True, False, -1) Then blnLineaInsertada = True
                 End If
                 iContadorLineas += 1
 
@@ -474,7 +484,7 @@ Public Class BalanzaInterpretarArchivo
                     stringParaProcesar = Mid(stringParaProcesar, 13)
 
                     If stringParaProcesar.Length > 0 Then
-                        sNumeroLineasProducto += 1
+                        sNumeroLineasProducto = 7
                         stringParaProcesar = Mid(stringParaProcesar, 7)
                         iContadorLineas = 0
                     End If
@@ -483,6 +493,7 @@ Public Class BalanzaInterpretarArchivo
             Return 1
         Catch ex As Exception
             MsgBox(ex.Message)
+            If blnLineaInsertada Then Return 1
         End Try
 
     End Function
