@@ -105,7 +105,7 @@ Public Class BarraAcciones
                 Me.BackColor = Color.FromArgb(184, 232, 255)
             Case "TPVNET VERDE", "VERDE"
                 Me.BackColor = Color.FromArgb(177, 215, 190)
-            Case "CELESTE1""CELESTE2"
+            Case "CELESTE1", "CELESTE2"
                 Me.BackColor = Color.FromArgb(186, 203, 223)
             Case "ROSA"
                 Me.BackColor = Color.FromArgb(237, 210, 235)
@@ -654,7 +654,8 @@ Public Class BarraAcciones
             End If
         Next i
 
-        ' After loading, every button shows its Normal page, whatever Estado holds.
+        ' After loading, the bar returns to its Normal page and every button shows it.
+        enmEstado = EnumBarraAccionesVentas.Normal
         For i = 1 To 8
             btnBoton = GetControlByName("btnAccion" & i.ToString)
             btnBoton.SetEstado(BotonAccion.EnumBarraAccionesVentas.Normal)
@@ -1182,6 +1183,15 @@ Public Class BarraAcciones
         If iVisibles = 0 Then
             Me.Height = 0
             Exit Sub
+        End If
+
+        ' Without a touch screen slot 0 always holds the modifier stack, even when no other page
+        ' has rows, so the buttons share the bar with it.
+        If Not Parametros.General.Configuracion.blnPantallaTactil Then
+            iVisibles = 1
+            For i = 1 To 8
+                If GetControlByName("btnAccion" & i.ToString).Visible Then iVisibles += 1
+            Next i
         End If
 
         ' Layout is suspended so that the many size and position changes below are applied in one
