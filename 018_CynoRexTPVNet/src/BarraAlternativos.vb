@@ -88,6 +88,12 @@ Public Class BarraAlternativos
         End Select
     End Sub
 
+    Private Sub LiberarImagen(ByVal objBoton As BotonArticulo2)
+        Dim img As Image = objBoton.ImageButton
+        objBoton.ImageButton = Nothing
+        If img IsNot Nothing Then img.Dispose()
+    End Sub
+
     Private Sub InicializaBotones()
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'Método: InicializaBotones                                                    '
@@ -209,7 +215,7 @@ Public Class BarraAlternativos
                         objBoton.ColorBoton = Parametros.PantallaPrincipal.Alternativos.arlBarraListaColores.Item((i + intPrimerAlternativoDisplay) Mod Parametros.PantallaPrincipal.Alternativos.arlBarraListaColores.Count)
                     End If
                     objBoton.ColorFuente = ColorTranslator.FromWin32(10)
-                    objBoton.ImageButton = Nothing
+                    LiberarImagen(objBoton)
 
 
                     ' Price and stock are read from the database each time a page is drawn, once
@@ -276,7 +282,7 @@ Public Class BarraAlternativos
                     objBoton = aBotones(k)
                     objBoton.Visible = False
                     objBoton.PrimaryKey = ""
-                    objBoton.ImageButton = Nothing
+                    LiberarImagen(objBoton)
                     objBoton = Nothing
                 End If
                 aBotones(k).Refrescar = True
@@ -296,7 +302,7 @@ Public Class BarraAlternativos
                 End If
                 objBoton.ColorFuente = Color.FromKnownColor(KnownColor.ControlText)
                 objBoton.Fuente = Parametros.General.Configuracion.fntFuenteNavegacion
-                objBoton.ImageButton = Nothing
+                LiberarImagen(objBoton)
                 objBoton.Refrescar = True
                 objBoton = Nothing
             End If
@@ -312,7 +318,7 @@ Public Class BarraAlternativos
                 End If
                 objBoton.ColorFuente = Color.FromKnownColor(KnownColor.ControlText)
                 objBoton.Fuente = Parametros.General.Configuracion.fntFuenteNavegacion
-                objBoton.ImageButton = Nothing
+                LiberarImagen(objBoton)
                 objBoton.Refrescar = True
                 objBoton = Nothing
             Else
@@ -501,6 +507,7 @@ Public Class BarraAlternativos
         For Each objBoton In Me.Controls
             RemoveHandler objBoton.Click, AddressOf btnAlternativo
             RemoveHandler objBoton.MouseDown, AddressOf ClickDerechoEnBoton
+            LiberarImagen(objBoton)
         Next
 
         salir = True
@@ -513,7 +520,9 @@ Public Class BarraAlternativos
                 ' buttons from being removed.
                 If Me.Controls(i).GetType.ToString.ToUpper = "CYNOREX.TPV.NET.BOTONARTICULO2" Then
                     salir = True
+                    Dim ctlQuitado As Control = Me.Controls(i)
                     Me.Controls.RemoveAt(i)
+                    ctlQuitado.Dispose()
                 End If
             Next
         End While
