@@ -172,6 +172,7 @@ Public Class BarraArticulos
 
                         .ColorFuente = ColorTranslator.FromWin32(10)
                         ' Imagen
+                        If .ImageButton IsNot Nothing Then .ImageButton.Dispose()
                         .ImageButton = Nothing
                         If Parametros.PantallaPrincipal.Articulos.blnVerPrecio Then
                             ' Rounded to the company's price decimals. A null price shows as 0.
@@ -202,7 +203,9 @@ Public Class BarraArticulos
                             Else
                                 FullPath = Parametros.PantallaPrincipal.Articulos.strBarraDirectorioImagenes & dttArticulos.Rows(intIncremento + intPrimerArticuloDisplay)("CodigoDeArticulo") & Parametros.PantallaPrincipal.Articulos.strBarraExtensionFicheroImagen
                                 If System.IO.File.Exists(FullPath) Then
-                                    .ImageButton = New Bitmap(FullPath)
+                                    Using bmpFichero As New Bitmap(FullPath)
+                                        .ImageButton = New Bitmap(bmpFichero)
+                                    End Using
                                     If Parametros.PantallaPrincipal.Articulos.blnVerSoloFoto Then .Text = ""
                                 End If
                             End If
@@ -226,6 +229,9 @@ Public Class BarraArticulos
                                 .ColorFuente = ColorTranslator.FromWin32(CInt(dt2.Rows(0)("ColorFuente")))
                             End If
                         End If
+                        If Parametros.PantallaPrincipal.Articulos.blnActivarSeleccionBoton AndAlso .PrimaryKey = strPKBotonSeleccionado Then
+                            .Fuente = Parametros.PantallaPrincipal.Articulos.fntBarraFuenteSeleccionada
+                        End If
                     End With
                     intIncremento = intIncremento + 1
                 Else
@@ -234,6 +240,7 @@ Public Class BarraArticulos
                     With aBotones(i)
                         .Visible = False
                         .PrimaryKey = ""
+                        If .ImageButton IsNot Nothing Then .ImageButton.Dispose()
                         .ImageButton = Nothing
                     End With
                 End If
@@ -250,6 +257,11 @@ Public Class BarraArticulos
                     .Visible = True
                     .Text = "t"
                     .PrimaryKey = strBotonPaginaAnterior
+                    If .ImageButton IsNot Nothing Then .ImageButton.Dispose()
+                    .ImageButton = Nothing
+                    .EnOferta = False
+                    .Precio = 0
+                    .Stock = 0
                     If Parametros.PantallaPrincipal.Articulos.arlBarraListaColores.Count > 0 Then
                         .ColorBoton = Color.FromKnownColor(KnownColor.Control)
                     End If
@@ -265,6 +277,11 @@ Public Class BarraArticulos
                     .Visible = True
                     .Text = "u"
                     .PrimaryKey = strBotonPaginaSiguiente
+                    If .ImageButton IsNot Nothing Then .ImageButton.Dispose()
+                    .ImageButton = Nothing
+                    .EnOferta = False
+                    .Precio = 0
+                    .Stock = 0
                     If Parametros.PantallaPrincipal.Articulos.arlBarraListaColores.Count > 0 Then
                         .ColorBoton = Color.FromKnownColor(KnownColor.Control)
                     End If
@@ -435,6 +452,7 @@ Public Class BarraArticulos
         Dim strMenuArticulosIN As String = ""
         TelviZa.Helpers.SQL.String2INClause(Parametros.Menu.Configuracion.strArticulosMenu, TelviZa.Helpers.SQL.Tipo.Texto, strMenuArticulosIN, ",")
         strFamilia = Familia
+        strSubfamilia = Nothing
         If Parametros.PantallaPrincipal.Articulos.blnBarraMostrarImagen Then
             If Parametros.PantallaPrincipal.Articulos.intBarraCampoImagen < 4 Then
                 ' Values 0 and 1 give Imagen, 2 gives Imagen1, and 3 gives Imagen2.
@@ -577,12 +595,13 @@ Public Class BarraArticulos
     Public Sub SetFamilia(ByVal Familia As String, ByVal SubFamilia As String, ByVal cColor As Color)
         Dim strWhere As String = ""
         ' Choosing the same family and subfamily again keeps the current page and skips the query.
-        If strFamilia = Familia And strSubfamilia = SubFamilia Then Exit Sub
+        If strFamilia = Familia AndAlso strSubfamilia IsNot Nothing AndAlso strSubfamilia = SubFamilia Then Exit Sub
         Dim strCampos As String
         Dim strMenuArticulosIN As String = ""
         TelviZa.Helpers.SQL.String2INClause(Parametros.Menu.Configuracion.strArticulosMenu, TelviZa.Helpers.SQL.Tipo.Texto, strMenuArticulosIN, ",")
 
         strFamilia = Familia
+        strSubfamilia = SubFamilia
         ' Same queries as the family-only overload, with an added Subfamilia filter.
         If Parametros.PantallaPrincipal.Articulos.blnBarraMostrarImagen Then
             If Parametros.PantallaPrincipal.Articulos.intBarraCampoImagen < 4 Then
@@ -749,6 +768,8 @@ Public Class BarraArticulos
         Dim blnSeguir As Boolean
         intColumnas = Parametros.PantallaPrincipal.Articulos.intBarraColumnas
         intFilas = Parametros.PantallaPrincipal.Articulos.intBarraFilas
+        ' The rebuilt bar is empty, so choosing the same subfamily again must load it.
+        strSubfamilia = Nothing
         Dim btnTmp As BotonArticulo2
 
         ' Each control is cast to BotonArticulo2, so the bar must hold no other control type.
@@ -756,6 +777,7 @@ Public Class BarraArticulos
             ' Handlers are detached first, so removed buttons no longer call back into the bar.
             RemoveHandler btnTmp.Click, AddressOf btnArticulo
             RemoveHandler btnTmp.MouseDown, AddressOf ClickDerechoEnBoton
+            If btnTmp.ImageButton IsNot Nothing Then btnTmp.ImageButton.Dispose()
         Next
 
         blnSeguir = True
@@ -768,7 +790,9 @@ Public Class BarraArticulos
                 ' the removal.
                 If Me.Controls(i).GetType.ToString.ToUpper = "CYNOREX.TPV.NET.BOTONARTICULO2" Then
                     blnSeguir = True
+                    Dim ctlTmp As Control = Me.Controls(i)
                     Me.Controls.RemoveAt(i)
+                    ctlTmp.Dispose()
                 End If
             Next
         End While
