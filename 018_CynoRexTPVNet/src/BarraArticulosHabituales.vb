@@ -222,6 +222,9 @@ Public Class BarraArticulosHabituales
                 End If
                 objBoton.ColorFuente = System.Drawing.ColorTranslator.FromWin32(&HA)
 
+                If Not objBoton.ImageButton Is Nothing Then
+                    objBoton.ImageButton.Dispose()
+                End If
                 objBoton.ImageButton = Nothing
                 If Parametros.PantallaPrincipal.ArticulosHabituales.blnVerPrecio Then
                     ' Rounded to the company's price decimals. dttEmpresa must have at least
@@ -302,6 +305,9 @@ Public Class BarraArticulosHabituales
                 objBoton = aBotones(intPos)
                 objBoton.Visible = False
                 objBoton.PrimaryKey = ""
+                If Not objBoton.ImageButton Is Nothing Then
+                    objBoton.ImageButton.Dispose()
+                End If
                 objBoton.ImageButton = Nothing
             End If
             aBotones(intPos).Refrescar = True
@@ -316,7 +322,7 @@ Public Class BarraArticulosHabituales
                 .Visible = True
                 .Text = "t"
                 .PrimaryKey = strBotonPaginaAnterior
-                If Parametros.PantallaPrincipal.Articulos.arlBarraListaColores.Count > 0 Then
+                If Parametros.PantallaPrincipal.ArticulosHabituales.arlBarraListaColores.Count > 0 Then
                     .ColorBoton = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.Control)
                 End If
                 .ColorFuente = System.Drawing.Color.FromKnownColor(System.Drawing.KnownColor.ControlText)
@@ -504,7 +510,9 @@ Public Class BarraArticulosHabituales
                 ' moving BotonArticulo2 stops them from being removed.
                 If Me.Controls(intX).GetType().ToString.ToUpper = "CYNOREX.TPV.NET.BOTONARTICULO2" Then
                     blnHayBoton = True
+                    Dim objControl As System.Windows.Forms.Control = Me.Controls(intX)
                     Me.Controls.RemoveAt(intX)
+                    objControl.Dispose()
                 End If
             Next
         Loop
@@ -556,7 +564,7 @@ Public Class BarraArticulosHabituales
                             ' of the code. A repeated code gives a repeated button.
                             arlAux = Split(Parametros.PantallaPrincipal.ArticulosHabituales.strBarraCodigosDeArticulos, ",")
                             For intQ = 0 To arlAux.Length - 1
-                                strSQL = "SELECT Articulos.CodigoDeArticulo, Articulos.Descripcion, ArticulosModelo.{1} AS Imagen,Articulos.EnOferta,0 as DestacadoEnTpv  "
+                                strSQL = "SELECT Articulos.CodigoDeArticulo, Articulos.Descripcion, ArticulosModelo.{1} AS Imagen,ArticulosModelo.EnOferta,0 as DestacadoEnTpv  "
                                 strSQL = strSQL + " FROM Articulos "
                                 strSQL = strSQL + " LEFT OUTER JOIN ArticulosModelo ON Articulos.Modelo=ArticulosModelo.CodigoDeArticulo "
                                 strSQL = strSQL + " LEFT OUTER JOIN  TpvArticulosConfiguracion  ON Articulos.CodigoDeArticulo = TpvArticulosConfiguracion.CodigoDeArticulo AND  "
