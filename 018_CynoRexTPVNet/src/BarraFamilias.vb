@@ -205,6 +205,7 @@ Public Class BarraFamilias
 
                     .ColorFuente = ColorTranslator.FromWin32(10)
 
+                    If Not .ImageButton Is Nothing Then .ImageButton.Dispose()
                     .ImageButton = Nothing
 
                     If Parametros.PantallaPrincipal.Familias.blnBarraMostrarImagen Then
@@ -223,7 +224,9 @@ Public Class BarraFamilias
 
                             strImagen = Parametros.PantallaPrincipal.Familias.strBarraDirectorioImagenes & dttFamilias.Rows(i + intPrimeraFamiliaDisplay).Item("CodigoDeFamilia") & Parametros.PantallaPrincipal.Familias.strBarraExtensionFicheroImagen
                             If System.IO.File.Exists(strImagen) Then
-                                .ImageButton = New Bitmap(strImagen)
+                                Using bmpFichero As New Bitmap(strImagen)
+                                    .ImageButton = New Bitmap(bmpFichero)
+                                End Using
                             End If
                         End If
                     End If
@@ -267,6 +270,7 @@ Public Class BarraFamilias
                 With aBotones(j)
                     .Visible = False
                     .PrimaryKey = ""
+                    If Not .ImageButton Is Nothing Then .ImageButton.Dispose()
                     .ImageButton = Nothing
                 End With
             End If
@@ -383,8 +387,8 @@ Public Class BarraFamilias
                             End If
                             ' This resets the text to the plain description, dropping any
                             ' subfamily suffix added by an earlier click. A null description gives
-                            ' an empty text.
-                            aBotones(i).Text = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Descripcion IS NULL THEN '' ELSE Descripcion END FROM FamiliasDeArticulos WHERE CodigoDeFamilia='" & Microsoft.VisualBasic.Replace(aBotones(i).PrimaryKey, "'", "''") & "'", True)
+                            ' the family code.
+                            aBotones(i).Text = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Descripcion IS NULL THEN CodigoDeFamilia ELSE Descripcion END FROM FamiliasDeArticulos WHERE CodigoDeFamilia='" & Microsoft.VisualBasic.Replace(aBotones(i).PrimaryKey, "'", "''") & "'", True)
                             Exit For
                         End If
                     Next
@@ -395,7 +399,7 @@ Public Class BarraFamilias
                 ' The handler left a subfamily, so the text is rebuilt from the description, not
                 ' the current text. Otherwise repeated clicks would stack suffixes.
                 If strSubFamilia.Length > 0 Then
-                    btnPulsado.Text = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Descripcion IS NULL THEN '' ELSE Descripcion END FROM FamiliasDeArticulos WHERE CodigoDeFamilia='" & Microsoft.VisualBasic.Replace(strPKBotonSeleccionado, "'", "''") & "'", True)
+                    btnPulsado.Text = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Descripcion IS NULL THEN CodigoDeFamilia ELSE Descripcion END FROM FamiliasDeArticulos WHERE CodigoDeFamilia='" & Microsoft.VisualBasic.Replace(strPKBotonSeleccionado, "'", "''") & "'", True)
                     btnPulsado.Text += " (" & strSubFamilia & ")"
                 End If
         End Select
@@ -535,7 +539,9 @@ Public Class BarraFamilias
             For intIndexSSQL = Me.Controls.Count - 1 To 0 Step -1
                 If Me.Controls(intIndexSSQL).GetType().ToString().ToUpper() = "CYNOREX.TPV.NET.BOTONFAMILIA2" Then
                     blnHasToRepeat = True
+                    Dim ctlBoton As Control = Me.Controls(intIndexSSQL)
                     Me.Controls.RemoveAt(intIndexSSQL)
+                    ctlBoton.Dispose()
                 End If
 
             Next
