@@ -207,6 +207,7 @@ Partial Public Class BarraSubFamilias
                     objBotonControl.ColorBoton = CType(Parametros.SubFamilias.Formulario.arlBarraListaColores(intIndice Mod Parametros.SubFamilias.Formulario.arlBarraListaColores.Count), Color)
                 End If
                 objBotonControl.ColorFuente = ColorTranslator.FromWin32(&HA)
+                If objBotonControl.ImageButton IsNot Nothing Then objBotonControl.ImageButton.Dispose()
                 objBotonControl.ImageButton = Nothing
 
 
@@ -240,6 +241,7 @@ Partial Public Class BarraSubFamilias
                 objBotonControl = aBotones(intIndice)
                 objBotonControl.Visible = False
                 objBotonControl.PrimaryKey = ""
+                If objBotonControl.ImageButton IsNot Nothing Then objBotonControl.ImageButton.Dispose()
                 objBotonControl.ImageButton = Nothing
             End If
 
@@ -344,7 +346,9 @@ Partial Public Class BarraSubFamilias
                 ' indices stay valid, and passes repeat until nothing is removed.
                 If Me.Controls(itemIndex).GetType.ToString.ToUpper = "CYNOREX.TPV.NET.BOTONSUBFAMILIA2" Then
                     bucle = True
+                    Dim ctlBoton As Control = Me.Controls(itemIndex)
                     Me.Controls.RemoveAt(itemIndex)
+                    ctlBoton.Dispose()
                 End If
             Next itemIndex
         End While
