@@ -208,6 +208,7 @@ Public Class BarraSuplementos
                         b.ColorBoton = Parametros.PantallaPrincipal.Suplementos.arlBarraListaColores((Primer + intPrimerSuplementoDisplay) Mod Parametros.PantallaPrincipal.Suplementos.arlBarraListaColores.Count)
                     End If
                     b.ColorFuente = ColorTranslator.FromWin32(10)
+                    If b.ImageButton IsNot Nothing Then b.ImageButton.Dispose()
                     b.ImageButton = Nothing
                     If Parametros.PantallaPrincipal.Suplementos.blnVerPrecio Then b.Precio = Helpers.DAL.Rutinas.PrecioTarifa(b.PrimaryKey, 0L).ToString
 
@@ -269,6 +270,7 @@ Public Class BarraSuplementos
                     b = aBotones(intIndice)
                     b.Visible = False
                     b.PrimaryKey = ""
+                    If b.ImageButton IsNot Nothing Then b.ImageButton.Dispose()
                     b.ImageButton = Nothing
 
                 End If
@@ -292,6 +294,7 @@ Public Class BarraSuplementos
                 b.ColorFuente = Color.FromKnownColor(KnownColor.ControlText)
                 b.Fuente = Parametros.General.Configuracion.fntFuenteNavegacion
 
+                If b.ImageButton IsNot Nothing Then b.ImageButton.Dispose()
                 b.ImageButton = Nothing
                 b.Refrescar = True
 
@@ -309,6 +312,7 @@ Public Class BarraSuplementos
                 End If
                 b.ColorFuente = Color.FromKnownColor(KnownColor.ControlText)
                 b.Fuente = Parametros.General.Configuracion.fntFuenteNavegacion
+                If b.ImageButton IsNot Nothing Then b.ImageButton.Dispose()
                 b.ImageButton = Nothing
                 b.Refrescar = True
 
@@ -574,7 +578,9 @@ Public Class BarraSuplementos
                 If Me.Controls.Item(i).GetType().ToString().ToUpper = "CYNOREX.TPV.NET.BOTONARTICULO2" Then
 
                     BorrarOtraVez = True
+                    Dim c As Control = Me.Controls.Item(i)
                     Me.Controls.RemoveAt(i)
+                    c.Dispose()
                 End If
             Next
         End While
