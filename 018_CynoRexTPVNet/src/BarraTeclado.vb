@@ -124,7 +124,7 @@ Partial Public Class BarraTeclado
         ' names in CargarFondo. A theme name has to be added in each place it should affect.
         Select Case UCase$(Parametros.General.Configuracion.strAspectoPantalla)
             'SKIN
-            Case "ULTRAFLAT", "SKIN MONEY TWINS", "SKIN LIQUID SKY", "SKIN THE ASPHALT WORLD", "AZUL"
+            Case "ULTRAFLAT", "SKIN MONEY TWINS", "SKIN LIQUID SKY", "SKIN THE ASPHALT WORLD", "AZUL", "AZUL CLARO"
                 pnbEnter.ImageButton = CType(resImagenes.GetResource("General.Intro.Azul.png"), System.Drawing.Image)
 
             Case "SKIN GLASS OCEANS"
