@@ -2,6 +2,7 @@
 
 Imports System.IO
 Imports System.Data
+Imports System.Collections.Generic
 
 #End Region
 
@@ -37,6 +38,7 @@ Public Class BarraVendedores : Inherits DevExpress.XtraEditors.XtraUserControl
 
     Private oImagenGenerica As Image
     Private oImagenCarrito As Image
+    Private lstFotos As New List(Of Image)
 
 #End Region
 
@@ -119,7 +121,9 @@ Public Class BarraVendedores : Inherits DevExpress.XtraEditors.XtraUserControl
                 ' would leave the old buttons in place.
                 If Me.Controls(i).GetType.ToString.ToUpper = "CYNOREX.TPV.NET.BOTONVENDEDOR" Then
                     encontrado = True
+                    Dim ctlBoton As Control = Me.Controls(i)
                     Me.Controls.RemoveAt(i)
+                    ctlBoton.Dispose()
                 End If
             Next
         End While
@@ -440,6 +444,9 @@ Public Class BarraVendedores : Inherits DevExpress.XtraEditors.XtraUserControl
 
         Dim sSQL As String
 
+        Dim lstFotosAnteriores As List(Of Image) = Me.lstFotos
+        Me.lstFotos = New List(Of Image)
+
         Dim i As Int32
         Dim x As Int32 = 0
         Dim y As Int32 = 0
@@ -518,7 +525,9 @@ Public Class BarraVendedores : Inherits DevExpress.XtraEditors.XtraUserControl
                                 ' An empty byte array is treated like a missing photo.
                                 If ms.Length > 0 Then
 
-                                    .ImageButton = New Bitmap(ms)
+                                    Dim oBitmap As Bitmap = New Bitmap(ms)
+                                    Me.lstFotos.Add(oBitmap)
+                                    .ImageButton = oBitmap
 
                                     If Parametros.Vendedores.Formulario.blnVerNombreConFoto Then
                                         .Text = dttVendedores.Rows(y).Item("Vendedor") & "-" & dttVendedores.Rows(y).Item("Nombre")
@@ -640,6 +649,10 @@ Public Class BarraVendedores : Inherits DevExpress.XtraEditors.XtraUserControl
             Me.intPrimerVendedorDisplay = Me.intPrimerVendedorDisplay - 1
 
         End If
+
+        For Each oFotoAnterior As Image In lstFotosAnteriores
+            oFotoAnterior.Dispose()
+        Next
 
 
     End Sub
