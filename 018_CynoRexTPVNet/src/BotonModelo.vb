@@ -336,7 +336,8 @@ Public Class BotonModelo
         While Me.lbColor.Top + Me.lbColor.Height + (Me.lbTalla.Top - Me.lbStock.Top) + Me.lbTalla.Height > Me.BtModelo.Height OrElse Me.lbTalla.Top < Me.lbStock.Top + Me.lbStock.Height
             Me.dFuente -= 2
             sngFuente -= 2
-            ' Any exception here is swallowed, and the loop goes on with the next smaller size.
+            ' Any exception here is swallowed, and the loop goes on with the next smaller size
+            ' unless the size floor below has been reached.
             Try
                 Me.lbTalla.Font = New Font(Parametros.Articulos.Desglose.fntFuente.FontFamily, sngFuente, Parametros.Articulos.Desglose.fntFuente.Style, GraphicsUnit.Point, CType(0, Byte))
                 Me.lbPrecio.Font = New Font(Parametros.Articulos.Desglose.fntFuente.FontFamily, sngFuente, Parametros.Articulos.Desglose.fntFuente.Style, GraphicsUnit.Point, CType(0, Byte))
@@ -352,7 +353,9 @@ Public Class BotonModelo
                     Exit While
                 End If
             Catch ex As Exception
-
+                If sngFuente - 2 <= 2 Then
+                    Exit While
+                End If
             End Try
         End While
     End Sub
