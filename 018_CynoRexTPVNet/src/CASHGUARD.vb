@@ -166,6 +166,7 @@ Public Class CASHGUARD
                 oCajonMonedero.ofrmCashGuardCobrar = New frmCashGuardCobrar
                 oCajonMonedero.ofrmCashGuardCobrar.APagar = ImportParameterObligatorio
                 oCajonMonedero.ofrmCashGuardCobrar.ShowDialog()
+                oCajonMonedero.ofrmCashGuardCobrar.Dispose()
                 If oCajonMonedero.EsperandoDinero = False Then
                     Do While lngErrores = 6 AndAlso iIntentos < 3
                         lngErrores = oCajonMonedero.oCashGuard.amountDueCG(ImportParameterObligatorio, Timestamp, ChangeToBeReturned, strResult)
