@@ -1,11 +1,11 @@
 Public Class ConnectionParams
-    Private Instancia As Int32 = 0
+    Private Shared Instancia As Int32 = 0
     Public Shared Server As String = ""
     Public Shared Database As String = ""
     Public Shared User As String = ""
     Public Shared Pwd As String = ""
     Public Sub New()
-        ' Instancia is per object and starts at 0, so every New clears all shared connection
+        ' Instancia is shared and starts at 0, so only the first New clears all shared connection
         ' values.
         If Instancia = 0 Then
             Instancia = 1
