@@ -395,6 +395,7 @@ Public Class BalanzaMettlerToledo
                     Application.DoEvents()
                 End If
             Loop
+            RelojPeso.Dispose()
             If icod = 0 Then
                 Return dcantidad
             Else
@@ -412,8 +413,8 @@ Public Class BalanzaMettlerToledo
         ireintentos = ireintentos + 1
     End Sub
     ''' <summary>
-    ''' Sends record 01 with the six-character price between ESC marks. Returns 0 when accepted; a
-    ''' checksum exchange (10) also counts as accepted once record 01 has been sent again.
+    ''' Sends record 01 with the six-character price between ESC marks. Returns 0 when accepted; after
+    ''' a checksum exchange (10) record 01 is sent again and its reply decides the result.
     ''' </summary>
     Private Shared Function SetPrecio(ByVal Precio As String) As Int64
         Dim ret As Int64
@@ -443,8 +444,9 @@ Public Class BalanzaMettlerToledo
                             Return 0
 
                         Case 1
-                        ' After the checksum exchange record 01 is resent with a fixed six-digit
-                        ' value, not Precio, and its reply is not read.
+                            Return ret
+                        ' After the checksum exchange record 01 is resent with Precio and its
+                        ' reply is interpreted.
                         Case 10
                             CmdBuf.Remove(0, CmdBuf.Length)
                             CmdBuf.Append(Convert.ToChar(EOT))
@@ -452,17 +454,18 @@ Public Class BalanzaMettlerToledo
                             CmdBuf.Append(0)
                             CmdBuf.Append(1)
                             CmdBuf.Append(Convert.ToChar(ESC))
-                            CmdBuf.Append(0)
-                            CmdBuf.Append(0)
-                            CmdBuf.Append(5)
-                            CmdBuf.Append(3)
-                            CmdBuf.Append(2)
-                            CmdBuf.Append(4)
+                            CmdBuf.Append(Mid(Precio, 1, 1))
+                            CmdBuf.Append(Mid(Precio, 2, 1))
+                            CmdBuf.Append(Mid(Precio, 3, 1))
+                            CmdBuf.Append(Mid(Precio, 4, 1))
+                            CmdBuf.Append(Mid(Precio, 5, 1))
+                            CmdBuf.Append(Mid(Precio, 6, 1))
                             CmdBuf.Append(Convert.ToChar(ESC))
                             CmdBuf.Append(Convert.ToChar(ETX))
                             CmdBuf.Append(Convert.ToChar(0))    '-- Incluir el '\0' del final.
-                            Enviar()
-                            Return 0
+                            ret = Enviar()
+                            If ret = 0 Then ret = InterpDlg06()
+                            Return ret
                         Case Else
                             Return ret
                     End Select
@@ -675,10 +678,10 @@ L0:
                                 End If
                                 sLinea = ""
                             End If
-                            ' Every "#" must start a full four-character tag; with fewer than four
-                            ' characters left this throws, the Catch shows the message and the
-                            ' rest of the ticket is skipped.
-                            Select Case sTextoSinEtiqueta.Substring(i, 4)
+                            ' Every "#" starts a four-character tag; with fewer than four
+                            ' characters left it is read padded with spaces and skipped as an
+                            ' unknown tag.
+                            Select Case sTextoSinEtiqueta.PadRight(i + 4).Substring(i, 4)
                                 Case "#DBD"
                                     ImprimirTipoFuente(3)
                                 Case "#PBD"
