@@ -97,8 +97,8 @@ Public Class Db2Cash
                     Return False
                 End If
             End If
-            ' 1 is the only success. Codes not listed leave sError empty but still fail and are
-            ' logged.
+            ' 1 is the only success. Codes not listed are reported with their numeric code, still
+            ' fail and are logged.
             If intRetorno <> 1 Then 'Si devuelve 1 significa que OK
 
                 Select Case intRetorno
@@ -117,6 +117,8 @@ Public Class Db2Cash
                         sError = "Timeout, la operación ha llevado mucho tiempo y no se ha podido completar."
                     Case 116
                         sError = "Error al procesar los datos enviados"
+                    Case Else
+                        sError = "Error DB2Cash, código: " & intRetorno.ToString
 
                 End Select
 
