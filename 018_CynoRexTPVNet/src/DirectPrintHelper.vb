@@ -269,7 +269,7 @@ Public Class DirectPrintHelper
   End Function
 
   ''' <summary>
-  ''' EAN check digit: weight 1 on even 0-based positions from the left, 3 on odd ones. For
+  ''' EAN check digit: weight 3 on the last digit and every second one before it, 1 on the rest. For
   ''' "123456789012" the weighted sum is 92, so the digit is (10 - 2) Mod 10 = 8. The outer Mod
   ''' turns a sum that is already a multiple of 10 into 0 rather than 10. A non-digit character
   ''' makes Convert.ToInt32 throw.
@@ -283,7 +283,7 @@ Public Class DirectPrintHelper
 
     For iCntr = 0 To strCodeBar.Length - 1
       intValue = Convert.ToInt32(strCodeBar.Substring(iCntr, 1))
-      If (iCntr Mod 2) = 0 Then
+      If ((strCodeBar.Length - iCntr) Mod 2) = 0 Then
         intTotal = intTotal + (intValue * 1)
       Else
         intTotal = intTotal + (intValue * 3)
@@ -369,6 +369,13 @@ Public Class DirectPrintHelper
 
     '## Guarda la imagen
     FSal.Save(Application.StartupPath & "\CodeBar.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+
+    varGraficoImagen.Dispose()
+    FSal.Dispose()
+    varBarrasBrushB.Dispose()
+    varBarrasBrushW.Dispose()
+    varFuente.Dispose()
+    varFuenteCodigo.Dispose()
 
   End Sub
 
@@ -638,7 +645,7 @@ Public Class DirectPrintHelper
                   ' Every '#' starts a four-character token. If the four characters match no
                   ' case they are still skipped, so a literal '#' in ticket text hides itself
                   ' and the three characters after it.
-                  Select Case varAuxFila.Substring(varK, 4)
+                  Select Case varAuxFila.PadRight(varK + 4).Substring(varK, 4)
 
                     Case "#DBD"
                       varFuenteActual = varFuenteDobleHG
@@ -688,6 +695,7 @@ Public Class DirectPrintHelper
                       Dim varBRec As New Rectangle(CInt(varPosicionRecuadro.X - varFuenteActual.Size), CInt(varPosicionTexto.Y - 2), CInt(varSrtaury), varFuenteActual.Height)
                       Dim varPinRect As New Pen(Color.Black, 5)
                       varGraficoImagen.DrawRectangle(varPinRect, varBRec)
+                      varPinRect.Dispose()
                       varBEnc = False
                     Else
 
@@ -717,6 +725,7 @@ Public Class DirectPrintHelper
 
               ' Line height follows the font in use at the end of the line.
               varPosicionTexto.Y = varPosicionTexto.Y + varFuenteActual.Height
+              If varBCodeBarImpreso Then varPosicionTexto.Y = varPosicionTexto.Y + varFCodeBar.Height + 5
               varPosicionTexto.X = varAuxPoisiconTexto
 
             Else
@@ -746,6 +755,19 @@ Public Class DirectPrintHelper
 
       ' Imprimir prints this file from the startup folder, so the name must match there.
       varTicket.Save(Application.StartupPath & "\" & varMultiLinea & ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+
+      varGraficoImagen.Dispose()
+      varTicket.Dispose()
+      varForeColorBrush.Dispose()
+      varBackColorBrush.Dispose()
+      varFuenteNormal.Dispose()
+      varFuenteNormalHG.Dispose()
+      varFuenteDoble.Dispose()
+      varFuenteDobleHG.Dispose()
+      varFuenteComprimida.Dispose()
+      varFuenteComprimidaHG.Dispose()
+      If varFCodeBar IsNot Nothing Then varFCodeBar.Dispose()
+      If varFImagen IsNot Nothing Then varFImagen.Dispose()
 
       BmpImpresoraDALBEBEX = True
     Catch ex As Exception
@@ -1019,6 +1041,7 @@ Public Class DirectPrintHelper
             If .Open() Then
               .Print(TextoImpresora(NumCopia))
               .Close()
+              Return True
             End If
           End With
 
@@ -1038,6 +1061,7 @@ Public Class DirectPrintHelper
               If .Open() Then
                 .Print(TextoImpresora(NumCopia))
                 .Close()
+                Return True
               End If
             End With
 
@@ -1102,6 +1126,7 @@ Public Class DirectPrintHelper
                   Catch ex As Exception
                     ' Print errors here are logged, not shown.
                     Aplicacion.GuardarError(Aplicacion.CadenaTraducida("Generico", "msg_ErrorImprimiendo", False), ex.Message)
+                    Return False
                   End Try
 
                 Case "C"
@@ -1120,6 +1145,7 @@ Public Class DirectPrintHelper
                 Case "S"
 
               End Select
+              Return True
             Catch ex As Exception
               XtraMessageBox.Show(Aplicacion.CadenaTraducida("Generico", "msg_ImprimirOPOS", False) & " " & ex.Message, Aplicacion.CadenaTraducida("Error", "String_Form_Text", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
@@ -1141,6 +1167,7 @@ Public Class DirectPrintHelper
               Case "C"
                 BalanzaMettlerToledo.AbrirCajon()
             End Select
+            Return True
 
           End If
 
@@ -1156,6 +1183,7 @@ Public Class DirectPrintHelper
               Case "C"
                 DispositivosIP.AbrirCajon(dttTPVPeriferico.Rows(0)("NombreWin"))
             End Select
+            Return True
           End If
 
         Case Else
