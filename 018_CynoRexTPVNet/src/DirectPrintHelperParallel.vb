@@ -46,9 +46,9 @@ Public Class DirectPrintHelperParallel
             Open = True
             hPort = CreateFile("LPT" & intParallelPort, GENERIC_WRITE, FILE_SHARE_WRITE, security, OPEN_EXISTING, 0, 0)
             pointer = New IntPtr(hPort)
-            ' Passing True makes the SafeFileHandle own the handle, so closing outFile also
-            ' releases it.
-            safeHandle = New Microsoft.Win32.SafeHandles.SafeFileHandle(pointer, True)
+            ' Passing False leaves the handle owned here, so Close releases it with CloseHandle
+            ' after outFile is closed.
+            safeHandle = New Microsoft.Win32.SafeHandles.SafeFileHandle(pointer, False)
             outFile = New System.IO.FileStream(safeHandle, FileAccess.Write)
             If IsNothing(outFile) Then
                 Open = False
@@ -64,6 +64,9 @@ Public Class DirectPrintHelperParallel
         Try
             ' Each call wraps the same stream in a new writer that encodes with code page 850.
             ' AutoFlush is off, so the bytes may stay buffered until Close flushes them.
+            If Not IsNothing(fileWriter) Then
+                fileWriter.Flush()
+            End If
             fileWriter = New System.IO.StreamWriter(outFile, System.Text.Encoding.GetEncoding(850))
             fileWriter.AutoFlush = False
 
@@ -76,9 +79,14 @@ Public Class DirectPrintHelperParallel
     Public Sub Close()
         ' The flush must come before the stream is closed, or text still held in the writer is
         ' lost.
-        fileWriter.Flush()
-        fileWriter.Close()
-        outFile.Close()
+        If Not IsNothing(fileWriter) Then
+            fileWriter.Flush()
+            fileWriter.Close()
+            fileWriter = Nothing
+        End If
+        If Not IsNothing(outFile) Then
+            outFile.Close()
+        End If
         CloseHandle(hPort)
     End Sub
 End Class
