@@ -159,7 +159,10 @@ Public Class DirectPrintHelperSerial
             ' port for the next call. When no bytes are waiting, BufferPuerto keeps its previous
             ' value.
             Dim cad(Longitud - 1) As Byte
-            SerialPort.Read(cad, 0, cad.Length)
+            Dim intLeidos As Integer = 0
+            Do While intLeidos < cad.Length
+                intLeidos += SerialPort.Read(cad, intLeidos, cad.Length - intLeidos)
+            Loop
             Me.BufferPuerto = DecodificarScanner(cad)
         End If
     End Sub
