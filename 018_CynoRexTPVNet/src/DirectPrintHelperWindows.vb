@@ -20,7 +20,7 @@ Public Class DirectPrintHelperWindows
     Private strPrinterName As String = ""
 
     <Runtime.InteropServices.DllImport("winspool.Drv", EntryPoint:="OpenPrinterW", SetLastError:=True, CharSet:=Runtime.InteropServices.CharSet.Unicode, ExactSpelling:=True, CallingConvention:=Runtime.InteropServices.CallingConvention.StdCall)> _
-    Private Shared Function OpenPrinter(ByVal src As String, ByRef hPrinter As IntPtr, ByVal pd As Long) As Boolean
+    Private Shared Function OpenPrinter(ByVal src As String, ByRef hPrinter As IntPtr, ByVal pd As IntPtr) As Boolean
     End Function
 
     <Runtime.InteropServices.DllImport("winspool.Drv", EntryPoint:="ClosePrinter", SetLastError:=True, CharSet:=Runtime.InteropServices.CharSet.Unicode, ExactSpelling:=True, CallingConvention:=Runtime.InteropServices.CallingConvention.StdCall)> _
@@ -65,7 +65,7 @@ Public Class DirectPrintHelperWindows
         bSuccess = False   ' Asume fallo hasta que tengamos evidencias de lo contrario.
 
         ' Abrir impresora.
-        If OpenPrinter(strPrinterName, hPrinter, 0) Then
+        If OpenPrinter(strPrinterName, hPrinter, IntPtr.Zero) Then
 
             ' Iniciar un documento.
             If StartDocPrinter(hPrinter, 1, di) Then
