@@ -58,12 +58,15 @@ Public Class DispositivosIP
         End Try
     End Sub
     ''' <summary>
-    ''' Handles completion for both the drawer and the print requests. The result and any error in e
-    ''' are not read.
+    ''' Handles completion for both the drawer and the print requests. The result in e is not read;
+    ''' an error in e is shown in a message box.
     ''' </summary>
     Private Shared Sub UploadStringCompletedEventHandler(ByVal sender As Object, ByVal e As UploadStringCompletedEventArgs)
         Try
             'aqui se pueden leer los valores de retorno de la variable e
+            If e.Error IsNot Nothing Then
+                MsgBox("Error: " & e.Error.Message)
+            End If
         Catch ex As Exception
 
         End Try
