@@ -39,7 +39,7 @@ Public Class DispositivosOPOS
                 Visor.Close()
             End If
             If Not Balanza Is Nothing Then
-                Balanza.Release()
+                If Balanza.Claimed Then Balanza.Release()
                 Balanza.Close()
             End If
             If Not ImpresoraFiscal.Printer Is Nothing Then
@@ -71,7 +71,7 @@ Public Class DispositivosOPOS
 
         ' Names are stored uppercase and separated by ";". A receipt printer already listed
         ' returns at once, before the device list is touched.
-        If InStr(sNombresDispositivosCargados & ";", dttTPVPeriferico.Rows(0).Item("NombreWin").ToUpper) > 0 And dttTPVPeriferico.Rows(0).Item("TipoPeriferico").ToUpper = "I" Then Exit Sub
+        If InStr(";" & sNombresDispositivosCargados, ";" & dttTPVPeriferico.Rows(0).Item("NombreWin").ToUpper & ";") > 0 And dttTPVPeriferico.Rows(0).Item("TipoPeriferico").ToUpper = "I" Then Exit Sub
         ' Devices are enumerated once and cached. ReiniciarImpresoraFiscal reopens from this same
         ' cached list.
         If oDispositivos Is Nothing Then oDispositivos = explorer.GetDevices()
@@ -98,7 +98,12 @@ Public Class DispositivosOPOS
                                 estr.Printer = explorer.CreateInstance(oDispositivos(j))
                                 estr.Printer.Open()
                                 ' Claim waits up to 50 ms for exclusive access.
-                                estr.Printer.Claim(50)
+                                Try
+                                    estr.Printer.Claim(50)
+                                Catch
+                                    estr.Printer.Close()
+                                    Throw
+                                End Try
                                 estr.Printer.DeviceEnabled = True
                                 estr.NamePrinter = dttTPVPeriferico.Rows(0).Item("NombreWin").ToUpper
                                 sLogo = Aplicacion.strDirectorioAplicacion & "Logo.bmp"
