@@ -158,7 +158,7 @@ Public Class DocumentoInforme
 
         ci = Nothing
 
-        rptDocument.Dispose()
+        If rptDocument IsNot Nothing Then rptDocument.Dispose()
 
     End Sub
 
@@ -221,12 +221,12 @@ Public Class DocumentoInforme
                     sAux += CadenaTraducidaT("Generico", "Telefono") & ":  " & Parametros.General.Empresa.dttEmpresa.Rows(0)("Telefono1") & " - "
                     sAux += CadenaTraducidaT("Generico", "Fax") & ":  " & Parametros.General.Empresa.dttEmpresa.Rows(0)("Fax") & " - "
                     sAux += IIf(Parametros.General.Empresa.dttEmpresa.Rows(0)("RegistroMercantil") Is System.DBNull.Value, "", Parametros.General.Empresa.dttEmpresa.Rows(0)("RegistroMercantil"))
-                    sAux = Replace(sAux, vbCrLf, " + chr(13) + ")
-                    SetValorFormula(oFormula, sAux)
+                    sAux = Replace(Replace(sAux, "'", "''"), vbCrLf, "' + chr(13) + '")
+                    oFormula.Text = "'" & sAux & "'"
                 Case "Origen"
-                    ' The translated text has its quotes doubled before SetValorFormula runs,
-                    ' and a colon is appended.
-                    SetValorFormula(oFormula, Replace(CadenaTraducidaT("Generico", "DatosEnvio"), "'", "''") & ":")
+                    ' A colon is appended to the translated text; SetValorFormula doubles its
+                    ' quotes.
+                    SetValorFormula(oFormula, CadenaTraducidaT("Generico", "DatosEnvio") & ":")
 
                 Case "TextoPagina"
                     SetValorFormula(oFormula, CadenaTraducidaT("Generico", "Pagina"))
@@ -643,7 +643,9 @@ Public Class DocumentoInforme
                 cr.SetDataSource(dsDataSet)
             Case DataSourceType.XMLFile
                 If strReportDocumentFileName.Length > 0 Then
-                    t.Location = strXMLFile
+                    For Each t In cr.Database.Tables
+                        t.Location = strXMLFile
+                    Next t
                 End If
         End Select
 
@@ -695,7 +697,7 @@ Public Class DocumentoInforme
 
     ''' <summary>
     ''' Returns False after any exception during generation and shows the generic printer
-    ''' warning. It returns True when nothing was thrown, even if Logon returned False.
+    ''' warning. It also returns False when Logon returns False.
     ''' </summary>
     Private Function Generar() As Boolean
 
@@ -706,7 +708,7 @@ Public Class DocumentoInforme
             ' Only SQLDatabase and XMLFile reach this block, so Parameters and RecordSelection
             ' have no effect for DataSet or None.
             If Not enmDataSourceType = DataSourceType.None And Not enmDataSourceType = DataSourceType.DataSet Then
-                Logon(rptDocument)
+                If Not Logon(rptDocument) Then Return False
                 SetParameters()
                 SetRecordSelection()
             End If
