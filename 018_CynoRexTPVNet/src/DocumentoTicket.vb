@@ -41,7 +41,7 @@ Public Class DocumentoTicket
                 bPermiteVacios = False
             End If
             strValor = ""
-            If aValores.GetUpperBound(0) = 6 Then      'No separador miles
+            If aValores.GetUpperBound(0) >= 6 Then      'No separador miles
                 bNoSeparadorMiles = aValores(6).ToUpper = "M"
             Else
                 bNoSeparadorMiles = False
@@ -479,6 +479,7 @@ Public Class DocumentoTicket
             Next
 
         Catch ex As Exception
+            MsgBox("Error en la generacion del ticket:" & ex.Message)
         End Try
 
     End Sub
@@ -517,7 +518,11 @@ Public Class DocumentoTicket
                     Case "System.Double", "System.Int16", "System.Int32"
                         If Valor = 0 Then Return TelviZa.Helpers.String.PadRight("", Campo.Longitud)
                     Case Else
-                        If Val("0" & Trim(CStr(Valor))) = 0 Then Return TelviZa.Helpers.String.PadRight("", Campo.Longitud)
+                        If IsNumeric(Valor) Then
+                            If CDbl(Valor) = 0 Then Return TelviZa.Helpers.String.PadRight("", Campo.Longitud)
+                        ElseIf Val("0" & Trim(CStr(Valor))) = 0 Then
+                            Return TelviZa.Helpers.String.PadRight("", Campo.Longitud)
+                        End If
                 End Select
             End If
             'Si el campo es de tipo numérico se le dá el formato para Epson
@@ -583,8 +588,8 @@ Public Class DocumentoTicket
                     bPasarTexto = True
                 End While
             Finally
+                sr.Close()
             End Try
-            sr.Close()
         Else
             DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("VisorInforme", "msg_NoExisteInforme", False) & " " & FicheroDefinicion, Aplicacion.CadenaTraducida("Generico", "msg_Error", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
