@@ -220,6 +220,7 @@ Public Class frmSeleccionMesa
                 Loop
             End If
         End With
+        ofrmSeleccionVendedor.Dispose()
         Return blnLoguear
     End Function
     Private Function ProcesaTecla(ByVal sender As Object, ByVal Key As System.Windows.Forms.Keys) As Boolean
@@ -257,10 +258,10 @@ Public Class frmSeleccionMesa
                             ExecuteSQL("UPDATE TPVVentasEnReposo SET Capacidad=" & CabeceraMesa.Rows(0)("Capacidad") & _
                                    " WHERE NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & _
                                    " AND Mesa=" & strPrimaryKey & _
-                                   " AND SeccionId='" & EscaparSQL(Aplicacion.Seccion) & "'", False, True)
+                                   " AND SeccionId='" & EscaparSQL(CStr(CabeceraMesa.Rows(0)("SeccionId"))) & "'", False, True)
                         End If
 
-                        If CabeceraMesa.Rows(0)("Situacion") > 0 AndAlso CabeceraMesa.Rows(0)("CodigoDeVendedorUltimo") = 0 Then
+                        If CabeceraMesa.Rows(0)("Situacion") > 0 AndAlso (CabeceraMesa.Rows(0)("CodigoDeVendedorUltimo") Is DBNull.Value OrElse CabeceraMesa.Rows(0)("CodigoDeVendedorUltimo") = 0) Then
                             If Venta.Vendedor Is Nothing OrElse Venta.Vendedor.Rows.Count = 0 Then
                                 CabeceraMesa.Rows(0)("CodigoDeVendedorUltimo") = Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor")
                             Else
@@ -270,11 +271,14 @@ Public Class frmSeleccionMesa
                                 ExecuteSQL("UPDATE TPVVentasEnReposo SET CodigoDeVendedorUltimo=" & CabeceraMesa.Rows(0)("CodigoDeVendedorUltimo") & _
                                        " WHERE NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & _
                                        " AND Mesa=" & strPrimaryKey & _
-                                       " AND SeccionId='" & EscaparSQL(Aplicacion.Seccion) & "'", False, True)
+                                       " AND SeccionId='" & EscaparSQL(CStr(CabeceraMesa.Rows(0)("SeccionId"))) & "'", False, True)
                                 Rutinas.GrabarAuditoria(Aplicacion.CadenaTraducidaT("Generico", "Cambio", False).ToUpper & Aplicacion.CadenaTraducidaT("Generico", "Vendedor", True).ToUpper, _
                                                          Aplicacion.CadenaTraducidaT("frmSeleccionMesa", "msg_Situacion_EnUso", False).ToLower & "-" & Aplicacion.CadenaTraducidaT("Generico", "pnbNuevo", False).ToLower, _
                                                          "0 - " & CabeceraMesa.Rows(0)("CodigoDeVendedorUltimo"), "M")
                             Catch ex As Exception
+                                DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+                                Timer1.Enabled = True
+                                Return blnResult
                             End Try
                         End If
                         If CabeceraMesa.Rows(0)("Situacion") > 0 Then
@@ -309,6 +313,8 @@ Public Class frmSeleccionMesa
                             ExecuteSQL("UPDATE TPVVentasEnReposo SET Situacion=0 WHERE Situacion=2", False, True) 'Mesas modificadas y situadas en ENUSO, se desbloquean al salir a esta pantalla.
                             Timer1.Enabled = True
                         Catch ex As Exception
+                            DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+                            Timer1.Enabled = True
                         End Try
                     End If
                     txtMesa.EditValue = Buffer
@@ -410,8 +416,8 @@ Public Class frmSeleccionMesa
                         bRecargarVenta = frmUnirMesas.RecargaVenta
                         BarraMesas1.CargarBarra(Aplicacion.Seccion)
                         .Close()
-                        .Dispose()
                     End If
+                    .Dispose()
                 End With
             Case Keys.F6
                 If Parametros.General.Configuracion.strSector.ToUpper = "RES" Then
@@ -872,7 +878,7 @@ Public Class frmSeleccionMesa
         Dim drCombinacion As DataRow
 
         For Each drCombinacion In dttFamColores.Rows
-            If drCombinacion("Colores") = Me.GVColores.GetRowCellValue(Me.GVColores.FocusedRowHandle, "Colores") Then
+            If drCombinacion.RowState <> DataRowState.Deleted AndAlso drCombinacion("Colores") = Me.GVColores.GetRowCellValue(Me.GVColores.FocusedRowHandle, "Colores") Then
                 drCombinacion.Delete()
                 Exit Sub
             End If
