@@ -200,6 +200,7 @@ Namespace Helpers.DAL
                 ' This is the total declared over all CD rows, including payment methods hidden
                 ' from DeclaracionDiario.
                 drLinea("ImporteTotalDeclaracion") = dttCintaDeclaracion.Compute("SUM(ImporteZ)", "")
+                If IsDBNull(drLinea("ImporteTotalDeclaracion")) Then drLinea("ImporteTotalDeclaracion") = 0
                 drLinea("ImporteTotalDeclaracionDivisa1") = drLinea("ImporteTotalDeclaracion") * FactorCambioDeDivisa( _
                  strDivisa, strDivisa1)
                 If Not dttCierre Is Nothing AndAlso dttCierre.Rows.Count > 0 Then
@@ -1395,6 +1396,7 @@ Namespace Helpers.DAL
                 End If
 
                 dsDeclaracion.Tables.Clear()
+                Return True
 
             Catch ex As Exception
                 ' strSQL holds only the last query built in that variable. Failures in steps that
