@@ -46,7 +46,7 @@ Namespace Helpers.DAL
                         sFiltro = "CodigoCliente=" & lCliente & " AND Estado is null"
                         If CBool(VGSQL.ExecuteSQLScalar("SELECT GenerarChequeRegalo FROM Clientes WHERE CodigoDeCliente=" & lCliente, True)) = True Then sFiltro = sFiltro & " AND TipoDocumento='X'"
                         dttMovimientos = VGSQL.ExecuteSQL2DT("SELECT * FROM MovimientosPuntos WHERE " & sFiltro & " ORDER BY Posicion", False, True)
-                        If dttMovimientos.Rows.Count > 0 Then iPuntosCliente = dttMovimientos.Compute("SUM(Puntos)", "") Else iPuntosCliente = 0
+                        If dttMovimientos.Rows.Count > 0 Then iPuntosCliente = IIf(dttMovimientos.Compute("SUM(Puntos)", "") Is DBNull.Value, 0, dttMovimientos.Compute("SUM(Puntos)", "")) Else iPuntosCliente = 0
                         dttClientes = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & lCliente, False, True)
                     End Try
                 Else
@@ -115,7 +115,7 @@ Namespace Helpers.DAL
 
             If blnUtilizarWS = False OrElse dttTienda.Rows(0).Item("OnlineActualizacionCliente") = False Then
                 sFiltro = "CodigoCliente=" & lCliente & " AND Estado is null"
-                If CBool(VGSQL.ExecuteSQLScalar("SELECT GenerarChequeRegalos FROM Clientes WHERE CodigoDeCliente=" & lCliente, True)) = True Then sFiltro = sFiltro & " AND TipoDocumento='X'"
+                If CBool(VGSQL.ExecuteSQLScalar("SELECT GenerarChequeRegalo FROM Clientes WHERE CodigoDeCliente=" & lCliente, True)) = True Then sFiltro = sFiltro & " AND TipoDocumento='X'"
                 dttMovimientos = VGSQL.ExecuteSQL2DT("SELECT * FROM MovimientosPuntos WHERE " & sFiltro & " ORDER BY Posicion", False, True)
                 If dttMovimientos.Rows.Count > 0 Then dblImporteMovimientos = dttMovimientos.Compute("SUM(ImportePuntos)", "") Else dblImporteMovimientos = 0
             Else
@@ -125,7 +125,7 @@ Namespace Helpers.DAL
                 Catch ex As Exception
                     blnDesactivadosWS = True
                     sFiltro = "CodigoCliente=" & lCliente & " AND Estado is null"
-                    If CBool(VGSQL.ExecuteSQLScalar("SELECT GenerarChequeRegalos FROM Clientes WHERE CodigoDeCliente=" & lCliente, True)) = True Then sFiltro = sFiltro & " AND TipoDocumento='X'"
+                    If CBool(VGSQL.ExecuteSQLScalar("SELECT GenerarChequeRegalo FROM Clientes WHERE CodigoDeCliente=" & lCliente, True)) = True Then sFiltro = sFiltro & " AND TipoDocumento='X'"
                     dttMovimientos = VGSQL.ExecuteSQL2DT("SELECT * FROM MovimientosPuntos WHERE " & sFiltro & " ORDER BY Posicion", False, True)
                     If dttMovimientos.Rows.Count > 0 Then dblImporteMovimientos = dttMovimientos.Compute("SUM(ImportePuntos)", "") Else dblImporteMovimientos = 0
                 End Try
@@ -178,6 +178,7 @@ Namespace Helpers.DAL
             Dim bDevuelve As Boolean
             Dim dttArticulo As DataTable
             Dim dMiPrecio As Double
+            Dim dPrecioIntroducido As Double
             Dim sNombreArt As String
             bDevuelve = True
             Dim BtModelo As BotonModelo
@@ -189,6 +190,7 @@ Namespace Helpers.DAL
                 Else
                     dMiPrecio = 0
                 End If
+                dPrecioIntroducido = dMiPrecio
                 For Each BtModelo In sModelos
 
                     ' Buttons without a PrimaryKey or without a positive Cantidad are skipped.
@@ -200,7 +202,7 @@ Namespace Helpers.DAL
                             ' in the sale.
                             sNombreArt = Mid(dttArticulo.Rows(0).Item("Descripcion"), 1, 50)
 
-                            If dMiPrecio = 0 Then dMiPrecio = BtModelo.Precio
+                            If dPrecioIntroducido = 0 Then dMiPrecio = BtModelo.Precio Else dMiPrecio = dPrecioIntroducido
                             If bForzarPrecio0 = True Then dMiPrecio = 0
 
                             If bEsSuplemento = True Then
