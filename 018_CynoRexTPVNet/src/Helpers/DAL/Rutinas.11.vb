@@ -94,7 +94,7 @@ Namespace Helpers.DAL
                 If con.Rows(0)("Franquicia") Is DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & IIf(con.Rows(0)("Franquicia"), 0, 1) & ","
+                    sSQL = sSQL & IIf(con.Rows(0)("Franquicia"), 1, 0) & ","
                 End If
 
                 If con.Rows(0)("EsAlbaranOrigen") Is DBNull.Value Then
