@@ -65,14 +65,14 @@ Namespace Helpers.DAL
                     sSqL += FormatearNumeroSQL(dttCabecera.Rows(0).Item("CodigoDeAlmacen")) & ","
                 End If
                 If dttCabecera.Rows(0).Item("CodigoDeAlmacenDestino") Is DBNull.Value Then
-                    sSqL += "null,"
+                    sSqL += "null,0,"
                 Else
                     sSqL += FormatearNumeroSQL(dttCabecera.Rows(0).Item("CodigoDeAlmacenDestino")) & ",0,"
                 End If
                 If dttCabecera.Rows(0).Item("Franquicia") Is DBNull.Value Then
                     sSqL += "null,"
                 Else
-                    sSqL += IIf(CBool(dttCabecera.Rows(0).Item("Franquicia")), 0, 1) & ","
+                    sSqL += IIf(CBool(dttCabecera.Rows(0).Item("Franquicia")), 1, 0) & ","
                 End If
                 If (dttCabecera.Rows(0).Item("EsAlbaranOrigen")) Is DBNull.Value Then
                     sSqL += "null,"
