@@ -184,7 +184,8 @@ Namespace Helpers.DAL
                 If Not rSec Is Nothing AndAlso rSec.Rows.Count > 0 Then Return True
                 Return False
             Catch ex As Exception
-
+                GuardarError(Now.ToString & " -> Error ExisteSeccion : " & ex.Message)
+                Throw
             End Try
         End Function
 
