@@ -63,7 +63,7 @@ Namespace Helpers.DAL
                 If blnConsultaOnline = True Then
                     Try
                         Aplicacion.blnDesactivadosWS = False
-                        dttEstadisticas = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, "SELECT * FROM Estadisticas WHERE " & str1).Tables(0).Copy()
+                        dttEstadisticas = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, "SELECT * FROM Estadisticas WHERE " & str1 & " ORDER BY Posicion").Tables(0).Copy()
 
                         ' The time zone adjustment is applied only to tables that come back from
                         ' the service, not to local results.
@@ -106,7 +106,7 @@ Namespace Helpers.DAL
                     End If
                 End If
 
-                If dttTarifa Is Nothing Then
+                If dttTarifa Is Nothing OrElse dttTarifa.Rows.Count = 0 Then
                     dttTarifa = CargaTipoDeTarifa(Nothing)
                 End If
 
@@ -164,9 +164,9 @@ Namespace Helpers.DAL
                 ' taken over an empty table. TotalLineas counts the statistic rows, so lines
                 ' removed later for the RES sector still count here.
                 drLinea("TotalUnidades") = dttEstadisticas.Compute("SUM(Cantidad)", "")
-                ' The sale total is base plus IVA only. The equivalence surcharge is not included
-                ' here, although line Importe includes it for tax-included tariffs.
-                drLinea("ImporteTotalVenta") = dttEstadisticas.Compute("SUM(ImporteFactura)", "") + dttEstadisticas.Compute("SUM(ImporteIva)", "")
+                ' The sale total is base plus IVA plus the equivalence surcharge, which line
+                ' Importe also includes for tax-included tariffs.
+                drLinea("ImporteTotalVenta") = dttEstadisticas.Compute("SUM(ImporteFactura)", "") + dttEstadisticas.Compute("SUM(ImporteIva)", "") + IIf(dttEstadisticas.Compute("SUM(ImporteRecargoEquivalencia)", "") Is System.DBNull.Value, 0, dttEstadisticas.Compute("SUM(ImporteRecargoEquivalencia)", ""))
 
                 ' The total is converted to the second currency and rounded to DecimalesImporte.
                 ' For example, 20.00 × 0.85 with 2 decimals gives 17.00.
@@ -228,7 +228,7 @@ Namespace Helpers.DAL
                     End If
                 End If
 
-                ' Unlike the earlier tariff lookup, an empty result also falls back to the default
+                ' As in the earlier tariff lookup, an empty result also falls back to the default
                 ' here, because row 0 is read right below.
                 If dttTarifaCab Is Nothing OrElse dttTarifaCab.Rows.Count = 0 Then
                     dttTarifaCab = CargaTipoDeTarifa(Nothing)
@@ -821,8 +821,13 @@ Namespace Helpers.DAL
                         Else
                             ' With an inactive peripheral, nothing is printed and the document is
                             ' not marked printed.
-                            If CynoRex.TPV.Net.Parametros.Impresion.Ticket.dttTPVPeriferico.Rows(0).Item("Activo") Then
-                                Doc.Imprimir(1, CynoRex.TPV.Net.Parametros.Impresion.Ticket.dttTPVPeriferico)
+                            If drDiario("ConceptoId") = "TK" Then
+                                dttPerifericos = CynoRex.TPV.Net.Parametros.Impresion.Ticket.dttTPVPeriferico
+                            Else
+                                dttPerifericos = CynoRex.TPV.Net.Parametros.Impresion.Factura.dttTPVPeriferico
+                            End If
+                            If dttPerifericos.Rows(0).Item("Activo") Then
+                                Doc.Imprimir(1, dttPerifericos)
                                 MarcarDocumentoImpreso(drDiario("PosicionCinta"), drDiario("Tienda"), drDiario("Caja"))
                             End If
                         End If
