@@ -135,6 +135,8 @@ Namespace Helpers.DAL
 
                 dttTarifaCliente = VGSQL.ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa='" & VGSQL.ExecuteSQLScalar("SELECT Tarifa FROM Clientes WHERE CodigoDeCliente=" & lCliente, True) & "' AND CodigoDeArticulo=N'" & Replace(sCodigoDeArticulo, "'", "''") & "'", False, True)
                 If dttTarifaCliente IsNot Nothing AndAlso dttTarifaCliente.Rows.Count > 0 AndAlso dttTarifaCliente.Rows(0).Item("Precio") IsNot System.DBNull.Value Then
+                    Dim dttTipoDeTarifaCliente As DataTable = CargaTipoDeTarifa(VGSQL.ExecuteSQLScalar("SELECT Tarifa FROM Clientes WHERE CodigoDeCliente=" & lCliente, True))
+                    If dttTipoDeTarifaCliente IsNot Nothing AndAlso dttTipoDeTarifaCliente.Rows.Count > 0 Then dttTipoDeTarifa = dttTipoDeTarifaCliente
                     PrecioTarifa = Math.Round(dttTarifaCliente.Rows(0).Item("Precio") * FactorCambioDeDivisa(dttTipoDeTarifa.Rows(0).Item("Divisa"), Aplicacion.strDivisa), Parametros.General.Empresa.intDecimalesPrecio)
                 Else
                     PrecioTarifa = 0
