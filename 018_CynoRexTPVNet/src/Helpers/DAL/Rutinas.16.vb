@@ -765,7 +765,7 @@ Namespace Helpers.DAL
                             Dim MyConnexionObject As New SqlConnection(ConnectionString)
                             Try
                                 MyConnexionObject.Open()
-                                Dim cmdimagen As New SqlCommand(sSQL, MyConnexionObject)
+                                Using cmdimagen As New SqlCommand(sSQL, MyConnexionObject)
                                 ' Sent as SqlDbType.Image so the picture bytes are stored in the
                                 ' Imagen column as they arrived.
                                 Dim Param As New SqlParameter("@Imagen", SqlDbType.Image)
@@ -774,10 +774,13 @@ Namespace Helpers.DAL
                                 Param.Value = ds.Tables(0).Rows(0)("Imagen")
                                 cmdimagen.Parameters.Add(Param)
                                 cmdimagen.ExecuteNonQuery()
+                                End Using
 
                             Catch exc As Exception
                                 MsgBox("Error dando de alta el cliente en la tienda imagen: " & exc.Message)
                                 Return False
+                            Finally
+                                MyConnexionObject.Dispose()
                             End Try
 
                         Else
@@ -798,6 +801,8 @@ Namespace Helpers.DAL
                             Catch exc As Exception
                                 MsgBox("Error dando de alta el cliente en la tienda imagen: " & exc.Message)
                                 Return False
+                            Finally
+                                MyConnexionObjectCE.Dispose()
                             End Try
 
                         End If
