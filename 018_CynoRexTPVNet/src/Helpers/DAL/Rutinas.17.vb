@@ -219,6 +219,7 @@ Partial Public Class Rutinas
 
         Catch ex As Exception
             MsgBox("Error visualizando pedido: " & ex.Message)
+            Exit Sub
         End Try
 
         If Parametros.General.Configuracion.blnMostrarMensajesError Then
