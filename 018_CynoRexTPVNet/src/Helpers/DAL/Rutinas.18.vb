@@ -99,10 +99,10 @@ Namespace Helpers.DAL
                             sqlInsertVentaRestaurante &= "NumeroDeDocumentoOrigen,FechaUltimaModificacion,PosicionCinta,FormatoDocumento,Posicion)  VALUES ("
 
 
-                            ' The table number is the row position plus one, not the stored Mesa
-                            ' value. The till is taken from the table row, which matters when all
+                            ' The table number is the stored Mesa value of the table row. The till
+                            ' is taken from the table row, which matters when all
                             ' tills are shown.
-                            sqlInsertVentaRestaurante &= CynoRex.TPV.Net.Aplicacion.intNumeroDeTienda & "," & i + 1 & "," & dtComprobar.Rows(i)("Caja") & ","
+                            sqlInsertVentaRestaurante &= CynoRex.TPV.Net.Aplicacion.intNumeroDeTienda & "," & dtComprobar.Rows(i)("Mesa") & "," & dtComprobar.Rows(i)("Caja") & ","
 
                             ' A table with no capacity gets 1, and a table with no name gets its
                             ' position number.
@@ -169,9 +169,9 @@ Namespace Helpers.DAL
                                 sqlInsertVentaRestaurante &= dtComprobar.Rows(i)("CodigoDeCliente") & ","
                             End If
 
-                            ' Style 103 reads day/month/year, so the text from Now() must come out
-                            ' in that order under the current culture.
-                            sqlInsertVentaRestaurante &= CynoRex.TPV.Net.Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & Now() & "',103),0,'',0)"
+                            ' Style 103 reads day/month/year, so the text from Now() is written
+                            ' out in that order.
+                            sqlInsertVentaRestaurante &= CynoRex.TPV.Net.Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & Now().ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,'',0)"
 
                             VGSQL.ExecuteSQL(sqlInsertVentaRestaurante, False, True)
 
@@ -229,11 +229,11 @@ Namespace Helpers.DAL
                 End If
 
             Catch ex As Exception
-                ' A failure returns True with the message in sMens, so callers see the check as
-                ' passed.
+                ' A failure returns False with the message in sMens, so callers see the check as
+                ' not passed.
                 GuardarError("Comprobando si existe albaran origen en central y no transito: " & ex.Message, ex.StackTrace.ToString)
                 sMens = ex.Message
-                Return True
+                Return False
             End Try
 
         End Function
