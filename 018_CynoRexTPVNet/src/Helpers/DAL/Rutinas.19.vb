@@ -74,7 +74,7 @@ Partial Public Class Rutinas
             Dim SQL As String = ""
 
             'Añadimos el albarán y sus líneas
-            Dim iNumLineas As Integer = dttAlbaranDet.Rows.Count
+            Dim iNumLineas As Integer = dttAlbaranDet.Select(String.Format("Año={0} AND Serie='{1}' AND Numero={2}", iAño, cCodigoDoc, cNumero)).Length
 
             'CABECERA
 
@@ -477,7 +477,7 @@ Partial Public Class Rutinas
                     'Si está el artículo modificamos la cantidad total al real recibido
                     If Not Tabla Is Nothing AndAlso Tabla.Rows.Count > 0 Then
                         ' The received quantity replaces the stored one; it is not added to it.
-                        ExecuteSQL("UPDATE DetalleAlbaranTraspaso SET CantidadRecepcionada=" & dttMovAlm.Rows(iCont).Item("Cantidad") & " WHERE Contador=" & Tabla.Rows(0).Item("Contador"), False, True)
+                        ExecuteSQL("UPDATE DetalleAlbaranTraspaso SET CantidadRecepcionada=" & Replace(dttMovAlm.Rows(iCont).Item("Cantidad"), sSeparadorDecimales, ".") & " WHERE Contador=" & Tabla.Rows(0).Item("Contador"), False, True)
                     Else
                         'Si no está, lo insertamos generando todos los datos a partir del traspaso.
                         iNumLineas = iNumLineas + 1
@@ -552,7 +552,12 @@ Partial Public Class Rutinas
                 'Actualizamos el número del albarán maestro con su propio datos tras el proceso de recepción 
                 SQL = "UPDATE AlbaranTraspaso SET CodigoDeCuenta=CodigoDeCuenta WHERE Numero={0} AND Año={1} AND Serie='{2}'"
                 SQL = String.Format(SQL, cNumero, iAño, cCodigoDoc)
-                ExecuteSQL(SQL, False, True)
+                Try
+                    ExecuteSQL(SQL, False, True)
+                Catch ex As Exception
+                    XtraMessageBox.Show(ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    GuardarError("RecepcionarAlbaranDeTraspaso: " & ex.Message, ex.StackTrace.ToString)
+                End Try
 
             End If
 
@@ -604,9 +609,9 @@ Partial Public Class Rutinas
                     blnDesactivadosWS = True
 
                     XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS", False) & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    ' The receipt is already committed here; False only reports that the print
-                    ' data could not be fetched.
-                    Return False
+                    ' The receipt is already committed here, so True is returned; only printing
+                    ' is skipped.
+                    Return True
                 End Try
             Else
                 dttImp = ExecuteSQL2DT(sSQL, False, True)
