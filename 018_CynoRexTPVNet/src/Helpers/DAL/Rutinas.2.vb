@@ -92,8 +92,8 @@ Partial Public Class Rutinas
 
             If General.Configuracion.dttTienda.Rows(0)("AlbaranValorado") Then  ' Imprime formato valorado
 
+                Impresion.AlbaranTraspaso.strFicheroDocumentoValorado = Impresion.AlbaranTraspaso.strListadoDocumentoValorado(0)
                 If strSufijoInforme IsNot DBNull.Value AndAlso strSufijoInforme <> "" Then
-                    Impresion.AlbaranTraspaso.strFicheroDocumentoValorado = Impresion.AlbaranTraspaso.strListadoDocumentoValorado(0)
                     ' Inserts the series suffix before the first "." of the first listed file, for
                     ' example "Albaran.rpt" with suffix "B" becomes "AlbaranB.rpt". The name must
                     ' contain a "."; otherwise Mid gets a negative length, throws, and the Catch
@@ -120,8 +120,8 @@ Partial Public Class Rutinas
 
                     EscribeAFichero(nombreRPTTICK, ticketAlbaran)
 
-                    ' Only entry notes ask before printing. bPreguntarImpresion is honoured only
-                    ' in this priced-ticket branch. Answering No jumps to fin with blnResultado
+                    ' Only entry notes ask before printing, and only when bPreguntarImpresion is
+                    ' True. Answering No jumps to fin with blnResultado
                     ' still True, after the .dti copy has already been saved.
                     If bEsDeEntrada AndAlso bPreguntarImpresion AndAlso XtraMessageBox.Show(CadenaTraducida("frmVentas", "msg_ImprimirTicket", False), CadenaTraducida("Generico", "msg_Imprimir", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                         GoTo fin
@@ -161,7 +161,7 @@ Partial Public Class Rutinas
                     ' when blnGuardarInformesImpresos is set.
                     dIAct.ExportToRPT(nombreRPTTICK)
 
-                    If bEsDeEntrada AndAlso XtraMessageBox.Show(CadenaTraducida("frmVentas", "msg_ImprimirTicket", False), CadenaTraducida("Generico", "msg_Imprimir", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                    If bEsDeEntrada AndAlso bPreguntarImpresion AndAlso XtraMessageBox.Show(CadenaTraducida("frmVentas", "msg_ImprimirTicket", False), CadenaTraducida("Generico", "msg_Imprimir", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                         GoTo fin
                     End If
 
@@ -180,8 +180,8 @@ Partial Public Class Rutinas
 
             Else ' Imprime formato no valorado
 
+                Impresion.AlbaranTraspaso.strFicheroDocumentoNoValorado = Impresion.AlbaranTraspaso.strListadoDocumentoNoValorado(0)
                 If strSufijoInforme IsNot DBNull.Value AndAlso strSufijoInforme <> "" Then
-                    Impresion.AlbaranTraspaso.strFicheroDocumentoNoValorado = Impresion.AlbaranTraspaso.strListadoDocumentoNoValorado(0)
                     Impresion.AlbaranTraspaso.strFicheroDocumentoNoValorado = Mid(Impresion.AlbaranTraspaso.strFicheroDocumentoNoValorado, 1, InStr(Impresion.AlbaranTraspaso.strFicheroDocumentoNoValorado, ".") - 1) & strSufijoInforme & _
                                                                               Mid(Impresion.AlbaranTraspaso.strFicheroDocumentoNoValorado, InStr(Impresion.AlbaranTraspaso.strFicheroDocumentoNoValorado, "."))
                 End If
@@ -200,7 +200,7 @@ Partial Public Class Rutinas
 
                     EscribeAFichero(nombreRPTTICK, ticketAlbaran)
 
-                    If bEsDeEntrada AndAlso XtraMessageBox.Show(CadenaTraducida("frmVentas", "msg_ImprimirTicket", False), CadenaTraducida("Generico", "msg_Imprimir", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                    If bEsDeEntrada AndAlso bPreguntarImpresion AndAlso XtraMessageBox.Show(CadenaTraducida("frmVentas", "msg_ImprimirTicket", False), CadenaTraducida("Generico", "msg_Imprimir", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                         GoTo fin
                     End If
 
@@ -236,7 +236,7 @@ Partial Public Class Rutinas
                         dIAlbaran.ExportToRPT(nombreRPTTICK)
                     End If
 
-                    If bEsDeEntrada AndAlso XtraMessageBox.Show(CadenaTraducida("frmVentas", "msg_ImprimirTicket", False), CadenaTraducida("Generico", "msg_Imprimir", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+                    If bEsDeEntrada AndAlso bPreguntarImpresion AndAlso XtraMessageBox.Show(CadenaTraducida("frmVentas", "msg_ImprimirTicket", False), CadenaTraducida("Generico", "msg_Imprimir", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                         GoTo fin
                     End If
 
