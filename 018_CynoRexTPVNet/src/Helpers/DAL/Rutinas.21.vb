@@ -62,6 +62,7 @@ Partial Public Class Rutinas
         ' Declaration rows are summed on ImporteZ, while withdrawal rows below are summed on
         ' Importe.
         drWrk("ImporteTotalDeclaracion") = dttDiarioCD.Compute("SUM(ImporteZ)", "")
+        If drWrk("ImporteTotalDeclaracion") Is DBNull.Value Then drWrk("ImporteTotalDeclaracion") = 0
         ' The second-currency amount is the total times the exchange factor: 100 at a factor of
         ' 1.2 gives 120.
         drWrk("ImporteTotalDeclaracionDivisa1") = drWrk("ImporteTotalDeclaracion") * FactorCambioDeDivisa(Aplicacion.strDivisa, Aplicacion.strDivisa1)
@@ -214,6 +215,7 @@ Partial Public Class Rutinas
 
         End If
 
+        GenerarImpresionSalidaFondos = True
     End Function
 
     Public Shared Function GenerarImpresionInicioDia(ByVal drDiario As DataRow, Optional ByVal blnZDesasistida As Boolean = False) As Boolean
@@ -416,6 +418,7 @@ Partial Public Class Rutinas
 
                 End If
             End If
+            GenerarImpresionInicioDia = True
         Catch ex As Exception
             ' Any failure in the queries, parsing or printing ends here with a message, and the
             ' function returns False.
