@@ -299,6 +299,7 @@ HayMenosDe9DigitosMovil:
 
             VGSQL.ExecuteSQL(sSQL, False, True)
         Catch ex As Exception
+            Aplicacion.ErrorHandler("Error en ActualizarLineaPedidoAntesBorrar: " & ex.Message, Aplicacion.SeveridadError.Informacion)
         End Try
 
 
