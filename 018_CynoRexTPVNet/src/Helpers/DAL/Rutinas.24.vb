@@ -109,7 +109,7 @@ Partial Public Class Rutinas
                     ' The sum covers every line with the same article, so an article split across
                     ' lines is compared in total. Each of its lines is then checked and reported
                     ' separately.
-                    dCantidadPedida = .Compute("SUM(Cantidad)", "CodigoDeArticulo='" & .Rows(i).Item("CodigoDeArticulo") & "'")
+                    dCantidadPedida = .Compute("SUM(Cantidad)", "CodigoDeArticulo='" & Replace(.Rows(i).Item("CodigoDeArticulo"), "'", "''") & "'")
 
                     ' With blnAlmacenPorLinea, each line's own Almacen is used instead of the
                     ' resolved warehouse.
@@ -210,7 +210,7 @@ Partial Public Class Rutinas
                 For i As Integer = 0 To .Rows.Count - 1
                     ' CantidadFacturada is summed over all sale lines of the article, so the total
                     ' quantity is compared with stock.
-                    dCantidadPedida = .Compute("SUM(CantidadFacturada)", "CodigoDeArticulo='" & .Rows(i).Item("CodigoDeArticulo") & "'")
+                    dCantidadPedida = .Compute("SUM(CantidadFacturada)", "CodigoDeArticulo='" & Replace(.Rows(i).Item("CodigoDeArticulo"), "'", "''") & "'")
                     Dim strSQL As String
 
                     ' A NULL StockReal is read as 0. Stock is read from the local store's
