@@ -382,8 +382,8 @@ Namespace Helpers.DAL
 
                 'Procedemos al ajuste de stocks y movimientos de almacén
                 'Obtenemos las líneas del movimiento
-                SQLTmp = "SELECT * FROM Estadisticas WHERE NumeroDeFactura={0} AND NumeroDeTienda={1} AND NumeroDeCaja={2} AND TipoDocumento='{3}'"
-                SQLTmp = String.Format(SQLTmp, DtFila.Rows(0)("Ticket"), DtFila.Rows(0)("Tienda"), DtFila.Rows(0)("Caja"), LiteralSQL(DtFila.Rows(0)("ConceptoId")))
+                SQLTmp = "SELECT * FROM Estadisticas WHERE NumeroDeFactura={0} AND NumeroDeTienda={1} AND NumeroDeCaja={2} AND TipoDocumento='{3}' AND Serie='{4}'"
+                SQLTmp = String.Format(SQLTmp, DtFila.Rows(0)("Ticket"), DtFila.Rows(0)("Tienda"), DtFila.Rows(0)("Caja"), LiteralSQL(DtFila.Rows(0)("ConceptoId")), LiteralSQL(DtFila.Rows(0)("Serie")))
                 dtE = VGSQL.ExecuteSQL2DT(SQLTmp, False, True)
 
                 For Fila = 0 To dtE.Rows.Count - 1
@@ -655,7 +655,7 @@ Namespace Helpers.DAL
                                                 & " NumeroDocumento,Cantidad,CodigoParLotSerie,PLS,Modelo,Color,Talla,CodigoDeAlmacen,PrecioCosteMedio," _
                                                 & " PrecioCosteReal,CodigoDeCliente) " _
                                                 & " VALUES ('" _
-                                                & Replace(.Item("CodigoDeArticulo"), "'", "''") & "'," _
+                                                & Replace(vCodigoDeArticulo, "'", "''") & "'," _
                                                 & Aplicacion.intNumeroDeTienda & _
                                                 ",CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(True) & "',103)," _
                                                 & "'" & LiteralSQL(DtFila.Rows(0)("ConceptoId")) & "','S',"
@@ -667,7 +667,7 @@ Namespace Helpers.DAL
                                                 End If
                                                 SQLTmp = SQLTmp & "'" & LiteralSQL(vSerie) & "'," _
                                                 & Replace(cantidad * -1, Aplicacion.sSeparadorDecimales, ".") & "," _
-                                                & "'" & Replace(dtM.Rows(0)("CodigoParLotSerie"), "'", "''") & "',"
+                                                & "'" & LiteralSQL(dtM.Rows(0)("CodigoParLotSerie")) & "',"
                                                 ' PLS is 1 only when a non-empty lot/serial code
                                                 ' exists.
                                                 If Not dtM.Rows(0)("CodigoParLotSerie") Is DBNull.Value AndAlso dtM.Rows(0)("CodigoParLotSerie") <> "" Then
@@ -733,7 +733,7 @@ Namespace Helpers.DAL
                                     End If
                                     SQLTmp = SQLTmp & "'" & LiteralSQL(vSerie) & "'," _
                                     & Replace(dtE.Rows(Fila)("Cantidad") * -1, Aplicacion.sSeparadorDecimales, ".") & "," _
-                                    & "'" & Replace(dtM.Rows(0)("CodigoParLotSerie"), "'", "''") & "',"
+                                    & "'" & LiteralSQL(dtM.Rows(0)("CodigoParLotSerie")) & "',"
                                     If Not dtM.Rows(0)("CodigoParLotSerie") Is DBNull.Value AndAlso dtM.Rows(0)("CodigoParLotSerie") <> "" Then
                                         SQLTmp = SQLTmp & "1,"
                                     Else
