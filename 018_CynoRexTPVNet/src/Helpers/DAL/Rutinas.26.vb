@@ -118,7 +118,7 @@ Namespace Helpers.DAL
                     TablaLocal = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, strSQL).Tables(0)
                     ' An unknown series shows a message and returns Nothing without changing
                     ' SerieDocumento.
-                    If TablaLocal Is Nothing Then
+                    If TablaLocal Is Nothing OrElse TablaLocal.Rows.Count = 0 Then
                         MsgBox("Serie: " & strSerieDocumento & " no existe en central")
                         Return Nothing
                     Else
