@@ -109,8 +109,8 @@ Namespace Helpers.DAL
                     'No se envió un número de factura a esta función
                     If NuevoNumeroDeFactura(strSerieFactura, False, Transaccion).Rows(0)("UltimaFacturaClienteAñoActual") > Venta.Cabecera.Rows(0)("NumeroDeDocumento") Then
                         Venta.Cabecera.Rows(0)("NumeroDeDocumento") = NuevoNumeroDeFactura(strSerieFactura, False, Transaccion).Rows(0)("UltimaFacturaClienteAñoActual")
-                        lNumeroFactura = Venta.Cabecera.Rows(0)("NumeroDeDocumento")
                     End If
+                    lNumeroFactura = Venta.Cabecera.Rows(0)("NumeroDeDocumento")
                 End If
 
 
@@ -705,7 +705,7 @@ Namespace Helpers.DAL
                         'Error de clave duplicada
                         'Obtenemos el siguiente numero de factura
                         Dim lNumFact2 As Long
-                        lNumFact2 = Venta.Cabecera.Rows(0)("NumeroDeDocumento")
+                        lNumFact2 = lNumeroFactura
                         Venta.Cabecera.Rows(0)("NumeroDeDocumento") = NuevoNumeroDeFactura(strSerieFactura, False, Transaccion).Rows(0)("UltimaFacturaClienteAñoActual")
                         ' The retry swaps only the year, number and series at the start of the
                         ' VALUES clause. The search text must match the one built for the first
@@ -714,6 +714,7 @@ Namespace Helpers.DAL
                         ' reaches the outer one.
                         strSQL = Replace(strSQL, " VALUES (" & Year(CDate(Venta.Cabecera.Rows(0)("FechaOperacion"))) & "," & lNumFact2 & ",'" & Replace(strSerieFactura, "'", "''") & "',", " VALUES (" & Year(CDate(Venta.Cabecera.Rows(0)("FechaOperacion"))) & "," & Venta.Cabecera.Rows(0)("NumeroDeDocumento") & ",'" & Replace(strSerieFactura, "'", "''") & "',")
                         VGSQL.ExecuteSQL(strSQL, False, True)
+                        lNumeroFactura = Venta.Cabecera.Rows(0)("NumeroDeDocumento")
 
                     Else
                         bln = False
@@ -854,7 +855,7 @@ Namespace Helpers.DAL
 
 
                             fila("Precio1") = Math.Round(dblPrecioPagadoPorArticulo * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesPrecio"))
-                            fila("Importe1") = Math.Round(dblImporteConDescuento, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
+                            fila("Importe1") = Math.Round(dblImporteConDescuento * Aplicacion.dblFactorCambioDeDivisaADivisa1, CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
                             fila("Almacen") = CynoRex.TPV.Net.Aplicacion.intNumeroDeTienda
                             fila("ComentarioImpreso") = sngImprimirItem
                             fila("Comentario") = strDescripcionItem
