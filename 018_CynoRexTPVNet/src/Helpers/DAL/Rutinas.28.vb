@@ -25,8 +25,8 @@ Namespace Helpers.DAL
             'Indica si ha entrado en CB de peso o precio
             Dim blnEsEspecial As Boolean = False
 
-            ' Zero means no weight or price came from the code; the quantity logic further down
-            ' relies on this.
+            ' Zero with blnEsEspecial unset means no weight or price came from the code; the
+            ' quantity logic further down relies on this.
             dblValor = 0
             ' With either option off, this whole pass is skipped, and only the label format below
             ' can find the item.
@@ -96,11 +96,11 @@ Namespace Helpers.DAL
                     ' The fallback table is searched with the untruncated code.
                     dttAuxCodigoBarras = VGSQL.ExecuteSQL2DT("SELECT * FROM CodigosDeBarras WHERE CodigoBarras=N'" & Replace(strCodigoDeArticulo, "'", "''") & "'", False, True)
                     If Not dttAuxCodigoBarras Is Nothing AndAlso dttAuxCodigoBarras.Rows.Count > 0 Then
-                        ' From here, dblValor still at 0 means the code carried no weight or
-                        ' price, so the quantity comes from the barcode row and the keyboard.
+                        ' From here, when the code carried no weight or price, the quantity
+                        ' comes from the barcode row and the keyboard.
                         strCodigoDeArticulo = dttAuxCodigoBarras.Rows(0).Item("CodigoDeArticulo")
                         'En caso de introducir por el lector...
-                        If dblValor = 0 Then
+                        If dblValor = 0 AndAlso Not blnEsEspecial Then
 
                             'Si tenemos un codigo de barras que ya tiene unidades (para un determinado articulo y codigo de barras
                             'multiplicamos por la cantidad que queria el usuario.
