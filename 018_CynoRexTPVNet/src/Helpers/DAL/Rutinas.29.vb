@@ -155,11 +155,11 @@ Namespace Helpers.DAL
                                         vLong = VGSQL.ExecuteSQLScalar(txtSQL, True)
                                     End If
                                 Catch ex As Exception
-                                    ' A failed insert is only logged at Informacion severity. The
-                                    ' loop then goes on with the next component, and earlier
-                                    ' inserts stay, so a reservation can end up with only some of
-                                    ' its movements.
+                                    ' A failed insert is logged and passed on to the caller, which
+                                    ' stops the loop. Earlier inserts stay, so a reservation can
+                                    ' end up with only some of its movements.
                                     Aplicacion.ErrorHandler(ex, Aplicacion.SeveridadError.Informacion)
+                                    Throw
                                 End Try
                             Else
                                 DevExpress.XtraEditors.XtraMessageBox.Show(Aplicacion.CadenaTraducida("frmVentas", "msg_ArticuloNoExiste", False) & " " & dtArticulosEscandallo.Rows(intCounter).Item("CodigoDeArticulo"), Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -227,6 +227,7 @@ Namespace Helpers.DAL
                                 End If
                             Catch ex As Exception
                                 Aplicacion.ErrorHandler(ex, Aplicacion.SeveridadError.Informacion)
+                                Throw
                             End Try
                         End If
                     End If
