@@ -315,9 +315,9 @@ Namespace Helpers.DAL
                             _ArrayList.Add(_Linea)
                         End While
                     Finally
+                        sr.Close()
+                        sr.Dispose()
                     End Try
-                    sr.Close()
-                    sr.Dispose()
                 End If
 
                 Return _ArrayList
@@ -400,17 +400,17 @@ Namespace Helpers.DAL
                         Dim strValorWS As String = ""
                         Try
                             strValorWS = Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSQLStock)
+
+                            ' An empty reply from the web service is taken as zero available.
+                            If strValorWS = "" Then 'Por si el WS nos devuelve una cadena vacía porque se produce algún error
+                                dceDisponible = 0
+                            Else
+                                dceDisponible = strValorWS
+                            End If
                         Catch ex As Exception
                             'Para la primera vez que todavía no haya tabla de Transaccionpendiente no de error
                             dceDisponible = VGSQL.ExecuteSQLScalar(strSQLStock, True)
                         End Try
-
-                        ' An empty reply from the web service is taken as zero available.
-                        If strValorWS = "" Then 'Por si el WS nos devuelve una cadena vacía porque se produce algún error
-                            dceDisponible = 0
-                        Else
-                            dceDisponible = strValorWS
-                        End If
                     Else
                         dceDisponible = VGSQL.ExecuteSQLScalar(strSQLStock, True)
                     End If
