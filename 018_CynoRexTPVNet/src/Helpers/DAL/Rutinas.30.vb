@@ -75,7 +75,7 @@ Namespace Helpers.DAL
             ' The printed total and the payment line use the absolute amount, so a negative
             ' Importe in the journal row still prints as positive, e.g. -25.50 prints as 25.50.
             drComun.Item("ImporteTotal") = Math.Abs(drDiario("Importe"))
-            drComun.Item("ImporteTotalDivisa1") = (drDiario("Importe") * FactorCambioDeDivisa(strDivisa, strDivisa1))
+            drComun.Item("ImporteTotalDivisa1") = (Math.Abs(drDiario("Importe")) * FactorCambioDeDivisa(strDivisa, strDivisa1))
 
             drComun.Item("IdConcepto") = drDiario("ConceptoId")
             drComun.Item("Concepto") = CadenaTraducida("Generico", "pnbCancelar", False) & " " & CadenaTraducida("Generico", "ACuenta", False)
