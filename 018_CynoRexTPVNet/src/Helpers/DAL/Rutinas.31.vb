@@ -131,7 +131,7 @@ Partial Public Class Rutinas
                     End If
                 End If
 
-                If (Parametros.PedidoCliente.Configuracion.blnComprobarImporteMinimoProveedorPRT AndAlso dttPedido.Rows(0)("TipoPedidoTienda") = "PRT") Then
+                If (Parametros.PedidoCliente.Configuracion.blnComprobarImporteMinimoProveedorPRT AndAlso dttPedido.Rows(0)("TipoPedidoTienda").ToString() = "PRT") Then
                     If Aplicacion.dttTienda.Rows(0)("Franquicia") AndAlso Not Aplicacion.dttTienda.Rows(0)("ProveedorAsociado") Is DBNull.Value AndAlso Aplicacion.dttTienda.Rows(0)("ProveedorAsociado") <> 0 Then
                         Dim sqlCadena As String = "SELECT CASE WHEN ImportePedidoMinimo IS NULL THEN 0 ELSE ImportePedidoMinimo END as Importe FROM Proveedores WHERE CodigoDeProveedor=" & Aplicacion.dttTienda.Rows(0)("ProveedorAsociado")
                         Dim dImporteMinimo As Double = CDbl(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, sqlCadena))
@@ -183,7 +183,8 @@ Partial Public Class Rutinas
                 Return False
             End If
         Catch ex As Exception
-            XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & strError, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & strError & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            GuardarError("Error WS encargo cliente: " & strError & " " & ex.Message)
             Aplicacion.blnDesactivadosWS = True
             Return False
         End Try
@@ -246,7 +247,7 @@ Partial Public Class Rutinas
             End If
         Catch ex As Exception
             XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & strError, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            GuardarError("Error WS Albaran cliente: " & strError)
+            GuardarError("Error WS Albaran cliente: " & strError & " " & ex.Message)
             Aplicacion.blnDesactivadosWS = True
             Return False
         End Try
