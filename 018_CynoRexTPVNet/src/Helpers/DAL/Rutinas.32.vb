@@ -124,6 +124,7 @@ Namespace Helpers.DAL
             Dim oVisorTicket As VisorTicket
             Dim oDocInforme As DocumentoInforme
             Dim oVisorInforme As VisorInforme
+            Dim sFicheroOriginal As String = Impresion.Presupuesto.strFicheroDocumento
 
             Try
                 If dttPresupuesto.Rows(0).Item("PersonaDeContacto") IsNot DBNull.Value Then
@@ -178,7 +179,7 @@ Namespace Helpers.DAL
                     sFicheroInforme = Aplicacion.strDirectorioInformes & Mid(sFicheroInforme, 1, InStr(sFicheroInforme, ".") - 1) & oDs.Tables("SeriesDocumentos").Rows(0).Item("SufijoRpt") & Mid(sFicheroInforme, InStr(sFicheroInforme, "."))
                     'SI EXISTE EL INFORME LO CARGAMOS
                     If IO.File.Exists(sFicheroInforme) Then
-                        ' This setting stays as set and is used by later prints. A missing
+                        ' This setting is restored once this print ends. A missing
                         ' suffixed file leaves whatever file was set before.
                         Impresion.Presupuesto.strFicheroDocumento = sFicheroInforme
                     End If
@@ -222,10 +223,9 @@ Namespace Helpers.DAL
                         If sMail IsNot Nothing AndAlso sMail <> "" Then
                             Dim sDatos() As String
                             ' PersonaDeContacto holds '#'-separated fields, and the address is the
-                            ' third. A value with fewer than two '#' makes sDatos(2) throw, and
-                            ' the Catch returns False after the document has already been printed.
+                            ' third. A value with fewer than two '#' sends no mail.
                             sDatos = Split(sMail, "#")
-                            If sDatos(2) IsNot Nothing AndAlso sDatos(2) <> "" Then
+                            If UBound(sDatos) >= 2 AndAlso sDatos(2) <> "" Then
                                 EnviarMailPresupuestoDTI(dttPresupuesto.Rows(0).Item("Año"), dttPresupuesto.Rows(0).Item("Serie"), dttPresupuesto.Rows(0).Item("Numero"), arrTicket, sDatos(2))
                             End If
                         End If
@@ -255,7 +255,7 @@ Namespace Helpers.DAL
                         If sMail IsNot Nothing AndAlso sMail <> "" Then
                             Dim sDatos() As String
                             sDatos = Split(sMail, "#")
-                            If sDatos(2) IsNot Nothing AndAlso sDatos(2) <> "" Then
+                            If UBound(sDatos) >= 2 AndAlso sDatos(2) <> "" Then
                                 EnviarMailPresupuestoRPT(dttPresupuesto.Rows(0).Item("Año"), dttPresupuesto.Rows(0).Item("Serie"), dttPresupuesto.Rows(0).Item("Numero"), sDatos(2))
                             End If
                         End If
@@ -265,6 +265,8 @@ Namespace Helpers.DAL
                 If General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Error Imprimiendo Presupuesto: " & ex.Message)
                 Aplicacion.GuardarError(Now.ToString & " -> Error Imprimiendo Presupuestoo: " & ex.Message, "")
                 Return False
+            Finally
+                Impresion.Presupuesto.strFicheroDocumento = sFicheroOriginal
             End Try
 
             ' Nothing sets this to False, so every run that reaches here returns True.
