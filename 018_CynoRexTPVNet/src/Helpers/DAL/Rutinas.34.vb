@@ -246,6 +246,11 @@ salir2:
             Mensaje = Mensaje & " 2-> " & ex.Message
             XtraMessageBox.Show(Mensaje, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+        Finally
+
+            If Not Msg Is Nothing Then Msg.Dispose()
+            If Not Client Is Nothing Then Client.Dispose()
+
         End Try
 
     End Sub
@@ -326,6 +331,7 @@ salir2:
     Public Shared Sub ExportToPDF(ByVal FileName As String, ByVal sDestino As String)
 
         Dim reportDocument As New ReportDocument
+        Try
         reportDocument.Load(FileName, OpenReportMethod.OpenReportByDefault)
 
         ' Create a Shared.ExportOptions object.
@@ -345,6 +351,10 @@ salir2:
 
         ' Export the report.
         reportDocument.Export()
+        Finally
+            reportDocument.Close()
+            reportDocument.Dispose()
+        End Try
 
     End Sub
 
