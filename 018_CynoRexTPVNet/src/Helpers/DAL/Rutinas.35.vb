@@ -291,7 +291,7 @@ Namespace Helpers.DAL
                 For j = 0 To dttEtiquetas.Rows.Count - 1
                     ' InStr searches the list text built so far, so a code already in it is not
                     ' added again.
-                    If InStr(sCadena, dttEtiquetas.Rows(j).Item("CodigoDeArticulo")) = 0 Then
+                    If InStr(sCadena, "'" & dttEtiquetas.Rows(j).Item("CodigoDeArticulo") & "'") = 0 Then
                         sCadena &= IIf(sCadena.Length = 0, "'" & dttEtiquetas.Rows(j).Item("CodigoDeArticulo") & "'", ",'" & dttEtiquetas.Rows(j).Item("CodigoDeArticulo") & "'")
                     End If
                 Next
