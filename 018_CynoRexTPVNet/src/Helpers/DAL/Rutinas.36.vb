@@ -130,7 +130,7 @@ Namespace Helpers.DAL
             blnError = False
 
             letraNif = UCase(Microsoft.VisualBasic.Right(sNif, 1))
-            blnLetraDevuelta = Not IsNumeric(letraNif)
+            blnLetraDevuelta = letraNif <> "" AndAlso Not IsNumeric(letraNif)
 
             ' Asigna el número y letra del NIF
             If blnLetraDevuelta Then ' Si contiene una letra
