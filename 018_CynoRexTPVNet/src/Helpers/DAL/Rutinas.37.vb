@@ -341,6 +341,8 @@ Namespace Helpers.DAL
                             End If
                         Case "TIPO"
                             dttT.Rows(0).Item(i) = Aplicacion.CadenaTraducidaT("Generico", "Tipo", False)
+                        Case "TODOS"
+                            dttT.Rows(0).Item(i) = Aplicacion.CadenaTraducidaT("Generico", "Todos", False)
                         Case "TOTAL"
                             dttT.Rows(0).Item(i) = Aplicacion.CadenaTraducidaT("Generico", "Total", False)
                         Case "TOTALOPERACIONES"
