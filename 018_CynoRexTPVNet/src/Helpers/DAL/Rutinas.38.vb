@@ -203,7 +203,7 @@ Partial Public Class Rutinas
         Case "unterfamilie"
           strLiteral = "Unterfamilien"
         Case "unterkategorie"
-          strLiteral = "Kategorie anzeigen"
+          strLiteral = "Unterkategorien"
       End Select
     End If
 
@@ -257,7 +257,7 @@ Partial Public Class Rutinas
         Case "brand"
           strLiteral = "Brands"
         Case "marke"
-          strLiteral = "Markierungen"
+          strLiteral = "Marken"
         Case "marque"
           strLiteral = "Marques"
       End Select
@@ -319,7 +319,7 @@ Partial Public Class Rutinas
           'Insertar el desglose
           sSQL = "INSERT INTO  TpvDesgloseMonetario (NumeroDeTienda,NumeroDeCaja,ConceptoId,Fecha,FormaDePago,CodigoZ,PosicionCinta,ImporteTotal,Desglose)"
           sSQL += " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",N'" & Replace(sIdConcepto, "'", "''") & "',"
-          sSQL += "CONVERT(Datetime,'" & dteFechaOperacion & "',103),N'" & Replace(sFormaPago, "'", "''") & "'," & iCodigoZ & "," & lPosicionCinta & "," & Replace(dblImporteTotal, ",", ".") & ",'" & sDesglose & "')"
+          sSQL += "CONVERT(Datetime,'" & dteFechaOperacion.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),N'" & Replace(sFormaPago, "'", "''") & "'," & iCodigoZ & "," & lPosicionCinta & "," & Replace(dblImporteTotal, ",", ".") & ",'" & sDesglose & "')"
           VGSQL.ExecuteSQL(sSQL, False, True)
         End If
       End If
@@ -394,7 +394,7 @@ Partial Public Class Rutinas
                 result = PAzaleaEAN13(EAN)
             Case 11, 12 'upc-A
                 result = AzaleaUPCverA(EAN, "")
-            Case 13
+            Case Is >= 13
                 result = PAzaleaEAN13(EAN)
             Case Else
                 result = PAzaleaEAN8(EAN)
