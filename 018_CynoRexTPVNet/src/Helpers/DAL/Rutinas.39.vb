@@ -187,8 +187,8 @@ Partial Public Class Rutinas
     Private Shared Function Azalea5Suppl(ByVal supp As String) As String
 
         Dim tmpsuppl As String = ""
-        Dim chen As Integer = 3 * (Val(Mid(supp, 1, 1)) & Val(Mid(supp, 3, 1)) & Val(Mid(supp, 5, 1)))
-        chen &= 9 * (Val(Mid(supp, 2, 1)) & Val(Mid(supp, 4, 1)))
+        Dim chen As Integer = 3 * (Val(Mid(supp, 1, 1)) + Val(Mid(supp, 3, 1)) + Val(Mid(supp, 5, 1)))
+        chen += 9 * (Val(Mid(supp, 2, 1)) + Val(Mid(supp, 4, 1)))
         chen = Right(Str(chen), 1)
         ' The selector, 0 to 9, chooses which two of the five digits use the even set.
         Select Case chen
@@ -257,10 +257,10 @@ Partial Public Class Rutinas
         ' A supplement of any length other than 2 or 5 adds nothing.
         If Len(Trim(supp)) Then
             If Len(Trim(supp)) = 5 Then
-                tmptrans = tmptrans + Azalea5Suppl(supp)
+                tmptrans = tmptrans + Azalea5Suppl(Trim(supp))
             End If
             If Len(Trim(supp)) = 2 Then
-                tmptrans = tmptrans + Azalea2Suppl(supp)
+                tmptrans = tmptrans + Azalea2Suppl(Trim(supp))
             End If
         End If
 
@@ -285,7 +285,7 @@ Partial Public Class Rutinas
             Case "2"
                 systemn = "V|xc"
             Case "3"
-                systemn = "}|xd"
+                systemn = "W|xd"
             Case "4"
                 systemn = "X|xe"
             Case "5"
