@@ -167,7 +167,7 @@ Partial Public Class Rutinas
 
 				' The total is the sum of Cantidad over all lines, not just this one. It is stored
 				' as a constant expression column.
-				lPedidoDs.Tables("Pedido").Columns.Add("TotalCantidad", GetType(Double), CStr(dttDetallePed.Compute("SUM(Cantidad)", "")))
+				lPedidoDs.Tables("Pedido").Columns.Add("TotalCantidad", GetType(Double), Convert.ToString(dttDetallePed.Compute("SUM(Cantidad)", ""), System.Globalization.CultureInfo.InvariantCulture))
 				lPedidoDs.Tables("Pedido").Columns.Add("Orden", GetType(Integer), CStr(iOrden))
 				Traducir(lPedidoDs)
 				' The file is overwritten for every unit, so it holds only the last one printed.
