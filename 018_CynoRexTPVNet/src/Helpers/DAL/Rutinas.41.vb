@@ -150,6 +150,7 @@ Partial Public Class Rutinas
 
         Catch ex As Exception
             iChequesDevueltos = 0
+            ErrorHandler(ex.Message, SeveridadError.Informacion)
         End Try
 
         Return iChequesDevueltos
@@ -275,6 +276,8 @@ Partial Public Class Rutinas
 
         Catch ex As Exception
             iChequesDevueltos = 0
+            iChequesAImprimir = 0
+            ErrorHandler(ex.Message, SeveridadError.Informacion)
         End Try
 
         Return iChequesDevueltos
@@ -313,6 +316,7 @@ Partial Public Class Rutinas
 
             If iPuntos >= iPuntosFijosParaCheques AndAlso iPuntos > 0 Then
                 'Partimos los puntos en número de cheques
+                If iPuntosFijosParaCheques = 0 Then iPuntosFijosParaCheques = iPuntos
                 Dim iChequesAImprimir As Integer = Fix(iPuntos / iPuntosFijosParaCheques)
                 iPuntosQueSobran = iPuntos - iChequesAImprimir * iPuntosFijosParaCheques
             End If
