@@ -341,12 +341,12 @@ Partial Public Class Rutinas
 
                     drwDatos = dttControlHorario.NewRow
 
-                    ' SumTotalTiempo is already "hh:mm:ss" text from above, so normally only its
-                    ' first eight characters are taken.
+                    ' SumTotalTiempo is already "hh:mm:ss" text from above, so normally the whole
+                    ' text is taken.
                     If Mid(Mid(dtsGeneral.Tables("VendedoresHorario").Rows(i)("SumTotalTiempo").ToString, 1, 8), 1, 4) = "1.00" Then
                         drwDatos("SumTotal") = "24" & Mid(dtsGeneral.Tables("VendedoresHorario").Rows(i)("SumTotalTiempo").ToString, 5, 6)
                     Else
-                        drwDatos("SumTotal") = Mid(dtsGeneral.Tables("VendedoresHorario").Rows(i)("SumTotalTiempo").ToString, 1, 8)
+                        drwDatos("SumTotal") = dtsGeneral.Tables("VendedoresHorario").Rows(i)("SumTotalTiempo").ToString
                     End If
 
                     dttControlHorario.Rows.Add(drwDatos)
