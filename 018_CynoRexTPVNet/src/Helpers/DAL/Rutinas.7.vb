@@ -56,9 +56,9 @@ Namespace Helpers.DAL
                                 End If
                         End Select
                     Catch ex As Exception
-                        ' An entry that cannot be read falls back to the current time instead of
-                        ' ending the loop.
-                        dTurnoObtenido = Time
+                        ' An entry that cannot be read is skipped instead of ending the loop. The
+                        ' current time is used only while no entry has matched yet.
+                        If EMinutos = -1 Then dTurnoObtenido = Time
                     End Try
                 Next
 
