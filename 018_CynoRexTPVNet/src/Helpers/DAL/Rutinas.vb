@@ -368,7 +368,7 @@ Partial Public Class Rutinas
         ' Example: counter 10 gives 11, but a highest note of 15 this year gives 16. The result is
         ' written back as the new counter.
         lUltimoNumeroAlbaran = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN MAX(Numero) IS NULL THEN 0 ELSE MAX(Numero) END FROM AlbaranTraspaso WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "' AND Año=" & Format(Now, "yyyy"), True)
-        If lUltimoNumeroAlbaran > lUltimoNumeroAlbaranAñoActual Then
+        If lUltimoNumeroAlbaran >= lUltimoNumeroAlbaranAñoActual Then
             lUltimoNumeroAlbaranAñoActual = lUltimoNumeroAlbaran + 1
         End If
         VGSQL.ExecuteSQL("UPDATE SeriesDocumentos SET UltimoAlbaranTraspasoAñoActual=" & lUltimoNumeroAlbaranAñoActual & " WHERE Serie='" & Replace(strSerieAlbaranTraspaso, "'", "''") & "'", False, True)
