@@ -140,7 +140,7 @@ Partial Public Class Rutinas
         For i = 0 To dsDatos.Tables("ImportesDePago").Rows.Count - 1
             If CDbl(dsDatos.Tables("ImportesDePago").Rows(i).Item("ImporteDivisaOrigen")) <> 0 Then
                 sMensaje = sMensaje & "     <tr>"
-                sMensaje = sMensaje & "        <td colspan='5'</td>"
+                sMensaje = sMensaje & "        <td colspan='5'></td>"
                 sMensaje = sMensaje & "        <td colspan='5'><span style='font-size: 10pt;'>" & dsDatos.Tables("ImportesDePago").Rows(i).Item("DocumentoDePago") & "</span></td>"
                 sMensaje = sMensaje & "        <td colspan='8' style='TEXT-ALIGN: left;font-size: 10pt'>" & Format(CDbl(dsDatos.Tables("ImportesDePago").Rows(i).Item("ImporteDivisaOrigen").ToString), "n" & dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) & "</td>"
                 sMensaje = sMensaje & "     </tr>"
@@ -152,7 +152,7 @@ Partial Public Class Rutinas
         ' row appears only when the rounded difference is not zero.
         If Math.Round(dImporteTotalPagos - dsDatos.Tables("Factura").Rows(0).Item("Total"), dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) <> 0 Then
             sMensaje = sMensaje & "     <tr>"
-            sMensaje = sMensaje & "        <td colspan='5'</td>"
+            sMensaje = sMensaje & "        <td colspan='5'></td>"
             sMensaje = sMensaje & "        <td colspan='5'><span style='font-size: 10pt;'>" & CadenaTraducidaT("Generico", "Cambio", False) & "</span></td>"
             sMensaje = sMensaje & "        <td colspan='8' style='TEXT-ALIGN: left; font-size: 10pt'>" & Format(Math.Round(dImporteTotalPagos - dsDatos.Tables("Factura").Rows(0).Item("Total"), dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")), "n" & dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) & "</td>"
             sMensaje = sMensaje & "     </tr>"
