@@ -349,6 +349,8 @@ Partial Public Class Rutinas
                 If dttP Is Nothing OrElse dttP.Rows.Count = 0 Then
                     MsgBox("Rate " & General.Empresa.dttEmpresa.Rows(0).Item("Tarifa") & " company does not exist")
                     dttP = CargarTarifaDefecto().Copy
+                ElseIf Not dttP.Rows(0).Item("FechaFin") Is DBNull.Value AndAlso dttP.Rows(0).Item("FechaFin") < Aplicacion.ObtenerFecha(False) Then
+                    dttP = CargarTarifaDefecto().Copy
                 End If
             End If
         End If
