@@ -305,7 +305,7 @@ Public Class Tablas
                         End If
                     Next
                     If Not b Then
-                        Z = 0
+                        Z = ds.Tables("VendedoresHorario").Rows.Count
                         Dim row As DataRow = ds.Tables("VendedoresHorario").NewRow
                         row.Item("Vendedor") = dtt.Rows(i - 1).Item("Vendedor")
                         ds.Tables("VendedoresHorario").Rows.Add(row)
@@ -333,8 +333,8 @@ Public Class Tablas
                 HorasTrabajadasDia = TimeSpan.Parse("00:00:00")
                 HorasTrabajadasDiaReales = TimeSpan.Parse("00:00:00")
                 Try
-                    HorasTrabajadasDia = ds.Tables("DiferenciaHoras").Compute("MAX(TotalTiempoDia)", "Vendedor=" & dtt.Rows(i).Item("Vendedor") & " AND Fecha=CONVERT(Datetime,'" & Format(dtt.Rows(i).Item("Dia"), "dd/MM/yyyy") & "',103)")
-                    HorasTrabajadasDiaReales = ds.Tables("DiferenciaHoras").Compute("MAX(TotalTiempoDiaReal)", "Vendedor=" & dtt.Rows(i).Item("Vendedor") & " AND Fecha=CONVERT(Datetime,'" & Format(dtt.Rows(i).Item("Dia"), "dd/MM/yyyy") & "',103)")
+                    HorasTrabajadasDia = ds.Tables("DiferenciaHoras").Compute("MAX(TotalTiempoDia)", "Vendedor=" & dtt.Rows(i).Item("Vendedor") & " AND Fecha='" & Format(dtt.Rows(i).Item("Dia"), "dd/MM/yyyy") & "'")
+                    HorasTrabajadasDiaReales = ds.Tables("DiferenciaHoras").Compute("MAX(TotalTiempoDiaReal)", "Vendedor=" & dtt.Rows(i).Item("Vendedor") & " AND Fecha='" & Format(dtt.Rows(i).Item("Dia"), "dd/MM/yyyy") & "'")
                 Catch ex As Exception
                 End Try
                 If CynoRex.TPV.Net.Parametros.Impresion.ControlHorario.intHorasMaximas > 0 AndAlso HorasTrabajadasDia.Hours >= CynoRex.TPV.Net.Parametros.Impresion.ControlHorario.intHorasMaximas Then
@@ -352,6 +352,10 @@ Public Class Tablas
                 ts = dtt.Rows(i).Item("Diferencia")
                 SumHorasDiferencia = SumHorasDiferencia.Add(ts)
             Next
+            If dtt.Rows.Count = 0 Then
+                dtt.TableName = "VendedoresHorarioDias"
+                Return dtt
+            End If
             b = False
             For Z = 0 To ds.Tables("VendedoresHorario").Rows.Count - 1
                 If dtt.Rows(i - 1).Item("Vendedor") = ds.Tables("VendedoresHorario").Rows(Z).Item("Vendedor") Then
@@ -360,7 +364,7 @@ Public Class Tablas
                 End If
             Next
             If Not b Then
-                Z = 0
+                Z = ds.Tables("VendedoresHorario").Rows.Count
                 Dim row As DataRow = ds.Tables("VendedoresHorario").NewRow
                 row.Item("Vendedor") = dtt.Rows(i - 1).Item("Vendedor")
                 ds.Tables("VendedoresHorario").Rows.Add(row)
@@ -803,6 +807,8 @@ Public Class Tablas
             Try
                 dtt = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy
             Catch ex As Exception
+                XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                GuardarError("Error WS Imprimiendo facura cliente: " & ex.Message)
                 Return Nothing
             End Try
         Else
@@ -1177,6 +1183,9 @@ Public Class Tablas
                     Catch ex As Exception
                         dCantidad = 0
                     End Try
+                ElseIf strCodigo = "" AndAlso InStr(Lineas(i), " ") = 0 Then
+                    strCodigo = Trim(Lineas(i))
+                    dCantidad = dCantidadAUX
                 Else
                     Try
                         dCantidad = CDbl(Trim(Mid(Lineas(i), InStr(Lineas(i), " "))))
