@@ -36,7 +36,7 @@ Public Class MenuAplicacion
         ' This entry is hidden whatever the stock permission says.
         mnuMainMenu.Manager.Items("StocksPropuestaDePedidoAutomatico").Visibility = BarItemVisibility.Never
 
-        mnuMainMenu.Manager.Items("VentasAlbaranesDeCliente").Visibility = CType(Aplicacion.blnVgeonCloud, BarItemVisibility)
+        mnuMainMenu.Manager.Items("VentasAlbaranesDeCliente").Visibility = If(Aplicacion.blnVgeonCloud, BarItemVisibility.Never, BarItemVisibility.Always)
 
     End Sub
 
@@ -103,6 +103,8 @@ Public Class MenuAplicacion
                 objNuevoMenu = New MenuItemAccionFinalNodo
                 ' Only final items get an Id here. Submenu nodes are registered without one.
                 objNuevoMenu.Id = mnuMainMenu.Manager.GetNewItemId()
+                Dim objNuevoNodoFinal As MenuItemAccionFinalNodo = objNuevoMenu
+                AddHandler objNuevoNodoFinal.ItemClick, AddressOf MnuClick
                 blnMenuNodo = False
             End If
 
@@ -121,8 +123,8 @@ Public Class MenuAplicacion
                     .Accion = dts.Rows(intnum).Item("Accion")
                     .Nivel = 1
                     .Name = dts.Rows(intnum).Item("Accion")
-                    AsignaShortCut(objNuevoMenu, dts.Rows(intnum), CType(objNuevoMenu.Visibility, BarItemVisibility))
                     AsignaTexto(objNuevoMenu, dts.Rows(intnum))
+                    AsignaShortCut(objNuevoMenu, dts.Rows(intnum), CType(objNuevoMenu.Visibility, BarItemVisibility))
 
                 Catch ex As Exception
 
