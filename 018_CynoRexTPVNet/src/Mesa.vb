@@ -517,7 +517,7 @@ Proceso:
 
                 ' Without automatic selection any sale of the shop will do. TOP 1 has no section
                 ' or Situacion filter, and the number is then read back under the current section.
-                ' With no sale at all, table 1 is created and 1 is returned.
+                ' With no sale at all, table 1 is created and the number Crea returns is given back.
                 If Parametros.SeleccionMesa.Formulario.blnSeleccionAutomatica = False Then
                     If Parametros.General.Configuracion.strSector.ToUpper = "RES" Then
                         ' The Compact variant uses the parenthesised TOP (1) form; both forms
@@ -547,12 +547,13 @@ Proceso:
                         Dim dttt As DataTable
                         dttt = ExecuteSQL2DT("SELECT * FROM TPVVentasEnReposo WHERE NumeroDeTienda=" & intNumeroDeTienda & " AND Mesa=" & dttAvr.Rows(0)("Mesa") & " AND SeccionId='" & SeccionActual() & "'", False, True)
 
-                        Selecciona = dttt.Rows(0)("Mesa")
-                        Exit Function
+                        If dttt.Rows.Count > 0 Then
+                            Selecciona = dttt.Rows(0)("Mesa")
+                            Exit Function
+                        End If
 
                     Else
-                        Crea(1)
-                        Selecciona = 1
+                        Selecciona = Crea(1)
                         Exit Function
                     End If
                 End If
@@ -742,7 +743,7 @@ Proceso:
     ''' Inserts a header for table Mesa in the current section with the usual customer and tariff,
     ''' and returns the number actually inserted. Callers must use that return value, because a
     ''' failed insert moves the number to the next free MAX+1. Returns 0 after showing and logging
-    ''' the error if anything outside the retry loop throws.
+    ''' the error if an insert fails while its number is free, or if anything else throws.
     ''' </summary>
     Public Shared Function Crea(ByVal Mesa As Integer) As Integer
         Dim Mensaje As String = ""
@@ -789,8 +790,8 @@ Proceso:
                             Parametros.General.Configuracion.dttClienteHabitual.Rows(0)("CodigoDeCliente"), Vendedor, 0, "", Aplicacion.ObtenerFecha(True), 0, "", 0)
 
             bSalir = False
-            ' Ends only when an INSERT succeeds. If the failing number is absent from the section,
-            ' the same statement is tried again.
+            ' Ends when an INSERT succeeds. If the failing number is absent from the section, the
+            ' error is passed on to the outer handler.
             Do While bSalir = False
 
                 Try
@@ -802,6 +803,7 @@ Proceso:
                     Dim dttMesas As DataTable
                     sSQL = "SELECT * FROM TPVVentasEnReposo WHERE NumeroDeTienda=" & intNumeroDeTienda & " AND Mesa=" & Mesa & " AND SeccionId='" & Sec & "'"
                     dttMesas = ExecuteSQL2DT(sSQL, False, True)
+                    If dttMesas Is Nothing OrElse dttMesas.Rows.Count = 0 Then Throw
 
                     ' Moves to MAX+1 over shop and section until the number is free. Example: 5
                     ' already exists and MAX is 9, so 10 is tried.
