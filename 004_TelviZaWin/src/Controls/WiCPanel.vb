@@ -25,11 +25,12 @@ Public Class WiCPanel
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal pe As System.Windows.Forms.PaintEventArgs)
-        ' When themed, the Paint event is not raised; only the background is drawn.
+        ' When themed, the background is drawn before the Paint event is raised.
         If (Not XPThemeManager.IsAppThemed) Then
             MyBase.OnPaint(pe)
         Else
             OnPaintBackground(pe)
+            MyBase.OnPaint(pe)
         End If
     End Sub
 End Class
