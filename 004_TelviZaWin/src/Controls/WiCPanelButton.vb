@@ -172,7 +172,9 @@ Public Class WiCPanelButton
                     ' is drawn afterwards, on top of the image.
                     e.Graphics.DrawImage(oImgButton, rectPanelPictureImage)
                     If blnImageDrawBorder = True Then
-                        e.Graphics.DrawRectangle(New Pen(clrImageBorderColor), rectPanelPictureImage)
+                        Using oPen As New Pen(clrImageBorderColor)
+                            e.Graphics.DrawRectangle(oPen, rectPanelPictureImage)
+                        End Using
                     End If
                 Catch ex As Exception
                 End Try
@@ -188,7 +190,9 @@ Public Class WiCPanelButton
                         If blnImageDrawBorder = True Then
                             ' The border marks the whole box; it is drawn before the box is
                             ' narrowed to the image.
-                            e.Graphics.DrawRectangle(New Pen(clrImageBorderColor), rectPanelPictureImage)
+                            Using oPen As New Pen(clrImageBorderColor)
+                                e.Graphics.DrawRectangle(oPen, rectPanelPictureImage)
+                            End Using
                         End If
 
                         ' Centers the image using integer division. The field is rebuilt on every
@@ -204,7 +208,9 @@ Public Class WiCPanelButton
                     Else
                         ' Ancho y alto son menores 
                         If blnImageDrawBorder = True Then
-                            e.Graphics.DrawRectangle(New Pen(clrImageBorderColor), rectPanelPictureImage)
+                            Using oPen As New Pen(clrImageBorderColor)
+                                e.Graphics.DrawRectangle(oPen, rectPanelPictureImage)
+                            End Using
                         End If
 
                         ' Images that fit keep their own size and are centered, not enlarged.
@@ -231,6 +237,7 @@ Public Class WiCPanelButton
                 Me.Appearance.TextOptions.Trimming = DevExpress.Utils.Trimming.EllipsisCharacter
             End If
         End If
+        strformat.Dispose()
     End Sub
 #End Region
 End Class
