@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Windows.Forms
 Imports TelviZa.Win.Controls
 Imports TelviZa.Win.Forms
@@ -51,5 +52,83 @@ Public Class EditoresTests
             Assert.Equal(12.5, frm.Buffer)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' An empty digits memo with the on-screen keyboard: a click opens the numeric pad, and the
+    ''' number typed on it fills the memo.
+    ''' </summary>
+    <Fact>
+    Public Sub WiCMemoEditDeDigitosVacioRecibeElNumeroDelTeclado()
+        Using frm As New Form(), memo As New WiCMemoEdit()
+            memo.Properties.TouchScreenKeyboard = True
+            memo.Properties.CharactersAllowed = CharactersAllowed.Digits
+            frm.Controls.Add(memo)
+            frm.Show()
+            Using reloj As Timer = Pulsar("pb7", "pbEnter")
+                ' The user's click on the memo's text box.
+                GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(memo.MaskBox, {EventArgs.Empty})
+            End Using
+            Assert.Equal("7", memo.Text)
+        End Using
+    End Sub
+
+    ''' <summary>The pad made without a start value and without a mask opens and returns the number typed.</summary>
+    <Fact>
+    Public Sub TecladoNumericoSinValorNiMascaraDevuelveElNumeroTecleado()
+        Using frm As New TouchScreenNumeric()
+            Dim resultado As DialogResult
+            Using reloj As Timer = Pulsar("pb4", "pbEnter")
+                resultado = frm.ShowDialog()
+            End Using
+            Assert.Equal(DialogResult.OK, resultado)
+            Assert.Equal(4.0, frm.Buffer)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A caption on the right with a margin of 10 sits TextPadding away from the rule on each side,
+    ''' as it does on the left.
+    ''' </summary>
+    <Fact>
+    Public Sub WiCLabelLineALaDerechaDejaElMismoHuecoACadaLado()
+        Using frm As New Form(), linea As New WiCLabelLine()
+            linea.Width = 300
+            linea.TextMarginSpace = 10
+            linea.TextAlign = WiCLabelLine.Alignment.Right
+            linea.Text = "Salida de fondos"
+            frm.Controls.Add(linea)
+            frm.Show()
+            linea.Refresh()
+            Dim etiqueta As WiCLabel = linea.Controls.OfType(Of WiCLabel)().Single()
+            Dim reglas As List(Of WiCHorizontalRule) = linea.Controls.OfType(Of WiCHorizontalRule)().OrderBy(Function(r) r.Left).ToList()
+            Assert.Equal(linea.TextPadding, etiqueta.Left - reglas(0).Right)
+            Assert.Equal(linea.TextPadding, reglas(1).Left - etiqueta.Right)
+            Assert.Equal(linea.TextMarginSpace, linea.Width - reglas(1).Left)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Presses the keys, one each 150 ms, on the numeric pad once it is shown (activated first, so
+    ''' that SendKeys reaches it).
+    ''' </summary>
+    Private Shared Function Pulsar(ByVal ParamArray teclas() As String) As Timer
+        Dim cola As New Queue(Of String)(teclas)
+        Dim activa As TouchScreenNumeric = Nothing
+        Dim reloj As New Timer() With {.Interval = 150}
+        AddHandler reloj.Tick, Sub()
+                                   Dim pad As TouchScreenNumeric = Application.OpenForms.OfType(Of TouchScreenNumeric)().FirstOrDefault(Function(f) f.Visible)
+                                   If pad Is Nothing Then Return
+                                   If pad IsNot activa Then
+                                       activa = pad
+                                       VentanaActiva.Activar(pad.Handle)
+                                   ElseIf cola.Count > 0 Then
+                                       CType(pad.Controls(cola.Dequeue()), WiCPanelButton).PerformClick()
+                                   Else
+                                       pad.Close()
+                                   End If
+                               End Sub
+        reloj.Start()
+        Return reloj
+    End Function
 
 End Class
