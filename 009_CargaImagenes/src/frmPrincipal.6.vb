@@ -31,7 +31,7 @@ Partial Public Class frmPrincipal
 
                 Application.DoEvents()
                 pBar.Position = i + 1
-                If bParar = True Then Exit For
+                If bParar = True Then i = i + 1 : Exit For
             Next
             bParar = False
             Me.Cursor = Windows.Forms.Cursors.Default
@@ -45,9 +45,13 @@ Partial Public Class frmPrincipal
             pBar.Visible = False
 
         Catch ex As Exception
+            bParar = False
             Me.Cursor = Windows.Forms.Cursors.Default
+            pBar.Visible = False
+            BtSalir.Text = "Salir" : BtSalir.ImageButton = ImageList1.Images(2)
             btnCargarDatos.Enabled = True
             slog.WriteLine("Se ha producido un error leyendo las imagenes a importar: {0}", ex.Message)
+            MsgBox("Se ha producido un error leyendo las imagenes a importar: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 
