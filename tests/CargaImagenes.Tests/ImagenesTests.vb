@@ -148,6 +148,93 @@ Public Class ImagenesTests
         Assert.Equal(DBNull.Value, Imagen("Imagen", "A1"))
     End Sub
 
+    <Fact>
+    Public Sub Importar_GuardaElFicheroTalCualNoBorraLaImagenSiNoSePuedeReducirYNoAmplia()
+        Dim sA1 As String = Path.Combine(sCarpeta, "entrada", "A1.png")
+        Dibujar(sA1, 21)
+        Pestana("TbImportar")
+        Cargar()
+        Assert.Equal(File.ReadAllBytes(sA1), CType(Imagen("Imagen", "A1"), Byte()))
+
+        ' At 1 % the picture has no pixels left; the stored one stays.
+        Texto("txtPixeles", "1")
+        Cargar()
+        Assert.Equal(File.ReadAllBytes(sA1), CType(Imagen("Imagen", "A1"), Byte()))
+
+        ' A landscape picture narrower than the pixel limit keeps its width.
+        CType(Control("Op1"), RadioButton).Checked = True
+        Texto("txtPixeles", "100")
+        Cargar()
+        Assert.Equal(21, Ancho(Imagen("Imagen", "A1")))
+    End Sub
+
+    <Fact>
+    Public Sub Compact_ListaLasColumnasDeRutaYFiltraUnaClaveNumericaComoNumero()
+        GetType(frmPrincipal).GetMethod("cbRuta_Enter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+        Assert.Contains("CodigoDeArticulo", CType(Control("cbRuta"), DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Cast(Of Object).Select(Function(o) CStr(o)))
+
+        Ejecutar("CREATE TABLE Fotos (Codigo int NOT NULL PRIMARY KEY, Imagen image)")
+        For Each n As Integer In {2, 10, 30}
+            Ejecutar("INSERT INTO Fotos (Codigo) VALUES (" & n & ")")
+            Dibujar(Path.Combine(sCarpeta, "entrada", n & ".png"), 20 + n)
+        Next
+        Texto("cbTablas", "Fotos")
+        Texto("cbCampos", "Codigo")
+        Texto("cbDesde", "2")
+        Texto("cbHasta", "10")
+        Pestana("TbImportar")
+        Cargar()
+        Using cn As New SqlCeConnection("Data Source=" & sSdf)
+            cn.Open()
+            Assert.Equal(2, CInt(New SqlCeCommand("SELECT COUNT(*) FROM Fotos WHERE Imagen IS NOT NULL AND Codigo IN (2, 10)", cn).ExecuteScalar()))
+            Assert.Equal(DBNull.Value, New SqlCeCommand("SELECT Imagen FROM Fotos WHERE Codigo = 30", cn).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Exportar_SigueTrasUnaFilaQueFallaYNoAmpliaLasApaisadas()
+        Dibujar(Path.Combine(sCarpeta, "b1.png"), 31)
+        Ejecutar("INSERT INTO Articulos (CodigoDeArticulo) VALUES ('{X}')")
+        Ejecutar("INSERT INTO Articulos (CodigoDeArticulo) VALUES ('B1')")
+        Using cn As New SqlCeConnection("Data Source=" & sSdf)
+            cn.Open()
+            Dim cmd As New SqlCeCommand("UPDATE Articulos SET Imagen=@i WHERE CodigoDeArticulo=@c", cn)
+            cmd.Parameters.AddWithValue("@i", New Byte() {1, 2, 3})
+            cmd.Parameters.AddWithValue("@c", "{X}")
+            cmd.ExecuteNonQuery()
+            cmd.Parameters("@i").Value = File.ReadAllBytes(Path.Combine(sCarpeta, "b1.png"))
+            cmd.Parameters("@c").Value = "B1"
+            cmd.ExecuteNonQuery()
+        End Using
+        CType(Control("Op1"), RadioButton).Checked = True
+        Pestana("TbExportar")
+        Cargar()
+        Assert.Equal(31, Ancho(File.ReadAllBytes(Path.Combine(sCarpeta, "salida", "B1.png"))))
+        Dim sLinea As String = File.ReadAllLines(Path.Combine(sCarpeta, "entrada", "Imagenes.log")).Single(Function(l) l.Contains("{X}"))
+        Assert.True(sLinea.Length > sLinea.IndexOf("{X}") + 5, sLinea)
+    End Sub
+
+    <Fact>
+    Public Sub Articulo_GuardaElFicheroTalCualNoAmpliaYAvisaSiFallaUnaImagen()
+        Dim sFichero As String = Path.Combine(sCarpeta, "foto.png")
+        Dibujar(sFichero, 40)
+        Dim aFichero As Byte() = File.ReadAllBytes(sFichero)
+        Pestana("TbArticulos")
+        Texto("txtImagen", sFichero)
+        Texto("txtArticulos", "A2")
+        CType(Control("PB"), PictureBox).Image = Image.FromFile(sFichero)
+        For Each s As String In {"1", "2", "3"}
+            CType(Control("ckIma" & s), DevExpress.XtraEditors.CheckEdit).Checked = True
+        Next
+        Texto("lbIma1", "100 %")
+        Texto("lbIma2", "1 %")
+        Texto("lbIma3", "100 px")
+        Cargar()
+        Assert.Equal(aFichero, CType(Imagen("Imagen", "A2"), Byte()))
+        Assert.Equal(40, Ancho(Imagen("Imagen2", "A2")))
+        Assert.Equal("Proceso completado K0", Control("lbProceso").Text)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         t.Stop()
         f.Dispose()
