@@ -173,4 +173,28 @@ Public Class ServicioTests
         Assert.Equal("vg", oLeida.Usuario)
         Assert.Equal(5, oLeida.Reintentos)
     End Sub
+
+    <Fact>
+    Public Sub ElEditorConservaLaBaseSiSeCancelaLaBusquedaDelFichero()
+        Dim tForm As Type = GetType(TorvaRia.INI.Form1)
+        Using f As New TorvaRia.INI.Form1
+            f.Controls.Find("txPwd", True)(0).Text = "clave"
+            f.Controls.Find("cbBases", True)(0).Text = "/datos/tienda.sdf"
+            ' The user closes the file dialog with Cancel.
+            Dim oReloj As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler oReloj.Tick, Sub()
+                                        For Each oDialogo As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                            If oDialogo IsNot f Then
+                                                oReloj.Stop()
+                                                oDialogo.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                                                Exit For
+                                            End If
+                                        Next
+                                    End Sub
+            oReloj.Start()
+            tForm.GetMethod("btBuscar_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {Nothing, EventArgs.Empty})
+            oReloj.Dispose()
+            Assert.Equal("/datos/tienda.sdf", f.Controls.Find("cbBases", True)(0).Text)
+        End Using
+    End Sub
 End Class

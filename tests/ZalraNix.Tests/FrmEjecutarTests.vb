@@ -99,4 +99,20 @@ Public Class FrmEjecutarTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ConectarBD_SinCarpetaLogsAnotaElErrorEnUnLogNuevo()
+        ' The share of a new install has no Logs folder yet; the refused connection is logged there.
+        Dim sLogs As String = Temporal() & "Logs\"
+        ZalraNix.Aplicacion.RutaLog = sLogs
+        ZalraNix.Aplicacion.Servidor = "127.0.0.1,1"
+        ZalraNix.Aplicacion.BaseDatos = "ZALRA"
+        ZalraNix.Aplicacion.Usuario = "vge"
+        ZalraNix.Aplicacion.Password = "vge"
+        Using f As New ZalraNix.frmEjecutar
+            Assert.False(CBool(Llamar(f, "ConectarBD")))
+        End Using
+        Dim sLog As String = sLogs & "VGSABECO_" & Now.ToString("yyyyMM") & ".log"
+        Assert.Contains("Error abriendo la conexión con ZALRA", File.ReadAllText(sLog, Text.Encoding.GetEncoding(850)))
+    End Sub
+
 End Class
