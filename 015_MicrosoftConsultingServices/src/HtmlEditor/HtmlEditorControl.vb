@@ -189,7 +189,7 @@ Namespace HtmlEditor
         ''' <summary>Writes the body back to its column; False (and HtmlException) when it cannot.</summary>
         Public Function Guardar() As Boolean
             Dim aCampos() As String = Split("" & Campos, ",")
-            Dim aValores() As String = Split("" & Clave, "-")
+            Dim aValores() As String = Split("" & Clave, "-", aCampos.Length)
             Dim sSQL As String
             Dim iCnt As Integer
 
