@@ -69,7 +69,40 @@ Public Class EditorTests
         Assert.Equal("<p>Otro</p>", Valor("A2"))
     End Sub
 
+    ''' <summary>A key value with a hyphen loads and saves its own row, not the row named by its first part.</summary>
+    <Fact>
+    Public Sub ClaveConGuion_CargaYGuardaSuPropiaFila()
+        Using cn As New SqlConnection(sConexion)
+            cn.Open()
+            Call New SqlCommand("INSERT INTO Articulos VALUES ('PAN', '<p>Pan</p>')", cn).ExecuteNonQuery()
+            Call New SqlCommand("INSERT INTO Articulos VALUES ('PAN-1', '<p>Pan de molde</p>')", cn).ExecuteNonQuery()
+        End Using
+        EditorTestForm.sArgServidor = "127.0.0.1," & Puerto
+        EditorTestForm.sArgBase = "TPV"
+        EditorTestForm.sArgUsuario = "vg"
+        EditorTestForm.sArgPWD = "vgpass"
+        EditorTestForm.sArgTabla = "Articulos"
+        EditorTestForm.sArgCampoClave = "CodigoDeArticulo"
+        EditorTestForm.sArgClave = "PAN-1"
+        EditorTestForm.sArgCampo = "ArticulosExtendidoHtml1"
+
+        Using f As New EditorTestForm
+            f.Show()
+            Application.DoEvents()
+            Dim oEditor As HtmlEditorControl = CType(f.Controls.Find("htmlEditorControl", True)(0), HtmlEditorControl)
+            Assert.Equal("<p>Pan de molde</p>", oEditor.InnerHtml)
+
+            oEditor.InnerHtml = "<p>Pan de molde integral</p>"
+            Assert.True(oEditor.Guardar())
+            f.Close()
+        End Using
+        Assert.Equal("<p>Pan de molde integral</p>", Valor("PAN-1"))
+        Assert.Equal("<p>Pan</p>", Valor("PAN"))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Each test has its own server: no pooled connection outlives it.
+        SqlConnection.ClearAllPools()
         Try
             oServidor.Kill()
         Catch
