@@ -128,4 +128,73 @@ Public Class TicketTests
         Assert.Contains(strAviso, Function(l) l.TrimEnd().EndsWith("1 Leche"))
     End Sub
 
+    ''' <summary>
+    ''' A second kitchen printer whose name holds the first one's (COCINA2 for the bread, COCINA
+    ''' for the milk): each gets its own notice.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaImpresoraDeCocinaRecibeSuAviso()
+        File.WriteAllText(strDispositivos, "<PosDevices><Device Type=""PosPrinter"" Name=""TICKET"" /><Device Type=""CashDrawer"" Name=""CAJON"" /><Device Type=""PosPrinter"" Name=""COCINA"" /><Device Type=""PosPrinter"" Name=""COCINA2"" /></PosDevices>")
+        File.Delete(Path.Combine(strCarpeta, "COCINA2.txt"))
+        DispositivosOPOS.oDispositivos = Nothing
+        oBase.Ejecutar("INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, NombrePeriferico, TipoPeriferico, TipoPuerto, NombreWin, Activo, IdCodigoDeControl, IdCharset) VALUES (1, 1, 4, 'Cocina 2', 'I', 'O', 'COCINA2', 1, 1, 1)")
+        oBase.Ejecutar("INSERT INTO TpvArticulosConfiguracion (CodigoDeArticulo, EsFamilia, SeccionId, NumeroPeriferico1, TiendaPeriferico1, CajaPeriferico1) VALUES ('A1', 0, '1', 4, 1, 1)")
+        Aplicacion.strDirectorioInformes = Path.Combine(strCarpeta, "Informes") & "\"
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Accion("OcultoAvisoCocina", Nothing, Nothing, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Assert.Contains(File.ReadAllLines(Path.Combine(strCarpeta, "COCINA2.txt")), Function(l) l.TrimEnd().EndsWith("1 Pan"))
+        Assert.Contains(File.ReadAllLines(Path.Combine(strCarpeta, "COCINA.txt")), Function(l) l.TrimEnd().EndsWith("1 Leche"))
+    End Sub
+
+    ''' <summary>
+    ''' The shop's own ticket template (Impresion/Ticket/FicheroDocumento): its line amount leaves
+    ''' zero blank (column 6 "S") and its total goes without the thousands point (column 7 "M",
+    ''' the field line ended by its separator). A bag of 0,50 and a total over a thousand print
+    ''' as they are.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaPlantillaPropiaImprimeLosImportesComoLosDefine()
+        File.WriteAllLines(Path.Combine(strCarpeta, "TicketPropio.dti"), {
+            "(#IniCampos)",
+            "Lineas;Descripcion;18;I",
+            "Lineas;Importe;8;D;2;S",
+            "General;ImporteTotalVenta;10;D;2;N;M;",
+            "(#FinCampos)",
+            "(#IniDetalle;Lineas)",
+            "%Lineas;Descripcion% %Lineas;Importe%(#LF)",
+            "(#FinDetalle;Lineas)",
+            "TOTAL %General;ImporteTotalVenta%(#LF)"})
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'FicheroDocumento', 'TicketPropio.dti')")
+        Parametros.Impresion.Ticket.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
+        Aplicacion.CargarPerifericos()
+        ' A bag of 0,50 and a television of 1.200,00 join the bread and the milk.
+        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, OcultarEnTpv, TratamientoPeso, TratarStock, EnOferta, Familia) VALUES ('A3', 'Bolsa', 'G', 0, 0, 0, 0, 0, 'ALI')")
+        oBase.Ejecutar("INSERT INTO Articulos (CodigoDeArticulo, Descripcion, TipoIva, Obsoleto, OcultarEnTpv, TratamientoPeso, TratarStock, EnOferta, Familia) VALUES ('A4', 'Televisor', 'G', 0, 0, 0, 0, 0, 'ALI')")
+        oBase.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES ('A3', '1', 0.5)")
+        oBase.Ejecutar("INSERT INTO Tarifas (CodigoDeArticulo, Tarifa, Precio) VALUES ('A4', '1', 1200)")
+        Aplicacion.Venta.InsertaLinea("A3")
+        Aplicacion.Venta.InsertaLinea("A4")
+        ' The thousands point of the Spanish till, as its start reads it from the culture.
+        Dim sMiles As String = Aplicacion.sSeparadorMiles
+        Aplicacion.sSeparadorMiles = "."
+        Dim lstAvisos As List(Of String) = Nothing
+        Try
+            Cobro.Cobrar(Sub(f)
+                             For Each strTecla As String In {"1", "2", "0", "5"}
+                                 Cobro.Pulsar(f, "TecladoCobros1_Click", 0, strTecla)
+                             Next
+                             Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                         End Sub, lstAvisos)
+        Finally
+            Aplicacion.sSeparadorMiles = sMiles
+        End Try
+        Assert.Empty(lstAvisos)
+        Dim strTicket() As String = File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("Bolsa") AndAlso l.EndsWith(" 0,50"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith(" 1204,25"))
+    End Sub
+
 End Class

@@ -1,5 +1,7 @@
+Imports System.Collections.Generic
 Imports System.Data
 Imports System.IO
+Imports System.Windows.Forms
 Imports CynoRex.TPV.Net
 Imports Xunit
 
@@ -41,6 +43,31 @@ Public Class VentaTests
         Assert.True(Aplicacion.Venta.SuprimeLinea(CInt(Venta.Lineas.Rows(0)("Contador"))))
         Assert.Equal(2.25, Venta.ImporteTotalVenta, 2)
         Assert.Equal(1L, CLng(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposoLin WHERE Mesa=0", True)))
+    End Sub
+
+    ''' <summary>
+    ''' A main-menu entry with no submenu under it (a one-letter TpvTareas row alone) runs its
+    ''' action from the sales screen's menu: "Acerca de" opens its window.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaEntradaDelMenuSinSubmenuLanzaSuAccion()
+        oBase.Ejecutar("DELETE FROM TpvTareas")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, DeSector, VisibleEnMenu, VisibleEnBarraAcciones) VALUES ('Y', 'AyudaAcercaDe', '0', 1, 0)")
+        Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(Path.Combine(oBase.Carpeta, "VGETpvNet.ini"))
+        Aplicacion.resImagenes = New Helpers.ResourceManager("CynoRex.Tpv.Net.Imagenes")
+        Dim lstVentanas As New List(Of Type)
+        Using oVentas As New frmVentas, oTemporizador As New Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+                                                   If f Is oVentas Then Continue For
+                                                   lstVentanas.Add(f.GetType())
+                                                   f.Close()
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            CType(Pantalla.Campo(oVentas, "StbMenu"), DevExpress.XtraBars.Bar).Manager.Items("AyudaAcercaDe").PerformClick()
+        End Using
+        Assert.Contains(GetType(frmAbout), lstVentanas)
     End Sub
 
 End Class
