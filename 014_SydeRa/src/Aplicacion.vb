@@ -238,6 +238,10 @@ Public Class Aplicacion
                 IniciarServicio = True
             End If
         End If
+
+        For i = 0 To garsadexServicios.Length - 1
+            garsadexServicios(i).Dispose()
+        Next
     End Function
 
     Public Shared Sub EscribirEnLog(ByVal Texto As String)
