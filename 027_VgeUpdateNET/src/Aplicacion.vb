@@ -1508,6 +1508,9 @@ Public Class Aplicacion
                 If bVisualizarDatosParaINI Then MsgBox("El servicio ya está detenido", MsgBoxStyle.Information, "Aviso")
             End If
         End If
+        For i = 0 To servicios.Length - 1
+            servicios(i).Dispose()
+        Next
     End Function
 
     Private Shared Function IniciarServicio(ByVal sServicio As String) As Boolean
@@ -1544,6 +1547,9 @@ Public Class Aplicacion
                 IniciarServicio = True
             End If
         End If
+        For i = 0 To servicios.Length - 1
+            servicios(i).Dispose()
+        Next
     End Function
 #End Region
 
@@ -2128,6 +2134,7 @@ Public Class Aplicacion
             Dim procesos() As Process = Process.GetProcessesByName(sTipoAplicacion)
             Do While procesos.Length > 0
                 procesos(0).Kill()
+                procesos(0).WaitForExit()
                 procesos = Process.GetProcessesByName(sTipoAplicacion)
             Loop
         Catch ex As Exception
