@@ -969,6 +969,10 @@ Public Class frmINI
 
         End If
 
+        For i = 0 To seServicios.Length - 1
+            seServicios(i).Dispose()
+        Next
+
         If bOK OrElse strResultado = "" Then
             strResultado = ComprobandoConexion()
         End If
