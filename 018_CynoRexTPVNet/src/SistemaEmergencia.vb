@@ -931,6 +931,10 @@ Public Class SistemaEmergencia
                 End If
             Next i
         End If
+        ' The chosen controller is kept in servicio for the next call; the others are released.
+        For i = 0 To servicios.Length - 1
+            If servicios(i) IsNot servicio Then servicios(i).Dispose()
+        Next i
         If Not servicio Is Nothing Then
             servicio.Refresh()
             If servicio.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
