@@ -192,6 +192,9 @@ Partial Public Class CCServicio
 
                         If bNoPuedoConectarme = False Then
                             Aplicacion.EscribeLog(Now & "  Después de varios reintentos no se ha podido establecer conexión con el servidor de SQL.")
+                            For i = 0 To Servicios.Length - 1
+                                Servicios(i).Dispose()
+                            Next
                             Exit Function
                         Else
                             ' After a restart the queue is emptied, so jobs queued before the
@@ -211,6 +214,9 @@ Partial Public Class CCServicio
             Else
                 Aplicacion.EscribeLog(Now & "   servicio de sql es nothing")
             End If
+            For i = 0 To Servicios.Length - 1
+                Servicios(i).Dispose()
+            Next
             blnServicio = False
         Else
             blnOk = True
