@@ -4,11 +4,12 @@ Namespace Helpers
     ''' </summary>
     Public Class ResourceManager
 
-        Private Shared rmgResourceManager As System.Resources.ResourceManager
-        Private Shared strResourceFileName As String = ""
+        Private rmgResourceManager As System.Resources.ResourceManager
+        Private strResourceFileName As String = ""
 
         ''' <summary>
-        ''' The fields are shared, so each new instance replaces the base name for every instance.
+        ''' The fields are held per instance, so each instance reads from the base name it was
+        ''' created with.
         ''' </summary>
         Public Sub New(ByVal ResourceFileName As String)
             strResourceFileName = ResourceFileName
