@@ -3,13 +3,13 @@ Option Strict On
 
 Namespace Helpers
     ''' <summary>
-    ''' Both fields are Shared, so each New replaces the manager used by every instance. The last
-    ''' base name given wins.
+    ''' Both fields are held per instance, so each instance reads from the base name it was
+    ''' created with.
     ''' </summary>
     Public Class ResourceManager
 
-        Private Shared rmgResourceManager As System.Resources.ResourceManager
-        Private Shared strResourceFileName As String = ""
+        Private rmgResourceManager As System.Resources.ResourceManager
+        Private strResourceFileName As String = ""
 
         Public Sub New(ByVal ResourceFileName As String)
             strResourceFileName = ResourceFileName
