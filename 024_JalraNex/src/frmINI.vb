@@ -184,11 +184,10 @@ Public Class frmINI
                 IniFile.WriteString("UltimaEmpresa", "Password", Aplicacion.Encriptar(txPassword.Text, True))
                 IniFile.WriteString("UltimaEmpresa", "BaseDeDatos", cbBases.Text)
                 ' The stored number is the text before the first hyphen: "12 - Centro" gives "12
-                ' ". The combo text must keep the "number - name" form built by CargarTiendas and
-                ' CargarValores. Without a hyphen the length becomes -1 and Mid throws.
-                IniFile.WriteInteger("Tienda", "NumeroDeTienda", Mid(cbTienda.Text, 1, InStr(cbTienda.Text, "-") - 1))
-                IniFile.WriteInteger("Caja", "NumeroDeCaja", Mid(cbCaja.Text, 1, InStr(cbCaja.Text, "-") - 1))
-                IniFile.WriteInteger("Caja", "NumeroDeCaja", Mid(cbCaja.Text, 1, InStr(cbCaja.Text, "-") - 1))
+                ' ". Text typed with no hyphen, such as "12", is taken whole.
+                IniFile.WriteInteger("Tienda", "NumeroDeTienda", Mid(cbTienda.Text, 1, InStr(cbTienda.Text & "-", "-") - 1))
+                IniFile.WriteInteger("Caja", "NumeroDeCaja", Mid(cbCaja.Text, 1, InStr(cbCaja.Text & "-", "-") - 1))
+                IniFile.WriteInteger("Caja", "NumeroDeCaja", Mid(cbCaja.Text, 1, InStr(cbCaja.Text & "-", "-") - 1))
 
                 ' The flag is derived from the Compact marker rather than chosen separately.
                 If cbServidor.Text = "SQL Server Compact" Then
@@ -280,7 +279,7 @@ Public Class frmINI
                    "WHERE NumeroDeTienda=@NumeroDeTienda"
         ' Val ignores the trailing space left by Mid, so "12 - Centro" gives 12. The same hyphen
         ' rule as on save applies.
-        Dim iTienda As Integer = CInt(Val(Mid(cbTienda.Text, 1, InStr(cbTienda.Text, "-") - 1)))
+        Dim iTienda As Integer = CInt(Val(Mid(cbTienda.Text, 1, InStr(cbTienda.Text & "-", "-") - 1)))
         Dim rowDeCommand As SqlClient.SqlDataReader
         Dim rowDeCommand1 As SqlServerCe.SqlCeDataReader
         Dim CadenaConea As String
@@ -425,10 +424,8 @@ Public Class frmINI
         OFD.InitialDirectory = Mid(Application.StartupPath, 1, InStrRev(Application.StartupPath, "\")) + "Server\Data"
         OFD.FileName = ""
 
-        OFD.ShowDialog()
+        If OFD.ShowDialog() <> DialogResult.OK Then Exit Sub
 
-        ' FileName was reset to "" before the dialog opened, so cancelling leaves the database box
-        ' empty.
         sFile = OFD.FileName()
 
         cbBases.Text = sFile
