@@ -786,7 +786,7 @@ Public Class frmSeccionFicha
                     End If
                     Pi.Image.Save(Application.StartupPath & "\imagen.png", ImageFormat.Png)
                     fstArchivoBinario = New FileStream(Application.StartupPath & "\imagen.png", FileMode.OpenOrCreate, FileAccess.Read)
-                    Dim arrImagen(fstArchivoBinario.Length) As Byte
+                    Dim arrImagen(fstArchivoBinario.Length - 1) As Byte
                     fstArchivoBinario.Read(arrImagen, 0, fstArchivoBinario.Length)
                     fstArchivoBinario.Close()
                     File.Delete(Application.StartupPath & "\imagen.png")
