@@ -149,4 +149,54 @@ Public Class SeccionesTests
         End Try
     End Sub
 
+    ' The setup form as a start with the settings file opens it (Compact, this database).
+    Private Shared Function FormularioINI() As frmINI
+        Aplicacion.bExisteIni = True
+        Aplicacion.Server = "SQL Server Compact"
+        Dim frm As New frmINI()
+        frm.Show()
+        Windows.Forms.Application.DoEvents()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub StoreAndTillTypedAsNumbersListTheTillsAndAreSaved()
+        Dim sIni As String = Windows.Forms.Application.StartupPath & "\VGETpvNet.ini"
+        Try
+            Using frm As frmINI = FormularioINI()
+                ' The user types the store's bare number, then enters the till box.
+                Control(frm, "cbTienda").Text = "1"
+                GetType(frmINI).GetMethod("cbCaja_Enter", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {frm, EventArgs.Empty})
+                Assert.Equal(New Object() {"1 - Caja 1"}, CType(Control(frm, "cbCaja"), DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Cast(Of Object)().ToArray())
+                Control(frm, "cbCaja").Text = "1"
+                Control(frm, "pnbAceptar").PerformClick()
+                Assert.Equal(Windows.Forms.DialogResult.OK, frm.DialogResult)
+            End Using
+            Dim oIni As New TelviZa.Helpers.IniFileIO(sIni)
+            Assert.Equal(1, oIni.GetInteger("Tienda", "NumeroDeTienda", 0))
+            Assert.Equal(1, oIni.GetInteger("Caja", "NumeroDeCaja", 0))
+        Finally
+            If File.Exists(sIni) Then File.Delete(sIni)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelledDatabasePickerKeepsTheDatabase()
+        Using frm As frmINI = FormularioINI()
+            ' The picker asks for the file's password first.
+            Control(frm, "txPassword").Text = "clave"
+            Using oTemporizador As New Windows.Forms.Timer With {.Interval = 200}
+                AddHandler oTemporizador.Tick, Sub()
+                                                   For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToList()
+                                                       If f IsNot frm Then f.DialogResult = Windows.Forms.DialogResult.Cancel
+                                                   Next
+                                               End Sub
+                oTemporizador.Start()
+                Control(frm, "btBuscar").PerformClick()
+                oTemporizador.Stop()
+            End Using
+            Assert.Equal(sBase, Control(frm, "cbBases").Text)
+        End Using
+    End Sub
+
 End Class
