@@ -194,6 +194,10 @@ Public Class Aplicacion
                 Exit For
             End If
         Next
+        ' The chosen controller is kept in servicio for the next call; the others are released.
+        For j As Integer = 0 To servicios.Length - 1
+            If servicios(j) IsNot servicio Then servicios(j).Dispose()
+        Next
         If Not servicio Is Nothing Then
             servicio.Refresh()
             If servicio.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
@@ -321,6 +325,9 @@ L0:
                 Exit For
             End If
         Next
+        For j As Integer = 0 To servicios.Length - 1
+            If servicios(j) IsNot servicio Then servicios(j).Dispose()
+        Next
         If Not servicio Is Nothing Then
             servicio.Refresh()
             If servicio.Status = ServiceProcess.ServiceControllerStatus.Running Then
@@ -349,6 +356,9 @@ L0:
                 servicio = servicios(j)
                 Exit For
             End If
+        Next
+        For j As Integer = 0 To servicios.Length - 1
+            If servicios(j) IsNot servicio Then servicios(j).Dispose()
         Next
         If Not servicio Is Nothing Then
             servicio.Refresh()
@@ -384,6 +394,9 @@ L0:
                     servicio = servicios(j)
                     Exit For
                 End If
+            Next
+            For j As Integer = 0 To servicios.Length - 1
+                If servicios(j) IsNot servicio Then servicios(j).Dispose()
             Next
             If Not servicio Is Nothing Then
                 servicio.Refresh()

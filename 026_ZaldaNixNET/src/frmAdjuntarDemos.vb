@@ -111,6 +111,10 @@ Public Class frmAdjuntarDemos
             Next
         End If
 
+        For i = 0 To oScTTotal.Length - 1
+            oScTTotal(i).Dispose()
+        Next
+
         ' When no running service was found, the server is read from the Seguridad section of the
         ' ini file, and the machine name is used as a last resort.
         If Servidor = "" Then

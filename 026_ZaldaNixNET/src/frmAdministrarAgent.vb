@@ -655,6 +655,9 @@ Public Class frmAdministrarAgent
                 Exit For
             End If
         Next
+        For i = 0 To sv.Length - 1
+            If sv(i) IsNot service Then sv(i).Dispose()
+        Next
 
         If Not service Is Nothing Then
             ' Refresh makes Status current. Only Stopped blocks the run, so pending or paused
