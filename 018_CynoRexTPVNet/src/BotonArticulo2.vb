@@ -87,8 +87,8 @@ Public Class BotonArticulo2
     End Property
     Overloads Property ImageButton() As Image
         Get
-            ' The getter always returns Nothing; the picture set here is only held by Foto.Image.
-            Return Nothing
+            ' The picture shown, so the bars can dispose it when they replace it.
+            Return Foto.Image
 
         End Get
         Set(ByVal Value As Image)

@@ -49,11 +49,11 @@ Public Class BotonFamilia2
     End Property
 
     ''' <summary>
-    ''' Reading always returns Nothing; the picture is held only by Foto.
+    ''' The picture shown by Foto, so the bar can dispose it when it replaces it.
     ''' </summary>
     Public Property ImageButton() As Image
         Get
-            Return Nothing
+            Return Foto.Image
         End Get
         Set(ByVal Value As Image)
             Foto.Image = Value

@@ -60,7 +60,7 @@ Public Class BotonSubFamilia2
     End Property
     Public Property ImageButton() As Image
         Get
-            Return Nothing
+            Return Foto.Image
         End Get
         Set(ByVal Value As Image)
             Foto.Image = Value
