@@ -1102,7 +1102,9 @@ Public Class BarraMesas
             For i As Integer = Me.Controls.Count - 1 To 0 Step -1
                 If Me.Controls.Item(i).GetType.ToString.ToUpper = "CYNOREX.TPV.NET.BOTONMESA" Then
                     b1 = True
+                    Dim ctlBoton As Control = Me.Controls.Item(i)
                     Me.Controls.RemoveAt(i)
+                    ctlBoton.Dispose()
                 End If
             Next
         Loop
