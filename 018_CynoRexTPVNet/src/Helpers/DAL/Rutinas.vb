@@ -203,14 +203,13 @@ Partial Public Class Rutinas
         End If
 
         If Aplicacion.blnUtilizarWS AndAlso Parametros.ArqueoDeCaja.Configuracion.blnArquearPorVendedor AndAlso Aplicacion.dttTienda.Rows(0)("OnlineDiarioCaja") Then
-            ' Style 103 expects dd/mm/yyyy, so Fecha must turn into text in that form on this
-            ' machine for the date to be stored right.
+            ' Style 103 expects dd/mm/yyyy, so Fecha is written out in that form.
             strSQL = "INSERT TPVCintaDeControlCajas (NumeroDeTienda,NumeroDeCaja,Z,Fecha) VALUES ({0},{1},{2},CONVERT(Datetime,'{3}',103))"
-            strSQL = String.Format(strSQL, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja, intNumeroZ, Fecha)
+            strSQL = String.Format(strSQL, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja, intNumeroZ, Fecha.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
             Aplicacion.WS.EjecutarQuery(Aplicacion.iOfficeClienteID, strSQL)
         Else
             strSQL = "INSERT INTO TPVCintaDeControlCajas (NumeroDeTienda,NumeroDeCaja,Z,Fecha) VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ","
-            strSQL = strSQL & intNumeroZ & ",CONVERT(Datetime,'" & Fecha & "',103))"
+            strSQL = strSQL & intNumeroZ & ",CONVERT(Datetime,'" & Fecha.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103))"
             VGSQL.ExecuteSQL(strSQL, False, True)
         End If
 
