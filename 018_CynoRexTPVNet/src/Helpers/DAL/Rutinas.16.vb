@@ -379,10 +379,9 @@ Namespace Helpers.DAL
                     If ds.Tables(0).Rows(0)("FechaAlta") Is DBNull.Value Then
                         sSQL = sSQL & "null,"
                     Else
-                        ' Style 103 reads day/month/year, so the string form of FechaAlta must put
-                        ' the day first. That string comes from the implicit conversion of the row
-                        ' value, which follows the current culture.
-                        sSQL = sSQL & "CONVERT(Datetime,'" & Replace(ds.Tables(0).Rows(0)("FechaAlta"), "'", "''") & "',103),"
+                        ' Style 103 reads day/month/year, so FechaAlta is written out with the
+                        ' day first.
+                        sSQL = sSQL & "CONVERT(Datetime,'" & CDate(ds.Tables(0).Rows(0)("FechaAlta")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
                     End If
 
                     If ds.Tables(0).Rows(0)("Divisa") Is DBNull.Value Then
@@ -432,7 +431,7 @@ Namespace Helpers.DAL
                         sSQL = sSQL & "null,"
                     Else
                         ' Same day/month/year rule as FechaAlta.
-                        sSQL = sSQL & "CONVERT(Datetime,'" & Replace(ds.Tables(0).Rows(0)("FechaBaja"), "'", "''") & "',103),"
+                        sSQL = sSQL & "CONVERT(Datetime,'" & CDate(ds.Tables(0).Rows(0)("FechaBaja")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
                     End If
 
 
