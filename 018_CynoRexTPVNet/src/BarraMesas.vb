@@ -414,10 +414,8 @@ Public Class BarraMesas
                             sSQLInsert = sSQLInsert & "TipoDeDocumentoOrigen,SerieDocumento,DocumentoImpreso ,CodigoDeCliente ,SeccionId ,ClienteVentasConImpuestosIncluido,"
                             sSQLInsert = sSQLInsert & "ClienteRegargoEnImpuestos ,ClienteExentoDeImpuestos ,Tarifa ,TarifaImpuestosIncluidos ,ClienteHabitual ,CodigoDeVendedorUltimo,PorDescuentoUltimo,"
                             sSQLInsert = sSQLInsert & "NumeroDeDocumentoOrigen,FechaUltimaModificacion,PosicionCinta,FormatoDocumento,Posicion)  VALUES ("
-                            ' Mesa is written as j + 1, the row's position in dtMesas (ordered by
-                            ' Mesa), not Mesas.Mesa. The two agree only when the section's tables
-                            ' are numbered 1, 2, 3… with no gaps.
-                            sSQLInsert = sSQLInsert & intNumeroDeTienda & "," & j + 1 & "," & dtMesas.Rows(j)("Caja") & ","
+                            ' Mesa is written as the table's own Mesas.Mesa.
+                            sSQLInsert = sSQLInsert & intNumeroDeTienda & "," & dtMesas.Rows(j)("Mesa") & "," & dtMesas.Rows(j)("Caja") & ","
                             If dtMesas.Rows(j)("Capacidad") Is DBNull.Value Then
                                 sSQLInsert = sSQLInsert & "1,"
                             Else
@@ -473,9 +471,8 @@ Public Class BarraMesas
                                 sSQLInsert = sSQLInsert & dtMesas.Rows(j)("CodigoDeCliente") & ","
                             End If
                             ' FechaUltimaModificacion goes through CONVERT style 103
-                            ' (day/month/year). Now() is turned into text with the current
-                            ' culture, so that culture must write the day first.
-                            sSQLInsert = sSQLInsert & Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & Now() & "',103),0,'',0)"
+                            ' (day/month/year), so Now() is written out with the day first.
+                            sSQLInsert = sSQLInsert & Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & Now().ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,'',0)"
                             VGSQL.ExecuteSQL(sSQLInsert, False, True)
 
                         Next
