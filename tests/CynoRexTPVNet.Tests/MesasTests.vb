@@ -99,6 +99,13 @@ Public Class MesasTests
     End Sub
 
     <Fact>
+    Public Sub UnaMesaConNumeroSaltadoSeEligePorSuNumero()
+        ' Table 5 added to the section after tables 1 and 2; the cashier types its number.
+        oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', 5, '5', 4, 0, 1)")
+        Assert.Equal(5, ElegirMesa("5"))
+    End Sub
+
+    <Fact>
     Public Sub UnaCuentaSeparadaYLoQueQuedaSumanElTotal()
         Aplicacion.Venta = New Venta(1)
         Aplicacion.Venta.InsertaLinea("A1")

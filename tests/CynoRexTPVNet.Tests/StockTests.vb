@@ -171,6 +171,38 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub UnaRecepcionConCantidadDecimalQuedaRecibida()
+        ' A note from the central store for 2,5 units of Pan, confirmed on this Spanish till.
+        oBase.Ejecutar("INSERT INTO AlbaranTraspaso (Año, Serie, Numero, FechaDocumento, CodigoDeAlmacen, CodigoDeAlmacenDestino, Vendedor, Recepcionado, Retenido, Total) VALUES (2026, 'T2', 8, '2026-12-01', 2, 1, 2, 0, 0, 3.75)")
+        oBase.Ejecutar("INSERT INTO DetalleAlbaranTraspaso (Año, Serie, Numero, NumLinea, CodigoDeArticulo, Descripcion, Cantidad, CantidadRecepcionada, PrecioVenta, Importe, PorDescuento) VALUES (2026, 'T2', 8, 1, 'A1', 'Pan', 2.5, 0, 1.5, 3.75, 0)")
+        Dim f As New frmRecepcionAlbaranes
+        Mostrar(f, Sub()
+                       Miembro(f, "GCabecera").SetRowCellValue(0, "Seleccionar", True)
+                       Llamar(f, "BtConfirmar_Click", f, EventArgs.Empty)
+                   End Sub)
+        Dim aRecepcion() As Object = {CBool(Valor("SELECT Recepcionado FROM AlbaranTraspaso WHERE Serie='T2' AND Numero=8")),
+                                      CDbl(Valor("SELECT CantidadRecepcionada FROM DetalleAlbaranTraspaso WHERE Serie='T2' AND Numero=8"))}
+        Assert.Equal(New Object() {True, 2.5}, aRecepcion)
+    End Sub
+
+    <Fact>
+    Public Sub UnTraspasoNoRepiteElNumeroDeUnAlbaranYaGrabado()
+        ' Note 7 of this year is already written while the series counter still says 6, as a note
+        ' from the central store inserted with its own number leaves it.
+        oBase.Ejecutar("UPDATE SeriesDocumentos SET UltimoAlbaranTraspasoAñoActual=6 WHERE Serie='T1'")
+        oBase.Ejecutar("INSERT INTO AlbaranTraspaso (Año, Serie, Numero, FechaDocumento, CodigoDeAlmacen, CodigoDeAlmacenDestino, Vendedor, Recepcionado, Retenido, Total) VALUES (" & Now.Year & ", 'T1', 7, '" & Now.ToString("yyyy-MM-dd") & "', 2, 1, 2, 1, 0, 0)")
+        Aplicacion.Venta.InsertaLinea("A1")
+        Dim f As New frmTraspasoTiendas With {.EsEntrada = False}
+        Mostrar(f, Sub()
+                       Miembro(f, "GridView").FocusedRowHandle = 0
+                       Llamar(f, "BtAceptar_Click", f, EventArgs.Empty)
+                   End Sub)
+        Dim aNotas() As Object = {CLng(Valor("SELECT COUNT(*) FROM AlbaranTraspaso WHERE Serie='T1' AND Numero=7")),
+                                  CLng(Valor("SELECT COUNT(*) FROM AlbaranTraspaso WHERE Serie='T1' AND Numero=8"))}
+        Assert.Equal(New Object() {1L, 1L}, aNotas)
+    End Sub
+
+    <Fact>
     Public Sub ElPedidoACentralGuardaLaVentaComoPedidoDeReposicion()
         Aplicacion.Venta.InsertaLinea("A2")
         Dim f As New frmPedidoReposicionTienda

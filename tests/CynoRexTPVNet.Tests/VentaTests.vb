@@ -70,4 +70,15 @@ Public Class VentaTests
         Assert.Contains(GetType(frmAbout), lstVentanas)
     End Sub
 
+    <Fact>
+    Public Sub CadaArticuloDeUnModeloEntraConSuPrecio()
+        ' Two buttons of the model window, each with its article's price as the window shows it
+        ' (Articulos/Desglose VerModeloPrecio), accepted without asking a price.
+        Dim aBotones() As BotonModelo = {New BotonModelo With {.PrimaryKey = "A1", .Cantidad = 1, .Precio = Aplicacion.Venta.PrecioVenta("A1")},
+                                         New BotonModelo With {.PrimaryKey = "A2", .Cantidad = 1, .Precio = Aplicacion.Venta.PrecioVenta("A2")}}
+        Assert.True(Helpers.DAL.Rutinas.DescargarArticulosModelo(aBotones, False))
+        Assert.Equal(2, Venta.Lineas.Rows.Count)
+        Assert.Equal(3.75, Venta.ImporteTotalVenta, 2)
+    End Sub
+
 End Class
