@@ -227,9 +227,9 @@ Namespace Helpers.DAL
                         strCadenaSQL &= " Divisa,"
 
                         strCadenaSQL &= " Serie,PosicionCinta, FormatoDocumento, EnviadoACentral,ImporteZ,CodigoZ)"
-                        ' Style 103 reads the date as dd/mm/yyyy, so the date's text form in the
-                        ' current culture has to match it.
-                        strCadenaSQL &= " VALUES (" & intNumeroDeTienda & "," & intNumeroDeCaja & ",CONVERT(Datetime,'" & fechaFinDeCalculo & "',103),0,"
+                        ' Style 103 reads the date as dd/mm/yyyy, so the date is written out in
+                        ' that form.
+                        strCadenaSQL &= " VALUES (" & intNumeroDeTienda & "," & intNumeroDeCaja & ",CONVERT(Datetime,'" & fechaFinDeCalculo.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,"
                         strCadenaSQL &= "N'" & sDescripcionConceptoCuentaCD & "',"
 
                         strCadenaSQL &= "N'" & .Rows(iRow)("FormaDePago") & "',"
