@@ -179,7 +179,7 @@ Partial Public Class Rutinas
                 ' Payment rows with a zero amount are neither shown nor added to the amount paid.
                 If CDbl(dsDatos.Tables("ImportesDePago").Rows(intContador).Item("ImporteDivisaOrigen")) <> 0 Then
                     strCuerpo = strCuerpo & "     <tr>"
-                    strCuerpo = strCuerpo & "        <td colspan='5'</td>"
+                    strCuerpo = strCuerpo & "        <td colspan='5'></td>"
                     strCuerpo = strCuerpo & "        <td colspan='5'><span style='font-size: 10pt;'>" & dsDatos.Tables("ImportesDePago").Rows(intContador).Item("DocumentoDePago") & "</span></td>"
                     strCuerpo = strCuerpo & "        <td colspan='8' style='TEXT-ALIGN: left;font-size: 10pt'>" & Format(CDbl(dsDatos.Tables("ImportesDePago").Rows(intContador).Item("ImporteDivisaOrigen").ToString), "n" & dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) & "</td>"
                     strCuerpo = strCuerpo & "     </tr>"
@@ -195,7 +195,7 @@ Partial Public Class Rutinas
                 ' floating-point leftovers from producing a change row, and a negative result is
                 ' printed too.
                 strCuerpo = strCuerpo & "     <tr>"
-                strCuerpo = strCuerpo & "        <td colspan='5'</td>"
+                strCuerpo = strCuerpo & "        <td colspan='5'></td>"
                 strCuerpo = strCuerpo & "        <td colspan='5'><span style='font-size: 10pt;'>" & CadenaTraducidaT("Generico", "Cambio", False) & "</span></td>"
                 strCuerpo = strCuerpo & "        <td colspan='8' style='TEXT-ALIGN: left; font-size: 10pt'>" & Format(Math.Round(CDbl(dImporteDePago - dSegunTarifa), dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")), "n" & dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) & "</td>"
                 strCuerpo = strCuerpo & "     </tr>"
