@@ -427,7 +427,7 @@ Public Class frmModelosStock
                 Next
             End With
             For i = 0 To dttModelos.Rows.Count - 1
-                r = dttArticulos.Select("CodigoDeArticulo='" & dttModelos.Rows(i)("CodigoDeArticulo") & "'")
+                r = dttArticulos.Select("CodigoDeArticulo='" & Replace(dttModelos.Rows(i)("CodigoDeArticulo"), "'", "''") & "'")
                 dr = dttModelosStock.NewRow
 
                 ' Remembers which row holds the article the form was opened for. If none matches,
