@@ -136,7 +136,7 @@ Partial Public Class Venta
                     Else
                         ' Other types total only the quantities of this article under this
                         ' promotion code.
-                        oVentasPromocion = dtAGrabar.Compute("Sum(CantidadFacturada)", "CodigoDeArticulo= '" & dt.Rows(0)("CodigoDeArticulo") & "' AND CodigoPromocion='" & dtAGrabar.Rows(0)("CodigoPromocion") & "'")
+                        oVentasPromocion = dtAGrabar.Compute("Sum(CantidadFacturada)", "CodigoDeArticulo= '" & Replace(dt.Rows(0)("CodigoDeArticulo"), "'", "''") & "' AND CodigoPromocion='" & dtAGrabar.Rows(0)("CodigoPromocion") & "'")
                     End If
 
                     ' Compute returns DBNull when no row matches its filter.
