@@ -795,7 +795,9 @@ Partial Public Class frmVentas
             Dim strFicheroRpt As String
             ' The series suffix is inserted before the first dot of the template name:
             ' "Ticket.rpt" with suffix "B" gives "TicketB.rpt". The name must contain a dot. If
-            ' the built file does not exist, strFicheroDocumento is left as it was.
+            ' the built file does not exist, strFicheroDocumento is left as it was. The setting is
+            ' restored once this print ends.
+            Dim strFicheroOriginal As String = Parametros.Impresion.Ticket.strFicheroDocumento
             If Not dsTicket.Tables("SeriesDocumentos").Rows(0).Item("SufijoRpt") Is DBNull.Value AndAlso dsTicket.Tables("SeriesDocumentos").Rows(0).Item("SufijoRpt") <> "" Then
                 strFicheroRpt = Parametros.Impresion.Ticket.strListadoDocumento(0)
                 strFicheroRpt = Aplicacion.strDirectorioInformes & Mid(strFicheroRpt, 1, InStr(strFicheroRpt, ".") - 1) & dsTicket.Tables("SeriesDocumentos").Rows(0).Item("SufijoRpt") & Mid(strFicheroRpt, InStr(strFicheroRpt, "."))
@@ -1017,6 +1019,8 @@ Partial Public Class frmVentas
                 ' data go to the outer catch with the trace stage and stack.
                 Aplicacion.ErrorHandler("Error impresión: " & ex.Message, Aplicacion.SeveridadError.Informacion)
                 MsgBox("Error impresión: " & ex.Message)
+            Finally
+                Parametros.Impresion.Ticket.strFicheroDocumento = strFicheroOriginal
             End Try
         Catch ex As Exception
             Aplicacion.GuardarError("Error obteniendo datos para la impresión : " & ex.Message & " sTRAZA: " & strTrazaTicket, ex.StackTrace.ToString)
