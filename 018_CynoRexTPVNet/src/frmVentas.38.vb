@@ -358,15 +358,15 @@ Partial Public Class frmVentas
             dts.WriteXml(Aplicacion.strDirectorioDatos & "Factura.xml", XmlWriteMode.WriteSchema)
 
             Dim strFichero As String
+            Dim strFicheroOriginal As String = CynoRex.TPV.Net.Parametros.Impresion.Factura.strFicheroDocumento
             If Not dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") Is DBNull.Value AndAlso dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") <> "" Then
                 strFichero = CynoRex.TPV.Net.Parametros.Impresion.Factura.strListadoDocumento(0)
                 ' A series with SufijoRpt uses its own layout: the suffix goes before the first
                 ' dot of the listing name, so "Factura.rpt" with "B" becomes "FacturaB.rpt". The
                 ' name must contain a dot.
                 strFichero = Aplicacion.strDirectorioInformes & Mid(strFichero, 1, InStr(strFichero, ".") - 1) & dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") & Mid(strFichero, InStr(strFichero, "."))
-                ' strFicheroDocumento is a shared parameter, so a found series layout stays
-                ' selected for later invoices of other series. If the file is missing, the current
-                ' layout is kept.
+                ' strFicheroDocumento is a shared parameter, so it is restored once this print
+                ' ends. If the file is missing, the current layout is kept.
                 If File.Exists(strFichero) Then CynoRex.TPV.Net.Parametros.Impresion.Factura.strFicheroDocumento = strFichero
             End If
 
@@ -687,6 +687,8 @@ Partial Public Class frmVentas
                 MsgBox(ex.Message)
                 Me.Cursor = Cursors.Default
                 dts.Tables.Clear()
+            Finally
+                CynoRex.TPV.Net.Parametros.Impresion.Factura.strFicheroDocumento = strFicheroOriginal
             End Try
         End If
 
