@@ -24,6 +24,10 @@ Partial Public Class frmMovimientoDeFondos
     ''' Errors are logged and shown, not rethrown, so the caller cannot tell that printing failed.
     ''' </summary>
     Private Sub Imprimir()
+        ' The delivery-note layouts are shared settings; a series suffix changes them only for
+        ' this print.
+        Dim strFicheroValorado As String = Parametros.Impresion.AlbaranCliente.strFicheroDocumentoValorado
+        Dim strFicheroNoValorado As String = Parametros.Impresion.AlbaranCliente.strFicheroDocumentoNoValorado
         Try
             Dim strFichero As String
 
@@ -397,9 +401,8 @@ Partial Public Class frmMovimientoDeFondos
                                          dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") &
                                          Mid(strFichero, InStr(strFichero, "."))
                             ' The suffixed file is used only if it exists, otherwise the previous
-                            ' value stays. The assignment goes into the shared print parameters
-                            ' and is not restored here, so it also applies to later delivery notes
-                            ' printed with those parameters.
+                            ' value stays. The shared print parameter is restored when this print
+                            ' ends.
                             If File.Exists(strFichero) Then
                                 Parametros.Impresion.AlbaranCliente.strFicheroDocumentoValorado = strFichero
                             End If
@@ -1061,6 +1064,9 @@ Partial Public Class frmMovimientoDeFondos
             ' Steps already done, such as writing the XML or the control tape, stay done.
             Aplicacion.GuardarError("Error Imprimiendo MovimientosDeFondos", ex.StackTrace.ToString)
             DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        Finally
+            Parametros.Impresion.AlbaranCliente.strFicheroDocumentoValorado = strFicheroValorado
+            Parametros.Impresion.AlbaranCliente.strFicheroDocumentoNoValorado = strFicheroNoValorado
         End Try
 
     End Sub
