@@ -410,6 +410,8 @@ Partial Public Class frmVentas
                         System.Windows.Forms.Application.DoEvents()
                         Aplicacion.Venta.Vacia()
                         ProcesaAccion("OcultoNuevaVenta", Me)
+                    Else
+                        .Dispose()
                     End If
                 End With
             End If
