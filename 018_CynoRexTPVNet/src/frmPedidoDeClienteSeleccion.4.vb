@@ -625,6 +625,8 @@ Partial Public Class frmPedidoDeClienteSeleccion
                         Me.InitData()
                         .Close()
                         .Dispose()
+                    Else
+                        .Dispose()
                     End If
                 End With
 
