@@ -58,6 +58,8 @@ Partial Public Class frmEtiquetasImprimir
                 ' only rows whose Impresiones is above zero.
                 GCabecera.Columns("CodigoDeArticulo").SummaryItem.DisplayFormat = CadenaTraducida("Diseño", "Lineas") & ": " & dttEtiquetas.Rows.Count
                 GCabecera.Columns("Impresiones").SummaryItem.DisplayFormat = CadenaTraducida("Generico", "Etiquetas") & ": " & dttEtiquetas.Compute("SUM(Impresiones)", "Impresiones>0")
+            Else
+                frm.Dispose()
             End If
         Catch ex As Exception
             ' Lines inserted before an exception stay in the table. The error is logged and shown,
