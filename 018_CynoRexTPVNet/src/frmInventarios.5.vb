@@ -256,6 +256,8 @@ Partial Public Class frmInventarios : Inherits DevExpress.XtraEditors.XtraForm
                     .Close()
                     .Dispose()
                     GCabecera.FocusedColumn = GCabecera.Columns("Cantidad")
+                Else
+                    .Dispose()
                 End If
             End With
 
