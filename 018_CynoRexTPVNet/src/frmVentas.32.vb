@@ -469,7 +469,7 @@ Partial Public Class frmVentas
                                             ' The movement stays an 'S' with a negated quantity,
                                             ' so the reversal is a negative exit, not an entry.
                                             sentencia &= Replace(dttMovimientosAlmacen.Rows(0)("Cantidad") * -1, sSeparadorDecimales, ".") & ",'"
-                                            sentencia &= Replace(dttMovimientosAlmacen.Rows(0)("CodigoParLotSerie"), "'", "''") & "',"
+                                            sentencia &= TextoSQL(dttMovimientosAlmacen.Rows(0)("CodigoParLotSerie")) & "',"
                                             ' PLS is 1 only when the row carries a lot/serial
                                             ' code.
                                             If dttMovimientosAlmacen.Rows(0)("CodigoParLotSerie") Is DBNull.Value Then
