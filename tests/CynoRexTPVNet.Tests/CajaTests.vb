@@ -523,4 +523,51 @@ Public Class CajaTests
         Assert.Equal(New String() {"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub ElTicketModificadoDesdeElDiarioSeAnulaSoloEnSuSerie()
+        ' The day's ticket 1 (Pan and Leche in cash, printed), whose stock movements carry no
+        ' lot/serial code (NULL, as rows from the central office), and ticket 1 of another series
+        ' of this till in the statistics.
+        Dim lstAvisos As List(Of String) = Nothing
+        Impreso(Sub()
+                    Cobro.PrepararCaja(oBase, strImpresora, "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'NumeroDePeriferico', '1')")
+                    Cobro.Cobrar(Sub(f)
+                                     Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                                     Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                 End Sub, lstAvisos)
+                End Sub)
+        Dim strSerie As String = CStr(Valor("SELECT Serie FROM DiarioCaja WHERE Ticket=1"))
+        oBase.Ejecutar("UPDATE MovimientosAlmacen SET CodigoParLotSerie=NULL")
+        oBase.Ejecutar("INSERT INTO Estadisticas (FechaFactura, NumeroDeTienda, NumeroDeCaja, NumeroDeFactura, Serie, TipoDocumento, CodigoDeArticulo, CodigoDeCliente, Familia, Cantidad, ImporteFactura, ImporteIva, ImporteRecargoEquivalencia, IvaIncluido, Impreso) VALUES (GETDATE(), 1, 1, 1, 'Z9', 'TK', 'A1', 0, 'ALI', 4, 4.96, 1.04, 0, 1, 1)")
+        Dim oVentas As New frmVentas
+        For Each strPaso As String In New String() {"PreparaGrid", "PreparaLayout"}
+            Llamar(oVentas, strPaso)
+        Next
+        Parametros.General.Configuracion.blnPermitirModificarVenta = True
+        Try
+            ' The ticket from the day's detail, then Modificar: the sale is cancelled (Yes) and recovered.
+            Accion("CajaConsultaDiarioDeCaja", Sub(f)
+                                                   If TypeOf f Is frmConsultaDiarioDeCaja Then
+                                                       Llamar(f, "OnActivated", EventArgs.Empty)
+                                                       CType(Campo(f, "BtDetalle"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                       Dim oVista = Campo(f, "GridViewDetalle")
+                                                       oVista.FocusedRowHandle = oVista.LocateByValue(0, "Ticket", 1)
+                                                       CType(Campo(f, "BtTicket"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                   ElseIf TypeOf f Is VisorTicket Then
+                                                       CType(Campo(f, "pnbModificar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                   End If
+                                               End Sub, oVentas:=oVentas)
+        Finally
+            Parametros.General.Configuracion.blnPermitirModificarVenta = False
+            oVentas.Dispose()
+        End Try
+        ' Only the question, no error; the ticket's journal, statistics and stock are undone, the
+        ' other series' ticket is left as it was.
+        Assert.True(Avisos.Count = 1, String.Join(" / ", Avisos))
+        Assert.Equal(0.0, CDbl(Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE Serie='" & strSerie & "'")), 2)
+        Assert.Equal(0.0, CDbl(Valor("SELECT SUM(Cantidad) FROM Estadisticas WHERE Serie='" & strSerie & "'")), 2)
+        Assert.Equal(0.0, CDbl(Valor("SELECT SUM(Cantidad) FROM MovimientosAlmacen")), 2)
+        Assert.Equal(1L, CLng(Valor("SELECT COUNT(*) FROM Estadisticas WHERE Serie='Z9'")))
+    End Sub
+
 End Class
