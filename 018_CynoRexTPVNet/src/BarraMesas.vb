@@ -472,7 +472,7 @@ Public Class BarraMesas
                             End If
                             ' FechaUltimaModificacion goes through CONVERT style 103
                             ' (day/month/year), so Now() is written out with the day first.
-                            sSQLInsert = sSQLInsert & Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & Now().ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,'',0)"
+                            sSQLInsert = sSQLInsert & Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & Helpers.DAL.Rutinas.FechaEstilo103(Now()) & "',103),0,'',0)"
                             VGSQL.ExecuteSQL(sSQLInsert, False, True)
 
                         Next

@@ -64,13 +64,13 @@ Namespace Helpers.DAL
                 If con.Rows(0)("FechaDocumento") Is DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(con.Rows(0)("FechaDocumento")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & FechaEstilo103(CDate(con.Rows(0)("FechaDocumento"))) & "',103),"
                 End If
 
                 If con.Rows(0)("FechaUltimaModificacion") Is DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(con.Rows(0)("FechaUltimaModificacion")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & FechaEstilo103(CDate(con.Rows(0)("FechaUltimaModificacion"))) & "',103),"
                 End If
 
                 If con.Rows(0)("Vendedor") Is DBNull.Value Then

@@ -47,12 +47,12 @@ Namespace Helpers.DAL
                 Else
                     ' Style 103 makes SQL Server read the text as dd/mm/yyyy, so the value is
                     ' written out in that day-first order.
-                    sSqL += "CONVERT(Datetime,'" & CDate(dttCabecera.Rows(0).Item("FechaDocumento")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                    sSqL += "CONVERT(Datetime,'" & FechaEstilo103(CDate(dttCabecera.Rows(0).Item("FechaDocumento"))) & "',103),"
                 End If
                 If dttCabecera.Rows(0).Item("FechaUltimaModificacion") Is DBNull.Value Then
                     sSqL += "null,"
                 Else
-                    sSqL += "CONVERT(Datetime,'" & CDate(dttCabecera.Rows(0).Item("FechaUltimaModificacion")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                    sSqL += "CONVERT(Datetime,'" & FechaEstilo103(CDate(dttCabecera.Rows(0).Item("FechaUltimaModificacion"))) & "',103),"
                 End If
                 If dttCabecera.Rows(0).Item("Vendedor") Is DBNull.Value Then
                     sSqL += "null,"

@@ -381,7 +381,7 @@ Namespace Helpers.DAL
                     Else
                         ' Style 103 reads day/month/year, so FechaAlta is written out with the
                         ' day first.
-                        sSQL = sSQL & "CONVERT(Datetime,'" & CDate(ds.Tables(0).Rows(0)("FechaAlta")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                        sSQL = sSQL & "CONVERT(Datetime,'" & FechaEstilo103(CDate(ds.Tables(0).Rows(0)("FechaAlta"))) & "',103),"
                     End If
 
                     If ds.Tables(0).Rows(0)("Divisa") Is DBNull.Value Then
@@ -431,7 +431,7 @@ Namespace Helpers.DAL
                         sSQL = sSQL & "null,"
                     Else
                         ' Same day/month/year rule as FechaAlta.
-                        sSQL = sSQL & "CONVERT(Datetime,'" & CDate(ds.Tables(0).Rows(0)("FechaBaja")).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                        sSQL = sSQL & "CONVERT(Datetime,'" & FechaEstilo103(CDate(ds.Tables(0).Rows(0)("FechaBaja"))) & "',103),"
                     End If
 
 

@@ -171,7 +171,7 @@ Namespace Helpers.DAL
 
                             ' Style 103 reads day/month/year, so the text from Now() is written
                             ' out in that order.
-                            sqlInsertVentaRestaurante &= CynoRex.TPV.Net.Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & Now().ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,'',0)"
+                            sqlInsertVentaRestaurante &= CynoRex.TPV.Net.Parametros.Caja.Configuracion.intCajaVendedorHabitual & ",0,'',CONVERT(Datetime,'" & FechaEstilo103(Now()) & "',103),0,'',0)"
 
                             VGSQL.ExecuteSQL(sqlInsertVentaRestaurante, False, True)
 

@@ -174,7 +174,7 @@ Partial Public Class Rutinas
                     ' way. The values are positional: Tienda gets the
                     ' origin warehouse, and the last four set VgeComunicacion=0, Enviado=0,
                     ' Leido=1 and Sistema=0.
-                    strSQL &= "CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103)," & iAlmacenOrigen & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,0,1,0)"
+                    strSQL &= "CONVERT(Datetime,'" & FechaEstilo103(Now) & "',103),CONVERT(Datetime,'" & FechaEstilo103(Now) & "',103)," & iAlmacenOrigen & ",CONVERT(Datetime,'" & FechaEstilo103(Now) & "',103),0,0,1,0)"
                     ExecuteSQL(strSQL, False, True)
 
                 End If
@@ -318,7 +318,7 @@ Partial Public Class Rutinas
                                 SQL &= " NumeroDocumento,Cantidad,CodigoParLotSerie,PLS,Modelo,Color,Talla,CodigoDeAlmacen,PrecioCosteMedio,"
                                 SQL &= " PrecioCosteReal,CodigoDeCliente,EnviadoACentral,NumeroDetalleDocumento,ActivadoNumeroDetalle) "
                                 SQL &= " VALUES ('" & Replace(dtr.Rows(0).item("CodigoDeArticulo"), "'", "''") & "'," & intNumeroDeTienda _
-                                      & ",CONVERT(Datetime,'" & dtFechaRecepAlb.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                                      & ",CONVERT(Datetime,'" & FechaEstilo103(dtFechaRecepAlb) & "',103),"
                                 ' NumeroDocumento is written as Serie-Numero, the same text the
                                 ' duplicate check searches for. Referencia holds the origin
                                 ' warehouse, and Almacen (set above) holds this store.
@@ -412,7 +412,7 @@ Partial Public Class Rutinas
                         SQL &= " NumeroDocumento,Cantidad,CodigoParLotSerie,PLS,Modelo,Color,Talla,CodigoDeAlmacen,PrecioCosteMedio,"
                         SQL &= " PrecioCosteReal,CodigoDeCliente,EnviadoACentral,NumeroDetalleDocumento,ActivadoNumeroDetalle) "
                         SQL &= " VALUES ('" & Replace(dttMovAlm.Rows(iCont).Item("CodigoDeArticulo"), "'", "''") & "'," & intNumeroDeTienda _
-                              & ",CONVERT(Datetime,'" & dtFechaRecepAlb.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
+                              & ",CONVERT(Datetime,'" & FechaEstilo103(dtFechaRecepAlb) & "',103),"
                         SQL &= "'ET','E','" & Replace(iAlmacenOrigen.ToString, "'", "''") & "','" & cCodigoDoc & "-" & cNumero.ToString & "',"
                         SQL &= Replace(dttMovAlm.Rows(iCont).Item("Cantidad"), sSeparadorDecimales, ".") & ","
                         If dttMovAlm.Rows(iCont).Item("CodigoParLotSerie") Is DBNull.Value Then

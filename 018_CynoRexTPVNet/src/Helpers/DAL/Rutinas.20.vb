@@ -258,7 +258,7 @@ Namespace Helpers.DAL
                     sSQL += "'T" & Aplicacion.intNumeroDeTienda & ".Administrador." & ConnectionParams.Server.ToUpper & "',"
                     ' Style 103 reads dd/mm/yyyy, so the text of Now must come out in that order
                     ' for the conversion to succeed.
-                    sSQL += "CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103)," & sPropietarios(i) & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,0,1,0)"
+                    sSQL += "CONVERT(Datetime,'" & FechaEstilo103(Now) & "',103),CONVERT(Datetime,'" & FechaEstilo103(Now) & "',103)," & sPropietarios(i) & ",CONVERT(Datetime,'" & FechaEstilo103(Now) & "',103),0,0,1,0)"
 
                     VGSQL.ExecuteSQL(sSQL, False, True)
                 End If

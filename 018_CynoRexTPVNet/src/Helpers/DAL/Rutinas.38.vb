@@ -319,7 +319,7 @@ Partial Public Class Rutinas
           'Insertar el desglose
           sSQL = "INSERT INTO  TpvDesgloseMonetario (NumeroDeTienda,NumeroDeCaja,ConceptoId,Fecha,FormaDePago,CodigoZ,PosicionCinta,ImporteTotal,Desglose)"
           sSQL += " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",N'" & Replace(sIdConcepto, "'", "''") & "',"
-          sSQL += "CONVERT(Datetime,'" & dteFechaOperacion.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),N'" & Replace(sFormaPago, "'", "''") & "'," & iCodigoZ & "," & lPosicionCinta & "," & Replace(dblImporteTotal, ",", ".") & ",'" & sDesglose & "')"
+          sSQL += "CONVERT(Datetime,'" & FechaEstilo103(dteFechaOperacion) & "',103),N'" & Replace(sFormaPago, "'", "''") & "'," & iCodigoZ & "," & lPosicionCinta & "," & Replace(dblImporteTotal, ",", ".") & ",'" & sDesglose & "')"
           VGSQL.ExecuteSQL(sSQL, False, True)
         End If
       End If

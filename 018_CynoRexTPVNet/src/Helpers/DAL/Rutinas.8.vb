@@ -229,7 +229,7 @@ Namespace Helpers.DAL
                         strCadenaSQL &= " Serie,PosicionCinta, FormatoDocumento, EnviadoACentral,ImporteZ,CodigoZ)"
                         ' Style 103 reads the date as dd/mm/yyyy, so the date is written out in
                         ' that form.
-                        strCadenaSQL &= " VALUES (" & intNumeroDeTienda & "," & intNumeroDeCaja & ",CONVERT(Datetime,'" & fechaFinDeCalculo.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,"
+                        strCadenaSQL &= " VALUES (" & intNumeroDeTienda & "," & intNumeroDeCaja & ",CONVERT(Datetime,'" & FechaEstilo103(fechaFinDeCalculo) & "',103),0,"
                         strCadenaSQL &= "N'" & sDescripcionConceptoCuentaCD & "',"
 
                         strCadenaSQL &= "N'" & .Rows(iRow)("FormaDePago") & "',"

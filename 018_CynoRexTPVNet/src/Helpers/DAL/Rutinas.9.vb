@@ -85,7 +85,7 @@ Partial Public Class Rutinas
                 strSql = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, "
                 strSql = strSql & " FormaDePago, CobroOPago, Importe, Situacion, Vendedor,Concepto,ConceptoId,  Divisa,"
                 strSql = strSql & " Serie,PosicionCinta, FormatoDocumento, EnviadoACentral,ImporteZ,Impreso,Cancelado)"
-                strSql = strSql & " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & dFechaApertura.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),0,"
+                strSql = strSql & " VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",CONVERT(Datetime,'" & FechaEstilo103(dFechaApertura) & "',103),0,"
                 strSql = strSql & "N'" & dttGridDeclaracion.Rows(n)("FormaDePago") & "',"
                 strSql = strSql & "'C',0,'P',"
                 strSql = strSql & Venta.Vendedor.Rows(0)("Vendedor") & ","

@@ -10,6 +10,13 @@ Namespace Helpers.DAL
 Partial Public Class Rutinas
 
     ''' <summary>
+    ''' The date as text for CONVERT(Datetime, ..., 103): dd/MM/yyyy HH:mm:ss whatever the culture.
+    ''' </summary>
+    Public Shared Function FechaEstilo103(ByVal dteFecha As Date) As String
+        Return dteFecha.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
     ''' Returns 1 to 4 for the list in force, or 0 when none of the four is. Timed switches for
     ''' today are checked first, and the start-date rule applies only when no switch matches.
     ''' </summary>
@@ -205,11 +212,11 @@ Partial Public Class Rutinas
         If Aplicacion.blnUtilizarWS AndAlso Parametros.ArqueoDeCaja.Configuracion.blnArquearPorVendedor AndAlso Aplicacion.dttTienda.Rows(0)("OnlineDiarioCaja") Then
             ' Style 103 expects dd/mm/yyyy, so Fecha is written out in that form.
             strSQL = "INSERT TPVCintaDeControlCajas (NumeroDeTienda,NumeroDeCaja,Z,Fecha) VALUES ({0},{1},{2},CONVERT(Datetime,'{3}',103))"
-            strSQL = String.Format(strSQL, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja, intNumeroZ, Fecha.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+            strSQL = String.Format(strSQL, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja, intNumeroZ, FechaEstilo103(Fecha))
             Aplicacion.WS.EjecutarQuery(Aplicacion.iOfficeClienteID, strSQL)
         Else
             strSQL = "INSERT INTO TPVCintaDeControlCajas (NumeroDeTienda,NumeroDeCaja,Z,Fecha) VALUES (" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ","
-            strSQL = strSQL & intNumeroZ & ",CONVERT(Datetime,'" & Fecha.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103))"
+            strSQL = strSQL & intNumeroZ & ",CONVERT(Datetime,'" & FechaEstilo103(Fecha) & "',103))"
             VGSQL.ExecuteSQL(strSQL, False, True)
         End If
 
