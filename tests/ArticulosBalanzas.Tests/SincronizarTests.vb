@@ -68,22 +68,7 @@ Public Class SincronizarTests
         Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Balanza', 'Configuracion', 'ArchivoSincronizacionArticulosBalanza', '" & sFichero & "')")
 
         ' The prices are written as the Spanish machines format them (comma decimals).
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
-        frmSincronizar.intNumeroDeTienda = 1
-        frmSincronizar.dttTienda = VGSQL.ExecuteSQL2DT("SELECT * FROM Tiendas WHERE NumeroDeTienda=1")
-        Using f As New frmSincronizar
-            f.Controls("lbRuta").Text = sFichero
-            ' The end of the run shows a message box: close it.
-            Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
-            AddHandler t.Tick, Sub()
-                                   For Each o As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If Not o Is f Then o.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            GetType(frmSincronizar).GetMethod("BtGenerar_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
-            t.Stop()
-        End Using
+        Generar(sFichero)
 
         Assert.Equal("anterior", File.ReadAllText(sFichero & ".BAK"))
         Dim aLineas() As String = File.ReadAllLines(sFichero)

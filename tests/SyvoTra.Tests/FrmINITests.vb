@@ -23,13 +23,9 @@ Public Class FrmINITests
     Public Sub Aceptar_EscribeElIniConLaTiendaYCajaElegidas()
         Dim sCarpeta As String = Path.Combine(Path.GetTempPath(), "syvotra_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sCarpeta)
-        Dim sSdf As String = Path.Combine(sCarpeta, "tpv.sdf")
-        Call New SqlCeEngine("Data Source=" & sSdf).CreateDatabase()
-        Using cn As New SqlCeConnection("Data Source=" & sSdf)
-            cn.Open()
-            Call New SqlCeCommand("CREATE TABLE Tiendas (NumeroDeTienda int NOT NULL PRIMARY KEY, Nombre nvarchar(255))", cn).ExecuteNonQuery()
-            Call New SqlCeCommand("INSERT INTO Tiendas (NumeroDeTienda, Nombre) VALUES (3, 'Centro')", cn).ExecuteNonQuery()
-        End Using
+        Dim sSdf As String = CrearSdf(sCarpeta,
+            "CREATE TABLE Tiendas (NumeroDeTienda int NOT NULL PRIMARY KEY, Nombre nvarchar(255))",
+            "INSERT INTO Tiendas (NumeroDeTienda, Nombre) VALUES (3, 'Centro')")
 
         Dim sIni As String = Path.Combine(Application.StartupPath, "GARSADEXTpvNet.ini")
         Dim sAnterior As String = If(File.Exists(sIni), File.ReadAllText(sIni), Nothing)
