@@ -171,6 +171,18 @@ Public Class CajaTests
         oBase.Ejecutar(sCampos & "0, 'EF', 'P', 10, NULL, 'P', 1, 'PA')")
     End Sub
 
+    ''' <summary>The day's ticket 1: Pan and Leche collected with a 10 note, printed.</summary>
+    Private Sub TicketDelDiaCobrado()
+        Dim lstAvisos As List(Of String) = Nothing
+        Impreso(Sub()
+                    Cobro.PrepararCaja(oBase, strImpresora, "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'NumeroDePeriferico', '1')")
+                    Cobro.Cobrar(Sub(f)
+                                     Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                                     Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                 End Sub, lstAvisos)
+                End Sub)
+    End Sub
+
     ''' <summary>A cash denomination, with its picture as the back office stores it.</summary>
     Private Sub Billete(ByVal iValor As Integer)
         ' A white 1x1 PNG.
@@ -486,14 +498,7 @@ Public Class CajaTests
     <Fact>
     Public Sub ElDiarioListaElTicketDelDiaYLoRecuperaEnLaVenta()
         ' The day's ticket: Pan and Leche collected in cash, printed (its text goes to the control tape).
-        Dim lstAvisos As List(Of String) = Nothing
-        Impreso(Sub()
-                    Cobro.PrepararCaja(oBase, strImpresora, "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'NumeroDePeriferico', '1')")
-                    Cobro.Cobrar(Sub(f)
-                                     Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
-                                     Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
-                                 End Sub, lstAvisos)
-                End Sub)
+        TicketDelDiaCobrado()
         Dim oVentas As New frmVentas
         For Each strPaso As String In New String() {"PreparaGrid", "PreparaLayout"}
             Llamar(oVentas, strPaso)
@@ -528,14 +533,7 @@ Public Class CajaTests
         ' The day's ticket 1 (Pan and Leche in cash, printed), whose stock movements carry no
         ' lot/serial code (NULL, as rows from the central office), and ticket 1 of another series
         ' of this till in the statistics.
-        Dim lstAvisos As List(Of String) = Nothing
-        Impreso(Sub()
-                    Cobro.PrepararCaja(oBase, strImpresora, "INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'NumeroDePeriferico', '1')")
-                    Cobro.Cobrar(Sub(f)
-                                     Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
-                                     Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
-                                 End Sub, lstAvisos)
-                End Sub)
+        TicketDelDiaCobrado()
         Dim strSerie As String = CStr(Valor("SELECT Serie FROM DiarioCaja WHERE Ticket=1"))
         oBase.Ejecutar("UPDATE MovimientosAlmacen SET CodigoParLotSerie=NULL")
         oBase.Ejecutar("INSERT INTO Estadisticas (FechaFactura, NumeroDeTienda, NumeroDeCaja, NumeroDeFactura, Serie, TipoDocumento, CodigoDeArticulo, CodigoDeCliente, Familia, Cantidad, ImporteFactura, ImporteIva, ImporteRecargoEquivalencia, IvaIncluido, Impreso) VALUES (GETDATE(), 1, 1, 1, 'Z9', 'TK', 'A1', 0, 'ALI', 4, 4.96, 1.04, 0, 1, 1)")
