@@ -414,6 +414,7 @@ Partial Public Class ServicioComunicaciones
                     dtRelacionada = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & dtItem.Rows(0)("Cliente"), False, True)
                     If dtRelacionada Is Nothing OrElse dtRelacionada.Rows.Count = 0 Then
                         bOk = False
+                        sMensaje = "Error grabando DireccionesEnvioCliente, cliente " & dtItem.Rows(0)("Cliente").ToString & " no encontrado"
                     End If
                 End If
 
