@@ -85,14 +85,18 @@ Namespace Parametros.Impresion
                 '----- Tratamiento de datos -----
 
                 ' --- NoValorado ---
-                strFicheroDocumentoNoValorado = Mid(strFicheroDocumentoNoValorado, 1, InStr(strFicheroDocumentoNoValorado, ".") - 1) & _
-                    CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc & _
-                    Mid(strFicheroDocumentoNoValorado, InStr(strFicheroDocumentoNoValorado, "."))
+                If InStr(strFicheroDocumentoNoValorado, ".") > 0 Then
+                    strFicheroDocumentoNoValorado = Mid(strFicheroDocumentoNoValorado, 1, InStr(strFicheroDocumentoNoValorado, ".") - 1) & _
+                        CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc & _
+                        Mid(strFicheroDocumentoNoValorado, InStr(strFicheroDocumentoNoValorado, "."))
+                End If
 
                 ' --- Valorado ---
-                strFicheroDocumentoValorado = Mid(strFicheroDocumentoValorado, 1, InStr(strFicheroDocumentoValorado, ".") - 1) & _
-                    CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc & _
-                    Mid(strFicheroDocumentoValorado, InStr(strFicheroDocumentoValorado, "."))
+                If InStr(strFicheroDocumentoValorado, ".") > 0 Then
+                    strFicheroDocumentoValorado = Mid(strFicheroDocumentoValorado, 1, InStr(strFicheroDocumentoValorado, ".") - 1) & _
+                        CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc & _
+                        Mid(strFicheroDocumentoValorado, InStr(strFicheroDocumentoValorado, "."))
+                End If
 
             End If
 
