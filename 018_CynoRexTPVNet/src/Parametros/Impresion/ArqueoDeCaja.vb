@@ -115,14 +115,18 @@ Namespace Parametros.Impresion
                 '----- Tratamiento de datos -----
 
                 ' --- Declaracion de Caja ---
-                strFicheroDocumentoDeclaracion = Mid(strFicheroDocumentoDeclaracion, 1, InStr(strFicheroDocumentoDeclaracion, ".") - 1) & _
+                If InStr(strFicheroDocumentoDeclaracion, ".") > 0 Then
+                    strFicheroDocumentoDeclaracion = Mid(strFicheroDocumentoDeclaracion, 1, InStr(strFicheroDocumentoDeclaracion, ".") - 1) & _
                         CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc & _
                         Mid(strFicheroDocumentoDeclaracion, InStr(strFicheroDocumentoDeclaracion, "."))
+                End If
 
                 ' --- Salida de Efectivo ---
-                strFicheroDocumentoSalida = Mid(strFicheroDocumentoSalida, 1, InStr(strFicheroDocumentoSalida, ".") - 1) & _
+                If InStr(strFicheroDocumentoSalida, ".") > 0 Then
+                    strFicheroDocumentoSalida = Mid(strFicheroDocumentoSalida, 1, InStr(strFicheroDocumentoSalida, ".") - 1) & _
                         CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc & _
                         Mid(strFicheroDocumentoSalida, InStr(strFicheroDocumentoSalida, "."))
+                End If
 
             End If
 
