@@ -274,9 +274,9 @@ Public Class Navegacion
     ''' </summary>
     Public Shared Sub CargaValores()
 
-        ' Any exception shows its message and ends the load. Every assignment after the failing
-        ' step is skipped. Because the fixed keys come after the database queries, a query failure
-        ' on the first load leaves them all at Keys.None.
+        ' An exception in the database queries shows its message and skips the remaining
+        ' queries. The fixed keys that follow are still assigned. An exception while assigning
+        ' them shows its message and skips the rest of them.
         Try
 
             Dim strSQL As String
@@ -298,10 +298,11 @@ Public Class Navegacion
                 ' for other stores or tills are never considered.
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT MAX(C.NumeroDeTienda) FROM vTPVTareas AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
-                ' Both maxima are taken independently and then must match one real row. With only
-                ' (5,0) and (0,2) present, the pair (5,2) matches nothing and the join returns no
-                ' row for that menu.
+                ' The till maximum is taken only among rows of the highest store, so the pair
+                ' always matches one real row. With only (5,0) and (0,2) present, the (5,0) row
+                ' is used.
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='ArchivoClientes' "
             Else
@@ -318,7 +319,8 @@ Public Class Navegacion
                 strSQL &= " ) "
                 strSQL &= " AS T INNER JOIN ( "
                 ' Same MAX-per-IdMenu selection as the other branch, over the same inline union,
-                ' so both branches pick the row by the same rule.
+                ' so both branches pick the row by the same rule. TPVTareas rows count as store 0,
+                ' so the highest store is the alternative rows' highest, or 0.
                 strSQL &= "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
                 strSQL &= "		FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
                 strSQL &= "      VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
@@ -328,6 +330,7 @@ Public Class Navegacion
                 strSQL &= " ) AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT COALESCE(MAX(C.NumeroDeTienda), 0) FROM TPVTareasAlternativos AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='ArchivoClientes' "
@@ -360,6 +363,7 @@ Public Class Navegacion
                 strSQL &= "		FROM vTPVTareas AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT MAX(C.NumeroDeTienda) FROM vTPVTareas AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='ArchivoVendedores' "
@@ -379,6 +383,7 @@ Public Class Navegacion
                 strSQL &= "      FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT COALESCE(MAX(C.NumeroDeTienda), 0) FROM TPVTareasAlternativos AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='ArchivoVendedores' "
@@ -406,6 +411,7 @@ Public Class Navegacion
                 strSQL &= "		FROM vTPVTareas AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT MAX(C.NumeroDeTienda) FROM vTPVTareas AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='OcultoSeleccionarMesa' "
@@ -425,6 +431,7 @@ Public Class Navegacion
                 strSQL &= "      FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT COALESCE(MAX(C.NumeroDeTienda), 0) FROM TPVTareasAlternativos AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='OcultoSeleccionarMesa' "
@@ -461,6 +468,7 @@ Public Class Navegacion
                 strSQL &= "		FROM vTPVTareas AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT MAX(C.NumeroDeTienda) FROM vTPVTareas AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='OcultoFacturarYCobrar' "
@@ -480,6 +488,7 @@ Public Class Navegacion
                 strSQL &= "      FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT COALESCE(MAX(C.NumeroDeTienda), 0) FROM TPVTareasAlternativos AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='OcultoFacturarYCobrar' "
@@ -503,6 +512,7 @@ Public Class Navegacion
                 strSQL &= "		FROM vTPVTareas AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT MAX(C.NumeroDeTienda) FROM vTPVTareas AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='OcultoCobrar' "
@@ -522,6 +532,7 @@ Public Class Navegacion
                 strSQL &= "      FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS B "
                 strSQL &= "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
                 strSQL &= "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
+                strSQL &= "		      AND B.NumeroDeTienda = (SELECT COALESCE(MAX(C.NumeroDeTienda), 0) FROM TPVTareasAlternativos AS C WHERE C.IdMenu = B.IdMenu AND (C.NumeroDeTienda = {0} OR C.NumeroDeTienda = 0) AND (C.NumeroDeCaja = {1} OR C.NumeroDeCaja = 0)) "
                 strSQL &= "		GROUP BY B.IdMenu "
                 strSQL &= "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
                 strSQL &= "WHERE Accion='OcultoCobrar' "
@@ -541,6 +552,11 @@ Public Class Navegacion
                 keyCobrar = KeyFromString(dt.Rows(0)("Tecla"))
             End If
 
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+
+        Try
             'Ponemos key y texto (sin key) acordes al idioma usado
             'Aceptar
             strAceptar = CadenaTraducida("Generico", "pnbAceptar", "F12", , True)
