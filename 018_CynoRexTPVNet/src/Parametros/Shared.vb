@@ -15,9 +15,8 @@ Namespace Parametros
             If Instancia = 0 Then
                 Dim strTraza As String = ""
 
-                ' The flag is set before the query runs. If the load or any class below throws, a
-                ' later New will not try again.
-                Instancia = 1
+                ' The flag is set once the query has run. If any class below throws, a later New
+                ' will not try again.
 
                 dttTPVParametros = New DataTable
 
@@ -72,6 +71,7 @@ Namespace Parametros
                     strSQL = String.Format(strSQL, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja)
                 End If
                 dttTPVParametros = VGSQL.ExecuteSQL2DT(strSQL, False, True)
+                Instancia = 1
 
                 ' These constructors must run after the table is filled because they read it. The
                 ' first one that throws stops all the rest. strTraza names the one that failed,
@@ -276,10 +276,10 @@ Namespace Parametros
 
                 Tipo = TelviZa.Helpers.String.Token(Fuente, 1, ";")
 
-                ' The "." becomes "," so that the size reads as a decimal under a culture whose
-                ' decimal separator is a comma. A non-numeric size throws and ends in the fallback
+                ' The "." becomes the current culture's decimal separator so that the size reads
+                ' as a decimal under any culture. A non-numeric size throws and ends in the fallback
                 ' font.
-                Tamano = Replace(TelviZa.Helpers.String.Token(Fuente, 2, ";"), ".", ",")
+                Tamano = Replace(TelviZa.Helpers.String.Token(Fuente, 2, ";"), ".", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
 
                 Select Case UCase(TelviZa.Helpers.String.Token(Fuente, 3, ";"))
                     Case "REGULAR" : Estilo = FontStyle.Regular
