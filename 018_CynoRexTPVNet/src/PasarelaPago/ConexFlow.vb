@@ -80,7 +80,16 @@ Namespace PasarelaPago
                     ' spaces, and swaps the application's decimal separator for a comma before
                     ' CDbl. For example, "TOTAL: 12,50 EUR" yields 12,50. EnviarAnulacion later
                     ' sends this amount.
-                    PayLINK.Importe = CDbl(Replace(Trim(Replace(Mid(sCampo, InStr(sCampo, "TOTAL:") + 6, InStr(sCampo, "EUR") - (InStr(sCampo, "TOTAL:") + 6)), vbCrLf, "")), Aplicacion.sSeparadorDecimales, ","))
+                    ' If the markers or the number are missing, the amount is 0.
+                    Dim sImporte As String = ""
+                    If InStr(sCampo, "TOTAL:") > 0 And InStr(sCampo, "EUR") > InStr(sCampo, "TOTAL:") + 6 Then
+                        sImporte = Replace(Trim(Replace(Mid(sCampo, InStr(sCampo, "TOTAL:") + 6, InStr(sCampo, "EUR") - (InStr(sCampo, "TOTAL:") + 6)), vbCrLf, "")), Aplicacion.sSeparadorDecimales, ",")
+                    End If
+                    If IsNumeric(sImporte) Then
+                        PayLINK.Importe = CDbl(sImporte)
+                    Else
+                        PayLINK.Importe = 0
+                    End If
                 Else
                     PayLINK.Importe = 0
                 End If
@@ -270,8 +279,13 @@ Namespace PasarelaPago
             If oGateway.Connected Then
                 nsStream = oGateway.GetStream
                 sendbytes = System.Text.Encoding.ASCII.GetBytes(strEnviarEMV)
-                nsStream.Write(sendbytes, 0, sendbytes.Length)
-                nsStream.Flush()
+                Try
+                    nsStream.Write(sendbytes, 0, sendbytes.Length)
+                    nsStream.Flush()
+                Catch
+                    oGateway.Close()
+                    Throw
+                End Try
 
                 ' 7,200,000 ms is two hours, long enough for the customer to finish at the
                 ' terminal. It is set after the write and applies to the reads.
@@ -314,6 +328,7 @@ Namespace PasarelaPago
                     Enviar = False
                 End If
             Else
+                oGateway.Close()
                 Enviar = False
             End If
 
@@ -341,6 +356,7 @@ Namespace PasarelaPago
             Dim sendbytes As [Byte]()
             Dim sNumeroDatafoneEMV As String
             Dim sIPServidor As String
+            Dim blnCobradoAnterior As Boolean = blnCobradoConPasarelaPago
             If PayLINK.TipoTransaccion = "V" Then
                 strTipoOperacion = "04"
             ElseIf PayLINK.TipoTransaccion = "D" Then
@@ -380,8 +396,13 @@ Namespace PasarelaPago
             If oGateway.Connected Then
                 nsStream = oGateway.GetStream
                 sendbytes = System.Text.Encoding.ASCII.GetBytes(strEnviarEMV)
-                nsStream.Write(sendbytes, 0, sendbytes.Length)
-                nsStream.Flush()
+                Try
+                    nsStream.Write(sendbytes, 0, sendbytes.Length)
+                    nsStream.Flush()
+                Catch
+                    oGateway.Close()
+                    Throw
+                End Try
 
                 oGateway.ReceiveTimeout = 7200000
                 data = New [Byte](8192) {}
@@ -417,11 +438,13 @@ Namespace PasarelaPago
                     EnviarAnulacion = False
                 End If
             Else
+                oGateway.Close()
                 EnviarAnulacion = False
             End If
             ' CompletarEMV sets the charged flag on any success code. A successful cancellation
-            ' must leave the sale uncharged, so the flag is cleared afterwards.
-            If EnviarAnulacion = True Then blnCobradoConPasarelaPago = False
+            ' must leave the sale uncharged, so the flag is cleared afterwards; otherwise the
+            ' earlier value is restored.
+            If EnviarAnulacion = True Then blnCobradoConPasarelaPago = False Else blnCobradoConPasarelaPago = blnCobradoAnterior
         End Function
 
 	End Class
