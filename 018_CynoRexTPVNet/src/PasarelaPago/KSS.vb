@@ -25,9 +25,9 @@ Public Class KSS
             Dim xmlR As New Xml.XmlDocument
             ' The reply buffer carries trailing zero bytes, so it is cut just after the closing
             ' tag, which is 10 characters long. A tag starting at position 91 keeps 100
-            ' characters. Without the tag, InStr gives 0, only 10 characters remain, and LoadXml
+            ' characters. Without the tag, InStr gives 0, only 9 characters remain, and LoadXml
             ' throws into the Catch.
-            sResultado = Mid(sResultado, 1, InStr(sResultado, "</Transac>") + 10)
+            sResultado = Mid(sResultado, 1, InStr(sResultado, "</Transac>") + 9)
             xmlR.LoadXml(sResultado)
 
             If sFormaDePago = "COL" Then
@@ -65,6 +65,7 @@ Public Class KSS
                             strMsgError = "Error en transacción"
                     End Select
                 End If
+                XtraMessageBox.Show(strMsgError, "KSS")
                 CompletarKSS = False
                 Exit Function
             End If
@@ -210,8 +211,8 @@ Public Class KSS
         Catch ex As Exception
             XtraMessageBox.Show(ex.Message, "KSS")
         End Try
-        ' The buffer holds 8193 bytes and is filled by a single Read, so the reply must arrive in
-        ' that call and fit in it.
+        ' The buffer holds 8193 bytes and is filled by repeated Reads until the closing tag
+        ' arrives, so the reply must fit in it.
         Dim bytes(8192) As [Byte]
         Dim resultado As String = ""
         If iClientSocket.Connected Then
@@ -220,15 +221,25 @@ Public Class KSS
             ' ASCII encoding turns any non-ASCII character, such as an accent in the translated
             ' ticket text, into '?'.
             intSend = System.Text.Encoding.ASCII.GetBytes(strCmdVta)
-            iStream.Write(intSend, 0, intSend.Length)
-            iStream.Flush()
+            Try
+                iStream.Write(intSend, 0, intSend.Length)
+                iStream.Flush()
+            Catch
+                iClientSocket.Close()
+                Throw
+            End Try
 
             ' The timeout is in milliseconds: 18,000,000 ms is 5 hours.
             iClientSocket.ReceiveTimeout = 18000000
             Try
                 ' The whole buffer is decoded, unused zero bytes included, which is why
                 ' CompletarKSS trims at the closing tag.
-                iStream.Read(bytes, 0, bytes.Length)
+                Dim intLeidos As Integer = 0
+                Dim intTotal As Integer = 0
+                Do
+                    intLeidos = iStream.Read(bytes, intTotal, bytes.Length - intTotal)
+                    intTotal += intLeidos
+                Loop While intLeidos > 0 AndAlso intTotal < bytes.Length AndAlso InStr(System.Text.Encoding.ASCII.GetString(bytes, 0, intTotal), "</Transac>") = 0
                 'Convertimos el resultado a un string
                 resultado = System.Text.Encoding.ASCII.GetString(bytes)
             Catch ex As Exception
@@ -244,6 +255,7 @@ Public Class KSS
                 Enviar = False
             End If
         Else
+            iClientSocket.Close()
             Enviar = False
         End If
     End Function
