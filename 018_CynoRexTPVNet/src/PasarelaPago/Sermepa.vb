@@ -34,30 +34,30 @@ Public Class Sermepa
 
         xmlResultado = MiXML.SelectNodes("/Operaciones/resultadoOperacion")
         xmlnResultado = xmlResultado(0)
-        strEstado = xmlnResultado.Item("estado").Value
-        strResultado = xmlnResultado.Item("resultado").Value
+        strEstado = xmlnResultado.Item("estado").InnerText
+        strResultado = xmlnResultado.Item("resultado").InnerText
 
         Dim strMsgError As String = ""
         ' Only code 0 refreshes PayLINK, and -2 reports a service error. Any other code leaves
         ' PayLINK as it was and goes straight to the result check.
         Select Case iResultado
             Case 0
-                PayLINK.NComercio = xmlnResultado.Item("comercio").Value
-                PayLINK.TCOD = xmlnResultado.Item("idapp").Value
-                PayLINK.Fecha = Format(xmlnResultado.Item("fechaOperacion").Value, "dd/MM/yyyy")
-                PayLINK.Hora = Format(xmlnResultado.Item("fechaOperacion").Value, "HH:mm:ss")
-                PayLINK.NAutorizacion = xmlnResultado.Item("codigoRespuesta").Value
-                PayLINK.NOperacion = xmlnResultado.Item("pedido").Value
-                PayLINK.Importe = CDbl(xmlnResultado.Item("importe").Value)
-                PayLINK.RespuestaHost = xmlnResultado.Item("conttrans").Value
-                PayLINK.TarjetaOculto = xmlnResultado.Item("tarjetaClienteRecibo").Value
-                PayLINK.FechaCaducidad = xmlnResultado.Item("caducidad").Value
+                PayLINK.NComercio = xmlnResultado.Item("comercio").InnerText
+                PayLINK.TCOD = xmlnResultado.Item("idapp").InnerText
+                PayLINK.Fecha = Format(xmlnResultado.Item("fechaOperacion").InnerText, "dd/MM/yyyy")
+                PayLINK.Hora = Format(xmlnResultado.Item("fechaOperacion").InnerText, "HH:mm:ss")
+                PayLINK.NAutorizacion = xmlnResultado.Item("codigoRespuesta").InnerText
+                PayLINK.NOperacion = xmlnResultado.Item("pedido").InnerText
+                PayLINK.Importe = CDbl(xmlnResultado.Item("importe").InnerText)
+                PayLINK.RespuestaHost = xmlnResultado.Item("conttrans").InnerText
+                PayLINK.TarjetaOculto = xmlnResultado.Item("tarjetaClienteRecibo").InnerText
+                PayLINK.FechaCaducidad = xmlnResultado.Item("caducidad").InnerText
                 ' "PAGO" becomes V and anything else becomes D. EnviarAnulacion uses this letter
                 ' to choose how to reverse the operation.
-                PayLINK.TipoTransaccion = IIf(xmlnResultado.Item("tipoPago").Value = "PAGO", "V", "D")
+                PayLINK.TipoTransaccion = IIf(xmlnResultado.Item("tipoPago").InnerText = "PAGO", "V", "D")
                 ' 1 when the PIN was checked, otherwise 2.
-                PayLINK.ModoAutorizacion = IIf(xmlnResultado.Item("autenticadoPorPin").Value = "true", 1, 2)
-                PayLINK.ModoEntrada = IIf(xmlnResultado.Item("operacionemv").Value = "true", "C", "B")
+                PayLINK.ModoAutorizacion = IIf(xmlnResultado.Item("autenticadoPorPin").InnerText = "true", 1, 2)
+                PayLINK.ModoEntrada = IIf(xmlnResultado.Item("operacionemv").InnerText = "true", "C", "B")
                 ' Modes 2 and 3 require a signature; PIN-authorised operations do not.
                 If PayLINK.ModoAutorizacion IsNot Nothing AndAlso (PayLINK.ModoAutorizacion = "2" OrElse _
                                                                    PayLINK.ModoAutorizacion = "3") Then
@@ -74,7 +74,7 @@ Public Class Sermepa
         ' Only a result of AUTORIZADA, in any letter case, marks the payment as charged, even when
         ' iResultado was 0.
         If strResultado.ToUpper <> "AUTORIZADA" Then
-            Select Case xmlnResultado.Item("codigoRespuesta").Value
+            Select Case xmlnResultado.Item("codigoRespuesta").InnerText
                 Case "101"
                     strMsgError = CadenaTraducida("PasarelaPago", "msg_TarjetaCaducada", False)
                 Case "102"
@@ -96,7 +96,7 @@ Public Class Sermepa
             End Select
             ' Shows the raw response code beside the translated text so that unmapped codes can
             ' still be identified.
-            XtraMessageBox.Show("Resultado: " & xmlnResultado.Item("codigoRespuesta").Value & " --> " & strMsgError, CadenaTraducida("Error", "String_Form_Text", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            XtraMessageBox.Show("Resultado: " & xmlnResultado.Item("codigoRespuesta").InnerText & " --> " & strMsgError, CadenaTraducida("Error", "String_Form_Text", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
             CompletarSermepa = False
         Else
             blnCobradoConPasarelaPago = True
@@ -133,7 +133,7 @@ Public Class Sermepa
 
         ' The amount is given two decimals and a dot, so 12.5 becomes "12.50". The "#" pattern
         ' gives no leading zero, so 0.5 becomes ".50".
-        Importe = Replace(Format(CDbl(Replace(dImporte.ToString, sSeparadorDecimales, ".")), "#.00"), sSeparadorDecimales, ".")
+        Importe = Replace(Format(dImporte, "#.00"), sSeparadorDecimales, ".")
 
         ' Nothing shown resets bInicializacion, so after the first successful initialisation every
         ' later call in the process skips this block.
@@ -227,7 +227,7 @@ Public Class Sermepa
         Respuesta = Space(10240)
 
         ' Uses the stored amount, so the reversal matches what the original operation recorded.
-        Importe = Replace(Format(CDbl(Replace(PayLINK.Importe.ToString, sSeparadorDecimales, ".")), "#.00"), sSeparadorDecimales, ".")
+        Importe = Replace(Format(PayLINK.Importe, "#.00"), sSeparadorDecimales, ".")
 
         Dim strIDCaja As String
         Dim strServer As String
@@ -238,10 +238,10 @@ Public Class Sermepa
             strAccion = "1"
 
             Resultado = fnDllIniTpvpcLatenteExt(strIDCaja, strServer, strAccion)
-            bInicializacion = True
+            If Resultado = 0 Then bInicializacion = True
         End If
 
-        Factura = intNumeroDeTienda.ToString & (PayLINK.Importe).ToString
+        Factura = intNumeroDeTienda.ToString & (Math.Abs(PayLINK.Importe) * 100).ToString
 
         If PayLINK.TipoTransaccion = "V" Then
             Dim strNumPedido As String = ""
