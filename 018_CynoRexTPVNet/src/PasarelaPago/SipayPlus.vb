@@ -53,7 +53,7 @@ Public Class SipayPlus
                 End If
         End Select
 
-        If iResultado <> 1000 AndAlso sResultado.ToUpper <> "" Then
+        If iResultado <> 1000 Then
             sError = sResultado
             XtraMessageBox.Show("Resultado: " & iResultado & " --> " & sError, CadenaTraducida("Error", "String_Form_Text", False), MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Retorno = False
