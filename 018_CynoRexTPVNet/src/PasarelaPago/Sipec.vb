@@ -96,11 +96,11 @@ Public Class Sipec
 
                     ' Any value other than 0, 1 or 2 leaves ModoEntrada with its previous value.
                     If strModo = "0" Then
-                        PayLINK.ModoEntrada = "B"
-                    ElseIf strModo = "1" Then
-                        PayLINK.ModoEntrada = "C"
-                    ElseIf strModo = "2" Then
                         PayLINK.ModoEntrada = "M"
+                    ElseIf strModo = "1" Then
+                        PayLINK.ModoEntrada = "B"
+                    ElseIf strModo = "2" Then
+                        PayLINK.ModoEntrada = "C"
                     End If
 
                     ' Only "1" asks for a signature, and anything else gives "N".
