@@ -201,7 +201,7 @@ Partial Public Class ServicioComunicaciones
                             dttTarifasLocal = ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Replace(sTarifa, "'", "''") & "'", False, True)
                             If dttTarifasLocal Is Nothing OrElse dttTarifasLocal.Rows.Count = 0 Then
                                 'Podria estar en estado no activado. 
-                                sMsg = sMsg & "   No se ha podido dar de alta el TipoDeTarifa: " & sTarifa
+                                sConsulta = sMsg & "   No se ha podido dar de alta el TipoDeTarifa: " & sTarifa
                                 bOK = False
                             End If
                         End If
@@ -325,7 +325,10 @@ Partial Public Class ServicioComunicaciones
                         If dttPromocionesLocal Is Nothing OrElse dttPromocionesLocal.Rows.Count = 0 Then
                             'No podemos grabar el detalle de la promo porque no existe la promo
                             'Llamamos a tarea que graba promo
-                            GrabarPromociones(.Rows(0).Item("CodigoPromocion"), sMsg)
+                            If Not GrabarPromociones(.Rows(0).Item("CodigoPromocion"), sConsulta) Then
+                                sMsg = sConsulta
+                                Return False
+                            End If
                         End If
                     End If
                     ' Insert or update is decided by IdPromo alone, while the header lookup uses
