@@ -38,26 +38,36 @@ Partial Public Class ServicioComunicaciones
                 dstDatosPedido.ExtendedProperties("UTCDifference") = _
                     TimeZone.CurrentTimeZone.GetUtcOffset(DateTime.Now).Ticks.ToString()
 
+                ' A customer with no supplier code yields supplier 0. The address columns
+                ' below read dttProveedor.Rows(0), so a Proveedores row for this code must
+                ' exist. It is checked before sending to head office.
+                iProveedorNumero = ExecuteSQLScalar("SELECT CASE WHEN CodigoProveedorSegunCliente IS NULL THEN 0 ELSE CodigoProveedorSegunCliente END as Proveedor FROM Clientes WHERE CodigoDeCliente=" & dttCabecera.Rows(0)("CodigoDeCliente"), True)
+                dttProveedor = ExecuteSQL2DT("SELECT * FROM Proveedores WHERE CodigoDeProveedor=" & iProveedorNumero, False, True)
+
+                Try
+                    ' The series is read before sending to head office, and its row is
+                    ' checked below.
+                    sSQL = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(sSerie, "'", "''") & "'"
+                    dttSeriesDocumentos = ExecuteSQL2DT(sSQL, False, True)
+                Catch ex As Exception
+                    sMsg = "PedidosClientes: " & iNumero & "-" & sSerie & "/" & iAño & "  -> La serie " & sSerie & " no existe en la tienda"
+                    Return False
+                End Try
+
+                If dttSeriesDocumentos Is Nothing OrElse dttSeriesDocumentos.Rows.Count = 0 Then
+                    sMsg = "PedidosClientes: " & iNumero & "-" & sSerie & "/" & iAño & "  -> La serie " & sSerie & " no existe en la tienda"
+                    Return False
+                End If
+
+                If dttProveedor Is Nothing OrElse dttProveedor.Rows.Count = 0 Then
+                    sMsg = "PedidosClientes: " & iNumero & "-" & sSerie & "/" & iAño & "  -> El proveedor " & iProveedorNumero & " no existe en la tienda"
+                    Return False
+                End If
+
                 'Sincronizamos con central
                 If Aplicacion.WS.InsertPedidoCliente(Aplicacion.iOfficeClienteID, dstDatosPedido, lNuevoNumero, sMsgError, Nothing) Then
 
-                    ' A customer with no supplier code yields supplier 0. The address columns
-                    ' below read dttProveedor.Rows(0), so a Proveedores row for this code must
-                    ' exist, or the outer Catch returns the error.
-                    iProveedorNumero = ExecuteSQLScalar("SELECT CASE WHEN CodigoProveedorSegunCliente IS NULL THEN 0 ELSE CodigoProveedorSegunCliente END as Proveedor FROM Clientes WHERE CodigoDeCliente=" & dttCabecera.Rows(0)("CodigoDeCliente"), True)
-                    dttProveedor = ExecuteSQL2DT("SELECT * FROM Proveedores WHERE CodigoDeProveedor=" & iProveedorNumero, False, True)
-
-
                     'Grabamos el pedido como un pedido a proveeedor
-                    Try
-                        ' This Catch covers only a failing query. If the series has no row,
-                        ' Rows(0) below throws into the outer Catch instead.
-                        sSQL = "SELECT * FROM SeriesDocumentos WHERE Serie='" & Replace(sSerie, "'", "''") & "'"
-                        dttSeriesDocumentos = ExecuteSQL2DT(sSQL, False, True)
-                    Catch ex As Exception
-                        sMsg = "PedidosClientes: " & iNumero & "-" & sSerie & "/" & iAño & "  -> La serie " & sSerie & " no existe en la tienda"
-                        Return False
-                    End Try
 
                     ' The supplier order number is the series' last number plus one, starting at 1
                     ' when empty. For example, 41 gives 42. It is written back only after the
