@@ -48,7 +48,7 @@ Partial Public Class ServicioComunicaciones
                                                                    .Rows(iR).Item("CajaPeriferico2"), .Rows(iR).Item("NumeroPeriferico3"), _
                                                                    .Rows(iR).Item("NombrePeriferico3"), .Rows(iR).Item("TiendaPeriferico3"), _
                                                                    .Rows(iR).Item("CajaPeriferico3"), .Rows(iR).Item("Ocultar"), _
-                                                            .Rows(iR).Item("ColorFuente"), .Rows(iR).Item("SeccionId"), .Rows(0).Item("FechaUltimaModificacion"), s)
+                                                            .Rows(iR).Item("ColorFuente"), .Rows(iR).Item("SeccionId"), .Rows(iR).Item("FechaUltimaModificacion"), s)
                     End With
                     sMsg = s
                     If sMsg <> "" Then
