@@ -84,9 +84,9 @@ Partial Public Class ServicioComunicaciones
                             )
                     End With
                 End If
-                ' This replaces any message set by the parent checks above with sResult, which is
-                ' the text from the service call or from the write.
-                sMsg = sResult
+                ' When the write runs, this replaces any message left by the parent calls above with
+                ' sResult, which is the text from the service call or from the write.
+                If Result Then sMsg = sResult
             Else
                 ' With no rows from the service, sMsg keeps its incoming value unless the service
                 ' sent text. If the caller passed an empty sMsg, this counts as success with
@@ -98,7 +98,7 @@ Partial Public Class ServicioComunicaciones
         End Try
 
         ' Success is judged only by sMsg being empty. Result only decides whether the write runs,
-        ' and sMsg is reassigned from sResult at the end of the found branch.
+        ' and sMsg is reassigned from sResult in the found branch when the write runs.
         Return (sMsg = "")
 
     End Function
@@ -155,7 +155,7 @@ Partial Public Class ServicioComunicaciones
                             )
                     End With
                 End If
-                sMsg = sResult
+                If Result Then sMsg = sResult
             Else
                 If sResult <> "" Then sMsg = sResult
             End If
@@ -352,7 +352,7 @@ Partial Public Class ServicioComunicaciones
                             )
                     End With
                 End If
-                sMsg = sResult
+                If Result Then sMsg = sResult
 
             Else
                 If sResult <> "" Then sMsg = sResult
