@@ -615,12 +615,12 @@ Partial Public Class ServicioComunicaciones
 
                             ' Only lines that carry all three order fields feed sPedidos. It
                             ' is a comma-separated list of Año-Serie/Numero keys, and a key is
-                            ' added only when InStr does not already find it in the list.
+                            ' added only when it is not already a whole entry of the list.
                             If Not .Rows(i)("PedidoProveedorAño") Is System.DBNull.Value AndAlso Not .Rows(i)("PedidoProveedorSerie") Is System.DBNull.Value _
                                 AndAlso Not .Rows(i)("PedidoProveedorNumero") Is System.DBNull.Value Then
                                 sPedido = .Rows(i)("PedidoProveedorAño") & "-" & .Rows(i)("PedidoProveedorSerie") & "/" & .Rows(i)("PedidoProveedorNumero")
 
-                                If InStr(sPedidos, sPedido) = 0 Then
+                                If InStr("," & sPedidos & ",", "," & sPedido & ",") = 0 Then
                                     If sPedidos.Length > 0 Then sPedidos &= ","
                                     sPedidos &= sPedido
                                 End If
