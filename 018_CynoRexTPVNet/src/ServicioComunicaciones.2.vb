@@ -247,7 +247,7 @@ Partial Public Class ServicioComunicaciones
                     'Sólo pasamos el campo si el rango de fechas está entre los válidos en nuestro sistema
                     sFechaCaducidad = dtt.Rows(i).Item("FechaCaducidad").ToShortDateString
                 End If
-                If sFechaCaducidad < "01/01/1753" OrElse sFechaCaducidad > "01/01/9999" Then
+                If dtt.Rows(i).Item("FechaCaducidad") Is DBNull.Value OrElse CDate(dtt.Rows(i).Item("FechaCaducidad")) < New Date(1753, 1, 1) OrElse CDate(dtt.Rows(i).Item("FechaCaducidad")) > New Date(9999, 1, 1) Then
                     sFechaCaducidad = ""
                 End If
                 sCondicion = "Posicion=" & dtt.Rows(i).Item("Posicion")
