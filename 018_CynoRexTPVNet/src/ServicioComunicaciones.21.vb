@@ -219,7 +219,7 @@ Partial Public Class ServicioComunicaciones
         Try
 
             ' A missing property fails on ToString, and a non-numeric one fails in Long.Parse. The
-            ' empty Catch swallows either, and the table comes back with no dates shifted.
+            ' Catch logs either, and the table comes back with no dates shifted.
             Dim UTCDifferenceString As String = _
                 Originaldtt.ExtendedProperties("UTCDifference").ToString()
 
@@ -297,7 +297,7 @@ Partial Public Class ServicioComunicaciones
 
                             row.Delete()
 
-                        ' This throw lands in the empty Catch below, so the remaining rows are
+                        ' This throw lands in the Catch below, so the remaining rows are
                         ' left unshifted and the caller is not told.
                         Case Else
                             Throw New System.ApplicationException( _
@@ -308,7 +308,7 @@ Partial Public Class ServicioComunicaciones
             End With
 
         Catch ex As Exception
-
+            EscribeLog(Now & "   AdjustDSTimeZone: " & ex.Message)
         End Try
 
         Return Originaldtt
@@ -409,7 +409,7 @@ Partial Public Class ServicioComunicaciones
                 End With
             Next table
         Catch ex As Exception
-
+            EscribeLog(Now & "   AdjustDSTimeZone: " & ex.Message)
         End Try
 
         Return OriginalDataSet
@@ -471,11 +471,11 @@ Partial Public Class ServicioComunicaciones
     Public Shared Sub EnviarNotificaciones()
 
         Dim straza As String = ""
+        Dim m As MailMessage = Nothing
+        Dim c As SmtpClient = Nothing
         Try
             Dim subject As String
             Dim message As String
-            Dim m As MailMessage
-            Dim c As SmtpClient
             Dim nc As NetworkCredential
             Dim sNombreFichero As String
             Dim sEmailNotificacion As String
@@ -578,6 +578,9 @@ Partial Public Class ServicioComunicaciones
         Catch ex As Exception
 
             EscribeLog("*** Error enviando mail: " & ex.Message & " straza: " & straza)
+        Finally
+            If m IsNot Nothing Then m.Dispose()
+            If c IsNot Nothing Then c.Dispose()
         End Try
 
 
