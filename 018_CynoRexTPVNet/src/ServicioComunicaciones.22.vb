@@ -1311,6 +1311,8 @@ Partial Public Class ServicioComunicaciones
                         ' executing the statement, and it records the full SQL text next to the
                         ' message. The outer Catch does not see these errors.
                         sError = ex.Message & " sSQL: " & sSQL
+                    Finally
+                        _SqlConnection.Dispose()
                     End Try
                 Else
                     ' For the compact database, Data Source is ConnectionParams.Database; there is
@@ -1344,6 +1346,8 @@ Partial Public Class ServicioComunicaciones
                         _SqlCommand.ExecuteNonQuery()
                     Catch ex As Exception
                         sError = ex.Message & " sSQL: " & sSQL
+                    Finally
+                        _SqlConnection.Dispose()
                     End Try
                 End If
             Else
