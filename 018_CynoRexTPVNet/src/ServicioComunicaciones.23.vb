@@ -839,7 +839,7 @@ Partial Public Class ServicioComunicaciones
                 If UnidadDeMedida Is DBNull.Value Then
                     sSQL &= "UnidadDeMedida=null,"
                 Else
-                    sSQL &= "UnidadDeMedida='" & Replace(UnidadDeMedida, "'", "''") & "',"
+                    sSQL &= "UnidadDeMedida=N'" & Replace(UnidadDeMedida, "'", "''") & "',"
                 End If
                 If TratarStock Is DBNull.Value Then
                     sSQL &= "TratarStock=0,"
@@ -1025,12 +1025,12 @@ Partial Public Class ServicioComunicaciones
                 If TipoReparto Is DBNull.Value OrElse TipoReparto = "" Then
                     sSQL &= "TipoReparto=null,"
                 Else
-                    sSQL &= "TipoReparto='" & Replace(TipoReparto, "'", "''") & "',"
+                    sSQL &= "TipoReparto=N'" & Replace(TipoReparto, "'", "''") & "',"
                 End If
                 If CodigoReparto Is DBNull.Value OrElse CodigoReparto = "" Then
                     sSQL &= "CodigoReparto=null,"
                 Else
-                    sSQL &= "CodigoReparto='" & Replace(CodigoReparto, "'", "''") & "',"
+                    sSQL &= "CodigoReparto=N'" & Replace(CodigoReparto, "'", "''") & "',"
                 End If
                 If FechaUltimaModificacionImagen1 Is DBNull.Value Then
                     sSQL &= "FechaUltimaModificacionImagen1=null,"
@@ -1307,7 +1307,7 @@ Partial Public Class ServicioComunicaciones
                 ' The row is chosen by its article code alone. If no row has this code, the
                 ' UPDATE changes nothing and the database reports no error, so nothing is
                 ' inserted either.
-                sSQL &= " WHERE CodigoDeArticulo='" & Replace(CodigoDeArticulo, "'", "''") & "'"
+                sSQL &= " WHERE CodigoDeArticulo=N'" & Replace(CodigoDeArticulo, "'", "''") & "'"
             End If
 
             ' A statement with at least one picture must run on its own command object, so the
@@ -1324,9 +1324,9 @@ Partial Public Class ServicioComunicaciones
                     ' The connection is built from ConnectionParams on every call and given
                     ' 120 seconds to open.
                     Dim oCnn As New SqlClient.SqlConnection("Initial Catalog= " & ConnectionParams.Database & ";Data Source=" & ConnectionParams.Server & ";User Id=" & ConnectionParams.User & ";Pwd=" & ConnectionParams.Pwd & " ;Connect Timeout=120")
+                    Dim oCmd As SqlClient.SqlCommand = Nothing
                     Try
                         oCnn.Open()
-                        Dim oCmd As SqlClient.SqlCommand
                         oCmd = New SqlClient.SqlCommand(sSQL, oCnn)
                         If bImagen = True Then
                             ' The bytes travel as an Image-typed parameter. The parameter name
@@ -1351,6 +1351,9 @@ Partial Public Class ServicioComunicaciones
                         ' caught here and reported with the full SQL text. Note that the SQL
                         ' text includes every value except the picture bytes.
                         sError = ex.Message & " sSQL: " & sSQL
+                    Finally
+                        If oCmd IsNot Nothing Then oCmd.Dispose()
+                        oCnn.Dispose()
                     End Try
                 Else
                     ' For SQL Server Compact, ConnectionParams.Database is used as the data
@@ -1383,6 +1386,8 @@ Partial Public Class ServicioComunicaciones
                         ' This is the same reporting as in the SQL Server branch. The caller
                         ' cannot tell from sError which provider failed.
                         sError = ex.Message & " sSQL: " & sSQL
+                    Finally
+                        oCnn.Dispose()
                     End Try
                 End If
             Else
