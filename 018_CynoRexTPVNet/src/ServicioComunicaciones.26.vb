@@ -67,7 +67,7 @@ Partial Public Class ServicioComunicaciones
             End If
         Catch ex As Exception
             EscribeLog(Now & "    " & ex.Message)
-            sError = ""
+            sError = ex.Message
         End Try
 
     End Sub
