@@ -128,7 +128,7 @@ Partial Public Class ServicioComunicaciones
                 End If
                 ' Tarifa & "" turns DBNull into text, so building the key cannot throw. Tarifa
                 ' only locates the row and is never itself updated.
-                sSQL = sSQL & " WHERE Tarifa='" & Replace(Tarifa & "", "'", "''") & "'"
+                sSQL = sSQL & " WHERE Tarifa=N'" & Replace(Tarifa & "", "'", "''") & "'"
             End If
             VGSQL.ExecuteSQL(sSQL, False, True)
         Catch ex As Exception
@@ -284,7 +284,7 @@ Partial Public Class ServicioComunicaciones
                     sSQL = sSQL & "FechaActivacionPrecio2=CONVERT(Datetime,'" & Format(CDate(Replace(FechaActivacionPrecio2, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103)"
                 End If
                 ' Both keys locate the row, and the update changes neither key column.
-                sSQL = sSQL & " WHERE Tarifa='" & Replace(Tarifa & "", "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(CodigoDeArticulo, "'", "''") & "'"
+                sSQL = sSQL & " WHERE Tarifa=N'" & Replace(Tarifa & "", "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(CodigoDeArticulo, "'", "''") & "'"
             End If
             VGSQL.ExecuteSQL(sSQL, False, True)
         Catch ex As Exception
