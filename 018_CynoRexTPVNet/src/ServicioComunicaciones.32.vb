@@ -119,7 +119,7 @@ Partial Public Class ServicioComunicaciones
                 Else
                     ' Style 103 reads the text day first, so this format string and the 103
                     ' must change together. For example, day 5 of month 3 is written 05/03/...
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAviso, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaAviso, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If IdPromo Is DBNull.Value Then
                     ' The last value closes the VALUES list, so it has no trailing comma.
@@ -225,7 +225,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaAviso Is DBNull.Value Then
                     sSQL = sSQL & "FechaAviso=null,"
                 Else
-                    sSQL = sSQL & "FechaAviso=CONVERT(Datetime,'" & Format(CDate(Replace(FechaAviso, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "FechaAviso=CONVERT(Datetime,'" & CDate(Replace(FechaAviso, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If IdPromo Is DBNull.Value Then
                     ' The last SET item has no trailing comma because the WHERE clause follows
@@ -237,7 +237,7 @@ Partial Public Class ServicioComunicaciones
                 ' The row is found by IdPromo, so an update can never move a row to another
                 ' IdPromo. Appending "" turns DBNull into an empty string, so a null IdPromo
                 ' matches rows whose IdPromo is '', not rows where it is null.
-                sSQL = sSQL & " WHERE IdPromo='" & Replace(IdPromo & "", "'", "''") & "'"
+                sSQL = sSQL & " WHERE IdPromo=N'" & Replace(IdPromo & "", "'", "''") & "'"
             End If
             VGSQL.ExecuteSQL(sSQL, False, True)
         Catch ex As Exception
