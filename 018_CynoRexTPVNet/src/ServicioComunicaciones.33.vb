@@ -308,7 +308,7 @@ Partial Public Class ServicioComunicaciones
                 ' Every row sharing this IdPromo receives the same values. A DBNull IdPromo
                 ' becomes an empty string here, which matches rows whose IdPromo is '' and none
                 ' whose IdPromo is null.
-                strSQL += " WHERE IdPromo='" & Replace(IdPromo & "", "'", "''") & "'"
+                strSQL += " WHERE IdPromo=N'" & Replace(IdPromo & "", "'", "''") & "'"
 
                 'lanzamos la sentencia sql
                 VGSQL.ExecuteSQL(strSQL, False, True)
