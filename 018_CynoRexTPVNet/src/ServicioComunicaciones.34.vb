@@ -120,7 +120,7 @@ Partial Public Class ServicioComunicaciones
                 End If
 
                 ' If no row has this key, the UPDATE changes nothing and reports no error.
-                Consulta = Consulta & " WHERE Fabricante='" & Replace(Convert.ToString(Fabricante), "'", "''") & "'"
+                Consulta = Consulta & " WHERE Fabricante=N'" & Replace(Convert.ToString(Fabricante), "'", "''") & "'"
             End If
 
             If bImagen Then
@@ -345,7 +345,7 @@ Partial Public Class ServicioComunicaciones
                     Consulta = Consulta & "ProveedorHabitual=" & ValorNumerico(ProveedorHabitual)
                 End If
                 ' CodigoDeFamilia is only used to find the row and is never updated.
-                Consulta = Consulta & " WHERE CodigoDeFamilia='" & Replace(Convert.ToString(CodigoDeFamilia), "'", "''") & "'"
+                Consulta = Consulta & " WHERE CodigoDeFamilia=N'" & Replace(Convert.ToString(CodigoDeFamilia), "'", "''") & "'"
             End If
 
             If bImagen Then
