@@ -309,7 +309,7 @@ Partial Public Class ServicioComunicaciones
 					Else
 						sSQL = sSQL & "Codigo=N'" & Replace(Codigo, "'", "''") & "'"
 					End If
-					sSQL = sSQL & " WHERE Nombre='" & Replace(Nombre, "'", "''") & "'"
+					sSQL = sSQL & " WHERE Nombre=N'" & Replace(Nombre, "'", "''") & "'"
 				End If
 				VGSQL.ExecuteSQL(sSQL, False, True)
 		Catch ex As Exception
