@@ -609,7 +609,7 @@ Partial Public Class ServicioComunicaciones
                 ' leaving it off the new last one.
                 If CuentaContableVentas Is DBNull.Value Then sSQL += "CuentaContableVentas=null" Else sSQL += "CuentaContableVentas=N'" & Replace(CStr(CuentaContableVentas), "'", "''") & "'"
                 ' Serie selects the row to change and is never itself updated.
-                sSQL += " WHERE Serie='" & Replace(CStr(Serie & ""), "'", "''") & "'"
+                sSQL += " WHERE Serie=N'" & Replace(CStr(Serie & ""), "'", "''") & "'"
             End If
 
             ' Only the logo is bound as a parameter. Every other value is already literal text
