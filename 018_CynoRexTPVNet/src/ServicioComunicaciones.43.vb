@@ -140,7 +140,7 @@ Partial Public Class ServicioComunicaciones
 
                 sSql &= ")"
             Else
-                ' Only the columns from Descripcion to Ocultar are assigned here. The key
+                ' Only the columns from Descripcion to ColorFuente are assigned here. The key
                 ' columns are used in the WHERE and are never changed by this statement.
                 sSql = "UPDATE TpvArticulosConfiguracion SET Descripcion="
                 If Descripcion Is DBNull.Value Then
@@ -256,10 +256,17 @@ Partial Public Class ServicioComunicaciones
 
                 sSql &= "Ocultar="
                 If Ocultar Is DBNull.Value Then
-                    ' No trailing comma here, because the WHERE clause follows directly.
+                    ' No trailing comma here; the next assignment adds its own.
                     sSql &= "null"
                 Else
                     sSql &= "" & IIf(Ocultar, 1, 0)
+                End If
+
+                sSql &= ",ColorFuente="
+                If ColorFuente Is DBNull.Value Then
+                    sSql &= "null"
+                Else
+                    sSql &= "'" & Replace(ColorFuente, "'", "''") & "'"
                 End If
 
                 sSql &= " WHERE CodigoDeArticulo='" & Replace(CodigoDeArticulo, "'", "''") & "' AND EsFamilia=" & IIf(EsFamilia, 1, 0)
@@ -329,7 +336,7 @@ Partial Public Class ServicioComunicaciones
                 Else
                     sSql &= "" & IIf(Desactivado, 1, 0)
                 End If
-                sSql &= " WHERE Pregunta like '" & Replace(Pregunta, "'", "''") & "' AND Respuesta like '" & Replace(Respuesta, "'", "''") & "'"
+                sSql &= " WHERE Pregunta like N'" & Replace(Pregunta, "'", "''") & "' AND Respuesta like N'" & Replace(Respuesta, "'", "''") & "'"
             End If
             ExecuteSQL(sSql, False, True)
 
