@@ -140,6 +140,9 @@ Partial Public Class ServicioComunicaciones
                 sSQL = sSQL & " WHERE Ambito='" & Replace("" & Ambito, "'", "''") & "' AND Seccion='" & Replace("" & Seccion, "'", "''") & "' AND Clave='" & Replace("" & Clave, "'", "''") & "'"
             End If
             VGSQL.ExecuteSQL(sSQL, False, True)
+        Catch ex As Exception
+            sError = ex.Message & " sSQL: " & sSQL
+        Finally
             If bExistePorTienda Then
                 Try
                     'Reactivamos el trigger
@@ -147,8 +150,6 @@ Partial Public Class ServicioComunicaciones
                 Catch ex As Exception
                 End Try
             End If
-        Catch ex As Exception
-            sError = ex.Message & " sSQL: " & sSQL
         End Try
     End Sub
     Private Shared Sub AltaModificacionTpvParametrosAlternativos(ByVal bAlta As Object, ByVal NumeroDeTienda As Object, ByVal NumeroDeCaja As Object, ByVal Ambito As Object, ByVal Seccion As Object, ByVal Clave As Object, ByVal Valor As Object, ByVal Notas As Object, ByVal Tipo As Object, ByVal Prioridad As Object, ByVal Sistema As Object, ByVal FechaUltimaModificacion As Object, ByRef sError As String)
