@@ -260,7 +260,7 @@ Partial Public Class ServicioComunicaciones
             End If
             VGSQL.ExecuteSQL(sSql, False, True)
 
-            sSql = "UPDATE TPVPerifericosCodigosDeControl SET FechaUltimaModificacion=CONVERT(Datetime,'" & Format(CDate(FechaUltimaModificacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sSql = "UPDATE TPVPerifericosCodigosDeControl SET FechaUltimaModificacion=CONVERT(Datetime,'" & CDate(FechaUltimaModificacion).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103)"
             sSql = sSql & " WHERE IdCodigoDeControl=" & ValorNumericoSql(IdCodigoDeControl) & " AND Macro=N'" & Replace(Macro, "'", "''") & "'"
             VGSQL.ExecuteSQL(sSql, False, True)
         Catch ex As Exception
