@@ -473,9 +473,8 @@ Partial Public Class ServicioComunicaciones
                 End If
                 'Ocultar
                 If Ocultar Is System.DBNull.Value Then
-                    ' On UPDATE a DBNull Ocultar writes null, while on INSERT it writes 0, so
-                    ' the stored value depends on which path ran.
-                    sSQL &= "Ocultar=null"
+                    ' A DBNull Ocultar is stored as 0 on UPDATE, the same as on INSERT.
+                    sSQL &= "Ocultar=0"
                 Else
                     sSQL &= "Ocultar=" & IIf(Ocultar, 1, 0)
                 End If
