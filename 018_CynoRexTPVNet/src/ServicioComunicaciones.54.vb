@@ -133,7 +133,16 @@ Partial Public Class ServicioComunicaciones
                 ' changes these key columns. A DBNull flag matches 0, the same value the insert
                 ' stores for it, so a row inserted with DBNull flags is found again by an update
                 ' with DBNull flags.
-                sSQL &= " WHERE CodigoPromocion=N'" & Replace(CodigoPromocion, "'", "''") & "' AND CodigoProducto=N'" & Replace(CodigoProducto, "'", "''") & "'"
+                If CodigoPromocion Is DBNull.Value Then
+                    sSQL &= " WHERE CodigoPromocion IS NULL"
+                Else
+                    sSQL &= " WHERE CodigoPromocion=N'" & Replace(CodigoPromocion, "'", "''") & "'"
+                End If
+                If CodigoProducto Is DBNull.Value Then
+                    sSQL &= " AND CodigoProducto IS NULL"
+                Else
+                    sSQL &= " AND CodigoProducto=N'" & Replace(CodigoProducto, "'", "''") & "'"
+                End If
                 If EsArticulo Is DBNull.Value Then
                     sSQL &= " AND EsArticulo=0"
                 Else
