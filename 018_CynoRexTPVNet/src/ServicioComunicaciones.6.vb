@@ -55,9 +55,9 @@ Partial Public Class ServicioComunicaciones
                             If dttTienda.Rows(0)("PrecioCosteMedio") IsNot DBNull.Value AndAlso dttTienda.Rows(0)("PrecioCosteMedio") <> "" Then sFiltro &= IIf(sFiltro <> "", " OR ", "") & "Tarifa='" & Replace(dttTienda.Rows(0)("PrecioCosteMedio"), "'", "''") & "'"
                             If dttTienda.Rows(0)("PrecioCosteStandard") IsNot DBNull.Value AndAlso dttTienda.Rows(0)("PrecioCosteStandard") <> "" Then sFiltro &= IIf(sFiltro <> "", " OR ", "") & "Tarifa='" & Replace(dttTienda.Rows(0)("PrecioCosteStandard"), "'", "''") & "'"
                             If dttTienda.Rows(0)("PrecioCosteReal") IsNot DBNull.Value AndAlso dttTienda.Rows(0)("PrecioCosteReal") <> "" Then sFiltro &= IIf(sFiltro <> "", " OR ", "") & "Tarifa='" & Replace(dttTienda.Rows(0)("PrecioCosteReal"), "'", "''") & "'"
-                            Dim dttTarifas As DataTable
+                            Dim dttTarifas As DataTable = Nothing
                             ' The parentheses keep the OR list inside the product-code condition.
-                            dttTarifas = WS.Obtener(iOfficeClienteID, "SELECT * FROM Tarifas WHERE CodigoDeArticulo='" & Replace(.Rows(0)("CodigoDeArticulo"), "'", "''") & "' AND (" & sFiltro & ")").Tables(0).Copy()
+                            If sFiltro <> "" Then dttTarifas = WS.Obtener(iOfficeClienteID, "SELECT * FROM Tarifas WHERE CodigoDeArticulo='" & Replace(.Rows(0)("CodigoDeArticulo"), "'", "''") & "' AND (" & sFiltro & ")").Tables(0).Copy()
                             If Not dttTarifas Is Nothing AndAlso dttTarifas.Rows.Count > 0 Then
                                 ' grabamos las tarifas del articulo
 
