@@ -68,10 +68,10 @@ Partial Public Class ServicioComunicaciones
 
             If sDatosRecibidos <> "" Then sMsg = sDatosRecibidos
         Catch ex As Exception
-            ' The error is only logged and sMsg is cleared, so this function returns True after an
-            ' exception.
+            ' The error is logged and its message is returned in sMsg, so this function returns
+            ' False after an exception.
             EscribeLog(Now & "    " & ex.Message)
-            sMsg = ""
+            sMsg = ex.Message
         End Try
         Return (sMsg = "")
     End Function
