@@ -258,10 +258,9 @@ Partial Public Class ServicioComunicaciones
                                .Rows(0).Item("OcultarDescripcionSubFamilia"), .Rows(0).Item("OcultarDescripcionFabricante"), .Rows(0).Item("OcultarDescripcionMarca"), .Rows(0).Item("OcultarDescripcionTemporada"), _
                                .Rows(0).Item("Sincronizar"), .Rows(0).Item("OnlineEncargos"), .Rows(0).Item("OnlinePresupuestos"), _
                                .Rows(0).Item("SincronizarConfTpv"), .Rows(0).Item("SincronizarCatalogo"), .Rows(0).Item("SincronizarTablasVarias"), .Rows(0).Item("SincronizarClientes"), .Rows(0).Item("SincronizarPerifericos"), .Rows(0).Item("SincronizarProveedores"), .Rows(0).Item("OnlineTiempoSincronizar"), .Rows(0).Item("OnlineAuditoria"), .Rows(0).Item("OnlineEnviarAuditoria"), sError)
-                    ' This assignment replaces whatever the promotion and rate steps appended to
-                    ' sMsg, so from here on sMsg holds only sError as left by
-                    ' AltaModificacionTiendas.
-                    sMsg = sError
+                    ' sError as left by AltaModificacionTiendas is appended to whatever the
+                    ' promotion and rate steps already left in sMsg.
+                    sMsg &= sError
                     ' The cache is reloaded only after a successful save. The condition tests the
                     ' cached store number, not the downloaded one, so any successful save
                     ' refreshes the application's own store row.
@@ -281,7 +280,7 @@ Partial Public Class ServicioComunicaciones
             ' message. Steps completed before it are not undone.
             sMsg = ex.Message
         End Try
-        ' When the service returns rows, sMsg is overwritten. On the empty-result path it is never
+        ' When the service returns rows, sError is appended to sMsg. On the empty-result path it is never
         ' reassigned, so any text the caller passed in makes the result False.
         Return sMsg = ""
     End Function
