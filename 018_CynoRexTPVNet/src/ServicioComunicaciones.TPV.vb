@@ -208,7 +208,7 @@ Partial Public Class ServicioComunicaciones
 
                 ' Concatenating with an empty string keeps a DBNull code from failing the
                 ' string replace.
-                sSQL &= " WHERE CodigoPromocion='" & Replace("" & CodigoPromocion, "'", "''") & "'"
+                sSQL &= " WHERE CodigoPromocion=N'" & Replace("" & CodigoPromocion, "'", "''") & "'"
             End If
             ExecuteSQL(sSQL, False, True)
         Catch ex As Exception
