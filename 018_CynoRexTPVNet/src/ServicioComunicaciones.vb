@@ -432,7 +432,7 @@ Partial Public Class ServicioComunicaciones
                 EscribeLog(Now.TimeOfDay.ToString & "  Registros no procesados correctamente en InformacionAdicionalDetalleVenta: " & CStr(iNoEnviados) & " (" & sIn & ")")
             End If
         Catch ex As Exception
-            EscribeLog("Error Procesando InformacionAdicional: " & dt.Rows(i)("Posicion") & " -- " & (ex.Message))
+            EscribeLog("Error Procesando InformacionAdicional: " & sError & " -- " & (ex.Message))
         End Try
     End Sub
 
@@ -540,7 +540,7 @@ Partial Public Class ServicioComunicaciones
             End If
 
         Catch ex As Exception
-            EscribeLog("Error Procesando Diario de Caja: " & dt.Rows(i)("Posicion") & " -- " & (ex.Message))
+            EscribeLog("Error Procesando Diario de Caja: " & sError & " -- " & (ex.Message))
         End Try
     End Sub
 
