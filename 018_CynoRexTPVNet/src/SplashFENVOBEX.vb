@@ -85,7 +85,7 @@ Public Class SplashFENVOBEX
 
     ''' <summary>
     ''' This routine has no Try block. A failed query, an empty DataTable or a service exception
-    ''' goes up to btAceptar_Click instead of being put into MiError.
+    ''' goes up to btAceptar_Click, which puts it into MiError.
     ''' </summary>
     Public Sub AnularFENVOBEX()
         Refresh()
@@ -272,13 +272,16 @@ Public Class SplashFENVOBEX
                 Thread.Sleep(1000)
                 to_ = service.getPaymentStatus(miContexto, from.invoiceReference, 0)
             End While
-            ' The service is asked to cancel the invoice, and the cashier sees the cancellation
-            ' message.
-            If bCancelar Then
+            ' While the invoice is still unpaid, the service is asked to cancel it, and the cashier
+            ' sees the cancellation message only when the cancel succeeds.
+            If bCancelar AndAlso to_.resultCode = 0 AndAlso to_.status = FENVOBEX.invoiceStatus.ISSUED Then
                 rspCancel = service.cancelInvoice(miContexto, from.invoiceReference)
-                MiError = Aplicacion.CadenaTraducida("PasarelaPago", "msg_CanceladaPorUsuario", False)
-                Me.DialogResult = Windows.Forms.DialogResult.OK
-                Exit Sub
+                If rspCancel.resultCode = 0 Then
+                    MiError = Aplicacion.CadenaTraducida("PasarelaPago", "msg_CanceladaPorUsuario", False)
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
+                    Exit Sub
+                End If
+                to_ = service.getPaymentStatus(miContexto, from.invoiceReference, 0)
             End If
             If to_.resultCode <> 0 Then
                 MiError = "Oops... getPaymentStatus failed! error: " & to_.resultCode & ":" & to_.resultDescription
@@ -309,13 +312,25 @@ Public Class SplashFENVOBEX
     Private Shared bCancelar As Boolean
     Private Sub lkCancelar_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lkCancelar.LinkClicked
         bCancelar = True
+        If Importe < 0 Then
+            Resultado = False
+            sersReferencia = ""
+            MiError = Aplicacion.CadenaTraducida("PasarelaPago", "msg_CanceladaPorUsuario", False)
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+        End If
     End Sub
 
     Private Sub btAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAceptar.Click
         ' The guard repeats the Enabled rule in txtRef_TextChanged, so an empty reference is never
         ' sent.
         If txtRef.Text <> "" Then
-            AnularFENVOBEX()
+            Try
+                AnularFENVOBEX()
+            Catch ex As Exception
+                Resultado = False
+                MiError = "Error Refund with FENVOBEX " & ex.Message
+                Me.DialogResult = Windows.Forms.DialogResult.OK
+            End Try
         End If
     End Sub
 
