@@ -74,7 +74,7 @@ Public Class SplashPayLINK
         Dim d As Double = Math.Abs(Importe) * 100
         ' The amount is sent in hundredths with the sign dropped, padded to 10 digits. Example:
         ' 12.5 gives "0000001250".
-        sImporte = d.ToString.PadLeft(10, "0"c)
+        sImporte = Math.Round(d).ToString("0", System.Globalization.CultureInfo.InvariantCulture).PadLeft(10, "0"c)
 
         If Aplicacion.dttCaja.Rows(0)("IPServidor") IsNot Nothing AndAlso Not IsDBNull(Aplicacion.dttCaja.Rows(0)("IPServidor")) Then stTPV_IP_Servidor = CStr(Aplicacion.dttCaja.Rows(0)("IPServidor"))
         If Aplicacion.dttCaja.Rows(0)("IDPinPad") IsNot Nothing AndAlso Not IsDBNull(Aplicacion.dttCaja.Rows(0)("IDPinPad")) Then sIDPinPad = CStr(Aplicacion.dttCaja.Rows(0)("IDPinPad").PadRight(10))
@@ -91,11 +91,13 @@ Public Class SplashPayLINK
             oTcpClient.Connect(stTPV_IP_Servidor, 8888)
         Catch ex As Exception
             XtraMessageBox.Show(ex.Message, "PayLINK")
+            oTcpClient.Close()
             Resultado = ""
             DialogResult = System.Windows.Forms.DialogResult.OK
             Exit Sub
         End Try
 
+        Try
         If oTcpClient.Connected Then
 
             oNetStream = oTcpClient.GetStream
@@ -103,16 +105,20 @@ Public Class SplashPayLINK
             oNetStream.Write(oEnviar, 0, oEnviar.Length)
             oNetStream.Flush()
 
-            ' The timeout is 300000 ms, five minutes. It is set before the single Read.
+            ' The timeout is 300000 ms, five minutes. It is set before reading.
             oTcpClient.ReceiveTimeout = 300000
 
-            ' New Byte(256) holds 257 bytes. Unused bytes are decoded too and come through as NUL
-            ' characters.
+            ' New Byte(256) holds 257 bytes. Only the bytes actually received are decoded.
             oLeer = New Byte(256) {}
 
             Try
-                oNetStream.Read(oLeer, 0, oLeer.Length)
-                Resultado = System.Text.Encoding.ASCII.GetString(oLeer)
+                Dim iLeidos As Integer = 0
+                Dim iBytes As Integer
+                Do
+                    iBytes = oNetStream.Read(oLeer, iLeidos, oLeer.Length - 1 - iLeidos)
+                    iLeidos += iBytes
+                Loop While iBytes > 0 AndAlso iLeidos < oLeer.Length - 1
+                Resultado = System.Text.Encoding.ASCII.GetString(oLeer, 0, iLeidos)
             Catch ex As Exception
                 ' On a read error or timeout, a fixed cancelled reply is built with the same
                 ' fixed-width shape as a terminal answer.
@@ -122,6 +128,9 @@ Public Class SplashPayLINK
             oTcpClient.Close()
 
         End If
+        Finally
+            oTcpClient.Close()
+        End Try
 
 
         ' The dialog always ends with OK. The outcome lies only in Resultado.
