@@ -40,6 +40,7 @@ Public Class TecladoCobros
                             RaiseEvent Click(2, .Buffer)
                         End If
                     End With
+                    frmTecladoPantallaComandero.Dispose()
                 End If
             End If
         End If
