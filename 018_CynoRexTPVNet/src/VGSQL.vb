@@ -254,6 +254,7 @@ Partial Public Class VGSQL
         Catch ex As Exception
             If Not Main.oAplicacion Is Nothing Then Aplicacion.GuardarError(ex.Message & " QUERY-> " & sQuery, ex.StackTrace.ToString)
             If Aplicacion.TransactionCobrarSQL Is Nothing Then Reconectar()
+            If Not oCmd Is Nothing Then oCmd.Parameters.Clear()
             oCmd = New SqlClient.SqlCommand(sQuery, VGCnn)
             If Not Aplicacion.TransactionCobrarSQL Is Nothing Then oCmd.Transaction = Aplicacion.TransactionCobrarSQL
             If Not param1 Is Nothing Then oCmd.Parameters.Add(param1)
@@ -282,6 +283,7 @@ Partial Public Class VGSQL
         Catch ex As Exception
             If Not Main.oAplicacion Is Nothing Then Aplicacion.GuardarError(ex.Message & " QUERY-> " & sQuery, ex.StackTrace.ToString)
             If Aplicacion.TransactionCobrarSQL Is Nothing Then Reconectar()
+            If Not oCmd Is Nothing Then oCmd.Parameters.Clear()
             oCmd = New SqlClient.SqlCommand(sQuery, VGCnn)
             If Not Aplicacion.TransactionCobrarSQL Is Nothing Then oCmd.Transaction = Aplicacion.TransactionCobrarSQL
             Dim x As Integer
@@ -315,6 +317,7 @@ Partial Public Class VGSQL
         Catch ex As Exception
             If Not Main.oAplicacion Is Nothing Then Aplicacion.GuardarError(ex.Message & " QUERY-> " & sQuery, ex.StackTrace.ToString)
             If Aplicacion.TransactionCobrarCOMPACT Is Nothing Then Reconectar()
+            If Not oCmd Is Nothing Then oCmd.Parameters.Clear()
             oCmd = New SqlCeCommand(sQuery, VGCnn)
             If Not Aplicacion.TransactionCobrarCOMPACT Is Nothing Then oCmd.Transaction = Aplicacion.TransactionCobrarCOMPACT
             If Not param1 Is Nothing Then oCmd.Parameters.Add(param1)
@@ -345,6 +348,7 @@ Partial Public Class VGSQL
         Catch ex As Exception
             If Not Main.oAplicacion Is Nothing Then Aplicacion.GuardarError(ex.Message & " QUERY-> " & sQuery, ex.StackTrace.ToString)
             If Aplicacion.TransactionCobrarCOMPACT Is Nothing Then Reconectar()
+            If Not oCmd Is Nothing Then oCmd.Parameters.Clear()
             oCmd = New SqlCeCommand(sQuery, VGCnn)
             If Not Aplicacion.TransactionCobrarCOMPACT Is Nothing Then oCmd.Transaction = Aplicacion.TransactionCobrarCOMPACT
             Dim x As Integer
@@ -465,9 +469,10 @@ Partial Public Class VGSQL
                     ' For example, "tpv.sdf" with a date shown as dd/MM/yyyy becomes
                     ' "tpv.sdf.ddMMyyyy". Other date separators stay in the name, and a second
                     ' run on the same day overwrites that day's backup.
-                    System.IO.File.Copy(sFicheroBase, Replace(sFicheroBase & "." & Now.Date.ToShortDateString, "/", ""), True)
                     CerrarConexion()
+                    System.IO.File.Copy(sFicheroBase, Replace(sFicheroBase & "." & Now.Date.ToShortDateString, "/", ""), True)
                     If Not eng.Verify() Then eng.Repair(Nothing, RepairOption.RecoverAllPossibleRows)
+                    System.IO.File.Delete(sFichero)
                     ' The destination gets the same password as the original, so the moved
                     ' file still opens with ConnectionStringsCE.
                     eng.Compact("Data Source = " + sFichero + "; Password =" + ConnectionParams.Pwd)
