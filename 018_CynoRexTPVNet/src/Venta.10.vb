@@ -307,7 +307,7 @@ Partial Public Class Venta
             ' This second pass has to run after the first one, because the list of auto promotions
             ' and the CR flag are only complete once every line has been read.
             If dr("Promocion") = "" AndAlso PromocionGlobalCR AndAlso dr("PrecioVenta") = 0 _
-                    AndAlso InStr(strPromocionesGlobales, dr("CodigoDeArticulo")) > 0 Then
+                    AndAlso InStr("," & strPromocionesGlobales & ",", "," & dr("CodigoDeArticulo") & ",") > 0 Then
                 ' A line with no promotion of its own, a zero price and its article code in the
                 ' auto-promotion list is marked CR1.
                 dr("Promocion") = "CR1"
@@ -358,8 +358,10 @@ Partial Public Class Venta
 
             If blnRecalcularIva Then
                 dtArt = VGSQL.ExecuteSQL2DT("SELECT * FROM Articulos WHERE CodigoDeArticulo=N'" & Replace(dr("CodigoDeArticulo"), "'", "''") & "'", False, True)
-                ' The article must still exist, because Rows(0) is read with no check.
-                dr("ArticulosTipoImpuesto") = ComprobarIvaAlternativo(dtArt, dtArt.Rows(0).Item("TipoIva"))
+                ' The tax type is reloaded only when the article still exists.
+                If Not dtArt Is Nothing AndAlso dtArt.Rows.Count > 0 Then
+                    dr("ArticulosTipoImpuesto") = ComprobarIvaAlternativo(dtArt, dtArt.Rows(0).Item("TipoIva"))
+                End If
             End If
             CalculaImporteLinea(dr)
             GuardaLineaATabla(dr, False, 0, False, -1)
