@@ -32,7 +32,7 @@ Partial Public Class Venta
                         ' units with a pack quantity of 6 bill as 2.
                         dblCantidad = dr("CantidadFacturada") / Parametros.PantallaPrincipal.Teclado.dblCantidadVentaMacro1
                         If dr("CantidadFacturada") < 0 Then
-                            dblCantidad = dblCantidad * -1
+                            dblCantidad = -Math.Abs(dblCantidad)
                         End If
                     Else
                         dblCantidad = dr("CantidadFacturada")
@@ -42,7 +42,7 @@ Partial Public Class Venta
                     If Not Parametros.PantallaPrincipal.Teclado.strFormulaCantidadMacro2.Length = 0 Then
                         dblCantidad = dr("CantidadFacturada") / Parametros.PantallaPrincipal.Teclado.dblCantidadVentaMacro2
                         If dr("CantidadFacturada") < 0 Then
-                            dblCantidad = dblCantidad * -1
+                            dblCantidad = -Math.Abs(dblCantidad)
                         End If
                     Else
                         dblCantidad = dr("CantidadFacturada")
@@ -52,7 +52,7 @@ Partial Public Class Venta
                     If Not Parametros.PantallaPrincipal.Teclado.strFormulaCantidadMacro3.Length = 0 Then
                         dblCantidad = dr("CantidadFacturada") / Parametros.PantallaPrincipal.Teclado.dblCantidadVentaMacro3
                         If dr("CantidadFacturada") < 0 Then
-                            dblCantidad = dblCantidad * -1
+                            dblCantidad = -Math.Abs(dblCantidad)
                         End If
                     Else
                         dblCantidad = dr("CantidadFacturada")
@@ -62,7 +62,7 @@ Partial Public Class Venta
                     If Not Parametros.PantallaPrincipal.Teclado.strFormulaCantidadMacro4.Length = 0 Then
                         dblCantidad = dr("CantidadFacturada") / Parametros.PantallaPrincipal.Teclado.dblCantidadVentaMacro4
                         If dr("CantidadFacturada") < 0 Then
-                            dblCantidad = dblCantidad * -1
+                            dblCantidad = -Math.Abs(dblCantidad)
                         End If
                     Else
                         dblCantidad = dr("CantidadFacturada")
