@@ -190,9 +190,11 @@ Partial Public Class Venta
                     End If
                 End If
                 If dttArticulos.Rows(0).Item("Temporada") IsNot DBNull.Value Then
-                    ' Unlike the other groupings, Temporada is added whenever it is not null, even
-                    ' when empty.
-                    strSQL2 = strSQL2 & " OR (Temporada='" & TelviZa.Helpers.SQL.Quote(dttArticulos.Rows(0).Item("Temporada")) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
+                    ' Like the other groupings, Temporada is added only when it is not null and
+                    ' not empty.
+                    If dttArticulos.Rows(0).Item("Temporada") <> "" Then
+                        strSQL2 = strSQL2 & " OR (Temporada='" & TelviZa.Helpers.SQL.Quote(dttArticulos.Rows(0).Item("Temporada")) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
+                    End If
                 End If
             End If
             ' This closes the OR group opened after CodigoDeArticulo, so the date conditions and
@@ -394,7 +396,7 @@ Partial Public Class Venta
 
                             PrecioAnterior = PrecioDeTarifa
                             PorDescuento = PorDtoPromocion
-                            dblPrecio = PrecioAnterior - (PorDtoPromocion / 100 * PorDtoPrecioEspecial)
+                            dblPrecio = PrecioAnterior - (PrecioAnterior / 100 * PorDtoPromocion)
 
                         Else
 
@@ -415,7 +417,7 @@ Partial Public Class Venta
 
                                 PrecioAnterior = PrecioDeTarifa
                                 PorDescuento = PorDtoPromocion
-                                dblPrecio = PrecioAnterior - (PorDtoPromocion / 100 * PorDtoPrecioEspecial)
+                                dblPrecio = PrecioAnterior - (PrecioAnterior / 100 * PorDtoPromocion)
 
                             Else
 
