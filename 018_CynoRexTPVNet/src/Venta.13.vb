@@ -438,10 +438,9 @@ Partial Public Class Venta
         CargarPromocionesEnLineas()
 
         RaiseEvent CambioEnTotales()
-        ' Returns True only when no line needed recalculating. It also returns False when the
-        ' customer or tariff could not be loaded, so the return value alone cannot tell these two
-        ' cases apart.
-        Return Not blnRecalcularLineas
+        ' Returns True once the customer change has been applied, whether or not lines were
+        ' recalculated. False is returned only when the customer or tariff could not be loaded.
+        Return True
 
     End Function
 
