@@ -52,8 +52,8 @@ Partial Public Class Venta
             End If
 
             ' Lines are updated even when no held header was found.
-            Sql = "UPDATE TPVVentasEnReposoLin SET CodigoDeVendedor='{3}' WHERE NumeroDeTienda={0} AND NumeroDeCaja={1} AND Mesa={2} "
-            Sql = String.Format(Sql, Me.Cabecera.Rows(0)("NumeroDeTienda"), Me.Cabecera.Rows(0)("NumeroDeCaja"), Me.Cabecera.Rows(0)("Mesa"), CodigoDeVendedor)
+            Sql = "UPDATE TPVVentasEnReposoLin SET CodigoDeVendedor='{3}' WHERE NumeroDeTienda={0} AND NumeroDeCaja={1} AND Mesa={2} AND SeccionId='{4}'"
+            Sql = String.Format(Sql, Me.Cabecera.Rows(0)("NumeroDeTienda"), Me.Cabecera.Rows(0)("NumeroDeCaja"), Me.Cabecera.Rows(0)("Mesa"), CodigoDeVendedor, Convert.ToString(Me.Cabecera.Rows(0)("SeccionId")).Replace("'", "''"))
             ExecuteSQL(Sql, False, True)
 
             ' Keeps the in-memory lines in step with the stored ones.
