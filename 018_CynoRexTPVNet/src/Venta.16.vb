@@ -43,7 +43,7 @@ Partial Public Class Venta
             ' must also be non-zero for a merge.
             If General.Configuracion.blnSumarArticulosIguales AndAlso PrecioVenta <> 0 AndAlso Not bForzarNuevo Then
                 dttTarifaPrecio = VGSQL.ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa='" & Replace(Cabecera.Rows(0).Item("Tarifa").ToString, "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(CodigoDeArticulo, "'", "''") & "'", False, True)
-                If Not dttTarifaPrecio Is Nothing AndAlso dttTarifaPrecio.Rows.Count > 0 AndAlso dttTarifaPrecio.Rows.Item(0).Item("Precio") <> 0 Then
+                If Not dttTarifaPrecio Is Nothing AndAlso dttTarifaPrecio.Rows.Count > 0 AndAlso dttTarifaPrecio.Rows.Item(0).Item("Precio") IsNot System.DBNull.Value AndAlso dttTarifaPrecio.Rows.Item(0).Item("Precio") <> 0 Then
                     Sumar = True
                     If General.Configuracion.strSector.ToUpper = "RES" Then
                         'Verificamos si se trata de un articulo complementario que no pertenezca al menu, en caso afirmativo no se suma
