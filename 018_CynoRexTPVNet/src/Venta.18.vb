@@ -164,6 +164,7 @@ Partial Public Class Venta
         End If
         drLinea.AcceptChanges()
         GuardaLineaATabla(drLinea, False, Contador, MostrarEnVisor, -1)
+        Return True
     End Function
 
     ''' <summary>
@@ -363,6 +364,7 @@ Partial Public Class Venta
                     End If
                     drLinea.AcceptChanges()
                     GuardaLineaATabla(drLinea, False, 0, MostrarEnVisor, -1)
+                    Return True
                 End If
             End If
 
@@ -382,7 +384,7 @@ Partial Public Class Venta
     Public Function ActualizarArticulosATarifa(ByVal sTarifa As String) As Boolean
         Try
             Dim i As Integer = 0
-            For i = 0 To Lineas.Rows.Count - 1
+            For i = Lineas.Rows.Count - 1 To 0 Step -1
                 Dim sCodigoDeArticulo As String = Lineas.Rows(i)("CodigoDeArticulo")
                 Dim dttPrecio As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa='" & Replace(sTarifa, "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(sCodigoDeArticulo, "'", "''") & "'", False, True)
                 If Not dttPrecio Is Nothing AndAlso dttPrecio.Rows.Count > 0 Then
@@ -395,7 +397,7 @@ Partial Public Class Venta
                     ActualizaLinea(Lineas.Rows(i)("Contador"), sCodigoDeArticulo, Lineas.Rows(i)("Descripcion"), dttPrecio.Rows(0)("Precio"), dPorDescuento, Lineas.Rows(i)("CantidadFacturada"), Lineas.Rows(i)("Observaciones"), True)
                 End If
             Next
-
+            Return True
 
         Catch ex As Exception
             Return False
