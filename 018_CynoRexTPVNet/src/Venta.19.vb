@@ -34,7 +34,7 @@ Partial Public Class Venta
                 If dtrArticulos.Rows(0)("Subfamilia") IsNot DBNull.Value AndAlso dtrArticulos.Rows(0)("Subfamilia") <> "" Then sSQLArt += " OR (SubFamilia='" & Quote(dtrArticulos.Rows(0)("Subfamilia")) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
                 If dtrArticulos.Rows(0)("Fabricante") IsNot DBNull.Value AndAlso dtrArticulos.Rows(0)("Fabricante") <> "" Then sSQLArt += " OR (Fabricante='" & Quote(dtrArticulos.Rows(0)("Fabricante")) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
                 If dtrArticulos.Rows(0)("Marca") IsNot DBNull.Value AndAlso dtrArticulos.Rows(0)("Marca") <> "" Then sSQLArt += " OR (Marca='" & Quote(dtrArticulos.Rows(0)("Marca")) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
-                If dtrArticulos.Rows(0)("Temporada") IsNot DBNull.Value Then sSQLArt += " OR (Temporada='" & Quote(dtrArticulos.Rows(0)("Temporada")) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
+                If dtrArticulos.Rows(0)("Temporada") IsNot DBNull.Value AndAlso dtrArticulos.Rows(0)("Temporada") <> "" Then sSQLArt += " OR (Temporada='" & Quote(dtrArticulos.Rows(0)("Temporada")) & "' AND (CodigoDeArticulo is NULL OR CodigoDeArticulo=''))"
                 sSQLArt = sSQLArt & ")"
                 ' Scaled customer prices drop the Activa=1 test and keep only the dates and the
                 ' article/category match.
@@ -147,7 +147,7 @@ Partial Public Class Venta
                         Else
                             Dim Familias As String() = Split(PromocionGlobalFRFamilias, ",")
                             For i As Int32 = 0 To UBound(Familias)
-                                If dtrArticulos.Rows(0)("Familia") = Familias(i) Then
+                                If FamiliaText = Familias(i) Then
                                     FamiliaExiste = True
                                     Exit For
                                 End If
