@@ -42,6 +42,7 @@ Partial Public Class Venta
                 Cabecera = VGSQL.ExecuteSQL2DT("SELECT * FROM TPVVentasEnReposo WHERE NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND Mesa=" & iMesa & " AND SeccionId='" & Replace(Convert.ToString(Rutinas.SeccionActual), "'", "''") & "'", False, True)
             End If
 
+            Dim sSeccionOriginal As String = Convert.ToString(Cabecera.Rows(0).Item("SeccionId"))
             With (Cabecera)
 
                 ' With Situacion 0, the document fields are cleared and the customer, price
@@ -149,6 +150,7 @@ Partial Public Class Venta
                             End If
                         End If
 
+                        If TipoDeTarifa Is Nothing OrElse (TipoDeTarifa.Rows.Count = 0) Then TipoDeTarifa = Rutinas.CargaTipoDeTarifa(Nothing)
                         .Rows(0).Item("Tarifa") = TipoDeTarifa.Rows(0).Item("Tarifa")
                         .Rows(0).Item("TarifaImpuestosIncluidos") = TipoDeTarifa.Rows(0).Item("IvaIncluido")
                     Else
@@ -324,7 +326,7 @@ Partial Public Class Venta
                 sSQL &= " SeccionID='" & Replace(Convert.ToString(Cabecera.Rows(0).Item("SeccionID")), "'", "''") & "'"
             End If
             sSQL &= " WHERE NumeroDeTienda=" & Cabecera.Rows(0).Item("NumeroDeTienda") & " AND Mesa=" & Cabecera.Rows(0).Item("Mesa") & _
-                        " AND SeccionID='" & Replace(Convert.ToString(Cabecera.Rows(0).Item("SeccionId")), "'", "''") & "'"
+                        " AND SeccionID='" & Replace(sSeccionOriginal, "'", "''") & "'"
             VGSQL.ExecuteSQL(sSQL, False, True)
 
             ' FacturadoEnCaja is written in a separate statement, and any failure is ignored
@@ -346,10 +348,11 @@ Partial Public Class Venta
                 MsgBox(" Obtener Lineas cabecera")
             End If
 
-            ' The item lines are moved to this till before they are read, and they are keyed
-            ' on iMesa, which may have been reselected above.
+            ' The item lines are moved to this till and to the header's section before they
+            ' are read, and they are keyed on iMesa, which may have been reselected above.
             VGSQL.ExecuteSQL("UPDATE TPVVentasEnReposoLin SET NumeroDeCaja=" & Aplicacion.intNumeroDeCaja & _
-                " WHERE Mesa=" & iMesa & " AND NumeroDeTienda=" & Cabecera.Rows(0).Item("NumeroDeTienda") & " AND SeccionId='" & Replace(Convert.ToString(Cabecera.Rows(0).Item("SeccionId")), "'", "''") & "'", False, True)
+                ", SeccionId='" & Replace(Convert.ToString(Cabecera.Rows(0).Item("SeccionId")), "'", "''") & "'" & _
+                " WHERE Mesa=" & iMesa & " AND NumeroDeTienda=" & Cabecera.Rows(0).Item("NumeroDeTienda") & " AND SeccionId='" & Replace(sSeccionOriginal, "'", "''") & "'", False, True)
             Lineas = VGSQL.ExecuteSQL2DT("SELECT * FROM TPVVentasEnReposoLin WHERE Mesa=" & iMesa & " AND NumeroDeTienda=" & Cabecera.Rows(0).Item("NumeroDeTienda") & " AND SeccionId='" & Replace(Convert.ToString(Cabecera.Rows(0).Item("SeccionId")), "'", "''") & "'", False, True)
             ' Auto-increment is turned off, so any row added later must set Contador itself.
             Lineas.Columns("Contador").AutoIncrement = False
