@@ -16,9 +16,10 @@ Partial Public Class Venta
             For Each Linea As DataRow In Lineas.Rows
                 If Linea.Item("Contador") = Contador Then
                     If Linea("LineaDeDocumentoOrigen") Is DBNull.Value Then
-                        ' A line without an origin leaves SeHaBorradoLinea False, so the
-                        ' held-sale and origin-document updates below are skipped for it.
+                        ' A line without an origin sets SeHaBorradoLinea, so its held-sale
+                        ' row is removed below; the origin-document updates are skipped for it.
                         Linea.Delete()
+                        SeHaBorradoLinea = True
                         ' Leaving right after Delete stops the loop from moving on over a
                         ' changed row collection; only the first row matching Contador is
                         ' handled.
