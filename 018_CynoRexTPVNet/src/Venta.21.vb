@@ -53,11 +53,12 @@ Partial Public Class Venta
             'Verificamos si tenemos definidos puntos por valor vendido de un familia o fabricanta
             strSQL = "EsFamilia=1 AND NOT Puntos IS NULL AND NOT ValorTramo IS NULL AND NOT ImporteMinimo IS NULL "
             strSQL += " AND ((FechaBaja>CONVERT(Datetime,'" & ObtenerFecha(True) & "',103) Or FechaBaja Is NULL) AND (FechaAlta<=CONVERT(Datetime,'" & ObtenerFecha(True) & "',103) Or FechaAlta Is NULL))"
+            strSQL += " ORDER BY Puntos DESC"
 
             dttPuntosArticulo = ExecuteSQL2DT("SELECT * FROM PuntosDesglose WHERE " & strSQL, False, True)
             ' The whole family block is skipped when the first row returned has Puntos of 0 or
-            ' less. This query has no ORDER BY, so that depends on the order in which rows come
-            ' back.
+            ' less. Rows are ordered by Puntos descending, so that only happens when no rule
+            ' has positive points.
             If Not dttPuntosArticulo Is Nothing AndAlso dttPuntosArticulo.Rows.Count > 0 _
                    AndAlso dttPuntosArticulo.Rows(0).Item("Puntos") > 0 Then
                 'Tiene definidos puntos por familia y/o fabricante
@@ -209,6 +210,8 @@ Partial Public Class Venta
 
                 If Not dttPuntosArticulo Is Nothing AndAlso dttPuntosArticulo.Rows.Count > 0 Then
 
+                    strFechaAlta = ""
+                    strFechaUltimaModificacion = ""
                     If Not dttPuntosArticulo.Rows(0).Item("FechaAlta") Is DBNull.Value Then
                         strFechaAlta = dttPuntosArticulo.Rows(0).Item("FechaAlta")
                     Else
