@@ -344,7 +344,7 @@ Partial Public Class Venta
                     ' The rate includes taxes but the order prices do not, so tax is added to
                     ' the unit price: 10.00 at 21% becomes 12.10.
                     PvpOri = Math.Round(RedondearDecimalesImporte(CDbl(((PvpOri / 100) * dttLin.Rows(Fila).Item("PorImpuestos")) + PvpOri), -1), Empresa.intDecimalesPrecio)
-                    If dttLin.Rows(Fila).Item("PorDescuento") IsNot DBNull.Value Then
+                    If dttLin.Rows(Fila).Item("PorDescuento") IsNot DBNull.Value AndAlso CDbl(dttLin.Rows(Fila).Item("PorDescuento")) <> 100 Then
                         ' The pending amount is taken back to before the line discount: 90
                         ' with a 10% discount becomes 90 * 100 / 90 = 100.
                         ImportePte = Math.Round(RedondearDecimalesImporte(CDbl((ImportePte * 100) / (100 - dttLin.Rows(Fila).Item("PorDescuento"))), -1), Empresa.intDecimalesPrecio)
@@ -362,7 +362,7 @@ Partial Public Class Venta
                     InsertaLinea(dttLin.Rows(Fila).Item("CodigoDeArticulo"), _
                                      Mid(dttLin.Rows(Fila).Item("Descripcion"), 1, 50), _
                                      PvpOri,
-                                     IIf(dttLin.Rows(Fila).Item("PorDescuento") = 0, PorDescuento, dttLin.Rows(Fila).Item("PorDescuento")), _
+                                     IIf(dttLin.Rows(Fila).Item("PorDescuento") Is DBNull.Value OrElse dttLin.Rows(Fila).Item("PorDescuento") = 0, PorDescuento, dttLin.Rows(Fila).Item("PorDescuento")), _
                                      0, _
                                      dttLin.Rows(Fila).Item("Contador"), _
                                      "", _
@@ -371,7 +371,7 @@ Partial Public Class Venta
                     InsertaLinea(dttLin.Rows(Fila).Item("CodigoDeArticulo"), _
                                   Mid(dttLin.Rows(Fila).Item("Descripcion"), 1, 50), _
                                   PvpOri,
-                                  IIf(dttLin.Rows(Fila).Item("PorDescuento") = 0, PorDescuento, dttLin.Rows(Fila).Item("PorDescuento")), _
+                                  IIf(dttLin.Rows(Fila).Item("PorDescuento") Is DBNull.Value OrElse dttLin.Rows(Fila).Item("PorDescuento") = 0, PorDescuento, dttLin.Rows(Fila).Item("PorDescuento")), _
                                   CantF, _
                                   dttLin.Rows(Fila).Item("Contador"), _
                                   "", _
