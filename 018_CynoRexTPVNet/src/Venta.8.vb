@@ -172,10 +172,10 @@ Partial Public Class Venta
                     sSQL &= " WHERE (FechaInicio <= CONVERT(Datetime, '" & Aplicacion.ObtenerFecha(False) & "',103) Or FechaInicio Is NULL) AND "
                     sSQL &= " (FechaFin >= CONVERT(Datetime, '" & Aplicacion.ObtenerFecha(False) & "',103) Or FechaFin Is NULL) AND Promociones.TipoPromocion='ID' AND Promociones.Activa=1 AND Promociones.Finalizada=0"
                     dttPromocionID = VGSQL.ExecuteSQL2DT(sSQL, False, True)
-                    ' The store's Promociones field must contain the promotion code. InStr tests
-                    ' for a substring, so a code that sits inside a longer code in that field also
-                    ' matches. Only the first returned row is used.
-                    If dttPromocionID.Rows.Count > 0 AndAlso Aplicacion.dttTienda.Rows(0)("Promociones") IsNot DBNull.Value AndAlso InStr(CStr(Aplicacion.dttTienda.Rows(0)("Promociones")), CStr(dttPromocionID.Rows(0)("CodigoPromocion"))) > 0 Then
+                    ' The store's Promociones field must contain the promotion code. A code counts
+                    ' only where it is not part of a longer code in that field. Only the first
+                    ' returned row is used.
+                    If dttPromocionID.Rows.Count > 0 AndAlso Aplicacion.dttTienda.Rows(0)("Promociones") IsNot DBNull.Value AndAlso ContieneCodigoPromocion(CStr(Aplicacion.dttTienda.Rows(0)("Promociones")), CStr(dttPromocionID.Rows(0)("CodigoPromocion"))) Then
                         AplicadaAlgunaPromocion = True
                         Aplicacion.Venta.PromocionGlobalID = True
                     End If
@@ -187,7 +187,7 @@ Partial Public Class Venta
                     sSQL &= " WHERE (FechaInicio <= CONVERT(Datetime, '" & Aplicacion.ObtenerFecha(False) & "',103) Or FechaInicio Is NULL) AND "
                     sSQL &= " (FechaFin >= CONVERT(Datetime, '" & Aplicacion.ObtenerFecha(False) & "',103) Or FechaFin Is NULL) AND Promociones.TipoPromocion='TD' AND Promociones.Activa=1 AND Promociones.Finalizada=0"
                     dttPromocionTD = VGSQL.ExecuteSQL2DT(sSQL, False, True)
-                    If dttPromocionTD.Rows.Count > 0 AndAlso Aplicacion.dttTienda.Rows(0)("Promociones") IsNot DBNull.Value AndAlso InStr(CStr(Aplicacion.dttTienda.Rows(0)("Promociones")), CStr(dttPromocionTD.Rows(0)("CodigoPromocion"))) > 0 Then
+                    If dttPromocionTD.Rows.Count > 0 AndAlso Aplicacion.dttTienda.Rows(0)("Promociones") IsNot DBNull.Value AndAlso ContieneCodigoPromocion(CStr(Aplicacion.dttTienda.Rows(0)("Promociones")), CStr(dttPromocionTD.Rows(0)("CodigoPromocion"))) Then
                         AplicadaAlgunaPromocion = True
                         Aplicacion.Venta.PromocionGlobalTD = True
                     End If
@@ -326,6 +326,22 @@ Partial Public Class Venta
             MsgBox(ex.Message)
         End Try
         Return dImporte
+    End Function
+
+    ''' <summary>
+    ''' True when sCodigo appears in sLista with no letter or digit directly before or after it.
+    ''' </summary>
+    Private Function ContieneCodigoPromocion(ByVal sLista As String, ByVal sCodigo As String) As Boolean
+        Dim iPos As Integer = InStr(sLista, sCodigo)
+        Dim iFin As Integer
+        Do While iPos > 0
+            iFin = iPos + Len(sCodigo)
+            If (iPos = 1 OrElse Not Char.IsLetterOrDigit(sLista(iPos - 2))) AndAlso (iFin > Len(sLista) OrElse Not Char.IsLetterOrDigit(sLista(iFin - 1))) Then
+                Return True
+            End If
+            iPos = InStr(iPos + 1, sLista, sCodigo)
+        Loop
+        Return False
     End Function
 
 End Class
