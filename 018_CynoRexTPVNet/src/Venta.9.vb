@@ -282,6 +282,7 @@ Partial Public Class Venta
             Case "CR", "CRX"
 
                 Dim blnBorrarRegaloZero As Boolean = False
+                Dim rowLineaDividida As DataRow = Nothing
                 For Each rowLinea In Lineas.Rows
                     If UCase(sArticuloRegalo) = UCase(rowLinea.Item("CodigoDeArticulo")) And Not blnOfertaSiguienteProducto Then
                         blnBorrarRegaloZero = True
@@ -309,6 +310,7 @@ Partial Public Class Venta
                             Me.CalculaImporteLinea(rowLinea)
                             Me.GuardaLineaATabla(rowLinea, False, 0, True, -1)
                             blnBorrarRegaloZero = False
+                            rowLineaDividida = rowLinea
                             Exit For
                         ElseIf rowLinea.Item("CantidadFacturada") < dPrecioFinal Then
 
@@ -332,14 +334,26 @@ Partial Public Class Venta
 
                     If Parametros.General.Configuracion.blnHeredarAvisosRupturaVGE Then
                         ' Stock equal to the gift quantity also triggers the warning.
-                        ' Answering No leaves the sub before the gift line is inserted and
-                        ' before CalculaTotales, while changes already saved by the first loop
-                        ' stay.
+                        ' Answering No puts back the quantity taken from a split line,
+                        ' recomputes the totals and leaves the sub before the gift line is
+                        ' inserted.
                         If ObtenerStock(sArticuloRegalo, Aplicacion.intNumeroDeTienda) <= dPrecioFinal Then
                             Dim sMensaje As String
                             sMensaje = Aplicacion.CadenaTraducida("Generico", "msg_NoExistencias", False)
                             sMensaje = String.Format(sMensaje, sArticuloRegalo)
                             If XtraMessageBox.Show(sMensaje, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
+                                If rowLineaDividida IsNot Nothing Then
+                                    rowLineaDividida.Item("CantidadFacturada") = rowLineaDividida.Item("CantidadFacturada") + dPrecioFinal
+                                    dPVP = Me.ObtenerImportePVP(rowLineaDividida.Item("CodigoDeArticulo"), rowLineaDividida.Item("CantidadFacturada"))
+                                    If Not dPVP = 0 Then
+                                        rowLineaDividida.Item("ImportePVP") = dPVP
+                                    Else
+                                        rowLineaDividida.Item("ImportePVP") = rowLineaDividida.Item("CantidadFacturada") * rowLineaDividida.Item("PrecioVenta")
+                                    End If
+                                    Me.CalculaImporteLinea(rowLineaDividida)
+                                    Me.GuardaLineaATabla(rowLineaDividida, False, 0, True, -1)
+                                End If
+                                Me.CalculaTotales()
                                 Exit Sub
                             End If
                         End If
