@@ -629,6 +629,12 @@ Partial Public Class Venta
                             For i As Integer = 0 To Lineas.Rows.Count - 1
                                 If Lineas.Rows(i).Item("CodigoDeArticulo") = dttArticulos.Rows(0).Item("CodigoDeArticulo") Then
                                     If ActualizaLinea(Lineas.Rows(i).Item("Contador"), "CantidadFacturada", Lineas.Rows(i).Item("CantidadFacturada") + Fila.Item("CantidadFacturada"), True) Then
+                                        CantidadPorDefecto = Configuracion.intCantidadPorDefecto
+                                        PorDescuento = Cabecera.Rows(0).Item("PorDescuentoUltimo")
+                                        DescripcionMacro = ""
+                                        PrecioVentaMacro1 = False : PrecioVentaMacro2 = False
+                                        PrecioVentaMacro3 = False : PrecioVentaMacro4 = False
+                                        DescuentoMacro = False
                                         Return 1 ' Ha actualizado
                                     Else
                                         RaiseEvent VentaError(New EventArgs, "") ' Ha fallado la actualización del artículo
