@@ -91,7 +91,7 @@ Partial Public Class Venta
                     StrSQL = StrSQL & Replace(dr("ImporteImpuestos"), sSeparadorDecimales, ".") & ","
                     StrSQL = StrSQL & Replace(dr("ImporteRecargoImpuestos"), sSeparadorDecimales, ".") & ","
                     StrSQL = StrSQL & Replace(dr("ImporteVenta"), sSeparadorDecimales, ".") & ","
-                    If dr("Observaciones") IsNot DBNull.Value Then
+                    If dr("Observaciones") IsNot DBNull.Value OrElse dr("CBPLU") IsNot DBNull.Value Then
                         StrSQL = StrSQL & "N'" & Replace(strObs, "'", "''") & "',"
                     Else
                         StrSQL = StrSQL & "null,"
@@ -130,7 +130,7 @@ Partial Public Class Venta
                     If Not drSel Is Nothing Then
                         dr.AcceptChanges()
                         StrSQL = "UPDATE TPVVentasEnReposoLin SET"
-                        StrSQL = StrSQL & " Descripcion=N'" & Replace(dr("Descripcion"), "'", "''") & "',"
+                        StrSQL = StrSQL & " Descripcion=N'" & Replace(dr("Descripcion").ToString(), "'", "''") & "',"
                         StrSQL = StrSQL & " Fecha=CONVERT(Datetime,'" & Replace(dr("Fecha"), "'", "''") & "',103)," & _
                         "CodigoDeVendedor=" & dr("CodigoDeVendedor") & ","
                         StrSQL = StrSQL & " PrecioVenta=" & Replace(dr("PrecioVenta"), sSeparadorDecimales, ".") & ","
