@@ -206,11 +206,11 @@ Public Class VisorDocumento
                         Dim strSQL As String
                         ' SQL Server Compact needs the parenthesised TOP (1) form.
                         If Not Aplicacion.blnSQLCompac Then
-                            strSQL = "SELECT TOP 1 Z FROM TpvCintaDeControlCajas WHERE NumeroDeTienda={0} AND NumeroDeCaja={1} AND Fecha >'{2}'"
+                            strSQL = "SELECT TOP 1 Z FROM TpvCintaDeControlCajas WHERE NumeroDeTienda={0} AND NumeroDeCaja={1} AND Fecha >'{2}' ORDER BY Fecha"
                         Else
-                            strSQL = "SELECT TOP (1) Z FROM TpvCintaDeControlCajas WHERE NumeroDeTienda={0} AND NumeroDeCaja={1} AND Fecha >'{2}'"
+                            strSQL = "SELECT TOP (1) Z FROM TpvCintaDeControlCajas WHERE NumeroDeTienda={0} AND NumeroDeCaja={1} AND Fecha >'{2}' ORDER BY Fecha"
                         End If
-                        strSQL = String.Format(strSQL, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja, drDiarioCaja("Fecha"))
+                        strSQL = String.Format(strSQL, Aplicacion.intNumeroDeTienda, intCaja, drDiarioCaja("Fecha"))
 
                         ' The web service is queried only for per-seller cash counts with the
                         ' online cash journal enabled.
