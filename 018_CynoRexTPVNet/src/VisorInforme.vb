@@ -165,8 +165,8 @@ Public Class VisorInforme
 
         ProcesaTecla = True
 
-        ' Every action checks its button's Visible flag before acting, so hiding a button in
-        ' Load also disables its shortcut key. A False result tells KeyDown the key was not
+        ' Every action checks its button's Visible flag before acting (the negative recovery also
+        ' its Enabled flag), so hiding a button in Load also disables its shortcut key. A False result tells KeyDown the key was not
         ' consumed.
         Select Case Key
             Case Parametros.Navegacion.keyRecuperarTicket
@@ -181,7 +181,7 @@ Public Class VisorInforme
                 End If
 
             Case Parametros.Navegacion.keyRecuperarTicketNegativo
-                If pnbRecuperarNeg.Visible Then
+                If pnbRecuperarNeg.Visible AndAlso pnbRecuperarNeg.Enabled Then
                     blnRecuperarTicket = True
                     intSignoTicket = -1
                     Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -262,7 +262,7 @@ Public Class VisorInforme
             DisplayStatusBar = False
 
             ' oDocumento must be assigned before the form loads. Any exception here is caught
-            ' below, which only restores the cursor, so the form still opens.
+            ' below, which restores the cursor and hides the action buttons, so the form still opens.
             BarStaticItem1.Caption = oDocumento.ReportDocumentFileName
 
             ' Lays out the buttons and the viewer before the report is bound to it.
@@ -300,6 +300,10 @@ Public Class VisorInforme
             Me.TopMost = True
 
         Catch ex As Exception
+            pnbRecuperar.Visible = False
+            pnbRecuperarNeg.Visible = False
+            pnbModificar.Visible = False
+            pnbReconstruir.Visible = False
             Me.Cursor = Cursors.Default
         End Try
 
