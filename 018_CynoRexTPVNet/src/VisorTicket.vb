@@ -153,8 +153,8 @@ Public Class VisorTicket
     End Sub
 #Region "Procesamiento de teclas"
     ''' <summary>
-    ''' Every action first checks its button's Enabled state (Visible for Modificar). Keyboard
-    ''' shortcuts are therefore limited by the same rules that Load applies to the buttons. Returns
+    ''' Every action first checks its button's Enabled state (Visible for Modificar, both for
+    ''' Reconstruir). Keyboard shortcuts are therefore limited by the same rules that Load applies to the buttons. Returns
     ''' False for unhandled keys so they keep their normal handling.
     ''' </summary>
     Private Function ProcesaTecla(ByVal sender As Object, ByVal Key As System.Windows.Forms.Keys) As Boolean
@@ -220,8 +220,8 @@ Public Class VisorTicket
                 End If
 
             Case Parametros.Navegacion.keyReconstruirTicket
-                ' Only Enabled is checked here, not Visible.
-                If Not pnbReconstruir.Enabled Then Exit Function
+                ' Both Enabled and Visible are checked here.
+                If Not pnbReconstruir.Enabled OrElse Not pnbReconstruir.Visible Then Exit Function
                 blnReconstruirTicket = True
                 intSignoTicket = 1
                 Me.DialogResult = Windows.Forms.DialogResult.OK
