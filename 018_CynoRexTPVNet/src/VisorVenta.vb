@@ -240,7 +240,7 @@ Public Class VisorVenta
                 "XP"
                 Me.BackColor = Color.FromArgb(220, 214, 197)
 
-            Case "ULTRA FLAT", _
+            Case "ULTRA FLAT", "ULTRAFLAT", _
                  "OFFICE2003", _
                  "SKIN THE ASPHALT WORLD", _
                  "SKIN LIQUID SKY", _
@@ -556,6 +556,7 @@ Public Class VisorVenta
     End Property
 
     Private oArticulo As DataTable
+    Private imgArticuloFichero As Image
     Public Property Articulo() As DataTable
         Get
             Return oArticulo
@@ -688,7 +689,12 @@ Public Class VisorVenta
                 If System.IO.File.Exists(strRutaFichImagen) Then
                     ' This branch has no fallback: a file that exists but cannot be read as an
                     ' image throws out of the setter.
-                    Me.PiArticulo.Image = New Bitmap(strRutaFichImagen)
+                    Dim imgAnterior As Image = imgArticuloFichero
+                    Using bmpFichero As New Bitmap(strRutaFichImagen)
+                        imgArticuloFichero = New Bitmap(bmpFichero)
+                    End Using
+                    Me.PiArticulo.Image = imgArticuloFichero
+                    If imgAnterior IsNot Nothing Then imgAnterior.Dispose()
 
                 Else
                     PiArticulo.Image = CType(Aplicacion.resImagenes.GetResource("48x48-General.Articulos.png"), Image)
@@ -783,6 +789,7 @@ Public Class VisorVenta
 
                     End If
                 Else
+                    oCliente = Nothing
                     lbCliente.Visible = False
                     lbCliente.Text = ""
                     lbImporte.Top = 28
