@@ -92,6 +92,7 @@ Public Class frmAbout
             Dim Clave As RegistryKey
             Clave = BaseClaves.OpenSubKey("Software\Microsoft\Shared Tools\MSInfo", False)
             Dim Path As String = Clave.GetValue("Path")
+            Clave.Close()
             Dim p As New Process
             Process.Start(Path)
             p.Dispose()
