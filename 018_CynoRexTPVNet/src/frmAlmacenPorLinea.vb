@@ -260,6 +260,8 @@ Public Class frmAlmacenPorLinea
                     Next
                 Else
                     For IndGrid = 0 To GCabecera.RowCount - 1
+                        ' A row still without a warehouse keeps its stored value.
+                        If IsDBNull(GCabecera.GetRowCellValue(IndGrid, "Almacen")) Then Continue For
                         If EsPresupuesto Then
                             ' One UPDATE runs per grid row, and its WHERE filters on Contador
                             ' alone.
