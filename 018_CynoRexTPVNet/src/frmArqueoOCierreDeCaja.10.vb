@@ -153,15 +153,15 @@ Partial Public Class frmArqueoOCierreDeCaja
         strSqlCmd = strSqlCmd & " DiarioCaja.ImporteZ, DiarioCaja.Importe, DiarioCaja.PosicionCinta FROM DiarioCaja LEFT OUTER JOIN "
         strSqlCmd = strSqlCmd & " FormasDePago ON DiarioCaja.FormaDePago = FormasDePago.FormaDePago "
         strSqlCmd = strSqlCmd & " LEFT OUTER JOIN Clientes ON DiarioCaja.Cliente = Clientes.CodigoDeCliente "
-        ' Only the first matching row of this query is added to the grid. Its date filter is
-        ' always today, even when a Z code was chosen above.
+        ' Only the first matching row of this query is added to the grid, and only when a Z code
+        ' was chosen above: without one, the query of today's entries already lists it.
         strSqlCmd = strSqlCmd & " WHERE (DiarioCaja.Tienda = {0}) AND  (DiarioCaja.Caja = {1}) AND (DiarioCaja.ConceptoId ='ID') AND DiarioCaja.Situacion='P' "
         strSqlCmd = strSqlCmd & " AND (Fecha >= '{2}') AND   (Fecha <= '{3}') "
 
         strSqlCmd = String.Format(strSqlCmd, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja, TelviZa.Helpers.DateTime.Date2StartDateTime(Now.Date), TelviZa.Helpers.DateTime.Date2EndDateTime(Now.Date))
         dttDiarioCaja = VGSQL.ExecuteSQL2DT(strSqlCmd, False, True)
 
-        If dttDiarioCaja.Rows.Count > 0 Then
+        If intZ > 0 AndAlso dttDiarioCaja.Rows.Count > 0 Then
             drwNewRow = dttGridArqueo.NewRow
             drwNewRow.Item("PosicionCinta") = dttDiarioCaja.Rows(0).Item("PosicionCinta")
             drwNewRow.Item("Fecha") = dttDiarioCaja.Rows(0).Item("Fecha")
@@ -368,10 +368,9 @@ Partial Public Class frmArqueoOCierreDeCaja
             arr = objDocumentoTicket.ArrayTicket
             CintaDeControl.EscribeAFichero(strFicheroCintaDeControl, arr)
 
-            ' The Activo flag is read from the SalidaDeFondos device table, but the ticket is sent
-            ' to the ArqueoDeCaja device table. Because And evaluates both operands, both tables
-            ' need a row.
-            If CynoRex.TPV.Net.Parametros.Impresion.ArqueoDeCaja.blnImprimirSalida And CynoRex.TPV.Net.Parametros.Impresion.SalidaDeFondos.dttTPVPeriferico.Rows(0).Item("Activo") Then
+            ' The Activo flag is read from the ArqueoDeCaja device table, the same one the ticket
+            ' is sent to. Because And evaluates both operands, that table needs a row.
+            If CynoRex.TPV.Net.Parametros.Impresion.ArqueoDeCaja.blnImprimirSalida And CynoRex.TPV.Net.Parametros.Impresion.ArqueoDeCaja.dttTPVPeriferico.Rows(0).Item("Activo") Then
                 If Not CynoRex.TPV.Net.Parametros.Impresion.ArqueoDeCaja.blnImprimirSalidaVistaPreliminar Then
                     objDocumentoTicket.Imprimir(CynoRex.TPV.Net.Parametros.Impresion.ArqueoDeCaja.intNumeroDeCopias, CynoRex.TPV.Net.Parametros.Impresion.ArqueoDeCaja.dttTPVPeriferico)
                 Else
