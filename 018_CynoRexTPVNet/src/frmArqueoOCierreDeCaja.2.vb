@@ -192,7 +192,7 @@ Partial Public Class frmArqueoOCierreDeCaja
                                 ' nothing, because the Enabled check above fails while the close
                                 ' is running.
                                 BtAceptarD.Enabled = False
-                                If Not AccionDeclaracionDeFondos() Then Return blnReturnValue
+                                If Not AccionDeclaracionDeFondos() Then BtAceptarD.Enabled = True : Return blnReturnValue
 
                                 If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Grabacion Z(saldo caja vivo)")
                                 GuardaDeclaracionDeFondos()
@@ -223,13 +223,17 @@ Partial Public Class frmArqueoOCierreDeCaja
                                 ' processed without showing it, and the day is closed in one step.
                                 If Parametros.ArqueoDeCaja.Configuracion.blnSalidaDeFondosDesasistida Then
                                     CargaGridSalida()
-                                    AccionSalidaDeFondos()
+                                    If Not AccionSalidaDeFondos() Then Return blnReturnValue
                                     GuardaDeclaracionDeFondos()
                                     GuardaSalidaDeFondos()
                                     CreaInicioDia()
-                                    ImprimirDeclaracion()
-                                    Application.DoEvents()
-                                    ImprimirSalidaFondos()
+                                    Try
+                                        ImprimirDeclaracion()
+                                        Application.DoEvents()
+                                        ImprimirSalidaFondos()
+                                    Catch ex As Exception
+                                        If Parametros.General.Configuracion.blnUtilizarLog Then CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   Error Imprimiendo Z" & ex.Message)
+                                    End Try
                                     Rutinas.GuardaCintaDeControl(intZ)
                                     ImprimirInicioDia()
                                     If Parametros.Impresion.ArqueoDeCaja.blnImprimirDiarioCaja Then ImprimirDiarioCaja()
@@ -324,6 +328,7 @@ Partial Public Class frmArqueoOCierreDeCaja
                                 GridViewDeclaracion.SetRowCellValue(GridViewDeclaracion.FocusedRowHandle, "Declaracion", frm.Total * GridViewDeclaracion.GetRowCellValue(GridViewDeclaracion.FocusedRowHandle, "FactorCambioDeDivisa"))
                             End If
                         Catch ex As Exception
+                            MsgBox(ex.Message)
                         End Try
                     End If
                 End If
