@@ -219,10 +219,10 @@ cero:               .Rows(i)("Declaracion") = 0
                 '
 Siguiente:          '
                 ' Hidden methods get their expected amount as the declaration even in a blind
-                ' count, overriding the zero above. Membership is a substring test on the
-                ' configured text.
+                ' count, overriding the zero above. Membership is an exact match against the
+                ' codes in the configured list.
                 If Parametros.ArqueoDeCaja.Configuracion.strFPNOVisiblesEnDeclaracion.Length > 0 Then
-                    If Parametros.ArqueoDeCaja.Configuracion.strFPNOVisiblesEnDeclaracion.IndexOf(.Rows(i)("FormaDePago")) > -1 Then
+                    If EstaEnListaDeCodigos(Parametros.ArqueoDeCaja.Configuracion.strFPNOVisiblesEnDeclaracion, .Rows(i)("FormaDePago").ToString()) Then
                         .Rows(i)("EsVisible") = False
                         .Rows(i)("Declaracion") = Math.Round(.Rows(i)("SaldoCaja"), Parametros.General.Empresa.intDecimalesImporte)
                     End If
@@ -235,6 +235,14 @@ Siguiente:          '
         GridDeclaracion.DataSource = dttGridDeclaracion
         '
     End Sub
+
+    ''' <summary>
+    ''' Whether the code appears in the configured list as a whole code: whatever separates the
+    ''' codes, a match may not run on into a letter or digit, so "T" is not found in "TA".
+    ''' </summary>
+    Private Shared Function EstaEnListaDeCodigos(ByVal strLista As String, ByVal strCodigo As String) As Boolean
+        Return System.Text.RegularExpressions.Regex.IsMatch(strLista, "(?<![A-Za-z0-9])" & System.Text.RegularExpressions.Regex.Escape(strCodigo) & "(?![A-Za-z0-9])")
+    End Function
 #End Region
 
 End Class
