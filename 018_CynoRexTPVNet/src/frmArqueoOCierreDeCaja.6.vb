@@ -209,8 +209,8 @@ Partial Public Class frmArqueoOCierreDeCaja
             End If
         End If
 
-        strSQL &= "    Situacion='P'"
-        strSQL &= "    OR (ConceptoID='X' AND CodigoZ IS NULL)"
+        strSQL &= "    (Situacion='P'"
+        strSQL &= "    OR (ConceptoID='X' AND CodigoZ IS NULL))"
 
         strSQL = String.Format(strSQL, intZ, Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja)
         ExecuteSQL(strSQL, False, True)
