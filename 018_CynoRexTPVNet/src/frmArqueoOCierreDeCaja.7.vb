@@ -244,7 +244,7 @@ Partial Public Class frmArqueoOCierreDeCaja
         '
         strSql = "SELECT * FROM DiarioCaja WHERE "
 
-        strSql &= "    CodigoZ={0} AND "
+        strSql &= "    CodigoZ={3} AND "
 
         If Parametros.ArqueoDeCaja.Configuracion.blnArquearPorVendedor Then
             '
@@ -259,12 +259,11 @@ Partial Public Class frmArqueoOCierreDeCaja
 
         strSql &= "    Tienda={1} AND "
 
-        strSql &= "    ConceptoID IN ('SF') "
+        strSql &= "    PosicionCinta={0} "
 
-        ' Unlike the declaration report, this filters by CodigoZ and not by tape position, so
-        ' earlier SF rows with the same Z and filters are returned too. Only ConceptoID 'SF' is
-        ' matched, so rows booked under an id taken from AIngresar are not included.
-        strSql = String.Format(strSql, intZ, intNumeroDeTienda, intNumeroDeCaja)
+        ' Like the declaration report, this filters by tape position, so only the rows inserted
+        ' by this call are returned, including those booked under an id taken from AIngresar.
+        strSql = String.Format(strSql, lngPosicionCintaSalida, intNumeroDeTienda, intNumeroDeCaja, intZ)
 
         dttInformeSalida = VGSQL.ExecuteSQL2DT(strSql, False, True)
 
@@ -295,9 +294,8 @@ Partial Public Class frmArqueoOCierreDeCaja
                 drwFila = dttImportesInicioDia.NewRow
                 drwFila("FormaDePago") = dttGridDeclaracion.Rows(intFila)("FormaDePago")
                 drwFila("DocumentoDePago") = Rutinas.DescripcionFormaDePago(CStr(dttGridDeclaracion.Rows(intFila)("FormaDePago")))
-                ' This always stores the declared amount, even in blind mode, where the journal
-                ' row gets SaldoCaja instead.
-                drwFila("ImporteDivisaOrigen") = dttGridDeclaracion.Rows(intFila)("Declaracion")
+                ' In blind mode this stores the rounded book balance, as the journal row does.
+                drwFila("ImporteDivisaOrigen") = If(Parametros.ArqueoDeCaja.Configuracion.blnArqueoCiego, Math.Round(dttGridDeclaracion.Rows(intFila)("SaldoCaja"), Parametros.General.Empresa.intDecimalesImporte), dttGridDeclaracion.Rows(intFila)("Declaracion"))
                 dttImportesInicioDia.Rows.Add(drwFila)
 
                 strSql = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,"
