@@ -26,7 +26,7 @@ Partial Public Class frmArqueoOCierreDeCaja
                 oDataRow = dttImportesInicioDia.NewRow
                 oDataRow.Item("FormaDePago") = dttGridDeclaracion.Rows(i1).Item("FormaDePago")
                 oDataRow.Item("DocumentoDePago") = DescripcionFormaDePago(dttGridDeclaracion.Rows(i1).Item("FormaDePago"))
-                If blnSalidaVariable = False Then
+                If blnSalidaVariable = False AndAlso blnSalidaDeFondosTotal = False Then
                     oDataRow.Item("ImporteDivisaOrigen") = Math.Round(dttGridDeclaracion.Rows(i1).Item("SaldoInicial"), intDecimalesImporte)
                 Else
                     oDataRow.Item("ImporteDivisaOrigen") = Math.Round(dttGridDeclaracion.Rows(i1).Item("Declaracion") - IIf(dttGridSalida.Compute("Sum(Importe)", "FormaDePago='" & oDataRow.Item("FormaDePago") & "'") Is DBNull.Value, 0, dttGridSalida.Compute("Sum(Importe)", "FormaDePago='" & oDataRow.Item("FormaDePago") & "'")), intDecimalesImporte)
