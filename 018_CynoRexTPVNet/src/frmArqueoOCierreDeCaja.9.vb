@@ -623,7 +623,11 @@ Partial Public Class frmArqueoOCierreDeCaja
                 For intCountFilas = 0 To .Rows.Count - 1
                     ' Example: total sales of 2000 and a family at 500 give 100 / 2000 × 500 = 25,
                     ' rounded to the company's number of decimals for amounts.
-                    .Rows(intCountFilas)("PorcentajeSobreVentas") = System.Math.Round((100 / dblTotalAcumuladoConceptos) * .Rows(intCountFilas)("Importe"), General.Empresa.intDecimalesImporte)
+                    If dblTotalAcumuladoConceptos = 0 Then
+                        .Rows(intCountFilas)("PorcentajeSobreVentas") = 0
+                    Else
+                        .Rows(intCountFilas)("PorcentajeSobreVentas") = System.Math.Round((100 / dblTotalAcumuladoConceptos) * .Rows(intCountFilas)("Importe"), General.Empresa.intDecimalesImporte)
+                    End If
 
                 Next
             End With
@@ -1264,6 +1268,8 @@ Partial Public Class frmArqueoOCierreDeCaja
             ' information.
             MsgBox("Error generando datos para la impresión: " & exGenerar.Message)
             Aplicacion.ErrorHandler(exGenerar, Aplicacion.SeveridadError.Informacion)
+        Finally
+            ds.Tables.Clear()
         End Try
 
 
