@@ -14,6 +14,8 @@ Partial Public Class frmArticulos
 
 #Region "Declaraciones"
 
+    Private bmpImagenFicha As Bitmap
+
 
 #End Region
 
@@ -120,6 +122,9 @@ Partial Public Class frmArticulos
 
                         If dttArticulos.Rows(0)("ProveedorHabitual") IsNot DBNull.Value Then
                             txtCodigoDeProveedor.Text = dttArticulos.Rows(0)("ProveedorHabitual")
+                        Else
+                            txtCodigoDeProveedor.Text = ""
+                            txtProveedorNombre.Text = ""
                         End If
                         ' The image is cleared first so an item without an image does not keep the
                         ' previous item's picture.
@@ -210,8 +215,15 @@ Partial Public Class frmArticulos
                             ' end with one. For example, "Imgs\" & "A100" & ".jpg" gives
                             ' "Imgs\A100.jpg".
                             Dim sImagenes As String = Parametros.Articulos.Formulario.strDirectorioImagenes & dttArticulos.Rows(0)("CodigoDeArticulo") & Parametros.Articulos.Formulario.strExtensionFicheroImagen
+                            If bmpImagenFicha IsNot Nothing Then
+                                bmpImagenFicha.Dispose()
+                                bmpImagenFicha = Nothing
+                            End If
                             If File.Exists(sImagenes) Then
-                                pctArticulo.Image = New Bitmap(sImagenes)
+                                Using bmpFichero As New Bitmap(sImagenes)
+                                    bmpImagenFicha = New Bitmap(bmpFichero)
+                                End Using
+                                pctArticulo.Image = bmpImagenFicha
                             End If
                         End If
 
@@ -566,7 +578,7 @@ Partial Public Class frmArticulos
                                         For i As Integer = 0 To dttStocks.Rows.Count - 1
                                             If dttStocks.Rows(i)("CodigoDeAlmacen") = intNumeroDeTienda Then
                                                 Try
-                                                    dttStocks.Rows(i)("PendienteServir") = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN PendienteServir IS NULL THEN 0 ELSE PendienteServir END FROM Stocks WHERE CodigoDeArticulo=N'" & Replace(Me.txtCodigoDeArticuloFicha.Text, "'", "''") & "' AND Almacen=" & intNumeroDeTienda, True)
+                                                    dttStocks.Rows(i)("PendienteServir") = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN PendienteServir IS NULL THEN 0 ELSE PendienteServir END FROM Stocks WHERE CodigoDeArticulo=N'" & Replace(strCodigoDeArticulo, "'", "''") & "' AND Almacen=" & intNumeroDeTienda, True)
                                                 Catch ex As Exception
                                                     dttStocks.Rows(i)("PendienteServir") = 0
                                                 End Try
@@ -586,15 +598,15 @@ Partial Public Class frmArticulos
                             Catch ex As Exception
                                 blnWS = False
                                 ' dttStocks is not cleared before the call, so it may still hold
-                                ' an earlier table. When it is Nothing, the error is only logged
-                                ' and no local fallback query runs. Otherwise the user is warned
-                                ' and the local query runs.
+                                ' an earlier table. When it is Nothing, the error is only logged;
+                                ' otherwise the user is warned. The local query runs in both
+                                ' cases.
                                 If dttStocks Is Nothing Then
                                     Aplicacion.ErrorHandler("Error de WS " & ex.Message, Aplicacion.SeveridadError.Informacion)
                                 Else
                                     DevExpress.XtraEditors.XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                                    dttStocks = VGSQL.ExecuteSQL2DT(sSQL, False, True)
                                 End If
+                                dttStocks = VGSQL.ExecuteSQL2DT(sSQL, False, True)
                                 ' With this flag set, the web-service condition above is false on
                                 ' later calls. Only that branch resets the flag, so later calls
                                 ' use the local database while it stays set.
