@@ -426,6 +426,7 @@ Partial Public Class frmArticulos
         ' When there is no photo, the user only hears a beep.
         If pctArticulo.EditValue Is Nothing Then
             Beep()
+            f.Dispose()
         Else
             f.Text = Me.txtCodigoDeArticuloFicha.Text & " - " & Me.txtDescripcionFicha.Text
             f.pctArticulo.EditValue = pctArticulo.EditValue
@@ -474,7 +475,7 @@ Partial Public Class frmArticulos
         If CynoRex.TPV.Net.Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
             ' On touch screens, moving to a row puts focus on Precio, the same column chosen on
             ' the first activation.
-            If Me.GridViewArticulos.FocusedRowHandle > 0 Then
+            If Me.GridViewArticulos.FocusedRowHandle >= 0 Then
                 Me.GridViewArticulos.FocusedColumn = Me.GridViewArticulos.Columns("Precio")
             End If
         End If
