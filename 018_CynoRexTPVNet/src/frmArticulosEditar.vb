@@ -411,7 +411,9 @@ Public Class frmArticulosEditar
                 DevExpress.XtraEditors.XtraMessageBox.Show(Me, Aplicacion.CadenaTraducida("Generico", "msg_ErrorConexion", False), Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ProcesaTecla(Nothing, Parametros.Navegacion.keySalir)
             End Try
-            .lbPrecio.Text = Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, "SELECT ISNULL(Comentario,Tarifa) FROM TiposDeTarifa WHERE Tarifa='" & dttTar.Rows(0)("Tarifa") & "'")
+            If dttTar IsNot Nothing AndAlso dttTar.Rows.Count > 0 Then
+                .lbPrecio.Text = Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, "SELECT ISNULL(Comentario,Tarifa) FROM TiposDeTarifa WHERE Tarifa='" & dttTar.Rows(0)("Tarifa") & "'")
+            End If
             .lbConIva.Text = Aplicacion.CadenaTraducida("Generico", "IncluirImpuestos", False)
             .lbStock.Text = Aplicacion.CadenaTraducida("frmArticulos", "Ficha_llnStocks", False) & " " & Aplicacion.CadenaTraducida("Generico", "Inicial", False).ToLower
 
@@ -546,7 +548,7 @@ Public Class frmArticulosEditar
 
             If Not dtt Is Nothing AndAlso dtt.Rows.Count > 0 Then
                 For i = 0 To dtt.Rows.Count - 1
-                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("CodigoDeFamilia")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("CodigoDeFamilia")) & " - " & Trim(dtt.Rows(i)("Descripcion")))
+                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("CodigoDeFamilia")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("CodigoDeFamilia")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")))
                 Next
             End If
 
@@ -581,7 +583,7 @@ Public Class frmArticulosEditar
 
             If Not dtt Is Nothing AndAlso dtt.Rows.Count > 0 Then
                 For i = 0 To dtt.Rows.Count - 1
-                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("SubFamilia")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("SubFamilia")) & " - " & Trim(dtt.Rows(i)("Descripcion")))
+                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("SubFamilia")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("SubFamilia")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")))
                 Next
             End If
 
@@ -616,7 +618,7 @@ Public Class frmArticulosEditar
 
             If Not dtt Is Nothing AndAlso dtt.Rows.Count > 0 Then
                 For i = 0 To dtt.Rows.Count - 1
-                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("Fabricante")) & " - " & Trim(Replace(dtt.Rows(i)("Nombre"), ",", ";")), Trim(dtt.Rows(i)("Fabricante")) & " - " & Trim(dtt.Rows(i)("Nombre")))
+                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("Fabricante")) & " - " & Trim(Replace(dtt.Rows(i)("Nombre"), ",", ";")), Trim(dtt.Rows(i)("Fabricante")) & " - " & Trim(Replace(dtt.Rows(i)("Nombre"), ",", ";")))
                 Next
             End If
 
@@ -651,7 +653,7 @@ Public Class frmArticulosEditar
 
             If Not dtt Is Nothing AndAlso dtt.Rows.Count > 0 Then
                 For i = 0 To dtt.Rows.Count - 1
-                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("Marca")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("Marca")) & " - " & Trim(dtt.Rows(i)("Descripcion")))
+                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("Marca")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("Marca")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")))
                 Next
             End If
 
@@ -687,7 +689,7 @@ Public Class frmArticulosEditar
 
             If Not dtt Is Nothing AndAlso dtt.Rows.Count > 0 Then
                 For i = 0 To dtt.Rows.Count - 1
-                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("Temporada")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("Temporada")) & " - " & Trim(dtt.Rows(i)("Descripcion")))
+                    sItems &= IIf(sItems.Length > 0, "," & Trim(dtt.Rows(i)("Temporada")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")), Trim(dtt.Rows(i)("Temporada")) & " - " & Trim(Replace(dtt.Rows(i)("Descripcion"), ",", ";")))
                 Next
             End If
 
