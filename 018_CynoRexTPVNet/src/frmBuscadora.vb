@@ -213,14 +213,16 @@ Public Class frmBuscadora
     End Sub
 
     Private Sub GCabecera_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GCabecera.FocusedRowChanged
+        ' blnSaltarFiltro still holds the previous row's state here, so this runs when focus
+        ' leaves the auto-filter row for a data row.
+        If CynoRex.TPV.Net.Parametros.General.Configuracion.blnPantallaTactil AndAlso blnSaltarFiltro AndAlso GCabecera.FocusedRowHandle >= 0 Then
+            GCabecera.FocusedColumn = GCabecera.Columns(GCabecera.Columns.Count - 1)
+        End If
+
         If CynoRex.TPV.Net.Parametros.General.Configuracion.blnPantallaTactil AndAlso GCabecera.FocusedRowHandle = DevExpress.XtraGrid.GridControl.AutoFilterRowHandle Then
             blnSaltarFiltro = True
         Else
             blnSaltarFiltro = False
-        End If
-
-        If CynoRex.TPV.Net.Parametros.General.Configuracion.blnPantallaTactil AndAlso blnSaltarFiltro AndAlso GCabecera.FocusedRowHandle > 0 Then
-            GCabecera.FocusedColumn = GCabecera.Columns(GCabecera.Columns.Count - 1)
         End If
     End Sub
 
