@@ -212,7 +212,7 @@ Partial Public Class frmCobrar
                                 Me.aRecibosACancelar.Clear()
                                 Me.RestoDelVale = 0
                                 Me.ImporteValesSeleccionados = 0
-                                For i As Integer = 0 To Me.GridView.DataRowCount
+                                For i As Integer = 0 To Me.GridView.DataRowCount - 1
                                     If Me.GridView.GetRowCellValue(i, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido Then
                                         Me.GridView.SetRowCellValue(i, "Importe", 0)
                                         ActualizaImportes(i, 0)
@@ -231,8 +231,7 @@ Partial Public Class frmCobrar
                                     Aplicacion.PantallaPrincipal.ActualizaLiteralesCliente()
 
                                     ' The saved cell value is restored and amounts and change are
-                                    ' recomputed. The card buffer is cleared only on this success
-                                    ' path.
+                                    ' recomputed. The card buffer is cleared here as well.
                                     Me.GridView.SetFocusedValue(sValorCelda)
                                     ActualizaImportes(Me.GridView.FocusedRowHandle, sValorCelda)
                                     ActualizaCambio()
@@ -268,6 +267,7 @@ Partial Public Class frmCobrar
                             End If
 
                         End If
+                        sClienteTarjetaFidelizacion = ""
                     End If
                 End If
 
@@ -309,7 +309,7 @@ Partial Public Class frmCobrar
                                     If Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") <> 0 Then
                                         Dim dtb As DataTable
                                         dtb = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente= " & CodCliente, False, True)
-                                        If Not dtb.Rows(0).Item("Serie") Is DBNull.Value Then
+                                        If dtb.Rows.Count > 0 AndAlso Not dtb.Rows(0).Item("Serie") Is DBNull.Value Then
                                             If Venta.Cabecera.Rows(0).Item("SerieDocumento") <> dtb.Rows(0).Item("Serie") Then
                                                 XtraMessageBox.Show(CadenaTraducida(Me.Name, "msg_NoImprimirFactura", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                                 bContinuar = False
@@ -333,7 +333,7 @@ Partial Public Class frmCobrar
                         Me.aRecibosACancelar.Clear()
                         Me.RestoDelVale = 0
                         Me.ImporteValesSeleccionados = 0
-                        For i As Integer = 0 To Me.GridView.DataRowCount
+                        For i As Integer = 0 To Me.GridView.DataRowCount - 1
                             If Me.GridView.GetRowCellValue(i, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido Then
                                 Me.GridView.SetRowCellValue(i, "Importe", 0)
                                 ActualizaImportes(i, 0)
