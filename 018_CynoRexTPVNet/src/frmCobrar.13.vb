@@ -134,9 +134,9 @@ Partial Public Class frmCobrar
                         Dim valueAdicional As Double = GridView.GetRowCellValue(e.FocusedRowHandle, "ImporteDivisaOrigen")
                         ' Whatever the new row already held is kept on top of the pending amount.
                         dblPendiente += valueAdicional
-                        ' An empty or negative exchange factor becomes 1 so the division below has
+                        ' An empty, zero or negative exchange factor becomes 1 so the division below has
                         ' a factor.
-                        If GridView.GetRowCellValue(e.FocusedRowHandle, "FactorCambioDivisa") Is DBNull.Value OrElse GridView.GetRowCellValue(e.FocusedRowHandle, "FactorCambioDivisa") < 0 Then
+                        If GridView.GetRowCellValue(e.FocusedRowHandle, "FactorCambioDivisa") Is DBNull.Value OrElse GridView.GetRowCellValue(e.FocusedRowHandle, "FactorCambioDivisa") <= 0 Then
                             GridView.SetRowCellValue(e.FocusedRowHandle, "FactorCambioDivisa", 1)
                         End If
                         ' This converts the amount into the row's currency. 110 with factor 1.1
