@@ -101,8 +101,9 @@ Partial Public Class frmCobrar
         'REVISADO: 28/09/2007
         '****************************************************************************************
         If Parametros.Cobros.Configuracion.blnEditarImporteVales = False Then
-            ' Only received vouchers are checked here. Issued vouchers still take taps.
+            ' Received and issued vouchers are both checked here.
             If GridView.GetRowCellValue(GridView.FocusedRowHandle, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido Then Exit Sub
+            If GridView.GetRowCellValue(GridView.FocusedRowHandle, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeEmitido Then Exit Sub
         End If
 
         If GridView.GetRowCellValue(GridView.FocusedRowHandle, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoPuntos Then Exit Sub
