@@ -45,6 +45,12 @@ Partial Public Class frmCobrar
                             ' of 0.5.
                             .SetRowCellValue(.FocusedRowHandle, .Columns.Item("Importe"), 1 * (sSeparadorDecimales & ButtonKey))
                             blnDecimalPendiente = False
+                            If ButtonKey = 0 Then
+                                intDecimalesPermitidos -= 1
+                                bln2DecimalPendiente = True
+                            Else
+                                bln2DecimalPendiente = False
+                            End If
                         Else
                             .SetRowCellValue(.FocusedRowHandle, .Columns.Item("Importe"), 1 * ButtonKey)
                         End If
@@ -81,6 +87,7 @@ Partial Public Class frmCobrar
                         End If
                     End If
                 Catch ex As Exception
+                    blnDecimalPendiente = False
                 End Try
 
                 Try
