@@ -42,6 +42,7 @@ Partial Public Class frmCobrar
 
         If CabeceraPedido.Diferencia = 0 Then
             CobrarPedidoExacto(CabeceraPedido)
+            Exit Sub
         ElseIf CabeceraPedido.Diferencia > 0 Then
             CabeceraPedido.ReEntrega = 0
 
