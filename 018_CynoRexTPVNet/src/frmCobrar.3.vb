@@ -298,7 +298,7 @@ Partial Public Class frmCobrar
         ' This check only applies when the sale's customer is the configured regular walk-in
         ' customer.
         If Venta.Cliente.Rows(0)("CodigoDeCliente") = Parametros.General.Configuracion.dttClienteHabitual.Rows(0)("CodigoDeCliente") Then
-            For i As Integer = 0 To GridView.DataRowCount
+            For i As Integer = 0 To GridView.DataRowCount - 1
                 ' Rows with a zero amount are ignored, so a voucher or credit row left at 0 does
                 ' not block the regular customer.
                 If GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen")) <> 0 AndAlso _
