@@ -553,6 +553,7 @@ Partial Public Class frmCobrar
                             If Venta.Cabecera.Rows(0)("DocumentoImpreso") AndAlso Venta.Cabecera.Rows(0)("TipoDeDocumento") = "FC" Then
 
                                 ProcesaTecla(sender, Parametros.Navegacion.keyFacturarYCobrar, "")
+                                If Me.DialogResult = Windows.Forms.DialogResult.None Then BtAceptar.Enabled = True
                             Else
 
                                 'Solo si hay factura no quiero que cierre la grid
@@ -760,6 +761,7 @@ Partial Public Class frmCobrar
                                     If Venta.ACredito Then
 
                                         If Helpers.DAL.Rutinas.RiesgoSobrePasado(CInt(Venta.Cliente.Rows(0)("CodigoDeCliente")), Venta.ImporteACredito) Then
+                                            BtAceptar.Enabled = True
                                             Return resultadoFuncion
                                         End If
 
@@ -1100,11 +1102,10 @@ Partial Public Class frmCobrar
                                                     ' If the habitual row cannot cover the new points
                                                     ' amount, the first row in grid order whose amount
                                                     ' does is adjusted instead. The points row, just set
-                                                    ' to ImportePuntos, also meets that test and can be
-                                                    ' the row chosen.
+                                                    ' to ImportePuntos, is skipped.
                                                     dblImporteArrastrado = 0 + nImportePuntos
                                                     For jRow As Integer = 0 To GridView.DataRowCount
-                                                        If CDbl(GridView.GetRowCellValue(jRow, "Importe")) >= ImportePuntos Then
+                                                        If jRow <> Row AndAlso CDbl(GridView.GetRowCellValue(jRow, "Importe")) >= ImportePuntos Then
                                                             If ImportePuntos > 0 Then
                                                                 dblImporteArrastrado = CDbl(GridView.GetRowCellValue(jRow, "Importe")) + nImportePuntos - ImportePuntos
                                                             Else
