@@ -174,9 +174,9 @@ Partial Public Class frmCobrar
             drNew("FormaDePago") = FormasDePago.Configuracion.strCodigoValeEmitido
             drNew("DocumentoDePago") = FormasDePago.Configuracion.strDescripcionValeEmitido
             drNew("ImporteDivisaOrigen") = Venta.ImporteCambioVales * -1
-            drNew("Importe") = Math.Round(Venta.ImporteCambioVales * dbFactorCambioDivOrigen, General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")) * -1
+            drNew("Importe") = Math.Round(Venta.ImporteCambioVales / dbFactorCambioDivOrigen, General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")) * -1
             drNew("ImporteDivOrigenNuevo") = Venta.ImporteCambioVales * -1
-            drNew("ImporteNuevo") = Math.Round(Venta.ImporteCambioVales * dbFactorCambioDivOrigen, General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")) * -1
+            drNew("ImporteNuevo") = Math.Round(Venta.ImporteCambioVales / dbFactorCambioDivOrigen, General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")) * -1
             Venta.ImportesDePago.Rows.Add(drNew)
             Venta.ValeEmitido = True 'Estado de venta
 
@@ -201,11 +201,16 @@ Partial Public Class frmCobrar
                    AndAlso Not Venta.Cliente.Rows(0)("Imagen") Is DBNull.Value _
                    AndAlso Not Venta.Cliente.Rows(0)("Imagen") Is Nothing Then
 
-                    Dim Binary As Byte() = CType(Venta.Cliente.Rows(0)("Imagen"), Byte())
-                    Dim lBinaryStream As New System.IO.MemoryStream(Binary)
-                    BtCliente.ImageButton = New Bitmap(lBinaryStream)
-                    ' The text is cleared so the photo is the button's only content.
-                    BtCliente.Text = ""
+                    Try
+                        Dim Binary As Byte() = CType(Venta.Cliente.Rows(0)("Imagen"), Byte())
+                        Dim lBinaryStream As New System.IO.MemoryStream(Binary)
+                        BtCliente.ImageButton = New Bitmap(lBinaryStream)
+                        ' The text is cleared so the photo is the button's only content.
+                        BtCliente.Text = ""
+                    Catch ex As Exception
+                        BtCliente.ImageButton = Aplicacion.resImagenes.GetResource("General.Cliente.png")
+                        BtCliente.Text = BotonCliente(Venta.Cliente)
+                    End Try
 
                 Else
 
