@@ -29,11 +29,11 @@ Partial Public Class frmConfTareas
         strSQL = strSQL & " UNION"
         strSQL = strSQL & " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
         strSQL = strSQL & "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-        ' For each IdMenu this takes the highest store number and the highest till number among
+        ' For each IdMenu this takes the highest store number and that store's highest till number among
         ' the rows allowed by the WHERE below. General tasks carry 0 for both, so any override
         ' outranks them. Example for store 3, till 2: a menu with rows (0,0), (3,0) and (3,2)
         ' resolves to (3,2). With only (0,0) and (3,0) it resolves to (3,0).
-        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
         strSQL = strSQL & vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
         strSQL = strSQL & "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
         strSQL = strSQL & "        UNION"
@@ -103,7 +103,7 @@ Partial Public Class frmConfTareas
         strSQL = strSQL & " UNION"
         strSQL = strSQL & " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
         strSQL = strSQL & "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
         strSQL = strSQL & vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
         strSQL = strSQL & "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
         strSQL = strSQL & "        UNION"
@@ -158,7 +158,7 @@ Partial Public Class frmConfTareas
         strSQL = strSQL & " UNION"
         strSQL = strSQL & " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
         strSQL = strSQL & "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
         strSQL = strSQL & vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
         strSQL = strSQL & "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
         strSQL = strSQL & "        UNION"
@@ -213,7 +213,7 @@ Partial Public Class frmConfTareas
         strSQL = strSQL & " UNION"
         strSQL = strSQL & " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
         strSQL = strSQL & "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+        strSQL = strSQL & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
         strSQL = strSQL & vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
         strSQL = strSQL & "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
         strSQL = strSQL & "        UNION"
