@@ -109,9 +109,11 @@ Partial Public Class frmConfTareas
                                    CadenaTraducida("Accion", _
                                                     strTeclaDeTarea, _
                                                     strTeclaTarea, True, True, dtTareas.Rows(intFila).Item("DeSector")))
-            ' Every occurrence of the Tecla text is removed, then all line feeds and carriage
-            ' returns, so each list entry is one line without its key.
-            strNombreDeTarea = Replace(strNombreDeTarea, strTeclaTarea, "")
+            ' The first occurrence of the Tecla text, where TextoBoton puts the key, is removed,
+            ' then all line feeds and carriage returns, so each list entry is one line without its
+            ' key.
+            Dim intPosTecla As Integer = InStr(strNombreDeTarea, strTeclaTarea)
+            If intPosTecla > 0 Then strNombreDeTarea = strNombreDeTarea.Remove(intPosTecla - 1, strTeclaTarea.Length)
             strNombreDeTarea = Replace(strNombreDeTarea, Chr(10), "")
             strNombreDeTarea = Replace(strNombreDeTarea, Chr(13), "")
 
