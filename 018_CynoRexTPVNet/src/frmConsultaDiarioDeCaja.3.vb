@@ -58,7 +58,7 @@ Partial Public Class frmConsultaDiarioDeCaja
                     GridViewDetalle.MoveLast()
                 End If
 
-            Case Parametros.Navegacion.keyPaginaSiguiente
+            Case Parametros.Navegacion.keyPaginaAnterior
                 If pnlResumen.Visible Then
                     GridViewResumen.MovePrevPage()
                 ElseIf pnlDetalle.Visible Then
