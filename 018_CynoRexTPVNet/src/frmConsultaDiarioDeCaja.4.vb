@@ -141,10 +141,10 @@ Partial Public Class frmConsultaDiarioDeCaja
             strSELECT += "      (DiarioCaja.Caja = {1}) AND "
         End If
         If strConcepto.Length > 0 Then
-            strSELECT += "Concepto LIKE '%" & Replace(TelviZa.Helpers.String.AllTrim(strConcepto), "'", "''") & "%' AND "
+            strSELECT += "Concepto LIKE '%" & Replace(Replace(Replace(TelviZa.Helpers.String.AllTrim(strConcepto), "'", "''"), "{", "{{"), "}", "}}") & "%' AND "
         End If
         If strNombre.Length > 0 Then
-            strSELECT += "Clientes.Nombre LIKE '%" & Replace(TelviZa.Helpers.String.AllTrim(strNombre), "'", "''") & "%' AND "
+            strSELECT += "Clientes.Nombre LIKE '%" & Replace(Replace(Replace(TelviZa.Helpers.String.AllTrim(strNombre), "'", "''"), "{", "{{"), "}", "}}") & "%' AND "
         End If
         If lNumeroCliente > 0 Then
             strSELECT += "      (DiarioCaja.Cliente= " & lNumeroCliente & ") AND "
@@ -220,10 +220,10 @@ Partial Public Class frmConsultaDiarioDeCaja
             strSELECT += "       (Caja = {1}) AND "
         End If
         If strConcepto.Length > 0 Then
-            strSELECT += "Concepto LIKE '%" & Replace(TelviZa.Helpers.String.AllTrim(strConcepto), "'", "''") & "%' AND "
+            strSELECT += "Concepto LIKE '%" & Replace(Replace(Replace(TelviZa.Helpers.String.AllTrim(strConcepto), "'", "''"), "{", "{{"), "}", "}}") & "%' AND "
         End If
         If strNombre.Length > 0 Then
-            strSELECT += "Clientes.Nombre LIKE '%" & Replace(TelviZa.Helpers.String.AllTrim(strNombre), "'", "''") & "%' AND "
+            strSELECT += "Clientes.Nombre LIKE '%" & Replace(Replace(Replace(TelviZa.Helpers.String.AllTrim(strNombre), "'", "''"), "{", "{{"), "}", "}}") & "%' AND "
         End If
         If lNumeroCliente > 0 Then
             strSELECT += "      (Cliente= " & lNumeroCliente & ") AND "
@@ -247,6 +247,10 @@ Partial Public Class frmConsultaDiarioDeCaja
         End If
         If dImporte <> 0 Then
             strSELECT += " AND  (DiarioCaja.Importe=" & Replace(dImporte, Aplicacion.sSeparadorDecimales, ".") & ") "
+        End If
+        'oculta las series configuradas en el usuario
+        If Parametros.General.Configuracion.strSeriesOcultar <> "" Then
+            strSELECT += " AND  (DiarioCaja.Serie NOT IN ('" & Replace(Parametros.General.Configuracion.strSeriesOcultar, ",", "','") & "')) "
         End If
         strSELECT += "GROUP BY DiarioCaja.FormaDePago "
 
@@ -293,10 +297,10 @@ Partial Public Class frmConsultaDiarioDeCaja
             strSELECT += " (Caja = {1}) AND "
         End If
         If strConcepto.Length > 0 Then
-            strSELECT += "Concepto LIKE '%" & Replace(TelviZa.Helpers.String.AllTrim(strConcepto), "'", "''") & "%' AND "
+            strSELECT += "Concepto LIKE '%" & Replace(Replace(Replace(TelviZa.Helpers.String.AllTrim(strConcepto), "'", "''"), "{", "{{"), "}", "}}") & "%' AND "
         End If
         If strNombre.Length > 0 Then
-            strSELECT += "Clientes.Nombre LIKE '%" & Replace(TelviZa.Helpers.String.AllTrim(strNombre), "'", "''") & "%' AND "
+            strSELECT += "Clientes.Nombre LIKE '%" & Replace(Replace(Replace(TelviZa.Helpers.String.AllTrim(strNombre), "'", "''"), "{", "{{"), "}", "}}") & "%' AND "
         End If
         If lNumeroCliente > 0 Then
             strSELECT += "      (DiarioCaja.Cliente=" & lNumeroCliente & ") AND "
@@ -381,10 +385,10 @@ Partial Public Class frmConsultaDiarioDeCaja
         ' Here concept and name text is matched as entered, without AllTrim as in the summary
         ' queries.
         If strConcepto <> "" Then
-            strSELECT += "       (DiarioCaja.Concepto LIKE '%" & Replace(strConcepto, "'", "''") & "%') AND "
+            strSELECT += "       (DiarioCaja.Concepto LIKE '%" & Replace(Replace(Replace(strConcepto, "'", "''"), "{", "{{"), "}", "}}") & "%') AND "
         End If
         If strNombre.Length > 0 Then
-            strSELECT += "       (Clientes.Nombre LIKE '%" & Replace(strNombre, "'", "''") & "%') AND "
+            strSELECT += "       (Clientes.Nombre LIKE '%" & Replace(Replace(Replace(strNombre, "'", "''"), "{", "{{"), "}", "}}") & "%') AND "
         End If
         If lNumeroCliente > 0 Then
             strSELECT += "      (DiarioCaja.Cliente=" & lNumeroCliente & ") AND "
