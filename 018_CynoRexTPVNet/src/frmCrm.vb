@@ -191,9 +191,9 @@ Public Class frmCrm
             ' k is the running top position inside the current column.
             k = pFont.Height * 2
             For i = 0 To dtPreg.Rows.Count - 1
-                ' Quotes are doubled for the DataTable filter expression. Answers of every
-                ' type for this question are returned.
-                Dim dr() As DataRow = dtRes.Select("Pregunta='" & Replace(dtPreg.Rows(i)("Pregunta").ToString, "'", "''") & "' AND Desactivado=0")
+                ' Quotes are doubled for the DataTable filter expression. Only answers of
+                ' this row's answer type for this question are returned.
+                Dim dr() As DataRow = dtRes.Select("Pregunta='" & Replace(dtPreg.Rows(i)("Pregunta").ToString, "'", "''") & "' AND TipoRespuesta='" & Replace(dtPreg.Rows(i)("TipoRespuesta").ToString, "'", "''") & "' AND Desactivado=0")
                 ' This estimates the block height: label margins plus two lines per answer. If
                 ' the block would pass the bottom, a new column starts AnchoColumna + 10 px to
                 ' the right.
