@@ -100,9 +100,9 @@ Public Class frmEnviarSMS
             Else
                 txtMovil.Text = Telefono
             End If
+            txtMensaje.Text = Helpers.DAL.Rutinas.ObtenerCuerpoSMS(Tipo, dttCliente.Rows(0)("CodigoDeCliente"))
         End If
         lblSaldo.Text = Aplicacion.CadenaTraducida("Generico", "Saldo", False) & ": " & EnviarSMS.ObtenerSaldoMovil
-        txtMensaje.Text = Helpers.DAL.Rutinas.ObtenerCuerpoSMS(Tipo, dttCliente.Rows(0)("CodigoDeCliente"))
     End Sub
     Private Sub PreparaLayout()
         With Me
