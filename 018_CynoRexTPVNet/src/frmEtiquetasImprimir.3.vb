@@ -50,7 +50,7 @@ Partial Public Class frmEtiquetasImprimir
                                                 strCodigoDeBarras = dttRes.Rows(0)("CodigoDeArticulo")
                                             Else 'si sigue sin encontrarlo, pudiera estar con dígito de control, y entonces sí probamos
                                                 If Parametros.General.Configuracion.blnCBIgnorarDigitoControl AndAlso strCodigoDeBarras.Length > 1 Then
-                                                    sSQL = "CodigoBarras_ean13='" & IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, strCodigoDeBarras.Substring(1, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > strCodigoDeBarras.Length - 1, strCodigoDeBarras.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), Mid(strCodigoDeBarras, 1, strCodigoDeBarras.Length - 1)) & "'"
+                                                    sSQL = "CodigoBarras_ean13='" & IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, strCodigoDeBarras.Substring(0, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > strCodigoDeBarras.Length - 1, strCodigoDeBarras.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), Mid(strCodigoDeBarras, 1, strCodigoDeBarras.Length - 1)) & "'"
                                                     dttRes = VGSQL.ExecuteSQL2DT("SELECT * FROM Articulos WHERE " & sSQL, False, True)
                                                     If Not dttRes Is Nothing AndAlso dttRes.Rows.Count > 0 Then
                                                         strCodigoDeBarras = dttRes.Rows(0)("CodigoDeArticulo")
@@ -158,7 +158,7 @@ Partial Public Class frmEtiquetasImprimir
                                         strCodigoDeBarras = dttRes.Rows(0)("CodigoDeArticulo")
                                     Else
                                         If Parametros.General.Configuracion.blnCBIgnorarDigitoControl AndAlso strCodigoDeBarras.Length > 1 Then
-                                            sSQL = "CodigoBarras_ean13='" & Replace(IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, strCodigoDeBarras.Substring(1, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > strCodigoDeBarras.Length - 1, strCodigoDeBarras.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), Mid(strCodigoDeBarras, 1, strCodigoDeBarras.Length - 1)), "'", "''") & "'"
+                                            sSQL = "CodigoBarras_ean13='" & Replace(IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, strCodigoDeBarras.Substring(0, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > strCodigoDeBarras.Length - 1, strCodigoDeBarras.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), Mid(strCodigoDeBarras, 1, strCodigoDeBarras.Length - 1)), "'", "''") & "'"
                                             dttRes = VGSQL.ExecuteSQL2DT("SELECT * FROM Articulos WHERE " & sSQL, False, True)
                                             If Not dttRes Is Nothing AndAlso dttRes.Rows.Count > 0 Then
                                                 strCodigoDeBarras = dttRes.Rows(0)("CodigoDeArticulo")
