@@ -35,7 +35,7 @@ Partial Public Class frmEtiquetasImprimir
         End If
 
         Try
-            Dim frm As New frmArticulos()
+            Using frm As New frmArticulos()
             frm.Buffer = ""
             frm.ArticuloFoco = ""
             frm.SeleccionMultiple = True
@@ -61,6 +61,7 @@ Partial Public Class frmEtiquetasImprimir
             Else
                 frm.Dispose()
             End If
+            End Using
         Catch ex As Exception
             ' Lines inserted before an exception stay in the table. The error is logged and shown,
             ' but the picker loop is not retried.
