@@ -215,11 +215,15 @@ Partial Public Class frmEtiquetasImprimir
             ' is the one in use afterwards.
             Impresora = Parametros.Impresion.Etiquetas.dttTPVPeriferico.Rows(0)("NombreWin")
             Parametros.Impresion.Etiquetas.dttTPVPeriferico.Rows(0)("NombreWin") = cbImpresora.EditValue
-            Helpers.DAL.Rutinas.ImprimirEtiquetas(dttCopia, sFiltro, cbEtiquetas.Text)
-            Parametros.Impresion.Etiquetas.dttTPVPeriferico.Rows(0)("NombreWin") = Impresora
+            Try
+                Helpers.DAL.Rutinas.ImprimirEtiquetas(dttCopia, sFiltro, cbEtiquetas.Text)
+            Finally
+                Parametros.Impresion.Etiquetas.dttTPVPeriferico.Rows(0)("NombreWin") = Impresora
+            End Try
 
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            MsgBox("ImprimirListado: " & ex.Message)
         End Try
     End Sub
 
@@ -411,7 +415,7 @@ Partial Public Class frmEtiquetasImprimir
             drwCab.AcceptChanges()
 
         Catch ex As Exception
-            XtraMessageBox.Show(Aplicacion.CadenaTraducida("frmVentas", "msg_ArticuloNoExiste", False) & ":" & sArticulo, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.YesNo, MessageBoxIcon.Error)
+            XtraMessageBox.Show(Aplicacion.CadenaTraducida("frmVentas", "msg_ArticuloNoExiste", False) & ":" & sArticulo, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
