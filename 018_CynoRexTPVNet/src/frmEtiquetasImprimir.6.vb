@@ -52,7 +52,7 @@ Partial Public Class frmEtiquetasImprimir
             GCabecera.Columns("Impresiones").SummaryItem.DisplayFormat = Aplicacion.CadenaTraducida("Generico", "Etiquetas", False) & ": " & dttEtiquetas.Compute("SUM(Impresiones)", "Impresiones>0")
 
         Catch ex As Exception
-
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
