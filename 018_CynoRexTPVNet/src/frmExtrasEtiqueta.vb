@@ -32,8 +32,8 @@ Public Class frmExtrasEtiqueta
     End Sub
     ''' <summary>
     ''' Fills captions, visibility and values from company row 0 and the product's first row. Any
-    ''' exception stops loading at that point. Controls not reached yet keep their designer
-    ''' captions, visibility and values.
+    ''' exception stops loading at that point with a message and disables Aceptar, as controls
+    ''' not reached yet keep their designer captions, visibility and values.
     ''' </summary>
     Private Sub CargarDatos()
         Try
@@ -300,7 +300,8 @@ Public Class frmExtrasEtiqueta
                 ck3.Checked = dttArticulo.Rows(0).Item("ArticulosExtendidoBooleano3")
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+            BtAceptar.Enabled = False
         End Try
     End Sub
     ''' <summary>
@@ -344,20 +345,21 @@ Public Class frmExtrasEtiqueta
     Private Sub BtAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtAceptar.Click
         Dim strSQL As String = " UPDATE Articulos SET "
         If DtFecha1.Visible Then
-            ' The date is sent as the editor's text, so the stored value depends on sFormatoFecha.
-            strSQL = strSQL & "ArticulosExtendidoFecha1='" & Replace(DtFecha1.Text, "'", "''") & "',"
+            ' The editor's text is read with sFormatoFecha and sent in a form the server reads alike
+            ' under any language setting. Empty text is stored as null.
+            strSQL = strSQL & "ArticulosExtendidoFecha1=" & LiteralFecha(DtFecha1.Text) & ","
         Else
             strSQL = strSQL & "ArticulosExtendidoFecha1=null,"
         End If
 
 
         If DtFecha2.Visible Then
-            strSQL = strSQL & "ArticulosExtendidoFecha2='" & Replace(DtFecha2.Text, "'", "''") & "',"
+            strSQL = strSQL & "ArticulosExtendidoFecha2=" & LiteralFecha(DtFecha2.Text) & ","
         Else
             strSQL = strSQL & "ArticulosExtendidoFecha2=null,"
         End If
         If DtFecha3.Visible Then
-            strSQL = strSQL & "ArticulosExtendidoFecha3='" & Replace(DtFecha3.Text, "'", "''") & "',"
+            strSQL = strSQL & "ArticulosExtendidoFecha3=" & LiteralFecha(DtFecha3.Text) & ","
         Else
             strSQL = strSQL & "ArticulosExtendidoFecha3=null,"
         End If
@@ -474,6 +476,18 @@ Public Class frmExtrasEtiqueta
         Dim strValor As String = Replace(strTexto, sSeparadorDecimales, ".")
         If Decimal.TryParse(strValor, System.Globalization.NumberStyles.AllowLeadingWhite Or System.Globalization.NumberStyles.AllowTrailingWhite Or System.Globalization.NumberStyles.AllowLeadingSign Or System.Globalization.NumberStyles.AllowDecimalPoint, System.Globalization.CultureInfo.InvariantCulture, decValor) Then
             Return decValor.ToString(System.Globalization.CultureInfo.InvariantCulture)
+        End If
+        Return "null"
+    End Function
+
+    ''' <summary>
+    ''' Turns editor date text in sFormatoFecha into a quoted SQL date literal, or the bare word
+    ''' null when the text is empty or does not match.
+    ''' </summary>
+    Private Function LiteralFecha(ByVal strTexto As String) As String
+        Dim datValor As DateTime
+        If DateTime.TryParseExact(strTexto, sFormatoFecha, System.Globalization.CultureInfo.CurrentCulture, System.Globalization.DateTimeStyles.AllowWhiteSpaces, datValor) Then
+            Return "'" & datValor.ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
         End If
         Return "null"
     End Function
