@@ -84,9 +84,9 @@ Public Class frmFiltroVentasPorArticulo
             DTDesde.EditValue = DateAdd(DateInterval.Day, Weekday(Now, FirstDayOfWeek.Monday) * -1 + 1, Now)
             DtHasta.EditValue = Now.Date
         ElseIf Periodo = CadenaTraducida("Generico", "MesActual", False) Then
-            ' The date is built as "01/MM/yyyy" text, so CDate must read it day first under the
-            ' current culture; the same holds for every CDate string in this method.
-            DTDesde.EditValue = CDate("01/" & IIf(Now.Month.ToString.Length = 1, "0" & Now.Month.ToString, Now.Month.ToString) & "/" & Now.Year.ToString)
+            ' The date is built from its year, month and day parts, so the current culture does
+            ' not change it; the CDate strings left in this method read the same either way.
+            DTDesde.EditValue = New Date(Now.Year, Now.Month, 1)
             DtHasta.EditValue = Now.Date
         ElseIf Periodo = CadenaTraducida("Generico", "AñoActual", False) Then
             DTDesde.EditValue = CDate("01/01/" & Now.Year.ToString)
@@ -100,9 +100,9 @@ Public Class frmFiltroVentasPorArticulo
             ' In January the previous month is December of last year; in any other month it stays
             ' in the current year.
             If Now.Month = 1 Then
-                DTDesde.EditValue = CDate("01/12/" & DateAdd(DateInterval.Year, -1, Now).Year)
+                DTDesde.EditValue = New Date(DateAdd(DateInterval.Year, -1, Now).Year, 12, 1)
             Else
-                DTDesde.EditValue = CDate("01/" & IIf(DateAdd(DateInterval.Month, -1, Now).Month.ToString.Length = 1, "0" & DateAdd(DateInterval.Month, -1, Now).Month.ToString, DateAdd(DateInterval.Month, -1, Now).Month.ToString) & "/" & Now.Year.ToString)
+                DTDesde.EditValue = New Date(Now.Year, DateAdd(DateInterval.Month, -1, Now).Month, 1)
             End If
             DTDesde.EditValue = CDate(DTDesde.EditValue)
             ' The end is the first day plus the month's length minus one. For February 2024 that
@@ -110,7 +110,7 @@ Public Class frmFiltroVentasPorArticulo
             DtHasta.EditValue = DateAdd(DateInterval.Day, System.DateTime.DaysInMonth(CDate(DTDesde.EditValue).Year, CDate(DTDesde.EditValue).Month) - 1, CDate(DTDesde.EditValue))
         ElseIf Periodo = CadenaTraducida("Generico", "UAño", False) Then
             DTDesde.EditValue = CDate("01/01/" & DateAdd(DateInterval.Year, -1, Now).Year.ToString)
-            DtHasta.EditValue = CDate("31/12/" & DateAdd(DateInterval.Year, -1, Now).Year.ToString)
+            DtHasta.EditValue = New Date(DateAdd(DateInterval.Year, -1, Now).Year, 12, 31)
         End If
     End Sub
 #End Region
