@@ -139,7 +139,7 @@ Public Class frmHistoricoMovimientos
             ' FechaMovimiento comes back as text so the result table can hold an empty date on the
             ' opening-stock row and a formatted date on the others. Ordering uses the real
             ' datetime and then Posicion, which is the order the running balance follows.
-            strSelect = "SELECT CAST(FechaMovimiento as nvarchar(20)) as FechaMovimiento,TipoDeMovimiento,NumeroDocumento,Referencia,CodigoParLotSerie,"
+            strSelect = "SELECT CONVERT(nvarchar(20), FechaMovimiento, 120) as FechaMovimiento,TipoDeMovimiento,NumeroDocumento,Referencia,CodigoParLotSerie,"
             strSelect &= " EntradaOSalida,0.0 AS Entrada, 0.0 AS Salida, Cantidad "
             strSelect &= " FROM MovimientosAlmacen  WHERE CodigoDeArticulo = '{0}' AND Almacen = {1}"
             strSelect &= " ORDER BY CAST(FechaMovimiento AS Datetime),Posicion ASC"
@@ -224,7 +224,11 @@ Public Class frmHistoricoMovimientos
                         dtrRow("Referencia") = .Rows(i).Item("Referencia")
                         dtrRow("CodigoParLotSerie") = .Rows(i).Item("CodigoParLotSerie")
 
-                        dtrRow("EntradaOSalida") = .Rows(i).Item("EntradaOSalida").ToString.ToUpper
+                        If .Rows(i)("EntradaOSalida") Is DBNull.Value Then
+                            dtrRow("EntradaOSalida") = EsMovimientosEntradaOSalida(.Rows(i)("TipoDeMovimiento")).ToUpper
+                        Else
+                            dtrRow("EntradaOSalida") = .Rows(i).Item("EntradaOSalida").ToString.ToUpper
+                        End If
 
                         ' Any value other than "E" counts as an outgoing. Only one of Entrada or
                         ' Salida is filled per row and the other keeps its null default, so each
