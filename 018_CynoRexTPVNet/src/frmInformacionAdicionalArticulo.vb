@@ -69,8 +69,8 @@ Public Class frmInformacionAdicionalArticulo
     Private Sub CargarDatos()
 
         ' The single quotes in the article code are doubled so the code stays inside the N'...'
-        ' literal. Any exception in this block ends the load silently, so every field after the
-        ' failing step keeps its designer label, value and position.
+        ' literal. Any exception in this block ends the load with a message, so every field after
+        ' the failing step keeps its designer label, value and position.
         Try
 
             'Obtener Informacion Adicional del Articulo
@@ -661,7 +661,7 @@ Public Class frmInformacionAdicionalArticulo
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
        
     End Sub
