@@ -457,7 +457,7 @@ Public Class frmInicioDiaTurno
                     ' that is not hidden.
                     dttDesgloseArq = VGSQL.ExecuteSQL2DT("SELECT * FROM DesgloseMonetario WHERE " & strFiltro & " ORDER BY Base", False, True)
                     If dttDesgloseArq.Rows.Count > 0 Then
-                        Dim frmAuxiliar As frmRecuentoMonetario
+                        Dim frmAuxiliar As frmRecuentoMonetario = Nothing
                         Try
 
 
@@ -478,6 +478,8 @@ Public Class frmInicioDiaTurno
                             End If
                         Catch Err As Exception
 
+                        Finally
+                            If frmAuxiliar IsNot Nothing Then frmAuxiliar.Dispose()
                         End Try
                     End If
                 End If
