@@ -210,7 +210,7 @@ Partial Public Class frmInventarios
                         If dttTMP Is Nothing OrElse dttTMP.Rows.Count = 0 Then
                             e.Valid = False
                             e.ErrorText = Aplicacion.CadenaTraducida("frmVentas", "msg_ArticuloNoExiste", False) & ":" & e.Value
-                            If e.Value = "" Then
+                            If e.Value <> "" Then
                                 CintaDeControl.EscribeAFichero(strDirectorioLog, Now & "   Artículo leido y no encuentra: " & sCodigo)
                             End If
                             e.Value = Nothing
