@@ -262,6 +262,7 @@ Partial Public Class frmInventarios
             Next
             Call Rutinas.ImprimirInventario(oDtt, strLiteralFiltro)
         Catch ex As Exception
+            XtraMessageBox.Show(Me, ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 #End Region
@@ -321,8 +322,12 @@ Partial Public Class frmInventarios
                     With pActualizarInventario
                         .CodigoInventario = cbInventarios.Text
                         .Referencia = txtRef.Text
-                        ' This needs the loaded count to have at least one row.
-                        .Fecha = dttInventario.Rows(0)("Fecha")
+                        ' A count with no lines yet takes the date shown on screen.
+                        If dttInventario.Rows.Count > 0 Then
+                            .Fecha = dttInventario.Rows(0)("Fecha")
+                        Else
+                            .Fecha = DTFecha.EditValue
+                        End If
                         If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                             Me.cbInventarios.Properties.Items.Clear()
                             Call CargarComboInventarios()
