@@ -113,17 +113,22 @@ Partial Public Class frmInventarios : Inherits DevExpress.XtraEditors.XtraForm
                 ' The code is the text before the first space, and the rest is the quantity, so
                 ' "ABC 3" gives code ABC and 3. With no space, InStr is 0, the code comes out
                 ' empty and the line is read as "code,quantity". With neither a space nor a comma,
-                ' Mid gets length -1 and throws.
-                cod = Trim(Mid(Lineas.Item(i), 1, InStr(Lineas.Item(i), " ")))
-                If cod = "" Then
-                    cod = Trim(Mid(Lineas.Item(i), 1, InStr(Lineas.Item(i), ",") - 1))
-                    ' The quantity is converted implicitly to Double. A non-numeric value throws,
-                    ' and the outer Catch then ends the whole import with Descarga.txt still in
-                    ' place.
-                    lCantidadAInsertar = Trim(Mid(Lineas.Item(i), InStr(Lineas.Item(i), ",") + 1))
-                Else
-                    lCantidadAInsertar = Trim(Mid(Lineas.Item(i), InStr(Lineas.Item(i), " ")))
-                End If
+                ' Mid gets length -1 and throws, and the line is logged as unread and skipped.
+                Try
+                    cod = Trim(Mid(Lineas.Item(i), 1, InStr(Lineas.Item(i), " ")))
+                    If cod = "" Then
+                        cod = Trim(Mid(Lineas.Item(i), 1, InStr(Lineas.Item(i), ",") - 1))
+                        ' The quantity is converted implicitly to Double. A non-numeric value throws,
+                        ' and the line is then logged as unread and skipped.
+                        lCantidadAInsertar = Trim(Mid(Lineas.Item(i), InStr(Lineas.Item(i), ",") + 1))
+                    Else
+                        lCantidadAInsertar = Trim(Mid(Lineas.Item(i), InStr(Lineas.Item(i), " ")))
+                    End If
+                Catch exLinea As Exception
+                    linealecturas = linealecturas + 1
+                    CintaDeControl.EscribeAFichero(fich, "*************** " & lineaDet & " ***************")
+                    Continue For
+                End Try
 
                 ' A barcode is tried first in CodigosDeBarras, then against CodigoBarras_ean13. If
                 ' neither matches, the text read is kept and checked as an article code below.
@@ -195,6 +200,7 @@ Partial Public Class frmInventarios : Inherits DevExpress.XtraEditors.XtraForm
                 ' The log is opened only when at least one line was unread.
                 Process.Start("notepad.exe", fich)
             End If
+            Return True
 
         Catch ex As Exception
             System.Windows.Forms.Application.DoEvents()
@@ -264,6 +270,10 @@ Partial Public Class frmInventarios : Inherits DevExpress.XtraEditors.XtraForm
         Catch ex As Exception
             Aplicacion.GuardarError(ex.Message, ex.StackTrace)
             XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Finally
+            If frmBuscaArticulo IsNot Nothing Then
+                frmBuscaArticulo.Dispose()
+            End If
         End Try
 
     End Sub
@@ -297,7 +307,7 @@ Partial Public Class frmInventarios : Inherits DevExpress.XtraEditors.XtraForm
                 AdjustDSTimeZone(dttInventario)
             End If
         Catch ex As Exception
-            Me.Cursor = Cursors.WaitCursor
+            Me.Cursor = Cursors.Default
             Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Informacion)
             ' On a load error the grid keeps its previous data source.
             Exit Sub
