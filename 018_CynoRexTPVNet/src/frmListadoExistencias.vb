@@ -174,6 +174,7 @@ Public Class frmListadoExistencias
     End Sub
     Private Sub ImprimirListado()
         Dim dttListado As DataTable
+        If dttExistencias Is Nothing Then Exit Sub
         dttListado = dttExistencias.Clone
         Dim row As DataRow
         For IndiceRow As Integer = 0 To GCabecera.DataRowCount - 1
@@ -417,9 +418,6 @@ Public Class frmListadoExistencias
                             End If
                         End If
                     Else
-                        strMensaje = Aplicacion.CadenaTraducida("frmListadoExistencias", "msg_NoListado", False)
-                        strMensaje = String.Format(strMensaje, cbPrecio.Text)
-                        XtraMessageBox.Show(strMensaje, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
                 Case 1 'Precio de Costo Real
