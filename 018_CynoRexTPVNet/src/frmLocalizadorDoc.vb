@@ -183,6 +183,7 @@ Public Class frmLocalizadorDoc
                     dtbParcial = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy()
                     Helpers.DAL.Rutinas.AdjustDSTimeZone(dtbParcial)
                 Catch ex As Exception
+                    dtbParcial = New DataTable
                     MsgBox(ex.Message)
                     blnDesactivadosWS = True
                 End Try
@@ -209,6 +210,7 @@ Public Class frmLocalizadorDoc
                     dtbParcial = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy()
                     Helpers.DAL.Rutinas.AdjustDSTimeZone(dtbParcial)
                 Catch ex As Exception
+                    dtbParcial = New DataTable
                     MsgBox(ex.Message)
                     blnDesactivadosWS = True
                 End Try
@@ -232,7 +234,9 @@ Public Class frmLocalizadorDoc
                 Try
                     blnDesactivadosWS = False
                     dtbParcial = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy()
+                    Helpers.DAL.Rutinas.AdjustDSTimeZone(dtbParcial)
                 Catch ex As Exception
+                    dtbParcial = New DataTable
                     MsgBox(ex.Message)
                     blnDesactivadosWS = True
                 End Try
@@ -253,7 +257,9 @@ Public Class frmLocalizadorDoc
                 Try
                     blnDesactivadosWS = False
                     dtbParcial = WS.Obtener(iOfficeClienteID, sSQL).Tables(0).Copy()
+                    Helpers.DAL.Rutinas.AdjustDSTimeZone(dtbParcial)
                 Catch ex As Exception
+                    dtbParcial = New DataTable
                     MsgBox(ex.Message)
                     blnDesactivadosWS = True
                 End Try
@@ -336,7 +342,7 @@ Public Class frmLocalizadorDoc
                 With GCabecera
                     ' Int32.MinValue is the grid's invalid row handle. It means no row is
                     ' focused, for example when the grid is empty.
-                    If .FocusedRowHandle <> Int32.MinValue Then
+                    If .FocusedRowHandle <> Int32.MinValue AndAlso .FocusedRowHandle <> GridControl.AutoFilterRowHandle Then
                         ' Only the first two characters of Doc, upper-cased, pick how the
                         ' document is opened.
                         Dim sDoc As String = Mid(.GetRowCellValue(.FocusedRowHandle, "Doc").ToString.ToUpper, 1, 2)
