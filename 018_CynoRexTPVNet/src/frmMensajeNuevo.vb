@@ -110,9 +110,11 @@ Public Class frmMensajeNuevo
             Case Navegacion.keyAceptar
                 ' The message is queued before OK is set, so if GenerarMensaje throws, the dialog
                 ' stays open.
-                GenerarMensaje("Mensaje", txtAsunto.EditValue, txtMensaje.EditValue, txtPara.EditValue)
+                If btEnviar.Enabled Then
+                    GenerarMensaje("Mensaje", txtAsunto.EditValue, txtMensaje.EditValue, txtPara.EditValue)
 
-                Me.DialogResult = Windows.Forms.DialogResult.OK
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
+                End If
 
             Case Else
                 blnProcesada = False
