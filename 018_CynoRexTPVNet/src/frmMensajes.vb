@@ -414,6 +414,8 @@ Public Class frmMensajes
                     CargarMensajesEntrada()
                     btResponder.Enabled = Not TPV.Net.Parametros.General.Configuracion.blnBloquearEnvioMensajes
                 End If
+                BtEliminar.Enabled = CardView.RowCount > 0
+                BtImprimir.Enabled = CardView.RowCount > 0
 
             Case Else
                 ProcesaTecla = False
@@ -495,8 +497,8 @@ Public Class frmMensajes
                 Try
                     ' The tables are copied out of the returned DataSet because a DataTable can
                     ' belong to only one DataSet. The header is renamed "Albaran" because later
-                    ' steps look it up by that name. Errors are swallowed: a failed header read
-                    ' leaves dttAlbaran as Nothing and ends in the no-data message below.
+                    ' steps look it up by that name. Errors are passed on to the outer catch,
+                    ' which shows them and stops the print.
                     dttAlbaran = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sSQL).Tables(0).Copy
                     CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dttAlbaran)
                     dttAlbaran.TableName = "Albaran"
@@ -504,6 +506,7 @@ Public Class frmMensajes
                     dttAlbaranDet.TableName = "DetalleAlbaranTraspaso"
                     CynoRex.TPV.Net.Helpers.DAL.Rutinas.AdjustDSTimeZone(dttAlbaranDet)
                 Catch ex As Exception
+                    Throw
                 End Try
             Else
                 ' The origin number is "series/year-number". For example, series B, year 9, number
@@ -627,7 +630,7 @@ Public Class frmMensajes
                         CintaDeControl.EscribeAFichero(strFichero, listTicket)
                     End If
 
-                    If TPV.Net.Parametros.Impresion.Mensajes.dttTPVPeriferico.Rows(0).Item("Activo") Then
+                    If TPV.Net.Parametros.Impresion.AlbaranTraspaso.dttTPVPeriferico.Rows(0).Item("Activo") Then
                         If TPV.Net.Parametros.Impresion.AlbaranTraspaso.blnImprimir Then
                             If Not TPV.Net.Parametros.Impresion.AlbaranTraspaso.blnVistaPreliminar Then
                                 'Utilizar la impresora o no
