@@ -321,7 +321,7 @@ siguente:
             ' dropped there and stay only in the imported dttD rows.
             CargarArticulos()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -402,7 +402,7 @@ siguente:
                 If drArticulo("Familia") = Parametros.Menu.Configuracion.strFamiliaMenu Then
                     If dttActiva Is Nothing OrElse dttActiva.Rows.Count = 0 Then
                         strSql = " INSERT INTO ArticulosComplementarios (Codi,Complementario,FechaUltimaModificacion) VALUES ("
-                        strSql = strSql & "'" & Replace(ObtenerCodigoArticuloMenuSeleccionado(), "'", "''") & "','" & Replace(drArticulo("CodigoDeArticulo"), "'", "''") & "',CONVERT(Datetime,'" & Now & "',103))"
+                        strSql = strSql & "'" & Replace(ObtenerCodigoArticuloMenuSeleccionado(), "'", "''") & "','" & Replace(drArticulo("CodigoDeArticulo"), "'", "''") & "',CONVERT(Datetime,'" & Helpers.DAL.Rutinas.FechaEstilo103(Now) & "',103))"
                         VGSQL.ExecuteSQL(strSql, False, True)
                     End If
                 Else
