@@ -147,8 +147,10 @@ Public Class frmMiTienda
 
 
                     If ckFamilias.Checked = False Then
-                        Parametros.PantallaPrincipal.ArticulosHabituales.intBarraFilas += (Parametros.PantallaPrincipal.Articulos.intBarraFilas + 1)
-                        Aplicacion.TPVParametrosAlternativosGuarda("PantallaPrincipal", "ArticulosHabituales", "BarraFilas", Parametros.PantallaPrincipal.ArticulosHabituales.intBarraFilas)
+                        If Parametros.PantallaPrincipal.ArticulosHabituales.intBarraFilas <= 2 Then
+                            Parametros.PantallaPrincipal.ArticulosHabituales.intBarraFilas += (Parametros.PantallaPrincipal.Articulos.intBarraFilas + 1)
+                            Aplicacion.TPVParametrosAlternativosGuarda("PantallaPrincipal", "ArticulosHabituales", "BarraFilas", Parametros.PantallaPrincipal.ArticulosHabituales.intBarraFilas)
+                        End If
                     Else
                         If Parametros.PantallaPrincipal.ArticulosHabituales.intBarraFilas > 2 Then
                             Parametros.PantallaPrincipal.ArticulosHabituales.intBarraFilas = 2
@@ -160,6 +162,7 @@ Public Class frmMiTienda
 
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                 Catch ex
+                    XtraMessageBox.Show(Me, ex.Message)
                 End Try
             Case Parametros.Navegacion.keySalir
                 Me.DialogResult = Windows.Forms.DialogResult.Cancel
@@ -183,7 +186,7 @@ Public Class frmMiTienda
             End If
 
             'Buscar articulos.
-            If sFavoritos.Length > 0 Then
+            If Not String.IsNullOrEmpty(sFavoritos) Then
                 'Si bañadir es True quiere decir que viene de la busqueda, sino es para borrar.
                 If bAñadir Then
                     strArticulos = sFavoritos.Split(",")
@@ -211,6 +214,7 @@ Public Class frmMiTienda
             'Cargar datatable
             Me.GCFavoritos.DataSource = dttArticulos
         Catch ex
+            XtraMessageBox.Show(Me, ex.Message)
         End Try
     End Sub
 
