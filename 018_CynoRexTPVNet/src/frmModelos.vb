@@ -106,7 +106,7 @@ Public Class frmModelos
         ' Every button is hidden and its key cleared first, so a cell with no article on the
         ' new page stays hidden and keeps nothing from the previous page.
         For i As Integer = 0 To UBound(aBotones)
-            aBotones(i).PrimaryKey = ""
+            aBotones(i).PrimaryKey = Nothing
             aBotones(i).Visible = False
         Next
         iFilasMostradas += intFilas
@@ -119,7 +119,7 @@ Public Class frmModelos
     End Sub
     Private Sub MoverPaginaAnterior()
         For i As Integer = 0 To UBound(aBotones)
-            aBotones(i).PrimaryKey = ""
+            aBotones(i).PrimaryKey = Nothing
             aBotones(i).Visible = False
         Next
         iFilasMostradas -= intFilas
@@ -216,7 +216,7 @@ Public Class frmModelos
                     ' when the size is null, and otherwise by size alone. Only the first
                     ' matching article fills the button.
                     If dttColor.Rows.Count > 0 AndAlso dttColor.Rows(j)("Color") IsNot DBNull.Value AndAlso dttTalla.Rows(i)("Talla") IsNot DBNull.Value Then
-                        drLinea = dttArtModelo.Select("Color='" & dttColor.Rows(j)("Color") & "' AND " & "Talla='" & dttTalla.Rows(i)("Talla") & "'")
+                        drLinea = dttArtModelo.Select("Color='" & Replace(dttColor.Rows(j)("Color"), "'", "''") & "' AND " & "Talla='" & Replace(dttTalla.Rows(i)("Talla"), "'", "''") & "'")
                     ElseIf dttColor.Rows.Count > 0 AndAlso dttColor.Rows(j)("Color") IsNot DBNull.Value Then
                         drLinea = dttArtModelo.Select("Color='" & Replace(dttColor.Rows(j)("Color"), "'", "''") & "'")
                     Else
@@ -369,7 +369,9 @@ Public Class frmModelos
         Else
             Dim sMyPicture As String = Parametros.Articulos.Formulario.strDirectorioImagenes & dttArticulosModelo.Rows(0)("CodigoDeArticulo") & Parametros.Articulos.Formulario.strExtensionFicheroImagen
             If System.IO.File.Exists(sMyPicture) Then
-                PiModelo.Image = New Bitmap(sMyPicture)
+                Using bmpFichero As New Bitmap(sMyPicture)
+                    PiModelo.Image = New Bitmap(bmpFichero)
+                End Using
             Else
                 PiModelo.Image = Aplicacion.resImagenes.GetResource("48x48-General.Articulos.png")
             End If
