@@ -105,6 +105,7 @@ Public Class frmModelosStock
         ' Beeps instead of opening an empty enlargement.
         If PiModelo.EditValue Is Nothing Then
             Beep()
+            fFotoArticulo.Dispose()
             Exit Sub
         End If
 
@@ -190,7 +191,7 @@ Public Class frmModelosStock
             blnSaltarFiltro = False
         End If
 
-        If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro AndAlso GridViewArticulos.FocusedRowHandle > 0 Then
+        If Parametros.General.Configuracion.blnPantallaTactil AndAlso e.PrevFocusedRowHandle = -999997 AndAlso GridViewArticulos.FocusedRowHandle >= 0 Then
             GridViewArticulos.FocusedColumn = GridViewArticulos.Columns.Item("CodigoDeArticulo")
         End If
     End Sub
@@ -438,7 +439,7 @@ Public Class frmModelosStock
 
                 dr("CodigoDeArticulo") = r(0)("CodigoDeArticulo")
 
-                sDescripcion = r(0)("Descripcion")
+                sDescripcion = "" & r(0)("Descripcion")
                 dr("Descripcion") = sDescripcion
 
 
@@ -457,6 +458,7 @@ Public Class frmModelosStock
             GCModelos.DataSource = dttModelosStock
             ' Set after binding, so the handle refers to the row order of dttModelosStock.
             GridViewArticulos.FocusedRowHandle = iFila
+            Return True
 
         Catch ex As Exception
             XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -666,11 +668,16 @@ Public Class frmModelosStock
         Else
             ' Imágenes por fichero
             ' Cargamos la imagen del fichero
-            sNombreFichero = Parametros.Articulos.Formulario.strDirectorioImagenes & dttArticulosModelo.Rows(0)("CodigoDeArticulo") & Parametros.Articulos.Formulario.strExtensionFicheroImagen
+            sNombreFichero = ""
+            If Not dttArticulosModelo Is Nothing AndAlso dttArticulosModelo.Rows.Count > 0 Then
+                sNombreFichero = Parametros.Articulos.Formulario.strDirectorioImagenes & dttArticulosModelo.Rows(0)("CodigoDeArticulo") & Parametros.Articulos.Formulario.strExtensionFicheroImagen
+            End If
             If System.IO.File.Exists(sNombreFichero) Then
-                ' A Bitmap built from a file keeps that file locked for as long as the image is
-                ' alive.
-                PiModelo.Image = New Bitmap(sNombreFichero)
+                ' A Bitmap built from a file keeps that file locked for as long as it is alive,
+                ' so a copy is shown and the file is released at once.
+                Using bmpFichero As New Bitmap(sNombreFichero)
+                    PiModelo.Image = New Bitmap(bmpFichero)
+                End Using
             Else
                 PiModelo.Image = Aplicacion.resImagenes.GetResource("48x48-General.Articulos.png")
             End If
@@ -697,7 +704,7 @@ Public Class frmModelosStock
         Dim posInGrid As Point = GCModelos.PointToClient(pos)
         Dim HI As DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitInfo = GridViewArticulos.CalcHitInfo(posInGrid)
 
-        If HI.HitTest = DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitTest.RowIndicator Then
+        If HI.HitTest = DevExpress.XtraGrid.Views.Grid.ViewInfo.GridHitTest.RowCell Then
             ' -2147483648 is the DevExpress invalid row handle and -999997 the filter row. The
             ' focused column must be a warehouse column, not the code or description.
             If Not GridViewArticulos.FocusedRowHandle = -2147483648 And GridViewArticulos.FocusedRowHandle <> -999997 _
