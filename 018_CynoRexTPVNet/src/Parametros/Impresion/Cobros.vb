@@ -64,9 +64,11 @@ Namespace Parametros.Impresion
 
                 '----- Tratamiento de datos -----
 
-                strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) &
-                    CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc &
-                    Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+                If InStr(strFicheroDocumento, ".") > 0 Then
+                    strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) &
+                        CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc &
+                        Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+                End If
 
             End If
 

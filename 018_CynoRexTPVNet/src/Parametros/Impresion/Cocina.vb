@@ -45,9 +45,11 @@ Namespace Parametros.Impresion
 
                 '----- Tratamiento de datos -----
 
-                strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) &
-                    CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc &
-                    Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+                If InStr(strFicheroDocumento, ".") > 0 Then
+                    strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) &
+                        CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc &
+                        Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+                End If
 
                 ' This setting does not depend on the file name, so reading it after the name
                 ' change makes no difference.

@@ -69,9 +69,11 @@ Namespace Parametros.Impresion
                 intHorasMaximas = CargaValor(NombreSeccion, NombreGrupo, "MaxHorasEntreMarcaje", "0")
                 '----- Tratamiento de datos -----
 
-                strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) &
-                    CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc &
-                    Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+                If InStr(strFicheroDocumento, ".") > 0 Then
+                    strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) &
+                        CynoRex.TPV.Net.Parametros.General.Configuracion.strSufijoDoc &
+                        Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+                End If
 
                 intMargenPuntualidad = CargaValor(NombreSeccion, NombreGrupo, "MargenPuntualidad", "0")
                 ' When Turnos is empty, strTurnos stays Nothing. Otherwise each ";"-separated

@@ -81,14 +81,16 @@ Namespace Parametros.Impresion
 				blnGuardarInformesImpresos = (CargaValor(strSeccionParam, strEntradaParam, "GuardarInformesImpresos", "0") = "1")
 				' Inserts strSufijoDoc before the extension, at the first dot. With
 				' "DiarioCajaDetalle.dti" and a suffix of "_2" the result is
-				' "DiarioCajaDetalle_2.dti"; with "Diario.Caja.dti" it is "Diario_2.Caja.dti". The
-				' name must contain a dot. Without one, InStr returns 0 and Mid gets a length of
-				' -1 and raises an ArgumentException. Instancia is already 1 by then, so the rest
-				' of the settings stay unloaded for the session.
-				strFicheroDocumentoDetalle = Mid(strFicheroDocumentoDetalle, 1, InStr(strFicheroDocumentoDetalle, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoDetalle, InStr(strFicheroDocumentoDetalle, "."))
-				strFicheroDocumentoResumen = Mid(strFicheroDocumentoResumen, 1, InStr(strFicheroDocumentoResumen, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoResumen, InStr(strFicheroDocumentoResumen, "."))
+				' "DiarioCajaDetalle_2.dti"; with "Diario.Caja.dti" it is "Diario_2.Caja.dti". A
+				' name without a dot, or an empty one, is kept as is and gets no suffix.
+				If InStr(strFicheroDocumentoDetalle, ".") > 0 Then
+					strFicheroDocumentoDetalle = Mid(strFicheroDocumentoDetalle, 1, InStr(strFicheroDocumentoDetalle, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoDetalle, InStr(strFicheroDocumentoDetalle, "."))
+				End If
+				If InStr(strFicheroDocumentoResumen, ".") > 0 Then
+					strFicheroDocumentoResumen = Mid(strFicheroDocumentoResumen, 1, InStr(strFicheroDocumentoResumen, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoResumen, InStr(strFicheroDocumentoResumen, "."))
+				End If
 			End If
 		End Sub
 		'---------------------------------------------------------------------------------------
@@ -166,8 +168,10 @@ Namespace Parametros.Impresion
 
 				' Only the main label file receives the suffix. The after-documents and articles
 				' files are used exactly as configured, apart from Trim.
-				strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				If InStr(strFicheroDocumento, ".") > 0 Then
+					strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				End If
 
 
 				blnLecturaCodigoBarras = (CargaValor(strSeccionParam, strEntradaParam, "LecturaCodigoBarras", "0") = "1")
@@ -256,10 +260,12 @@ Namespace Parametros.Impresion
 				End If
 				blnImprimir = (CargaValor(strSeccionParam, strEntradaParam, "Imprimir", "0") = "1")
 				blnVistaPreliminar = (CargaValor(strSeccionParam, strEntradaParam, "VistaPreliminar", "0") = "1")
-				' Same suffix insertion as the other documents, so the configured name must
-				' contain a dot.
-				strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				' Same suffix insertion as the other documents; a name without a dot is kept
+				' as is.
+				If InStr(strFicheroDocumento, ".") > 0 Then
+					strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				End If
 
 			End If
 		End Sub
@@ -310,8 +316,10 @@ Namespace Parametros.Impresion
 				blnPreguntarImprimirEtiqueta = (CargaValor(strSeccionParam, strEntradaParam, "PreguntarImprimirEtiqueta", "0") = "1")
 				' The suffix goes before the first dot, so "Factura.rpt" with a suffix of "_2"
 				' becomes "Factura_2.rpt".
-				strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				If InStr(strFicheroDocumento, ".") > 0 Then
+					strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+						Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				End If
 			End If
 		End Sub
 		'---------------------------------------------------------------------------------------
@@ -378,10 +386,12 @@ Namespace Parametros.Impresion
 				End If
 				blnImprimir = (CargaValor(strSeccionParam, strEntradaParam, "Imprimir", "0") = "1")
 				blnGuardarInformesImpresos = (CargaValor(strSeccionParam, strEntradaParam, "GuardarInformesImpresos", "0") = "1")
-				' Same suffix insertion as the other documents, so the configured name must
-				' contain a dot.
-				strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				' Same suffix insertion as the other documents; a name without a dot is kept
+				' as is.
+				If InStr(strFicheroDocumento, ".") > 0 Then
+					strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				End If
 			End If
 		End Sub
 		'---------------------------------------------------------------------------------------
@@ -425,8 +435,10 @@ Namespace Parametros.Impresion
 				End If
 				blnImprimir = (CargaValor(strSeccionParam, strEntradaParam, "Imprimir", "0") = "1")
 				blnVistaPreliminar = (CargaValor(strSeccionParam, strEntradaParam, "VistaPreliminar", "0") = "1")
-				strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				If InStr(strFicheroDocumento, ".") > 0 Then
+					strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				End If
 
 			End If
 		End Sub
@@ -485,16 +497,21 @@ Namespace Parametros.Impresion
 				blnGuardarInformesImpresos = (CargaValor(strSeccionParam, strEntradaParam, "GuardarInformesImpresos", "0") = "1")
 				blnVistaPreliminar = (CargaValor(strSeccionParam, strEntradaParam, "VistaPreliminar", "0") = "1")
 
-				strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				If InStr(strFicheroDocumento, ".") > 0 Then
+					strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+				End If
 
-				' Tariff and promotion files get the same suffix insertion as the main file, so
-				' each also needs a dot in its name.
-				strFicheroDocumentoTarifa = Mid(strFicheroDocumentoTarifa, 1, InStr(strFicheroDocumentoTarifa, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoTarifa, InStr(strFicheroDocumentoTarifa, "."))
+				' Tariff and promotion files get the same suffix insertion as the main file.
+				If InStr(strFicheroDocumentoTarifa, ".") > 0 Then
+					strFicheroDocumentoTarifa = Mid(strFicheroDocumentoTarifa, 1, InStr(strFicheroDocumentoTarifa, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoTarifa, InStr(strFicheroDocumentoTarifa, "."))
+				End If
 
-				strFicheroDocumentoPromo = Mid(strFicheroDocumentoPromo, 1, InStr(strFicheroDocumentoPromo, ".") - 1) & _
-				Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoPromo, InStr(strFicheroDocumentoPromo, "."))
+				If InStr(strFicheroDocumentoPromo, ".") > 0 Then
+					strFicheroDocumentoPromo = Mid(strFicheroDocumentoPromo, 1, InStr(strFicheroDocumentoPromo, ".") - 1) & _
+					Parametros.General.Configuracion.strSufijoDoc & Mid(strFicheroDocumentoPromo, InStr(strFicheroDocumentoPromo, "."))
+				End If
 
 			End If
 		End Sub

@@ -78,9 +78,11 @@ Public  Class Menu
 
 
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
         End If
 
     End Sub
@@ -132,9 +134,11 @@ Public Class Pagos
             blnImprimir = [Shared].CargaValor(strSeccion, strZona, "Imprimir", "0") = "1"
             blnGuardarInformesImpresos = [Shared].CargaValor(strSeccion, strZona, "GuardarInformesImpresos", "0") = "1"
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
 
         End If
 
@@ -193,7 +197,7 @@ Public Class PedidoCliente
             blnPreguntarImprimirEtiqueta = [Shared].CargaValor(strSeccion, strZona, "PreguntarImprimirEtiqueta", "0") = "1"
             'Sufijo tienda documento
             If InStr(strFicheroDocumento, ".") > 0 Then
-                ' Only this zone checks for a dot first; a name without one is kept as is and gets
+                ' As in every zone, a name without a dot is kept as is and gets
                 ' no store suffix. With suffix "B", "Pedido.dti" becomes "PedidoB.dti" and
                 ' "Pedido.v2.dti" becomes "PedidoB.v2.dti".
                 strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
@@ -251,9 +255,11 @@ Public Class PedidoClienteDetalle
             ' The ask-before-printing flag uses key "PreguntarImprimirDetalle".
             blnPreguntarImprimir = [Shared].CargaValor(strSeccion, strZona, "PreguntarImprimirDetalle", "0") = "1"
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
 
         End If
 
@@ -306,9 +312,11 @@ Public Class Presupuesto
             'Vista previa
             blnVistaPreliminar = [Shared].CargaValor(strSeccion, strZona, "VistaPreliminar", "0") = "1"
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
         End If
     End Sub
 End Class
@@ -356,9 +364,11 @@ Public Class SalidaDeFondos
             blnImprimir = [Shared].CargaValor(strSeccion, strZona, "Imprimir", "0") = "1"
             blnGuardarInformesImpresos = [Shared].CargaValor(strSeccion, strZona, "GuardarInformesImpresos", "0") = "1"
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
         End If
     End Sub
 End Class
@@ -433,16 +443,20 @@ Public Class Ticket
             blnGuardarInformesImpresos = [Shared].CargaValor(strSeccion, strZona, "GuardarInformesImpresos", "0") = "1"
 
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
 
             ' The gift name gets the same insertion as the receipt name: with suffix "B",
             ' "TicketRegalo.dti" becomes "TicketRegaloB.dti". The format flag comes from the
             ' receipt name only, and the gift template's ending is not checked.
-            strFicheroDocumentoSV = Mid(strFicheroDocumentoSV, 1, InStr(strFicheroDocumentoSV, ".") - 1) & _
-                                      Parametros.General.Configuracion.strSufijoDoc & _
-                                      Mid(strFicheroDocumentoSV, InStr(strFicheroDocumentoSV, "."))
+            If InStr(strFicheroDocumentoSV, ".") > 0 Then
+	            strFicheroDocumentoSV = Mid(strFicheroDocumentoSV, 1, InStr(strFicheroDocumentoSV, ".") - 1) & _
+	                                      Parametros.General.Configuracion.strSufijoDoc & _
+	                                      Mid(strFicheroDocumentoSV, InStr(strFicheroDocumentoSV, "."))
+            End If
 
             'PEFT 3.1.33
             intNumeroDeLineasXTicket = [Shared].CargaValor(strSeccion, strZona, "LineasPorTicket", "0")
@@ -504,9 +518,11 @@ Public Class Vale
             blnGuardarInformesImpresos = [Shared].CargaValor(strSeccion, strZona, "GuardarInformesImpresos", "0") = "1"
             blnImprimir = [Shared].CargaValor(strSeccion, strZona, "Imprimir", "0") = "1"
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
         End If
     End Sub
 End Class
@@ -551,9 +567,11 @@ Public Class VentasPorArticulo
             'Vista previa
             blnVistaPreliminar = [Shared].CargaValor(strSeccion, strZona, "VistaPreliminar", "0") = "1"
             'Sufijo tienda documento
-            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
-                                  Parametros.General.Configuracion.strSufijoDoc & _
-                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            If InStr(strFicheroDocumento, ".") > 0 Then
+	            strFicheroDocumento = Mid(strFicheroDocumento, 1, InStr(strFicheroDocumento, ".") - 1) & _
+	                                  Parametros.General.Configuracion.strSufijoDoc & _
+	                                  Mid(strFicheroDocumento, InStr(strFicheroDocumento, "."))
+            End If
         End If
 
     End Sub
