@@ -1005,7 +1005,8 @@ Public Class Aplicacion
             ErrorHandler("PasarelaDePago " & strPasarela & ": " & ex.Message, SeveridadError.Informacion)
             blnResultado = False
         End Try
-        blnCobradoConPasarelaPago = blnResultado AndAlso Not blnAnulacion
+        ' A cancellation the gateway did not accept leaves the charge standing.
+        blnCobradoConPasarelaPago = If(blnAnulacion, Not blnResultado, blnResultado)
         Return blnResultado
     End Function
 
