@@ -783,7 +783,7 @@ Partial Public Class ServicioComunicaciones
                 If UnidadDeMedida Is DBNull.Value Then
                     sSQL = sSQL & "UnidadDeMedida=null,"
                 Else
-                    sSQL = sSQL & "UnidadDeMedida='" & Replace(CStr(UnidadDeMedida), "'", "''") & "',"
+                    sSQL = sSQL & "UnidadDeMedida=N'" & Replace(CStr(UnidadDeMedida), "'", "''") & "',"
                 End If
                 If TratarStock Is DBNull.Value Then
                     sSQL = sSQL & "TratarStock=0,"
@@ -830,7 +830,7 @@ Partial Public Class ServicioComunicaciones
                 If Ubicacion Is DBNull.Value Then
                     sSQL = sSQL & "Ubicacion=null,"
                 Else
-                    sSQL = sSQL & "Ubicacion='" & Replace(CStr(Ubicacion), "'", "''") & "',"
+                    sSQL = sSQL & "Ubicacion=N'" & Replace(CStr(Ubicacion), "'", "''") & "',"
                 End If
                 If CodigoBarras_ean13 Is DBNull.Value Then
                     sSQL = sSQL & "CodigoBarras_ean13=null,"
@@ -840,7 +840,7 @@ Partial Public Class ServicioComunicaciones
                 If CodigoArticuloDelProveedor Is DBNull.Value Then
                     sSQL = sSQL & "CodigoArticuloDelProveedor=null,"
                 Else
-                    sSQL = sSQL & "CodigoArticuloDelProveedor='" & Replace(CStr(CodigoArticuloDelProveedor), "'", "''") & "',"
+                    sSQL = sSQL & "CodigoArticuloDelProveedor=N'" & Replace(CStr(CodigoArticuloDelProveedor), "'", "''") & "',"
                 End If
                 If DescripcionTecnica Is DBNull.Value Then
                     sSQL = sSQL & "DescripcionTecnica=null,"
@@ -973,7 +973,7 @@ Partial Public Class ServicioComunicaciones
                 If CodigoReparto Is DBNull.Value OrElse CodigoReparto = "" Then
                     sSQL = sSQL & "CodigoReparto=null,"
                 Else
-                    sSQL = sSQL & "CodigoReparto='" & Replace(CStr(CodigoReparto), "'", "''") & "',"
+                    sSQL = sSQL & "CodigoReparto=N'" & Replace(CStr(CodigoReparto), "'", "''") & "',"
                 End If
                 If FechaUltimaModificacionImagen1 Is DBNull.Value Then
                     sSQL = sSQL & "FechaUltimaModificacionImagen1=null,"
