@@ -138,7 +138,7 @@ Partial Public Class ServicioComunicaciones
                 'Grabar el resto de campos
                 With dttTiposTarifa
                     ' The tariff code is the only key, and doubled quotes embed it as a literal.
-                    dttTiposTarifaLocal = ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Replace(.Rows(0).Item("Tarifa"), "'", "''") & "'", False, True)
+                    dttTiposTarifaLocal = ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa=N'" & Replace(.Rows(0).Item("Tarifa"), "'", "''") & "'", False, True)
                     iPendiente = IIf(dttTiposTarifaLocal IsNot Nothing AndAlso dttTiposTarifaLocal.Rows.Count <> 0, 0, 1)
                     AltaModificacionTiposTarifa(CBool(iPendiente), .Rows(0).Item("Tarifa"), .Rows(0).Item("Comentario"), .Rows(0).Item("Divisa"), .Rows(0).Item("FechaInicio"), .Rows(0).Item("FechaFin"), .Rows(0).Item("EsEspecial"), .Rows(0).Item("IvaIncluido"), .Rows(0).Item("AplicarPromocion"), .Rows(0).Item("TarifaBase"), .Rows(0).Item("Neto"), sConsulta)
                 End With
@@ -178,7 +178,7 @@ Partial Public Class ServicioComunicaciones
                     'Grabar el resto de campos
                     'Grabar Precios de tarifas
                     'Comprobamos si existe el Articulo en nuestra tabla Articulos
-                    dttTarifasOLD = ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa='" & Replace(.Rows(0).Item("Tarifa"), "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
+                    dttTarifasOLD = ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa=N'" & Replace(.Rows(0).Item("Tarifa"), "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
                     ' The article and tariff type checks run only when the tariff row is not local
                     ' yet. An update of an existing row skips them.
                     If dttTarifasOLD Is Nothing OrElse dttTarifasOLD.Rows.Count = 0 Then
@@ -190,7 +190,7 @@ Partial Public Class ServicioComunicaciones
                         End If
                         If bOK Then
                             'Comprobamos si existe TiposDeTarifas
-                            dttTarifasLocal = ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Replace(sTarifa, "'", "''") & "'", False, True)
+                            dttTarifasLocal = ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa=N'" & Replace(sTarifa, "'", "''") & "'", False, True)
                             If dttTarifasLocal Is Nothing OrElse dttTarifasLocal.Rows.Count = 0 Then
                                 ' A missing tariff type is fetched from the service first, and its
                                 ' outcome is written into sMsg.
@@ -198,7 +198,7 @@ Partial Public Class ServicioComunicaciones
                             End If
                             ' The type is queried again to confirm it is stored locally after the
                             ' attempt.
-                            dttTarifasLocal = ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa='" & Replace(sTarifa, "'", "''") & "'", False, True)
+                            dttTarifasLocal = ExecuteSQL2DT("SELECT * FROM TiposDeTarifa WHERE Tarifa=N'" & Replace(sTarifa, "'", "''") & "'", False, True)
                             If dttTarifasLocal Is Nothing OrElse dttTarifasLocal.Rows.Count = 0 Then
                                 'Podria estar en estado no activado. 
                                 sConsulta = sMsg & "   No se ha podido dar de alta el TipoDeTarifa: " & sTarifa
@@ -253,7 +253,7 @@ Partial Public Class ServicioComunicaciones
                         ' dttTarifasOLD is replaced here by a fresh read, so
                         ' FechaUltimaModificacion is the value stored after
                         ' AltaModificacionTarifas ran, not the one read before it.
-                        dttTarifasOLD = ExecuteSQL2DT("SELECT FechaUltimaModificacion FROM Tarifas WHERE Tarifa='" & Replace(dttTarifasOLD.Rows(0).Item("Tarifa"), "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(dttTarifasOLD.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
+                        dttTarifasOLD = ExecuteSQL2DT("SELECT FechaUltimaModificacion FROM Tarifas WHERE Tarifa=N'" & Replace(dttTarifasOLD.Rows(0).Item("Tarifa"), "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(dttTarifasOLD.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
                         ' Desde is set only on the first counted change and Hasta on every one, so
                         ' they follow call order, not date order: changes processed with dates D1,
                         ' D2, D3 give Desde D1 and Hasta D3. The caller must pass an empty Desde
