@@ -63,12 +63,12 @@ Partial Public Class ServicioComunicaciones
                     ' The date is written day first and read back with CONVERT style 103
                     ' (dd/mm/yyyy), so the server's language and date format cannot swap day and
                     ' month. CDate reads the incoming value with the current culture.
-                    strSQL += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaInicio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    strSQL += "CONVERT(Datetime,'" & CDate(Replace(FechaInicio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If FechaFin Is DBNull.Value Then
                     strSQL += "null,"
                 Else
-                    strSQL += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaFin, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    strSQL += "CONVERT(Datetime,'" & CDate(Replace(FechaFin, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Activa Is DBNull.Value Then
                     ' A missing flag is stored as 0, not null, so this column never receives null
@@ -197,12 +197,12 @@ Partial Public Class ServicioComunicaciones
                 If FechaInicio Is DBNull.Value Then
                     strSQL += "FechaInicio=null,"
                 Else
-                    strSQL += "FechaInicio=CONVERT(Datetime,'" & Format(CDate(Replace(FechaInicio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    strSQL += "FechaInicio=CONVERT(Datetime,'" & CDate(Replace(FechaInicio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If FechaFin Is DBNull.Value Then
                     strSQL += "FechaFin=null,"
                 Else
-                    strSQL += "FechaFin=CONVERT(Datetime,'" & Format(CDate(Replace(FechaFin, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    strSQL += "FechaFin=CONVERT(Datetime,'" & CDate(Replace(FechaFin, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Activa Is DBNull.Value Then
                     strSQL += "Activa=0,"

@@ -50,13 +50,13 @@ Partial Public Class ServicioComunicaciones
                     ' culture. The literal is written day-first to match CONVERT style 103
                     ' (dd/mm/yyyy), so the server reads it the same way whatever its language
                     ' setting.
-                    Consulta = Consulta & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaBaja Is DBNull.Value Then
                     Consulta = Consulta & "null,"
                 Else
-                    Consulta = Consulta & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If ProveedorHabitual Is DBNull.Value Then
@@ -97,13 +97,13 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     Consulta = Consulta & "FechaAlta=null,"
                 Else
-                    Consulta = Consulta & "FechaAlta=CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "FechaAlta=CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaBaja Is DBNull.Value Then
                     Consulta = Consulta & "FechaBaja=null,"
                 Else
-                    Consulta = Consulta & "FechaBaja=CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "FechaBaja=CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If ProveedorHabitual Is DBNull.Value Then
@@ -229,13 +229,13 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     Consulta = Consulta & "null,"
                 Else
-                    Consulta = Consulta & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaBaja Is DBNull.Value Then
                     Consulta = Consulta & "null,"
                 Else
-                    Consulta = Consulta & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 ' The VALUES items must follow the column order listed above. Imagen comes before
@@ -323,13 +323,13 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     Consulta = Consulta & "FechaAlta=null,"
                 Else
-                    Consulta = Consulta & "FechaAlta=CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "FechaAlta=CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaBaja Is DBNull.Value Then
                     Consulta = Consulta & "FechaBaja=null,"
                 Else
-                    Consulta = Consulta & "FechaBaja=CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    Consulta = Consulta & "FechaBaja=CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If Imagen Is DBNull.Value Then

@@ -63,12 +63,12 @@ Partial Public Class ServicioComunicaciones
 				Else
 					' Style 103 reads the date day first, matching the dd/MM/yyyy format above, so
 					' the stored date does not depend on the server's language setting.
-					sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+					sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
 				End If
 				If FechaBaja Is DBNull.Value Then
 					sSQL = sSQL & "null,"
 				Else
-					sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+					sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
 				End If
 				If ProveedorHabitual Is DBNull.Value Then
 					sSQL = sSQL & "null,"
@@ -102,12 +102,12 @@ Partial Public Class ServicioComunicaciones
 				If FechaAlta Is DBNull.Value Then
 					sSQL = sSQL & "FechaAlta=null,"
 				Else
-					sSQL = sSQL & "FechaAlta=CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+					sSQL = sSQL & "FechaAlta=CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
 				End If
 				If FechaBaja Is DBNull.Value Then
 					sSQL = sSQL & "FechaBaja=null,"
 				Else
-					sSQL = sSQL & "FechaBaja=CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+					sSQL = sSQL & "FechaBaja=CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
 				End If
 				If ProveedorHabitual Is DBNull.Value Then
 					sSQL = sSQL & "ProveedorHabitual=null,"

@@ -277,7 +277,7 @@ Partial Public Class ServicioComunicaciones
             ' The format string and style 103 both mean day/month/year, so day 5 of month 3 is
             ' sent as 05/03 and read back as day 5 whatever the server's language. CDate
             ' throws on a value it cannot convert, which ends in the Catch.
-            sSql = "UPDATE TpvArticulosConfiguracion SET FechaUltimaModificacion=CONVERT(Datetime,'" & Format(CDate(FechaUltimaModificacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sSql = "UPDATE TpvArticulosConfiguracion SET FechaUltimaModificacion=CONVERT(Datetime,'" & CDate(FechaUltimaModificacion).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103)"
             ' Same key as the row written above. If that statement failed, the Catch is
             ' reached first and this stamp never runs.
             sSql &= " WHERE CodigoDeArticulo='" & Replace(CodigoDeArticulo, "'", "''") & "' AND EsFamilia=" & IIf(EsFamilia, 1, 0)

@@ -196,7 +196,7 @@ Partial Public Class ServicioComunicaciones
             End If
             VGSQL.ExecuteSQL(sSQL, False, True)
             'Alterando la fecha de última modificación podremos depurar los tpvparametrosAlternativos
-            sSQL = "UPDATE TpvParametrosAlternativos SET FechaUltimaModificacion=CONVERT(Datetime,'" & Format(CDate(FechaUltimaModificacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sSQL = "UPDATE TpvParametrosAlternativos SET FechaUltimaModificacion=CONVERT(Datetime,'" & CDate(FechaUltimaModificacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             sSQL = sSQL & " WHERE NumeroDeTienda=" & NumeroSQL(NumeroDeTienda) & " AND NumeroDeCaja=" & NumeroSQL(NumeroDeCaja) & " AND Ambito='" & Replace("" & Ambito, "'", "''") & "' AND Seccion='" & Replace("" & Seccion, "'", "''") & "' AND Clave='" & Replace("" & Clave, "'", "''") & "'"
             VGSQL.ExecuteSQL(sSQL, False, True)
         Catch ex As Exception

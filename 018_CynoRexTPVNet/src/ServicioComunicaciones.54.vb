@@ -92,7 +92,7 @@ Partial Public Class ServicioComunicaciones
                 Else
                     ' The dd/MM/yyyy pattern must match style 103 in CONVERT. If either changes
                     ' alone, day and month are swapped or rejected.
-                    sSQL &= "CONVERT(Datetime,'" & Format(CType(Replace(FechaAlta, "'", "''"), Date), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "CONVERT(Datetime,'" & CType(Replace(FechaAlta, "'", "''"), Date).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaBaja Is DBNull.Value Then
@@ -100,7 +100,7 @@ Partial Public Class ServicioComunicaciones
                     ' column.
                     sSQL &= "null)"
                 Else
-                    sSQL &= "CONVERT(Datetime,'" & Format(CType(Replace(FechaBaja, "'", "''"), Date), "dd/MM/yyyy HH:mm:ss") & "',103))"
+                    sSQL &= "CONVERT(Datetime,'" & CType(Replace(FechaBaja, "'", "''"), Date).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103))"
                 End If
             Else
                 sSQL = " UPDATE PuntosDesglose SET "
@@ -119,14 +119,14 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     sSQL &= "FechaAlta=null,"
                 Else
-                    sSQL &= "FechaAlta=CONVERT(Datetime,'" & Format(CType(Replace(FechaAlta, "'", "''"), Date), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "FechaAlta=CONVERT(Datetime,'" & CType(Replace(FechaAlta, "'", "''"), Date).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaBaja Is DBNull.Value Then
                     ' The last SET item has no trailing comma because WHERE follows.
                     sSQL &= "FechaBaja=null"
                 Else
-                    sSQL &= "FechaBaja=CONVERT(Datetime,'" & Format(CType(Replace(FechaBaja, "'", "''"), Date), "dd/MM/yyyy HH:mm:ss") & "',103)"
+                    sSQL &= "FechaBaja=CONVERT(Datetime,'" & CType(Replace(FechaBaja, "'", "''"), Date).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103)"
                 End If
 
                 ' The row is matched on promotion, product and all six flags, and the update never

@@ -58,14 +58,14 @@ Partial Public Class ServicioComunicaciones
                     ' CDate parses the value using the current culture. It is then written
                     ' day-first, and style 103 makes SQL Server read it day-first too,
                     ' whatever the server language is.
-                    sSQL &= "CONVERT(Datetime,'" & Strings.Format(CDate(Replace(FechaInicio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "CONVERT(Datetime,'" & CDate(Replace(FechaInicio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 '/* Fecha de fin de la promoción  */
                 If TypeOf FechaFin Is DBNull Then
                     sSQL &= "null,"
                 Else
-                    sSQL &= "CONVERT(Datetime,'" & Strings.Format(CDate(Replace(FechaFin, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "CONVERT(Datetime,'" & CDate(Replace(FechaFin, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 '/* Promocion activa o no  */
@@ -146,14 +146,14 @@ Partial Public Class ServicioComunicaciones
                 If TypeOf FechaInicio Is DBNull Then
                     sSQL &= "FechaInicio=null,"
                 Else
-                    sSQL &= "FechaInicio=CONVERT(Datetime,'" & Strings.Format(CDate(Replace(FechaInicio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "FechaInicio=CONVERT(Datetime,'" & CDate(Replace(FechaInicio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 '/* Fecha de fin de la promoción  */
                 If TypeOf FechaFin Is DBNull Then
                     sSQL &= "FechaFin=null,"
                 Else
-                    sSQL &= "FechaFin=CONVERT(Datetime,'" & Strings.Format(CDate(Replace(FechaFin, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "FechaFin=CONVERT(Datetime,'" & CDate(Replace(FechaFin, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 '/* Promocion activa o no  */
