@@ -136,7 +136,7 @@ Partial Public Class ServicioComunicaciones
                     ' March 2024 14:07:09 becomes '05/03/2024 14:07:09'. CDate reads the
                     ' incoming value with the current culture, and a value it cannot read ends
                     ' in the Catch.
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaUltimaLiquidacion, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaUltimaLiquidacion, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If Serie Is DBNull.Value Then
@@ -171,13 +171,13 @@ Partial Public Class ServicioComunicaciones
                     sSQL = sSQL & "null,"
                 Else
 
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If FechaBaja Is DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
 
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If Movil Is DBNull.Value Then
@@ -330,7 +330,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaUltimaLiquidacion Is DBNull.Value Then
                     sSQL = sSQL & "null"
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaUltimaLiquidacion, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103)"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaUltimaLiquidacion, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
                 End If
                 ' Serie, Pais and Provincia are written only when present. A missing value
                 ' keeps the stored one, unlike the other columns, which are overwritten with
@@ -360,13 +360,13 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     sSQL = sSQL & "null,FechaBaja="
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),FechaBaja="
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),FechaBaja="
                 End If
 
                 If FechaBaja Is DBNull.Value Then
                     sSQL = sSQL & "null,Movil="
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),Movil="
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),Movil="
                 End If
 
                 If Movil Is DBNull.Value Then

@@ -375,7 +375,7 @@ Partial Class ServicioComunicaciones
                     ' month. The "/" and ":" in the pattern are the current culture's separators,
                     ' so this depends on a culture that uses "/" and ":". A value CDate cannot
                     ' parse throws, and the error ends up in sError.
-                    SQLCliente += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Divisa Is DBNull.Value Then
                     SQLCliente += "null,"
@@ -423,7 +423,7 @@ Partial Class ServicioComunicaciones
                 Else
                     ' Same day-first CONVERT style 103 handling as FechaAlta. A missing FechaBaja
                     ' stays null.
-                    SQLCliente += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Idioma Is DBNull.Value Then
                     SQLCliente += "null,"
@@ -511,17 +511,17 @@ Partial Class ServicioComunicaciones
                 Else
                     ' The extended date fields use the same day-first text and CONVERT style 103
                     ' as FechaAlta.
-                    SQLCliente += "CONVERT(Datetime,'" & Format(CDate(Replace(ClientesExtendidoFecha1, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "CONVERT(Datetime,'" & CDate(Replace(ClientesExtendidoFecha1, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ClientesExtendidoFecha2 Is DBNull.Value Then
                     SQLCliente += "null,"
                 Else
-                    SQLCliente += "CONVERT(Datetime,'" & Format(CDate(Replace(ClientesExtendidoFecha2, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "CONVERT(Datetime,'" & CDate(Replace(ClientesExtendidoFecha2, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ClientesExtendidoFecha3 Is DBNull.Value Then
                     SQLCliente += "null,"
                 Else
-                    SQLCliente += "CONVERT(Datetime,'" & Format(CDate(Replace(ClientesExtendidoFecha3, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "CONVERT(Datetime,'" & CDate(Replace(ClientesExtendidoFecha3, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ClientesExtendidoObservaciones1 Is DBNull.Value Then
                     SQLCliente += "null,"
@@ -734,7 +734,7 @@ Partial Class ServicioComunicaciones
                 Else
                     ' Same day-first CONVERT style 103 handling as FechaAlta, also followed by the
                     ' closing bracket.
-                    SQLCliente += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaMandato, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103))"
+                    SQLCliente += "CONVERT(Datetime,'" & CDate(Replace(FechaMandato, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
                 End If
 
             Else
@@ -1018,7 +1018,7 @@ Partial Class ServicioComunicaciones
                 Else
                     ' Same day-first text and CONVERT style 103 as in the insert branch. The two
                     ' branches must use the same format and style.
-                    SQLCliente += "FechaAlta=CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "FechaAlta=CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Divisa Is DBNull.Value Then
                     SQLCliente += "Divisa=null,"
@@ -1059,7 +1059,7 @@ Partial Class ServicioComunicaciones
                 If FechaBaja Is DBNull.Value Then
                     SQLCliente += "FechaBaja=null,"
                 Else
-                    SQLCliente += "FechaBaja=CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "FechaBaja=CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Idioma Is DBNull.Value Then
                     SQLCliente += "Idioma=null,"
@@ -1139,17 +1139,17 @@ Partial Class ServicioComunicaciones
                 If ClientesExtendidoFecha1 Is DBNull.Value Then
                     SQLCliente += "ClientesExtendidoFecha1=null,"
                 Else
-                    SQLCliente += "ClientesExtendidoFecha1=CONVERT(Datetime,'" & Format(CDate(Replace(ClientesExtendidoFecha1, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "ClientesExtendidoFecha1=CONVERT(Datetime,'" & CDate(Replace(ClientesExtendidoFecha1, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ClientesExtendidoFecha2 Is DBNull.Value Then
                     SQLCliente += "ClientesExtendidoFecha2=null,"
                 Else
-                    SQLCliente += "ClientesExtendidoFecha2=CONVERT(Datetime,'" & Format(CDate(Replace(ClientesExtendidoFecha2, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "ClientesExtendidoFecha2=CONVERT(Datetime,'" & CDate(Replace(ClientesExtendidoFecha2, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ClientesExtendidoFecha3 Is DBNull.Value Then
                     SQLCliente += "ClientesExtendidoFecha3=null,"
                 Else
-                    SQLCliente += "ClientesExtendidoFecha3=CONVERT(Datetime,'" & Format(CDate(Replace(ClientesExtendidoFecha3, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQLCliente += "ClientesExtendidoFecha3=CONVERT(Datetime,'" & CDate(Replace(ClientesExtendidoFecha3, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ClientesExtendidoObservaciones1 Is DBNull.Value Then
                     SQLCliente += "ClientesExtendidoObservaciones1=null,"
@@ -1348,7 +1348,7 @@ Partial Class ServicioComunicaciones
                     ' Last assignment: no trailing comma, because WHERE follows directly.
                     SQLCliente += "FechaMandato=null"
                 Else
-                    SQLCliente += "FechaMandato=CONVERT(Datetime,'" & Format(CDate(Replace(FechaMandato, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103)"
+                    SQLCliente += "FechaMandato=CONVERT(Datetime,'" & CDate(Replace(FechaMandato, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
                 End If
 
 

@@ -474,13 +474,13 @@ Partial Public Class ServicioComunicaciones
                 If FechaUltimaPreparacion Is DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaUltimaPreparacion, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaUltimaPreparacion, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
                 ' Same format and style as the date above. Only the insert writes these two dates.
                 If FechaUltimaIncorporacion Is DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaUltimaIncorporacion, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & CDate(Replace(FechaUltimaIncorporacion, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If eComerce Is DBNull.Value Then
                     sSQL = sSQL & "0,"

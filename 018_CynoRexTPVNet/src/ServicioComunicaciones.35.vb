@@ -313,7 +313,7 @@ Partial Public Class ServicioComunicaciones
                     ' rewritten day first, and CONVERT style 103 reads it the same way, so the
                     ' server's language setting cannot swap day and month. For example, the 5th of
                     ' March is sent as 05/03.
-                    sQuery = sQuery & "CONVERT(Datetime,'" & Format(CDate(Replace(FechaActivacion, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sQuery = sQuery & "CONVERT(Datetime,'" & CDate(Replace(FechaActivacion, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Valor2 Is DBNull.Value Then
                     sQuery = sQuery & "null,"
@@ -352,7 +352,7 @@ Partial Public Class ServicioComunicaciones
                 Else
                     ' Same date conversion as the insert. A value CDate cannot read throws, and
                     ' sError then carries the statement built up to this point.
-                    sQuery = sQuery & "FechaActivacion=CONVERT(Datetime,'" & Format(CDate(Replace(FechaActivacion, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sQuery = sQuery & "FechaActivacion=CONVERT(Datetime,'" & CDate(Replace(FechaActivacion, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Valor2 Is DBNull.Value Then
                     sQuery = sQuery & "Valor2=null,"

@@ -67,12 +67,12 @@ Partial Public Class ServicioComunicaciones
                     ' writes day first, and style 103 reads day/month/year, so day 5 of month
                     ' 3 becomes '05/03/…' and is not swapped. The "/" and ":" in the pattern
                     ' are the current culture's date and time separators.
-                    sSQL &= "CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If FechaBaja Is DBNull.Value Then
                     sSQL &= "null,"
                 Else
-                    sSQL &= "CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ProveedorHabitual Is DBNull.Value Then
                     sSQL &= "null,"
@@ -102,12 +102,12 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     sSQL &= "FechaAlta=null,"
                 Else
-                    sSQL &= "FechaAlta=CONVERT(Datetime,'" & Format(CDate(Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "FechaAlta=CONVERT(Datetime,'" & CDate(Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If FechaBaja Is DBNull.Value Then
                     sSQL &= "FechaBaja=null,"
                 Else
-                    sSQL &= "FechaBaja=CONVERT(Datetime,'" & Format(CDate(Replace(FechaBaja, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL &= "FechaBaja=CONVERT(Datetime,'" & CDate(Replace(FechaBaja, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ProveedorHabitual Is DBNull.Value Then
                     sSQL &= "ProveedorHabitual=null,"

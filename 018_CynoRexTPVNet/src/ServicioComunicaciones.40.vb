@@ -304,7 +304,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaUltimoCierre Is System.DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format((CDate(Replace(FechaUltimoCierre, "'", "''"))), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & (CDate(Replace(FechaUltimoCierre, "'", "''"))).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If PasarMovimientosADiaAnterior Is System.DBNull.Value Then
                     sSQL = sSQL & "null,"
@@ -1095,7 +1095,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaUltimoCierre Is System.DBNull.Value Then
                     sSQL = sSQL & "null,"
                 Else
-                    sSQL = sSQL & "CONVERT(Datetime,'" & Format((CDate(Replace(FechaUltimoCierre, "'", "''"))), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL = sSQL & "CONVERT(Datetime,'" & (CDate(Replace(FechaUltimoCierre, "'", "''"))).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 sSQL = sSQL & "PasarMovimientosADiaAnterior="
                 If PasarMovimientosADiaAnterior Is System.DBNull.Value Then

@@ -124,7 +124,7 @@ Partial Public Class ServicioComunicaciones
             ' This runs after the insert or update. If CDate or this statement fails, nothing
             ' here undoes the row already written. Style 103 reads the text as day/month/year,
             ' matching the format string.
-            sSql = "UPDATE Mesas SET FechaUltimaModificacion=" & "CONVERT(Datetime,'" & Format(CDate(FechaUltimaModificacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sSql = "UPDATE Mesas SET FechaUltimaModificacion=" & "CONVERT(Datetime,'" & CDate(FechaUltimaModificacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
 
             sSql = sSql & " WHERE Mesa='" & Replace(sMesa & "", "'", "''") & "' AND NumeroDeTienda=" & TextoNumericoSql(iTienda) & " AND Caja=" & TextoNumericoSql(iCaja) & " AND Salon='" & Replace(sSalon & "", "'", "''") & "'"
 
@@ -188,7 +188,7 @@ Partial Public Class ServicioComunicaciones
 
                 ' This is the last value and closes the list. The value order must match the
                 ' column list above.
-                sSql = sSql & "CONVERT(Datetime,'" & Format(CDate(FechaUltimaModificacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+                sSql = sSql & "CONVERT(Datetime,'" & CDate(FechaUltimaModificacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
 
                 sSql = sSql & ")"
 
@@ -248,7 +248,7 @@ Partial Public Class ServicioComunicaciones
                     sSql = sSql & "'" & Replace(ColoresMesas, "'", "''") & "',"
 
                 End If
-                sSql = sSql & "FechaUltimaModificacion=" & "CONVERT(Datetime,'" & Format(CDate(FechaUltimaModificacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+                sSql = sSql & "FechaUltimaModificacion=" & "CONVERT(Datetime,'" & CDate(FechaUltimaModificacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
 
                 sSql = sSql & " WHERE SeccionId=N'" & Replace(SeccionId & "", "'", "''") & "'"
 

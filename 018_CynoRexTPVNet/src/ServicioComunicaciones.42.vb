@@ -232,7 +232,7 @@ Partial Public Class ServicioComunicaciones
             ' Format and style 103 both use day/month/year, so SQL Server reads the date the
             ' same way whatever its language setting. For example, day 5 of month 3 at
             ' 14:07:09 is sent as '05/03/... 14:07:09'.
-            sSQL = "UPDATE TPVPerifericos SET FechaUltimaModificacion=CONVERT(Datetime,'" & Format(CDate(FechaUltimaModificacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sSQL = "UPDATE TPVPerifericos SET FechaUltimaModificacion=CONVERT(Datetime,'" & CDate(FechaUltimaModificacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
 
             ' Same three-part key as the update, so a key that matches no row changes nothing
             ' in either statement, and no error is raised.

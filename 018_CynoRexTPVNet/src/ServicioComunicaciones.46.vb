@@ -202,7 +202,7 @@ Partial Public Class ServicioComunicaciones
                     ' CONVERT style 103 reads the string day first, so the server does not apply
                     ' its own date order. Text that does not convert to DateTime throws here, and
                     ' no command is run.
-                    sSQL += "CONVERT(Datetime,'" & Format(CType(Replace(FechaAlta, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CType(Replace(FechaAlta, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If NumeroDeCuentaCorriente Is DBNull.Value Then
                     sSQL += "null,"
@@ -237,7 +237,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaBaja Is DBNull.Value Then
                     sSQL += "null,"
                 Else
-                    sSQL += "CONVERT(Datetime,'" & Format(CType(Replace(FechaBaja, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CType(Replace(FechaBaja, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If ProveedorObsoleto Is DBNull.Value Then
                     sSQL += "0,"
@@ -252,17 +252,17 @@ Partial Public Class ServicioComunicaciones
                 If Fecha1 Is DBNull.Value Then
                     sSQL += "null,"
                 Else
-                    sSQL += "CONVERT(Datetime,'" & Format(CType(Replace(Fecha1, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CType(Replace(Fecha1, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Fecha2 Is DBNull.Value Then
                     sSQL += "null,"
                 Else
-                    sSQL += "CONVERT(Datetime,'" & Format(CType(Replace(Fecha2, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CType(Replace(Fecha2, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Fecha3 Is DBNull.Value Then
                     sSQL += "null,"
                 Else
-                    sSQL += "CONVERT(Datetime,'" & Format(CType(Replace(Fecha3, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CType(Replace(Fecha3, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Observaciones1 Is DBNull.Value Then
                     sSQL += "null,"
@@ -639,7 +639,7 @@ Partial Public Class ServicioComunicaciones
                 Else
                     ' Uses the same day-first format and style 103 as the INSERT. A missing
                     ' FechaAlta sets the stored date to null on update.
-                    sSQL += "FechaAlta=CONVERT(Datetime,'" & Format(CType(Replace(FechaAlta, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "FechaAlta=CONVERT(Datetime,'" & CType(Replace(FechaAlta, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If NumeroDeCuentaCorriente Is DBNull.Value Then
                     sSQL += "NumeroDeCuentaCorriente=null,"
@@ -672,7 +672,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaBaja Is DBNull.Value Then
                     sSQL += "FechaBaja=null,"
                 Else
-                    sSQL += "FechaBaja=CONVERT(Datetime,'" & Format(CType(Replace(FechaBaja, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "FechaBaja=CONVERT(Datetime,'" & CType(Replace(FechaBaja, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 ' A missing ProveedorObsoleto resets the column to 0 on update, even if the row
                 ' was marked 1 before. FechaBaja is handled separately, and neither value is
@@ -690,17 +690,17 @@ Partial Public Class ServicioComunicaciones
                 If Fecha1 Is DBNull.Value Then
                     sSQL += "Fecha1=null,"
                 Else
-                    sSQL += "Fecha1=CONVERT(Datetime,'" & Format(CType(Replace(Fecha1, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "Fecha1=CONVERT(Datetime,'" & CType(Replace(Fecha1, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Fecha2 Is DBNull.Value Then
                     sSQL += "Fecha2=null,"
                 Else
-                    sSQL += "Fecha2=CONVERT(Datetime,'" & Format(CType(Replace(Fecha2, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "Fecha2=CONVERT(Datetime,'" & CType(Replace(Fecha2, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Fecha3 Is DBNull.Value Then
                     sSQL += "Fecha3=null,"
                 Else
-                    sSQL += "Fecha3=CONVERT(Datetime,'" & Format(CType(Replace(Fecha3, "'", "''"), DateTime), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "Fecha3=CONVERT(Datetime,'" & CType(Replace(Fecha3, "'", "''"), DateTime).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Observaciones1 Is DBNull.Value Then
                     sSQL += "Observaciones1=null,"

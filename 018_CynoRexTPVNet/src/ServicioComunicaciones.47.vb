@@ -66,7 +66,7 @@ Partial Public Class ServicioComunicaciones
                     ' CDate reads the text in the current culture. Style 103 tells SQL Server the
                     ' string is day-first, matching the dd/MM/yyyy format. A value CDate cannot
                     ' read throws into the Catch.
-                    sSQL += "CONVERT(Datetime,'" & Format(CDate(Replace(Fecha, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CDate(Replace(Fecha, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If Observaciones Is DBNull.Value Then
@@ -120,13 +120,13 @@ Partial Public Class ServicioComunicaciones
                 If FechaInicioOferta Is DBNull.Value Then
                     sSQL += "null,"
                 Else
-                    sSQL += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaInicioOferta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CDate(Replace(FechaInicioOferta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaFinOferta Is DBNull.Value Then
                     sSQL += "null,"
                 Else
-                    sSQL += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaFinOferta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "CONVERT(Datetime,'" & CDate(Replace(FechaFinOferta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 ' The price flags are never stored as null. DBNull becomes 0, and any other value
@@ -178,7 +178,7 @@ Partial Public Class ServicioComunicaciones
                 If Fecha Is DBNull.Value Then
                     sSQL += "Fecha=null,"
                 Else
-                    sSQL += "Fecha=CONVERT(Datetime,'" & Format(CDate(Replace(Fecha, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "Fecha=CONVERT(Datetime,'" & CDate(Replace(Fecha, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If Observaciones Is DBNull.Value Then
@@ -232,13 +232,13 @@ Partial Public Class ServicioComunicaciones
                 If FechaInicioOferta Is DBNull.Value Then
                     sSQL += "FechaInicioOferta=null,"
                 Else
-                    sSQL += "FechaInicioOferta=CONVERT(Datetime,'" & Format(CDate(Replace(FechaInicioOferta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "FechaInicioOferta=CONVERT(Datetime,'" & CDate(Replace(FechaInicioOferta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If FechaFinOferta Is DBNull.Value Then
                     sSQL += "FechaFinOferta=null,"
                 Else
-                    sSQL += "FechaFinOferta=CONVERT(Datetime,'" & Format(CDate(Replace(FechaFinOferta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSQL += "FechaFinOferta=CONVERT(Datetime,'" & CDate(Replace(FechaFinOferta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
 
                 If BloquearPrecio Is DBNull.Value Then

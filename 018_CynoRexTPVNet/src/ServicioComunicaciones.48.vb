@@ -298,7 +298,7 @@ Partial Public Class ServicioComunicaciones
                     ' rewritten day first, and CONVERT style 103 reads it as dd/mm/yyyy, so day
                     ' and month cannot swap under the server's language setting. The fifth of
                     ' March at 14:30 is sent as 05/03/yyyy 14:30:00.
-                    sConsulta += "CONVERT(Datetime,'" & Format(CDate(Replace(FechaUltimoCambio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sConsulta += "CONVERT(Datetime,'" & CDate(Replace(FechaUltimoCambio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
                 'Comunitaria
                 If Comunitaria Is DBNull.Value Then
@@ -345,7 +345,7 @@ Partial Public Class ServicioComunicaciones
                 Else
                     ' Same day-first text and style 103 as in the insert. A value CDate cannot
                     ' read throws before the statement runs, so the row is left unchanged.
-                    sConsulta += "FechaUltimoCambio=CONVERT(Datetime,'" & Format(CDate(Replace(FechaUltimoCambio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sConsulta += "FechaUltimoCambio=CONVERT(Datetime,'" & CDate(Replace(FechaUltimoCambio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                 End If
                 'Comunitaria
                 If Comunitaria Is DBNull.Value Then

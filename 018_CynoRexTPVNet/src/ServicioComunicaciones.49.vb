@@ -39,7 +39,7 @@ Partial Public Class ServicioComunicaciones
                     ' form that culture reads; the result is always rewritten as dd/MM/yyyy
                     ' HH:mm:ss, which style 103 then reads day first, e.g. day 5 of month 3 at
                     ' 14:07:09 becomes '05/03/... 14:07:09'.
-                    sSql = sSql & "CONVERT(Datetime,'" & Format(CDate(VB.Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSql = sSql & "CONVERT(Datetime,'" & CDate(VB.Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Tiendas Is DBNull.Value Then
                     sSql = sSql & "null,"
@@ -69,7 +69,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     sSql = sSql & "FechaAlta=null,"
                 Else
-                    sSql = sSql & "FechaAlta=CONVERT(Datetime,'" & Format(CDate(VB.Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSql = sSql & "FechaAlta=CONVERT(Datetime,'" & CDate(VB.Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Tiendas Is DBNull.Value Then
                     sSql = sSql & "Tiendas=null,"
@@ -292,7 +292,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     sSql = sSql & "null,"
                 Else
-                    sSql = sSql & "CONVERT(Datetime,'" & Format(CDate(VB.Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSql = sSql & "CONVERT(Datetime,'" & CDate(VB.Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Firma Is DBNull.Value Then
                     sSql = sSql & "null,"
@@ -378,7 +378,7 @@ Partial Public Class ServicioComunicaciones
                 If FechaAlta Is DBNull.Value Then
                     sSql = sSql & "FechaAlta=null,"
                 Else
-                    sSql = sSql & "FechaAlta=CONVERT(Datetime,'" & Format(CDate(VB.Replace(FechaAlta, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    sSql = sSql & "FechaAlta=CONVERT(Datetime,'" & CDate(VB.Replace(FechaAlta, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If Firma Is DBNull.Value Then
                     sSql = sSql & "Firma=null,"

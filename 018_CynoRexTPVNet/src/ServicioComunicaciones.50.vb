@@ -210,12 +210,12 @@ Partial Public Class ServicioComunicaciones
                     ' dd/MM/yyyy HH:mm:ss, and CONVERT style 103 reads the day before the month,
                     ' so day 5 of month 3 is not taken as 3 May. A value CDate cannot read throws
                     ' into the Catch.
-                    SQL &= "CONVERT(Datetime,'" & Format(CDate(Replace(FechaInicio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQL &= "CONVERT(Datetime,'" & CDate(Replace(FechaInicio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If FechaFin Is System.DBNull.Value Then
                     SQL &= "null)"
                 Else
-                    SQL &= "CONVERT(Datetime,'" & Format(CDate(Replace(FechaFin, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103))"
+                    SQL &= "CONVERT(Datetime,'" & CDate(Replace(FechaFin, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
                 End If
             Else
                 SQL = " UPDATE Temporadas SET "
@@ -232,12 +232,12 @@ Partial Public Class ServicioComunicaciones
                 If FechaInicio Is System.DBNull.Value Then
                     SQL &= "FechaInicio=null,"
                 Else
-                    SQL &= "FechaInicio=CONVERT(Datetime,'" & Format(CDate(Replace(FechaInicio, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103),"
+                    SQL &= "FechaInicio=CONVERT(Datetime,'" & CDate(Replace(FechaInicio, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                 End If
                 If FechaFin Is System.DBNull.Value Then
                     SQL &= "FechaFin=null"
                 Else
-                    SQL &= "FechaFin=CONVERT(Datetime,'" & Format(CDate(Replace(FechaFin, "'", "''")), "dd/MM/yyyy HH:mm:ss") & "',103)"
+                    SQL &= "FechaFin=CONVERT(Datetime,'" & CDate(Replace(FechaFin, "'", "''")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
                 End If
                 ' The key column Temporada is matched here and is never changed by the update.
                 SQL &= " WHERE Temporada=N'" & Replace(Temporada, "'", "''") & "'"
