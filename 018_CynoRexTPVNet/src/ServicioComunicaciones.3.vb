@@ -103,7 +103,7 @@ Partial Public Class ServicioComunicaciones
             If nRegistrosError > 0 Then EscribeLog(TimeOfDay.ToString & "  Registros procesados incorrectamente en auditoria: " & nRegistrosError & " (" & sErrores & ")")
 
         Catch ex As Exception
-            EscribeLog("Error Procesando auditoria: " & tblAudit.Rows(i)("Posicion") & " -- " & ex.Message)
+            EscribeLog("Error Procesando auditoria: " & sCommand & " -- " & ex.Message)
         End Try
     End Sub
 
