@@ -96,7 +96,7 @@ Public Class frmAvisoSincronizando
                 ' A new base sets both marks to now, so neither direction replays earlier changes.
                 ' dttTienda is then reread so the steps below see the new marks.
                 If bBaseNuevaSydeRel Then
-                    sSQL = "UPDATE Tiendas SET FechaUltimaIncorporacion=CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss") & "',103), FechaUltimaPreparacion=CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss") & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda
+                    sSQL = "UPDATE Tiendas SET FechaUltimaIncorporacion=CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103), FechaUltimaPreparacion=CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda
                     ExecuteSQL(sSQL)
 
                     ExecuteSQL("UPDATE Empresa SET NumeroDeTiendaTPV=" & intNumeroDeTienda & ",WCliente=" & iOfficeClienteID)
@@ -201,13 +201,13 @@ Public Class frmAvisoSincronizando
             ' CodigoDeArticulo become "|" so the key still splits into exactly three parts on "/".
             ' Example: code "AB/1", EsFamilia 0, section S1 gives "AB|1/0/S1".
             sCA &= " SELECT 'TpvArticulosConfiguracion','CodigoDeArticulo/EsFamilia/SeccionId',ltrim(Replace(CodigoDeArticulo,'/','|')) + '/' + ltrim(str(EsFamilia)) + '/' + ltrim(SeccionId),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),45 as orden,'M' as Accion FROM TpvArticulosConfiguracion"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
         End If
 
         If dttTienda.Rows(0).Item("SincronizarConfTpv") Then
             sCA &= " UNION"
             sCA &= " SELECT 'TpvParametrosAlternativos','NumeroDeTienda/NumeroDeCaja/Ambito/Seccion/Clave',ltrim(str(NumeroDeTienda)) + '/' + ltrim(str(NumeroDeCaja)) + '/' + ltrim(Ambito) + '/' + ltrim(Seccion) + '/' + ltrim(Clave),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),35 as orden,'M' as Accion FROM TpvParametrosAlternativos"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             ' With EnviarDatosDeTodasLasTiendas off, rows are limited to this store. Secciones
             ' below carries no store filter.
             If Not EnviarDatosDeTodasLasTiendas Then
@@ -216,22 +216,22 @@ Public Class frmAvisoSincronizando
 
             sCA &= " UNION"
             sCA &= " SELECT 'TpvTareasAlternativos','NumeroDeTienda/NumeroDeCaja/IdMenu',ltrim(str(NumeroDeTienda)) + '/' + ltrim(str(NumeroDeCaja)) + '/' + ltrim(IdMenu),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),35 as orden,'M' as Accion FROM TpvTareasAlternativos"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             If Not EnviarDatosDeTodasLasTiendas Then
                 sCA &= " AND NumeroDeTienda =" & dttTienda.Rows(0).Item("NumeroDeTienda")
             End If
 
             sCA &= " UNION"
             sCA &= " SELECT 'Secciones','SeccionId',ltrim(SeccionId),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),35 as orden,'M' as Accion FROM Secciones"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
 
             sCA &= " UNION"
             sCA &= " SELECT 'Mesas','Mesa/NumeroDeTienda/Caja/Salon',ltrim(str(Mesa)) + '/' + ltrim(str(NumeroDeTienda)) + '/' + ltrim(str(Caja)) + '/' +  ltrim(Salon),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),50 as orden,'M' as Accion FROM Mesas"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
 
             sCA &= " UNION"
             sCA &= " SELECT 'TpvCrmEstadistica','Posicion/Tienda',ltrim(str(Posicion)) + '/' + ltrim(str(Tienda)),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),45 as orden,'M' as Accion FROM TpvCrmEstadistica"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             If Not EnviarDatosDeTodasLasTiendas Then
                 sCA &= " AND Tienda =" & dttTienda.Rows(0).Item("NumeroDeTienda")
             End If
@@ -239,7 +239,7 @@ Public Class frmAvisoSincronizando
             sCA &= " UNION"
             sCA &= " SELECT 'Tiendas','NumeroDeTienda',ltrim(str(NumeroDeTienda)),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),"
             sCA &= " 40 as orden,'M' as Accion FROM Tiendas"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             If Not EnviarDatosDeTodasLasTiendas Then
                 sCA &= " AND NumeroDeTienda =" & dttTienda.Rows(0).Item("NumeroDeTienda")
             End If
@@ -247,7 +247,7 @@ Public Class frmAvisoSincronizando
             sCA &= " UNION"
             sCA &= " SELECT 'Cajas','NumeroDeTienda/NumeroDeCaja',ltrim(str(NumeroDeTienda)) + '/' + ltrim(str(NumeroDeCaja)) ,DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),"
             sCA &= " 45 as orden,'M' as Accion FROM Cajas"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             If Not EnviarDatosDeTodasLasTiendas Then
                 sCA &= " AND NumeroDeTienda =" & dttTienda.Rows(0).Item("NumeroDeTienda")
             End If
@@ -256,7 +256,7 @@ Public Class frmAvisoSincronizando
         If dttTienda.Rows(0).Item("SincronizarPerifericos") Then
             sCA &= " UNION"
             sCA &= " SELECT 'TPVPerifericos','NumeroDeTienda/NumeroDeCaja/NumeroDePeriferico',ltrim(str(NumeroDeTienda)) + '/' + ltrim(str(NumeroDeCaja)) + '/' +  ltrim(str(NumeroDePeriferico)),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),35 as orden,'M' as Accion FROM TPVPerifericos"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             If Not EnviarDatosDeTodasLasTiendas Then
                 sCA &= " AND NumeroDeTienda =" & dttTienda.Rows(0).Item("NumeroDeTienda")
             End If
@@ -266,12 +266,12 @@ Public Class frmAvisoSincronizando
                 ' Listed only when not on SQL Server Compact. The case-sensitive collation keeps
                 ' keys that differ only in letter case apart, so UNION does not merge them.
                 sCA &= " SELECT 'TPVPerifericosCharset','IdCharset/SecuenciaEntrada',ltrim(str(IdCharset)) + '/' + ltrim(SecuenciaEntrada) COLLATE Latin1_General_CS_AS ,DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),45 as orden,'M' as Accion FROM TPVPerifericosCharset"
-                sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+                sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             End If
 
             sCA &= " UNION"
             sCA &= " SELECT 'TPVPerifericosCodigosDeControl','IdCodigoDeControl/Macro',ltrim(str(IdCodigoDeControl)) + '/' + ltrim(Macro)  ,DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),45 as orden,'M' as Accion FROM TPVPerifericosCodigosDeControl"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
         End If
 
         'Implantación de Pedidos de cliente a los proveedores asignados en la tienda
@@ -324,7 +324,7 @@ Public Class frmAvisoSincronizando
             ' Only rows with Incorporado=1 are sent. lUnico is cast to text to fit the shared
             ' Codigo column.
             sCA &= " SELECT 'InventarioFisico','lUnico',CAST(lUnico AS Nvarchar(100)),DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion),46 as orden,'M' as Accion FROM InventarioFisico"
-            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & "',103)"
+            sCA &= " WHERE DATEADD(MILLISECOND, -DATEPART(MILLISECOND ,FechaUltimaModificacion), FechaUltimaModificacion)>CONVERT(Datetime,'" & CDate(dFechaUltimaPreparacion).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103)"
             sCA &= " AND Incorporado=1"
         End If
 
@@ -342,7 +342,7 @@ Public Class frmAvisoSincronizando
         If dttSinc Is Nothing OrElse dttSinc.Rows.Count = 0 Then
             If LogExtendido Then EscribeLog(Now & "   Sin datos para enviar (" & Format(CDate(dFechaUltimaPreparacion), "dd/MM/yyyy HH:mm:ss") & ")")
             dttTienda.Rows(0).Item("FechaUltimaPreparacion") = Now
-            ExecuteSQL("UPDATE Tiendas SET FechaUltimaPreparacion=CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
+            ExecuteSQL("UPDATE Tiendas SET FechaUltimaPreparacion=CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
             Exit Sub
         End If
 
@@ -559,7 +559,7 @@ Public Class frmAvisoSincronizando
                         ' When a later row fails, the next run restarts after the last row
                         ' actually sent. The in-memory copy in dttTienda is kept equal to the
                         ' stored value.
-                        ExecuteSQL("UPDATE Tiendas SET FechaUltimaPreparacion=CONVERT(Datetime,'" & Format(CDate(dttSinc.Rows(iContador).Item("FechaUltimaModificacion")), "dd/MM/yyyy HH:mm:ss") & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
+                        ExecuteSQL("UPDATE Tiendas SET FechaUltimaPreparacion=CONVERT(Datetime,'" & CDate(dttSinc.Rows(iContador).Item("FechaUltimaModificacion")).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
                         dttTienda.Rows(0).Item("FechaUltimaPreparacion") = dttSinc.Rows(iContador).Item("FechaUltimaModificacion")
 
                         If oAviso IsNot Nothing AndAlso bConInterficie Then
@@ -1208,7 +1208,7 @@ Public Class frmAvisoSincronizando
                             '--- Desplaçament de la datacontrol per poder trobar, per ordre de tasks, els registres 
                             ' sobre els màsters. BASE: TPVNet.
                             sFechas = DateAdd(DateInterval.Second, -1.5, CDate(dttTienda.Rows(0).Item("FechaUltimaIncorporacion")))
-                            ExecuteSQL("UPDATE Tiendas SET FechaUltimaIncorporacion=CONVERT(Datetime,'" & Format(CDate(sFechas), "dd/MM/yyyy HH:mm:ss") & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
+                            ExecuteSQL("UPDATE Tiendas SET FechaUltimaIncorporacion=CONVERT(Datetime,'" & CDate(sFechas).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
                             dttTienda.Rows(0).Item("FechaUltimaIncorporacion") = sFechas
                         End If
                         ' Later rows keep Error "" and are dropped by the cleanup below, so only
@@ -1223,7 +1223,7 @@ Public Class frmAvisoSincronizando
                         ' Tiendas and dttTienda are updated together, because the equality test in
                         ' the error branch reads the in-memory copy.
                         sFechas = dttSinc.Rows(iContador).Item("FechaUltimaModificacion")
-                        ExecuteSQL("UPDATE Tiendas SET FechaUltimaIncorporacion=CONVERT(Datetime,'" & Format(CDate(sFechas), "dd/MM/yyyy HH:mm:ss") & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
+                        ExecuteSQL("UPDATE Tiendas SET FechaUltimaIncorporacion=CONVERT(Datetime,'" & CDate(sFechas).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103) WHERE NumeroDeTienda=" & intNumeroDeTienda)
                         dttTienda.Rows(0).Item("FechaUltimaIncorporacion") = sFechas
 
                         If bConInterficie Then
