@@ -64,8 +64,8 @@ Partial Public Class ServicioComunicaciones
                                 For i As Integer = 0 To dttTarifas.Rows.Count - 1
                                     Dim sTarifa As String = dttTarifas.Rows(i)("Tarifa")
                                     Dim sCodigoDeArticulo As String = dttTarifas.Rows(i)("CodigoDeArticulo")
-                                    ' Whatever this leaves in sMsg is replaced by sError after the
-                                    ' insert/update.
+                                    ' Whatever this leaves in sMsg is kept, and sError is added to it
+                                    ' after the insert/update.
                                     GrabarTarifas(sTarifa, sCodigoDeArticulo, sMsg, 0, "", "")
                                 Next
                             End If
@@ -74,8 +74,8 @@ Partial Public Class ServicioComunicaciones
                     ' grabamos/modificamos articuloTienda    
                     AltaModificacionArticulosTienda(dttAT Is Nothing OrElse dttAT.Rows.Count = 0, .Rows(0)("NumeroDeTienda"), .Rows(0)("CodigoDeArticulo"), sError)
                 End With
-                ' From here on, only sError decides success on this path.
-                sMsg = sError
+                ' sError is added to what the tariff step left in sMsg.
+                sMsg &= sError
             Else
                 If sError <> "" Then sMsg = sError
             End If
