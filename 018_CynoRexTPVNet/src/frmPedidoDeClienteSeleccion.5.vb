@@ -206,9 +206,9 @@ Partial Public Class frmPedidoDeClienteSeleccion
 
     Private Sub GCabecera_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GCabecera.FocusedRowChanged
         ' blnSaltarFiltro still holds the previous row's state here, so this runs only when focus
-        ' leaves the auto-filter row for a data row above handle 0.
+        ' leaves the auto-filter row for a data row.
         If General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
-            If GCabecera.FocusedRowHandle > 0 Then
+            If GCabecera.FocusedRowHandle >= 0 Then
                 GCabecera.FocusedColumn = GCabecera.Columns("Total")
             End If
         End If

@@ -986,9 +986,9 @@ Public Class frmPresupuestos
 
     Private Sub GCabecera_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GCabecera.FocusedRowChanged
         ' On touch screens blnSaltarFiltro is True while the auto-filter row is focused.
-        ' Leaving it for a data row other than the first moves focus to Total.
+        ' Leaving it for a data row moves focus to Total.
         If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
-            If GCabecera.FocusedRowHandle > 0 Then
+            If GCabecera.FocusedRowHandle >= 0 Then
                 GCabecera.FocusedColumn = GCabecera.Columns("Total")
             End If
         End If

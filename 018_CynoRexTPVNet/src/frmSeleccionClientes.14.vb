@@ -96,9 +96,9 @@ Partial Public Class frmSeleccionClientes
     Private Sub GridView_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GridView.FocusedRowChanged
         If bEstadoModoDiseño Then Exit Sub
 
-        ' On a touchscreen, moving to a row with a handle above 0 puts the caret on CodigoPostal,
+        ' On a touchscreen, moving to a data row puts the caret on CodigoPostal,
         ' once the first activation has finished.
-        If Parametros.General.Configuracion.blnPantallaTactil And Me.blnSaltarFiltro AndAlso Me.GridView.FocusedRowHandle > 0 Then
+        If Parametros.General.Configuracion.blnPantallaTactil And Me.blnSaltarFiltro AndAlso Me.GridView.FocusedRowHandle >= 0 Then
             Me.GridView.FocusedColumn = Me.GridView.Columns("CodigoPostal")
         End If
     End Sub

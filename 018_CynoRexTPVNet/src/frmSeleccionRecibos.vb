@@ -830,7 +830,7 @@ Public Class frmSeleccionRecibos
     Private Sub GridView_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GridView.FocusedRowChanged
         If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
             ' On touch screens, moving to a data row puts focus on the tick column.
-            If GridView.FocusedRowHandle > 0 Then
+            If GridView.FocusedRowHandle >= 0 Then
                 GridView.FocusedColumn = Me.GridView.Columns.Item("Seleccionar")
             End If
         End If
