@@ -1195,15 +1195,17 @@ Public Class frmRecepcionAlbaranes
 
     Private Sub GCabecera_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GCabecera.FocusedRowChanged
 
+        ' blnSaltarFiltro still holds the previous row's state here, so this runs when focus
+        ' leaves the auto-filter row for a data row.
+        If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
+            If GCabecera.FocusedRowHandle >= 0 Then
+                GCabecera.FocusedColumn = GCabecera.Columns("Total")
+            End If
+        End If
         If Parametros.General.Configuracion.blnPantallaTactil AndAlso GCabecera.FocusedRowHandle = -999997 Then
             blnSaltarFiltro = True
         Else
             blnSaltarFiltro = False
-        End If
-        If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
-            If GCabecera.FocusedRowHandle > 0 Then
-                GCabecera.FocusedColumn = GCabecera.Columns("Total")
-            End If
         End If
 
         ' Negative handles, such as the filter row, keep Confirm and Aceptar enabled. A received

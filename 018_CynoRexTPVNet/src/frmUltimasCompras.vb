@@ -670,16 +670,18 @@ Public Class frmUltimasCompras
     End Sub
 
     Private Sub GCabecera_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GCabecera.FocusedRowChanged
+        ' blnSaltarFiltro still holds the previous row's state here, so this runs when focus
+        ' leaves the auto-filter row for a data row.
+        If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro AndAlso Me.GCabecera.FocusedRowHandle >= 0 Then
+            'Seleccionamos la 2ª columna.
+            GCabecera.FocusedColumn = GCabecera.Columns("Importe")
+        End If
         ' blnSaltarFiltro is only set while the auto filter row is focused, which is what lets the
         ' keyboard open.
         If Parametros.General.Configuracion.blnPantallaTactil AndAlso GCabecera.FocusedRowHandle = -999997 Then
             blnSaltarFiltro = True
         Else
             blnSaltarFiltro = False
-        End If
-        If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro AndAlso Me.GCabecera.FocusedRowHandle > 0 Then
-            'Seleccionamos la 2ª columna.
-            GCabecera.FocusedColumn = GCabecera.Columns("Importe")
         End If
     End Sub
 
