@@ -297,8 +297,8 @@ Namespace Helpers.DAL
                         strCadenaSQL &= "    Caja={2} AND "
                     End If
                 End If
-                strCadenaSQL &= "    Situacion='P'"
-                strCadenaSQL &= "    OR (ConceptoID='X' AND CodigoZ IS NULL)"
+                strCadenaSQL &= "    (Situacion='P'"
+                strCadenaSQL &= "    OR (ConceptoID='X' AND CodigoZ IS NULL))"
 
                 strCadenaSQL = String.Format(strCadenaSQL, intNuevaCorrelativaParaZ, intNumeroDeTienda, intNumeroDeCaja)
 
