@@ -21,7 +21,8 @@ Partial Public Class frmCobrar
                 ' Voucher rows are locked when voucher editing is off. Points rows are always
                 ' locked. Account-payment rows are locked when receipt editing is blocked.
                 If CynoRex.TPV.Net.Parametros.Cobros.Configuracion.blnEditarImporteVales = False Then
-                    If GridView.GetRowCellValue(GridView.FocusedRowHandle, "FormaDePago") = CynoRex.TPV.Net.Parametros.FormasDePago.Configuracion.strCodigoValeRecibido Then
+                    If GridView.GetRowCellValue(GridView.FocusedRowHandle, "FormaDePago") = CynoRex.TPV.Net.Parametros.FormasDePago.Configuracion.strCodigoValeRecibido OrElse
+                       GridView.GetRowCellValue(GridView.FocusedRowHandle, "FormaDePago") = CynoRex.TPV.Net.Parametros.FormasDePago.Configuracion.strCodigoValeEmitido Then
                         Exit Sub
                     End If
                 End If
