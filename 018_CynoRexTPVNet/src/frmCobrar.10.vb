@@ -305,7 +305,7 @@ Partial Public Class frmCobrar
 
         ' This clears every amount except the deposit row, so the pre-filled credit survives while
         ' other methods start empty.
-        For jj = 0 To GridView.DataRowCount
+        For jj = 0 To GridView.DataRowCount - 1
             If GridView.GetRowCellValue(jj, GridView.Columns("FormaDePago")) <> Parametros.FormasDePago.Configuracion.strCodigoPagoEntregaACuenta Then
                 GridView.SetRowCellValue(jj, GridView.Columns("Importe"), 0)
                 GridView.SetRowCellValue(jj, GridView.Columns("ImporteDivisaOrigen"), 0)
@@ -338,7 +338,7 @@ Partial Public Class frmCobrar
             sMsgError = ""
 
 
-            For jj = 0 To GridView.DataRowCount
+            For jj = 0 To GridView.DataRowCount - 1
 
                 ' Card auto-checkout puts the whole amount due on the usual card method. If that
                 ' method is missing from the list, the checkout is cancelled before any row is
@@ -372,7 +372,7 @@ Partial Public Class frmCobrar
 
                 ' Cobro por defecto con la forma de pago habitual
 
-                For jj = 0 To GridView.DataRowCount
+                For jj = 0 To GridView.DataRowCount - 1
 
                     If GridView.GetRowCellValue(jj, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                         GridView.SetRowCellValue(jj, "Importe", dDescontado)
@@ -386,7 +386,7 @@ Partial Public Class frmCobrar
                 ' Focus rule: use the usual method if it already holds an amount, otherwise the
                 ' first row with a nonzero amount, otherwise the usual method row.
                 blnEncontradoSoloCreditoConMoneda = False
-                For ii = 0 To GridView.DataRowCount
+                For ii = 0 To GridView.DataRowCount - 1
                     If GridView.GetRowCellValue(ii, "FormaDePago") = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                         ' Voy a mirar si tiene o no importe.
 
@@ -400,7 +400,7 @@ Partial Public Class frmCobrar
                 If Not blnEncontradoSoloCreditoConMoneda Then
                     ' Miro la primera línea de cobro que tiene importe
 
-                    For kk = 0 To GridView.DataRowCount
+                    For kk = 0 To GridView.DataRowCount - 1
                         If GridView.GetRowCellValue(kk, "Importe") <> 0 Then
                             blnEncontradoSoloCreditoConMoneda = True
                         End If

@@ -390,7 +390,7 @@ Partial Public Class frmCobrar
         ' colour while the points button is enabled and visible.
         If BtPuntos.Enabled AndAlso BtPuntos.Visible Then
             Dim bHayPuntos As Boolean = False
-            For i As Integer = 0 To Me.GridView.DataRowCount
+            For i As Integer = 0 To Me.GridView.DataRowCount - 1
                 If Me.GridView.GetRowCellValue(i, Me.GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strCodigoPuntos AndAlso CDbl(Me.GridView.GetRowCellValue(i, "Importe")) > 0 Then
                     bHayPuntos = True
                     Exit For

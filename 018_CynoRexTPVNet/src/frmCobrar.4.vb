@@ -125,7 +125,7 @@ Partial Public Class frmCobrar
                     ' payments were recorded.
                     dtt = VGSQL.ExecuteSQL2DT("SELECT * FROM DiarioCaja WHERE " & myQuery & " ORDER BY Posicion", False, True)
                     For dttrow = 0 To dtt.Rows.Count - 1
-                        For row = 0 To GridView.DataRowCount
+                        For row = 0 To GridView.DataRowCount - 1
                             ' A journal line goes to the first grid row with the same payment
                             ' method. An issued or received voucher line may go to a row of either
                             ' voucher kind.
@@ -159,7 +159,7 @@ Partial Public Class frmCobrar
                                                 ' For a currency method, the converted amount is
                                                 ' added to the usual payment method's row, on top of
                                                 ' what that row already holds.
-                                                For iContador As Integer = 0 To GridView.DataRowCount
+                                                For iContador As Integer = 0 To GridView.DataRowCount - 1
                                                     If GridView.GetRowCellValue(iContador, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                                                         GridView.SetRowCellValue(iContador, "Importe", GridView.GetRowCellValue(iContador, "Importe") + Math.Round(dtt.Rows(dttrow)("Importe") / GridView.GetRowCellValue(row, GridView.Columns("FactorCambioDivisa")), Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")))
                                                         ActualizaImportes(iContador, GridView.GetRowCellValue(iContador, "Importe"))

@@ -126,7 +126,7 @@ Partial Public Class frmCobrar
                                 ImporteValesSeleccionados = Nothing
 
                                 'Aqui se pone el Vale a 0 si hubiese sido elegido antes
-                                For Row = 0 To GridView.DataRowCount
+                                For Row = 0 To GridView.DataRowCount - 1
                                     If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido Then
                                         GridView.SetRowCellValue(Row, "Importe", 0)
                                         ActualizaImportes(Row, 0)
@@ -341,7 +341,7 @@ Partial Public Class frmCobrar
 
                                 ' Only the first voucher row with a non-zero amount in its
                                 ' original currency counts.
-                                For Row = 0 To GridView.DataRowCount
+                                For Row = 0 To GridView.DataRowCount - 1
                                     If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido AndAlso GridView.GetRowCellValue(Row, "ImporteDivisaOrigen") <> 0 Then
                                         dblImporteValesTarjeta = GridView.GetRowCellValue(Row, "ImporteDivisaOrigen")
                                         CobroValeTicket = True
@@ -614,7 +614,7 @@ Partial Public Class frmCobrar
 
                                         Dim dblImporteValesSeleccionados As Double = 0
 
-                                        For Row = 0 To GridView.DataRowCount
+                                        For Row = 0 To GridView.DataRowCount - 1
                                             If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido AndAlso GridView.GetRowCellValue(Row, "ImporteDivisaOrigen") <> 0 Then
                                                 dblImporteValesSeleccionados = CDbl(GridView.GetRowCellValue(Row, "ImporteDivisaOrigen"))
                                                 CobroValeTicket = True
@@ -914,7 +914,7 @@ Partial Public Class frmCobrar
                                 Dim dblRestoImporteVale As Double
                                 ' There is no Exit For, so with several voucher rows the last
                                 ' row's amount is used.
-                                For Row = 0 To GridView.DataRowCount
+                                For Row = 0 To GridView.DataRowCount - 1
                                     If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido Then
                                         dblRestoImporteVale = GridView.GetRowCellValue(Row, "Importe")
                                     End If
@@ -923,7 +923,7 @@ Partial Public Class frmCobrar
                                 Dim dblImportetPaga As Double
                                 Dim dblImporteFPHabitual As Double
                                 Dim dblImporteFPTarjetaHabitual As Double
-                                For Row = 0 To GridView.DataRowCount
+                                For Row = 0 To GridView.DataRowCount - 1
                                     If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                                         dblImporteFPHabitual = GridView.GetRowCellValue(Row, "Importe")
                                     ElseIf GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strFormaDePagoTarjetaHabitual Then
@@ -935,7 +935,7 @@ Partial Public Class frmCobrar
                                 ' the voucher row's amount: cash 0, card 50 and a voucher of 10
                                 ' give 60.
                                 If dblImporteFPHabitual = 0 AndAlso dblImporteFPTarjetaHabitual <> 0 Then
-                                    For Row = 0 To GridView.DataRowCount
+                                    For Row = 0 To GridView.DataRowCount - 1
                                         If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strFormaDePagoTarjetaHabitual Then
                                             dblImportetPaga = GridView.GetRowCellValue(Row, "Importe") + dblRestoImporteVale
                                             bketPaga = True
@@ -945,7 +945,7 @@ Partial Public Class frmCobrar
 
                                 Else
 
-                                    For Row = 0 To GridView.DataRowCount
+                                    For Row = 0 To GridView.DataRowCount - 1
                                         If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                                             dblImportetPaga = GridView.GetRowCellValue(Row, "Importe") + dblRestoImporteVale
                                             Exit For
@@ -980,7 +980,7 @@ Partial Public Class frmCobrar
                                         ' Positive on-account rows are taken off before the
                                         ' voucher row is filled. Vouchers of 80 with an on-account
                                         ' row of 30 leave 50 on the voucher row.
-                                        For Row = 0 To GridView.DataRowCount
+                                        For Row = 0 To GridView.DataRowCount - 1
                                             If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoPagoEntregaACuenta AndAlso GridView.GetRowCellValue(Row, "Importe") > 0 Then
                                                 ImporteValesSeleccionados = ImporteValesSeleccionados - GridView.GetRowCellValue(Row, "Importe")
                                             End If
@@ -994,7 +994,7 @@ Partial Public Class frmCobrar
                                     ' filled.
                                     If ImporteValesSeleccionados >= 0 Then
 
-                                        For Row = 0 To GridView.DataRowCount
+                                        For Row = 0 To GridView.DataRowCount - 1
                                             If GridView.GetRowCellValue(Row, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido Then
                                                 If Not CancelandoValesPagos Then
                                                     GridView.SetRowCellValue(Row, "Importe", ImporteValesSeleccionados)
@@ -1013,7 +1013,7 @@ Partial Public Class frmCobrar
                                         FPareparar = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual
                                     End If
                                     Dim dblImporteFormaDePago As Double
-                                    For Row = 0 To GridView.DataRowCount
+                                    For Row = 0 To GridView.DataRowCount - 1
                                         If GridView.GetRowCellValue(Row, "FormaDePago") = FPareparar Then
                                             ' The paying row keeps what the vouchers do not cover,
                                             ' never less than zero. A base of 60 with vouchers of
@@ -1077,14 +1077,14 @@ Partial Public Class frmCobrar
                                 ' Only the points row and one other row change. Without a points
                                 ' row nothing in the grid is updated, although Puntos and
                                 ' ImportePuntos already hold the new values.
-                                For Row = 0 To GridView.DataRowCount
+                                For Row = 0 To GridView.DataRowCount - 1
                                     If GridView.GetRowCellValue(Row, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strCodigoPuntos Then
                                         GridView.SetRowCellValue(Row, GridView.Columns("Importe"), ImportePuntos)
                                         GridView.SetRowCellValue(Row, GridView.Columns("ImporteDivisaOrigen"), ImportePuntos)
                                         GridView.SetRowCellValue(Row, GridView.Columns("DocumentoDePago"), IIf(Puntos > 0, Puntos & " ", "") & Parametros.FormasDePago.Configuracion.strDescripcionPuntos)
                                         Dim iRow As Integer = 0
                                         Dim dblImporteArrastrado As Double
-                                        For iRow = 0 To GridView.DataRowCount
+                                        For iRow = 0 To GridView.DataRowCount - 1
                                             If GridView.GetRowCellValue(iRow, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                                                 Dim rowArrastrado As Integer = 0
                                                 ' The habitual row absorbs the change in points

@@ -41,7 +41,7 @@ Partial Public Class frmCobrar
     ''' </summary>
     Private Function CalcularTotalRepartido() As Double
         Dim dblTotalImporte As Double = 0
-        For i As Integer = 0 To GridView.DataRowCount
+        For i As Integer = 0 To GridView.DataRowCount - 1
             dblTotalImporte += GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen"))
         Next
 
@@ -51,7 +51,7 @@ Partial Public Class frmCobrar
     Private Function CalcularTotalPendiente() As Double
         Dim dblImporte As Double = 0
         With GridView
-            For i = 0 To .DataRowCount
+            For i = 0 To .DataRowCount - 1
                 ' Only received-voucher rows with a non-zero amount add to the total.
                 If (.GetRowCellValue(i, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido And .GetRowCellValue(i, "ImporteDivisaOrigen") <> 0) Or _
                    (.GetRowCellValue(i, "FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeRecibido And .GetRowCellValue(i, "ImporteDivisaOrigen") <> 0) Then
@@ -113,7 +113,7 @@ Partial Public Class frmCobrar
     Private Sub ActualizaCambio()
         ' The field still holds the previous result, so it is reset before summing.
         dblImporteCambio = 0
-        For i As Integer = 0 To GridView.DataRowCount
+        For i As Integer = 0 To GridView.DataRowCount - 1
             dblImporteCambio += GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen"))
         Next
         dblImporteCambio = Math.Round(dblImporteCambio, Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
