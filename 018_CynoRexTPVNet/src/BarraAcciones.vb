@@ -163,15 +163,15 @@ Public Class BarraAcciones
         If Not blnSQLCompac Then
             strSql = "SELECT * "
             strSql &= "FROM vTPVTareas AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM vTPVTareas AS B "
             strSql &= vbTab & vbTab & "WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
             strSql &= vbTab & vbTab & "      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
             strSql &= vbTab & vbTab & "GROUP BY B.IdMenu "
-            ' Store and till maxima are taken separately for each menu, and the join keeps only a
-            ' row that carries both. Example for store 5, till 3: rows (0,0) and (5,0) give maxima
-            ' (5,0), so the store row replaces the generic one. Rows (5,0) and (0,3) give (5,3),
-            ' which no row carries, so that menu is left out of the bar.
+            ' For each menu the highest store is taken, and the highest till among that store's
+            ' rows, and the join keeps the row that carries both. Example for store 5, till 3: rows
+            ' (0,0) and (5,0) give (5,0), so the store row replaces the generic one. Rows (5,0) and
+            ' (0,3) also give (5,0).
             strSql &= vbTab & vbTab & ") AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
             strSql &= "WHERE Posicion IS NOT NULL AND Tecla LIKE '{2}' AND VisibleEnBarraAcciones=1"
         Else
@@ -181,7 +181,7 @@ Public Class BarraAcciones
             strSql &= " UNION"
             strSql &= " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSql &= "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
             strSql &= "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
             strSql &= "        UNION"
@@ -305,7 +305,7 @@ Public Class BarraAcciones
         If Not blnSQLCompac Then
             strSql = "SELECT * "
             strSql &= "FROM vTPVTareas AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM vTPVTareas AS B "
             strSql &= vbTab & vbTab & "WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
             strSql &= vbTab & vbTab & "      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
@@ -319,7 +319,7 @@ Public Class BarraAcciones
             strSql &= " UNION"
             strSql &= " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSql &= " FechaUltimaModificacion, lUnico, Fuente, Literal FROM  TPVTareasAlternativos) AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
             strSql &= "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
             strSql &= "         UNION"
@@ -425,7 +425,7 @@ Public Class BarraAcciones
         If Not blnSQLCompac Then
             strSql = "SELECT * "
             strSql &= "FROM vTPVTareas AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM vTPVTareas AS B "
             strSql &= vbTab & vbTab & "WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
             strSql &= vbTab & vbTab & "      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
@@ -439,7 +439,7 @@ Public Class BarraAcciones
             strSql &= " UNION"
             strSql &= " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSql &= " FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSql &= "        FechaUltimaModificacion, lUnico, Fuente, Literal  FROM TPVTareas"
             strSql &= "        UNION"
@@ -539,7 +539,7 @@ Public Class BarraAcciones
         If Not blnSQLCompac Then
             strSql = "SELECT * "
             strSql &= "FROM vTPVTareas AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM vTPVTareas AS B "
             strSql &= vbTab & vbTab & "WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
             strSql &= vbTab & vbTab & "      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
@@ -553,7 +553,7 @@ Public Class BarraAcciones
             strSql &= " UNION"
             strSql &= " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSql &= " FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSql &= vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSql &= vbTab & vbTab & "FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSql &= "        FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
             strSql &= "        UNION"

@@ -50,15 +50,15 @@ Public Class MenuAplicacion
         If Not Aplicacion.blnSQLCompac Then
             strSQL = "SELECT * "
             strSQL = strSQL & "FROM vTPVTareas AS T INNER JOIN ( "
-            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSQL = strSQL & "		FROM vTPVTareas AS B "
             strSQL = strSQL & "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
             strSQL = strSQL & "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
             strSQL = strSQL & "		GROUP BY B.IdMenu "
             ' For each IdMenu, the highest store and till numbers among rows for this store or
             ' till, or for 0, are taken. A store- or till-specific row therefore replaces the 0
-            ' default. Example: rows (0,0) and (5,0) at store 5, till 2 give (5,0). The two maxima
-            ' are taken separately, so the entry appears only if one row holds both.
+            ' default. Example: rows (0,0) and (5,0) at store 5, till 2 give (5,0). The till is the
+            ' highest among the rows of the chosen store, so the pair is always a real row.
             strSQL = strSQL & "		) AS A ON A.Tienda = T.NumeroDeTienda AND A.Caja = T.NumeroDeCaja AND A.Menu = T.IdMenu "
             ' The length of IdMenu is its menu level. One character marks a top-level entry, and
             ' each child adds one character to its parent's id, so "A" has children "AB", "AC".
@@ -76,7 +76,7 @@ Public Class MenuAplicacion
             strSQL = strSQL & " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSQL = strSQL & "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos"
             strSQL = strSQL & ") AS T INNER JOIN ( "
-            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSQL = strSQL & "		FROM (SELECT  0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
             strSQL = strSQL & " VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
             strSQL = strSQL & " UNION"
@@ -287,7 +287,7 @@ Public Class MenuAplicacion
         If Not Aplicacion.blnSQLCompac Then
             strSQL = strSQL & "SELECT * "
             strSQL = strSQL & "FROM vTPVTareas AS T INNER JOIN ( "
-            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSQL = strSQL & "		FROM vTPVTareas AS B "
             strSQL = strSQL & "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
             strSQL = strSQL & "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
@@ -306,7 +306,7 @@ Public Class MenuAplicacion
             strSQL = strSQL & " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSQL = strSQL & "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos"
             strSQL = strSQL & " ) AS T INNER JOIN ( "
-            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSQL = strSQL & "		FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
             strSQL = strSQL & " VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
             strSQL = strSQL & " UNION"
@@ -399,7 +399,7 @@ Public Class MenuAplicacion
         If Not Aplicacion.blnSQLCompac Then
             strSQL = "SELECT * "
             strSQL = strSQL & "FROM vTPVTareas AS T INNER JOIN ( "
-            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSQL = strSQL & "		FROM vTPVTareas AS B "
             strSQL = strSQL & "		WHERE (B.NumeroDeTienda = {0} OR B.NumeroDeTienda = 0) AND "
             strSQL = strSQL & "		      (B.NumeroDeCaja = {1} OR B.NumeroDeCaja = 0) "
@@ -418,7 +418,7 @@ Public Class MenuAplicacion
             strSQL = strSQL & " UNION"
             strSQL = strSQL & " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, "
             strSQL = strSQL & " FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( "
-            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu "
+            strSQL = strSQL & "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu "
             strSQL = strSQL & "		FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, "
             strSQL = strSQL & " VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas"
             strSQL = strSQL & " UNION"

@@ -23,9 +23,9 @@ Partial Public Class frmConfTareas
         Dim strSQL As String
 
         ' Tasks come from TPVTareas, whose rows count as store 0 and register 0, joined with
-        ' TPVTareasAlternativos. For each IdMenu the inner query keeps the highest store and
-        ' register numbers among rows for this store or 0 and this register or 0. The join then
-        ' keeps the row carrying both. Example: a base row (0,0) and an alternative row (4,2) give
+        ' TPVTareasAlternativos. For each IdMenu the inner query keeps the highest store, and
+        ' that store's highest register, among rows for this store or 0 and this register or 0.
+        ' The join then keeps the row carrying both. Example: a base row (0,0) and an alternative row (4,2) give
         ' (4,2) on store 4, register 2. On store 4, register 3 only (0,0) matches, so the base row
         ' is used. LEN(Accion)>1 also drops rows with a null Accion, so the String assignment
         ' below never meets DBNull.
@@ -35,7 +35,7 @@ Partial Public Class frmConfTareas
         " UNION" & _
         " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, " & _
         "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( " & _
-        "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu " & _
+        "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu " & _
         "		FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, " & _
         "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas" & _
         "        UNION" & _
@@ -267,7 +267,7 @@ Partial Public Class frmConfTareas
         " UNION" & _
         " SELECT NumeroDeTienda, NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, VisibleEnBarraAcciones, " & _
         "FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareasAlternativos) AS T INNER JOIN ( " & _
-        "		SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu " & _
+        "		SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu " & _
         "		FROM (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu, Accion, Tecla, Posicion, DeSector, Color, Imagen, VisibleEnMenu, " & _
         "        VisibleEnBarraAcciones, FechaUltimaModificacion, lUnico, Fuente, Literal FROM TPVTareas" & _
         "        UNION" & _

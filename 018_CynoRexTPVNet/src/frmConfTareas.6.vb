@@ -147,9 +147,9 @@ Partial Public Class frmConfTareas
     sSQL &= " INNER JOIN"
     ' Each menu keeps only its most specific row. Base tasks count as shop 0 and till 0, and rows
     ' for another shop or till are filtered out, so MAX picks the current shop or till over 0.
-    ' Because shop and till are maximised separately, a menu is kept only if one row holds both
-    ' maxima.
-    sSQL &= " ( " & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu" &
+    ' The till is maximised among the rows of the chosen shop, so the pair is always a real
+    ' row.
+    sSQL &= " ( " & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu" &
                 " FROM" &
                 " (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu,  Tecla,Posicion,VisibleEnBarraAcciones FROM TPVTareas" &
                 " UNION" &
@@ -217,7 +217,7 @@ Partial Public Class frmConfTareas
     sSQL &= " UNION SELECT NumeroDeTienda, NumeroDeCaja, IdMenu,  Tecla,Posicion,VisibleEnBarraAcciones FROM TPVTareasAlternativos) AS T "
 
     sSQL &= " INNER JOIN"
-    sSQL &= " ( " & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, MAX(NumeroDeCaja) AS Caja, IdMenu AS Menu" &
+    sSQL &= " ( " & vbTab & vbTab & "SELECT MAX(NumeroDeTienda) AS Tienda, COALESCE(MAX(CASE WHEN B.NumeroDeTienda = {0} THEN B.NumeroDeCaja END), MAX(B.NumeroDeCaja)) AS Caja, IdMenu AS Menu" &
                 " FROM" &
                 " (SELECT 0 AS NumeroDeTienda, 0 AS NumeroDeCaja, IdMenu,  Tecla,Posicion,VisibleEnBarraAcciones FROM TPVTareas" &
                 " UNION" &
