@@ -378,6 +378,7 @@ Partial Public Class frmCobrar
                         BtFacCob.Enabled = True
                         BtRecibos.Enabled = True
                     End If
+                    sClienteTarjeta = ""
                 End If
             End If
         End If
