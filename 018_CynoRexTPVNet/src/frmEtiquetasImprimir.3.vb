@@ -65,7 +65,7 @@ Partial Public Class frmEtiquetasImprimir
                                     If dttRes Is Nothing OrElse dttRes.Rows.Count = 0 Then
                                         e.Valid = False
                                         e.ErrorText = (CadenaTraducida("frmVentas", "msg_ArticuloNoExiste", False) & ":" & e.Value)
-                                        If e.Value = "" Then ' escribiendo log de códigos de barras no encontrados (solo los que podrian venir de la lectora)
+                                        If e.Value <> "" Then ' escribiendo log de códigos de barras no encontrados (solo los que podrian venir de la lectora)
                                             CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now() & "   Artículo leido y no encuentra: " & strCodigoDeBarras)
                                         End If
                                         e.Value = Nothing 'si no lo encuentra, no permitimos y ponemos a vacío
