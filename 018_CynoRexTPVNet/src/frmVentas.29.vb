@@ -310,14 +310,14 @@ Partial Public Class frmVentas
                                         If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
                                             sArticulo = dt.Rows(0).Item("CodigoDeArticulo")
                                         Else
-                                            'Si no hay digito de control probamos a quitar el primer caracter
+                                            'Si no hay digito de control probamos a quitar el último carácter
                                             If General.Configuracion.blnCBIgnorarDigitoControl AndAlso sArticulo.Length > 1 Then
-                                                ' With a length limit set, this retry drops the
-                                                ' first character and keeps up to the limit, so
-                                                ' "0841234567890" with a limit of 12 becomes
-                                                ' "841234567890". With no limit (0), it drops the
-                                                ' last character instead.
-                                                sWhere = "CodigoBarras_ean13='" & IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, sArticulo.Substring(1, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > sArticulo.Length - 1, sArticulo.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), Mid(sArticulo, 1, sArticulo.Length - 1)) & "'"
+                                                ' This retry drops the last (check) character;
+                                                ' with a length limit set it also keeps at most
+                                                ' that many leading characters, so
+                                                ' "8412345678905" with a limit of 12 becomes
+                                                ' "841234567890".
+                                                sWhere = "CodigoBarras_ean13='" & IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, sArticulo.Substring(0, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > sArticulo.Length - 1, sArticulo.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), Mid(sArticulo, 1, sArticulo.Length - 1)) & "'"
                                                 dt = ExecuteSQL2DT("SELECT * FROM Articulos WHERE " & sWhere, False, True)
                                                 If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
                                                     sArticulo = dt.Rows(0).Item("CodigoDeArticulo")
