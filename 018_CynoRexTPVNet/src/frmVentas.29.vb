@@ -444,7 +444,7 @@ Partial Public Class frmVentas
                                         Else
                                             e.Valid = False
                                             e.ErrorText = CadenaTraducida(Me.Name, "msg_ArticuloNoExiste", False) & ":" & e.Value
-                                            If e.Value = "" Then
+                                            If e.Value <> "" Then
                                                 CintaDeControl.EscribeAFichero(strDirectorioLog, Now & "   Artículo leido y no encuentra: " & sArticulo)
                                             End If
                                             e.Value = Nothing
