@@ -966,15 +966,16 @@ Partial Public Class frmMovimientoDeFondos
                                         "' AND TipoDocumento='" & TipoDocumento.TPVPago & "'"
 
                         ' Vouchers are read through the web service when it is in use and the shop
-                        ' has OnlineClienteTesoreria. Any service error is swallowed, leaving
-                        ' dttValesAImprimir as Nothing, so no voucher prints and no message is
-                        ' shown.
+                        ' has OnlineClienteTesoreria. A service error is logged and shown to the
+                        ' user, leaving dttValesAImprimir as Nothing, so no voucher prints.
                         If Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria") Then
 
                             Try
                                 dttValesAImprimir = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, strSQL).Tables(0).Copy
                             Catch ex As Exception
-                                'LO IGNORAMOS PUESTO QUE SI TIENE ALGUN REGISTRO LO IMPRIMIMOS
+                                'INFORMAMOS DEL ERROR, EL VALE NO SE PUEDE IMPRIMIR
+                                Aplicacion.GuardarError("Error Imprimiendo MovimientosDeFondos", ex.StackTrace.ToString)
+                                DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             End Try
 
                         Else
