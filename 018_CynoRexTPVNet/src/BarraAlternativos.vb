@@ -247,7 +247,9 @@ Public Class BarraAlternativos
                             Dim strArchivo As String
                             strArchivo = Parametros.PantallaPrincipal.Alternativos.strBarraDirectorioImagenes & dttAlternativos.Rows(i + intPrimerAlternativoDisplay)("CodigoDeArticulo") & Parametros.PantallaPrincipal.Alternativos.strBarraExtensionFicheroImagen
                             If System.IO.File.Exists(strArchivo) = True Then
-                                objBoton.ImageButton = New Bitmap(strArchivo)
+                                Using bmpFichero As New Bitmap(strArchivo)
+                                    objBoton.ImageButton = New Bitmap(bmpFichero)
+                                End Using
                                 objBoton.Appearance.TextOptions.VAlignment = DevExpress.Utils.VertAlignment.Bottom
                                 If Parametros.PantallaPrincipal.Alternativos.blnVerSoloFoto Then
                                     objBoton.Text = ""

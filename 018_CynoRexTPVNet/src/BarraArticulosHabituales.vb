@@ -264,9 +264,11 @@ Public Class BarraArticulosHabituales
                                             Parametros.PantallaPrincipal.ArticulosHabituales.strBarraExtensionFicheroImagen
 
                         If System.IO.File.Exists(strRutaImagen) = True Then
-                            ' A Bitmap opened from a path keeps the file locked while the
-                            ' button holds it.
-                            objBoton.ImageButton = New Bitmap(strRutaImagen)
+                            ' A Bitmap opened from a path keeps the file locked while it
+                            ' lives, so the button gets a copy and the file is released.
+                            Using bmpFichero As New Bitmap(strRutaImagen)
+                                objBoton.ImageButton = New Bitmap(bmpFichero)
+                            End Using
                             If Parametros.PantallaPrincipal.ArticulosHabituales.blnVerSoloFoto Then
                                 objBoton.Text = ""
                             End If

@@ -235,7 +235,9 @@ Public Class BarraSuplementos
                             ' the directory setting must end with one.
                             strRutaImagen = Parametros.PantallaPrincipal.Suplementos.strBarraDirectorioImagenes & dttSuplementos.Rows(Primer + intPrimerSuplementoDisplay).Item("CodigoDeArticulo") & Parametros.PantallaPrincipal.Suplementos.strBarraExtensionFicheroImagen
                             If System.IO.File.Exists(strRutaImagen) Then
-                                b.ImageButton = New Bitmap(strRutaImagen)
+                                Using bmpFichero As New Bitmap(strRutaImagen)
+                                    b.ImageButton = New Bitmap(bmpFichero)
+                                End Using
                                 If Parametros.PantallaPrincipal.Suplementos.blnVerSoloFoto Then
                                     b.Text = ""
                                 End If
