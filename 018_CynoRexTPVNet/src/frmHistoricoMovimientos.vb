@@ -416,16 +416,18 @@ Public Class frmHistoricoMovimientos
     End Sub
 
     Private Sub GCabecera_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GCabecera.FocusedRowChanged
+        ' blnSaltarFiltro still holds the previous row's state here, so this runs when focus
+        ' leaves the auto-filter row for a data row.
+        If General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
+            If GCabecera.FocusedRowHandle >= 0 Then
+                GCabecera.FocusedColumn = GCabecera.Columns("Cantidad")
+            End If
+        End If
+
         If General.Configuracion.blnPantallaTactil AndAlso GCabecera.FocusedRowHandle = -999997 Then
             blnSaltarFiltro = True
         Else
             blnSaltarFiltro = False
-        End If
-
-        If General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
-            If GCabecera.FocusedRowHandle > 0 Then
-                GCabecera.FocusedColumn = GCabecera.Columns("Cantidad")
-            End If
         End If
     End Sub
 

@@ -97,7 +97,7 @@ Public Class frmListadoExistencias
     End Sub
     Private Sub GCabecera_FocusedRowChanged(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GCabecera.FocusedRowChanged
         If Parametros.General.Configuracion.blnPantallaTactil And blnSaltarFiltro Then
-            If GCabecera.FocusedRowHandle > 0 Then GCabecera.FocusedColumn = GCabecera.Columns("StockReal")
+            If GCabecera.FocusedRowHandle >= 0 Then GCabecera.FocusedColumn = GCabecera.Columns("StockReal")
         End If
     End Sub
 #End Region
