@@ -295,8 +295,8 @@ Public Class frmBuscadora
 
                 With GCabecera
 
-                    ' If no row is focused, for example in an empty grid, Resultado is "" but the
-                    ' dialog still closes with OK.
+                    ' If no row is focused, for example in an empty grid, or only the filter row is,
+                    ' Resultado is "" but the dialog still closes with OK.
                     If .FocusedRowHandle <> Int32.MinValue Then
 
                         If SeleccionMultiple Then
@@ -313,10 +313,10 @@ Public Class frmBuscadora
 
                             ' With nothing ticked, the focused row is returned, so multiple
                             ' selection still works with a single tap.
-                            If S = "" Then
+                            If S = "" AndAlso .FocusedRowHandle <> DevExpress.XtraGrid.GridControl.AutoFilterRowHandle Then
                                 S = .GetRowCellValue(.FocusedRowHandle, Campo).ToString
                             End If
-                        Else
+                        ElseIf .FocusedRowHandle <> DevExpress.XtraGrid.GridControl.AutoFilterRowHandle Then
                             S = .GetRowCellValue(.FocusedRowHandle, Campo).ToString
                         End If
 
