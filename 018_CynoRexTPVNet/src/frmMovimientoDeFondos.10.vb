@@ -389,11 +389,11 @@ Partial Public Class frmMovimientoDeFondos
                     If dttCliente.Rows(0)("AlbaranValorado") Then
 
                         'CARGAMOS EL DOCUMENTO
-                        If dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") IsNot DBNull.Value AndAlso dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") <> "" Then
+                        If dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") IsNot DBNull.Value AndAlso dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") <> "" AndAlso InStr(Parametros.Impresion.AlbaranCliente.strListadoDocumentoValorado(0), ".") > 0 Then
                             ' The series suffix goes in before the first dot of the configured
                             ' file name. "Albaran.rpt" with SufijoRpt "B" becomes "AlbaranB.rpt"
-                            ' inside strDirectorioInformes. The name must contain a dot: with
-                            ' none, InStr gives 0 and Mid is called with length -1, which throws.
+                            ' inside strDirectorioInformes. A name without a dot keeps the configured
+                            ' file.
                             strFichero = Parametros.Impresion.AlbaranCliente.strListadoDocumentoValorado(0)
 
                             strFichero = Aplicacion.strDirectorioInformes &
@@ -498,7 +498,7 @@ Partial Public Class frmMovimientoDeFondos
                     Else
 
                         'CARGAMOS EL DOCUMENTO
-                        If dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") IsNot DBNull.Value AndAlso dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") <> "" Then
+                        If dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") IsNot DBNull.Value AndAlso dttsMovimientoFondos.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") <> "" AndAlso InStr(Parametros.Impresion.AlbaranCliente.strListadoDocumentoNoValorado(0), ".") > 0 Then
                             strFichero = Parametros.Impresion.AlbaranCliente.strListadoDocumentoNoValorado(0)
 
                             strFichero = Aplicacion.strDirectorioInformes &

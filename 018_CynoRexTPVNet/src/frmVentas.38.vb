@@ -359,11 +359,11 @@ Partial Public Class frmVentas
 
             Dim strFichero As String
             Dim strFicheroOriginal As String = CynoRex.TPV.Net.Parametros.Impresion.Factura.strFicheroDocumento
-            If Not dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") Is DBNull.Value AndAlso dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") <> "" Then
+            If Not dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") Is DBNull.Value AndAlso dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") <> "" AndAlso InStr(CynoRex.TPV.Net.Parametros.Impresion.Factura.strListadoDocumento(0), ".") > 0 Then
                 strFichero = CynoRex.TPV.Net.Parametros.Impresion.Factura.strListadoDocumento(0)
                 ' A series with SufijoRpt uses its own layout: the suffix goes before the first
-                ' dot of the listing name, so "Factura.rpt" with "B" becomes "FacturaB.rpt". The
-                ' name must contain a dot.
+                ' dot of the listing name, so "Factura.rpt" with "B" becomes "FacturaB.rpt". A
+                ' name without a dot keeps the current layout.
                 strFichero = Aplicacion.strDirectorioInformes & Mid(strFichero, 1, InStr(strFichero, ".") - 1) & dts.Tables("SeriesDocumentos").Rows(0)("SufijoRpt") & Mid(strFichero, InStr(strFichero, "."))
                 ' strFicheroDocumento is a shared parameter, so it is restored once this print
                 ' ends. If the file is missing, the current layout is kept.
