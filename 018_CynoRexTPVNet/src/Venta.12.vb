@@ -263,13 +263,13 @@ Partial Public Class Venta
             If PrecioEspecial = -1 OrElse (PrecioEspecial <> -1 AndAlso strAplicarMejorPrecioPromocionesPreciosEspeciales = "S") Then
 
                 ' The article must be flagged EnOferta and carry both promotion fields. The
-                ' store's Promociones text must contain the code, and InStr tests for a substring.
+                ' store's Promociones text must contain the code, not as part of a longer code.
                 If (Not dttArticulos Is Nothing AndAlso dttArticulos.Rows.Count > 0) _
                     AndAlso dttArticulos.Rows(0).Item("EnOferta") _
                     AndAlso Not dttArticulos.Rows(0).Item("TipoPromocion") Is DBNull.Value _
                     AndAlso Not dttArticulos.Rows(0).Item("CodigoPromocion") Is DBNull.Value _
                     AndAlso Not Aplicacion.dttTienda.Rows(0).Item("Promociones") Is DBNull.Value _
-                    AndAlso InStr(Aplicacion.dttTienda.Rows(0).Item("Promociones"), dttArticulos.Rows(0).Item("CodigoPromocion")) > 0 Then
+                    AndAlso ContieneCodigoPromocion(CStr(Aplicacion.dttTienda.Rows(0).Item("Promociones")), CStr(dttArticulos.Rows(0).Item("CodigoPromocion"))) Then
 
                     ' The list that priced the article must have AplicarPromocion set.
                     If (Not dttTiposDeTarifa Is Nothing AndAlso dttTiposDeTarifa.Rows.Count > 0) _

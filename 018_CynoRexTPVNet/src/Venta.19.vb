@@ -76,7 +76,7 @@ Partial Public Class Venta
                     ' The article's global promotion applies only when the rate allows promotions,
                     ' the article is on offer, the promotion is active and not finished, and its
                     ' code appears in the shop's Promociones text.
-                    If TipoDeTarifa.Rows(0)("AplicarPromocion") AndAlso dtrArticulos.Rows(0)("EnOferta") AndAlso Not dtrPromocionesXDeClientes Is Nothing AndAlso (dtrPromocionesXDeClientes.Rows.Count > 0) AndAlso dtrPromocionesXDeClientes.Rows(0)("Activa") AndAlso (Not dtrPromocionesXDeClientes.Rows(0)("Finalizada")) AndAlso Not dttTienda.Rows(0)("Promociones") Is DBNull.Value AndAlso InStr(dttTienda.Rows(0)("Promociones"), dtrArticulos.Rows(0)("CodigoPromocion")) > 0 Then
+                    If TipoDeTarifa.Rows(0)("AplicarPromocion") AndAlso dtrArticulos.Rows(0)("EnOferta") AndAlso Not dtrPromocionesXDeClientes Is Nothing AndAlso (dtrPromocionesXDeClientes.Rows.Count > 0) AndAlso dtrPromocionesXDeClientes.Rows(0)("Activa") AndAlso (Not dtrPromocionesXDeClientes.Rows(0)("Finalizada")) AndAlso Not dttTienda.Rows(0)("Promociones") Is DBNull.Value AndAlso ContieneCodigoPromocion(CStr(dttTienda.Rows(0)("Promociones")), CStr(dtrArticulos.Rows(0)("CodigoPromocion"))) Then
                         sTipoPromocion = ExecuteSQLScalar("SELECT TipoPromocion FROM Articulos WHERE CodigoDeArticulo=N'" & Replace(sArticulo, "'", "''") & "'", True)
                         If sTipoPromocion = "CR" OrElse sTipoPromocion = "CRX" Then
                             sSQL = "SELECT CodigoDeArticuloRegalo FROM PromocionesEscalado INNER JOIN Articulos ON PromocionesEscalado.CodigoDeArticulo=Articulos.CodigoDeArticulo"
