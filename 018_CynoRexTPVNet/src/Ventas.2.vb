@@ -144,7 +144,7 @@ Partial Public Class Venta
                         StrSQL = StrSQL & "ImporteImpuestos=" & Replace(dr("ImporteImpuestos"), sSeparadorDecimales, ".") & ","
                         StrSQL = StrSQL & "ImporteRecargoImpuestos=" & Replace(dr("ImporteRecargoImpuestos"), sSeparadorDecimales, ".") & ","
                         StrSQL = StrSQL & "ImporteVenta=" & Replace(dr("ImporteVenta"), sSeparadorDecimales, ".") & ","
-                        If dr("Observaciones") IsNot DBNull.Value Then
+                        If dr("Observaciones") IsNot DBNull.Value OrElse dr("CBPLU") IsNot DBNull.Value Then
                             StrSQL = StrSQL & "Observaciones=N'" & Replace(strObs, "'", "''") & "',"
                         End If
                         StrSQL = StrSQL & "ImpresoCocina=" & IIf(dr("ImpresoCocina"), 1, 0) & ","
