@@ -576,9 +576,14 @@ Partial Public Class Venta
                                                 If (Not Lineas.Rows(i).Item("ImpresoCocina") AndAlso Not Lineas.Rows(i).Item("Facturado")) OrElse Configuracion.blnPermitirModificarVentaFacturada Then
                                                     ' Only the existing line's quantity changes; Fila is
                                                     ' never added. This return skips the resets at the
-                                                    ' end, so CantidadPorDefecto is reset here.
+                                                    ' end, so they are done here.
                                                     If ActualizaLinea(Lineas.Rows(i).Item("Contador"), "CantidadFacturada", Lineas.Rows(i).Item("CantidadFacturada") + Fila.Item("CantidadFacturada"), True) Then
                                                         CantidadPorDefecto = Configuracion.intCantidadPorDefecto
+                                                        PorDescuento = Cabecera.Rows(0).Item("PorDescuentoUltimo")
+                                                        DescripcionMacro = ""
+                                                        PrecioVentaMacro1 = False : PrecioVentaMacro2 = False
+                                                        PrecioVentaMacro3 = False : PrecioVentaMacro4 = False
+                                                        DescuentoMacro = False
                                                         Return 1
                                                     Else
                                                         CantidadPorDefecto = Configuracion.intCantidadPorDefecto
