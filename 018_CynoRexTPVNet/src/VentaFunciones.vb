@@ -629,7 +629,7 @@ Partial Public Class Venta
                         ' BUSCAR PRECIO POR TARIFA y si el precio de la línea es 0, hacer un update en vez de insertar nueva línea
                         ' hay que comparar tambien el precio con la tarifa
                         dttTemp = VGSQL.ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa='" & Replace(Cabecera.Rows(0).Item("Tarifa").ToString(), "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(Fila.Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
-                        If dttTemp IsNot Nothing AndAlso dttTemp.Rows.Count > 0 AndAlso dttTemp.Rows(0).Item("Precio") <> 0 Then
+                        If dttTemp IsNot Nothing AndAlso dttTemp.Rows.Count > 0 AndAlso dttTemp.Rows(0).Item("Precio") IsNot DBNull.Value AndAlso dttTemp.Rows(0).Item("Precio") <> 0 Then
                             ' Buscamos si está y si está hacemos un update en vez de insertar la línea
                             For i As Integer = 0 To Lineas.Rows.Count - 1
                                 If Lineas.Rows(i).Item("CodigoDeArticulo") = dttArticulos.Rows(0).Item("CodigoDeArticulo") Then
