@@ -49,9 +49,9 @@ Partial Public Class Venta
                         'Verificamos si se trata de un articulo complementario que no pertenezca al menu, en caso afirmativo no se suma
                         If InStr(Descripcion, "..") > 0 Then
                             If VGSQL.ExecuteSQL2DT("SELECT * FROM ArticulosComplementarios WHERE Codi=N'" & Replace(CodigoDeArticulo, "'", "''") & "' OR Complementario=N'" & Replace(CodigoDeArticulo, "'", "''") & "'", False, True).Rows.Count > 0 Then
-                                ' This is a plain substring search on the menu article list, so a
-                                ' code contained in a longer code also counts as found.
-                                If InStr(Menu.Configuracion.strArticulosMenu, CodigoDeArticulo) = 0 Then
+                                ' The code must be a whole entry of the menu article list, not
+                                ' part of a longer code.
+                                If Not ContieneCodigoPromocion(Menu.Configuracion.strArticulosMenu, CodigoDeArticulo) Then
                                     Sumar = False
                                 End If
                             End If

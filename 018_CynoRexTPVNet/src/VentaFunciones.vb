@@ -523,7 +523,7 @@ Partial Public Class Venta
                                 If VGSQL.ExecuteSQL2DT("SELECT * FROM ArticulosComplementarios WHERE Codi=N'" & Replace(dttArticulos.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "' OR Complementario=N'" & Replace(dttArticulos.Rows(0).Item("CodigoDeArticulo"), "'", "''") & "'", False, True).Rows.Count > 0 Then
                                     ' Articles listed in strArticulosMenu still merge even
                                     ' when they have complements.
-                                    If InStr(Parametros.Menu.Configuracion.strArticulosMenu, dttArticulos.Rows(0).Item("CodigoDeArticulo")) = 0 Then
+                                    If Not ContieneCodigoPromocion(Parametros.Menu.Configuracion.strArticulosMenu, dttArticulos.Rows(0).Item("CodigoDeArticulo")) Then
                                         ' Si tiene complementario no puede ser menú
                                         SumarLineas = False
                                     End If
