@@ -236,7 +236,7 @@ Partial Public Class Venta
 ' promotions, the quantity goes onto that line and the prepared row is dropped.
 ComprobarPrecio:
             dttTarifaPrecio = VGSQL.ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa='" & Replace(Cabecera.Rows(0).Item("Tarifa").ToString, "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(CodigoDeArticulo, "'", "''") & "'", False, True)
-            If Not dttTarifaPrecio Is Nothing AndAlso dttTarifaPrecio.Rows.Count > 0 AndAlso dttTarifaPrecio.Rows.Item(0).Item("Precio") <> 0 Then
+            If Not dttTarifaPrecio Is Nothing AndAlso dttTarifaPrecio.Rows.Count > 0 AndAlso dttTarifaPrecio.Rows.Item(0).Item("Precio") IsNot System.DBNull.Value AndAlso dttTarifaPrecio.Rows.Item(0).Item("Precio") <> 0 Then
                 For i = 0 To Lineas.Rows.Count - 1
                     If UCase(Lineas.Rows(i).Item("CodigoDeArticulo")) = UCase(CodigoDeArticulo) AndAlso Lineas.Rows(i).Item("Descripcion") = Descripcion Then
                         If Lineas.Rows(i).Item("PrecioVenta") <> 0 Then

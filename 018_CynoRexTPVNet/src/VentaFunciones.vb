@@ -510,7 +510,7 @@ Partial Public Class Venta
 
                 If Configuracion.blnSumarArticulosIguales Then
                     dttTemp = VGSQL.ExecuteSQL2DT("SELECT * FROM Tarifas WHERE Tarifa='" & Replace(Cabecera.Rows(0).Item("Tarifa").ToString(), "'", "''") & "' AND CodigoDeArticulo=N'" & Replace(Fila.Item("CodigoDeArticulo"), "'", "''") & "'", False, True)
-                    If dttTemp IsNot Nothing AndAlso dttTemp.Rows.Count > 0 AndAlso dttTemp.Rows(0).Item("Precio") <> 0 Then
+                    If dttTemp IsNot Nothing AndAlso dttTemp.Rows.Count > 0 AndAlso dttTemp.Rows(0).Item("Precio") IsNot DBNull.Value AndAlso dttTemp.Rows(0).Item("Precio") <> 0 Then
 
                         Dim SumarLineas As Boolean = True
                         ' In the restaurant sector ".." in the description marks an article
