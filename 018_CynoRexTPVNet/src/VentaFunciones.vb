@@ -104,12 +104,12 @@ Partial Public Class Venta
                     End If
 
                     ' Fallback on Articulos.CodigoBarras_ean13. The searched value is the
-                    ' first N characters of the code followed by the whole code, N being
-                    ' intLongitudMaxCodigoBarras capped at the code length; with N = 0 it is
-                    ' just the code. E.g. N = 3 and "12345" gives "12312345".
+                    ' first N characters of the code, N being intLongitudMaxCodigoBarras
+                    ' capped at the code length; with N = 0 it is just the code. E.g. N = 3
+                    ' and "12345" gives "123".
                     If dttCodigos Is Nothing OrElse dttCodigos.Rows.Count = 0 Then
                         ' Si el código de barras no se ha encontrado porque es un ean13, buscamos sin el último carácter que normalmente es la clave de control.
-                        wwhere = "CodigoBarras_ean13='" & Replace(IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, CodigoDeArticulo.Substring(0, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > CodigoDeArticulo.Length, CodigoDeArticulo.Length, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), ""), "'", "''") & Replace(CodigoDeArticulo, "'", "''") & "'"
+                        wwhere = "CodigoBarras_ean13='" & Replace(IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, CodigoDeArticulo.Substring(0, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > CodigoDeArticulo.Length, CodigoDeArticulo.Length, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), CodigoDeArticulo), "'", "''") & "'"
 
                         dttArticulos = VGSQL.ExecuteSQL2DT("SELECT * FROM Articulos WHERE " & wwhere, False, True)
                         If dttArticulos IsNot Nothing AndAlso dttArticulos.Rows.Count > 0 Then
@@ -117,11 +117,10 @@ Partial Public Class Venta
                             CodigoDeArticulo = dttArticulos.Rows(0).Item("CodigoDeArticulo")
 
                         Else
-                            ' Same search with the last character dropped and the prefix taken
-                            ' from the second character: N = 3 and "12345" gives "234" &
-                            ' "1234" = "2341234".
+                            ' Same search with the last character dropped: N = 3 and "12345"
+                            ' gives "123", N = 0 gives "1234".
                             If Configuracion.blnCBIgnorarDigitoControl AndAlso CodigoDeArticulo.Length > 1 Then
-                                wwhere = "CodigoBarras_ean13='" & Replace(IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, CodigoDeArticulo.Substring(1, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > CodigoDeArticulo.Length - 1, CodigoDeArticulo.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), ""), "'", "''") & Replace(Mid(CodigoDeArticulo, 1, CodigoDeArticulo.Length - 1), "'", "''") & "'"
+                                wwhere = "CodigoBarras_ean13='" & Replace(IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > 0, CodigoDeArticulo.Substring(0, IIf(Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras > CodigoDeArticulo.Length - 1, CodigoDeArticulo.Length - 1, Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras)), Mid(CodigoDeArticulo, 1, CodigoDeArticulo.Length - 1)), "'", "''") & "'"
 
                                 dttArticulos = VGSQL.ExecuteSQL2DT("SELECT * FROM Articulos WHERE " & wwhere, False, True)
                                 If dttArticulos IsNot Nothing AndAlso dttArticulos.Rows.Count > 0 Then
