@@ -133,6 +133,41 @@ Public Class AplicacionTests
     End Sub
 
     <Fact>
+    Public Sub UnAlbaranSinDocumentoNoImpideCargarLosDemasParametros()
+        Limpiar()
+        ConnectionParams.Database = oBase.Fichero
+        Aplicacion.blnSQLCompac = True
+        Aplicacion.intNumeroDeTienda = 1
+        Aplicacion.intNumeroDeCaja = 1
+        oBase.Ejecutar("DELETE FROM TPVParametros")
+        oBase.Ejecutar("DELETE FROM TPVParametrosAlternativos")
+        ' The shop prints no unvalued delivery note: its document setting is left empty.
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'AlbaranCliente', 'FicheroDocumentoNoValorado', '')")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'FicheroDocumento', 'TicketPropio.dti')")
+        Parametros.Impresion.AlbaranCliente.Instancia = 0
+        Parametros.Impresion.Ticket.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        ' Any error box the load opens is closed as it comes up.
+        Using oTemporizador As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As System.Windows.Forms.Form In New List(Of System.Windows.Forms.Form)(System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)())
+                                                   f.Close()
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            Dim oParametros As New Parametros.[Shared]()
+        End Using
+        Try
+            Assert.Equal("", Parametros.Impresion.AlbaranCliente.strFicheroDocumentoNoValorado)
+            Assert.Equal("TicketPropio.dti", Parametros.Impresion.Ticket.strFicheroDocumento)
+        Finally
+            ' The next load reads these settings again.
+            Parametros.Impresion.AlbaranCliente.Instancia = 0
+            Parametros.Impresion.Ticket.Instancia = 0
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ElVendedorDeLaTablaEntraYUnNumeroQueNoEstaNo()
         Limpiar()
         ConnectionParams.Database = oBase.Fichero

@@ -252,6 +252,24 @@ Public Class CajaTests
     End Sub
 
     <Fact>
+    Public Sub ElCierreZNoCierraLaDeclaracionXDeOtraCaja()
+        DiaConMovimientos()
+        ' Till 2 of the same store made an X declaration today that no Z has closed yet.
+        oBase.Ejecutar("INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, FormaDePago, CobroOPago, Importe, ImporteZ, Situacion, Vendedor, ConceptoId) VALUES (1, 2, GETDATE(), 0, 'EF', 'C', 60, 60, 'C', 1, 'X')")
+        Accion("CajaArqueoOCierreDeCaja", Sub(f)
+                                              If Not TypeOf f Is frmArqueoOCierreDeCaja Then Return
+                                              Dim oVista = Campo(f, "GridViewDeclaracion")
+                                              Celda(oVista, "EF", "Declaracion", 140.0)
+                                              Celda(oVista, "TA", "Declaracion", 30.0)
+                                              Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                              Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                          End Sub)
+        Assert.True(CInt(Valor("SELECT MAX(CodigoZ) FROM DiarioCaja")) > 0)
+        ' Till 1's Z leaves till 2's declaration for till 2's own Z.
+        Assert.Equal(1L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE Caja=2 AND ConceptoId='X' AND CodigoZ IS NULL")))
+    End Sub
+
+    <Fact>
     Public Sub ElCierreZImprimeLaDeclaracionYLaSalida()
         DiaConMovimientos()
         ' The till prints its cash counts on the OPOS printer TICKET (the Impresion rows README names).
@@ -289,6 +307,31 @@ Public Class CajaTests
         Assert.Contains("ARQUEO Z " & iZ.ToString().PadLeft(6), strImpreso)
         Assert.Contains("Efectivo               140,00     135,00", strImpreso)
         Assert.Contains("SALIDA DE FONDOS Z " & iZ.ToString().PadLeft(6), strImpreso)
+    End Sub
+
+    <Fact>
+    Public Sub ConSaldoVivoElCierreSeRepiteTrasRechazarLaDiferencia()
+        DiaConMovimientos()
+        Parametros.ArqueoDeCaja.Configuracion.blnSaldoCajaVivo = True
+        Try
+            Accion("CajaArqueoOCierreDeCaja", Sub(f)
+                                                  If Not TypeOf f Is frmArqueoOCierreDeCaja Then Return
+                                                  Dim oVista = Campo(f, "GridViewDeclaracion")
+                                                  Celda(oVista, "EF", "Declaracion", 135.0)
+                                                  Celda(oVista, "TA", "Declaracion", 30.0)
+                                                  ' The cashier does not accept the 5 short (No), counts the cash again and closes.
+                                                  Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                                  Celda(oVista, "EF", "Declaracion", 140.0)
+                                                  Llamar(f, "ProcesaTecla", f, Keys.F12)
+                                              End Sub, DialogResult.No)
+        Finally
+            Parametros.ArqueoDeCaja.Configuracion.blnSaldoCajaVivo = False
+        End Try
+        ' The difference was asked about once (the till has no printer set up for the count).
+        Assert.Single(Avisos, Function(a) a.Contains("Diferencias"))
+        ' The Z holds the second count: 140 in cash, no shortage.
+        Assert.Equal(140.0, CDbl(Valor("SELECT ImporteZ FROM DiarioCaja WHERE ConceptoId='CD' AND FormaDePago='EF'")))
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja WHERE ConceptoId IN ('DE','SU')")))
     End Sub
 
     <Fact>
@@ -496,6 +539,40 @@ Public Class CajaTests
     End Sub
 
     <Fact>
+    Public Sub ElResumenDelDiarioNoSumaLasSeriesOcultas()
+        ' The day's float 100 and a cash sale of 50 in series T1, and a cash sale of 20 in series
+        ' Z9, which the till's settings hide.
+        Dim sCampos As String = "INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie, FormaDePago, CobroOPago, Importe, ImporteZ, Situacion, Vendedor, ConceptoId) VALUES (1, 1, GETDATE(), "
+        oBase.Ejecutar(sCampos & "0, 'T1', 'EF', 'C', 0, 100, 'P', 1, 'ID')")
+        oBase.Ejecutar(sCampos & "1, 'T1', 'EF', 'C', 50, NULL, 'P', 1, 'VE')")
+        oBase.Ejecutar(sCampos & "1, 'Z9', 'EF', 'C', 20, NULL, 'P', 1, 'VE')")
+        Dim strSeries As String = Parametros.General.Configuracion.strSeriesOcultar
+        Parametros.General.Configuracion.strSeriesOcultar = "Z9"
+        Dim dCobros As Double = -1
+        Dim dDetalle As Double = -1
+        Try
+            Accion("CajaConsultaDiarioDeCaja", Sub(f)
+                                                   If Not TypeOf f Is frmConsultaDiarioDeCaja Then Return
+                                                   Llamar(f, "OnActivated", EventArgs.Empty)
+                                                   Dim oResumen = Campo(f, "GridViewResumen")
+                                                   dCobros = oResumen.GetRowCellValue(oResumen.LocateByValue(0, "FormaDePago", "EF"), "Cobros")
+                                                   CType(Campo(f, "BtDetalle"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                   Dim oDetalle = Campo(f, "GridViewDetalle")
+                                                   dDetalle = 0
+                                                   For i As Integer = 0 To oDetalle.DataRowCount - 1
+                                                       dDetalle += oDetalle.GetRowCellValue(i, "ImporteCobro")
+                                                   Next
+                                               End Sub)
+        Finally
+            Parametros.General.Configuracion.strSeriesOcultar = strSeries
+        End Try
+        Assert.Empty(Avisos)
+        ' The summary's receipts are the detail's: the sale of the hidden series is in neither.
+        Assert.Equal(50.0, dDetalle, 2)
+        Assert.Equal(50.0, dCobros, 2)
+    End Sub
+
+    <Fact>
     Public Sub ElDiarioListaElTicketDelDiaYLoRecuperaEnLaVenta()
         ' The day's ticket: Pan and Leche collected in cash, printed (its text goes to the control tape).
         TicketDelDiaCobrado()
@@ -526,6 +603,28 @@ Public Class CajaTests
         Assert.Equal(3.75, dCobrado, 2)
         ' The ticket's lines are the sale's again.
         Assert.Equal(New String() {"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub SinPermitirReconstruirLaTeclaNoReconstruyeElTicket()
+        ' The day's ticket, opened from the journal's detail; the store does not allow rebuilding
+        ' printouts, so the viewer hides that button.
+        TicketDelDiaCobrado()
+        Dim blnAbierto As Boolean
+        Accion("CajaConsultaDiarioDeCaja", Sub(f)
+                                               If TypeOf f Is frmConsultaDiarioDeCaja Then
+                                                   Llamar(f, "OnActivated", EventArgs.Empty)
+                                                   CType(Campo(f, "BtDetalle"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                   Dim oVista = Campo(f, "GridViewDetalle")
+                                                   oVista.FocusedRowHandle = oVista.LocateByValue(0, "Ticket", 1)
+                                                   CType(Campo(f, "BtTicket"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                               ElseIf TypeOf f Is VisorTicket Then
+                                                   ' The cashier presses the rebuild key anyway.
+                                                   Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyReconstruirTicket)
+                                                   blnAbierto = (f.DialogResult = DialogResult.None)
+                                               End If
+                                           End Sub)
+        Assert.True(blnAbierto)
     End Sub
 
     <Fact>

@@ -250,6 +250,53 @@ Public Class ClientesTests
     End Sub
 
     ''' <summary>
+    ''' A survey question with two radio answers and a check answer: the window shows one group
+    ''' of the two radio answers and the one check box; the cashier picks one of each and accepts.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaPreguntaCRMConRespuestasDeDosTipos()
+        Cobro.PrepararCaja(oBase)
+        oBase.Ejecutar("DELETE FROM TpvCrm")
+        oBase.Ejecutar("DELETE FROM TpvCrmEstadistica")
+        For Each aRespuesta() As String In New String()() {New String() {"Bien", "2"}, New String() {"Mal", "2"}, New String() {"Quiero ofertas", "1"}}
+            oBase.Ejecutar("INSERT INTO TpvCrm (Pregunta, Respuesta, TipoRespuesta, Desactivado) VALUES ('¿Qué le pareció?', '" & aRespuesta(0) & "', '" & aRespuesta(1) & "', 0)")
+        Next
+        Parametros.General.Configuracion.blnActivarCrm = True
+        Parametros.General.Configuracion.intMostrarCrmEn = Constantes.CrmVisible.TPV
+        Dim lstOpciones As New List(Of String)
+        Dim iCasillas As Integer = -1
+        Dim lstAvisos As List(Of String)
+        Try
+            lstAvisos = EnLaVenta("OcultoCobrar", New Dictionary(Of Type, Action(Of Form)) From {
+                {GetType(frmCobrar), Sub(f)
+                                         Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                     End Sub},
+                {GetType(frmCrm), Sub(f)
+                                      For Each oGrupo As DevExpress.XtraEditors.RadioGroup In f.Controls.OfType(Of DevExpress.XtraEditors.RadioGroup)()
+                                          For Each oOpcion As DevExpress.XtraEditors.Controls.RadioGroupItem In oGrupo.Properties.Items
+                                              lstOpciones.Add(oOpcion.Description)
+                                          Next
+                                          oGrupo.SelectedIndex = 0
+                                      Next
+                                      iCasillas = 0
+                                      For Each oCasilla As DevExpress.XtraEditors.CheckEdit In f.Controls.OfType(Of DevExpress.XtraEditors.CheckEdit)()
+                                          iCasillas += 1
+                                          oCasilla.Checked = True
+                                      Next
+                                      Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                  End Sub}})
+        Finally
+            Parametros.General.Configuracion.blnActivarCrm = False
+        End Try
+        Assert.True(lstAvisos.Count = 0, String.Join(" | ", lstAvisos))
+        Assert.Equal({"Bien", "Mal"}, lstOpciones.ToArray())
+        Assert.Equal(1, iCasillas)
+        Dim dttEncuesta As DataTable = VGSQL.ExecuteSQL2DT("SELECT Respuesta FROM TpvCrmEstadistica ORDER BY Respuesta", False, True)
+        Assert.Equal({"Bien", "Quiero ofertas"}, dttEncuesta.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Respuesta"))).ToArray())
+    End Sub
+
+    ''' <summary>
     ''' Customers (action ArchivoClientes): a customer allowed to change tariffs is picked, the
     ''' tariff window offers the tariffs in force (not one that has ended) on the customer's own,
     ''' the cashier picks the wholesale one: the sale's lines take its prices.

@@ -64,6 +64,23 @@ Public Class CobroTests
         Assert.Equal(1.75, CDbl(Cobro.Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE Ticket=1 AND FormaDePago='EFECTIVO'")), 2)
     End Sub
 
+    <Fact>
+    Public Sub UnosCentimosTecleadosEmpezandoPorLaComa()
+        Dim lstAvisos As List(Of String) = Nothing
+        Dim oVisor As VisorVenta = Cobro.Cobrar(Sub(f)
+                ' On the cash row, 0,05 from the keypad (comma, 0, 5) and a 5 euro note: 5,05.
+                Cobro.Pulsar(f, "TecladoCobros1_Click", 1, ",")
+                Cobro.Pulsar(f, "TecladoCobros1_Click", 0, "0")
+                Cobro.Pulsar(f, "TecladoCobros1_Click", 0, "5")
+                Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete5"))
+                Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+            End Sub, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Assert.Equal(5.05, oVisor.Recibido, 2)
+        Assert.Equal(1.3, oVisor.Cambio, 2)
+        Assert.Equal(3.75, CDbl(Cobro.Valor("SELECT SUM(Importe) FROM DiarioCaja WHERE Ticket=1 AND FormaDePago='EFECTIVO'")), 2)
+    End Sub
+
 End Class
 
 ''' <summary>

@@ -73,6 +73,23 @@ Public Class MensajesTests
     End Sub
 
     <Fact>
+    Public Sub SinDestinatarioLaTeclaDeAceptarNoDaElMensajePorEnviado()
+        Dim oNuevo As New frmMensajeNuevo
+        Try
+            oNuevo.Show()
+            Application.DoEvents()
+            CType(Miembro(oNuevo, "txtAsunto"), Control).Text = "Pedido"
+            CType(Miembro(oNuevo, "txtMensaje"), Control).Text = "Faltan 3 cajas"
+            ' The recipient is left empty, so Send stays disabled; the user presses the accept key.
+            Llamar(oNuevo, "frmMensajeNuevo_KeyDown", oNuevo, New KeyEventArgs(Parametros.Navegacion.keyAceptar))
+            Assert.NotEqual(DialogResult.OK, oNuevo.DialogResult)
+        Finally
+            oNuevo.Close()
+            oNuevo.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UnMensajeRecibidoQuedaLeidoAlAbrirlo()
         ' A message from the central office for shop 1, as the synchronisation leaves it.
         oBase.Ejecutar("INSERT INTO Mensajes (Tipo, Asunto, Mensaje, Propietario, Tienda, Enviado, Leido, VgeComunicacion) VALUES ('Mensaje', 'Inventario', 'Contar el lunes', 'C.Administrador', 1, 1, 0, 0)")
@@ -92,6 +109,26 @@ Public Class MensajesTests
             oMensajes.Dispose()
         End Try
         Assert.False(Helpers.DAL.Existe.CorreoPendiente)
+    End Sub
+
+    <Fact>
+    Public Sub LaBandejaDeEnviadosVaciaNoDejaBorrarNiImprimir()
+        ' The inbox holds a message from the central office; shop 1 has sent none.
+        oBase.Ejecutar("INSERT INTO Mensajes (Tipo, Asunto, Mensaje, Propietario, Tienda, Enviado, Leido, VgeComunicacion) VALUES ('Mensaje', 'Inventario', 'Contar el lunes', 'C.Administrador', 1, 1, 0, 0)")
+
+        Dim oMensajes As New frmMensajes
+        Try
+            oMensajes.Show()
+            Application.DoEvents()
+            Llamar(oMensajes, "BtBandeja_Click", Nothing, EventArgs.Empty)
+            Dim oVista As DevExpress.XtraGrid.Views.Card.CardView = Miembro(oMensajes, "CardView")
+            Assert.Equal(0, oVista.RowCount)
+            Assert.False(CType(Miembro(oMensajes, "BtEliminar"), Control).Enabled)
+            Assert.False(CType(Miembro(oMensajes, "BtImprimir"), Control).Enabled)
+        Finally
+            oMensajes.Close()
+            oMensajes.Dispose()
+        End Try
     End Sub
 
     <Fact>

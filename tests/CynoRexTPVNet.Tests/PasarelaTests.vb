@@ -106,6 +106,29 @@ Public Class PasarelaTests
     End Sub
 
     <Fact>
+    Public Sub UnaAnulacionDenegadaDejaLaVentaCobrada()
+        ' The card part is charged; the terminal then declines the cancellation of that charge.
+        PasarelaConexFlow("127.0.0.44")
+        Dim oTerminal As PaymentTerminal.Terminal = PaymentTerminal.Terminal.Create("conexflow", IPAddress.Parse("127.0.0.44"), -1, True)
+        oTerminal.Start()
+        Try
+            Pagos("TARJETA", 12.5)
+            Assert.True(Cobrar())
+        Finally
+            oTerminal.Stop()
+        End Try
+        oTerminal = PaymentTerminal.Terminal.Create("conexflow", IPAddress.Parse("127.0.0.44"), -1, False)
+        oTerminal.Start()
+        Try
+            Assert.False(VentanasCerradas(Function() Aplicacion.PasarelaDePago(True, Constantes.TipoMovimientoDeFondos.Otros)))
+        Finally
+            oTerminal.Stop()
+        End Try
+        ' The charge still stands.
+        Assert.True(Aplicacion.blnCobradoConPasarelaPago)
+    End Sub
+
+    <Fact>
     Public Sub UnCobroSinTarjetaNoPasaPorLaPasarela()
         ' No terminal listens: a cash-only collect must not need one.
         PasarelaConexFlow("127.0.0.43")

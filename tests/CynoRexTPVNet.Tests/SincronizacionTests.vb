@@ -179,6 +179,39 @@ Public Class SincronizacionTests
     End Sub
 
     <Fact>
+    Public Sub SincronizarTraeElNuevoColorDeLetraDeUnBoton()
+        ' The shop also takes the till configuration. Item A1's button in section 1 has black
+        ' lettering (Win32 colour 0) at the till, as an earlier synchronisation left it.
+        oCentral.Ejecutar("UPDATE Tiendas SET SincronizarConfTpv=1")
+        oBase.Ejecutar("DELETE FROM TpvArticulosConfiguracion")
+        oBase.Ejecutar("INSERT INTO TpvArticulosConfiguracion (CodigoDeArticulo, EsFamilia, SeccionId, Descripcion, Ocultar, ColorFuente, FechaUltimaModificacion) VALUES ('A1', 0, '1', 'Pan', 0, '0', '" & Now.AddDays(-2).ToString("yyyy-MM-dd HH:mm:ss") & "')")
+        ' At the central the button's lettering is changed to red (Win32 colour 255).
+        oCentral.Ejecutar("DELETE FROM TpvArticulosConfiguracion")
+        oCentral.Ejecutar("INSERT INTO TpvArticulosConfiguracion (CodigoDeArticulo, EsFamilia, SeccionId, Descripcion, Ocultar, ColorFuente, FechaUltimaModificacion) VALUES ('A1', 0, '1', 'Pan', 0, '255', GETDATE())")
+
+        SincronizarAhora()
+
+        Assert.Equal("255", VGSQL.ExecuteSQLScalar("SELECT ColorFuente FROM TpvArticulosConfiguracion WHERE CodigoDeArticulo='A1' AND EsFamilia=0 AND SeccionId='1'", True))
+    End Sub
+
+    ''' <summary>Utilidades > Comunicaciones, then "Sincronizar ahora" on its window.</summary>
+    Private Shared Sub SincronizarAhora()
+        Dim oVentas As frmVentas = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmVentas)), frmVentas)
+        GC.SuppressFinalize(oVentas)
+        GetType(frmVentas).GetField("sPermisosVendedor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oVentas, ";")
+        Using oTemporizador As New Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As frmSincronizar In Application.OpenForms.OfType(Of frmSincronizar)().ToList()
+                                                   oTemporizador.Stop()
+                                                   GetType(frmSincronizar).GetMethod("BtSincronizar_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {Nothing, EventArgs.Empty})
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            GetType(frmVentas).GetMethod("ProcesaAccion", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oVentas, New Object() {"UtilidadesComunicaciones", Nothing})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UnaVentaSubeALaCentral()
         For Each sTabla As String In {"DiarioCaja", "Estadisticas", "MovimientosAlmacen"}
             oCentral.Ejecutar("DELETE FROM " & sTabla)

@@ -118,6 +118,21 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub ImprimirLasExistenciasAntesDeCargarlasNoFalla()
+        Dim f As New frmListadoExistencias
+        Mostrar(f, Sub() Llamar(f, "BtImprimir_Click", f, EventArgs.Empty))
+        Assert.DoesNotContain(lstAvisos, Function(s) s.StartsWith("ERROR"))
+    End Sub
+
+    <Fact>
+    Public Sub UnInventarioNuevoSinLineasSePuedeIncorporar()
+        Dim f As New frmInventarios
+        Mostrar(f, Sub() Llamar(f, "BtActualizar_Click", f, EventArgs.Empty))
+        Assert.DoesNotContain(lstAvisos, Function(s) s.StartsWith("ERROR"))
+        Assert.Contains(lstAvisos, Function(s) s.StartsWith("frmInventariosActualizar"))
+    End Sub
+
+    <Fact>
     Public Sub UnaLineaDeInventarioIncorporadaEsElStockReal()
         Dim f As New frmInventarios
         Dim strInventario As String = ""
@@ -232,6 +247,19 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub UnMovimientoSinMarcaDeEntradaSumaSegunSuTipo()
+        ' A purchase movement whose entry/exit mark was left empty; its type says entry.
+        oBase.Ejecutar("DELETE FROM MovimientosAlmacen")
+        oBase.Ejecutar("DELETE FROM TiposMovimientoAlmacen")
+        oBase.Ejecutar("INSERT INTO TiposMovimientoAlmacen (TipoDeMovimiento, Descripcion, EntradaOSalida) VALUES ('EC', 'Compra', 'E')")
+        oBase.Ejecutar("INSERT INTO MovimientosAlmacen (CodigoDeArticulo, Almacen, CodigoDeAlmacen, FechaMovimiento, TipoDeMovimiento, Cantidad, NumeroDocumento) VALUES ('A1', 1, 1, '" & Now.ToString("yyyy-MM-dd") & "', 'EC', 6, 'C-1')")
+        Dim fMovimientos As New frmHistoricoMovimientos With {.Articulo = "A1"}
+        Dim dtv As DataView = Nothing
+        Mostrar(fMovimientos, Sub() dtv = CType(Miembro(fMovimientos, "GridHistorico").DataSource, DataView))
+        Assert.Equal(6.0, CDbl(dtv(dtv.Count - 1)("Cantidad")))
+    End Sub
+
+    <Fact>
     Public Sub LaInformacionAdicionalDelArticuloVuelveEnElBuffer()
         Dim f As New frmInformacionAdicionalArticulo With {.Articulo = "A1"}
         Mostrar(f, Sub() Llamar(f, "BtAceptar_Click", f, EventArgs.Empty))
@@ -251,6 +279,24 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub ElAlmacenElegidoSeGuardaEnLaLineaDelPedido()
+        ' A stored customer order: its first line still without a warehouse, the second in the shop's.
+        oBase.Ejecutar("INSERT INTO DetallePedidosCliente (Serie, Numero, Año, CodigoDeArticulo, Descripcion, Cantidad, Almacen) VALUES ('T1', 5, " & Today.Year & ", 'A1', 'Pan', 1, NULL)")
+        oBase.Ejecutar("INSERT INTO DetallePedidosCliente (Serie, Numero, Año, CodigoDeArticulo, Descripcion, Cantidad, Almacen) VALUES ('T1', 5, " & Today.Year & ", 'A2', 'Leche', 2, 1)")
+        ' As the order's screen opens it (F7).
+        Dim f As New frmAlmacenPorLinea With {.Pedido = "T1-5/" & Today.Year, .EsPresupuesto = False, .PedidoClienteCentral = False}
+        Mostrar(f, Sub()
+                       ' The second line goes to the central warehouse, then Aceptar.
+                       Dim oVista = Miembro(f, "GCabecera")
+                       oVista.SetRowCellValue(oVista.LocateByValue(0, "CodigoDeArticulo", "A2"), "Almacen", "2 - Centro")
+                       Llamar(f, "BtAceptar_Click", f, EventArgs.Empty)
+                   End Sub)
+        Assert.DoesNotContain(lstAvisos, Function(s) s.StartsWith("ERROR"))
+        Assert.Equal(2, CInt(Valor("SELECT Almacen FROM DetallePedidosCliente WHERE CodigoDeArticulo='A2'")))
+        Assert.True(IsDBNull(Valor("SELECT Almacen FROM DetallePedidosCliente WHERE CodigoDeArticulo='A1'")))
+    End Sub
+
+    <Fact>
     Public Sub ElStockDelModeloSeVePorAlmacen()
         oBase.Ejecutar("DELETE FROM ArticulosModelo")
         oBase.Ejecutar("INSERT INTO ArticulosModelo (CodigoDeArticulo, Descripcion) VALUES ('M1', 'Camiseta')")
@@ -265,6 +311,22 @@ Public Class StockTests
         Mostrar(f, Sub() dtt = CType(Miembro(f, "GCModelos").DataSource, DataTable))
         Assert.DoesNotContain(lstAvisos, Function(s) s.StartsWith("ERROR"))
         Assert.Equal(New Object() {"A1", "5", "3"}, New Object() {dtt.Rows(0)("CodigoDeArticulo"), dtt.Rows(0)("1 - Tienda"), dtt.Rows(0)("2 - Centro")})
+    End Sub
+
+    <Fact>
+    Public Sub ElStockDelModeloSeVeConUnArticuloSinDescripcion()
+        oBase.Ejecutar("DELETE FROM ArticulosModelo")
+        oBase.Ejecutar("INSERT INTO ArticulosModelo (CodigoDeArticulo, Descripcion) VALUES ('M1', 'Camiseta')")
+        oBase.Ejecutar("UPDATE Articulos SET Modelo='M1', Descripcion=NULL WHERE CodigoDeArticulo='A1'")
+        oBase.Ejecutar("UPDATE Stocks SET Modelo='M1'")
+        Aplicacion.SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aplicacion.Aspecto.ActiveLookAndFeel)
+        Dim f As New frmModelosStock With {.Articulo = "A1", .Modelo = "M1"}
+        Dim bCargado As Boolean
+        Mostrar(New Form, Sub() bCargado = f.CargarDatos())
+        Dim dtt As DataTable = Nothing
+        Mostrar(f, Sub() dtt = CType(Miembro(f, "GCModelos").DataSource, DataTable))
+        Assert.True(bCargado, String.Join(" | ", lstAvisos))
+        Assert.Equal(New Object() {"A1", "", "5"}, New Object() {dtt.Rows(0)("CodigoDeArticulo"), dtt.Rows(0)("Descripcion"), dtt.Rows(0)("1 - Tienda")})
     End Sub
 
     <Fact>

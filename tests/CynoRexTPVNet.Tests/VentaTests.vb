@@ -35,6 +35,26 @@ Public Class VentaTests
         Assert.Equal(1L, CLng(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposoLin WHERE Mesa=0", True)))
     End Sub
 
+    ''' <summary>
+    ''' A shop that reads barcodes with a maximum length of 12: a scanned 13-digit code finds the
+    ''' article whose EAN-13 field holds its first 12 digits.
+    ''' </summary>
+    <Fact>
+    Public Sub UnCodigoDeBarrasMasLargoQueElMaximoEncuentraSuArticulo()
+        oBase.Ejecutar("UPDATE Articulos SET CodigoBarras_ean13='841234567890' WHERE CodigoDeArticulo='A1'")
+        Dim blnCodigoDeBarras As Boolean = Parametros.General.Configuracion.blnAccesoPorCodigoDeBarras
+        Dim intLongitud As Integer = Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras
+        Parametros.General.Configuracion.blnAccesoPorCodigoDeBarras = True
+        Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras = 12
+        Try
+            Assert.Equal(1, Aplicacion.Venta.InsertaLinea("8412345678905"))
+            Assert.Equal("Pan", Venta.Lineas.Rows(0)("Descripcion"))
+        Finally
+            Parametros.General.Configuracion.blnAccesoPorCodigoDeBarras = blnCodigoDeBarras
+            Parametros.Especiales.Configuracion.intLongitudMaxCodigoBarras = intLongitud
+        End Try
+    End Sub
+
     <Fact>
     Public Sub BorrarUnaLineaBajaElTotal()
         Aplicacion.Venta.InsertaLinea("A1")
@@ -43,6 +63,44 @@ Public Class VentaTests
         Assert.True(Aplicacion.Venta.SuprimeLinea(CInt(Venta.Lineas.Rows(0)("Contador"))))
         Assert.Equal(2.25, Venta.ImporteTotalVenta, 2)
         Assert.Equal(1L, CLng(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposoLin WHERE Mesa=0", True)))
+    End Sub
+
+    ''' <summary>
+    ''' A collected ticket recovered into the new sale as the screen's recover does it (Libera,
+    ''' Mesa.RecuperaDeEstadisticas, the sale loaded), one of its lines deleted: when the sale is
+    ''' loaded again, that line is not in it.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaLineaBorradaDeUnTicketRecuperadoNoVuelve()
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.PrepararCaja(oBase)
+        Cobro.Cobrar(Sub(f)
+                         Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete10"))
+                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                     End Sub, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Dim dttTicket As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM Estadisticas", False, True)
+        Dim iMesa As Integer = Venta.Cabecera.Rows(0)("Mesa")
+        Aplicacion.Venta.Libera()
+        Mesa.RecuperaDeEstadisticas(iMesa, dttTicket.Rows(0)("Serie"), dttTicket.Rows(0)("TipoDocumento"), 1, 1, 1, 0, CDate(dttTicket.Rows(0)("FechaFactura")), "")
+        Aplicacion.Venta = New Venta(iMesa)
+        Assert.Equal(2, Venta.Lineas.Rows.Count)
+        Assert.True(Aplicacion.Venta.SuprimeLinea(CInt(Venta.Lineas.Rows(0)("Contador"))))
+        Aplicacion.Venta = New Venta(iMesa)
+        Assert.Equal(1, Venta.Lineas.Rows.Count)
+        Assert.Equal("A2", Venta.Lineas.Rows(0)("CodigoDeArticulo"))
+    End Sub
+
+    ''' <summary>
+    ''' The sale changed to a customer with a 10% discount: the change is reported as done, and
+    ''' the line takes his discount.
+    ''' </summary>
+    <Fact>
+    Public Sub CambiarAUnClienteConDescuentoSeDaPorHecho()
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto) VALUES (9, 'Eva', 1, 0, 0, 10, 0)")
+        Aplicacion.Venta.InsertaLinea("A1")
+        Assert.True(Aplicacion.Venta.CambioDeCliente(9, Nothing))
+        Assert.Equal(1.35, Venta.ImporteTotalVenta, 2)
     End Sub
 
     ''' <summary>
