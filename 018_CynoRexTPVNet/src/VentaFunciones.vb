@@ -577,12 +577,7 @@ Partial Public Class Venta
                                                     ' never added. This return skips the resets at the
                                                     ' end, so they are done here.
                                                     If ActualizaLinea(Lineas.Rows(i).Item("Contador"), "CantidadFacturada", Lineas.Rows(i).Item("CantidadFacturada") + Fila.Item("CantidadFacturada"), True) Then
-                                                        CantidadPorDefecto = Configuracion.intCantidadPorDefecto
-                                                        PorDescuento = Cabecera.Rows(0).Item("PorDescuentoUltimo")
-                                                        DescripcionMacro = ""
-                                                        PrecioVentaMacro1 = False : PrecioVentaMacro2 = False
-                                                        PrecioVentaMacro3 = False : PrecioVentaMacro4 = False
-                                                        DescuentoMacro = False
+                                                        ReiniciarValoresDelEscaneo()
                                                         Return 1
                                                     Else
                                                         CantidadPorDefecto = Configuracion.intCantidadPorDefecto
@@ -633,12 +628,7 @@ Partial Public Class Venta
                             For i As Integer = 0 To Lineas.Rows.Count - 1
                                 If Lineas.Rows(i).Item("CodigoDeArticulo") = dttArticulos.Rows(0).Item("CodigoDeArticulo") Then
                                     If ActualizaLinea(Lineas.Rows(i).Item("Contador"), "CantidadFacturada", Lineas.Rows(i).Item("CantidadFacturada") + Fila.Item("CantidadFacturada"), True) Then
-                                        CantidadPorDefecto = Configuracion.intCantidadPorDefecto
-                                        PorDescuento = Cabecera.Rows(0).Item("PorDescuentoUltimo")
-                                        DescripcionMacro = ""
-                                        PrecioVentaMacro1 = False : PrecioVentaMacro2 = False
-                                        PrecioVentaMacro3 = False : PrecioVentaMacro4 = False
-                                        DescuentoMacro = False
+                                        ReiniciarValoresDelEscaneo()
                                         Return 1 ' Ha actualizado
                                     Else
                                         RaiseEvent VentaError(New EventArgs, "") ' Ha fallado la actualización del artículo
@@ -671,16 +661,7 @@ Partial Public Class Venta
                     Fila.Item("ImportePVP") = Fila.Item("CantidadFacturada") * Fila.Item("PrecioVenta")
                 End If
 
-                ' Per-scan state goes back to defaults so the next article does not inherit
-                ' this one's quantity, discount, description prefix or macro price.
-                CantidadPorDefecto = Configuracion.intCantidadPorDefecto
-                PorDescuento = Cabecera.Rows(0).Item("PorDescuentoUltimo")
-                DescripcionMacro = ""
-
-                ' Para no aplicar dos veces el descuento y la promoción
-                PrecioVentaMacro1 = False : PrecioVentaMacro2 = False
-                PrecioVentaMacro3 = False : PrecioVentaMacro4 = False
-                DescuentoMacro = False
+                ReiniciarValoresDelEscaneo()
             Else
                 RaiseEvent VentaError(New EventArgs, "") ' msg_ArticuloNoEncontrado
                 Return 0
@@ -713,6 +694,21 @@ Partial Public Class Venta
             End If
         End Try
     End Function
+
+    ''' <summary>
+    ''' Per-scan state goes back to defaults so the next article does not inherit this one's
+    ''' quantity, discount, description prefix or macro price.
+    ''' </summary>
+    Private Sub ReiniciarValoresDelEscaneo()
+        CantidadPorDefecto = Configuracion.intCantidadPorDefecto
+        PorDescuento = Cabecera.Rows(0).Item("PorDescuentoUltimo")
+        DescripcionMacro = ""
+
+        ' Para no aplicar dos veces el descuento y la promoción
+        PrecioVentaMacro1 = False : PrecioVentaMacro2 = False
+        PrecioVentaMacro3 = False : PrecioVentaMacro4 = False
+        DescuentoMacro = False
+    End Sub
 
 
 End Class
