@@ -132,7 +132,7 @@ Partial Public Class frmMovimientoDeFondos
         Dim intFCobro As Integer
         ' Amounts start at zero. The row of the usual payment method is remembered for initial
         ' focus; intFCobro stays 0 if none matches.
-        For i = 0 To Me.GridView.DataRowCount
+        For i = 0 To Me.GridView.DataRowCount - 1
             Me.GridView.SetRowCellValue(i, Me.GridView.Columns("Importe"), 0)
             Me.GridView.SetRowCellValue(i, Me.GridView.Columns("ImporteDivisaOrigen"), 0)
             If Me.GridView.GetRowCellValue(i, Me.GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
@@ -176,8 +176,8 @@ Partial Public Class frmMovimientoDeFondos
             Dim dttPedido, dttPedidos As DataTable
             Dim blnFormaDePagoEncontrada As Boolean
             ' Read online through the web service when it is enabled and the store has
-            ' OnlineEncargos set. Otherwise read from the local PedidosClientes table. Only the
-            ' web-service path maps DBNull to 0 or "".
+            ' OnlineEncargos set. Otherwise read from the local PedidosClientes table. Both
+            ' paths map DBNull to 0 or "".
             If Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0)("OnlineEncargos") Then
                 dttPedido = Aplicacion.WS.CargarPedidoCliente(Aplicacion.iOfficeClienteID, intAñoEncargo, strSerieEncargo, lngNumeroEncargo).Tables(0).Copy
                 dACuentaEncargo = IIf(dttPedido.Rows(0)("EntregaACuenta") Is DBNull.Value, 0, dttPedido.Rows(0)("EntregaACuenta"))
@@ -189,16 +189,16 @@ Partial Public Class frmMovimientoDeFondos
                 dttPedidos = VGSQL.ExecuteSQL2DT("SELECT * FROM PedidosClientes WHERE Año=" & intAñoEncargo & _
                                                         " AND Serie='" & Replace(strSerieEncargo, "'", "''") & _
                                                         "' AND Numero=" & lngNumeroEncargo, False, True)
-                dACuentaEncargo = dttPedidos.Rows(0)("EntregaACuenta")
-                sFormaPagoEncargo = dttPedidos.Rows(0)("FormaDePago")
-                strObservacionesEncargo = dttPedidos.Rows(0)("Observaciones")
+                dACuentaEncargo = IIf(dttPedidos.Rows(0)("EntregaACuenta") Is DBNull.Value, 0, dttPedidos.Rows(0)("EntregaACuenta"))
+                sFormaPagoEncargo = IIf(dttPedidos.Rows(0)("FormaDePago") Is DBNull.Value, "", dttPedidos.Rows(0)("FormaDePago"))
+                strObservacionesEncargo = IIf(dttPedidos.Rows(0)("Observaciones") Is DBNull.Value, "", dttPedidos.Rows(0)("Observaciones"))
             End If
 
             ' The advance is capped at the sale total. For example, an advance of 50 on a 30 sale
             ' puts 30 in the row.
             If dACuentaEncargo > 0 Then
                 blnFormaDePagoEncontrada = False
-                For i = 0 To Me.GridView.DataRowCount
+                For i = 0 To Me.GridView.DataRowCount - 1
                     If Me.GridView.GetRowCellValue(i, Me.GridView.Columns("FormaDePago")) = sFormaPagoEncargo Then
                         Me.GridView.SetRowCellValue(i, Me.GridView.Columns("Importe"), Math.Min(dACuentaEncargo, Venta.ImporteTotalVenta))
                         Me.GridView.SetRowCellValue(i, Me.GridView.Columns("ImporteDivisaOrigen"), Math.Round(Val(Math.Min(dACuentaEncargo, Venta.ImporteTotalVenta)) * Me.GridView.GetRowCellValue(i, Me.GridView.Columns("FactorCambioDivisa")), Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")))
@@ -213,7 +213,7 @@ Partial Public Class frmMovimientoDeFondos
                 ' the advance on that row.
                 If blnFormaDePagoEncontrada = False Then
                     sFormaPagoEncargo = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual
-                    For i = 0 To Me.GridView.DataRowCount
+                    For i = 0 To Me.GridView.DataRowCount - 1
                         If Me.GridView.GetRowCellValue(i, Me.GridView.Columns("FormaDePago")) = sFormaPagoEncargo Then
                             Me.GridView.SetRowCellValue(i, Me.GridView.Columns("Importe"), Math.Min(dACuentaEncargo, Venta.ImporteTotalVenta))
                             Me.GridView.SetRowCellValue(i, Me.GridView.Columns("ImporteDivisaOrigen"), Math.Round(Val(Math.Min(dACuentaEncargo, Venta.ImporteTotalVenta)) * Me.GridView.GetRowCellValue(i, Me.GridView.Columns("FactorCambioDivisa")), Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")))
@@ -265,17 +265,17 @@ Partial Public Class frmMovimientoDeFondos
     Private Sub GridView_FocusedRowChanged(ByVal sender As System.Object, ByVal e As DevExpress.XtraGrid.Views.Base.FocusedRowChangedEventArgs) Handles GridView.FocusedRowChanged
 
         ' When closing a customer order, leaving the order's payment-method row with less than the
-        ' advance puts the full advance back before focus moves. This restores the whole
-        ' dACuentaEncargo, not the Math.Min with the sale total used in Load.
-        If Me.TipoMovimientoDeFondos = Constantes.TipoMovimientoDeFondos.AlbaranCliente AndAlso Me.CancelarEncargo IsNot Nothing AndAlso Me.GridView.GetRowCellValue(e.PrevFocusedRowHandle, "FormaDePago") = sFormaPagoEncargo AndAlso Me.GridView.GetRowCellValue(e.PrevFocusedRowHandle, "Importe") < dACuentaEncargo Then
+        ' advance puts the advance back before focus moves. This restores the same Math.Min
+        ' of dACuentaEncargo with the sale total used in Load.
+        If Me.TipoMovimientoDeFondos = Constantes.TipoMovimientoDeFondos.AlbaranCliente AndAlso Me.CancelarEncargo IsNot Nothing AndAlso Me.GridView.GetRowCellValue(e.PrevFocusedRowHandle, "FormaDePago") = sFormaPagoEncargo AndAlso Me.GridView.GetRowCellValue(e.PrevFocusedRowHandle, "Importe") < Math.Min(dACuentaEncargo, Venta.ImporteTotalVenta) Then
             'No permitir seleccionar otra forma de pago hasta que no se entregue lo a cuenta del encargo
-            Me.GridView.SetRowCellValue(e.PrevFocusedRowHandle, "Importe", dACuentaEncargo)
-            Me.GridView.SetRowCellValue(e.PrevFocusedRowHandle, "ImporteDivisaOrigen", dACuentaEncargo * Me.GridView.GetRowCellValue(e.PrevFocusedRowHandle, "FactorCambioDivisa"))
+            Me.GridView.SetRowCellValue(e.PrevFocusedRowHandle, "Importe", Math.Min(dACuentaEncargo, Venta.ImporteTotalVenta))
+            Me.GridView.SetRowCellValue(e.PrevFocusedRowHandle, "ImporteDivisaOrigen", Math.Min(dACuentaEncargo, Venta.ImporteTotalVenta) * Me.GridView.GetRowCellValue(e.PrevFocusedRowHandle, "FactorCambioDivisa"))
             ActualizaImporteTotal()
         End If
 
-        ' blnCargando is set True only at the end of Load, so after loading the handler stops here
-        ' once the advance check is done.
+        ' blnCargando is set at the end of Load and cleared by the first Activated, which restores
+        ' the saved layout; until then the handler stops here once the advance check is done.
         If blnCargando Then Exit Sub
 
         ActualizaImporteTotal()
@@ -294,9 +294,9 @@ Partial Public Class frmMovimientoDeFondos
 
     Private Sub Grid_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid.Leave
         With Me.GridView
-            ' Leaving the grid copies Importe into ImporteDivisaOrigen for the focused row, with
-            ' no conversion factor applied.
-            .SetRowCellValue(.FocusedRowHandle, .Columns("ImporteDivisaOrigen"), .GetRowCellValue(.FocusedRowHandle, .Columns("Importe")))
+            ' Leaving the grid sets ImporteDivisaOrigen for the focused row from Importe, with
+            ' the conversion factor applied.
+            .SetRowCellValue(.FocusedRowHandle, .Columns("ImporteDivisaOrigen"), Math.Round(Val(.GetRowCellValue(.FocusedRowHandle, .Columns("Importe"))) * .GetRowCellValue(.FocusedRowHandle, .Columns("FactorCambioDivisa")), Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")))
         End With
         ActualizaImporteTotal()
         Me.blnPrimeraEdicion = True
