@@ -223,8 +223,8 @@ Partial Public Class frmMovimientoDeFondos
                             dblImporteRecibo = 0
 
                             For i As Integer = 0 To Me.arlRecibos.Count - 1
-                                ' On a web-service error the loop stops early. The partial total
-                                ' then goes on to the checks below.
+                                ' On a web-service error the processing stops and nothing is
+                                ' posted.
                                 If blnUtilizarWS AndAlso CType(Aplicacion.dttTienda.Rows(0).Item("OnlineClienteTesoreria"), Boolean) Then
                                     Try
                                         dblImporteRecibo = CType(ObtenerReciboWS(CLng(arlRecibos.Item(i))).Rows(0).Item("Importe"), Double)
@@ -246,7 +246,7 @@ Partial Public Class frmMovimientoDeFondos
                                         dblImporteTotalVales += dblImporteRecibo
                                     Catch ex As Exception
                                         XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                                        Exit For
+                                        Exit Function
                                     End Try
                                 Else
                                     ' A NULL amount reads as 0, so such a receipt adds nothing to
@@ -324,6 +324,9 @@ Partial Public Class frmMovimientoDeFondos
                                 Me.Cursor = Cursors.Default
                                 'Cancelar pasarela de pago
                                 Aplicacion.PasarelaDePago(True, TipoMovimientoDeFondos.Otros)
+                                Aplicacion.blnCobradoConPasarelaPago = False
+                                XtraMessageBox.Show(ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                Exit Function
                             End Try
 
                             Me.Imprimir()
