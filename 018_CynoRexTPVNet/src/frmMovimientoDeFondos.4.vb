@@ -195,8 +195,8 @@ Partial Public Class frmMovimientoDeFondos
 
                 End If
 
-                ' Actualizamos la Cinta, a todos los asientos anteriores con la Serie y Factura correspondiente.
-                For j = 0 To arlPosicionesCancelacion.Count - 1
+                ' Actualizamos la Cinta, al asiento de este recibo con la Serie y Factura correspondiente.
+                For j = arlPosicionesCancelacion.Count - 1 To arlPosicionesCancelacion.Count - 1
                     VGSQL.ExecuteSQL("UPDATE DiarioCaja SET IdMovimientoCliente='" & strIdMovimiento & "' WHERE Posicion=" & arlPosicionesCancelacion.Item(j), False, True)
                 Next
 
