@@ -43,7 +43,7 @@ Partial Public Class frmMovimientoDeFondos
             .Add("ImporteDivisaOrigen", GetType(Double))
         End With
 
-        For lngFila = 0 To GridView.DataRowCount
+        For lngFila = 0 To GridView.DataRowCount - 1
             strFormaDePago = GridView.GetRowCellValue(lngFila, GridView.Columns("FormaDePago"))
             ' Each amount is rounded to the company's DecimalesImporte before it is added, so the
             ' total is a sum of rounded values.
