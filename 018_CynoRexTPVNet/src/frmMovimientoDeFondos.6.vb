@@ -237,7 +237,7 @@ Partial Public Class frmMovimientoDeFondos
     ''' </summary>
     Private Sub ActualizaImporteTotal()
         Dim dblTotal As Double
-        For i As Integer = 0 To GridView.DataRowCount
+        For i As Integer = 0 To GridView.DataRowCount - 1
             dblTotal = dblTotal + GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen"))
         Next
         lbIImportes.Text = Format(dblTotal, TelviZa.Helpers.String.FormatStringNumeric(Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")))
