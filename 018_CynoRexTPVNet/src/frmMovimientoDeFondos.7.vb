@@ -154,7 +154,7 @@ Partial Public Class frmMovimientoDeFondos
                         strDescripcion = Mid(dttConceptos.Rows(CInt(txtIdConcepto.EditValue) - 1).Item("Descripcion") & " - " & txtDescripcion.Text, 1, 50)
                         strIdConcepto = dttConceptos.Rows(CInt(txtIdConcepto.EditValue) - 1).Item("IdConcepto")
                         arlDataRow = dttConceptos.Select("IdConcepto='CO'", "IdConcepto")
-                        If Not arlDataRow Is Nothing Then
+                        If arlDataRow.Length > 0 Then
                             strDescripcion = Mid(arlDataRow(0).Item("Descripcion") & " - " & txtDescripcion.Text, 1, 50)
                             strIdConcepto = arlDataRow(0).Item("IdConcepto")
                         End If
@@ -246,7 +246,7 @@ Partial Public Class frmMovimientoDeFondos
                             strDescripcion = Mid(dttConceptos.Rows(CInt(txtIdConcepto.EditValue) - 1).Item("Descripcion") & " - " & txtDescripcion.Text, 1, 50)
                             strIdConcepto = dttConceptos.Rows(CInt(txtIdConcepto.EditValue) - 1).Item("IdConcepto")
                             arlDataRow = dttConceptos.Select("IdConcepto='CO'", "IdConcepto")
-                            If Not arlDataRow Is Nothing Then
+                            If arlDataRow.Length > 0 Then
                                 strDescripcion = Mid(arlDataRow(0).Item("Descripcion") & " - " & Aplicacion.CadenaTraducida("Generico", "Ticket", False) & ":" & dteFicticia.Rows(0).Item("NumeroDocumento"), 1, 50)
                                 strIdConcepto = arlDataRow(0).Item("IdConcepto")
                             End If
@@ -402,7 +402,7 @@ Partial Public Class frmMovimientoDeFondos
                                 VGSQL.ExecuteSQL("UPDATE Recibos SET Situacion='CO' WHERE NumeroRecibo=" & dteFicticia.Rows(0).Item("NumeroRecibo"), False, True)
                             End If
                             'actualiza el movimiento del diario con el movimiento de Cliente
-                            VGSQL.ExecuteSQL("UPDATE DiarioCaja SET IdMovimientoCliente='" & ComillasSQL(strIdMovimientoCliente) & "' WHERE Posicion=" & lngPosicionRelacionada, False, True)
+                            If Not IsDBNull(dteFicticia.Rows(0).Item("TipoDocumento")) Then VGSQL.ExecuteSQL("UPDATE DiarioCaja SET IdMovimientoCliente='" & ComillasSQL(strIdMovimientoCliente) & "' WHERE Posicion=" & lngPosicionRelacionada, False, True)
                         Else
                             If Aplicacion.blnUtilizarWS = True AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineClienteTesoreria") Then
                                 If Not UpdateReciboWS(dteFicticia) Then
@@ -430,7 +430,7 @@ Partial Public Class frmMovimientoDeFondos
             bCreandoVale = False
             dImporteValeCreado = 0
             'Realizar el Cobro/Pago y Actualizar las Formas de Pago y el Diario de Caja
-            For iIdRecibo = 0 To GridView.DataRowCount 'Nos cargamos la última pq es la línea en blanco para el getrowcellvalue (caram que hay más lineas).
+            For iIdRecibo = 0 To GridView.DataRowCount - 1 'Nos cargamos la última pq es la línea en blanco para el getrowcellvalue (caram que hay más lineas).
 
                 sFormaDePago = GridView.GetRowCellValue(iIdRecibo, GridView.Columns("FormaDePago"))
                 dblImportePorFormasDePago = Venta.RedondearDecimalesImporte(GridView.GetRowCellValue(iIdRecibo, GridView.Columns("ImporteDivisaOrigen")), Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
@@ -456,6 +456,7 @@ Partial Public Class frmMovimientoDeFondos
                     ' row of 100 give -20.
                     If TipoMovimientoDeFondos = Constantes.TipoMovimientoDeFondos.Cobro AndAlso dblImportePago <> 0 AndAlso dblImportePago > dblImporteTotalFinal AndAlso dblImportePorFormasDePago < dblImportePago Then
                         dblImportePorFormasDePago = dblImportePorFormasDePago - dblImportePago
+                        dblImportePago = 0
                     End If
 
 
@@ -500,7 +501,7 @@ Partial Public Class frmMovimientoDeFondos
                                 If dblTotalIgual = dblImportePorFormasDePago Then
                                     arlDataRow = dttConceptos.Select("IdConcepto='" & strIdConcepto & "'", "IdConcepto")
                                     If Not arlDataRow Is Nothing AndAlso arlDataRow(0).Item("Asiento") <> 4 Then arlDataRow = dttConceptos.Select("IdConcepto='CO'", "IdConcepto")
-                                    If Not arlDataRow Is Nothing Then
+                                    If arlDataRow.Length > 0 Then
                                         strDescripcion = Mid(arlDataRow(0).Item("Descripcion") & " - " & txtDescripcion.Text, 1, 50)
                                         strIdConcepto = arlDataRow(0).Item("IdConcepto")
                                     End If
@@ -910,15 +911,15 @@ Partial Public Class frmMovimientoDeFondos
             End If
 
         Catch ex As Exception
-            ' Nothing is rethrown. After a rollback, whether from an exception or a failed
-            ' web-service step, the Sub returns normally, and an exception is only reported with
-            ' Informacion severity.
+            ' An exception is logged and rethrown after the rollback, so the caller neither
+            ' prints nor closes with OK. A failed web-service step returns normally.
             If Aplicacion.blnSQLCompac = True Then
                 Aplicacion.TransactionCobrarCOMPACT.Rollback()
             Else
                 Aplicacion.TransactionCobrarSQL.Rollback()
             End If
             Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Informacion)
+            Throw
         End Try
 
     End Sub
