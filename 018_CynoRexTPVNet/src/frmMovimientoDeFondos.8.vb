@@ -339,7 +339,7 @@ Partial Public Class frmMovimientoDeFondos
                                                    EscaparTextoSQL(dttEncargo.Rows(0)("Serie")),
                                                    Aplicacion.intNumeroDeTienda,
                                                    EscaparTextoSQL("MC" & Strings.Left(CStr(dttEncargo.Rows(0)("Serie") & "000"), 3) & Strings.Right(CStr(Year(Aplicacion.ObtenerFecha(False))), 2) & Strings.Right("00000000" & strIdMovimientoCliente.Substring(InStr(strIdMovimientoCliente, "-")), 8)),
-                                                   Year(dteFechaMovimiento),
+                                                   Year(CDate(dttEncargo.Rows(0)("FechaDocumento"))),
                                                    EscaparTextoSQL(dttEncargo.Rows(0)("Serie")),
                                                    Venta.Vendedor.Rows(0)("Vendedor"))
                             VGSQL.ExecuteSQL(strSQL, False, True)
@@ -359,7 +359,7 @@ Partial Public Class frmMovimientoDeFondos
                     arrPosiciones.Clear()
                 End If
             End If
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 strFormaDePago = CStr(GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")))
                 ' Each amount is rounded to the company's DecimalesImporte before it is added, so
                 ' dblImporteTotal equals the sum of the amounts booked.
@@ -567,7 +567,9 @@ Partial Public Class frmMovimientoDeFondos
                 drwFila("ImporteDtoPp") = 0
                 drwFila("Financ") = 0
                 drwFila("ImporteFinanc") = 0
-                drwFila("TipoDeFacturacion") = Venta.Cliente.Rows(0)("TipoFacturacion")
+                If Venta.Cliente.Rows(0)("TipoFacturacion") IsNot DBNull.Value Then
+                    drwFila("TipoDeFacturacion") = Venta.Cliente.Rows(0)("TipoFacturacion")
+                End If
                 drwFila("ImportePortesA") = 0
                 drwFila("ImporteDto2a") = 0
                 drwFila("ImporteDtoPpa") = 0
@@ -1108,6 +1110,8 @@ Partial Public Class frmMovimientoDeFondos
                 ' header warehouse on the note line.
                 If CancelarEncargo IsNot Nothing AndAlso Venta.Lineas.Rows(j)("LineaDeDocumentoOrigen") > 0 Then
                     dttDetallePedido = VGSQL.ExecuteSQL2DT("SELECT * FROM DetallePedidosCliente WHERE Contador=" & Venta.Lineas.Rows(j)("LineaDeDocumentoOrigen"), False, True)
+                Else
+                    dttDetallePedido = Nothing
                 End If
                 drwFila = dttDetalleAlbaran.NewRow()
                 drwFila("Año") = dttAlbaranCliente.Rows(0)("Año")
@@ -1170,7 +1174,7 @@ Partial Public Class frmMovimientoDeFondos
                 End If
                 If Not Venta.Cliente.Rows(0)("ExentoDeIva") Then
                     If Venta.TipoDeTarifa.Rows(0)("IvaIncluido") AndAlso Not Venta.Cliente.Rows(0)("VentasConIvaIncluido") Then
-                        drwFila("Importe") = 100 * Venta.Lineas.Rows(j)("Importe") / (100 + Venta.Lineas.Rows(j)("PorImpuestos"))
+                        drwFila("Importe") = 100 * drwFila("Importe") / (100 + Venta.Lineas.Rows(j)("PorImpuestos"))
                     End If
                     If Not Venta.TipoDeTarifa.Rows(0)("IvaIncluido") AndAlso Venta.Cliente.Rows(0)("VentasConIvaIncluido") Then
                         drwFila("Importe") += drwFila("Importe") * Venta.Lineas.Rows(j)("PorImpuestos") / 100
@@ -1191,7 +1195,7 @@ Partial Public Class frmMovimientoDeFondos
                 ' For a reserved order ('RE') with stock-in-reserve updates on, the in-memory
                 ' order line is given the delivered quantity before the reserve movement is
                 ' generated. The order row in the database is not changed here.
-                If CancelarEncargo IsNot Nothing AndAlso dttEncargo IsNot Nothing AndAlso dttEncargo.Rows.Count > 0 AndAlso dttEncargo.Rows(0)("Situacion") = "RE" AndAlso Parametros.General.Configuracion.blnActualizarStockEnReserva Then
+                If CancelarEncargo IsNot Nothing AndAlso dttEncargo IsNot Nothing AndAlso dttEncargo.Rows.Count > 0 AndAlso dttEncargo.Rows(0)("Situacion") = "RE" AndAlso Parametros.General.Configuracion.blnActualizarStockEnReserva AndAlso dttDetallePedido IsNot Nothing AndAlso dttDetallePedido.Rows.Count > 0 Then
                     dttDetallePedido.Rows(0)("Cantidad") = drwFila("Cantidad")
                     Rutinas.GenerarMovimientoAlmacenReserva(dttEncargo, dttDetallePedido.Rows(0), True)
                 End If
@@ -1283,7 +1287,7 @@ Partial Public Class frmMovimientoDeFondos
                 ' note collected, never below zero. Example: deposit 50 and total 30 leave 20;
                 ' deposit 50 and total 80 leave 0. dttEncargo still holds the value read before
                 ' the EntregaACuenta UPDATE above, so the earlier change is not seen here.
-                Rutinas.ActualizarEncargo(CDbl(dttEncargo.Rows(0)("EntregaACuenta") - Math.Min(CDbl(dttEncargo.Rows(0)("EntregaACuenta")), dblImporteTotal)), CobrarEncargoTotal)
+                Rutinas.ActualizarEncargo(If(dttEncargo.Rows(0)("EntregaACuenta") Is DBNull.Value, 0.0, CDbl(dttEncargo.Rows(0)("EntregaACuenta")) - Math.Min(CDbl(dttEncargo.Rows(0)("EntregaACuenta")), dblImporteTotal)), CobrarEncargoTotal)
                 Rutinas.GrabarAuditoria(Aplicacion.CadenaTraducidaT("Generico", "Encargo", False).ToUpper(), Aplicacion.CadenaTraducidaT("Generico", "Numero", False), CStr(dttEncargo.Rows(0)("Serie") & "-" & dttEncargo.Rows(0)("Numero") & "/" & dttEncargo.Rows(0)("Año")), "M")
             End If
             ' A note with no payment lines still gets one zero-amount till row under the habitual
