@@ -137,7 +137,7 @@ Partial Public Class frmMovimientoDeFondos
                 ' applies when it is inherited, and if not, the shop's invoice series. The
                 ' button series below overrides all of these when series editing is on.
                 If Parametros.General.Configuracion.blnAlbaranSerieCliente = True AndAlso Tabla3.Rows(0)("Serie") IsNot DBNull.Value Then
-                    Tabla4.Item("Serie") = Venta.Cliente.Rows(0)("Serie")
+                    Tabla4.Item("Serie") = Tabla3.Rows(0)("Serie")
                 Else
                     If Parametros.Impresion.Ticket.blnHeredarSeriePedido = True Then
                         Tabla4.Item("Serie") = .Rows(0)("Serie")
@@ -338,9 +338,9 @@ Partial Public Class frmMovimientoDeFondos
                     Tabla4.Item("Importe1") = .Rows(Indice)("Importe1")
                     Tabla4.Item("NumeroDePedido") = lngNumeroPedido
                     Tabla4.Item("DetallePedido") = .Rows(Indice)("Contador")
-                    Tabla4.Item("FechaPedido") = Tabla1.Rows(0)("FechaDocumento")
-                    Tabla4.Item("SerieNumeroDePedido") = Tabla1.Rows(0)("Serie")
-                    Tabla4.Item("AñoDePedido") = Tabla1.Rows(0)("Año")
+                    Tabla4.Item("FechaPedido") = dttPedido.Rows(0)("FechaDocumento")
+                    Tabla4.Item("SerieNumeroDePedido") = strSerie
+                    Tabla4.Item("AñoDePedido") = intAño
                     ' The order line's own warehouse replaces the header warehouse assigned
                     ' above.
                     Tabla4.Item("Almacen") = .Rows(Indice)("Almacen")
@@ -511,7 +511,7 @@ Partial Public Class frmMovimientoDeFondos
                                 strCodigoAlbaran &= Replace(Tabla6.Rows(0)("PrecioCosteReal"), sSeparadorDecimales, ".") & ","
                             End If
 
-                            strCodigoAlbaran &= Venta.Cliente.Rows(0)("CodigoDeCliente") & ")"
+                            strCodigoAlbaran &= Tabla3.Rows(0)("CodigoDeCliente") & ")"
                             Try
                                 If blnSQLCompac = False Then
                                     strCodigoAlbaran = strCodigoAlbaran & " ;SELECT scope_identity();"
@@ -544,7 +544,7 @@ Partial Public Class frmMovimientoDeFondos
             Next Indice
 
             'Guardar diario de caja
-            For Indice = 0 To GridView.DataRowCount
+            For Indice = 0 To GridView.DataRowCount - 1
                 strFormaDePago = GridView.GetRowCellValue(Indice, GridView.Columns("FormaDePago"))
                 ' Each amount is rounded to the company's decimals before use: 10.126 becomes
                 ' 10.13 with two decimals. Zero amounts still count toward the total but get
@@ -555,7 +555,7 @@ Partial Public Class frmMovimientoDeFondos
 
                     ' The concept is cut to 50 characters. Any payment-gateway suffix is added
                     ' after the cut.
-                    Campos = Mid(CadenaTraducidaT("frmMovimientoDeFondos", "FormText_AlbaranCliente", False) & " " & Tabla1.Rows(0)("Serie") & "-" & Tabla1.Rows(0)("Numero") & "/" & Format(Tabla1.Rows(0)("Año"), "yy"), 1, 50)
+                    Campos = Mid(CadenaTraducidaT("frmMovimientoDeFondos", "FormText_AlbaranCliente", False) & " " & Tabla1.Rows(0)("Serie") & "-" & Tabla1.Rows(0)("Numero") & "/" & Mid(Tabla1.Rows(0)("Año").ToString, 3), 1, 50)
 
                     Tabla8 = VGSQL.ExecuteSQL2DT("SELECT * FROM FormasDePago WHERE FormaDePago='" & ComillasSQL(strFormaDePago) & "'", False, True)
 
@@ -611,7 +611,7 @@ Partial Public Class frmMovimientoDeFondos
             ' posted, using the usual payment method and concept 'AB'. Together with the loop
             ' above, this means every delivery note always leaves at least one DiarioCaja row.
             If blnContabilizarCobro = False Then
-                Campos = Mid(CadenaTraducidaT("frmMovimientoDeFondos", "FormText_AlbaranCliente", False) & " " & Tabla1.Rows(0)("Serie") & "-" & Tabla1.Rows(0)("Numero") & "/" & Format(Tabla1.Rows(0)("Año"), "yy"), 1, 50)
+                Campos = Mid(CadenaTraducidaT("frmMovimientoDeFondos", "FormText_AlbaranCliente", False) & " " & Tabla1.Rows(0)("Serie") & "-" & Tabla1.Rows(0)("Numero") & "/" & Mid(Tabla1.Rows(0)("Año").ToString, 3), 1, 50)
                 strCodigoAlbaran = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Concepto, "
                 strCodigoAlbaran &= " FormaDePago, CobroOPago, Importe, "
                 strCodigoAlbaran &= " Situacion, Vendedor,ConceptoId, Cliente, Divisa,"
@@ -1226,6 +1226,7 @@ Partial Public Class frmMovimientoDeFondos
                             Else
                                 TransactionCobrarSQL.Rollback()
                             End If
+                            Me.Cursor = Cursors.Default
                             Return False
                         End If
 
@@ -1295,6 +1296,7 @@ Partial Public Class frmMovimientoDeFondos
                     Else
                         TransactionCobrarSQL.Rollback()
                     End If
+                    Me.Cursor = Cursors.Default
                     Return False
                 End If
 
@@ -1331,6 +1333,7 @@ Partial Public Class frmMovimientoDeFondos
                     Else
                         TransactionCobrarSQL.Rollback()
                     End If
+                    Me.Cursor = Cursors.Default
                     Return False
                 End If
 
@@ -1378,7 +1381,7 @@ Partial Public Class frmMovimientoDeFondos
             ' The deposit left on the order is the deposit minus whatever part of it the till
             ' total covered. A deposit of 30 with 50 paid leaves 0, and a deposit of 80 with
             ' 50 paid leaves 30.
-            DAL.Rutinas.ActualizarEncargo(dttPedido.Rows(0)("EntregaACuenta") - Math.Min(dttPedido.Rows(0)("EntregaACuenta"), dblImporteTotal), CobrarEncargoTotal)
+            DAL.Rutinas.ActualizarEncargo(If(dttPedido.Rows(0)("EntregaACuenta") Is DBNull.Value, 0.0, dttPedido.Rows(0)("EntregaACuenta") - Math.Min(dttPedido.Rows(0)("EntregaACuenta"), dblImporteTotal)), CobrarEncargoTotal)
             DAL.Rutinas.GrabarAuditoria(CadenaTraducidaT("Generico", "Encargo", False).ToUpper, CadenaTraducidaT("Generico", "Numero", False), dttPedido.Rows(0)("Serie") & "-" & dttPedido.Rows(0)("Numero") & "/" & dttPedido.Rows(0)("Año"), "M")
             ' These hold the key of the saved note once the method has returned True.
             iAño = Tabla1.Rows(0)("Año")
