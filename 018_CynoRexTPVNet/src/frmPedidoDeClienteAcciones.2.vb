@@ -25,6 +25,7 @@ Partial Public Class frmPedidoDeClienteAcciones
         Dim dttDetallePedidos As DataTable
         Dim drDocumento As DataRow
         Dim dttTiendaCentral As DataTable
+        Dim blnTransaccionAbierta As Boolean = False
 
         Try
             ' Passing False sets the cursor for local work. The web service path switches to True
@@ -47,6 +48,7 @@ Partial Public Class frmPedidoDeClienteAcciones
 
             ' This check fails before any transaction has been opened.
             If Not DAL.Rutinas.ComprobarPosibilidadDeCatalogosDiferentes(EsUnicoCatalogo, MiFabricante, dttLineasPedido) Then
+                Me.Cursor = Cursors.Default
                 Return False
             End If
 
@@ -60,11 +62,6 @@ Partial Public Class frmPedidoDeClienteAcciones
                 If dttCliente Is Nothing OrElse dttCliente.Rows.Count = 0 Then
                     XtraMessageBox.Show("No existe el cliente asociado a la tienda", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-                    If blnSQLCompac Then
-                        TransactionCobrarCOMPACT.Rollback()
-                    Else
-                        TransactionCobrarSQL.Rollback()
-                    End If
                     Me.Cursor = Cursors.Default
                     Return False
                 End If
@@ -73,12 +70,6 @@ Partial Public Class frmPedidoDeClienteAcciones
                 dttCliente = ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & dttTienda.Rows(0).Item("CodigoDeCliente"), False, True)
                 If dttCliente Is Nothing OrElse dttCliente.Rows.Count = 0 Then
                     XtraMessageBox.Show("No existe el cliente asociado a la tienda", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-
-                    If blnSQLCompac Then
-                        TransactionCobrarCOMPACT.Rollback()
-                    Else
-                        TransactionCobrarSQL.Rollback()
-                    End If
 
                     Me.Cursor = Cursors.Default
                     Return False
@@ -110,6 +101,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction
             End If
+            blnTransaccionAbierta = True
 
             ' dNumero is reused here. It stops being the source order's number and becomes the new
             ' order's number in the series chosen above. A result of 0 means the series does not
@@ -225,7 +217,8 @@ Partial Public Class frmPedidoDeClienteAcciones
                 If dblDtoEnPDE = 100 AndAlso Venta.ImporteTotalVenta = 0 Then
                     'Casos en los que la base imponible es cero. Utilizamos los datos del documento
 
-                    For iRes = 0 To Venta.Lineas.Rows.Count - 1
+                    drDocumento("ImporteDto1") = 0
+                    For iRes = 0 To dttLineasPedido.Rows.Count - 1
                         drDocumento("ImporteDto1") += dttLineasPedido.Rows(iRes).Item("Importe")
                     Next
 
@@ -757,13 +750,14 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL.Commit()
             End If
+            blnTransaccionAbierta = False
             Me.Cursor = Cursors.Default
 
             ' This update runs after the commit, so the transaction does not cover it. A failure
             ' here leaves the new order saved. A source order in situation 'RE' keeps its
             ' situation.
             If dttPedido.Rows(0).Item("Situacion") <> "RE" Then
-                ExecuteSQL("UPDATE PedidosClientes SET Situacion='AU' WHERE Año=" & dttPedidos.Rows(0).Item("Año") & " AND Serie='" & Replace(dttPedidos.Rows(0).Item("Serie"), "'", "''") & "' AND Numero=" & dttPedidos.Rows(0).Item("Numero"), False, True)
+                ExecuteSQL("UPDATE PedidosClientes SET Situacion='AU' WHERE Año=" & dttPedido.Rows(0).Item("Año") & " AND Serie='" & Replace(dttPedido.Rows(0).Item("Serie"), "'", "''") & "' AND Numero=" & dttPedido.Rows(0).Item("Numero"), False, True)
             End If
 
             ' The print offer comes only after a successful save, and it uses the new order's
@@ -779,12 +773,14 @@ Partial Public Class frmPedidoDeClienteAcciones
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             Call ErrorHandler(ex.Message, SeveridadError.Critico)
-            ' Any exception rolls back whichever transaction type is in use and reports the
-            ' failure as False.
-            If blnSQLCompac Then
-                TransactionCobrarCOMPACT.Rollback()
-            Else
-                TransactionCobrarSQL.Rollback()
+            ' Any exception rolls back the open transaction, whichever type is in use, and
+            ' reports the failure as False.
+            If blnTransaccionAbierta Then
+                If blnSQLCompac Then
+                    TransactionCobrarCOMPACT.Rollback()
+                Else
+                    TransactionCobrarSQL.Rollback()
+                End If
             End If
             Return False
         End Try
