@@ -26,6 +26,7 @@ Partial Public Class frmPedidoDeClienteAcciones
         Dim DocRow As DataRow
         Dim dttPedidosPRT As New DataTable
         Dim dttLineasPedidosPRT As New DataTable
+        Dim blnTransaccionIniciada As Boolean = False
 
 
         Try
@@ -47,6 +48,7 @@ Partial Public Class frmPedidoDeClienteAcciones
 
 
             If Not ComprobarPosibilidadDeCatalogosDiferentes(EsUnicoCatalogo, MiFabricante, Lineas) Then
+                Me.Cursor = Cursors.Default
                 Return False
             End If
 
@@ -72,6 +74,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction
             End If
+            blnTransaccionIniciada = True
 
             Dim dttCliente As DataTable
             Dim strSerie As String
@@ -517,7 +520,7 @@ Partial Public Class frmPedidoDeClienteAcciones
                     sDocumento = sDocumento & "'" & Replace("" & DocRow("Provincia"), "'", "''") & "',"
                 End If
 
-                sDocumento = sDocumento & "'" & Replace(DocRow("Nombre"), "'", "''") & "',"
+                sDocumento = sDocumento & "'" & Replace("" & DocRow("Nombre"), "'", "''") & "',"
                 sDocumento = sDocumento & DocRow("Tienda") & "," & DocRow("NumeroDeEmpresa") & ","
 
                 If DocRow("NotasPie") Is DBNull.Value Then
@@ -670,6 +673,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL.Commit()
             End If
+            blnTransaccionIniciada = False
 
             Me.Cursor = Cursors.Default
 
@@ -690,10 +694,12 @@ Partial Public Class frmPedidoDeClienteAcciones
             Me.Cursor = Cursors.Default
             Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Critico)
 
-            If (blnSQLCompac) Then
-                TransactionCobrarCOMPACT.Rollback()
-            Else
-                TransactionCobrarSQL.Rollback()
+            If blnTransaccionIniciada Then
+                If (blnSQLCompac) Then
+                    TransactionCobrarCOMPACT.Rollback()
+                Else
+                    TransactionCobrarSQL.Rollback()
+                End If
             End If
 
         End Try
