@@ -26,6 +26,7 @@ Partial Public Class frmPedidoDeClienteAcciones
         Dim dttbCache As DataTable
         Dim sGroupBy As String
         Dim dttDiarioCaja As DataTable
+        Dim blnTransaccionAbierta As Boolean = False
 
         Try
 
@@ -52,6 +53,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction
             End If
+            blnTransaccionAbierta = True
 
             sSql = "UPDATE PedidosClientes SET Estado='C'WHERE Año=" & iAño & " AND Serie='" & sSerie & "' AND Numero=" & lNumero
 
@@ -114,6 +116,7 @@ Partial Public Class frmPedidoDeClienteAcciones
                             Else
                                 TransactionCobrarSQL.Rollback()
                             End If
+                            Me.Cursor = Cursors.Default
                             Exit Try
                         End If
 
@@ -187,6 +190,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL.Commit()
             End If
+            blnTransaccionAbierta = False
 
             Me.Cursor = Cursors.Default
 
@@ -198,9 +202,9 @@ Partial Public Class frmPedidoDeClienteAcciones
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             ErrorHandler(ex.Message, SeveridadError.Critico)
-            If blnSQLCompac Then
+            If blnTransaccionAbierta AndAlso blnSQLCompac Then
                 TransactionCobrarCOMPACT.Rollback()
-            Else
+            ElseIf blnTransaccionAbierta Then
                 TransactionCobrarSQL.Rollback()
             End If
         End Try
@@ -219,6 +223,7 @@ Partial Public Class frmPedidoDeClienteAcciones
         Dim sMensaje As String
         Dim dceImporte As Double
         Dim dttDiarioCaja As DataTable
+        Dim blnTransaccionAbierta As Boolean = False
 
         Try
 
@@ -227,6 +232,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction
             End If
+            blnTransaccionAbierta = True
 
             Me.Cursor = CargarCursorWS(True)
 
@@ -307,6 +313,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Else
                 TransactionCobrarSQL.Commit()
             End If
+            blnTransaccionAbierta = False
 
             Me.Cursor = Cursors.Default
 
@@ -316,9 +323,9 @@ Partial Public Class frmPedidoDeClienteAcciones
         Catch ex As Exception
             Me.Cursor = Cursors.Default
             ErrorHandler(ex.Message, SeveridadError.Critico)
-            If blnSQLCompac Then
+            If blnTransaccionAbierta AndAlso blnSQLCompac Then
                 TransactionCobrarCOMPACT.Rollback()
-            Else
+            ElseIf blnTransaccionAbierta Then
                 TransactionCobrarSQL.Rollback()
             End If
         End Try
