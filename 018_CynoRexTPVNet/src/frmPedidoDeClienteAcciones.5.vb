@@ -12,6 +12,7 @@ Partial Public Class frmPedidoDeClienteAcciones : Inherits DevExpress.XtraEditor
             Dim AñoPCC As Integer
             Dim NumeroPCC As Long
             Dim SeriePCC As String = ""
+            Dim TransaccionAbierta As Boolean = False
 
             Try
 
@@ -31,6 +32,7 @@ Partial Public Class frmPedidoDeClienteAcciones : Inherits DevExpress.XtraEditor
                 Else
                     Aplicacion.TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction
                 End If
+                TransaccionAbierta = True
 
                 Dim Condicion As String
                 ' Reserved stock is released only while the order is still a reservation ("RE")
@@ -82,6 +84,7 @@ Partial Public Class frmPedidoDeClienteAcciones : Inherits DevExpress.XtraEditor
                 Else
                     Aplicacion.TransactionCobrarSQL.Commit()
                 End If
+                TransaccionAbierta = False
 
                 If XtraMessageBox.Show(Aplicacion.CadenaTraducida(Me.Name, "msg_DocOk", False), _
                                         Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), _
@@ -96,10 +99,12 @@ Partial Public Class frmPedidoDeClienteAcciones : Inherits DevExpress.XtraEditor
 
             Catch ex As Exception
                 Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Critico)
-                If Aplicacion.blnSQLCompac Then
-                    Aplicacion.TransactionCobrarCOMPACT.Rollback()
-                Else
-                    Aplicacion.TransactionCobrarSQL.Rollback()
+                If TransaccionAbierta Then
+                    If Aplicacion.blnSQLCompac Then
+                        Aplicacion.TransactionCobrarCOMPACT.Rollback()
+                    Else
+                        Aplicacion.TransactionCobrarSQL.Rollback()
+                    End If
                 End If
 
                 Return False
