@@ -32,6 +32,7 @@ Partial Public Class frmPedidoDeClienteAcciones
 
         Dim gstrSerieDestino As String
         Dim gstrSerieConMarca As String
+        Dim blnConfirmado As Boolean = False
 
         Try
 
@@ -572,17 +573,21 @@ Partial Public Class frmPedidoDeClienteAcciones
                 Else
                     Aplicacion.TransactionCobrarSQL.Commit()
                 End If
+                blnConfirmado = True
             End If
 
             '4ºIMPRIMIR PEDIDO CLIENTE GENERADO A PARTIR DE UN ENCARGO
             Helpers.DAL.Rutinas.ImprimirPedido(dttVentaInsertar.Rows(0).Item("Año"), dttVentaInsertar.Rows(0).Item("Serie"), lngNumeroDocumentoPCC, 2, 0)
 
+            Me.Cursor = Cursors.Default
             Return True
 
         Catch ex As Exception
 
             Me.Cursor = Cursors.Default
             Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Critico)
+
+            If blnConfirmado Then Return True
 
             If Aplicacion.blnSQLCompac Then
                 Aplicacion.TransactionCobrarCOMPACT.Rollback()
