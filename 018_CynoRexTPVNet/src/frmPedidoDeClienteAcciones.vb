@@ -247,6 +247,8 @@ Partial Public Class frmPedidoDeClienteAcciones
                             .Close()
                             .Dispose()
                         End With
+                        Me.Close()
+                        Me.Dispose()
                     End If
                 Else 'Bloque de generar.
                     ' With Generar set, the document is produced directly and the result follows
