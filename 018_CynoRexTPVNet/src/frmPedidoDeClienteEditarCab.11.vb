@@ -146,6 +146,9 @@ Partial Public Class frmPedidoDeClienteEditarCab
                 Catch ex As Exception
                     If Parametros.General.Configuracion.blnMostrarMensajesError = True Then MsgBox("Error en procesa pedido: " & ex.Message)
                     Aplicacion.PasarelaDePago(True, TipoMovimientoDeFondos.Otros)
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
+                    Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                    Exit Select
                 End Try
 
 
