@@ -232,11 +232,11 @@ Partial Public Class frmPedidoDeClienteEditarCab
             End If
         Next
         Grid.DataSource = dttFormasDePago
-        For intFila = 0 To Me.GridView.DataRowCount
+        For intFila = 0 To Me.GridView.DataRowCount - 1
             Me.GridView.SetRowCellValue(intFila, Me.GridView.Columns("Importe"), 0)
             Me.GridView.SetRowCellValue(intFila, Me.GridView.Columns("ImporteDivisaOrigen"), 0)
         Next
-        Me.GridView.FocusedRowHandle = intFila
+        Me.GridView.FocusedRowHandle = 0
         Me.GridView.FocusedColumn = Me.GridView.Columns("Importe")
     End Sub
     Private Sub ActualizaImportes(ByVal GridRow As Integer, ByVal dblImporteOrigen As Double)
