@@ -17,7 +17,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
         Me.cbModista.Width = Me.RG.Width - lbModista.Width - 10
 
         ' Side buttons take the space right of the notes box, less a 30-pixel margin.
-        Me.BtVendedor.Width = Me.Width - (Me.txObs.Left + Me.txObs.Width) - 30
+        Me.BtVendedor.Width = Me.Width - (Me.Grid.Left + Me.Grid.Width + 10 + Me.txObs.Width) - 30
         Me.BtCliente.Width = Me.BtVendedor.Width
         Me.BtSerie.Width = Me.BtVendedor.Width
         Me.BtAlmacen.Width = Me.BtVendedor.Width
@@ -70,7 +70,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
         Dim dbpCalculoTotal As Double = 0
         ' Sums ImporteDivisaOrigen, not Importe; Grid_Leave copies the focused row's Importe into
         ' it before recalculating.
-        For i As Integer = 0 To GridView.DataRowCount
+        For i As Integer = 0 To GridView.DataRowCount - 1
             dbpCalculoTotal += GridView.GetRowCellValue(i, GridView.Columns.Item("ImporteDivisaOrigen"))
         Next
         Return dbpCalculoTotal
@@ -202,9 +202,9 @@ Partial Public Class frmPedidoDeClienteEditarCab
                 If Me.blnPrimeraEdicion Then
                     If Me.blnDecimalPendiente Then
                         ' Multiplying by 1 converts the text under the current culture, so key 5
-                        ' after the separator gives ",5", which is 0.5 only where comma is the
-                        ' decimal separator.
-                        Me.GridView.SetRowCellValue(Me.GridView.FocusedRowHandle, "Importe", 1 * ("," & ButtonKey))
+                        ' after the separator gives the configured separator followed by 5, which
+                        ' is 0.5.
+                        Me.GridView.SetRowCellValue(Me.GridView.FocusedRowHandle, "Importe", 1 * (Aplicacion.sSeparadorDecimales & ButtonKey))
                         Me.blnDecimalPendiente = False
                     Else
                         Me.GridView.SetRowCellValue(Me.GridView.FocusedRowHandle, "Importe", 1 * ButtonKey)
@@ -213,7 +213,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
                     Me.blnPrimeraEdicion = False
                 Else
                     If Me.blnDecimalPendiente Then
-                        Me.GridView.SetRowCellValue(Me.GridView.FocusedRowHandle, "Importe", Me.GridView.GetRowCellValue(Me.GridView.FocusedRowHandle, "Importe") & "," & ButtonKey)
+                        Me.GridView.SetRowCellValue(Me.GridView.FocusedRowHandle, "Importe", Me.GridView.GetRowCellValue(Me.GridView.FocusedRowHandle, "Importe") & Aplicacion.sSeparadorDecimales & ButtonKey)
                         Me.blnDecimalPendiente = False
                         ' A zero typed right after the comma would be lost once the text becomes a
                         ' number. It is counted by lowering intDecimalesPermitidos and is
@@ -230,7 +230,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
                             ' Pads back the zeros counted so far. With 2 decimals, keys 1 2 , 0 5
                             ' give a pad of one zero and the text "12,05".
                             strImporte = strImporte.PadRight(Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte") - intDecimalesPermitidos, "0"c)
-                            Me.GridView.SetRowCellValue(Me.GridView.FocusedRowHandle, "Importe", Me.GridView.GetRowCellValue(Me.GridView.FocusedRowHandle, "Importe") & "," & strImporte & ButtonKey)
+                            Me.GridView.SetRowCellValue(Me.GridView.FocusedRowHandle, "Importe", Me.GridView.GetRowCellValue(Me.GridView.FocusedRowHandle, "Importe") & Aplicacion.sSeparadorDecimales & strImporte & ButtonKey)
                             If ButtonKey = 0 Then
                                 intDecimalesPermitidos -= 1
                                 bln2DecimalPendiente = True
@@ -274,7 +274,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
                     Me.blnDecimalPendiente = False
                     ProcesaTecla(GridView, Keys.Enter, "")
                 Case Aplicacion.sSeparadorDecimales
-                    ' Only sets the flag. The comma itself is written by the next digit key.
+                    ' Only sets the flag. The separator itself is written by the next digit key.
                     With GridView
                         Me.blnDecimalPendiente = True
                     End With
