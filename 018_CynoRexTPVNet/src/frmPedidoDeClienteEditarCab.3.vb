@@ -158,10 +158,10 @@ Partial Public Class frmPedidoDeClienteEditarCab
             ' Stops on the first row whose payment method equals the usual one, and that row gets
             ' the focus below. The grid must already be filled by CargaGrid for this search to
             ' find anything.
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then Exit For
             Next
-            GridView.FocusedRowHandle = i
+            If i < GridView.DataRowCount Then GridView.FocusedRowHandle = i
             GridView.FocusedColumn = GridView.Columns("Importe")
             intDecimalesPermitidos = Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte")
             sPermisosVendedor = Helpers.DAL.Rutinas.PermisosVendedor(0L)
@@ -217,8 +217,15 @@ Partial Public Class frmPedidoDeClienteEditarCab
     End Sub
 
     Private Sub frmPedidoDeClienteEditarCab_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        ' Whether the key counts as handled is decided by ProcesaTecla's result.
-        e.Handled = ProcesaTecla(sender, e.KeyData, "")
+        ' Whether the key counts as handled is decided by ProcesaTecla's result. The customer and
+        ' salesperson keys pass the same action as their buttons, so the permission check applies.
+        Dim sAccion As String = ""
+        If e.KeyData = Parametros.Navegacion.keyClientes Then
+            sAccion = "ArchivoClientes"
+        ElseIf e.KeyData = Parametros.Navegacion.keyVendedores Then
+            sAccion = "ArchivoVendedores"
+        End If
+        e.Handled = ProcesaTecla(sender, e.KeyData, sAccion)
     End Sub
 
 End Class
