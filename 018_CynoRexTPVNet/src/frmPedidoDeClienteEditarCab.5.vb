@@ -70,7 +70,7 @@ Partial Class frmPedidoDeClienteEditarCab
         End With
 
         With GridView
-            For I = 0 To .DataRowCount
+            For I = 0 To .DataRowCount - 1
                 sTemp = .GetRowCellValue(I, .Columns("FormaDePago"))
                 ' Each amount is rounded to the company's DecimalesImporte before it is added,
                 ' so the total is the sum of rounded amounts. With 2 decimals, 12.3456 counts
