@@ -97,7 +97,8 @@ Partial Public Class frmPedidoDeClienteEditarCab
 
         If CDbl(lbICambio.Text) > 0 Then
             blnHayCambio = True
-            For i = 0 To GridView.DataRowCount
+            dblEntregadoADevolver = CDbl(lbICambio.Text)
+            For i = 0 To GridView.DataRowCount - 1
                 dblImporteAdevolver = Math.Round(GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
 
                 If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
@@ -105,7 +106,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
                         dblEntregadoADevolver = 0
                         Exit For
                     Else
-                        dblEntregadoADevolver = Math.Round(CDbl(lbICambio.Text) - dblImporteAdevolver, Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesPrecio"))
+                        dblEntregadoADevolver = Math.Round(CDbl(lbICambio.Text) - dblImporteAdevolver, Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                         Exit For
                     End If
                 End If
@@ -116,14 +117,13 @@ Partial Public Class frmPedidoDeClienteEditarCab
         ' Second pass applies the change split. The habitual row gets its amount minus the change,
         ' or 0 when it cannot cover it. The leftover comes off the other rows in grid order until
         ' it reaches 0. Example: change 30, habitual 20, card 50 gives habitual 0 and card 40. If
-        ' no row uses the habitual method, dblEntregadoADevolver keeps its initial 0 and no row is
-        ' adjusted.
+        ' no row uses the habitual method, the whole change comes off the other rows.
         If blnHayCambio Then
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 dblImporteAdevolver = Math.Round(GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
 
                 If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
-                    If dblEntregadoADevolver = 0 Then
+                    If dblImporteAdevolver >= CDbl(lbICambio.Text) Then
                         ActualizaImportesOrigen(i, dblImporteAdevolver - CDbl(lbICambio.Text))
                     Else
                         ActualizaImportesOrigen(i, 0)
@@ -170,7 +170,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
             bAbrirCajon = False
 
             'METEMOS ENTREGAS
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 strFormaElegida = GridView.GetRowCellValue(i, GridView.Columns("FormaDePago"))
 
                 dblImporteDespreciable = Math.Round(GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
@@ -544,7 +544,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
                 ' Example: 2 × 90/100 × 121 = 217.8, or 180 when exempt at 21%.
                 dblCant = drwDiario("CantidadPteServir")
                 dblCant = dblCant * ((100 - drwDiario("PorDescuento")) / 100)
-                dblCant = dblCant * Venta.Lineas.Rows(intPosicion).Item("PrecioVenta")
+                dblCant = dblCant * IIf(Venta.Lineas.Rows(intPosicion).Item("PrecioVenta") Is DBNull.Value, 0, Venta.Lineas.Rows(intPosicion).Item("PrecioVenta"))
                 If Venta.Cliente.Rows(0).Item("ExentoDeIva") Then
                     dblCant = (dblCant * 100) / (100 + Venta.Lineas.Rows(intPosicion).Item("PorImpuestos"))
                 Else
