@@ -29,6 +29,8 @@ Partial Public Class frmPedidoDeClienteEditarCab
         ' commit. Every False path has rolled back first. It sets sPedidoFinal, bAbrirCajon
         ' and bCambiadaSituacionOK as side effects.
         Dim colPosicionesDiario As New ArrayList
+        Dim colJustificantes As New ArrayList
+        Dim iIndiceJustificante As Integer = 0
         Dim lContador As Long
         Dim bImprimirDivisa As Boolean
         Dim dblImporteFormaDePago, dblImporteTotalFormasDePago, dblImporte1, dblImporteCambioDivisa As Double
@@ -69,8 +71,8 @@ Partial Public Class frmPedidoDeClienteEditarCab
 
         Dim strCodigoCliente As String
 
-        ' The date and tape position are taken before the transaction opens. A failure here is
-        ' only reported in debug mode, and the save carries on.
+        ' The date and tape position are taken before the transaction opens. A failure here
+        ' abandons the save before anything is written.
         Try
             dtmFechaHora = Aplicacion.ObtenerFecha(True)
             lngPosicionCinta = Helpers.DAL.Rutinas.NuevaPosicionCinta()
@@ -78,6 +80,8 @@ Partial Public Class frmPedidoDeClienteEditarCab
             If Parametros.General.Configuracion.blnMostrarMensajesError Then
                 MsgBox("error 2 linesa ProcesaPedidoCliente")
             End If
+            Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Critico)
+            Return False
         End Try
 
         iNumeroRegistros = 0
@@ -87,18 +91,19 @@ Partial Public Class frmPedidoDeClienteEditarCab
         ' Change is handed back from the habitual payment form first. This pass only works out
         ' how much change that row cannot cover. Example: change 15, habitual row 10,
         ' remainder 5. If the habitual row is 20, the remainder is 0. With no habitual row in
-        ' the grid the remainder stays 0. A non-numeric label makes CType throw here, before
-        ' any Try, so the exception reaches the caller.
+        ' the grid the whole change is the remainder. A non-numeric label makes CType throw
+        ' here, before any Try, so the exception reaches the caller.
         If CType(lbICambio.Text, Double) > 0 Then
             bImprimirDivisa = True
-            For iCont = 0 To GridView.DataRowCount
+            dblImporteCambioDivisa = CType(lbICambio.Text, Double)
+            For iCont = 0 To GridView.DataRowCount - 1
                 dblImporteFormaDePago = Math.Round(GridView.GetRowCellValue(iCont, GridView.Columns("ImporteDivisaOrigen")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                 If GridView.GetRowCellValue(iCont, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                     If dblImporteFormaDePago >= CType(lbICambio.Text, Double) Then
                         dblImporteCambioDivisa = 0
                         Exit For
                     Else
-                        dblImporteCambioDivisa = Math.Round(CType(lbICambio.Text, Double) - dblImporteFormaDePago, Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesPrecio"))
+                        dblImporteCambioDivisa = Math.Round(CType(lbICambio.Text, Double) - dblImporteFormaDePago, Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                         Exit For
                     End If
                 End If
@@ -111,10 +116,10 @@ Partial Public Class frmPedidoDeClienteEditarCab
             ' absorb the remainder in grid order. Example: change 15, habitual 10, card 50.
             ' The habitual row becomes 0 and the card row becomes 45. This runs before the
             ' journal loop below reads ImporteDivisaOrigen from the same grid.
-            For iCont = 0 To GridView.DataRowCount
+            For iCont = 0 To GridView.DataRowCount - 1
                 dblImporteFormaDePago = Math.Round(GridView.GetRowCellValue(iCont, GridView.Columns("ImporteDivisaOrigen")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                 If GridView.GetRowCellValue(iCont, GridView.Columns("FormaDePago")) = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
-                    If dblImporteCambioDivisa = 0 Then
+                    If dblImporteFormaDePago >= CType(lbICambio.Text, Double) Then
                         Call ActualizaImportesOrigen(iCont, dblImporteFormaDePago - CType(lbICambio.Text, Double))
                     Else
                         Call ActualizaImportesOrigen(iCont, 0)
@@ -196,7 +201,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
             dblImporteTotalFormasDePago = 0.0
             bAbrirCajon = False
 
-            For iCont = 0 To GridView.DataRowCount
+            For iCont = 0 To GridView.DataRowCount - 1
                 strCodigoCliente = GridView.GetRowCellValue(iCont, GridView.Columns("FormaDePago"))
                 dblImporte1 = Math.Round(GridView.GetRowCellValue(iCont, GridView.Columns("ImporteDivisaOrigen")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                 dblImporteTotalFormasDePago += dblImporte1
@@ -779,7 +784,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
                 ' The audit records "A" for a new order and "M" for an edit.
                 Call Helpers.DAL.Rutinas.GrabarAuditoria(CadenaTraducidaT("Generico", "Encargo", False).ToUpper, CadenaTraducidaT("Generico", "Numero", False), dttPedido.Rows(0).Item("Serie") & "-" & dttPedido.Rows(0).Item("Numero") & "/" & dttPedido.Rows(0).Item("Año"), "A")
             Else
-                Call Helpers.DAL.Rutinas.GrabarAuditoria(CadenaTraducidaT("Generico", "Encargo", False).ToUpper, CadenaTraducidaT("Generico", "Numero", False), sSerie & "-" & lNumero & "/" & Year(dtmFechaHora), "M")
+                Call Helpers.DAL.Rutinas.GrabarAuditoria(CadenaTraducidaT("Generico", "Encargo", False).ToUpper, CadenaTraducidaT("Generico", "Numero", False), sSerie & "-" & lNumero & "/" & lAño, "M")
             End If
 
 
@@ -1029,19 +1034,22 @@ Partial Public Class frmPedidoDeClienteEditarCab
                         ' just after the dash. Example: series "A", sJusti "3-4521" gives
                         ' "MCA00" + yy + "00004521". The receipts below rebuild the same
                         ' string from FechaDocumento, so both parts must stay in step.
-                        strSQL = String.Format(strSQL, sJusti, "MC" & Strings.Left(dttPedido.Rows(0).Item("Serie") & "000", 3) & Strings.Right(dtmFechaHora.Date.Year, 2) & Strings.Right("00000000" & sJusti.Substring(InStr(sJusti, "-")), 8), lContador)
+                        strSQL = String.Format(strSQL, sJusti, "MC" & Strings.Left(dttPedido.Rows(0).Item("Serie") & "000", 3) & Strings.Right(Year(CDate(dttPedido.Rows(0).Item("FechaDocumento"))), 2) & Strings.Right("00000000" & sJusti.Substring(InStr(sJusti, "-")), 8), lContador)
                         VGSQL.ExecuteSQL(strSQL, False, True)
                     End If
 
                     'Actualizamos el Identificador del Movimiento de Cliente (IdMovimientoCliente) en DiarioCaja
                     VGSQL.ExecuteSQL("UPDATE DiarioCaja SET IdMovimientoCliente='" & sJusti & "' WHERE Posicion=" & colPosicionesDiario(iCont), False, True)
+                    colJustificantes.Add(sJusti)
                 Next
 
                 'Generamos los recibos en tesorería
-                For iCont = 0 To GridView.DataRowCount
+                For iCont = 0 To GridView.DataRowCount - 1
                     strCodigoCliente = GridView.GetRowCellValue(iCont, GridView.Columns("FormaDePago"))
                     dblImporte1 = Math.Round(GridView.GetRowCellValue(iCont, GridView.Columns("ImporteDivisaOrigen")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                     If dblImporte1 <> 0 Then
+                        sJusti = CStr(colJustificantes(iIndiceJustificante))
+                        iIndiceJustificante += 1
                         'CheckoutOnline, gestión documental
                         If blnUtilizarWS AndAlso dttTienda.Rows(0).Item("OnlineClienteTesoreria") Then
                             If Helpers.DAL.Rutinas.InsertarReciboWS(CStr(Aplicacion.ObtenerFecha(False)), CLng(dttPedido.Rows(0).Item("Numero")), CStr(dttPedido.Rows(0).Item("FechaDocumento")), CStr(dtmFechaHora), -1 * dblImporte1, CInt(dttPedido.Rows(0).Item("CodigoDeCliente")), strCodigoCliente, False, 1, False, CInt(Venta.Vendedor.Rows(0).Item("Vendedor")), "AN", CStr(dttPedido.Rows(0).Item("Divisa")), -1 * dblImporte1, CStr(dttPedido.Rows(0).Item("Divisa1")), -1 * dblImporte1 * dblFactorCambioDeDivisaADivisa1, CStr(dttPedido.Rows(0).Item("Serie")), "MC" & Strings.Left(dttPedido.Rows(0).Item("Serie") & "000", 3) & Strings.Right(Year(CDate(dttPedido.Rows(0).Item("FechaDocumento"))), 2) & Strings.Right("00000000" & sJusti.Substring(InStr(sJusti, "-")), 8), CInt(dttPedido.Rows(0).Item("Tienda")), CStr(iFPCaptura), Year(CDate(dttPedido.Rows(0).Item("FechaDocumento"))), CStr(dttPedido.Rows(0).Item("Serie")), CLng(dttPedido.Rows(0).Item("Numero")), True) Then
