@@ -63,9 +63,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
         If General.Configuracion.blnMostrarMensajesError Then
             MsgBox("Dentro del ProcesaPedidoCliente")
         End If
-        ' A failure here is swallowed. dtmFecha then keeps the default Date value and
-        ' lngPosicionCinta keeps its previous value, and both are written to the journal and
-        ' the header later.
+        ' A failure here ends the save with False before any transaction is begun.
         Try
             dtmFecha = Aplicacion.ObtenerFecha(True)
 
@@ -74,6 +72,9 @@ Partial Public Class frmPedidoDeClienteEditarCab
             If General.Configuracion.blnMostrarMensajesError Then
                 MsgBox("error 2 linesa ProcesaPedidoCliente")
             End If
+            Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Critico)
+            Cursor = Cursors.Default
+            Return False
         End Try
         loPosDiario = 0
         strCodigoDeFormaDePago = ""
@@ -85,15 +86,16 @@ Partial Public Class frmPedidoDeClienteEditarCab
         ' cash 3 leaves 2 pending, and change 5 with cash 10 leaves 0.
         If lbICambio.Text > 0 Then
             bHayFormaDePagoHabitual = True
+            dblImportePteServirEnDivisaDePago = lbICambio.Text
 
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 dblDecimales = Math.Round(GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen")), General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
                 If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = FormasDePago.Configuracion.strFormaDePagoHabitual Then
                     If dblDecimales >= lbICambio.Text Then
                         dblImportePteServirEnDivisaDePago = 0
                         Exit For
                     Else
-                        dblImportePteServirEnDivisaDePago = Math.Round(lbICambio.Text - dblDecimales, General.Empresa.dttEmpresa.Rows(0)("DecimalesPrecio"))
+                        dblImportePteServirEnDivisaDePago = Math.Round(lbICambio.Text - dblDecimales, General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
                         Exit For
                     End If
                 End If
@@ -104,14 +106,14 @@ Partial Public Class frmPedidoDeClienteEditarCab
         ' first pass left. The habitual row keeps its amount minus the change when it covers
         ' it, and drops to 0 otherwise. Any change it could not cover is then taken from the
         ' other rows in grid order. Example: change 5, cash 3, card 20 gives cash 0 and card
-        ' 18. If the habitual method is not in the grid, the pending change stays 0 and no row
-        ' is reduced.
+        ' 18. If the habitual method is not in the grid, the whole change is taken from the
+        ' other rows.
         If bHayFormaDePagoHabitual Then
 
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 dblDecimales = Math.Round(GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen")), General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
                 If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = FormasDePago.Configuracion.strFormaDePagoHabitual Then
-                    If dblImportePteServirEnDivisaDePago = 0 Then
+                    If dblDecimales >= lbICambio.Text Then
                         ActualizaImportesOrigen(i, dblDecimales - lbICambio.Text)
                     Else
                         ActualizaImportesOrigen(i, 0)
@@ -201,7 +203,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
             ' One cash journal receipt ('C', situation 'P', concept 'AC', printed 1, not
             ' cancelled, not sent to central) per payment row with a nonzero amount. Amounts
             ' are read after the change adjustment above, so they are net of change.
-            For loPos = 0 To GridView.DataRowCount
+            For loPos = 0 To GridView.DataRowCount - 1
                 strFormaDePago = GridView.GetRowCellValue(loPos, GridView.Columns("FormaDePago"))
                 dblImporte = Math.Round(GridView.GetRowCellValue(loPos, GridView.Columns("ImporteDivisaOrigen")), General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte"))
                 dblImporteTotal = dblImporteTotal + dblImporte
@@ -601,7 +603,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
                     ' 74.38.
                     Dim dblImportePte As Double = dtrFilaNew("CantidadPteServir")
                     dblImportePte = dblImportePte * ((100 - dtrFilaNew("PorDescuento")) / 100)
-                    dblImportePte = dblImportePte * Venta.Lineas.Rows(loPos)("PrecioVenta")
+                    dblImportePte = dblImportePte * If(Venta.Lineas.Rows(loPos)("PrecioVenta") Is DBNull.Value, 0.0, Venta.Lineas.Rows(loPos)("PrecioVenta"))
                     ' Dependiendo de las tarifas, ¿Precio con IVA o sin IVA?
                     If Venta.Cliente.Rows(0)("ExentoDeIva") Then
                         dblImportePte = (dblImportePte * 100) / (100 + Venta.Lineas.Rows(loPos)("PorImpuestos"))
