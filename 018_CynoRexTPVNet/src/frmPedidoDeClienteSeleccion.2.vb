@@ -107,7 +107,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
         ' The XML layout is applied after the section layouts, so its visual options win where
         ' both define them.
         If File.Exists(Application.StartupPath & "\LayoutOrders.xml") Then
-            Me.GCabecera.RestoreLayoutFromXml("LayoutOrders.xml")
+            Me.GCabecera.RestoreLayoutFromXml(Application.StartupPath & "\LayoutOrders.xml")
         End If
 
         PosicionaControles()
@@ -195,7 +195,7 @@ FinAlbaran:
             Try
                 ' Any failure while locating the requested order is ignored. A handle below zero
                 ' means no match, and then nothing is selected or expanded.
-                Me.GCabecera.FocusedRowHandle = Me.GCabecera.LocateByValue(1, Me.GCabecera.Columns("Codigo"), Me.CargarPedido)
+                Me.GCabecera.FocusedRowHandle = Me.GCabecera.LocateByValue(0, Me.GCabecera.Columns("Codigo"), Me.CargarPedido)
                 If Me.GCabecera.FocusedRowHandle >= 0 Then
                     Me.GCabecera.SelectRow(Me.GCabecera.FocusedRowHandle)
                     Me.GCabecera.SetMasterRowExpanded(Me.GCabecera.FocusedRowHandle, True)
@@ -263,7 +263,7 @@ FinAlbaran:
         Me.GCabecera.OptionsLayout.StoreAllOptions = False
         Me.GCabecera.OptionsLayout.StoreDataSettings = False
         Me.GCabecera.OptionsLayout.StoreAppearance = False
-        Me.GCabecera.SaveLayoutToXml("LayoutOrders.xml")
+        Me.GCabecera.SaveLayoutToXml(Application.StartupPath & "\LayoutOrders.xml")
 
     End Sub
 
