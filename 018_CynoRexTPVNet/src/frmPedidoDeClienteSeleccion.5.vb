@@ -179,12 +179,13 @@ Partial Public Class frmPedidoDeClienteSeleccion
             Next
 
             ' Outstanding amount is the sum of ImportePte over the Detalles child rows minus
-            ' EntregaACuenta, e.g. 30 + 20 - 60 gives -10, shown as 0.
-            e.Value = dImporte - GCabecera.GetRowCellValue(e.RowHandle, "EntregaACuenta")
+            ' EntregaACuenta (none counts as 0), e.g. 30 + 20 - 60 gives -10, shown as 0.
+            e.Value = dImporte - If(IsDBNull(rowMaster("EntregaACuenta")), 0, rowMaster("EntregaACuenta"))
 
             If e.Value < 0 Then e.Value = 0
 
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError(ex.ToString())
         End Try
 
     End Sub
