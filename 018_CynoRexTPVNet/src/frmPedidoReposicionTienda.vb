@@ -122,6 +122,7 @@ Partial Public Class frmPedidoReposicionTienda
         Dim strIncidenciasArtProveedorAsociado As String
         Dim strSerieFacturacion As String
         Dim intAlmacenPCC As Integer
+        Dim blnTransaccionIniciada As Boolean = False
 
 
         Dim dblImporte As Double
@@ -162,6 +163,7 @@ Partial Public Class frmPedidoReposicionTienda
             Else
                 Aplicacion.TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction
             End If
+            blnTransaccionIniciada = True
 
             ' Picks the ordering customer and the series. With blnIgnorarClientePRT the sale's own
             ' customer is used with the store's SerieFacturas. A franchise store orders as its
@@ -340,6 +342,7 @@ Partial Public Class frmPedidoReposicionTienda
             ' total 0 uses the sum of the lines' ImportePVP instead.
             If dblPorDescuento1 > 0 Then
                 If dblPorDescuento1 = 100 AndAlso Venta.ImporteTotalVenta = 0 Then
+                    drw("ImporteDto1") = 0
                     For intLin = 0 To Venta.Lineas.Rows.Count - 1
                         drw("ImporteDto1") += Venta.Lineas.Rows(intLin)("ImportePVP")
                     Next
@@ -754,7 +757,7 @@ Partial Public Class frmPedidoReposicionTienda
                         If sngResto >= 5 OrElse dblCaja > 0 Then
                             ' Steps the quantity up to the next whole number of boxes: box 6 turns
                             ' 7 into 12, and 12 stays 12.
-                            Do While drw("Cantidad") Mod dblCaja <> 0
+                            Do While CDec(drw("Cantidad")) Mod CDec(dblCaja) <> 0
                                 If blnPiezasSueltas Then
                                     drw("Cantidad") += 0.1
                                     drw("Cantidad") = Math.Round(drw("Cantidad"), Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesCantidad"))
@@ -1034,6 +1037,7 @@ Partial Public Class frmPedidoReposicionTienda
                     'Descuento
                     If dblPorDescuento1 > 0 Then
                         If dblPorDescuento1 = 100 AndAlso Venta.ImporteTotalVenta = 0 Then
+                            .Rows(0)("ImporteDto1") = 0
                             For intLin = 0 To Venta.Lineas.Rows.Count - 1
                                 .Rows(0)("ImporteDto1") += Venta.Lineas.Rows(intLin)("ImportePVP")
                             Next
@@ -1251,12 +1255,14 @@ Partial Public Class frmPedidoReposicionTienda
 
         Catch excepcion As Exception
 
-            ' Any exception, such as a missing row or a failed insert, rolls back, is shown and
-            ' logged through GuardarError, and the method returns False.
-            If Aplicacion.blnSQLCompac Then
-                Aplicacion.TransactionCobrarCOMPACT.Rollback()
-            Else
-                Aplicacion.TransactionCobrarSQL.Rollback()
+            ' Any exception, such as a missing row or a failed insert, rolls back the transaction
+            ' if it was begun, is shown and logged through GuardarError, and the method returns False.
+            If blnTransaccionIniciada Then
+                If Aplicacion.blnSQLCompac Then
+                    Aplicacion.TransactionCobrarCOMPACT.Rollback()
+                Else
+                    Aplicacion.TransactionCobrarSQL.Rollback()
+                End If
             End If
             DevExpress.XtraEditors.XtraMessageBox.Show(excepcion.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Aplicacion.GuardarError(excepcion.Message, excepcion.StackTrace.ToString)
