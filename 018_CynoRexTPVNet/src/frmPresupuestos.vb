@@ -148,7 +148,7 @@ Public Class frmPresupuestos
             Try
                 ' When the code is not found, the handle is negative and nothing is selected
                 ' or expanded.
-                GCabecera.FocusedRowHandle = GCabecera.LocateByValue(1, GCabecera.Columns("Codigo"), CargarPresupuesto)
+                GCabecera.FocusedRowHandle = GCabecera.LocateByValue(0, GCabecera.Columns("Codigo"), CargarPresupuesto)
 
                 If GCabecera.FocusedRowHandle >= 0 Then
                     GCabecera.SelectRow(GCabecera.FocusedRowHandle)
@@ -199,7 +199,7 @@ Public Class frmPresupuestos
             Case Else
                 ' Handled is set only for keys ProcesaTecla recognises, so other keys still
                 ' reach the grid.
-                e.Handled = ProcesaTecla(sender, e.KeyData)
+                e.Handled = ProcesaTecla(sender, e.KeyData, If(e.KeyData = Parametros.Navegacion.keyEliminar, "OcultoBorrarVenta", ""))
         End Select
 
     End Sub
@@ -603,6 +603,7 @@ Public Class frmPresupuestos
                 End If
 
             Case Parametros.Navegacion.keyAceptar
+                If Not (BtAceptar.Enabled) Then Exit Select
                 ' Skips the auto-filter row.
                 If GCabecera.FocusedRowHandle <> -999997 Then
 
