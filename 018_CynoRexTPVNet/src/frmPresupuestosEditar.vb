@@ -22,7 +22,13 @@ Public Class frmPresupuestosEditar
     Private Sub frmPresupuestosEditar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is on in the designer, so the form sees each key before the focused editor.
         ' Marking it handled stops the editor from processing a navigation key again.
-        e.Handled = ProcesaTecla(sender, e.KeyData)
+        Dim sAccion As String = ""
+        If e.KeyData = Parametros.Navegacion.keyClientes Then
+            sAccion = "ArchivoClientes"
+        ElseIf e.KeyData = Parametros.Navegacion.keyVendedores Then
+            sAccion = "ArchivoVendedores"
+        End If
+        e.Handled = ProcesaTecla(sender, e.KeyData, sAccion)
     End Sub
 
     ''' <summary>
@@ -84,8 +90,8 @@ Public Class frmPresupuestosEditar
             ' 1 and 2 exist only when the text holds at least two # separators.
             Dim TextArray As String() = Split(Contacto, "#")
             txtContacto.Text = TextArray(0)
-            txtTelefono.Text = TextArray(1)
-            txtMail.Text = TextArray(2)
+            If TextArray.Length > 1 Then txtTelefono.Text = TextArray(1)
+            If TextArray.Length > 2 Then txtMail.Text = TextArray(2)
         End If
     End Sub
 
@@ -282,6 +288,8 @@ Public Class frmPresupuestosEditar
             Aceptado = ckAceptado.Checked
             If txtContacto.Text <> "" OrElse txtTelefono.Text <> "" OrElse txtMail.Text <> "" Then
                 Contacto = Mid(Me.txtContacto.Text & "#" & Me.txtTelefono.Text & "#" & Me.txtMail.Text, 1, 50)
+            Else
+                Contacto = ""
             End If
             Observaciones = Me.txObs.Text
 
@@ -380,6 +388,7 @@ Public Class frmPresupuestosEditar
                     ' 100 - 100. So the discount amount is taken as the sum of the lines'
                     ' ImportePVP instead.
                     If dblDtoCliente = 100 AndAlso Venta.ImporteTotalVenta = 0 Then
+                        rowDoc("ImporteDto1") = 0
                         For nRegistro = 0 To Venta.Lineas.Rows.Count - 1
                             rowDoc("ImporteDto1") += Venta.Lineas.Rows(nRegistro)("ImportePVP")
                         Next
@@ -655,6 +664,8 @@ Public Class frmPresupuestosEditar
                     If rowDoc("PaisCliente") Is DBNull.Value Then sSql &= "null," Else sSql &= "'" & Replace(rowDoc("PaisCliente"), "'", "''") & "',"
                     sSql &= "PersonaDeContacto = "
                     If rowDoc("PersonaDeContacto") Is DBNull.Value Then sSql &= "null," Else sSql &= "'" & Replace(rowDoc("PersonaDeContacto"), "'", "''") & "',"
+                    sSql &= "NombreVendedor = "
+                    If rowDoc("NombreVendedor") Is DBNull.Value Then sSql &= "null," Else sSql &= "'" & Replace(rowDoc("NombreVendedor"), "'", "''") & "',"
                     sSql &= "Aceptado="
                     If rowDoc("Aceptado") Is DBNull.Value Then sSql &= "0" Else sSql &= IIf(rowDoc("Aceptado"), 1, 0)
                     ' The update key is the series, number and year parsed from Presupuesto.
