@@ -162,7 +162,7 @@ Partial Public Class frmPuntos
                     Puntos = IIf(txPuntos.Text.Length > 0, txPuntos.Text, 0)
                     ' Out-of-range input shows a warning and resets the box to the maximum.
                     ' DialogResult stays unset, so the dialog stays open for another try.
-                    If CInt(txPuntos.Text) > CInt(lbPuntosMax.Text) OrElse CInt(txPuntos.Text) < 0 Then
+                    If Puntos > CInt(lbPuntosMax.Text) OrElse Puntos < 0 Then
                         DevExpress.XtraEditors.XtraMessageBox.Show(CadenaTraducida(Me.Name, "msg_PuntosIncorrectos", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         txPuntos.Text = CInt(lbPuntosMax.Text)
                         Exit Try
