@@ -324,21 +324,21 @@ Public Class frmReImpresionDoc
             ' 08/02 gives Fecha >= 06/02 and Fecha <= 09/02 00:00. Style 103 reads the text as
             ' dd/mm/yyyy, so the date must turn into text in that order.
             If DateDiff(DateInterval.Day, DETDesde.EditValue, DETHasta.EditValue) < 0 Then
-                sFechasT = " (Fecha >=CONVERT(Datetime,'" & DETHasta.EditValue & "',103) AND Fecha<=CONVERT(Datetime,'" & _
-                            DateAdd(DateInterval.Day, 1, CDate(DETDesde.EditValue)) & "',103))"
+                sFechasT = " (Fecha >=CONVERT(Datetime,'" & CDate(DETHasta.EditValue).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103) AND Fecha<=CONVERT(Datetime,'" & _
+                            DateAdd(DateInterval.Day, 1, CDate(DETDesde.EditValue)).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103))"
             Else
-                sFechasT = " (Fecha >=CONVERT(Datetime,'" & DETDesde.EditValue & "',103) AND Fecha<=CONVERT(Datetime,'" & _
-                            DateAdd(DateInterval.Day, 1, CDate(DETHasta.EditValue)) & "',103))"
+                sFechasT = " (Fecha >=CONVERT(Datetime,'" & CDate(DETDesde.EditValue).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103) AND Fecha<=CONVERT(Datetime,'" & _
+                            DateAdd(DateInterval.Day, 1, CDate(DETHasta.EditValue)).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103))"
             End If
         End If
         ' Invoices use their own date pair but follow the same swap and next-day rule as tickets.
         If ckFacturas.Checked Then
             If DateDiff(DateInterval.Day, DEFDesde.EditValue, DEFHasta.EditValue) < 0 Then
-                sFechasF = " (Fecha >=CONVERT(Datetime,'" & DEFHasta.EditValue & "',103) AND Fecha<=CONVERT(Datetime,'" & _
-                            DateAdd(DateInterval.Day, 1, CDate(DEFDesde.EditValue)) & "',103))"
+                sFechasF = " (Fecha >=CONVERT(Datetime,'" & CDate(DEFHasta.EditValue).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103) AND Fecha<=CONVERT(Datetime,'" & _
+                            DateAdd(DateInterval.Day, 1, CDate(DEFDesde.EditValue)).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103))"
             Else
-                sFechasF = " (Fecha >=CONVERT(Datetime,'" & DEFDesde.EditValue & "',103) AND Fecha<=CONVERT(Datetime,'" & _
-                            DateAdd(DateInterval.Day, 1, CDate(DEFHasta.EditValue)) & "',103))"
+                sFechasF = " (Fecha >=CONVERT(Datetime,'" & CDate(DEFDesde.EditValue).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103) AND Fecha<=CONVERT(Datetime,'" & _
+                            DateAdd(DateInterval.Day, 1, CDate(DEFHasta.EditValue)).ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "',103))"
             End If
         End If
 
@@ -452,6 +452,9 @@ Public Class frmReImpresionDoc
 
 
         dttDatos = VGSQL.ExecuteSQL2DT(sSQL, False, True)
+        If dttDatos Is Nothing Then
+            Exit Sub
+        End If
 
 
 
