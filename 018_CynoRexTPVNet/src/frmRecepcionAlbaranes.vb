@@ -719,7 +719,9 @@ Public Class frmRecepcionAlbaranes
                 End If
             Next
         Catch ex As Exception
+            RecepcionarAlbaranesTraspaso = False
             GuardarError("RecepcionarAlbaranesTraspaso: " & ex.Message, ex.StackTrace.ToString)
+            DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         'Cursor Normal
         Me.Cursor = Cursors.Default
@@ -810,7 +812,7 @@ Public Class frmRecepcionAlbaranes
                     'Eliminamos la tabla de articulos para que se pueda preparar el nuevo 
                     '(se va a imprimir la misma etiqueta tantas veces como unidades haya para esa línea)
 
-                    If i > 0 Then
+                    If dsEtiquetas.Tables.Contains("Articulo") Then
                         dsEtiquetas.Tables.Remove("Articulo")
                     End If
                     dtArticulo.TableName = "Articulo"
@@ -1208,11 +1210,11 @@ Public Class frmRecepcionAlbaranes
             blnSaltarFiltro = False
         End If
 
-        ' Negative handles, such as the filter row, keep Confirm and Aceptar enabled. A received
-        ' note disables both.
+        ' Negative handles, such as the filter row, keep Confirm enabled and Aceptar as
+        ' configured. A received note disables both.
         If GCabecera.FocusedRowHandle < 0 OrElse Not GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Recepcionado") Then
             BtConfirmar.Enabled = True
-            BtAceptar.Enabled = True
+            BtAceptar.Enabled = Parametros.AlbaranTraspaso.Configuracion.blnPermitirModificar
         Else
             BtConfirmar.Enabled = False
             BtAceptar.Enabled = False
