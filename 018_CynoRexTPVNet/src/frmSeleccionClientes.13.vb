@@ -18,7 +18,7 @@ Inherits DevExpress.XtraEditors.XtraForm
     ''' flag in the first Empresa row is set. Each gets a configured caption or a fixed fallback,
     ''' and is filled from the first row of dttCliente when that table is passed. With dttCliente =
     ''' Nothing the fields are placed and labelled but not filled. Any exception ends the method
-    ''' silently, so fields after the failing step keep their previous position, text and
+    ''' and is shown to the user, so fields after the failing step keep their previous position, text and
     ''' visibility.
     ''' </summary>
     Private Sub CargarExtras(Optional ByVal dttCliente As DataTable = Nothing)
@@ -62,12 +62,12 @@ Inherits DevExpress.XtraEditors.XtraForm
 
             dtEtiquetas = VGSQL.ExecuteSQL2DT(StrSQL, False, True)
 
-            ' Only row 0 of Empresa is read. An empty table throws, and the catch hides nothing
-            ' and shows nothing.
+            ' Only row 0 of Empresa is read. An empty table throws, and the catch shows the
+            ' error to the user.
             For i = 0 To dtt.Columns.Count - 1
-                ' The flag is used directly as a Boolean through late-bound conversion. A DBNull
-                ' flag throws and aborts the whole layout.
-                If dtt.Rows(0)(i) Then
+                ' The flag is used as a Boolean through late-bound conversion. A null flag
+                ' counts as not set.
+                If dtt.Rows(0)(i) IsNot DBNull.Value AndAlso dtt.Rows(0)(i) Then
                     ' This builds a comma list of enabled flag column names. Column names contain
                     ' no commas, so the Split below gives them back unchanged.
                     If ClienteExtendido.Length > 0 Then ClienteExtendido += ","
@@ -817,7 +817,7 @@ Inherits DevExpress.XtraEditors.XtraForm
             meObs3.Tag = lbObs3.Text
 
         Catch ex As Exception
-
+            XtraMessageBox.Show(ex.Message)
         End Try
 
     End Sub
