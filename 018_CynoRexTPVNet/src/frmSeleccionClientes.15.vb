@@ -31,10 +31,10 @@ Partial Public Class frmSeleccionClientes
         Dim strUltimoAutoIncrementable As String = ""
         Dim intRestoLongitud As Integer
         Try
-            ' Returns '0' when no client has a card, so the numeric test below fails and the
-            ' number is built from the prefix alone.
-            strSqlMax = "SELECT CASE WHEN MAX(TarjetaFidelizacion) IS NULL THEN '0' ELSE  MAX(TarjetaFidelizacion) END as TarjetaFidelizacion " & _
-            " FROM Clientes WHERE TarjetaFidelizacion IS NOT NULL AND TarjetaFidelizacion<>''"
+            ' The longest card, and the highest of those, is the highest number. With no card
+            ' there is no row, and the number is built from the prefix alone.
+            strSqlMax = "SELECT TOP (1) TarjetaFidelizacion FROM Clientes WHERE TarjetaFidelizacion IS NOT NULL AND TarjetaFidelizacion<>'' " & _
+            " ORDER BY LEN(TarjetaFidelizacion) DESC, TarjetaFidelizacion DESC"
             dt = ExecuteSQL2DT(strSqlMax, False, True)
             If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
                 ' With Option Strict Off the stored text is compared as a number, so a card
