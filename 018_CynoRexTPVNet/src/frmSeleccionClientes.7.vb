@@ -82,7 +82,7 @@ Partial Public Class frmSeleccionClientes
         If txtApellidos.EditValue <> "" Then
             strSQL = TelviZa.Helpers.SQL.Quote(AllTrim(txtApellidos.EditValue)) & ", " & TelviZa.Helpers.SQL.Quote(AllTrim(txtNombreFicha.EditValue))
             If strSQL.Length > 50 Then
-                rowCli("Nombre") = Mid(strSQL, strSQL.Length - 50, 50)
+                rowCli("Nombre") = Mid(strSQL, 1, 50)
             Else
                 rowCli("Nombre") = strSQL
             End If
@@ -315,12 +315,14 @@ Partial Public Class frmSeleccionClientes
                                 strResultado = Aplicacion.WS.InsertCliente2(Aplicacion.iOfficeClienteID, rowCli("CodigoDeCliente"), rowCli("Nombre"), rowCli("RazonSocial"), rowCli("Domicilio"), rowCli("CodigoPostal"), rowCli("Poblacion"), rowCli("CIF"), rowCli("Exportacion"), rowCli("Telefono1"), rowCli("Telefono2"), rowCli("Fax"), rowCli("Tarifa"), rowCli("RecargoEnElIva"), rowCli("ExentoDeIva"), rowCli("VentasConIvaIncluido"), rowCli("Descuento1"), rowCli("Pais"), rowCli("ClienteObsoleto"), rowCli("AlbaranValorado"), rowCli("FacturaPorAlbaran"), rowCli("FacturacionPorCentros"), rowCli("SuministroTotal"), rowCli("CodigoArticuloSegunCliente"), rowCli("Intracomunitario"), rowCli("Nacional"), rowCli("EsGrupo"), rowCli("FormaDePago"), rowCli("Serie"), rowCli("Observaciones"), rowCli("Email1"), rowCli("Email2"), rowCli("CuentaContable"), rowCli("TarjetaFidelizacion"), rowCli("Tienda"), rowCli("TipoDeCliente"), rowCli("CuentaContableVentas"), rowCli("CentroCoste"), rowCli("FechaMandato"), rowCli("Mandato"), rowCli("Juridica"), rowCli("UsarIban"), strFecha1, strFecha2, strFecha3, rowCli("ClientesExtendidoNombre1"), rowCli("ClientesExtendidoNombre2"), rowCli("ClientesExtendidoNombre3"), rowCli("ClientesExtendidoNombreEx1"), rowCli("ClientesExtendidoNombreEx2"), rowCli("ClientesExtendidoNumerador1"), rowCli("ClientesExtendidoNumerador2"), rowCli("ClientesExtendidoNumerador3"), rowCli("ClientesExtendidoAcumulado1"), rowCli("ClientesExtendidoAcumulado2"), rowCli("ClientesExtendidoAcumulado3"), rowCli("ClientesExtendidoObservaciones1"), rowCli("ClientesExtendidoObservaciones2"), rowCli("ClientesExtendidoObservaciones3"), rowCli("ClientesExtendidoBooleano1"), rowCli("ClientesExtendidoBooleano2"), rowCli("ClientesExtendidoBooleano3"), rowCli("ClientesExtendidoRelacionado1"), rowCli("ClientesExtendidoRelacionado2"))
                                 If strResultado <> "" Then
                                     XtraMessageBox.Show(Aplicacion.CadenaTraducida("Generico", "msg_ErrorWS", False) & " " & strResultado, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                    blnOk = False
                                     Exit Try
                                 End If
                                 Rutinas.GrabarAuditoria(Aplicacion.CadenaTraducidaT("frmSeleccionClientes", "Lista_lblLista", False).ToUpper, "ID", rowCli("CodigoDeCliente"), "A")
                             Catch ex As Exception
                                 Aplicacion.blnDesactivadosWS = True
                                 XtraMessageBox.Show(Aplicacion.CadenaTraducida("Generico", "msg_ErrorWS", False) & " " & ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                blnOk = False
                                 Exit Try
                             End Try
                         Else
