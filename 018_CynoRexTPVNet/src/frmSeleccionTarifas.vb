@@ -27,7 +27,7 @@ Public Class frmSeleccionTarifas
 
     Private Sub frmSeleccionTarifas_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is on, so Enter reaches the form even while the grid has focus.
-        If e.KeyData = Keys.Enter Then
+        If e.KeyData = Keys.Enter AndAlso Me.GridView.FocusedRowHandle <> Integer.MinValue And Me.GridView.FocusedRowHandle <> -999997 Then
             TipoTarifa = Me.GridView.GetRowCellValue(GridView.FocusedRowHandle, Me.GridView.Columns("Tarifa"))
             Me.DialogResult = DialogResult.OK
         End If
@@ -96,7 +96,7 @@ Public Class frmSeleccionTarifas
                 Exit For
             End If
         Next
-        GridView.FocusedRowHandle = i
+        If i < GridView.RowCount Then GridView.FocusedRowHandle = i
 
     End Sub
 
