@@ -240,8 +240,9 @@ Public Class frmSeleccionVendedor
                             DialogResult = Windows.Forms.DialogResult.OK
                         End If
                     Else
-                        If Me.EsControlHorario And Key = Keys.Return Then
-                            Me.Text = Aplicacion.CadenaTraducida(Me.Name, "ControlHorario_FormText", False) & "      " & VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Nombre IS NULL THEN '' ELSE Nombre END FROM Vendedores WHERE Vendedor=" & CInt(Me.txtVendedor.EditValue), True)
+                        Dim intCodigo As Integer
+                        If Me.EsControlHorario And Key = Keys.Return AndAlso Integer.TryParse(CStr(Me.txtVendedor.EditValue), intCodigo) Then
+                            Me.Text = Aplicacion.CadenaTraducida(Me.Name, "ControlHorario_FormText", False) & "      " & VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Nombre IS NULL THEN '' ELSE Nombre END FROM Vendedores WHERE Vendedor=" & intCodigo, True)
                             Ti.Interval = 10000
                         End If
                         ' An unknown code is cleared and reselected so the next attempt starts
@@ -661,6 +662,7 @@ Public Class frmSeleccionVendedor
         Dim Lista As String = ""
 
         For i = 0 To dttFamColores.Rows.Count - 1
+            If dttFamColores.Rows(i).RowState = DataRowState.Deleted Then Continue For
             If Not Lista = "" Then Lista &= ";"
             Lista &= ColorTranslator.ToWin32(dttFamColores.Rows(i)("Colores"))
         Next
@@ -740,6 +742,7 @@ Public Class frmSeleccionVendedor
 
     Private Sub BtVendedoresDel_Click(sender As Object, e As EventArgs) Handles BtVendedoresDel.Click
         For Each row As DataRow In dttFamColores.Rows
+            If row.RowState = DataRowState.Deleted Then Continue For
             ' Only the first row whose colour matches the focused one is deleted, so duplicate
             ' colours are removed one click at a time.
             If row("Colores") = GVVendedoresColores.GetRowCellValue(GVVendedoresColores.FocusedRowHandle, "Colores") Then
