@@ -75,7 +75,7 @@ Partial Class frmSepararCuentas
         dttFormasDePago = Parametros.FormasDePago.Configuracion.dttFormasDePago.Copy
 
         ' Quitamos el crédito.
-        If Parametros.FormasDePago.Configuracion.strCodigoCredito = "" Then
+        If Parametros.FormasDePago.Configuracion.strCodigoCredito <> "" Then
             For i = 0 To dttFormasDePago.Rows.Count - 1
                 If dttFormasDePago.Rows(i).Item("FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoCredito Then
                     dttFormasDePago.Rows.Remove(dttFormasDePago.Rows(i))
@@ -98,7 +98,7 @@ Partial Class frmSepararCuentas
 
         ' Every payment method except the payment-on-account one is reset to zero. That one keeps
         ' its amount.
-        For i = 0 To GridView.DataRowCount
+        For i = 0 To GridView.DataRowCount - 1
             If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) <> Parametros.FormasDePago.Configuracion.strCodigoPagoEntregaACuenta Then
                 GridView.SetRowCellValue(i, GridView.Columns("Importe"), 0)
                 GridView.SetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen"), 0)
@@ -134,7 +134,7 @@ Partial Class frmSepararCuentas
     Private Function ImporteVenta() As Double
         Dim dblImporteVenta As Double = 0
 
-        For i As Integer = 0 To GVD.DataRowCount
+        For i As Integer = 0 To GVD.DataRowCount - 1
             dblImporteVenta += GVD.GetRowCellValue(i, "Importe")
         Next
 
@@ -145,7 +145,7 @@ Partial Class frmSepararCuentas
     Private Function CalcularTotalRepartido() As Double
         Dim dblTotalRepartido As Double = 0
 
-        For i As Integer = 0 To GridView.DataRowCount
+        For i As Integer = 0 To GridView.DataRowCount - 1
             dblTotalRepartido += GridView.GetRowCellValue(i, "ImporteDivisaOrigen")
         Next
 
@@ -165,7 +165,7 @@ Partial Class frmSepararCuentas
         dblImporteCambio = 0
 
         ' Sumamos todo lo recibido.
-        For i As Integer = 0 To GridView.DataRowCount
+        For i As Integer = 0 To GridView.DataRowCount - 1
             dblImporteCambio += GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen"))
         Next
 
