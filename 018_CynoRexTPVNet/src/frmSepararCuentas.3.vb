@@ -55,8 +55,8 @@ Partial Public Class frmSepararCuentas
 
     ''' <summary>
     ''' Rebuilds Venta.ImportesDePago from the payment grid on every call. Clearing first keeps
-    ''' repeated calls from duplicating rows, but the ValeEmitido, ACredito and ValeRecibido flags
-    ''' are only ever set to True here and never reset.
+    ''' repeated calls from duplicating rows, and the ValeEmitido, ACredito and ValeRecibido flags
+    ''' are reset before being set again from the grid.
     ''' </summary>
     Private Sub CargaImportesPago()
         Dim dblImporte As Double = 0
@@ -68,6 +68,9 @@ Partial Public Class frmSepararCuentas
         Venta.ImporteCambioVales = Venta.ImporteCambio
         Venta.ImporteACredito = 0
         Venta.ImporteVales = 0
+        Venta.ValeEmitido = False
+        Venta.ACredito = False
+        Venta.ValeRecibido = False
 
         Dim dblImportePago As Double
         Dim dblImporteDivisaOrigenPago As Double
@@ -89,14 +92,14 @@ Partial Public Class frmSepararCuentas
             dblImportePago = Math.Round(GridView.GetRowCellValue(i, GridView.Columns("Importe")), Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
             dblImporteDivisaOrigenPago = Math.Round(GridView.GetRowCellValue(i, GridView.Columns("ImporteDivisaOrigen")), Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
 
-            ' These are assigned, not summed, and run before the zero filter, so the last matching
-            ' row wins even when its amount is zero.
+            ' The credit amount is assigned and the voucher amount summed, both before the zero
+            ' filter, so the last matching credit row wins even when its amount is zero.
             If FormasDePago.Configuracion.strCodigoCredito = GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) Then
                 Venta.ImporteACredito = dblImporteDivisaOrigenPago
             End If
             If FormasDePago.Configuracion.strCodigoValeEmitido = GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) _
                 Or FormasDePago.Configuracion.strCodigoValeRecibido = GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) Then
-                Venta.ImporteVales = dblImporteDivisaOrigenPago
+                Venta.ImporteVales += dblImporteDivisaOrigenPago
             End If
 
             ' A usual-method row is kept even at zero when there is an advance, so the advance has
