@@ -44,7 +44,7 @@ Partial Public Class frmSepararCuentas
                     _sSQL &= "ImporteRecargoImpuestos,ImporteVenta,ImpresoCocina,Facturado) VALUES ("
                     _sSQL &= _dtt.Rows(0).Item("NumeroDeTienda") & "," & _dtt.Rows(0).Item("Mesa") & "," & _dtt.Rows(0).Item("NumeroDeCaja") & ","
                     ' Style 103 makes SQL Server read the date text as day/month/year.
-                    _sSQL &= "N'" & Replace(_dtt.Rows(0).Item("SeccionId").ToString(), "'", "''") & "',CONVERT(Datetime,'" & Now & "',103),'" & Replace(dttDestino.Rows(i).Item("CodigoDeArticulo"), "'", "''", , , CompareMethod.Binary) & "',"
+                    _sSQL &= "N'" & Replace(_dtt.Rows(0).Item("SeccionId").ToString(), "'", "''") & "',CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),'" & Replace(dttDestino.Rows(i).Item("CodigoDeArticulo"), "'", "''", , , CompareMethod.Binary) & "',"
                     _sSQL &= "N'" & Replace(dttDestino.Rows(i).Item("Descripcion"), "'", "''", , , CompareMethod.Binary) & "',"
                     ' The local decimal separator is swapped for "." so SQL reads the number the
                     ' same way on any regional setting.
@@ -172,6 +172,8 @@ Partial Public Class frmSepararCuentas
                         End If
                     End If
                 Catch ex As Exception
+                    MsgBox("Error separando cuentas " & ex.Message)
+                    Aplicacion.GuardarError("Error separando cuentas " & ex.Message, ex.StackTrace.ToString)
                     Me.DialogResult = Windows.Forms.DialogResult.Cancel
                 End Try
 
@@ -202,7 +204,7 @@ Partial Public Class frmSepararCuentas
         Dim i As Integer
         With Me.GridView
 
-            For i = 0 To .DataRowCount
+            For i = 0 To .DataRowCount - 1
                 .SetRowCellValue(i, "Importe", 0)
                 Call ActualizaImportes(i, .GetRowCellValue(i, "Importe"))
             Next
@@ -215,7 +217,7 @@ Partial Public Class frmSepararCuentas
         Dim i As Integer
         With Me.GridView
             ' Se va a meter en la forma de pago habitual la diferencia de lo que queda por repartir de la mesa.
-            For i = 0 To .DataRowCount
+            For i = 0 To .DataRowCount - 1
                 If .GetRowCellValue(i, "FormaDePago") = Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
                     ' The remainder is recomputed for each row of the usual payment method and
                     ' added to that row's amount. For example, a sale of 50 with 35 distributed
