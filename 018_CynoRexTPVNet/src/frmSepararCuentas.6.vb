@@ -39,6 +39,7 @@ Partial Public Class frmSepararCuentas : Inherits DevExpress.XtraEditors.XtraFor
 
                     Fila.Item("CantidadFacturada") = GVD.GetRowCellValue(GVD.GetRowHandle(i), "CantidadFacturada")
                     Fila.Item("Importe") = Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(i), "Importe"), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
+                    Fila.Item("PorDescuento") = GVD.GetRowCellValue(GVD.GetRowHandle(i), "PorDescuento")
                     Fila.Item("CodigoDeArticulo") = GVD.GetRowCellValue(GVD.GetRowHandle(i), "CodigoDeArticulo")
                     Fila.Item("Descripcion") = GVD.GetRowCellValue(GVD.GetRowHandle(i), "Descripcion")
                     Fila.Item("PrecioVenta") = GVD.GetRowCellValue(GVD.GetRowHandle(i), "PrecioVenta")
@@ -222,15 +223,16 @@ Partial Public Class frmSepararCuentas : Inherits DevExpress.XtraEditors.XtraFor
                         If Not (Fila Is Nothing) Then
                             If RBP.Checked Then
                                 ' In proportional mode a line that is already on the destination
-                                ' ticket is not shared again, and the whole method stops here.
-                                Exit Sub
+                                ' ticket is not shared again, and it is skipped here.
+                                Continue For
                             Else
                                 With Fila
-                                    ' This adds one more unit at the original line's per-unit
-                                    ' amount, which already includes its discount. It must read
+                                    ' This adds one more unit, or the remainder below one unit, at
+                                    ' the original line's per-unit amount, which already includes
+                                    ' its discount. It must read
                                     ' the original values before they are reduced below.
                                     .Item("CantidadFacturada") += IIf(GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada") > 1, 1, GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada"))
-                                    .Item("Importe") += Math.Round(GVO.GetRowCellValue(GVO.GetRowHandle(i), "Importe") / GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada"), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
+                                    .Item("Importe") += Math.Round(GVO.GetRowCellValue(GVO.GetRowHandle(i), "Importe") / GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada") * IIf(GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada") > 1, 1, GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                                 End With
 
 
@@ -239,7 +241,7 @@ Partial Public Class frmSepararCuentas : Inherits DevExpress.XtraEditors.XtraFor
                                 ' The amount must be reduced before the quantity, because both
                                 ' lines divide by the current quantity. For example, 9.00 for 3
                                 ' units moves 3.00 and leaves 6.00 for 2.
-                                GVO.SetRowCellValue(GVO.GetRowHandle(i), "Importe", GVO.GetRowCellValue(GVO.GetRowHandle(i), "Importe") - Math.Round(GVO.GetRowCellValue(GVO.GetRowHandle(i), "Importe") / GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada"), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")))
+                                GVO.SetRowCellValue(GVO.GetRowHandle(i), "Importe", GVO.GetRowCellValue(GVO.GetRowHandle(i), "Importe") - Math.Round(GVO.GetRowCellValue(GVO.GetRowHandle(i), "Importe") / GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada") * IIf(GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada") > 1, 1, GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada")), Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")))
                                 GVO.SetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada", GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada") - IIf(GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada") > 1, 1, GVO.GetRowCellValue(GVO.GetRowHandle(i), "CantidadFacturada")))
                             End If
                             'Sino se añade
