@@ -42,10 +42,11 @@ Partial Public Class frmSepararCuentas
                                 ' The unit amount is Importe / CantidadFacturada, rounded to the
                                 ' company's DecimalesImporte. For example, 7.50 over 3 units at 2
                                 ' decimals moves 2.50 to the origin and leaves 5.00 for 2 units
-                                ' here. Both amounts divide by the current quantity, so they must
-                                ' be updated before the quantity is reduced below.
-                                drwEncontrado("Importe") = drwEncontrado("Importe") + System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
-                                GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "Importe", GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") - System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")))
+                                ' here. Below one unit the whole remaining amount moves. Both
+                                ' amounts divide by the current quantity, so they must be updated
+                                ' before the quantity is reduced below.
+                                drwEncontrado("Importe") = drwEncontrado("Importe") + System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") * IIf(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") < 1, GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), 1), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
+                                GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "Importe", GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") - System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") * IIf(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") < 1, GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), 1), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")))
                                 GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada", GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") - IIf(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") < 1, GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), 1))
                             End If
                             ' AcceptChanges leaves the updated origin row in the Unchanged state.
@@ -61,15 +62,15 @@ Partial Public Class frmSepararCuentas
                                 GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada", 0)
                             Else
                                 dtrArticulo.Item("CantidadFacturada") = IIf(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") > 1, 1, GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"))
-                                dtrArticulo.Item("Importe") = System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
-                                GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "Importe", GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") - System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")))
-                                GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada", GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") - 1)
+                                dtrArticulo.Item("Importe") = System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") * IIf(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") < 1, GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), 1), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
+                                GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "Importe", GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") - System.Math.Round(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Importe") / GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") * IIf(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") < 1, GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), 1), CynoRex.TPV.Net.Parametros.General.Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte")))
+                                GVD.SetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada", GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") - IIf(GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada") < 1, GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CantidadFacturada"), 1))
                             End If
                             dtrArticulo.Item("CodigoDeArticulo") = GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "CodigoDeArticulo")
                             dtrArticulo.Item("Descripcion") = GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Descripcion")
                             dtrArticulo.Item("PrecioVenta") = GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "PrecioVenta")
                             dtrArticulo.Item("Contador") = GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "Contador")
-                            dtrArticulo.Item("PorDescuento") = GVD.GetRowCellValue(GVO.GetRowHandle(intContador), "PorDescuento")
+                            dtrArticulo.Item("PorDescuento") = GVD.GetRowCellValue(GVD.GetRowHandle(intContador), "PorDescuento")
                             dttOrigen.Rows.Add(dtrArticulo)
                         End If
                     End If
