@@ -35,7 +35,7 @@ Public Class frmSincronizar
         Dim strConsulta As String
         Try
             ' The database is written first. If ExecuteSQL throws, the in-memory row keeps its old
-            ' values and the error is swallowed.
+            ' values and the error is shown to the user.
             strConsulta = "UPDATE Tiendas SET SincronizarIniciarPOS={0},SincronizarDespuesVenta={1},SincronizarPorInactividad={2} " & _
                           "WHERE NumeroDeTienda={3}"
             strConsulta = String.Format(strConsulta, IIf(ckIniciar.Checked, 1, 0), IIf(ckVenta.Checked, 1, 0), IIf(ckInact.Checked, 1, 0), _
@@ -46,7 +46,7 @@ Public Class frmSincronizar
             Aplicacion.dttTienda.Rows(0)("SincronizarDespuesVenta") = ckVenta.Checked
             Aplicacion.dttTienda.Rows(0)("SincronizarPorInactividad") = ckInact.Checked
         Catch ex As Exception
-
+            DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
