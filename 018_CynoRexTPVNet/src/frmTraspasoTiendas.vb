@@ -506,10 +506,10 @@ Public Class frmTraspasoTiendas
                     dttDetTraspasoFinal = VGSQL.ExecuteSQL2DT("SELECT * FROM DetalleAlbaranTraspaso WHERE " & sSQL, False, True)
                     If Not dttDetTraspasoFinal Is Nothing AndAlso dttDetTraspasoFinal.Rows.Count > 0 Then
                         ' The UPDATE filters by article only, so every line of that article on the
-                        ' source note takes this quantity. An article repeated in the sale leaves
-                        ' the last line's quantity. The decimal separator is swapped for ".", for
+                        ' source note takes this quantity. An article repeated in the sale records
+                        ' the total of its lines so far. The decimal separator is swapped for ".", for
                         ' example 2,5 becomes 2.5.
-                        VGSQL.ExecuteSQL("UPDATE DetalleAlbaranTraspaso SET CantidadRecepcionada=" & Replace(drLineaDetalle.Item("Cantidad"), Aplicacion.sSeparadorDecimales, ".") & " , Comentario='" & Replace(drLineaDetalle.Item("Comentario"), "'", "''") & "' WHERE " & sSQL, False, True)
+                        VGSQL.ExecuteSQL("UPDATE DetalleAlbaranTraspaso SET CantidadRecepcionada=" & Replace(dttDetTraspaso.Compute("SUM(Cantidad)", "CodigoDeArticulo='" & Replace(drLineaDetalle.Item("CodigoDeArticulo"), "'", "''") & "'"), Aplicacion.sSeparadorDecimales, ".") & " , Comentario='" & Replace(drLineaDetalle.Item("Comentario"), "'", "''") & "' WHERE " & sSQL, False, True)
                         If dttDetTraspasoFinal.Rows(0).Item("Cantidad") <> drLineaDetalle.Item("Cantidad") Then
                             Dim sCadena1 As String
                             sCadena1 = dttDetTraspasoFinal.Rows(0).Item("CodigoDeArticulo") & " - " & dttDetTraspasoFinal.Rows(0).Item("Descripcion")
@@ -660,7 +660,7 @@ Public Class frmTraspasoTiendas
                             sCadeNumerosTraspaso = sCadeNumerosTraspaso & lPosicion & ","
 
                             '---------Si el almacén central es la tienda origen, no se ha enviado pero debemos ponerlo como un envío y una recepción----------
-                            If Aplicacion.dttTienda.Rows(0).Item("ModoConexion") = 1 AndAlso Not EsEntrada AndAlso ((Not dttAlmacenCentral Is Nothing AndAlso dttAlmacenCentral.Rows.Count > 0 AndAlso dttAlmacenCentral.Rows(0).Item("NumeroDeTienda") = intAlmacenO) OrElse dttTiendaOrigen Is Nothing OrElse dttTiendaOrigen.Rows.Count = 0 OrElse (Not dttAlmacenDevolucion Is Nothing AndAlso dttAlmacenDevolucion.Rows.Count > 0 AndAlso dttAlmacenDevolucion.Rows(0).Item("CodigoDeAlmacen") = intAlmacenO)) OrElse Not dttAlmacenOrigen.Rows(0).Item("TratarTransito") OrElse Parametros.General.Empresa.dttEmpresa.Rows(0).Item("AlmacenTransito") Is DBNull.Value OrElse Parametros.General.Empresa.dttEmpresa.Rows(0).Item("AlmacenTransito").ToString = "" Then
+                            If Aplicacion.dttTienda.Rows(0).Item("ModoConexion") = 1 AndAlso Not EsEntrada AndAlso ((Not dttAlmacenCentral Is Nothing AndAlso dttAlmacenCentral.Rows.Count > 0 AndAlso dttAlmacenCentral.Rows(0).Item("NumeroDeTienda") = intAlmacenO) OrElse dttTiendaOrigen Is Nothing OrElse dttTiendaOrigen.Rows.Count = 0 OrElse (Not dttAlmacenDevolucion Is Nothing AndAlso dttAlmacenDevolucion.Rows.Count > 0 AndAlso dttAlmacenDevolucion.Rows(0).Item("CodigoDeAlmacen") = intAlmacenO) OrElse Not dttAlmacenOrigen.Rows(0).Item("TratarTransito") OrElse Parametros.General.Empresa.dttEmpresa.Rows(0).Item("AlmacenTransito") Is DBNull.Value OrElse Parametros.General.Empresa.dttEmpresa.Rows(0).Item("AlmacenTransito").ToString = "") Then
                                 ' The mirror row puts the origin warehouse in Almacen and reuses
                                 ' dblInicial, so it books the same converted quantity as the ST
                                 ' row above. Its id is not appended to sCadeNumerosTraspaso, but
