@@ -80,6 +80,7 @@ Public Class frmUltimasCompras
             Exit Sub
         End If
         blnSaltarFiltro = False
+        blnCargando = True
         lAnchoMaximizado = System.Windows.Forms.Screen.GetBounds(Me).Width
         lAltoMaximizado = System.Windows.Forms.Screen.GetBounds(Me).Height
         ' Order matters. The screen size is needed for positioning, and the saved layouts must be
@@ -540,8 +541,12 @@ Public Class frmUltimasCompras
 
                                     Dim dttDocMod As DataTable
                                     If (Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente"))) Then
-                                        dttDocMod = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, wSQL).Tables(0).Copy
-                                        Helpers.DAL.Rutinas.AdjustDSTimeZone(dttDocMod)
+                                        Try
+                                            dttDocMod = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, wSQL).Tables(0).Copy
+                                            Helpers.DAL.Rutinas.AdjustDSTimeZone(dttDocMod)
+                                        Catch ex As Exception
+                                            dttDocMod = VGSQL.ExecuteSQL2DT(wSQL, False, True)
+                                        End Try
                                     Else
                                         dttDocMod = VGSQL.ExecuteSQL2DT(wSQL, False, True)
                                     End If
