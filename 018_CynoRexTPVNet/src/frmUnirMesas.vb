@@ -246,7 +246,7 @@ Public Class frmUnirMesas
                     cadSecciones = cadSecciones & IIf(cadSecciones.Length > 0, ",'" & TextoSQL(Trim(Parametros.SeleccionMesa.Formulario.sSeccionesOcultar(i))) & "'", "'" & TextoSQL(Trim(Parametros.SeleccionMesa.Formulario.sSeccionesOcultar(i))) & "'")
                 Next
                 ' An empty sSeccionesOcultar array yields "NOT IN ( )", which the database
-                ' rejects. The empty Catch then leaves the grid without data.
+                ' rejects. The Catch then shows the error and leaves the grid without data.
                 strSQL = strSQL & " AND SeccionId NOT IN ( " & cadSecciones & ")"
             End If
             If Aplicacion.blnSQLCompac Then
@@ -262,7 +262,8 @@ Public Class frmUnirMesas
             KeyCol(1) = dttCabeceraO.Columns("NumeroDeTienda")
             KeyCol(2) = dttCabeceraO.Columns("Mesa")
             ' btMas passes values to Rows.Find in this key order. If two rows share all three
-            ' values, this assignment throws and the Catch leaves the origin grid without data.
+            ' values, this assignment throws and the Catch shows the error and leaves the origin
+            ' grid without data.
             dttCabeceraO.PrimaryKey = KeyCol
 
             strSQL = "SELECT TpvVentasEnReposo.SeccionId as SeccionId,TpvVentasEnReposo.Mesa as Mesa,Descripcion,CantidadFacturada,"
@@ -312,6 +313,7 @@ Public Class frmUnirMesas
             Me.GC.DataSource = view
 
         Catch ex As Exception
+            MsgBox("Cargar mesas: " & ex.Message)
 
         End Try
     End Sub
@@ -435,8 +437,8 @@ Public Class frmUnirMesas
                         dttDet = VGSQL.ExecuteSQL2DT("SELECT * FROM TPVVentasEnReposoLin WHERE " & strFiltro & " ORDER BY Contador", False, True)
                         For j = 0 To dttDet.Rows.Count - 1
                             ' Only Mesa is changed here, not SeccionId, so every absorbed table
-                            ' must share the target's section. btMas turns BtUnir off when the
-                            ' table just added is in a different section from the first one.
+                            ' must share the target's section. btMas turns BtUnir off when any
+                            ' table in the list is in a different section from the first one.
                             strSQL = "UPDATE TpvVentasEnReposoLin SET Mesa=" & dttOri.Rows(0)("Mesa") & " WHERE Contador=" & dttDet.Rows(j)("Contador")
                             VGSQL.ExecuteSQL(strSQL, False, True)
                         Next
@@ -491,10 +493,10 @@ Public Class frmUnirMesas
                 Dim strNomMesa As String
 
                 Try           'Key1 = SeccionId  Key2 = NumerodeTienda  Key3 = Mesa
-                    strNomMesa = dttCabeceraD.Rows(0)("Mesa")
-                    If Not dttCabeceraD.Rows(0)("Observaciones") Is DBNull.Value Then
-                        If dttCabeceraD.Rows(0)("Observaciones") <> "" Then
-                            strNomMesa = dttCabeceraD.Rows(0)("Observaciones")
+                    strNomMesa = GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "Mesa")
+                    If Not GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "Observaciones") Is DBNull.Value Then
+                        If GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "Observaciones") <> "" Then
+                            strNomMesa = GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "Observaciones")
                         End If
                     End If
                     If XtraMessageBox.Show(String.Format(Aplicacion.CadenaTraducida(Me.Name, "msg_SepararMesas", False), strNomMesa), Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then Return blnOk
@@ -512,8 +514,8 @@ Public Class frmUnirMesas
                                 VGSQL.ExecuteSQL("UPDATE TPVVentasEnReposo SET Situacion=0  WHERE NumeroDeTienda=" & GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "NumeroDeTienda") & " AND Mesa=" & dttMesa.Rows(0)("Mesa") & " AND SeccionId=N'" & TextoSQL(GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "SeccionId")) & "'", False, True)
                             Else
                                 ' NumeroSQL throws on a segment that is not a whole number. The
-                                ' empty Catch then ends the loop, so tables already freed stay at
-                                ' Situacion 0 and the target keeps its joined name.
+                                ' Catch then ends the loop and shows the error, so tables already
+                                ' freed stay at Situacion 0 and the target keeps its joined name.
                                 VGSQL.ExecuteSQL("UPDATE TPVVentasEnReposo SET Situacion=0  WHERE NumeroDeTienda=" & GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "NumeroDeTienda") & " AND Mesa=" & NumeroSQL(arrChars(i)) & " AND SeccionId=N'" & TextoSQL(GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "SeccionId")) & "'", False, True)
                             End If
                         Next
@@ -524,7 +526,7 @@ Public Class frmUnirMesas
                         strFiltro = strFiltro & " AND Mesa=" & GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "Mesa")
                         strFiltro = strFiltro & " AND Salon='" & TextoSQL(GCabeceraD.GetRowCellValue(GCabeceraD.FocusedRowHandle, "SeccionId")) & "'"
                         If Not Parametros.Caja.Configuracion.blnMostrarVentasDeTodasLasCajas Then
-                            strFiltro = strFiltro & " And NumeroDeCaja=" & Aplicacion.intNumeroDeCaja
+                            strFiltro = strFiltro & " And Caja=" & Aplicacion.intNumeroDeCaja
                         End If
                         Dim strNomMesaAdj As String
                         ' Restores the target's own name from Mesas, or its Mesa number as text
@@ -536,7 +538,7 @@ Public Class frmUnirMesas
                         Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     End If
                 Catch ex As Exception
-
+                    MsgBox("Separar mesas: " & ex.Message)
                 End Try
             Case Parametros.Navegacion.keySiguiente
                 'devuelve Mapa al original y elimina registros de mesas que se incorporan
@@ -597,7 +599,7 @@ Public Class frmUnirMesas
                                     VGSQL.ExecuteSQL("UPDATE TPVVentasEnReposo SET Situacion=0 WHERE NumeroDeTienda=" & dttDes.Rows(0)("NumeroDeTienda") & " AND Mesa=" & NumeroSQL(arrChars(n)) & " AND SeccionId='" & TextoSQL(dttDes.Rows(0)("SeccionId")) & "'", False, True)
                                 End If
                             Next
-                            dttDes.Rows(0)("Observaciones") = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Nombre IS NULL THEN CAST(Mesa as nvarchar(100)) ELSE Nombre END FROM Mesas WHERE Mesa=" & dttDes.Rows(0)("Mesa") & " AND NumeroDeTienda=" & dttDes.Rows(0)("NumeroDeTienda") & " AND NumeroDeCaja=" & dttDes.Rows(0)("NumeroDeCaja") & " AND SeccionId='" & TextoSQL(dttDes.Rows(0)("SeccionId")) & "'", True)
+                            dttDes.Rows(0)("Observaciones") = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Nombre IS NULL THEN CAST(Mesa as nvarchar(100)) ELSE Nombre END FROM Mesas WHERE Mesa=" & dttDes.Rows(0)("Mesa") & " AND NumeroDeTienda=" & dttDes.Rows(0)("NumeroDeTienda") & " AND Caja=" & dttDes.Rows(0)("NumeroDeCaja") & " AND Salon='" & TextoSQL(dttDes.Rows(0)("SeccionId")) & "'", True)
                         End If
                         ' A null Observaciones is written as an empty string, because TextoSQL
                         ' returns "" for DBNull.
@@ -608,7 +610,7 @@ Public Class frmUnirMesas
                     RecargaVenta = True
                     Me.DialogResult = System.Windows.Forms.DialogResult.OK
                 Catch ex As Exception
-
+                    MsgBox("Traspasar mesas: " & ex.Message)
                 End Try
             Case Else
                 blnOk = False
@@ -648,11 +650,13 @@ Public Class frmUnirMesas
                 If dttCabeceraD.Rows.Count > 1 Then
                     BtUnir.Enabled = True
                     Me.BtTraspasar.Enabled = True
-                    ' Only the row just added is compared with the first row's section. BtUnir is
+                    ' Every row in the list is compared with the first row's section. BtUnir is
                     ' switched back on at every add before this check.
-                    If sSala1 <> dr("SeccionId") Then
-                        Me.BtUnir.Enabled = False
-                    End If
+                    For i = 0 To dttCabeceraD.Rows.Count - 1
+                        If sSala1 <> dttCabeceraD.Rows(i)("SeccionId") Then
+                            Me.BtUnir.Enabled = False
+                        End If
+                    Next
                 Else
                     ' The first table added fixes the section that Unir allows. sSala1 is not
                     ' cleared when the list empties, but the next first add overwrites it.
@@ -663,7 +667,7 @@ Public Class frmUnirMesas
                     BtSeparar.Enabled = True
                 End If
                 Dim strFiltro As String
-                strFiltro = "SeccionId='" & Me.GCabecera.GetRowCellValue(Me.GCabecera.FocusedRowHandle, "SeccionId") & "' AND "
+                strFiltro = "SeccionId='" & TextoSQL(Me.GCabecera.GetRowCellValue(Me.GCabecera.FocusedRowHandle, "SeccionId")) & "' AND "
                 strFiltro = strFiltro & "NumeroDeTienda = " & Me.GCabecera.GetRowCellValue(Me.GCabecera.FocusedRowHandle, "NumeroDeTienda") & " AND "
                 strFiltro = strFiltro & "Mesa=" & Me.GCabecera.GetRowCellValue(Me.GCabecera.FocusedRowHandle, "Mesa")
                 ' The lines are copied, not moved. dttDetallesO keeps them, and GCabecera_RowStyle
