@@ -17,6 +17,7 @@ Public Class frmUsuario
     Private sPassword As String = ""
     Private bEsSydeRel As Boolean
     Private blnCambiadoIdioma As Boolean = False
+    Private blnReintentandoSesion As Boolean = False
 #End Region
 
 #Region "Properties"
@@ -654,6 +655,7 @@ Public Class frmUsuario
     Private Sub LKPwd_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LKPwd.LinkClicked
         If txtUsuario.Text = "" Then Exit Sub
         Me.Cursor = Cursors.WaitCursor
+        Try
         Dim strPassword As String = ""
         Dim bResultado As Boolean
         Dim sTituloMail As String = "SydeRel Software"
@@ -755,7 +757,11 @@ Public Class frmUsuario
         End If
 
         CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now.ToString("dd/MM/yyyy HH:mm:ss") & "  " & sPos & " :" & txtUsuario.Text & " -> " & strResultado)
-        Me.Cursor = Cursors.Default
+        Catch ex As Exception
+            DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
 
@@ -892,7 +898,14 @@ Public Class frmUsuario
 #Region "Cerrar Sesion"
     Private Sub CerrarSesion()
         CancelarSesion()
-        If Aplicacion.blnSydeRel Then btAceptar_Click(Nothing, Nothing)
+        If Aplicacion.blnSydeRel AndAlso Not blnReintentandoSesion Then
+            blnReintentandoSesion = True
+            Try
+                btAceptar_Click(Nothing, Nothing)
+            Finally
+                blnReintentandoSesion = False
+            End Try
+        End If
 
     End Sub
 #End Region
