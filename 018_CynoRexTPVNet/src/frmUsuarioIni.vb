@@ -16,9 +16,8 @@ Public Class frmUsuarioIni
     Public ReadOnly Property TiendaPOS() As String
         Get
             ' Takes the text before the first hyphen, so "12 - Centro" gives "12 " with its
-            ' trailing space. Text with no hyphen makes the length -1, and Mid then raises an
-            ' ArgumentException.
-            Return Mid(cbTienda.Text, 1, InStr(cbTienda.Text, "-") - 1)
+            ' trailing space. Text with no hyphen is taken whole.
+            Return cbTienda.Text.Split("-"c)(0)
         End Get
     End Property
     Public ReadOnly Property CajaPOS() As String
@@ -379,7 +378,7 @@ Public Class frmUsuarioIni
         ' with no leading digit becomes 0. Only that number goes into the SQL.
         strSQL = " SELECT NumeroDeCaja,NombreCaja,CASE WHEN SydeRelActiva IS NULL THEN 0 ELSE SydeRelActiva END as Activa" & _
                     " FROM Cajas" & _
-                    " WHERE NumeroDeTienda=" & CLng(Val(Mid(cbTienda.Text, 1, InStr(cbTienda.Text, "-") - 1)))
+                    " WHERE NumeroDeTienda=" & CLng(Val(cbTienda.Text.Split("-"c)(0)))
         If EsSydeRel Then
             dt = WSSydeRel.ObtenerDatosF(iOfficeClienteID, strSQL).Tables(0).Copy()
             strIdioma = strSydeRelIdioma
@@ -496,8 +495,8 @@ Public Class frmUsuarioIni
                     dt = WSSydeRel.ObtenerDatosF(iOfficeClienteID, strSQL).Tables(0).Copy()
                 Catch ex As Exception
                     ' Reached when the store query fails. If the database already exists, the
-                    ' error is dropped and dt stays Nothing, which leads to the no-stores message.
-                    ' The same happens if CrearBaseDeDatos returns False.
+                    ' error is passed on to the outer handler. If CrearBaseDeDatos returns False,
+                    ' dt stays Nothing, which leads to the no-stores message.
                     If WSSydeRel.ComprobarBaseDastosCreadaSydeRelEnServidor(iOfficeClienteID, strError) = False Then
                         Try
                             If WSSydeRel.CrearBaseDeDatos(iOfficeClienteID, strError) Then
@@ -532,12 +531,15 @@ Public Class frmUsuarioIni
                             CintaDeControl.EscribeAFichero(strDirectorioLog, Now.ToString("dd/MM/yyyy HH:mm:ss") & "  Error database: " & strError & " " & ex2.Message)
                             Return False
                         End Try
+                    Else
+                        Throw
                     End If
                 End Try
                 strIdioma = strSydeRelIdioma
             Else
                 ' With no service URL dt stays Nothing and the no-stores message is shown.
                 If WSCloud.Url <> "" Then
+                    strSQL = strSQL & "  GROUP BY Tiendas.NumeroDeTienda,Nombre"
                     dt = WSCloud.ObtenerDatosF(iOfficeClienteID, strSQL).Tables(0).Copy()
                 End If
                 strIdioma = strCloudIdioma
