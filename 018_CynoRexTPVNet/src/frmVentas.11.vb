@@ -207,7 +207,11 @@ Partial Public Class frmVentas
         ' The order logo replaces the normal one only if the file exists and the logo is visible.
         ' bLogoCambiado lets CargaMesa put the normal logo back.
         If System.IO.File.Exists(Application.StartupPath & "\LOGOENCARGO.PNG") AndAlso PiLogo.Visible Then
-            PiLogo.Image = Image.FromFile(Application.StartupPath & "\LOGOENCARGO.PNG")
+            Dim oLogoAnterior As Image = If(bLogoCambiado, PiLogo.Image, Nothing)
+            Using oLogoFichero As Image = Image.FromFile(Application.StartupPath & "\LOGOENCARGO.PNG")
+                PiLogo.Image = New Bitmap(oLogoFichero)
+            End Using
+            If oLogoAnterior IsNot Nothing Then oLogoAnterior.Dispose()
             bLogoCambiado = True
             PiLogo.SizeMode = PictureBoxSizeMode.StretchImage
         End If
@@ -256,6 +260,15 @@ Partial Public Class frmVentas
         ' CargaMesa builds the sale for the chosen table. That sale is then freed and replaced by
         ' the transfer-note lines under the same table number.
         CargaMesa(Mesa)
+
+        RemoveHandler Aplicacion.Venta.VentaError, AddressOf ErrorVenta
+        RemoveHandler Aplicacion.Venta.CambioEnTotales, AddressOf CalculaTotales
+        If CynoRex.TPV.Net.Parametros.General.Configuracion.blnPantallaTactil OrElse Parametros.PantallaPrincipal.Familias.blnBarraVisible OrElse Parametros.PantallaPrincipal.ArticulosHabituales.blnBarraVisible Then
+            RemoveHandler Aplicacion.Venta.CambioPosicionFila, AddressOf IrAPosicionFila
+        End If
+        If Parametros.PantallaPrincipal.Acciones.blnMostrarFotoArticulo Then
+            RemoveHandler Aplicacion.Venta.MuestraArticuloVisor, AddressOf MostrarArticuloEnVisor
+        End If
 
         Aplicacion.Venta.Libera()
         ' "AT" is the origin code CargaMesa checks to keep the transfer-note number in the charge
