@@ -85,6 +85,7 @@ Partial Public Class frmVentas
                 blnDesactivadosWS = True
                 DevExpress.XtraEditors.XtraMessageBox.Show(Me, Aplicacion.CadenaTraducida("Generico", "msg_ErrorWS", False) & " " & ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ErrorConexionWS()
+                Cursor = System.Windows.Forms.Cursors.Default
                 Return False
             End Try
         Else
