@@ -145,7 +145,7 @@ Partial Public Class frmVentas
                     ' amount computed above. Precio1 and Importe1 are the same price and amount in
                     ' the second currency, multiplied by dblFactorCambioDeDivisaADivisa1. Example:
                     ' factor 0.5 and amount 27 give Importe1 13.5.
-                    strCommandText = "UPDATE DetallePresupuestos SET Descripcion='{0}',Cantidad={1}, PorDescuento={2},PrecioVenta={3},Comentario='{4}',"
+                    strCommandText = "UPDATE DetallePresupuestos SET Descripcion='{0}',Cantidad={1}, PorDescuento={2},PrecioVenta={3},Comentario={4},"
                     strCommandText &= " Importe={5},Precio1={6},Importe1={7} WHERE Contador={8}"
                     ' Each number is turned into text in the current culture, and its decimal
                     ' separator is swapped for a point so SQL reads it. Example: "12,5" becomes
@@ -155,7 +155,7 @@ Partial Public Class frmVentas
                     Replace(Venta.Lineas.Rows(i)("CantidadFacturada"), sSeparadorDecimales, "."), _
                     Replace(Venta.Lineas.Rows(i)("PorDescuento"), sSeparadorDecimales, "."), _
                     Replace(dblPrecio, sSeparadorDecimales, "."), _
-                    IIf(Venta.Lineas.Rows(i)("Observaciones") Is DBNull.Value, "null", Replace(Venta.Lineas.Rows(i)("Observaciones").ToString, "'", "''")), _
+                    IIf(Venta.Lineas.Rows(i)("Observaciones") Is DBNull.Value, "null", "'" & Replace(Venta.Lineas.Rows(i)("Observaciones").ToString, "'", "''") & "'"), _
                     Replace(dblCantidad, sSeparadorDecimales, "."), _
                     Replace(dblPrecio * dblFactorCambioDeDivisaADivisa1, sSeparadorDecimales, "."), _
                     Replace(dblCantidad * dblFactorCambioDeDivisaADivisa1, sSeparadorDecimales, "."), _
