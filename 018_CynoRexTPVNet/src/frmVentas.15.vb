@@ -86,6 +86,7 @@ Partial Public Class frmVentas
                                 iCodigoUltimoVendedorPorLinea = 0
                             End If
                         End With
+                        ofrmSeleccionVendedor.Dispose()
                     End If
                 End If
             End If
