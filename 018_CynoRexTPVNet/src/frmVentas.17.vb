@@ -112,6 +112,8 @@ Partial Public Class frmVentas
         Catch ex As Exception
             XtraMessageBox.Show(Me, "Error Seleccionando vendedor: " & ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            If Not ofrmSeleccionVendedor Is Nothing Then ofrmSeleccionVendedor.Dispose()
         End Try
 
         ' Runs whether or not a seller was chosen, so input always returns to the article code
@@ -188,6 +190,8 @@ Partial Public Class frmVentas
 
     End Function
 
+    Private fntLineasRegular As System.Drawing.Font
+
     ''' <summary>
     ''' Every branch writes the view-wide FocusedRow appearance, not a per-row style. After the loop
     ''' it holds whatever the last matching row set.
@@ -228,7 +232,10 @@ Partial Public Class frmVentas
                 End If
                 ' Descriptions starting with ".." get the regular line font.
                 If Mid(CStr(GridView.GetRowCellValue(k, "Descripcion")), 1, 2) = ".." Then
-                    GridView.Appearance.FocusedRow.Font = New System.Drawing.Font(PantallaPrincipal.Grid.fntFuenteLineas.FontFamily, PantallaPrincipal.Grid.fntFuenteLineas.Size, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                    If fntLineasRegular Is Nothing OrElse Not fntLineasRegular.FontFamily.Equals(PantallaPrincipal.Grid.fntFuenteLineas.FontFamily) OrElse fntLineasRegular.Size <> PantallaPrincipal.Grid.fntFuenteLineas.Size Then
+                        fntLineasRegular = New System.Drawing.Font(PantallaPrincipal.Grid.fntFuenteLineas.FontFamily, PantallaPrincipal.Grid.fntFuenteLineas.Size, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+                    End If
+                    GridView.Appearance.FocusedRow.Font = fntLineasRegular
                 End If
                 'Mantenemos color para líneas ya impresas en KDS en cocina
                 If Not GridView.GetRowCellValue(k, "ImpresoCocina") Is DBNull.Value AndAlso GridView.GetRowCellValue(k, "ImpresoCocina") Then
@@ -256,6 +263,7 @@ Partial Public Class frmVentas
     Private Sub RestaurarLogo()
         If bLogoCambiado Then
             bLogoCambiado = False
+            Dim oLogoEncargo As Image = PiLogo.Image
             ' A logo file next to the executable takes precedence over the logo stored on the
             ' company record. Image.FromFile keeps the file locked while the image is in use.
             If File.Exists(Application.StartupPath & "\LOGOVGE.PNG") Then
@@ -276,6 +284,8 @@ Partial Public Class frmVentas
                     End Try
                 End If
             End If
+            ' The order logo is released once another logo has replaced it.
+            If PiLogo.Image IsNot oLogoEncargo AndAlso oLogoEncargo IsNot Nothing Then oLogoEncargo.Dispose()
         End If
     End Sub
 
