@@ -229,7 +229,7 @@ Partial Public Class frmVentas
             .DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
             .DisplayFormat.FormatString = "n" & General.Empresa.intDecimalesImporte
 
-            .UnboundType = DevExpress.Data.UnboundColumnType.Integer
+            .UnboundType = DevExpress.Data.UnboundColumnType.Decimal
 
             .OptionsColumn.AllowEdit = False
             .OptionsColumn.AllowFocus = False
