@@ -583,7 +583,7 @@ SaltaPantallaNormal:
                         iAltoNecesario = iAltoNecesario - BarraArticulos1.Height
 
                     Else
-                        If PantallaPrincipal.ArticulosHabituales.blnBarraVisible Then lblArticulosHabitualesDescripcion.Top = iTopMenu + 14
+                        lblArticulosHabitualesDescripcion.Top = iTopMenu + 14
                     End If
 
                     With BarraArticulosHabituales1
