@@ -327,7 +327,7 @@ Partial Public Class frmVentas
 
                             dtrNuevo.Item("Fecha") = Aplicacion.ObtenerFecha(False).ToString
                             dtrNuevo.Item("Hora") = Aplicacion.ObtenerFecha(False).TimeOfDay.ToString
-                            dtrNuevo.Item("CodigoDeArticulo") = .GetRowCellValue(.FocusedRowHandle, .Columns("Contador"))
+                            dtrNuevo.Item("CodigoDeArticulo") = .GetRowCellValue(.FocusedRowHandle, .Columns("CodigoDeArticulo"))
                             dtrNuevo.Item("Descripcion") = .GetRowCellValue(.FocusedRowHandle, .Columns("Descripcion"))
                             dtrNuevo.Item("PrecioVenta") = .GetRowCellValue(.FocusedRowHandle, .Columns("PrecioVenta"))
                             dtrNuevo.Item("CantidadFacturada") = .GetRowCellValue(.FocusedRowHandle, .Columns("CantidadFacturada"))
