@@ -98,15 +98,17 @@ Partial Public Class frmVentas
 
         Try
             Dim dSumaImporteImpuestos As Double = Venta.Impuestos.Compute("SUM(ImporteVenta)", "")
-            Dim i As Int32
-            For i = 0 To Venta.Impuestos.Rows.Count - 1
-                If Venta.Impuestos.Rows(i)("ImporteImpuestos") = 0 Then
-                    ' Points i at the row just before the first row whose tax is zero; that
-                    ' row takes the whole rounding difference.
-                    i = i - 1
+            Dim i As Int32 = -1
+            For j As Int32 = 0 To Venta.Impuestos.Rows.Count - 1
+                ' Points i at the last row of the first run of rows whose tax is not zero; that
+                ' row takes the whole rounding difference. With no such row nothing is corrected.
+                If Venta.Impuestos.Rows(j)("ImporteImpuestos") <> 0 Then
+                    i = j
+                ElseIf i >= 0 Then
                     Exit For
                 End If
             Next
+            If i < 0 Then Exit Sub
 
             '' comparar si tenemos que corregir el total
             If dSumaImporteImpuestos < dImporteTotal Then
