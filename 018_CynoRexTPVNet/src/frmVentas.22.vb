@@ -361,10 +361,10 @@ Partial Public Class frmVentas
                 ActualizaColorVendedor()
             End If
 
-            ' Application.Exit returns to the caller, so the rest of this Load handler still runs
-            ' after it.
+            ' Application.Exit returns to the caller, so this Load handler is left right after it.
             If Not VendedorIdentificadoCorrectamente(Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor")) Then
                 Application.Exit()
+                Exit Sub
             End If
 
         Else
@@ -563,26 +563,25 @@ Partial Public Class frmVentas
 
                     Next
 
-                End If
+                    ' The index i is still where the search loop stopped, so this picks the first
+                    ' seller with no row in TPVVentasEnReposo. When every seller already has one,
+                    ' bEncontrado ends True and the application exits instead.
+                    If Not bEncontrado Then
 
-                ' The index i is still where the search loop stopped, so this picks the first
-                ' seller with no row in TPVVentasEnReposo. When every seller already has one,
-                ' bEncontrado ends True and the application exits instead.
-                If Not bEncontrado Then
+                        'Se informa los datos basicos del control del vendedor Se elige el primer vendedor que no coincida con el seleccionado en el Modulo Dispositivo
+                        Parametros.General.Configuracion.dttVendedorHabitual = VGSQL.ExecuteSQL2DT("SELECT * FROM Vendedores WHERE Vendedor=" & Aplicacion.dttVendedores.Rows(i)("Vendedor"), False, True)
 
-                    'Se informa los datos basicos del control del vendedor Se elige el primer vendedor que no coincida con el seleccionado en el Modulo Dispositivo
-                    Parametros.General.Configuracion.dttVendedorHabitual = VGSQL.ExecuteSQL2DT("SELECT * FROM Vendedores WHERE Vendedor=" & Aplicacion.dttVendedores.Rows(i)("Vendedor"), False, True)
-
-                    intSecuencial = Mesa.CogerPrimeraLibreOCrear(Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor"), False)
+                        intSecuencial = Mesa.CogerPrimeraLibreOCrear(Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor"), False)
 
 
-                    If intSecuencial > 0 Then
-                        CargaMesa(intSecuencial)
+                        If intSecuencial > 0 Then
+                            CargaMesa(intSecuencial)
+                        Else
+                            Application.Exit()
+                        End If
                     Else
                         Application.Exit()
                     End If
-                Else
-                    Application.Exit()
                 End If
 
             End If
@@ -658,25 +657,24 @@ Partial Public Class frmVentas
 
                     Next
 
-                End If
+                    ' The index i is still where the search loop stopped, so this picks the first
+                    ' seller with no row in TPVVentasEnReposo. When every seller already has one,
+                    ' bEncontrado ends True and the application exits instead.
+                    If Not bEncontrado Then
 
-                ' The index i is still where the search loop stopped, so this picks the first
-                ' seller with no row in TPVVentasEnReposo. When every seller already has one,
-                ' bEncontrado ends True and the application exits instead.
-                If Not bEncontrado Then
+                        'Se informa los datos basicos del control del vendedor Se elige el primer vendedor que no coincida con el seleccionado en el Modulo Dispositivo
+                        Parametros.General.Configuracion.dttVendedorHabitual = VGSQL.ExecuteSQL2DT("SELECT * FROM Vendedores WHERE Vendedor=" & Aplicacion.dttVendedores.Rows(i)("Vendedor"), False, True)
 
-                    'Se informa los datos basicos del control del vendedor Se elige el primer vendedor que no coincida con el seleccionado en el Modulo Dispositivo
-                    Parametros.General.Configuracion.dttVendedorHabitual = VGSQL.ExecuteSQL2DT("SELECT * FROM Vendedores WHERE Vendedor=" & Aplicacion.dttVendedores.Rows(i)("Vendedor"), False, True)
+                        intSecuencial = Mesa.CogerPrimeraLibreOCrear(Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor"), False)
 
-                    intSecuencial = Mesa.CogerPrimeraLibreOCrear(Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Vendedor"), False)
-
-                    If intSecuencial > 0 Then
-                        CargaMesa(intSecuencial)
+                        If intSecuencial > 0 Then
+                            CargaMesa(intSecuencial)
+                        Else
+                            Application.Exit()
+                        End If
                     Else
                         Application.Exit()
                     End If
-                Else
-                    Application.Exit()
                 End If
 
             End If
@@ -744,10 +742,12 @@ Partial Public Class frmVentas
         'Activar timers
         TiFecha.Enabled = True
         TiLiberarVentaActiva.Enabled = False
-        ' The configured values are seconds, for example 30 becomes 30000 ms. These three are
-        ' assigned unconditionally, and a timer rejects an interval of 0 or less, unlike the
-        ' intervals further down that are set only when positive.
-        TiInactividad.Interval = Parametros.VisorCliente.Configuracion.intTiempoInactividad * 1000
+        ' The configured values are seconds, for example 30 becomes 30000 ms. The first is set
+        ' only when positive; the other two are assigned unconditionally, and a timer rejects an
+        ' interval of 0 or less, unlike the intervals further down that are set only when positive.
+        If Parametros.VisorCliente.Configuracion.intTiempoInactividad > 0 Then
+            TiInactividad.Interval = Parametros.VisorCliente.Configuracion.intTiempoInactividad * 1000
+        End If
         TiAlternativos.Interval = Parametros.PantallaPrincipal.Alternativos.intTiempoInactividad * 1000
         TiSuplementos.Interval = Parametros.PantallaPrincipal.Suplementos.intTiempoInactividad * 1000
         TiInactividadVenta.Enabled = False
