@@ -268,12 +268,12 @@ Partial Public Class frmVentas
                     ' quantity of the focused line.
                     Case ",X"  'Multiplicador
                         If txtInput.Visible Then
-                            If IsNumeric(txtInput.Text) AndAlso Val(txtInput.Text) > 0 Then
+                            If IsNumeric(txtInput.Text) AndAlso CDbl(txtInput.Text) > 0 Then
                                 If Parametros.General.Configuracion.dblCantidadMaxima < txtInput.Text Then
                                     XtraMessageBox.Show(Me, CadenaTraducida(strForm, "msg_CantidadMaxSuperada", False), _
                                          CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Stop)
                                 Else
-                                    Venta.CantidadPorDefecto = Val(txtInput.Text)
+                                    Venta.CantidadPorDefecto = CDbl(txtInput.Text)
                                     StbDatosVenta.Caption = Venta.CantidadPorDefecto.ToString & "x"
                                 End If
                                 OcultarInput(False)
