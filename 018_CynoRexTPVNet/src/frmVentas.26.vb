@@ -261,12 +261,13 @@ Partial Public Class frmVentas
         Else
             Try
 
-                ComprobarInactividadVentaActiva(False)
-
-                Me.TiSuplementos.Enabled = False
                 ' Integer.MinValue is the grid's invalid row handle. Without a focused line there
                 ' is nowhere to insert, so nothing is added.
                 If GridView.FocusedRowHandle = Integer.MinValue Then Exit Sub
+
+                ComprobarInactividadVentaActiva(False)
+
+                Me.TiSuplementos.Enabled = False
                 Dim Modelo As String = e.PrimaryKey
                 Dim Descripcion As String
                 Dim PrecioVenta As Double
@@ -295,9 +296,9 @@ Partial Public Class frmVentas
                                     Venta.CantidadPorDefecto = Parametros.General.Configuracion.intCantidadPorDefecto
                                 End If
                             End If
-                            .Close()
-                            .Dispose()
                         End If
+                        .Close()
+                        .Dispose()
                     End With
 
                 Else
@@ -520,9 +521,9 @@ Partial Public Class frmVentas
                                     Venta.CantidadPorDefecto = Parametros.General.Configuracion.intCantidadPorDefecto
                                 End If
                             End If
-                            .Close()
-                            .Dispose()
                         End If
+                        .Close()
+                        .Dispose()
                     End With
                 Else
                     Descripcion = ExecuteSQLScalar("SELECT CASE WHEN Descripcion IS NULL THEN '' ELSE Descripcion END FROM Articulos WHERE CodigoDeArticulo=N'" &
