@@ -152,8 +152,8 @@ Partial Public Class frmVentas
                     PopupEditFamilia.Top = CInt(iTop - (PopupEditFamilia.Height - (iDistancia - iTop)))
                 End If
             Else
-                'si no hay sitio por arriba pero hay por debajo ponemos el final del popup en la posición del ratón, por arriba
-                PopupEditFamilia.Top = iTop - PopupEditFamilia.Height
+                'si no hay sitio por arriba pero hay por debajo ponemos el inicio del popup en la posición del ratón, por debajo
+                PopupEditFamilia.Top = iTop
             End If
 
             PopupEditFamilia.Left = Windows.Forms.Control.MousePosition.X
@@ -195,7 +195,7 @@ Partial Public Class frmVentas
         Call OcultarInput(False)
 
         Dim intHayNumeroSerie As Integer
-        Dim intCantidadPorDefecto As Integer
+        Dim intCantidadPorDefecto As Double
 
         ' Errors while preparing the supplement and alternative bars are only shown in a message
         ' box. Execution continues, and the article is still inserted below.
@@ -279,7 +279,7 @@ Partial Public Class frmVentas
 
         ' The default quantity is captured before insertion because the model path can reset
         ' Venta.CantidadPorDefecto. The alternatives added below use this captured value.
-        intCantidadPorDefecto = CInt(Venta.CantidadPorDefecto)
+        intCantidadPorDefecto = Venta.CantidadPorDefecto
         ' A result of 1 or 2 takes the serial-number path and 3 opens the model form. Any other
         ' value needs no further step here.
         intHayNumeroSerie = Aplicacion.Venta.InsertaLinea(e.PrimaryKey, True, GridView.FocusedRowHandle)
@@ -328,9 +328,9 @@ Partial Public Class frmVentas
 
                         End If
                     End If
-                    objFrmModelos.Close()
-                    objFrmModelos.Dispose()
                 End If
+                objFrmModelos.Close()
+                objFrmModelos.Dispose()
             End With
         End If
 
@@ -489,9 +489,9 @@ Partial Public Class frmVentas
                             End If
                         End If
                     End If
-                    objFrmModelos.Close()
-                    objFrmModelos.Dispose()
                 End If
+                objFrmModelos.Close()
+                objFrmModelos.Dispose()
             End With
         End If
 
