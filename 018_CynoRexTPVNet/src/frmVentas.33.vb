@@ -53,6 +53,7 @@ Partial Public Class frmVentas
         Catch ex As Exception
             ' Reset here too, so a failure does not leave the wait cursor showing.
             Me.Cursor = Cursors.Default
+            XtraMessageBox.Show(Me, ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Imprimir", False), System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
 
     End Sub
