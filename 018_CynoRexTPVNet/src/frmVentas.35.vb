@@ -60,7 +60,7 @@ Partial Public Class frmVentas
             dttArticuloTemp.Rows(0)("Precio") = GridView.GetRowCellValue(GridView.FocusedRowHandle, "PrecioVenta")
             dttArticuloTemp.Rows(0)("Importe") = GridView.GetRowCellValue(GridView.FocusedRowHandle, "Importe")
             If GridView.GetRowCellValue(GridView.FocusedRowHandle, "Observaciones") IsNot DBNull.Value Then
-                dttArticuloTemp.Rows(0)("Observaciones") = Replace(GridView.GetRowCellValue(GridView.FocusedRowHandle, "Observaciones"), "'", "''")
+                dttArticuloTemp.Rows(0)("Observaciones") = CStr(GridView.GetRowCellValue(GridView.FocusedRowHandle, "Observaciones"))
             Else
                 dttArticuloTemp.Rows(0)("Observaciones") = ""
             End If
