@@ -867,11 +867,9 @@ Partial Public Class frmVentas
                             Next
 
                             For i = 0 To Venta.ImportesDePago.Rows.Count - 1
-                                ' The amount×100 gets a dot before its last two digits: 12.34
-                                ' gives "1234" and then "12.34", and 0.50 gives ".50". Below 0.10
-                                ' the text has fewer than two digits. The insert index is then
-                                ' negative and throws, which ends in the catch below.
-                                strConvertir = (Venta.ImportesDePago.Rows(i).Item("ImporteDivisaOrigen") * 100).ToString.Insert(((Venta.ImportesDePago.Rows(i).Item("ImporteDivisaOrigen") * 100).ToString.Length - 2), ".")
+                                ' The amount with a dot and two decimals: 12.34 gives "12.34",
+                                ' 0.50 gives ".50" and 0.05 gives ".05".
+                                strConvertir = CDec(Venta.ImportesDePago.Rows(i).Item("ImporteDivisaOrigen")).ToString("#.00", System.Globalization.CultureInfo.InvariantCulture)
                                 ' E1 is the usual payment method, E2 the usual card method and E3
                                 ' any other.
                                 If Venta.ImportesDePago.Rows(i).Item("FormaDePago") = CynoRex.TPV.Net.Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual Then
@@ -1017,12 +1015,14 @@ Partial Public Class frmVentas
             Catch ex As Exception
                 ' Print-stage errors are logged at informational severity. Errors while gathering
                 ' data go to the outer catch with the trace stage and stack.
+                dsTicket.Tables.Clear()
                 Aplicacion.ErrorHandler("Error impresión: " & ex.Message, Aplicacion.SeveridadError.Informacion)
                 MsgBox("Error impresión: " & ex.Message)
             Finally
                 Parametros.Impresion.Ticket.strFicheroDocumento = strFicheroOriginal
             End Try
         Catch ex As Exception
+            dsTicket.Tables.Clear()
             Aplicacion.GuardarError("Error obteniendo datos para la impresión : " & ex.Message & " sTRAZA: " & strTrazaTicket, ex.StackTrace.ToString)
             MsgBox("Error obteniendo datos para la impresión : " & ex.Message)
         End Try
