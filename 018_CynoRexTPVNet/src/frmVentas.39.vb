@@ -82,7 +82,7 @@ Partial Public Class frmVentas
                 blnDesactivadosWS = False
                 dttModelos = WS.Obtener(iOfficeClienteID, "SELECT * FROM Stocks WHERE Modelo='" & Replace(sModelo, "'", "''") & "'").Tables(0).Copy
             Catch ex As Exception
-                If dttModelos Is Nothing Then
+                If dttModelos IsNot Nothing Then
                     ErrorHandler("Error de Credenciales en WS " & ex.Message, SeveridadError.Informacion)
                 Else
                     XtraMessageBox.Show(Me, CadenaTraducida("Generico", "msg_ErrorWS") & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -180,7 +180,7 @@ Partial Public Class frmVentas
                     Try
                         ComprobarDatosIntroducidos(sCodigo)
                     Catch exCodigo As Exception
-
+                        XtraMessageBox.Show(Me, CadenaTraducida("Generico", "msg_Error") & " " & exCodigo.Message, CadenaTraducida("Generico", "msg_Aviso"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
 
                 End If
@@ -246,6 +246,7 @@ Partial Public Class frmVentas
 
             End If
             titleItem1.Text = sToolTipWS
+            Me.sTooltip1.Items.Clear()
             Me.sTooltip1.Items.Add(Me.titleItem1)
             StbConexion.SuperTip = sTooltip1
 
