@@ -308,7 +308,7 @@ Partial Public Class frmVentas
             ComprobarInactividadVentaActiva(False)
             ' The default quantity is read before the insert and reused for the automatic
             ' alternatives.
-            Dim dblCantidad As Integer = Venta.CantidadPorDefecto
+            Dim dblCantidad As Double = Venta.CantidadPorDefecto
             Dim iRet As Integer = Aplicacion.Venta.InsertaLinea(sTexto, True, GridView.FocusedRowHandle)
             ' Results 1, 2 and 4 mean a line was added, and 4 also changed the client, so its
             ' labels are refreshed. Result 3 means the text is a model that needs a size and
@@ -329,9 +329,9 @@ Partial Public Class frmVentas
                         If .ShowDialog = Windows.Forms.DialogResult.OK Then
                             DescargarArticulosModelo(.aBotones, .PrecioIgual0, False, False, GridView.FocusedRowHandle)
                         End If
-                        .Close()
-                        .Dispose()
                     End If
+                    .Close()
+                    .Dispose()
                 End With
             End If
             ' Every alternative is added at the focused position, at its sale price and the
