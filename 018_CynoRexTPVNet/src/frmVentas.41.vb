@@ -177,6 +177,7 @@ Partial Public Class frmVentas
 					End Try
 					Try
 						Aplicacion.WS.VersionWS()
+						Me.Cursor = Cursors.Default
 					Catch ex As Exception
 						Me.Cursor = Cursors.Default
 						sError &= "Error de Conexión " & ex.Message
