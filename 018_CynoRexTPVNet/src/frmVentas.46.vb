@@ -136,7 +136,7 @@ Partial Public Class frmVentas
             If dttAccionTNTareas Is Nothing OrElse dttAccionTNTareas.Rows.Count = 0 Then
                 'carga valores
                 With dttAccionTareas
-                    TxAccionesTecla.Text = .Rows(0).Item("Tecla")
+                    TxAccionesTecla.Text = IIf(.Rows(0).Item("Tecla") Is DBNull.Value, "", .Rows(0).Item("Tecla"))
 
                     ' A null position is shown as 0.
                     SEAccionesPosicion.Text = IIf(Not .Rows(0).Item("Posicion") Is DBNull.Value, .Rows(0).Item("Posicion"), 0)
@@ -417,6 +417,7 @@ Partial Public Class frmVentas
 
         Cursor = Cursors.Default
         blnRefrescando = False
+        blnCargando = False
 
     End Sub
 #End Region
