@@ -257,7 +257,9 @@ Partial Public Class frmVentas
                         cmd.Parameters.Add(prmImage)
                         cmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        DevExpress.XtraEditors.XtraMessageBox.Show(Me, ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Finally
+                        cn.Dispose()
                     End Try
                 Else
                     ' For SQL Server Compact, ConnectionParams.Database is used as the Data
@@ -279,7 +281,9 @@ Partial Public Class frmVentas
                         cmd.Parameters.Add(prmImage)
                         cmd.ExecuteNonQuery()
                     Catch ex As Exception
-
+                        DevExpress.XtraEditors.XtraMessageBox.Show(Me, ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Finally
+                        cn.Dispose()
                     End Try
                 End If
             End If
