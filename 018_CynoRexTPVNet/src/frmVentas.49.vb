@@ -33,8 +33,12 @@ Partial Public Class frmVentas
             ' Most Case labels are translated texts, so the same option matches in any interface
             ' language. "San Valentin" is also accepted literally.
             Select Case RGAspecto.Properties.Items.Item(RGAspecto.SelectedIndex).Description
-                Case "Caramel", "Asphalt", "Sky", "Coffee", "Stardust", "Glass Oceans", "Money Twins"
+                Case "Caramel", "Coffee", "Stardust", "Glass Oceans", "Money Twins"
                     skin = "Skin " & RGAspecto.Properties.Items.Item(RGAspecto.SelectedIndex).Description
+                Case "Asphalt"
+                    skin = "Skin The Asphalt World"
+                Case "Sky"
+                    skin = "Skin Liquid Sky"
                 Case "San Valentin", aplicacion.CadenaTraducida("Diseño", "Valentin", False)
                     skin = "Valentin"
                 Case aplicacion.CadenaTraducida("Diseño", "Metalico", False)
@@ -358,7 +362,7 @@ Partial Public Class frmVentas
         For Each drt In dttFamColores.Rows
             ' The row is matched by colour value, not by position. When the same colour appears
             ' twice, only the first match is removed on each click.
-            If drt("Colores") = GVColores.GetRowCellValue(GVColores.FocusedRowHandle, "Colores") Then
+            If drt.RowState <> DataRowState.Deleted AndAlso drt("Colores") = GVColores.GetRowCellValue(GVColores.FocusedRowHandle, "Colores") Then
                 drt.Delete()
                 ' The loop stops right after the delete, so each click removes one row at most.
                 Exit Sub
