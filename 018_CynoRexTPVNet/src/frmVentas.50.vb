@@ -23,8 +23,9 @@ Partial Public Class frmVentas
             sColores = ""
             ' Each colour is stored as its Win32 integer (red + green*256 + blue*65536) and the
             ' values are joined with ";". Pure red gives 255 and pure blue 16711680. An empty
-            ' colour table saves an empty string.
+            ' colour table saves an empty string; colours deleted in the popup are skipped.
             For iInd = 0 To dttFamColores.Rows.Count - 1
+                If dttFamColores.Rows(iInd).RowState = DataRowState.Deleted Then Continue For
                 If sColores <> "" Then
                     sColores = sColores & ";"
                 End If
@@ -100,9 +101,9 @@ Partial Public Class frmVentas
 
                 If ckArticuloFavorito.Checked Then
                     If Not btnArticulo Is Nothing Then
-                        ' The key is appended only when InStr finds no occurrence of it in the
-                        ' current list.
-                        If InStr(Parametros.PantallaPrincipal.ArticulosHabituales.strBarraCodigosDeArticulos, btnArticulo.PrimaryKey) = 0 Then
+                        ' The key is appended only when it is not already in the current list
+                        ' as a whole code between commas.
+                        If InStr("," & Replace(Parametros.PantallaPrincipal.ArticulosHabituales.strBarraCodigosDeArticulos, "'", "") & ",", "," & btnArticulo.PrimaryKey & ",") = 0 Then
                             ' Any single quotes in the in-memory list are stripped, so the saved
                             ' value is a bare comma-separated list such as A1,B2.
                             sBotSel = Replace(Parametros.PantallaPrincipal.ArticulosHabituales.strBarraCodigosDeArticulos, "'", "")
@@ -120,10 +121,10 @@ Partial Public Class frmVentas
                         If InStr(Parametros.PantallaPrincipal.ArticulosHabituales.strBarraCodigosDeArticulos, btnArticulo.PrimaryKey) > 0 Then
                             sHex = Replace(Parametros.PantallaPrincipal.ArticulosHabituales.strBarraCodigosDeArticulos, "'", "")
                             ' The list and the key are both upper-cased before the key is removed,
-                            ' so the list is saved in upper case. The "key," form is removed first
-                            ' so no comma is left behind when the key sits before other codes.
-                            sHex = Replace(sHex.ToUpper, btnArticulo.PrimaryKey.ToUpper & ",", "")
-                            sHex = Replace(sHex.ToUpper, btnArticulo.PrimaryKey.ToUpper, "")
+                            ' so the list is saved in upper case. Only a whole code between commas
+                            ' is removed, and no comma is left behind at either end.
+                            sHex = Replace("," & sHex.ToUpper & ",", "," & btnArticulo.PrimaryKey.ToUpper & ",", ",")
+                            sHex = sHex.Trim(","c)
                             sHex = Replace(sHex, ",,", ",")
                             Call TPVParametrosAlternativosGuarda("PantallaPrincipal", "ArticulosHabituales", "BarraCodigosDeArticulos", sHex)
                         End If
