@@ -133,6 +133,7 @@ Partial Public Class frmVentas
             ' Red is 255 and blue is 16711680, so red then blue gives "255;16711680". An empty
             ' table saves an empty string.
             For ind = 0 To dttFamColores.Rows.Count - 1
+                If dttFamColores.Rows(ind).RowState = DataRowState.Deleted Then Continue For
                 If sColores <> "" Then sColores = sColores + ";"
                 sColores = sColores & ColorTranslator.ToWin32(CType(dttFamColores.Rows(ind)("Colores"), Color))
             Next
@@ -210,7 +211,7 @@ Partial Public Class frmVentas
         For Each ind In dttFamColores.Rows
             ' Exit For stops after the first match. With duplicate colours, only one of them is
             ' removed per click.
-            If ind.Item("Colores") = GVVendedoresColores.GetRowCellValue(GVVendedoresColores.FocusedRowHandle, "Colores") Then
+            If ind.RowState <> DataRowState.Deleted AndAlso ind.Item("Colores") = GVVendedoresColores.GetRowCellValue(GVVendedoresColores.FocusedRowHandle, "Colores") Then
                 ind.Delete()
                 Exit For
             End If
