@@ -179,10 +179,10 @@ Partial Public Class frmVentas
             TelviZa.Win.Helpers.Shell.Shell(Application.StartupPath & "\SolnoVik.exe " & Parametros, vbNormalFocus)
             ' After the tool is started, this runs the same action as the exit-design link. Any
             ' exception from building the arguments or launching skips this step, and the error is
-            ' not shown.
+            ' shown in a message box.
             ProcesaAccion("ArchivoModoDiseño", Me)
         Catch ex As Exception
-
+            DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
