@@ -250,7 +250,7 @@ Partial Public Class frmVentas
                                 Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                                     bCambiadoDeTicketAFactura = True
                                     If Not CambioTipoDeDocumentoDeVenta("TK", "FC", False, True, False, Nothing) Then
-                                        Return blnContinuar
+                                        Return False
                                     Else
                                         blnSesionAutomaticaFactura = True
                                         dttNumeroFactura = CynoRex.TPV.Net.Helpers.DAL.Rutinas.NuevoNumeroDeFactura(dttVenta.Rows(0).Item("SerieDocumento"), False, Nothing)
@@ -1707,7 +1707,7 @@ Partial Public Class frmVentas
                         Dim lngTicketActual As Long = VGSQL.ExecuteSQLScalar("SELECT NumeroDeTicketCliente FROM Cajas WHERE NumeroDetienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, True)
                         If lngTicketActual < Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") Then
                             VGSQL.ExecuteSQL("UPDATE Cajas SET NumeroDeTicketCliente=" & Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & " WHERE  NumeroDetienda=" & Aplicacion.intNumeroDeTienda & " AND NumeroDeCaja=" & Aplicacion.intNumeroDeCaja, False, True)
-                            Aplicacion.oIniIO.WriteString(Aplicacion.strNombreBaseDatos, "TicketT" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja, lngTicketActual)
+                            Aplicacion.oIniIO.WriteString(Aplicacion.strNombreBaseDatos, "TicketT" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja, Venta.Cabecera.Rows(0).Item("NumeroDeDocumento"))
                         End If
                     End If
                     If CynoRex.TPV.Net.Parametros.Especiales.Familias.strFamiliasConImportes0EnEstadisticas.Length > 0 Then
@@ -1743,6 +1743,7 @@ Partial Public Class frmVentas
                     CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now() & "   Error cobrando" & ex.Message & " PILA: " & ex.StackTrace.ToString)
                     Aplicacion.ErrorHandler(ex.Message, Aplicacion.SeveridadError.Informacion)
                     Aplicacion.PasarelaDePago(True, Constantes.TipoMovimientoDeFondos.Otros)
+                    frmCobro.Dispose()
                     Return blnContinuar
                 End Try
                 ' ****************************************************
@@ -1844,6 +1845,7 @@ Partial Public Class frmVentas
                                 .ShowDialog()
 
                             End With
+                            frmCrmVenta.Dispose()
                         End If
                     End If
                     'fin bloque crm
