@@ -143,7 +143,7 @@ Partial Public Class frmVentas
                             For intIndexEncargo = 0 To AnticiposEncargo.Count - 1
                                 ' Stops as soon as the deposit is fully used, so later receipts
                                 ' are not fetched.
-                                If dblImporteAnticipo = 0 Then Exit For
+                                If Math.Round(dblImporteAnticipo, CynoRex.TPV.Net.Parametros.General.Empresa.intDecimalesImporte) = 0 Then Exit For
                                 ' Receipts come from the web service when the store has
                                 ' OnlineClienteTesoreria set, otherwise from the local Recibos
                                 ' table. Rows(0) must exist in either case.
