@@ -65,9 +65,9 @@ Partial Public Class frmVentas
                 strSQL &= ",CodigoParLotSerie"
                 strSQL &= ")"
                 strSQL &= " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ","
-                ' Style 103 reads the text as dd/mm/yyyy, so FechaOperacion.ToString must produce
-                ' that order.
-                strSQL &= " CONVERT(Datetime,'" & Venta.Cabecera.Rows(0).Item("FechaOperacion").ToString & "',103)," & Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ","
+                ' Style 103 reads the text as dd/mm/yyyy, so FechaOperacion is written in that
+                ' order with the invariant culture.
+                strSQL &= " CONVERT(Datetime,'" & CDate(Venta.Cabecera.Rows(0).Item("FechaOperacion")).ToString("dd/MM/yyyy HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "',103)," & Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ","
                 strSQL &= "'" & Venta.Cabecera.Rows(0).Item("TipoDeDocumento") & "'," & Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ","
                 strSQL &= "'" & Venta.Cabecera.Rows(0).Item("SerieDocumento") & "','" & Replace(Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), "'", "''") & "',"
                 strSQL &= "N'" & Replace(dta.Rows(0).Item("Descripcion"), "'", "''") & "'"
