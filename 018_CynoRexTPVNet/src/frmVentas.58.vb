@@ -227,12 +227,12 @@ Partial Public Class frmVentas
                                         Catch ex As Exception
 
                                             ' On an insert error the result becomes Nothing and
-                                            ' bError True, and the statement is logged. Exit For
-                                            ' here leaves only the component loop.
+                                            ' bError True, and the statement is logged. Exit Function
+                                            ' here stops processing of all remaining sale lines.
                                             ActualizaMovimientosAlmacen = Nothing
                                             bError = True
                                             CintaDeControl.EscribeAFichero(Aplicacion.strDirectorioLog, Now & "   ActualizaMovimientosAlmacen:  " & ex.Message & " -> SQL: " & sErrSQL)
-                                            Exit For
+                                            Exit Function
 
                                         End Try
 
