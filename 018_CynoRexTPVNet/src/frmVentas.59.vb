@@ -431,7 +431,7 @@ Partial Public Class frmVentas
                     Else
                         strSQL = strSQL & "'" & Replace(Venta.Cliente.Rows(0)!Provincia, "'", "''") & "',"
                     End If
-                    strSQL = strSQL & IIf(Venta.Cliente.Rows(0)("TarifaImpuestosIncluidos") AndAlso Not Venta.Cliente.Rows(0)("ExentoDeIva"), 1, 0) & ",'" &
+                    strSQL = strSQL & IIf(Venta.Cabecera.Rows(0)("TarifaImpuestosIncluidos") AndAlso Not Venta.Cliente.Rows(0)("ExentoDeIva"), 1, 0) & ",'" &
                                         Replace(strTipoIva, "'", "''") & "'," &
                                         Replace(dblIvaArticulo, Aplicacion.sSeparadorDecimales, ".") & ","
                     If Venta.Lineas.Rows(intFila)!PorRecargoImpuestos Is DBNull.Value Then
@@ -474,7 +474,7 @@ Partial Public Class frmVentas
                     strSQL = strSQL & Venta.Cabecera.Rows(0)("NumeroDeTienda") & ","
 
                     'Secciones
-                    strSQL = strSQL & "'" & Replace(Venta.Cliente.Rows(0)("SeccionId"), "'", "''") & "'" & ","
+                    strSQL = strSQL & "'" & Replace(Venta.Cabecera.Rows(0)("SeccionId"), "'", "''") & "'" & ","
 
                     strSQL = strSQL & IIf(strModista = "", "null", strModista) & ","
                     If intComenzales = 0 Then
