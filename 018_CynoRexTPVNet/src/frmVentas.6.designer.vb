@@ -179,7 +179,7 @@ Partial Public Class frmVentas
         Me.PopupEditGrid.Location = New System.Drawing.Point(556, 358)
         Me.PopupEditGrid.Name = "PopupEditGrid"
         Me.PopupEditGrid.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(CType(8, DevExpress.XtraEditors.Controls.ButtonPredefines))})
-        Me.PopupEditGrid.Properties.PopupControl = Me.PopupContainerTeclado
+        Me.PopupEditGrid.Properties.PopupControl = Me.PopupContainerGrid
         Me.PopupEditGrid.Properties.PopupSizeable = False
         Me.PopupEditGrid.Properties.ShowPopupCloseButton = False
         Me.PopupEditGrid.Size = New System.Drawing.Size(100, 20)
