@@ -9,7 +9,7 @@ Partial Public Class frmVentas
     ''' <summary>
     ''' Writes the customer's loyalty point movements for the current sale and returns the new
     ''' MovimientosPuntos IDs in insert order. On any exception it sets bError and returns Nothing,
-    ''' and it returns Nothing with bError False when dttPuntos has no rows.
+    ''' and it returns Nothing with bError False when dttPuntos has no rows and no points were earned.
     ''' </summary>
     Private Function ActualizarMovimientosPuntos(ByVal iPuntosVenta As Integer, ByVal iPuntosCobrados As Integer, ByRef bError As Boolean) As ArrayList
         Dim arrListaIdMovimientosPuntos As New ArrayList
@@ -92,6 +92,7 @@ Partial Public Class frmVentas
                     DevExpress.XtraEditors.XtraMessageBox.Show(Me, String.Format(Aplicacion.CadenaTraducida("Generico", "msg_AvisoPuntos", False), Parametros.Especiales.Fidelizacion.dblDtoAplicarPuntosSuperados), _
                                               Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
+                If arrListaIdMovimientosPuntos.Count > 0 Then Return arrListaIdMovimientosPuntos
                 Return Nothing
 
             End If
