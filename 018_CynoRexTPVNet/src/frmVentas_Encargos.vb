@@ -157,7 +157,7 @@ Partial Public Class frmVentas
                 ' Treated as a partial charge when lines marked 'D' exist, or when the pending
                 ' quantity exceeds what is on screen. Example: pending 5 and screen total 3
                 ' gives 5 > 3, so the question is asked.
-                If arrLin > 0 OrElse dblPteDevolver > Venta.Lineas.Compute("SUM(CantidadFacturada)", "") Then
+                If arrLin > 0 OrElse (Venta.Lineas.Compute("SUM(CantidadFacturada)", "") IsNot DBNull.Value AndAlso dblPteDevolver > Venta.Lineas.Compute("SUM(CantidadFacturada)", "")) Then
                     ' The question is only asked while charging. When only saving, bBorrarPed
                     ' stays False, so 'D' lines are deleted without asking.
                     If bCobrandoEncargo = True Then
@@ -184,7 +184,7 @@ Partial Public Class frmVentas
                     ' Reversing the order would leave nothing to read.
                     If bBorrarPed = False Then
                         'ACTUALIZAMOS STOCK EN RESERVA
-                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                             'Lo recargamos con las modificaciones que lleva.
                             sSQL = "SELECT * FROM DetallePedidosCliente WHERE Año={0} AND Serie='{1}' AND Numero={2} AND EstadoLin='{3}' ORDER BY NumLinea"
                             sSQL = String.Format(sSQL, CabeceraPed.Rows(0)("Año"), Replace(CabeceraPed.Rows(0)("Serie").ToString, "'", "''"), CabeceraPed.Rows(0)("Numero"), "D")
@@ -247,16 +247,18 @@ Partial Public Class frmVentas
                             ' gives Cantidad 4 and pending 3.
                             If dttPed.Rows(0)("Cantidad") < Venta.Lineas.Rows(y)("CantidadFacturada") Then
                                 'ACTUALIZAMOS STOCK EN RESERVA
-                                If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                     'Reponemos el stock que le estaban descontando al artículo.
                                     DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPed, dttPed.Rows(0), True)
                                 End If
 
                                 dblCant = Venta.Lineas.Rows(y)("CantidadFacturada")
                                 dblPteDevolver = dblCant - dttPed.Rows(0)("CantidadServida")
+                                dttPed.Rows(0)("Cantidad") = dblCant
+                                dttPed.Rows(0)("CantidadPteServir") = dblPteDevolver
 
                                 'ACTUALIZAMOS STOCK EN RESERVA
-                                If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                     'Le quitamos el stock que le estamos sumando al artículo (La CantidadFacturada).
                                     DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPed, dttPed.Rows(0), False)
                                 End If
@@ -270,7 +272,7 @@ Partial Public Class frmVentas
                                     If Venta.Lineas.Rows(y)("CantidadFacturada") <> dttPed.Rows(0)("CantidadPteServir") Then
 
                                         'ACTUALIZAMOS STOCK EN RESERVA
-                                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                             'Reponemos el stock que le estaban descontando al artículo.
                                             DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPed, dttPed.Rows(0), True)
                                         End If
@@ -288,9 +290,11 @@ Partial Public Class frmVentas
                                         End If
 
                                         dblPteDevolver = Venta.Lineas.Rows(y)("CantidadFacturada")
+                                        dttPed.Rows(0)("Cantidad") = dblCant
+                                        dttPed.Rows(0)("CantidadPteServir") = dblPteDevolver
 
                                         'ACTUALIZAMOS STOCK EN RESERVA
-                                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                             'Le quitamos el stock que le estamos sumando al artículo (La CantidadFacturada).
                                             DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPed, dttPed.Rows(0), False)
                                         End If
@@ -342,16 +346,16 @@ Partial Public Class frmVentas
                             ' decimal separator is then replaced by "." so SQL reads them.
                             ' Example: "12,5" becomes "12.5".
                             sSQL = "UPDATE DetallePedidosCliente SET Descripcion='{0}',Cantidad={1},CantidadPteServir={2},CantidadReservada={3},"
-                            sSQL += " PorDescuento={4},PrecioVenta={5},Comentario='{6}',Importe={7},Precio1={8},Importe1={9},ImportePte={10}, ImportePte1={11}"
+                            sSQL += " PorDescuento={4},PrecioVenta={5},Comentario={6},Importe={7},Precio1={8},Importe1={9},ImportePte={10}, ImportePte1={11}"
                             sSQL += " WHERE Contador={12}"
                             sSQL = String.Format(sSQL,
                                                  Replace(Venta.Lineas.Rows(y)("Descripcion"), "'", "''"),
                                                  Replace(dblCant, sSeparadorDecimales, "."),
                                                  Replace(dblPteDevolver, sSeparadorDecimales, "."),
-                                                 IIf(dttLeerPed.Rows(0)("Situacion") = "RE", Replace(dblPteDevolver, sSeparadorDecimales, "."), 0),
+                                                 IIf(dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE", Replace(dblPteDevolver, sSeparadorDecimales, "."), 0),
                                                  Replace(Venta.Lineas.Rows(y)("PorDescuento"), sSeparadorDecimales, "."),
                                                  Replace(dblPrecio, sSeparadorDecimales, "."),
-                                                 IIf(Venta.Lineas.Rows(y)("Observaciones") Is DBNull.Value, "null", Replace(Venta.Lineas.Rows(y)("Observaciones"), "'", "''")),
+                                                 If(Venta.Lineas.Rows(y)("Observaciones") Is DBNull.Value, "null", "'" & Replace(Venta.Lineas.Rows(y)("Observaciones"), "'", "''") & "'"),
                                                  Replace(dblImporteLinea, sSeparadorDecimales, "."),
                                                  Replace(dblPrecio * dblFactorCambioDeDivisaADivisa1, sSeparadorDecimales, "."),
                                                  Replace(dblImporteLinea * dblFactorCambioDeDivisaADivisa1, sSeparadorDecimales, "."),
@@ -438,7 +442,7 @@ Partial Public Class frmVentas
                         sSQL += Replace(Venta.Lineas.Rows(y)("CantidadFacturada"), sSeparadorDecimales, ".") & ","
                         sSQL += Replace(Venta.Lineas.Rows(y)("CantidadFacturada"), sSeparadorDecimales, ".") & ","
                         ' Only an order with Situacion 'RE' reserves stock on its lines.
-                        If dttLeerPed.Rows(0)("Situacion") = "RE" Then
+                        If dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" Then
                             sSQL += Replace(Venta.Lineas.Rows(y)("CantidadFacturada"), sSeparadorDecimales, ".") & ","
                         Else
                             sSQL += "0,"
@@ -474,7 +478,7 @@ Partial Public Class frmVentas
 
                         Venta.Lineas.Rows(y)("LineaDeDocumentoOrigen") = lngId
 
-                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                        If Not dttLeerPed Is Nothing AndAlso dttLeerPed.Rows.Count > 0 AndAlso dttLeerPed.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPed.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                             'Le quitamos el stock que le estamos sumando al artículo (La CantidadFacturada).
                             DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPed, Venta.Lineas.Rows(y), False)
                         End If
@@ -691,6 +695,8 @@ Partial Public Class frmVentas
                                 If (Cliente.Rows(0)("ExentoDeIva") OrElse Not Cliente.Rows(0)("VentasConIvaIncluido")) AndAlso (Not Cabecera Is Nothing AndAlso Cabecera.Rows(0)("TarifaImpuestosIncluidos")) Then
                                     .Rows(0)("PrecioVenta") = Math.Round(((.Rows(0)("PrecioVenta") * 100) / (100 + Venta.Lineas.Rows(y)("PorImpuestos"))), CynoRex.TPV.Net.Parametros.General.Empresa.intDecimalesPrecio)
                                     .Rows(0)("Importe") = Math.Round(((.Rows(0)("Importe") * 100) / (100 + Venta.Lineas.Rows(y)("PorImpuestos"))), CynoRex.TPV.Net.Parametros.General.Empresa.intDecimalesImporte)
+                                    .Rows(0)("Precio1") = .Rows(0)("PrecioVenta") * dblFactorCambioDeDivisaADivisa1
+                                    .Rows(0)("Importe1") = .Rows(0)("Importe") * dblFactorCambioDeDivisaADivisa1
                                 End If
                             End With
                             sSQL = "UPDATE DetallePedidosCliente SET "
@@ -704,7 +710,7 @@ Partial Public Class frmVentas
                             End If
                             sSQL &= "PorDescuento=" & Replace(dttPed.Rows(0)("PorDescuento"), sSeparadorDecimales, ".") & ","
                             sSQL &= "PrecioVenta=" & Replace(dttPed.Rows(0)("PrecioVenta"), sSeparadorDecimales, ".") & ","
-                            If Venta.Lineas.Rows(y)("Observaciones") IsNot DBNull.Value Then
+                            If Venta.Lineas.Rows(y)("Observaciones") IsNot DBNull.Value AndAlso Venta.Lineas.Rows(y)("Observaciones") <> "" Then
                                 sSQL &= "Comentario=N'" & Replace(Venta.Lineas.Rows(y)("Observaciones"), "'", "''") & "',"
                             End If
                             sSQL &= "Importe=" & Replace(dttPed.Rows(0)("Importe"), sSeparadorDecimales, ".") & ","
