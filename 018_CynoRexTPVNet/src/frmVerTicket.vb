@@ -65,13 +65,16 @@ Public Class frmVerTicket
         ProcesaTecla = True
         Select Case Key
             Case keyImprimir
+                If Not pnbReimprimir.Enabled Then Exit Select
                 oPrinter.ArrayListTexto = alTicket
                 oPrinter.Imprimir(1)
             Case keyRecuperarTicket
+                If Not pnbRecuperar.Enabled Then Exit Select
                 blnRecuperarTicket = True
                 intSignoTicket = 1
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Case keyRecuperarTicketNegativo
+                If Not pnbRecuperarNeg.Enabled Then Exit Select
                 blnRecuperarTicket = True
                 intSignoTicket = -1
                 Me.DialogResult = Windows.Forms.DialogResult.OK
