@@ -47,14 +47,14 @@ Public Class Aplicacion
                                 ' and password.
                                 ValorArray = Split(c(1), ",")
                                 BaseDeDatosSQL.Server = ValorArray(0)
-                                BaseDeDatosSQL.Database = ValorArray(1)
-                                BaseDeDatosSQL.User = ValorArray(2)
-                                BaseDeDatosSQL.Pwd = ValorArray(3)
+                                BaseDeDatosSQL.Database = If(UBound(ValorArray) >= 1, ValorArray(1), "")
+                                BaseDeDatosSQL.User = If(UBound(ValorArray) >= 2, ValorArray(2), "")
+                                BaseDeDatosSQL.Pwd = If(UBound(ValorArray) >= 3, ValorArray(3), "")
                             Case "DESTINO"
                                 ' DESTINO takes two comma-separated values: file and password.
                                 ValorArray = Split(c(1), ",")
                                 BaseDeDatosSQLCompact.Database = ValorArray(0)
-                                BaseDeDatosSQLCompact.Pwd = ValorArray(1)
+                                BaseDeDatosSQLCompact.Pwd = If(UBound(ValorArray) >= 1, ValorArray(1), "")
                             Case "EXCLUIR"
                                 ' Tables to skip are written in brackets, such as "[A][B]".
                                 sTablasExcluir = c(1)
@@ -64,6 +64,10 @@ Public Class Aplicacion
                 ' This is set before the run starts, so the whole run sees non-interactive mode.
                 blnInterficie = False
                 Dim Resposta As String = LanzarProcesoCreacionSDF()
+                If Resposta <> "" Then
+                    Console.Error.WriteLine(Resposta)
+                    Environment.ExitCode = 1
+                End If
             End If
         Else
             MDISQL.ShowDialog()
@@ -117,6 +121,7 @@ Public Class Aplicacion
               "WHERE TABLE_TYPE='BASE TABLE' AND TABLE_NAME<>'dtproperties' " & _
               "ORDER BY TABLE_NAME"
         Dt = VGSQL.ExecuteSQL2DT(sSQL, Mensaje)
+        If Mensaje <> "" Then Return Mensaje
         Dim sTabla As String = ""
         ' Indexes are built with each table. Foreign keys wait for a second pass so that every
         ' referenced table already exists.
@@ -151,7 +156,8 @@ Public Class Aplicacion
         '==================================================================
         sSQL = "SELECT Tabla,nivel,ISNULL(Dependencias,'') as Dependencias from Vge_Tablas Order by nivel asc,Tabla"
         ' Ordering by nivel loads tables that others depend on first.
-        Dt = VGSQL.ExecuteSQL2DT(sSQL, "")
+        Dt = VGSQL.ExecuteSQL2DT(sSQL, Mensaje)
+        If Mensaje <> "" Then Return Mensaje
         For i = 0 To Dt.Rows.Count - 1 Step 1
             ' The bracketed name is matched as a plain substring of the exclude list.
             If InStr(sTablasExcluir, "[" & Dt.Rows(i).Item("Tabla") & "]") = 0 Then
