@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Globalization
 Imports System.Data.SqlClient
 Imports System.Data.SqlServerCe
 Imports CynoRex.Helpers
@@ -41,6 +42,7 @@ Public Class MdfToSdf
             Dim iUltimoID As Integer = 0
             Dim bContinuar As Boolean = True
             Dim bPasoIdent As Boolean = False
+            sError = ""
             oDt = VGSQLCOMPACT.ExecuteSQL2DT("SELECT * FROM [" & sTabla & "]")
             ' Rows are copied only into an empty target table; if the compact table already holds
             ' any row, nothing is copied and the call reports success.
@@ -67,7 +69,7 @@ Public Class MdfToSdf
                     ' Identity tables are read in pages of 5000 rows ordered by the identity, each
                     ' page starting after the last identity copied. This keeps each read bounded,
                     ' and the last row of a page is always its highest value.
-                    sSQL = "SELECT TOP 5000 * FROM [" & sTabla & "] WHERE [" & sColumnaIdentidad & "] > " & iUltimoID & " ORDER BY [" & sColumnaIdentidad & "]"
+                    sSQL = "SELECT TOP 5000 * FROM [" & sTabla & "]" & If(bPasoIdent, " WHERE [" & sColumnaIdentidad & "] > " & iUltimoID, "") & " ORDER BY [" & sColumnaIdentidad & "]"
                 Else
                     sSQL = "SELECT * FROM [" & sTabla & "]"
                 End If
@@ -102,10 +104,10 @@ Public Class MdfToSdf
                                         Case "SYSTEM.GUID"
                                             sSQLValores += "'" & Replace(oData.Rows(j).Item(k).ToString, "'", "''") & "',"
                                         Case "SYSTEM.DATETIME", "SYSTEM.DATETIME"
-                                            ' The value is written in the current culture's text
-                                            ' form and read back with style 103 (day/month/year),
+                                            ' The value is written as day/month/year text
+                                            ' and read back with style 103 (day/month/year),
                                             ' so the two must agree.
-                                            sSQLValores += "CONVERT(Datetime,'" & oData.Rows(j).Item(k) & "',103),"
+                                            sSQLValores += "CONVERT(Datetime,'" & CDate(oData.Rows(j).Item(k)).ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & "',103),"
                                         Case "SYSTEM.BOOLEAN"
                                             sSQLValores += IIf(CBool(oData.Rows(j).Item(k)), 1, 0) & ","
                                         Case "SYSTEM.BYTE[]"
@@ -156,11 +158,11 @@ Public Class MdfToSdf
                 VGSQLCOMPACT.ExecuteSQL(sSQL)
                 If bPasoIdent Then
                     ' Ponemos el contador del campo identidad en el máximo del existente + 1
-                    sSQL = "SELECT MAX(" & sColumnaIdentidad & ") As MaxID from " & sTabla
+                    sSQL = "SELECT MAX([" & sColumnaIdentidad & "]) As MaxID from [" & sTabla & "]"
                     iIDMax = VGSQLCOMPACT.ExecuteSQLScalar(sSQL)
 
                     iIDMax += 1
-                    sSQL = "ALTER TABLE " & sTabla & " ALTER COLUMN " & sColumnaIdentidad & " IDENTITY (" & iIDMax & ", 1)"
+                    sSQL = "ALTER TABLE [" & sTabla & "] ALTER COLUMN [" & sColumnaIdentidad & "] IDENTITY (" & iIDMax & ", 1)"
                     VGSQLCOMPACT.ExecuteSQL(sSQL)
                 End If
 
@@ -397,8 +399,8 @@ Public Class MdfToSdf
         sSQL = sSQL & "            END +"
         sSQL = sSQL & "          CASE WHEN c.is_nullable = 1 THEN ' NULL' ELSE ' NOT NULL' END +"
         sSQL = sSQL & "          CASE WHEN dc.[definition] IS NOT NULL THEN ' DEFAULT' + dc.[definition] ELSE '' END + "
-        sSQL = sSQL & "          CASE WHEN ic.is_identity = 1 THEN ' IDENTITY(' + CAST(ISNULL(ic.seed_value, '0') AS CHAR(1)) + ',' "
-        sSQL = sSQL & "             + CAST(ISNULL(ic.increment_value, '1') AS CHAR(1)) + ')' ELSE '' END "
+        sSQL = sSQL & "          CASE WHEN ic.is_identity = 1 THEN ' IDENTITY(' + CAST(ISNULL(ic.seed_value, '0') AS VARCHAR(40)) + ',' "
+        sSQL = sSQL & "             + CAST(ISNULL(ic.increment_value, '1') AS VARCHAR(40)) + ')' ELSE '' END "
         sSQL = sSQL & "          END + CHAR(13)"
         sSQL = sSQL & "   FROM sys.columns c WITH (NOWAIT)"
         sSQL = sSQL & "   JOIN sys.types tp WITH (NOWAIT) ON c.user_type_id = tp.user_type_id"
@@ -476,14 +478,15 @@ Public Class MdfToSdf
             Return ""
         Catch ex As Exception
             Return ex.Message
+        Finally
+            oEng.Dispose()
         End Try
 
     End Function
     Public Shared Sub CerrarConexiones()
         Try
-            ' Any exception, such as the command never having been created, skips the closes after
-            ' it and is discarded.
-            oCmdEstructura.Connection.Close()
+            ' Any exception skips the closes after it and is discarded.
+            If oCmdEstructura IsNot Nothing Then oCmdEstructura.Connection.Close()
             VGSQL.CerrarConexion()
             VGSQLCOMPACT.CerrarConexion()
 
