@@ -64,9 +64,13 @@ Public Class VGSQLCOMPACT
                 TransactionCE = Nothing
             End Try
             Dim adapter As New SqlCeDataAdapter(oCommand)
-            adapter.Fill(dt)
-            ExecuteSQL2DT = dt.Copy
-            adapter.Dispose()
+            Try
+                adapter.Fill(dt)
+                ExecuteSQL2DT = dt.Copy
+            Finally
+                adapter.Dispose()
+                oCommand.Dispose()
+            End Try
 
         Catch ex As Exception
             sMostrarMsg = ex.Message
@@ -78,7 +82,7 @@ Public Class VGSQLCOMPACT
     ''' caller's value when the call fails before execution.
     ''' </summary>
     Public Shared Function ExecuteSQL(ByVal sQuery As String, Optional ByRef sMostrarMsg As String = "", Optional ByRef iFilasAfectadas As Integer = 0, Optional ByVal parametros As SqlCeParameter() = Nothing) As Object
-        Dim oCommand As SqlCeCommand
+        Dim oCommand As SqlCeCommand = Nothing
         Dim sDefable As String = ""
         ExecuteSQL = ""
         sMostrarMsg = ""
@@ -101,18 +105,19 @@ Public Class VGSQLCOMPACT
             '-------------------------------------------------------------------------------------------------
 
             iFilasAfectadas = oCommand.ExecuteNonQuery()
-            oCommand.Dispose()
 
         Catch ex As Exception
             sMostrarMsg = ex.Message
             ExecuteSQL = Nothing
+        Finally
+            If oCommand IsNot Nothing Then oCommand.Dispose()
         End Try
     End Function
     '
     'Se usa al hacer un count(), ya sea para obtener el codigo que viene.
     '
     Public Shared Function ExecuteSQLScalar(ByVal sQuery As String, Optional ByRef sMostrarMsg As String = "") As Object
-        Dim oCommand As SqlCeCommand
+        Dim oCommand As SqlCeCommand = Nothing
         Dim sDefable As String = ""
         ExecuteSQLScalar = ""
         sMostrarMsg = ""
@@ -128,11 +133,12 @@ Public Class VGSQLCOMPACT
             ' Nothing here means either no rows or failure; an empty sMostrarMsg marks the first
             ' case.
             ExecuteSQLScalar = oCommand.ExecuteScalar()
-            oCommand.Dispose()
 
         Catch ex As Exception
             sMostrarMsg = ex.Message
             ExecuteSQLScalar = Nothing
+        Finally
+            If oCommand IsNot Nothing Then oCommand.Dispose()
         End Try
     End Function
 
