@@ -68,7 +68,7 @@ Public Class frmManagement
             ' clicking one queries it like a table.
             TVTablas.Nodes("Base").Nodes("Vistas").Nodes.Add("INFORMATION_SCHEMA.COLUMNS", "INFORMATION_SCHEMA.COLUMNS", 8, 8)
             TVTablas.Nodes("Base").Nodes("Vistas").Nodes.Add("INFORMATION_SCHEMA.INDEXES", "INFORMATION_SCHEMA.INDEXES", 8, 8)
-            TVTablas.Nodes("Base").Nodes("Vistas").Nodes.Add("INFORMATION_SCHEMA.KEY_COLUM_USAGE", "INFORMATION_SCHEMA.KEY_COLUM_USAGE", 8, 8)
+            TVTablas.Nodes("Base").Nodes("Vistas").Nodes.Add("INFORMATION_SCHEMA.KEY_COLUMN_USAGE", "INFORMATION_SCHEMA.KEY_COLUMN_USAGE", 8, 8)
             TVTablas.Nodes("Base").Nodes("Vistas").Nodes.Add("INFORMATION_SCHEMA.TABLES", "INFORMATION_SCHEMA.TABLES", 8, 8)
             TVTablas.Nodes("Base").Nodes("Vistas").Nodes.Add("INFORMATION_SCHEMA.TABLE_CONSTRAINTS", "INFORMATION_SCHEMA.TABLE_CONSTRAINTS", 8, 8)
             TVTablas.Nodes("Base").Nodes("Vistas").Nodes.Add("INFORMATION_SCHEMA.PROVIDER_TYPES", "INFORMATION_SCHEMA.PROVIDER_TYPES", 8, 8)
@@ -99,8 +99,8 @@ Public Class frmManagement
 
     Private Sub btFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFile.Click
         OpenFileDialog1.Filter = "sdf Files (*.sdf)|*.sdf"
-        OpenFileDialog1.InitialDirectory = Application.StartupPath & "\VGETpvNet.ini"
-        OpenFileDialog1.ShowDialog()
+        OpenFileDialog1.InitialDirectory = Application.StartupPath
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         Dim sData As String = OpenFileDialog1.FileName
         txtBase.Text = sData
     End Sub
@@ -119,12 +119,12 @@ Public Class frmManagement
             ' schema view, so both open in the grid; column nodes (level 3) are ignored.
             If e.Node.Level = 2 Then 'son las tablas
                 ' Doubling ] keeps a table name containing ] as one bracketed identifier.
-                Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT * FROM [" & e.Node.Name.Replace("]", "]]") & "]", sError)
+                Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT * FROM " & If(e.Node.Parent.Name = "Vistas", e.Node.Name, "[" & e.Node.Name.Replace("]", "]]") & "]"), sError)
                 DGV.DataSource = dt
                 FilasDatatable.Text = dt.Rows.Count & " filas"
                 lbUltimaTabla.Text = e.Node.Name
                 ' The query box is filled only when it is empty, so text typed there is kept.
-                If txtSQL.Visible AndAlso txtSQL.Text = "" Then txtSQL.Text = "SELECT * FROM [" & lbUltimaTabla.Text & "]"
+                If txtSQL.Visible AndAlso txtSQL.Text = "" Then txtSQL.Text = "SELECT * FROM " & If(e.Node.Parent.Name = "Vistas", lbUltimaTabla.Text, "[" & lbUltimaTabla.Text & "]")
 
                 If txtError.Visible Then
                     txtError.Text = ""
@@ -184,13 +184,13 @@ Public Class frmManagement
         Dim lRet As Integer
         Try
             If txtSQL.Text <> "" Then
-                Dim sSQL As String = txtSQL.Text
-                Dim sSQL2 As String = sSQL
-                While InStr(sSQL2, "/*") > 0 AndAlso InStr(sSQL2, "*/") > 0
-                    sSQL = Mid(sSQL2, 1, InStr(sSQL2, "/*") - 1)
-                    sSQL = sSQL & Mid(sSQL2, InStr(sSQL2, "*/") + 3)
-                    sSQL2 = Mid(sSQL2, InStr(sSQL2, "*/") + 3)
+                Dim sSQL As String = ""
+                Dim sSQL2 As String = txtSQL.Text
+                While InStr(sSQL2, "/*") > 0 AndAlso InStr(InStr(sSQL2, "/*") + 2, sSQL2, "*/") > 0
+                    sSQL = sSQL & Mid(sSQL2, 1, InStr(sSQL2, "/*") - 1)
+                    sSQL2 = Mid(sSQL2, InStr(InStr(sSQL2, "/*") + 2, sSQL2, "*/") + 2)
                 End While
+                sSQL = sSQL & sSQL2
 
                 Me.Cursor = Cursors.WaitCursor
 
