@@ -23,7 +23,7 @@ Public Class frmMantenimiento
 
     Private Sub btFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFile.Click
         OpenFileDialog1.Filter = "sdf Files (*.sdf)|*.sdf"
-        OpenFileDialog1.InitialDirectory = Application.StartupPath & "\VGETpvNet.ini"
+        OpenFileDialog1.InitialDirectory = Application.StartupPath
         If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         Dim varFile As String
         varFile = OpenFileDialog1.FileName
