@@ -125,15 +125,15 @@ Public Class frmSeleccionTablas
         'marcar hijos
         If bValor Then
             For iInd = 0 To dttTablas.Rows.Count - 1
-                lPos = InStr(1, dttTablas.Rows(iInd)("Dependencias"), sTbl)
+                lPos = InStr(1, ";" & dttTablas.Rows(iInd)("Dependencias") & ";", ";" & sTbl & ";")
                 ' Skipping the table itself keeps it from recursing onto its own name.
                 If dttTablas.Rows(iInd)("Tabla") <> sTbl AndAlso lPos > 0 Then
                     sTemp = IIf(sTemp.Length > 0, sTemp & ";", "") & dttTablas.Rows(iInd)("Tabla")
                 End If
             Next
         Else
-            ' iInd is still the row found above, because Exit For leaves it there.
-            sTemp = dttTablas.Rows(iInd)("Dependencias")
+            ' iInd is still the row found above when Exit For left it there; a name not found leaves it at the row count.
+            If iInd < dttTablas.Rows.Count Then sTemp = dttTablas.Rows(iInd)("Dependencias")
         End If
 
         'buscar hijos IOS HIJOS
