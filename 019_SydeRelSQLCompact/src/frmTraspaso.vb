@@ -144,6 +144,10 @@ Public Class frmTraspaso
         strSql = "SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES " & _
                  "WHERE TABLE_TYPE='BASE TABLE' AND TABLE_NAME<>'dtproperties' ORDER BY TABLE_NAME"
         Dim dtTablas As DataTable = VGSQL.ExecuteSQL2DT(strSql, strError)
+        If strError <> "" Then
+            Me.Cursor = Cursors.Default
+            Return strError
+        End If
 
         Dim sTabla As String = ""
         Me.pbTotal.Minimum = 0
@@ -213,7 +217,11 @@ Public Class frmTraspaso
 
         ' Only tables listed in Vge_Tablas are copied, in ascending nivel and then by name.
         strSql = "SELECT Tabla,nivel,ISNULL(Dependencias,'') as Dependencias from Vge_Tablas Order by nivel asc,Tabla"
-        Dim dt As DataTable = VGSQL.ExecuteSQL2DT(strSql, "")
+        Dim dt As DataTable = VGSQL.ExecuteSQL2DT(strSql, strError)
+        If strError <> "" Then
+            Me.Cursor = Cursors.Default
+            Return strError
+        End If
 
         Me.pbTotal.Value = 0
         Me.pbTotal.Maximum = dt.Rows.Count
@@ -279,23 +287,24 @@ Public Class frmTraspaso
                                              Me.cbServidor.Text & ";User Id=" & Me.txtUsuario.Text & ";Pwd=" & Me.txtPwd.Text
 
             Dim strSQl As String
-            Dim conexion As New System.Data.SqlClient.SqlConnection
-            conexion.ConnectionString = connectionString
-            conexion.Open()
-            If txtPwd.Text = "" Then
-                strSQl = "SELECT Name FROM master.dbo.sysdatabases WHERE UPPER(Name) <> UPPER('Master') And UPPER(Name) <> UPPER('Model') "
-                strSQl &= "And UPPER(Name) <> UPPER('msdb') And UPPER(Name) <> UPPER('tempdb')"
-            Else
-                strSQl = "SELECT Name FROM SYSDATABASES WHERE UPPER(Name) <> UPPER('Master') And UPPER(Name) <> UPPER('Model') "
-                strSQl &= "And UPPER(Name) <> UPPER('msdb') And UPPER(Name) <> UPPER('tempdb')"
-            End If
+            Using conexion As New System.Data.SqlClient.SqlConnection
+                conexion.ConnectionString = connectionString
+                conexion.Open()
+                If txtPwd.Text = "" Then
+                    strSQl = "SELECT Name FROM master.dbo.sysdatabases WHERE UPPER(Name) <> UPPER('Master') And UPPER(Name) <> UPPER('Model') "
+                    strSQl &= "And UPPER(Name) <> UPPER('msdb') And UPPER(Name) <> UPPER('tempdb')"
+                Else
+                    strSQl = "SELECT Name FROM SYSDATABASES WHERE UPPER(Name) <> UPPER('Master') And UPPER(Name) <> UPPER('Model') "
+                    strSQl &= "And UPPER(Name) <> UPPER('msdb') And UPPER(Name) <> UPPER('tempdb')"
+                End If
 
-            Dim dataset As New DataSet
-            Dim comando As New System.Data.SqlClient.SqlCommand(strSQl, conexion)
-            Dim adpt As New SqlClient.SqlDataAdapter(comando)
+                Dim dataset As New DataSet
+                Dim comando As New System.Data.SqlClient.SqlCommand(strSQl, conexion)
+                Dim adpt As New SqlClient.SqlDataAdapter(comando)
 
-            adpt.Fill(dataset)
-            dtEmp = dataset.Tables(0).Copy()
+                adpt.Fill(dataset)
+                dtEmp = dataset.Tables(0).Copy()
+            End Using
 
             If dtEmp.Rows.Count > 0 Then
                 For iRow = 0 To dtEmp.Rows.Count - 1
