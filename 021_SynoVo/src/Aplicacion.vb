@@ -78,8 +78,7 @@ Public Class Aplicacion
         intNumeroDeCaja = oIniIO.GetString("Caja", "NumeroDeCaja", "")
         blnSQLCompac = (oIniIO.GetString("UltimaEmpresa", "SQLCOMPACT", "N").ToUpper = "S")
       End If
-      ComprobarConexion()
-      Return True
+      Return CBool(ComprobarConexion())
     Catch ex As Exception
       MsgBox(ex.Message)
       Return False
