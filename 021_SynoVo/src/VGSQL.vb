@@ -158,8 +158,8 @@ Public Class VGSQL
 
 
     ''' <summary>
-    ''' Always returns an empty string. A failed second attempt is reported only through the message
-    ''' box, and nothing at all is reported when bMostrarMsg is False.
+    ''' Returns an empty string on success, or the error message when the second attempt fails. That
+    ''' failure is also shown in a message box when bMostrarMsg is True.
     ''' </summary>
     Public Shared Function ExecuteSQL(ByVal sQuery As String, Optional ByVal bIsProcedure As Boolean = False, Optional ByVal bMostrarMsg As Boolean = True)
         Dim strError As String
@@ -193,6 +193,7 @@ Public Class VGSQL
                 Try
                     oCommand.ExecuteNonQuery()
                 Catch ex2 As Exception
+                    ExecuteSQL = ex2.Message
                     If bMostrarMsg = True Then
                         MsgBox(ex2.Message & " sSQL -> " & sQuery)
                     End If
@@ -224,6 +225,7 @@ Public Class VGSQL
                 Try
                     oCommand.ExecuteNonQuery()
                 Catch ex2 As Exception
+                    ExecuteSQL = ex2.Message
                     If bMostrarMsg = True Then
                         MsgBox(ex2.Message & " sSQL -> " & sQuery)
                     End If
@@ -252,7 +254,11 @@ Public Class VGSQL
                 oCommand.Parameters.Add(param1)
             End If
 
-            oCommand.ExecuteNonQuery()
+            Try
+                oCommand.ExecuteNonQuery()
+            Finally
+                oCommand.Parameters.Clear()
+            End Try
             oCommand.Dispose()
 
 
