@@ -23,11 +23,13 @@ Public Class Main
         VgeListProcess = Process.GetProcessesByName(("VgeTPVNet"))
         If VgeListProcess.Length > 0 Then
             VgeListProcess(0).Kill()
+            VgeListProcess(0).WaitForExit()
         End If
 
         VgeListProcess = Process.GetProcessesByName(("SydeRel"))
         If VgeListProcess.Length > 0 Then
             VgeListProcess(0).Kill()
+            VgeListProcess(0).WaitForExit()
         End If
 
         If CmdArgs.Length > 0 Then
@@ -291,9 +293,9 @@ Public Class Main
         Try
             'Para que pueda machacar datos
             If File.Exists(sRutaDestino) Then
-                ' Read-only is cleared only when the attributes are exactly Archive plus ReadOnly.
-                If GetAttr(sRutaDestino) = vbArchive + vbReadOnly Then
-                    SetAttr(sRutaDestino, vbArchive)
+                ' Read-only is cleared whatever other attributes are set; the others are kept.
+                If (File.GetAttributes(sRutaDestino) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
+                    File.SetAttributes(sRutaDestino, File.GetAttributes(sRutaDestino) And Not FileAttributes.ReadOnly)
                 End If
             End If
 
