@@ -132,9 +132,12 @@ Imports System.IO
             oCom.Connection = oConex
             oCom.CommandText = sSQL
             oDa = New SqlCeDataAdapter(oCom)
-            oDa.Fill(oDt)
-            oDa.Dispose()
-            oConex.Close()
+            Try
+                oDa.Fill(oDt)
+            Finally
+                oDa.Dispose()
+                oConex.Close()
+            End Try
         Else
             Dim oDa As SqlDataAdapter
             Dim oConex As SqlConnection
@@ -154,10 +157,13 @@ Imports System.IO
             oCom.CommandTimeout = 120
             oCom.CommandText = sSQL
             oDa = New SqlDataAdapter(oCom)
-            oDa.Fill(oDt)
-            oDa.Dispose()
-            oConex.Close()
-            SqlConnection.ClearPool(oConex)
+            Try
+                oDa.Fill(oDt)
+            Finally
+                oDa.Dispose()
+                oConex.Close()
+                SqlConnection.ClearPool(oConex)
+            End Try
         End If
 
         Return oDt.Copy
@@ -344,8 +350,9 @@ Imports System.IO
     Public Shared Sub RepararSQLCompact()
 
         Try
-            Dim oEng As New SqlCeEngine(strConnectionString)
-            oEng.Repair(Nothing, RepairOption.RecoverCorruptedRows)
+            Using oEng As New SqlCeEngine(strConnectionString)
+                oEng.Repair(Nothing, RepairOption.RecoverCorruptedRows)
+            End Using
         Catch exx As Exception
 
         End Try
@@ -360,10 +367,10 @@ Imports System.IO
                     Dim sSQL As String
 
                     sSQL = "UPDATE Articulos SET EnOferta=0,CodigoPromocion = '', TipoPromocion = '' WHERE EnOferta = 1"
-                    ExecuteSQL(sSQL)
+                    If Not ExecuteSQL(sSQL) Then Return False
 
                     sSQL = "UPDATE ArticulosModelo SET EnOferta=0,CodigoPromocion = '',  TipoPromocion = '' WHERE EnOferta = 1"
-                    ExecuteSQL(sSQL)
+                    If Not ExecuteSQL(sSQL) Then Return False
 
                     Return True
             End Select
@@ -423,6 +430,7 @@ Imports System.IO
                 SqlConnection.ClearPool(oCn)
                 Return True
             Catch ex As Exception
+                oCn.Close()
                 Return False
             End Try
         End If
