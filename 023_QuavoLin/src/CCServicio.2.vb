@@ -38,6 +38,7 @@ Partial Public Class CCServicio : Inherits System.ServiceProcess.ServiceBase
             Catch ex As Exception
                 ' If the pending rows cannot be read, nothing is sent, blnProcesando is cleared
                 ' and the method returns.
+                Aplicacion.EscribeLog(Now & "   Inicio ProcesaInformacionAdicional " & ex.Message)
                 blnProcesando = False
                 Exit Sub
             End Try
