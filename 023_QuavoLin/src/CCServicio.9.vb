@@ -377,10 +377,10 @@ Partial Public Class CCServicio
                                                              .Rows(0)("OnlineEnviarAuditoria"), _
                                                              sResultado)
 
-                    ' Replaces rather than appends. Any message still in sMsg from the price list
-                    ' steps is dropped, and the outcome reported is that of this call and
-                    ' sResultado.
-                    sMsg = sResultado
+                    ' Appends rather than replaces. Any message still in sMsg from the price list
+                    ' steps is kept, and the outcome reported covers those steps as well as this
+                    ' call and sResultado.
+                    sMsg = sMsg & sResultado
 
                     ' The cached dttTienda is reloaded only after a clean write and only when it
                     ' holds the current shop (Tienda). Later reads then see the new settings
