@@ -142,6 +142,7 @@ Public Class Aplicacion
                 blnSQLCompac = (oIniIO.GetString("UltimaEmpresa", "SQLCOMPACT", "N") = "S")
 
             End If
+            If oConexion IsNot Nothing Then oConexion.Close()
             If blnSQLCompac Then
                 sConexion = "Data Source=" & Database & "; Max Database Size =4091; Max Buffer Size = 1024;Password =" & Pwd
                 oConexion = New SqlServerCe.SqlCeConnection(sConexion)
@@ -393,25 +394,25 @@ Public Class Aplicacion
         Dim idioma As String = "es-ES"
         Dim si As String = sIdioma.ToUpper
         Select Case si
-            Case "ESP"
+            Case "ESP", "ES"
                 idioma = "es-ES"
                 If sIdioma.Length > 2 Then sIdioma = "ES"
-            Case "CAT"
+            Case "CAT", "CA"
                 idioma = "ca-ES"
                 If sIdioma.Length > 2 Then sIdioma = "CA"
-            Case "PTG"
+            Case "PTG", "PT"
                 idioma = "pt-ES"
                 If sIdioma.Length > 2 Then sIdioma = "PT"
-            Case "FRA"
+            Case "FRA", "FR"
                 idioma = "fr-ES"
                 If sIdioma.Length > 2 Then sIdioma = "FR"
-            Case "ITA"
+            Case "ITA", "IT"
                 idioma = "it-IT"
                 If sIdioma.Length > 2 Then sIdioma = "IT"
-            Case "DEU"
+            Case "DEU", "DE"
                 idioma = "de-DE"
                 If sIdioma.Length > 2 Then sIdioma = "DE"
-            Case "CHI"
+            Case "CHI", "ZH"
                 idioma = "zh-CN"
                 sIdioma = "ZH"
             Case Else
@@ -736,7 +737,7 @@ Public Class Aplicacion
     End Function
     Public Shared Function EsTarifaVigente(ByVal dttTarifa As DataTable) As Boolean
 
-        If dttTarifa Is Nothing Then
+        If dttTarifa Is Nothing OrElse dttTarifa.Rows.Count = 0 Then
             Return False
 
         ElseIf dttTarifa.Rows(0).Item("FechaInicio") Is DBNull.Value OrElse dttTarifa.Rows(0).Item("FechaInicio").ToString = "" Then
