@@ -23,6 +23,7 @@ Public Class BarraMesas
     Private strMesaSituacionAbierta, strMesaSituacionEnUso, strMesaObservacionesEnEstaCaja, strMesaObservacionesEnOtraCaja As String
 
     Private iNumeroDeMesasCreadas As Integer
+    Private fntBotonPaginaSiguiente As System.Drawing.Font
 
 #Region " Windows Form Designer generated code "
 
@@ -185,7 +186,7 @@ Public Class BarraMesas
                         sSQLAux = sSQLAux & " VALUES ("
 
                         'Insertamos el resto de campos de cabecera según el cliente habitual
-                        sSQLAux = sSQLAux & intNumeroDeTienda & "," & CType(i + 1, String) & ","
+                        sSQLAux = sSQLAux & intNumeroDeTienda & "," & CType(dttCopiaMesas.Rows(i)("Mesa"), String) & ","
                         sSQLAux = sSQLAux & dttCopiaMesas.Rows(i)("Caja") & ","
 
                         If dttCopiaMesas.Rows(i)("Capacidad") Is System.DBNull.Value Then
@@ -602,8 +603,9 @@ Public Class BarraMesas
                         .Appearance.Font = fntAux
 
                         ' The slot is used even when the table is flagged not visible, so hidden
-                        ' tables leave gaps in the page instead of pulling later tables forward.
-                        If Not VGSQL.ExecuteSQLScalar("SELECT Visible FROM Mesas WHERE " & sWHERECAJAMESA, True) Then
+                        ' tables leave gaps in the page instead of pulling later tables forward. A table
+                        ' that the designer added has no Visible value and is shown.
+                        If False.Equals(VGSQL.ExecuteSQLScalar("SELECT Visible FROM Mesas WHERE " & sWHERECAJAMESA, True)) Then
                             .Visible = False
                         End If
                     End With
@@ -628,13 +630,24 @@ Public Class BarraMesas
                     .Text = "u"
                     .PrimaryKey = strBotonPaginaSiguiente
                     .Appearance.BackColor = System.Drawing.Color.FromKnownColor(KnownColor.Control)
-                    .Appearance.Font = New System.Drawing.Font("Wingdings 3", 24, FontStyle.Bold, GraphicsUnit.Point, 2)
+                    If fntBotonPaginaSiguiente Is Nothing Then
+                        fntBotonPaginaSiguiente = New System.Drawing.Font("Wingdings 3", 24, FontStyle.Bold, GraphicsUnit.Point, 2)
+                    End If
+                    .Appearance.Font = fntBotonPaginaSiguiente
                 End With
             Else
                 ' When everything fits on one page, the offset ends one below the slot count.
                 intPrimeraMesaDisplay -= 1
             End If
         Catch ex As Exception
+            If aBotones IsNot Nothing Then
+                Dim y As Integer
+                For y = ii To aBotones.Length - 1
+                    aBotones(y).Visible = False
+                    aBotones(y).PrimaryKey = ""
+                Next
+            End If
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -746,7 +759,9 @@ Public Class BarraMesas
             For y = Me.Controls.Count - 1 To 0 Step -1
                 If Me.Controls(y).GetType.ToString.ToUpper = "JALRANEX.BOTONMESA" Then
                     fBarraProcesadoConColor = True
+                    Dim ctlBoton As System.Windows.Forms.Control = Me.Controls(y)
                     Me.Controls.RemoveAt(y)
+                    ctlBoton.Dispose()
                 End If
             Next
         End While
