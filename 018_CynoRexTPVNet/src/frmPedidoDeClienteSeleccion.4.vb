@@ -171,6 +171,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                         Dim intCodigoDeCliente As Integer
                         Dim strConcepto As String
                         Dim lngPosicionDevolucion As Long
+                        Dim blnConfirmado As Boolean = False
                         Try
                             dttPedidoCliente = Aplicacion.WS.CargarPedidoCliente(Aplicacion.iOfficeClienteID, intAño, strSerie, lngNumero).Tables(0).Copy
                             intCodigoDeCliente = dttPedidoCliente.Rows(0)("CodigoDeCliente")
@@ -295,6 +296,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 Aplicacion.TransactionCobrarCOMPACT.Commit()
                             Else : Aplicacion.TransactionCobrarSQL.Commit()
                             End If
+                            blnConfirmado = True
 
                             If dblImporte <> 0 Then
                                 If Not blnImprimirTicket Then
@@ -305,9 +307,11 @@ Partial Public Class frmPedidoDeClienteSeleccion
                             End If
                         Catch ex As Exception
                             MsgBox(ex.Message)
-                            If Aplicacion.blnSQLCompac Then
-                                Aplicacion.TransactionCobrarCOMPACT.Rollback()
-                            Else : Aplicacion.TransactionCobrarSQL.Rollback()
+                            If Not blnConfirmado Then
+                                If Aplicacion.blnSQLCompac Then
+                                    Aplicacion.TransactionCobrarCOMPACT.Rollback()
+                                Else : Aplicacion.TransactionCobrarSQL.Rollback()
+                                End If
                             End If
                         End Try
                     Else
@@ -323,6 +327,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                         Dim lngPosicionCaja As Long
                         Dim lngPosicionNacimiento As Long
                         Dim lngPosicionVenta As Long
+                        Dim blnConfirmado As Boolean = False
                         Try
                             strSql = "SELECT * FROM PedidosClientes WHERE Año=" & intAño & " AND Serie='" & strSerie & "' AND Numero=" & lngNumero
                             detPedidosClientes = VGSQL.ExecuteSQL2DT(strSql, False, True)
@@ -357,6 +362,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 Try
                                     dblImporte = Math.Abs(CDbl(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSql)))
                                 Catch ex As Exception
+                                    MsgBox(ex.Message)
                                     If Aplicacion.blnSQLCompac Then : Aplicacion.TransactionCobrarCOMPACT.Rollback() : Else : Aplicacion.TransactionCobrarSQL.Rollback() : End If
                                     Exit Function
                                 End Try
@@ -585,6 +591,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 Aplicacion.TransactionCobrarCOMPACT.Commit()
                             Else : Aplicacion.TransactionCobrarSQL.Commit()
                             End If
+                            blnConfirmado = True
 
                             If dblImporte <> 0 Then
                                 If Not blnImprimirTicket Then
@@ -596,9 +603,11 @@ Partial Public Class frmPedidoDeClienteSeleccion
                         Catch ex As Exception
 
                             MsgBox(ex.Message)
-                            If Aplicacion.blnSQLCompac Then
-                                Aplicacion.TransactionCobrarCOMPACT.Rollback()
-                            Else : Aplicacion.TransactionCobrarSQL.Rollback()
+                            If Not blnConfirmado Then
+                                If Aplicacion.blnSQLCompac Then
+                                    Aplicacion.TransactionCobrarCOMPACT.Rollback()
+                                Else : Aplicacion.TransactionCobrarSQL.Rollback()
+                                End If
                             End If
                         End Try
                     End If
