@@ -514,6 +514,7 @@ Public Class frmSeleccionRecibos
                             frmNumeroUsuario.Dispose()
                             Me.DialogResult = Windows.Forms.DialogResult.Cancel
                             Me.Dispose()
+                            Exit Sub
                         End If
                         ' Only a comma-separated list of digits reaches the IN clause; an empty,
                         ' cancelled or malformed entry becomes 0. Each pass replaces the previous
@@ -533,14 +534,16 @@ Public Class frmSeleccionRecibos
                     XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS", False) & " " & ex.Message, CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     GuardarError(ex.Message, "")
                     Helpers.DAL.Rutinas.GrabarAuditoria("WS", "Warning No WS", "Error carga recibos online", "Sesión")
-                    Me.ProcesaTecla(Me, Parametros.Navegacion.keyCancelar)
+                    Me.GridView.CloseEditor()
+                    Me.DialogResult = Windows.Forms.DialogResult.Cancel
                 End Try
             Else
                 ' Once the service has been flagged as down, a shop whose treasury is online gets
                 ' a warning and the dialog cancels instead of reading the local database.
                 If CBool(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineClienteTesoreria"))) Then
                     XtraMessageBox.Show(CadenaTraducida("Generico", "msg_ErrorWS", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                    Me.ProcesaTecla(Me, Parametros.Navegacion.keyCancelar)
+                    Me.GridView.CloseEditor()
+                    Me.DialogResult = Windows.Forms.DialogResult.Cancel
                     Exit Sub
                 End If
                 dtsRecibos = VGSQL.ExecuteSQL2DT(strQuery, False, True)
@@ -649,8 +652,8 @@ Public Class frmSeleccionRecibos
                     Me.Height = Me.lAltoMaximizado
                     dteFechaInicio = Me.DTFecha1.EditValue
                     dteFechaFin = Me.DTFecha2.EditValue
-                    intDoc = Me.txtDoc.Text
-                    intRecibo = Me.txtTicket.Text
+                    intDoc = If(Trim(Me.txtDoc.Text) = "", 0, CInt(Me.txtDoc.Text))
+                    intRecibo = If(Trim(Me.txtTicket.Text) = "", 0, CInt(Me.txtTicket.Text))
                     Call CargaGrid()
                     PnlRecibos.Visible = True
                     PnlBuscar.Visible = False
