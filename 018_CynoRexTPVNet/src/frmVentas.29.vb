@@ -32,9 +32,9 @@ Partial Public Class frmVentas
             Dim bValid As Boolean = True
             Dim bModificaDescipcion As Boolean = False
             Dim dCantidad As Double
-            ' This starts from the configured default quantity; barcode units, box quantity or
-            ' weight may replace it below.
-            Dim dCantidadArticulo As Double = General.Configuracion.intCantidadPorDefecto
+            ' This starts at 0, which falls back to the sale's default quantity; barcode units,
+            ' box quantity or weight may replace it below.
+            Dim dCantidadArticulo As Double = 0
             Dim dCantidadTratada As Double = 0
             Dim bEsCP, bEsPesoVariable As Boolean
             ' The row handle is captured once, and all later cell writes use it.
@@ -742,8 +742,8 @@ Partial Public Class frmVentas
                             End If
 
                             If e.Valid = True Then
-                                If e.Value <= General.Configuracion.dblPrecioMaximo Then
-                                    ' The maximum is compared before the sign is removed. A
+                                If Math.Abs(CDbl(e.Value)) <= General.Configuracion.dblPrecioMaximo Then
+                                    ' The maximum is compared on the absolute value. A
                                     ' negative price is stored as positive, e.g. -3 becomes 3.
                                     If e.Value < 0 Then e.Value *= -1
                                     With GridView
@@ -779,7 +779,7 @@ Partial Public Class frmVentas
                                 If Math.Sign(GridView.GetRowCellValue(row, "CantidadFacturada")) <> 0 Then
                                     If Math.Sign(e.Value) <> 0 Then
                                         ' Only a flip between two nonzero signs is checked here.
-                                        ' Changing to or from zero passes, and every flip leaves
+                                        ' Changing to or from zero passes, and a refused flip leaves
                                         ' validation at this point.
                                         If Math.Sign(GridView.GetRowCellValue(row, "CantidadFacturada")) <> Math.Sign(e.Value) Then
                                             If Venta.Cabecera.Rows(0).Item("TipoDeDocumentoOrigen") = "PC" Then
@@ -793,8 +793,8 @@ Partial Public Class frmVentas
                                                 e.ErrorText = CadenaTraducida(Me.Name, "msg_NoPermiso", False)
                                                 GridView.SetRowCellValue(row, "CantidadFacturada", GridView.GetRowCellValue(row, "CantidadFacturada"))
                                                 e.Valid = False
+                                                Exit Sub
                                             End If
-                                            Exit Sub
                                         End If
                                     End If
                                 End If
