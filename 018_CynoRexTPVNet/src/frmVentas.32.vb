@@ -569,8 +569,9 @@ Partial Public Class frmVentas
                             End If  'bSoloImpresion
 
                             ' The last ticket number is also kept in the ini file under a key per
-                            ' store and till; for example, store 3, till 2 uses "TicketT3C2".
-                            Aplicacion.oIniIO.WriteString(strNombreBaseDatos, "TicketT" & intNumeroDeTienda & "C" & intNumeroDeCaja, NumeroDeTicket)
+                            ' store and till; for example, store 3, till 2 uses "TicketT3C2". A
+                            ' print-only change takes no new number, so the key is left alone.
+                            If Not bSoloImpresion Then Aplicacion.oIniIO.WriteString(strNombreBaseDatos, "TicketT" & intNumeroDeTienda & "C" & intNumeroDeCaja, NumeroDeTicket)
 
                             ' Only an FC destination renumbers the header into the invoice series.
                             ' An AC destination keeps the header as it was.
