@@ -405,10 +405,9 @@ Partial Public Class frmVentas
                             Next
 
                             For intI = 0 To Venta.ImportesDePago.Rows.Count - 1
-                                ' Amount times 100 with a point put back before the last two
-                                ' digits: 12.50 gives "1250", then "12.50". The value reaches the
-                                ' fiscal file in that form.
-                                strVal = (Venta.ImportesDePago.Rows(intI)("ImporteDivisaOrigen") * 100).ToString.Insert((Venta.ImportesDePago.Rows(intI)("ImporteDivisaOrigen") * 100).ToString.Length - 2, ".")
+                                ' The amount with a point and two decimals: 12.5 gives "12.50" and
+                                ' 0.05 gives ".05". The value reaches the fiscal file in that form.
+                                strVal = CDec(Venta.ImportesDePago.Rows(intI)("ImporteDivisaOrigen")).ToString("#.00", System.Globalization.CultureInfo.InvariantCulture)
 
                                 ' E1 is the habitual form of payment, E2 the habitual card form,
                                 ' E3 every other form.
@@ -688,6 +687,8 @@ Partial Public Class frmVentas
                 Me.Cursor = Cursors.Default
                 dts.Tables.Clear()
             Finally
+                ' Also reached by the eTicket-only exits above.
+                Me.Cursor = Cursors.Default
                 CynoRex.TPV.Net.Parametros.Impresion.Factura.strFicheroDocumento = strFicheroOriginal
             End Try
         End If
