@@ -20,35 +20,50 @@ Partial Public Class CCServicio
     Private Shared oweb As web.VgeServicios
     Private Shared blnProcesando As Boolean
     Private Shared blnServicio As Boolean 'Esta variable global se usará como semáforo
+    Private Shared ReadOnly oBloqueoCola As New Object
 
     Private Shared Sub RelojDiario_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
         ' A job name is queued at most once, so repeated ticks while the queue is stalled add
         ' nothing.
-        If Not aCola.Contains("ProcesaDiario") Then aCola.Enqueue("ProcesaDiario")
+        SyncLock aCola
+            If Not aCola.Contains("ProcesaDiario") Then aCola.Enqueue("ProcesaDiario")
+        End SyncLock
     End Sub
 
     Private Shared Sub RelojPuntos_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        If Not aCola.Contains("ProcesaPuntos") Then aCola.Enqueue("ProcesaPuntos")
+        SyncLock aCola
+            If Not aCola.Contains("ProcesaPuntos") Then aCola.Enqueue("ProcesaPuntos")
+        End SyncLock
     End Sub
 
     Private Shared Sub RelojMensajes_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        If Not aCola.Contains("ProcesaMensajes") Then aCola.Enqueue("ProcesaMensajes")
+        SyncLock aCola
+            If Not aCola.Contains("ProcesaMensajes") Then aCola.Enqueue("ProcesaMensajes")
+        End SyncLock
     End Sub
 
     Private Shared Sub RelojAuditoria_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        If Not aCola.Contains("ProcesaAuditoria") Then aCola.Enqueue("ProcesaAuditoria")
+        SyncLock aCola
+            If Not aCola.Contains("ProcesaAuditoria") Then aCola.Enqueue("ProcesaAuditoria")
+        End SyncLock
     End Sub
 
     Private Shared Sub RelojEstVen_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        If Not aCola.Contains("ProcesaEstVen") Then aCola.Enqueue("ProcesaEstVen")
+        SyncLock aCola
+            If Not aCola.Contains("ProcesaEstVen") Then aCola.Enqueue("ProcesaEstVen")
+        End SyncLock
     End Sub
 
     Private Shared Sub RelojMovAlm_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        If Not aCola.Contains("ProcesaMovAlm") Then aCola.Enqueue("ProcesaMovAlm")
+        SyncLock aCola
+            If Not aCola.Contains("ProcesaMovAlm") Then aCola.Enqueue("ProcesaMovAlm")
+        End SyncLock
     End Sub
 
     Private Shared Sub RelojSincronizar_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        If Not aCola.Contains("SincronizarConLaBaseDeCentral") Then aCola.Enqueue("SincronizarConLaBaseDeCentral")
+        SyncLock aCola
+            If Not aCola.Contains("SincronizarConLaBaseDeCentral") Then aCola.Enqueue("SincronizarConLaBaseDeCentral")
+        End SyncLock
     End Sub
 
     Private Shared Sub RelojGeneralCola_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
@@ -70,9 +85,9 @@ Partial Public Class CCServicio
         End Try
         ' Ticks run one at a time, because every outcome stops the timer and it only restarts
         ' while attempts remain. The wait loop in ServicioIniciadoOK quits when iIntentosGastados
-        ' reaches Reintentos, but this check only stops at Reintentos+1. With Reintentos=3, a
-        ' fourth attempt still runs after the loop has given up.
-        If iIntentosGastados > oAplicacion.Reintentos Then
+        ' reaches Reintentos, and this check stops the timer at that same count. With
+        ' Reintentos=3, no fourth attempt runs.
+        If iIntentosGastados >= oAplicacion.Reintentos Then
             If RelojIntentosConexion.Enabled Then
                 RelojIntentosConexion.Stop()
             End If
@@ -195,11 +210,14 @@ Partial Public Class CCServicio
                             For i = 0 To Servicios.Length - 1
                                 Servicios(i).Dispose()
                             Next
+                            blnServicio = False
                             Exit Function
                         Else
                             ' After a restart the queue is emptied, so jobs queued before the
                             ' outage are dropped until their timers enqueue them again.
-                            aCola.Clear()
+                            SyncLock aCola
+                                aCola.Clear()
+                            End SyncLock
                             blnProcesando = False
                         End If
 
@@ -226,6 +244,9 @@ Partial Public Class CCServicio
     End Function
 
     Private Shared Sub ProcesaCola()
+        'Solo un tick procesa la cola a la vez
+        If Not Monitor.TryEnter(oBloqueoCola) Then Exit Sub
+        Try
 
         If oAplicacion.LogExtendido AndAlso aCola.Count = 0 Then
             Aplicacion.EscribeLog(Now & "   Checking tasks...")
@@ -298,7 +319,9 @@ Partial Public Class CCServicio
                 ' Jobs run in first-in, first-out order, one at a time. Names not listed below are
                 ' dequeued and dropped.
                 Do While aCola.Count > 0
-                    sFuncion = aCola.Dequeue
+                    SyncLock aCola
+                        sFuncion = aCola.Dequeue
+                    End SyncLock
                     blnProcesando = True
                     Select Case sFuncion
                         Case "ProcesaMovAlm"
@@ -327,6 +350,9 @@ Partial Public Class CCServicio
             End If
         End If
 
+        Finally
+            Monitor.Exit(oBloqueoCola)
+        End Try
     End Sub
 
     ''' <summary>
