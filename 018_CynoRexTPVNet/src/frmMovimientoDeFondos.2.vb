@@ -119,7 +119,7 @@ Partial Public Class frmMovimientoDeFondos
 
         ImporteCobrado = 0
 
-        For iCont = 0 To GridView.DataRowCount
+        For iCont = 0 To GridView.DataRowCount - 1
             ImporteCobrado = ImporteCobrado + GridView.GetRowCellValue(iCont, GridView.Columns("ImporteDivisaOrigen"))
         Next
 
