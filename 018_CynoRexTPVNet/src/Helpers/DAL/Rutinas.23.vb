@@ -359,8 +359,8 @@ Namespace Helpers.DAL
 
                     strSQL += " TotalA =" & Replace(dblImporteLineasPedidoTotal * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
 
-                    strSQL += " EntregaACuenta =" & Replace(dttPedidoCliente.Rows(0).Item("EntregaACuenta"), Aplicacion.sSeparadorDecimales, ".") & ","
-                    strSQL += " EntregaACuentaA =" & Replace(dttPedidoCliente.Rows(0).Item("EntregaACuenta") * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " EntregaACuenta =" & Replace(IIf(dttPedidoCliente.Rows(0).Item("EntregaACuenta") Is System.DBNull.Value, 0, dttPedidoCliente.Rows(0).Item("EntregaACuenta")), Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " EntregaACuentaA =" & Replace(IIf(dttPedidoCliente.Rows(0).Item("EntregaACuenta") Is System.DBNull.Value, 0, dttPedidoCliente.Rows(0).Item("EntregaACuenta")) * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
 
                     strSQL += " Situacion ='" & LiteralTextoSQL(strSituacion) & "',"
                     strSQL += " Descuento1=0"
