@@ -60,7 +60,7 @@ Partial Public Class frmMovimientoDeFondos
                         'La 1ª edición viene al user que pulsa un decimal primero
                         If blnDecimalPendiente Then
                             'Poner detrás de la coma el valor que viene en el botón
-                            .SetRowCellValue(.FocusedRowHandle, .Columns("Importe"), 1.0 * CDbl("," & ButtonKey))
+                            .SetRowCellValue(.FocusedRowHandle, .Columns("Importe"), 1.0 * CDbl(Aplicacion.sSeparadorDecimales & ButtonKey))
                             blnDecimalPendiente = False
                         Else
                             .SetRowCellValue(.FocusedRowHandle, .Columns("Importe"), 1.0 * CDbl(ButtonKey))
@@ -69,7 +69,7 @@ Partial Public Class frmMovimientoDeFondos
                     Else
                         If blnDecimalPendiente Then
                             'Poner detrás de la coma el valor que viene en el botón
-                            .SetRowCellValue(.FocusedRowHandle, .Columns("Importe"), .GetRowCellValue(.FocusedRowHandle, .Columns("Importe")) & "," & ButtonKey)
+                            .SetRowCellValue(.FocusedRowHandle, .Columns("Importe"), .GetRowCellValue(.FocusedRowHandle, .Columns("Importe")) & Aplicacion.sSeparadorDecimales & ButtonKey)
                             blnDecimalPendiente = False
                             ' A zero right after the separator is lost once the text is stored as
                             ' a number, so it is counted here and added back with the next digit.
@@ -90,7 +90,7 @@ Partial Public Class frmMovimientoDeFondos
                                 ' DecimalesImporte = 2, typing 12, the separator, 0 and 5 stores
                                 ' 12, then pads with "0" to give "12,05".
                                 strRelleno = strRelleno.PadRight(Parametros.General.Empresa.dttEmpresa.Rows(0)("DecimalesImporte") - intDecimalesPermitidos, "0")
-                                .SetRowCellValue(.FocusedRowHandle, .Columns("Importe"), .GetRowCellValue(.FocusedRowHandle, .Columns("Importe")) & "," & strRelleno & ButtonKey)
+                                .SetRowCellValue(.FocusedRowHandle, .Columns("Importe"), .GetRowCellValue(.FocusedRowHandle, .Columns("Importe")) & Aplicacion.sSeparadorDecimales & strRelleno & ButtonKey)
                                 If CDbl(ButtonKey) = 0 Then
                                     'Si es un 0 el tipeado hay que tener en cuenta uno más
                                     intDecimalesPermitidos = intDecimalesPermitidos - 1
