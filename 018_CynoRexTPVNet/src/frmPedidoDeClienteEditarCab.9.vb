@@ -56,12 +56,15 @@ Partial Public Class frmPedidoDeClienteEditarCab
         bCambiadaSituacionOK = False
         If Parametros.General.Configuracion.blnMostrarMensajesError Then MsgBox("Dentro del ProcesaPedidoCliente")
         Try
-            ' If getting the date or the tape position fails, the error is only shown, not fatal.
-            ' Processing continues with dtmFechaUltima at DateTime's default value.
+            ' If getting the date or the tape position fails, the save ends with False before
+            ' anything is written.
             dtmFechaUltima = Aplicacion.ObtenerFecha(True)
             lngPosicionCinta = DAL.Rutinas.NuevaPosicionCinta()
         Catch ex3 As Exception
             If Parametros.General.Configuracion.blnMostrarMensajesError Then MsgBox("error 2 linesa ProcesaPedidoCliente")
+            Aplicacion.ErrorHandler(ex3.Message, Aplicacion.SeveridadError.Critico)
+            Me.Cursor = Cursors.Default
+            Return False
         End Try
 
         x = 0
@@ -72,14 +75,15 @@ Partial Public Class frmPedidoDeClienteEditarCab
         'cojo los importes al cambio
         If CDbl(lbICambio.Text) > 0 Then
             blnTodoCobrado = True
-            For i = 0 To GridView.DataRowCount
+            RecData = CDbl(lbICambio.Text)
+            For i = 0 To GridView.DataRowCount - 1
                 MultiplyByDto = Math.Round(GridView.GetRowCellValue(i, GridView.Columns.Item("ImporteDivisaOrigen")), Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                 If GridView.GetRowCellValue(i, GridView.Columns.Item("FormaDePago")) = FormasDePago.Configuracion.strFormaDePagoHabitual Then
                     If MultiplyByDto >= CDbl(lbICambio.Text) Then
                         RecData = 0
                         Exit For
                     Else
-                        RecData = Math.Round(CDbl(lbICambio.Text) - MultiplyByDto, Empresa.dttEmpresa.Rows(0).Item("DecimalesPrecio"))
+                        RecData = Math.Round(CDbl(lbICambio.Text) - MultiplyByDto, Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                         Exit For
                     End If
 
@@ -96,10 +100,10 @@ Partial Public Class frmPedidoDeClienteEditarCab
         ' remainder drops to 0 and the rest carries on to the following rows.
         If blnTodoCobrado Then
             'reduzco cobros
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 MultiplyByDto = Math.Round(GridView.GetRowCellValue(i, GridView.Columns.Item("ImporteDivisaOrigen")), Empresa.dttEmpresa.Rows(0).Item("DecimalesImporte"))
                 If GridView.GetRowCellValue(i, GridView.Columns.Item("FormaDePago")) = FormasDePago.Configuracion.strFormaDePagoHabitual Then
-                    If RecData = 0 Then
+                    If MultiplyByDto >= CDbl(lbICambio.Text) Then
                         ActualizaImportesOrigen(i, MultiplyByDto - CDbl(lbICambio.Text))
                     Else
                         ActualizaImportesOrigen(i, 0)
@@ -194,7 +198,7 @@ Partial Public Class frmPedidoDeClienteEditarCab
 
             bAbrirCajon = False
 
-            For i = 0 To GridView.DataRowCount
+            For i = 0 To GridView.DataRowCount - 1
                 strFormaDePago = GridView.GetRowCellValue(i, GridView.Columns.Item("FormaDePago"))
                 ' The running total adds the payments as they stand after the change adjustment,
                 ' so it is the amount actually kept. EntregaACuentaA is derived from this total.
