@@ -35,6 +35,9 @@ Partial Public Class frmCobrar
         Venta.ImporteCambioVales = Venta.ImporteCambio
         Venta.ImporteACredito = 0
         Venta.ImporteVales = 0
+        Venta.ValeEmitido = False
+        Venta.ACredito = False
+        Venta.ValeRecibido = False
 
         ' Comprobar si el descuadre se debe a un pago a una cuenta
         For i As Integer = 0 To GridView.DataRowCount - 1
@@ -67,7 +70,7 @@ Partial Public Class frmCobrar
 
             If GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = FormasDePago.Configuracion.strCodigoValeEmitido _
              OrElse GridView.GetRowCellValue(i, GridView.Columns("FormaDePago")) = FormasDePago.Configuracion.strCodigoValeRecibido Then
-                Venta.ImporteVales = dbFColOrigen
+                Venta.ImporteVales += dbFColOrigen
             End If
 
             ' Zero-amount rows are dropped, except the row that must carry the imbalance. That
