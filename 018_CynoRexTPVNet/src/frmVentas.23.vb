@@ -193,14 +193,14 @@ Partial Public Class frmVentas
                 ' For example, 3 then X shows "3x" in the status bar.
                 If UCase(e.KeyChar) = "X" Then
                     If txtInput.Visible Then
-                        If IsNumeric(txtInput.Text) AndAlso Val(txtInput.Text) > 0 Then
+                        If IsNumeric(txtInput.Text) AndAlso CDbl(txtInput.Text) > 0 Then
                             If Not Parametros.PantallaPrincipal.Teclado.blnDesactivarPulsarXParaCantidad Then
                                 ' Going over the maximum only shows a message. The quantity is
                                 ' still applied below.
                                 If Parametros.General.Configuracion.dblCantidadMaxima < txtInput.Text Then
                                     XtraMessageBox.Show(Me, Aplicacion.CadenaTraducida(strForm, "msg_CantidadMaxSuperada", False), Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
                                 End If
-                                Venta.CantidadPorDefecto = Val(txtInput.Text)
+                                Venta.CantidadPorDefecto = CDbl(txtInput.Text)
                                 StbDatosVenta.Caption = Venta.CantidadPorDefecto & "x"
                                 OcultarInput(False)
                             End If
