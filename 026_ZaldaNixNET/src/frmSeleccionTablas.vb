@@ -141,8 +141,8 @@ Public Class frmSeleccionTablas
         If bValor Then
             For n = 0 To dttTablas.Rows.Count - 1
 
-                ' This is a substring search in the Dependencias text, not a match on whole names.
-                nPos = InStr(1, dttTablas.Rows(n).Item("Dependencias"), sTbl)
+                ' Whole names are matched in the ";" list of Dependencias.
+                nPos = InStr(1, ";" & dttTablas.Rows(n).Item("Dependencias") & ";", ";" & sTbl & ";")
 
                 If dttTablas.Rows(n).Item("Tabla") <> sTbl AndAlso nPos > 0 Then
                     sSeleccion = IIf(sSeleccion.Length > 0, sSeleccion & ";", "") & dttTablas.Rows(n).Item("Tabla")
@@ -150,8 +150,8 @@ Public Class frmSeleccionTablas
             Next
         Else
             ' n still holds the index where the search above stopped, so unmarking follows that
-            ' row's own Dependencias list.
-            sSeleccion = dttTablas.Rows(n).Item("Dependencias")
+            ' row's own Dependencias list; a name not found leaves n at the row count.
+            If n < dttTablas.Rows.Count Then sSeleccion = dttTablas.Rows(n).Item("Dependencias")
         End If
 
 
