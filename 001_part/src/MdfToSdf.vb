@@ -135,10 +135,9 @@ Public Class MdfToSdf
                                 Case "SYSTEM.GUID"
                                     sSQLInValues += "'" & Replace(oDS.Rows(iReg).Item(iCol).ToString, "'", "''") & "',"
                                 Case "SYSTEM.DATETIME", "SYSTEM.DATETIME"
-                                    ' Dates travel as text read with style 103, day first. The
-                                    ' text comes from the row value's ToString, so the current
-                                    ' culture must write dates day first.
-                                    sSQLInValues &= "CONVERT(Datetime,'" & oDS.Rows(iReg).Item(iCol) & "',103),"
+                                    ' Dates travel as day/month/year text read with style 103,
+                                    ' whatever the current culture.
+                                    sSQLInValues &= "CONVERT(Datetime,'" & CDate(oDS.Rows(iReg).Item(iCol)).ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),"
                                 Case "SYSTEM.BOOLEAN"
                                     sSQLInValues &= IIf(oDS.Rows(iReg).Item(iCol), 1, 0) & ","
                                 ' Binary values cannot be inlined as literals, so each becomes a
@@ -179,12 +178,12 @@ Public Class MdfToSdf
                 sSQL = "SET IDENTITY_INSERT [" & sTabla & "] OFF "
                 Aplicacion.ExecuteSQLCE(oConexionCE, sSQL, "", Nothing, 0, Nothing)
                 Dim iMaxCod As Integer
-                sSQL = "SELECT MAX(" & sColumnClave & ") As MaxID from " & sTabla
+                sSQL = "SELECT MAX([" & sColumnClave & "]) As MaxID from [" & sTabla & "]"
                 iMaxCod = Aplicacion.ExecuteSQLScalarCE(oConexionCE, sSQL, "", Nothing)
                 iMaxCod = iMaxCod + 1
                 ' Restarts the counter just past the copied keys so new rows do not collide with
                 ' them; a highest key of 57 gives IDENTITY (58, 1).
-                sSQL = "ALTER TABLE " & sTabla & " ALTER COLUMN " & sColumnClave & " IDENTITY (" & iMaxCod & ", 1)"
+                sSQL = "ALTER TABLE [" & sTabla & "] ALTER COLUMN [" & sColumnClave & "] IDENTITY (" & iMaxCod & ", 1)"
 
 
                 Aplicacion.ExecuteSQLCE(oConexionCE, sSQL, "", Nothing, 0, Nothing)
