@@ -94,10 +94,9 @@ Public Class Aplicacion
         CopiarFichero = False
         Try
             If IO.File.Exists(sRutaDestino) Then
-                ' 33 is ReadOnly (1) plus Archive (32). File.Copy cannot overwrite a read-only
-                ' target, so the read-only flag is dropped first. Only this exact value is
-                ' handled.
-                If GetAttr(sRutaDestino) = 33 Then SetAttr(sRutaDestino, FileAttribute.Archive)
+                ' File.Copy cannot overwrite a read-only target, so the read-only flag is dropped
+                ' first, whatever other flags are set; those are kept.
+                If (IO.File.GetAttributes(sRutaDestino) And IO.FileAttributes.ReadOnly) = IO.FileAttributes.ReadOnly Then IO.File.SetAttributes(sRutaDestino, IO.File.GetAttributes(sRutaDestino) And Not IO.FileAttributes.ReadOnly)
             End If
 
             IO.File.Copy(sRutaOrigen, sRutaDestino, True)

@@ -1468,8 +1468,8 @@ Public Class Aplicacion
             If Not sNombreCarpeta = "." And Not sNombreCarpeta = ".." Then
                 'Quitar el atributo de solo lectura a los ficheros.
                 If ((GetAttr(sCarpetaDestino & sNombreCarpeta) And FileAttribute.Directory) <> FileAttribute.Directory) Then
-                    If (GetAttr(sCarpetaDestino & sNombreCarpeta) = (FileAttribute.ReadOnly Or FileAttribute.Archive)) Then
-                        SetAttr(sCarpetaDestino & sNombreCarpeta, FileAttribute.Archive)
+                    If (File.GetAttributes(sCarpetaDestino & sNombreCarpeta) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
+                        File.SetAttributes(sCarpetaDestino & sNombreCarpeta, File.GetAttributes(sCarpetaDestino & sNombreCarpeta) And Not FileAttributes.ReadOnly)
                     End If
                 End If
             End If
@@ -1557,8 +1557,8 @@ Public Class Aplicacion
         CopiarFichero = False
         Try
             If System.IO.File.Exists(sRutaDestino) Then
-                If GetAttr(sRutaDestino) = (FileAttribute.ReadOnly Or FileAttribute.Archive) Then
-                    SetAttr(sRutaDestino, FileAttribute.Archive)
+                If (File.GetAttributes(sRutaDestino) And FileAttributes.ReadOnly) = FileAttributes.ReadOnly Then
+                    File.SetAttributes(sRutaDestino, File.GetAttributes(sRutaDestino) And Not FileAttributes.ReadOnly)
                 End If
             End If
             System.IO.File.Copy(sRutaOrigen, sRutaDestino, True)
