@@ -512,6 +512,42 @@ Public Class CajaTests
         Assert.Contains("20,00", strImpreso)
     End Sub
 
+    ''' <summary>
+    ''' Rosa's pending receipt of 20 and her 20 on account, both picked in the collection with
+    ''' nothing more paid: each receipt's journal line keeps its own customer movement.
+    ''' </summary>
+    <Fact>
+    Public Sub DosRecibosCanceladosJuntosGuardanCadaUnoSuMovimiento()
+        oBase.Ejecutar("DELETE FROM MovimientosCliente")
+        oBase.Ejecutar("DELETE FROM Recibos")
+        oBase.Ejecutar("INSERT INTO ConceptosCuentas (IdConcepto, Descripcion, Cobros, Pagos, Asiento) VALUES ('EC', 'Entrega a cuenta', 1, 0, 0)")
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto) VALUES (7, 'Rosa', 1, 0, 0, 0, 0)")
+        oBase.Ejecutar("INSERT INTO Recibos (NumeroRecibo, Importe, Situacion, CodigoDeCliente, FormaDePago, NumeroDocumento, FechaDocumento) VALUES (1, 20, 'PC', 7, 'EF', 11, GETDATE())")
+        oBase.Ejecutar("INSERT INTO Recibos (NumeroRecibo, Importe, Situacion, CodigoDeCliente, FormaDePago, NumeroDocumento, FechaDocumento) VALUES (2, -20, 'AN', 7, 'EF', 12, GETDATE())")
+        ' The shop's invoice series, which receipts are journaled under.
+        oBase.Ejecutar("UPDATE Tiendas SET SerieFacturas='T1'")
+        Aplicacion.CargarDatosTienda()
+        Parametros.General.Configuracion.dttTienda = Aplicacion.dttTienda
+        FormasDePago()
+        Aplicacion.Venta.CambioDeCliente(7, Nothing)
+        Accion("CajaCobros", Sub(f)
+                                 If TypeOf f Is frmMovimientoDeFondos Then
+                                     Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyRecibos, "")
+                                     Movimiento(f)
+                                 ElseIf TypeOf f Is frmSeleccionRecibos Then
+                                     Dim oVista As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GridView")
+                                     For i As Integer = 0 To oVista.DataRowCount - 1
+                                         Llamar(f, "GridView_CellValueChanging", oVista, New DevExpress.XtraGrid.Views.Base.CellValueChangedEventArgs(i, oVista.Columns("Seleccionar"), True))
+                                     Next
+                                     Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar)
+                                 End If
+                             End Sub)
+        Assert.Empty(Avisos)
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM Recibos WHERE Situacion<>'CO'")))
+        ' Each journal line points to the customer movement written for its receipt.
+        Assert.Equal(2L, CLng(Valor("SELECT COUNT(*) FROM DiarioCaja d INNER JOIN MovimientosCliente m ON m.IdMovimientoCliente=d.IdMovimientoCliente AND m.NumeroDocumento=d.Posicion AND m.Importe=d.Importe")))
+    End Sub
+
     <Fact>
     Public Sub ElDiarioSeImprimeConSusTotales()
         DiaConMovimientos()

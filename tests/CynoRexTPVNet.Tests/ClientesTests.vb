@@ -80,6 +80,47 @@ Public Class ClientesTests
     End Sub
 
     ''' <summary>
+    ''' New (F7), the cashier types surnames and a first name that together pass the 50 characters
+    ''' of the name: the customer is saved under the first 50 characters of "surnames, name".
+    ''' </summary>
+    <Fact>
+    Public Sub UnNombreLargoSeGuardaPorSuPrincipio()
+        Dim sCodigo As String
+        Using f As New frmSeleccionClientes
+            f.Buffer = "0"
+            f.Show()
+            Application.DoEvents()
+            DocumentosTests.ContestandoAvisos(Sub() DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyInsertar), f)
+            sCodigo = DocumentosTests.Campo(f, "txtCodigoDeClienteFicha").Text
+            DocumentosTests.Campo(f, "txtApellidos").Text = "Fernández de la Concepción y Martínez"
+            DocumentosTests.Campo(f, "txtNombreFicha").Text = "María de los Ángeles"
+            DocumentosTests.ContestandoAvisos(Sub() DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar), f)
+        End Using
+        Assert.Equal("Fernández de la Concepción y Martínez, María de lo", Valor("SELECT Nombre FROM Clientes WHERE CodigoDeCliente=" & CLng(sCodigo)))
+    End Sub
+
+    ''' <summary>
+    ''' Two customers hold loyalty cards 9 and 10; on a new customer's card the cashier asks for a
+    ''' card number: 11, the one after the highest, not 10, which is already held.
+    ''' </summary>
+    <Fact>
+    Public Sub LaTarjetaPropuestaSigueALaMasAlta()
+        For Each sCliente As String In New String() {"21, 'Rosa Gil', '9'", "22, 'Luis Paz', '10'"}
+            oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, TarjetaFidelizacion, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto) VALUES (" & sCliente & ", 1, 0, 0, 0, 0)")
+        Next
+        Dim sTarjeta As String
+        Using f As New frmSeleccionClientes
+            f.Buffer = "0"
+            f.Show()
+            Application.DoEvents()
+            DocumentosTests.ContestandoAvisos(Sub() DocumentosTests.Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyInsertar), f)
+            DocumentosTests.ContestandoAvisos(Sub() DocumentosTests.Llamar(f, "btGenerarTarjeta_Click", DocumentosTests.Campo(f, "btGenerarTarjeta"), EventArgs.Empty), f)
+            sTarjeta = DocumentosTests.Campo(f, "txtTarjeta").Text
+        End Using
+        Assert.Equal("11", sTarjeta)
+    End Sub
+
+    ''' <summary>
     ''' Search by part of the name lists only the customers that match; Edit on the one found, a
     ''' new phone typed and accepted: its row in Clientes has the new phone and keeps its name.
     ''' </summary>

@@ -325,4 +325,24 @@ Public Class ConfiguracionIniTests
         Assert.Equal(New Object() {"S", 2, 3}, New Object() {Aplicacion.oIniIO.GetString("UltimaEmpresa", "SQLCOMPACT", ""), Aplicacion.oIniIO.GetInteger("Tienda", "NumeroDeTienda", 0), Aplicacion.oIniIO.GetInteger("Caja", "NumeroDeCaja", 0)})
     End Sub
 
+    ''' <summary>
+    ''' The cashier types the shop number alone in the shop box: its tills are listed and that shop
+    ''' goes into the INI.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaTiendaEscritaSinNombreSeGuardaEnElIni()
+        Dim sIni As String = Path.Combine(oBase.Carpeta, "VGETpvNet.ini")
+        File.WriteAllText(sIni, "[UltimaEmpresa]" & vbCrLf & "SQLCOMPACT=S" & vbCrLf & "[Tienda]" & vbCrLf & "NumeroDeTienda=1" & vbCrLf & "[Caja]" & vbCrLf & "NumeroDeCaja=1" & vbCrLf)
+        Aplicacion.oIniIO = New TelviZa.Helpers.IniFileIO(sIni)
+        ConnectionParams.Server = "SQL Server Compact"
+        Dim sCajas As String = Nothing
+        Pantalla.Accion("UtilidadesConfigurarINI", Sub(f)
+                                                        f.Controls.Find("cbTienda", True)(0).Text = "2"
+                                                        sCajas = String.Join(";", CType(f.Controls.Find("cbCaja", True)(0), DevExpress.XtraEditors.ComboBoxEdit).Properties.Items.Cast(Of Object)())
+                                                        CType(f.Controls.Find("btAceptar", True)(0), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                    End Sub)
+        Assert.Equal("3 - Terraza", sCajas)
+        Assert.Equal(New Object() {2, 3}, New Object() {Aplicacion.oIniIO.GetInteger("Tienda", "NumeroDeTienda", 0), Aplicacion.oIniIO.GetInteger("Caja", "NumeroDeCaja", 0)})
+    End Sub
+
 End Class

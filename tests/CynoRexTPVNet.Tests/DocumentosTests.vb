@@ -142,6 +142,40 @@ Public Class DocumentosTests
     End Sub
 
     ''' <summary>
+    ''' The sale of 3,75 becomes an order with 1,00 on account in cash and 0,75 by card: each
+    ''' receipt on account carries the voucher of its own customer movement.
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoPagadoConDosFormasLlevaSuJustificanteEnCadaRecibo()
+        oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTPV, EsMoneda) VALUES ('TJ', 'Tarjeta', 1, 0)")
+        Parametros.FormasDePago.Configuracion.Instancia = 0
+        Dim oFormas As New Parametros.FormasDePago.Configuracion()
+        Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EF"
+        VentaDeRosa()
+        Using f As New frmPedidoDeClienteEditarCab
+            f.Pedido = ""
+            f.TotalImporte = Venta.ImporteTotalVenta
+            f.FechaEntrega = Today.AddDays(3).ToString("dd/MM/yyyy")
+            f.HoraEntrega = "10:00"
+            f.Observaciones = ""
+            f.FormaPago = "EF"
+            f.Show()
+            Application.DoEvents()
+            ' The grid lists the payment methods by name: cash first, then card.
+            Llamar(f, "ComprobarValorCorrecto", 0L, "1")
+            Llamar(f, "ComprobarValorCorrecto", 1L, "0,75")
+            ContestandoAvisos(Sub() Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar, ""), f)
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+
+        Dim dttRecibos As DataTable = VGSQL.ExecuteSQL2DT("SELECT FormaDePago, Importe, Justificante FROM Recibos ORDER BY FormaDePago", False, True)
+        Assert.Equal({"EF", "TJ"}, dttRecibos.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("FormaDePago"))).ToArray())
+        For Each oRecibo As DataRow In dttRecibos.Rows
+            Assert.Equal(-CDbl(oRecibo("Importe")), CDbl(Valor("SELECT Importe FROM MovimientosCliente WHERE Justificante='" & CStr(oRecibo("Justificante")) & "'")), 2)
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The sale of 3,75 becomes a quote; later the quote, chosen in the quotes window, comes back
     ''' into a new sale whole: both lines, the same total, marked as coming from the quote.
     ''' </summary>
@@ -179,6 +213,27 @@ Public Class DocumentosTests
         Assert.Equal("PP", Venta.Cabecera.Rows(0)("TipoDeDocumentoOrigen"))
         Assert.Equal({"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).OrderBy(Function(c) c).ToArray())
         Assert.Equal(3.75, Venta.ImporteTotalVenta, 2)
+    End Sub
+
+    ''' <summary>
+    ''' Rosa has a 100% discount, so her sale totals 0: the quote is still stored, with the lines'
+    ''' list prices as its discount amount.
+    ''' </summary>
+    <Fact>
+    Public Sub UnPresupuestoConTodoDescontadoSeGuarda()
+        oBase.Ejecutar("UPDATE Clientes SET Descuento1=100 WHERE CodigoDeCliente=7")
+        Assert.Equal(0.0, VentaDeRosa(), 2)
+        Using f As New frmPresupuestosEditar
+            f.Presupuesto = ""
+            f.Observaciones = ""
+            f.Contacto = ""
+            f.Show()
+            Application.DoEvents()
+            ContestandoAvisos(Sub() Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar, ""), f)
+            Assert.Equal(DialogResult.OK, f.DialogResult)
+        End Using
+        Assert.Equal(1L, CLng(Valor("SELECT COUNT(*) FROM Presupuestos WHERE CodigoDeCliente=7")))
+        Assert.Equal(3.75, CDbl(Valor("SELECT ImporteDto1 FROM Presupuestos WHERE CodigoDeCliente=7")), 2)
     End Sub
 
     ''' <summary>
@@ -398,6 +453,111 @@ Public Class DocumentosTests
         Assert.Equal(2L, CLng(Valor("SELECT COUNT(*) FROM DetallePedidosCliente WHERE EstadoLin='F' AND CantidadServida=1")))
         ' A new, empty sale follows.
         Assert.Equal(0, Venta.Lineas.Rows.Count)
+    End Sub
+
+    ''' <summary>
+    ''' Rosa's order, its rows then as aCambios leave them, delivered from the orders window with
+    ''' "Albarán" (its concept, nothing paid now, Aceptar). Returns the total of her delivery
+    ''' notes (0 when none was saved); the notes are removed again.
+    ''' </summary>
+    Private Function EncargoEntregadoConUnAlbaran(ByVal ParamArray aCambios() As String) As Double
+        oBase.Ejecutar("DELETE FROM ConceptosCuentas")
+        oBase.Ejecutar("INSERT INTO ConceptosCuentas (IdConcepto, Descripcion, Cobros, Pagos, Asiento) VALUES ('AB', 'Albaran', 1, 0, 0)")
+        oBase.Ejecutar("DELETE FROM TpvTareas WHERE IdMenu='A3'")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, DeSector, VisibleEnBarraAcciones, VisibleEnMenu) VALUES ('A3', 'VentasAlbaranesDeCliente', '0', 1, 1)")
+        EncargoDeRosa()
+        For Each strCambio As String In aCambios
+            oBase.Ejecutar(strCambio)
+        Next
+        Try
+            oBase.Ejecutar("DELETE FROM AlbaranCliente")
+            EnLaVenta("VentasEncargosDeCliente", Sub(f)
+                                                     If TypeOf f Is frmPedidoDeClienteSeleccion Then
+                                                         Campo(f, "GCabecera").FocusedRowHandle = 0
+                                                         Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAlbaran, "")
+                                                     ElseIf TypeOf f Is frmMovimientoDeFondos Then
+                                                         CType(CType(Campo(f, "BarraMovimientoFondos1"), Control).Controls("btnArticulo0"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                         CType(Campo(f, "BtAceptar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                     End If
+                                                 End Sub)
+            Dim oTotal As Object = Valor("SELECT SUM(Total) FROM AlbaranCliente WHERE CodigoDeCliente=7")
+            Return If(oTotal Is DBNull.Value, 0.0, CDbl(oTotal))
+        Finally
+            ' The other delivery case counts the notes from none.
+            oBase.Ejecutar("DELETE FROM AlbaranCliente")
+            oBase.Ejecutar("DELETE FROM DetalleAlbaranCliente")
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' An order whose remarks are null (as frmPedidoDeClienteAcciones copies an order without
+    ''' them): the payment window opens and the order becomes its delivery note.
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoSinObservacionesSeEntregaConUnAlbaran()
+        Assert.Equal(3.75, EncargoEntregadoConUnAlbaran("UPDATE PedidosClientes SET Observaciones=NULL"), 2)
+        Assert.Equal("F", Valor("SELECT Situacion FROM PedidosClientes"))
+    End Sub
+
+    ''' <summary>
+    ''' An order with nothing on account, its amount on account null and no receipt: delivered
+    ''' with nothing paid, the note is saved and the order is finished with nothing on account.
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoSinEntregaACuentaSeEntregaConUnAlbaran()
+        Assert.Equal(3.75, EncargoEntregadoConUnAlbaran("UPDATE PedidosClientes SET EntregaACuenta=NULL", "DELETE FROM Recibos", "DELETE FROM DiarioCaja"), 2)
+        Assert.Equal("F", Valor("SELECT Situacion FROM PedidosClientes"))
+        Assert.Equal(0.0, CDbl(Valor("SELECT EntregaACuenta FROM PedidosClientes")), 2)
+    End Sub
+
+    ''' <summary>
+    ''' From the orders window, Rosa's order is generated as the shop's replenishment order to the
+    ''' central (Generar, then the replenishment key; no web service; the print offer answered No):
+    ''' the new order, billed to the shop's customer, is pending and the order it came from is
+    ''' marked as ordered (AU).
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoGeneradoComoPedidoDeReposicionQuedaPedido()
+        EncargoDeRosa()
+        oBase.Ejecutar("UPDATE Tiendas SET CodigoDeCliente=7, Franquicia=0")
+        Aplicacion.CargarDatosTienda()
+        Parametros.General.Configuracion.dttTienda = Aplicacion.dttTienda
+        GenerarDesdeLosEncargos()
+        Assert.Equal(1, Pantalla.Avisos.Count)
+        Assert.Equal("P", Valor("SELECT Situacion FROM PedidosClientes WHERE TipoPedidoTienda='PRT'"))
+        Assert.Equal("AU", Valor("SELECT Situacion FROM PedidosClientes WHERE TipoPedidoTienda IS NULL OR TipoPedidoTienda<>'PRT'"))
+    End Sub
+
+    ''' <summary>
+    ''' The same generation while the shop's customer is missing from the customers table: the
+    ''' cashier is told, nothing is saved and the windows go on.
+    ''' </summary>
+    <Fact>
+    Public Sub SinElClienteDeLaTiendaElPedidoDeReposicionSeAvisaYNoSeGuarda()
+        EncargoDeRosa()
+        oBase.Ejecutar("UPDATE Tiendas SET CodigoDeCliente=99, Franquicia=0")
+        Aplicacion.CargarDatosTienda()
+        Parametros.General.Configuracion.dttTienda = Aplicacion.dttTienda
+        GenerarDesdeLosEncargos()
+        Assert.Equal(1, Pantalla.Avisos.Count)
+        Assert.Contains("No existe el cliente asociado a la tienda", Pantalla.Avisos(0))
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM PedidosClientes WHERE TipoPedidoTienda='PRT'")))
+    End Sub
+
+    ''' <summary>
+    ''' The orders window (VentasEncargosDeCliente on an empty sale) with its first order chosen and
+    ''' Generar pressed; in the actions window that opens, the shop replenishment key. Message boxes
+    ''' are answered No.
+    ''' </summary>
+    Private Shared Sub GenerarDesdeLosEncargos()
+        Pantalla.Accion("VentasEncargosDeCliente", Sub(f)
+                                                       If TypeOf f Is frmPedidoDeClienteSeleccion Then
+                                                           Campo(f, "GCabecera").FocusedRowHandle = 0
+                                                           Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyPedido, "")
+                                                       ElseIf TypeOf f Is frmPedidoDeClienteAcciones Then
+                                                           Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyPedRepTie)
+                                                       End If
+                                                   End Sub, DialogResult.No)
     End Sub
 
 End Class

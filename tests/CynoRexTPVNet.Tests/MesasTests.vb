@@ -132,6 +132,42 @@ Public Class MesasTests
     End Sub
 
     ''' <summary>
+    ''' A till with cash and credit, credit set up as its credit payment method: the split-bill
+    ''' window offers cash to pay the split bill, and not credit.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaCuentaSeparadaNoSeOfreceACredito()
+        oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsMoneda) VALUES ('EFECTIVO', 'Efectivo', 1, 0)")
+        oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTpv, EsMoneda) VALUES ('CREDITO', 'Crédito', 1, 0)")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('FormasDePago', 'Configuracion', 'CodigoCredito', 'CREDITO')")
+        Dim lstFormas As New List(Of String)
+        Try
+            Parametros.FormasDePago.Configuracion.Instancia = 0
+            Parametros.[Shared].Instancia = 0
+            Dim oParametros As New Parametros.[Shared]()
+            Aplicacion.Venta = New Venta(1)
+            Aplicacion.Venta.InsertaLinea("A1")
+            Aplicacion.Venta.InsertaLinea("A2")
+            Aplicacion.Venta.CalculaTotales()
+            Using f As New frmSepararCuentas
+                f.Show()
+                Application.DoEvents()
+                For Each oFila As DataRow In CType(Campo(f, "dttFormasDePago"), DataTable).Rows
+                    lstFormas.Add(CStr(oFila("FormaDePago")))
+                Next
+            End Using
+        Finally
+            ' The till of the other tests has no payment methods and no credit.
+            oBase.Ejecutar("DELETE FROM TPVParametros WHERE Ambito='FormasDePago' AND Clave='CodigoCredito'")
+            oBase.Ejecutar("DELETE FROM FormasDePago")
+            Parametros.FormasDePago.Configuracion.Instancia = 0
+            Parametros.[Shared].Instancia = 0
+            Dim oParametros As New Parametros.[Shared]()
+        End Try
+        Assert.Equal({"EFECTIVO"}, lstFormas.ToArray())
+    End Sub
+
+    ''' <summary>
     ''' Splitting the bill from the collect window of the sales screen (its receipts key in a
     ''' restaurant): "Leche" is paid as a bill of its own, the cashier leaves the split window and
     ''' the sales screen is reloaded with what is left on table 1, with no error box on the way.
@@ -261,6 +297,78 @@ Public Class MesasTests
         Aplicacion.Venta.CalculaTotales()
         Assert.Equal({"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).OrderBy(Function(c) c).ToArray())
         Assert.Equal(3.75, Venta.ImporteTotalVenta, 2)
+    End Sub
+
+    ''' <summary>
+    ''' Puts the tables in the join window's list in this order (the last one is the target) and
+    ''' presses the action button.
+    ''' </summary>
+    Private Shared Function EnLaLista(ByVal aMesas() As Integer, ByVal sBoton As String) As DialogResult
+        Using f As New frmUnirMesas
+            f.Sala = "1"
+            f.Show()
+            Application.DoEvents()
+            Dim GCabecera As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GCabecera")
+            For Each iMesa As Integer In aMesas
+                For i As Integer = 0 To GCabecera.RowCount - 1
+                    If CInt(GCabecera.GetRowCellValue(i, "Mesa")) = iMesa Then
+                        GCabecera.ClearSelection()
+                        GCabecera.FocusedRowHandle = i
+                        GCabecera.SelectRow(i)
+                        Exit For
+                    End If
+                Next
+                Campo(f, "btMas").PerformClick()
+            Next
+            Campo(f, sBoton).PerformClick()
+            Return f.DialogResult
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Tables 1 and 2 joined, then moved to table 3: table 3 takes the lines of both, and tables 1
+    ''' and 2 are free again, table 1 under its own name.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaMesaUnidaTraspasadaLiberaSusMesas()
+        oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', 3, '3', 4, 0, 1)")
+        Assert.Equal(3, Mesa.Crea(3))
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.Libera()
+        Aplicacion.Venta = New Venta(2)
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.Libera()
+        Assert.Equal(DialogResult.OK, EnLaLista({2, 1}, "BtUnir"))
+
+        Assert.Equal(DialogResult.OK, EnLaLista({1, 3}, "BtTraspasar"))
+
+        Dim aMesas() As Object = {CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=1 AND SeccionId='1'", True)),
+                                  CStr(VGSQL.ExecuteSQLScalar("SELECT Observaciones FROM TPVVentasEnReposo WHERE Mesa=1 AND SeccionId='1'", True)),
+                                  CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=2 AND SeccionId='1'", True))}
+        Assert.Equal(New Object() {0, "1", 0}, aMesas)
+        Aplicacion.Venta = New Venta(3)
+        Assert.Equal({"A1", "A2"}, Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).OrderBy(Function(c) c).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' Tables 1 and 2 joined, then split again: table 2 is free and table 1 has its own name back.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaMesaUnidaSeparadaRecuperaSuNombre()
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.Libera()
+        Aplicacion.Venta = New Venta(2)
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.Libera()
+        Assert.Equal(DialogResult.OK, EnLaLista({2, 1}, "BtUnir"))
+
+        Assert.Equal(DialogResult.OK, EnLaLista({1}, "BtSeparar"))
+
+        Dim aMesas() As Object = {CStr(VGSQL.ExecuteSQLScalar("SELECT Observaciones FROM TPVVentasEnReposo WHERE Mesa=1 AND SeccionId='1'", True)),
+                                  CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=2 AND SeccionId='1'", True))}
+        Assert.Equal(New Object() {"1", 0}, aMesas)
     End Sub
 
     ''' <summary>

@@ -208,4 +208,69 @@ Public Class ServidorTests
         Assert.True(CBool(Cobro.Valor("SELECT Incorporado FROM InventarioFisico WHERE IdInventario='" & sInventario & "'")), String.Join(" / ", Pantalla.Avisos))
     End Sub
 
+    ''' <summary>
+    ''' Main's splash and sales screen, shown; seller 1 logs in on its Load. Returns the boxes it showed.
+    ''' The splash, which its timer would close later, goes at once.
+    ''' </summary>
+    Private Shared Function PantallaDeVentas(ByVal oVentas As frmVentas) As List(Of String)
+        Main.frmSplash = New SplashScreen
+        Try
+            Return SydeRelTests.Atendiendo(New Dictionary(Of Type, Action(Of Form)) From {{GetType(frmSeleccionVendedor), Sub(f)
+                                                                                                                   Pantalla.Campo(f, "txtVendedor").EditValue = 1
+                                                                                                                   Pantalla.Llamar(f, "pnbAceptar_Click", Nothing, EventArgs.Empty)
+                                                                                                               End Sub}},
+                                           Sub()
+                                               Main.frmSplash.ShowSplash()
+                                               oVentas.Show()
+                                           End Sub)
+        Finally
+            Main.frmSplash.Dispose()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A till whose customer display has its idle time at 0 (VisorCliente TiempoInactividad): the
+    ''' sales screen loads and becomes the program's main screen.
+    ''' </summary>
+    <Fact>
+    Public Sub ConElVisorSinTiempoDeInactividadLaPantallaDeVentasArranca()
+        oServidor.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('VisorCliente', 'Configuracion', 'TiempoInactividad', '0')")
+        ' The settings read anew, as a new start of the till reads them.
+        Parametros.VisorCliente.Configuracion.Instancia = 0
+        Try
+            CargarTienda()
+            Using oVentas As New frmVentas
+                Assert.Empty(PantallaDeVentas(oVentas))
+                Assert.Same(oVentas, Aplicacion.PantallaPrincipal)
+            End Using
+        Finally
+            Aplicacion.PantallaPrincipal = Nothing
+            oServidor.Ejecutar("DELETE FROM TPVParametros WHERE Ambito='VisorCliente' AND Clave='TiempoInactividad'")
+            Parametros.VisorCliente.Configuracion.Instancia = 0
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' On the sales screen the cashier types 2,5 on the keypad and presses the multiplier key: the
+    ''' next article (2,50 each) enters with a quantity of 2,5.
+    ''' </summary>
+    <Fact>
+    Public Sub ElMultiplicadorDelTecladoGuardaUnaCantidadConDecimales()
+        Try
+            Using oVentas As New frmVentas
+                PantallaDeVentas(oVentas)
+                For Each sTecla As String In New String() {"2", ",", "5"}
+                    Pantalla.Llamar(oVentas, "BarraTeclado1_Click", 0, sTecla)
+                Next
+                Pantalla.Llamar(oVentas, "BarraTeclado1_Click", 1, ",X")
+                Aplicacion.Venta.InsertaLinea("1")
+            End Using
+            Assert.Equal(2.5, CDbl(Venta.Lineas.Rows(0)("CantidadFacturada")), 3)
+            Assert.Equal(6.25, Venta.ImporteTotalVenta, 2)
+        Finally
+            Aplicacion.PantallaPrincipal = Nothing
+            Venta.CantidadPorDefecto = Parametros.General.Configuracion.intCantidadPorDefecto
+        End Try
+    End Sub
+
 End Class

@@ -148,6 +148,34 @@ Public Class TicketTests
     End Sub
 
     ''' <summary>
+    ''' A till with a fiscal printer folder (Impresion/Ticket/RutaImpresoraFiscal): a card payment
+    ''' of 0,05 goes to its .bon file as ".05", and the ticket still prints.
+    ''' </summary>
+    <Fact>
+    Public Sub UnPagoDeCentimosConImpresoraFiscalNoImpideElTicket()
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'RutaImpresoraFiscal', '" & oBase.Carpeta & "')")
+        Parametros.Impresion.Ticket.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
+        Aplicacion.CargarPerifericos()
+        Dim strFiscal As String = Path.Combine(oBase.Carpeta, "T1C1_1.bon")
+        File.Delete(strFiscal)
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Cobrar(Sub(f)
+                         Cobro.Fila(f, "TARJETA")
+                         Cobro.Pulsar(f, "TecladoCobros1_Click", 1, ",")
+                         Cobro.Pulsar(f, "TecladoCobros1_Click", 0, "0")
+                         Cobro.Pulsar(f, "TecladoCobros1_Click", 0, "5")
+                         Cobro.Fila(f, "EFECTIVO")
+                         Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete5"))
+                         Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                     End Sub, lstAvisos)
+        Assert.Empty(lstAvisos)
+        Assert.Contains(File.ReadAllLines(strFiscal), Function(l) l = "#E2.05")
+        Assert.Contains(File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt")), Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("3,75"))
+    End Sub
+
+    ''' <summary>
     ''' The shop's own ticket template (Impresion/Ticket/FicheroDocumento): its line amount leaves
     ''' zero blank (column 6 "S") and its total goes without the thousands point (column 7 "M",
     ''' the field line ended by its separator). A bag of 0,50 and a total over a thousand print

@@ -126,6 +126,43 @@ Public Class SeccionesTests
     End Sub
 
     <Fact>
+    Public Sub HeldSalesOfTheDesignerKeepTheTablesNumbers()
+        ' Terraza, widened to two columns, has tables 1 and 5 (tables 2 to 4 were taken away) and
+        ' holds no sales yet.
+        VGSQL.ExecuteSQL("UPDATE Secciones SET Columnas=2 WHERE SeccionId=N'Terraza'", False, False)
+        VGSQL.ExecuteSQL("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, N'Terraza', 5, '5', 1, 1, 1)", False, False)
+        ' The section's card (frmSecciones' edit) opens the designer, which is left with Salir.
+        Using oTemporizador As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToList()
+                                                   If TypeOf f Is frmDiseño Then Control(f, "pnbSalir").PerformClick()
+                                               Next
+                                           End Sub
+            Using frm As New frmSeccionFicha()
+                frm.Modo = "E"
+                frm.Seccion = "Terraza"
+                frm.Show()
+                Windows.Forms.Application.DoEvents()
+                oTemporizador.Start()
+                Control(frm, "btDiseño").PerformClick()
+                oTemporizador.Stop()
+            End Using
+        End Using
+        Dim dt As DataTable = VGSQL.ExecuteSQL2DT("SELECT Mesa FROM TpvVentasEnReposo WHERE NumeroDeTienda=1 AND SeccionId=N'Terraza' ORDER BY Mesa", False, False)
+        Assert.Equal({1, 5}, dt.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("Mesa"))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub WithNoLanguageGivenTheEditorsSpeakTheStoresLanguage()
+        ' A start from the settings file with no Cloud or SydeRel language takes the store's
+        ' language from its Idiomas row (ES).
+        Aplicacion.sIdioma = ""
+        Assert.True(Aplicacion.CargarValores(False))
+        Assert.Equal("ES", Aplicacion.sIdioma)
+        Assert.Equal("Error de Cálculo", DevExpress.XtraEditors.Controls.Localizer.Active.GetLocalizedString(DevExpress.XtraEditors.Controls.StringId.CalcError))
+    End Sub
+
+    <Fact>
     Public Sub StartedAsTheTillStartsItItOpensTheTillsDatabase()
         ' The program and argument line of the till's "configure sections" action
         ' (frmVentas.HiperConfSecciones_OpenLink) for a till in Compact mode on this database.

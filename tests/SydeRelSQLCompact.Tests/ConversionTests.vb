@@ -138,6 +138,88 @@ Public Class ConversionTests
         End Using
     End Sub
 
+    ' A source database with Vge_Tablas listing the one table the statements create.
+    Private Function CrearOrigen(ByVal sTabla As String, ParamArray sentencias() As String) As String
+        Dim sBase As String = "Origen" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Using oCn As New SqlConnection(oServidor.Conexion("master"))
+            oCn.Open()
+            Ejecutar(oCn, "CREATE DATABASE [" & sBase & "]")
+        End Using
+        Using oCn As New SqlConnection(oServidor.Conexion(sBase))
+            oCn.Open()
+            Ejecutar(oCn, "CREATE TABLE Vge_Tablas (Tabla NVARCHAR(100) NOT NULL PRIMARY KEY, nivel INT NOT NULL, Dependencias NVARCHAR(200) NULL)")
+            Ejecutar(oCn, "INSERT INTO Vge_Tablas (Tabla, nivel) VALUES (@Tabla, 1)", New SqlParameter("@Tabla", sTabla))
+            For Each sSentencia As String In sentencias
+                Ejecutar(oCn, sSentencia)
+            Next
+        End Using
+        Return sBase
+    End Function
+
+    ' Runs the unattended conversion of sBase into a new .sdf under the given culture and returns its path.
+    Private Function Convertir(ByVal sBase As String, ByVal sCultura As String, Optional ByVal sClave As String = Nothing) As String
+        Dim sSdf As String = Path.Combine(oServidor.Carpeta, sBase & ".sdf")
+        Dim oCultura As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo(sCultura)
+        Try
+            Dim oAplicacion As New Aplicacion(New String() {"ORIGEN=" & oServidor.Direccion & "," & sBase & "," & ServidorSqlPrueba.Usuario & "," & If(sClave, oServidor.Clave) & ";DESTINO=" & sSdf & ",clave"})
+        Finally
+            Thread.CurrentThread.CurrentCulture = oCultura
+            MdfToSdf.CerrarConexiones()
+        End Try
+        Return sSdf
+    End Function
+
+    <Fact>
+    Public Sub ConversionUnderAMonthFirstCultureKeepsTheDates()
+        Dim sBase As String = CrearOrigen("Tickets",
+            "CREATE TABLE Tickets (IdTicket INT IDENTITY(1,1) NOT NULL, Fecha DATETIME NULL, CONSTRAINT PK_Tickets PRIMARY KEY (IdTicket))",
+            "INSERT INTO Tickets (Fecha) VALUES ('2026-03-04T10:15:00')",
+            "INSERT INTO Tickets (Fecha) VALUES ('2026-12-14T09:30:00')")
+
+        Dim sSdf As String = Convertir(sBase, "en-US")
+
+        Using oCe As New SqlCeConnection("Data Source=" & sSdf & ";Password=clave")
+            oCe.Open()
+            Assert.Equal(New List(Of String) From {"1|2026-03-04 10:15:00", "2|2026-12-14 09:30:00"}, Filas(New SqlCeCommand("SELECT IdTicket, Fecha FROM Tickets ORDER BY IdTicket", oCe)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RowsWithAnIdentityOfZeroAreCopied()
+        ' An identity seeded at zero gives its first row the value 0.
+        Dim sBase As String = CrearOrigen("Zonas",
+            "CREATE TABLE Zonas (IdZona INT IDENTITY(0,1) NOT NULL, Nombre NVARCHAR(50) NOT NULL, CONSTRAINT PK_Zonas PRIMARY KEY (IdZona))",
+            "SET IDENTITY_INSERT Zonas ON",
+            "INSERT INTO Zonas (IdZona, Nombre) VALUES (0, 'Barra')",
+            "INSERT INTO Zonas (IdZona, Nombre) VALUES (1, 'Terraza')",
+            "SET IDENTITY_INSERT Zonas OFF")
+
+        Dim sSdf As String = Convertir(sBase, "es-ES")
+
+        Using oCe As New SqlCeConnection("Data Source=" & sSdf & ";Password=clave")
+            oCe.Open()
+            Assert.Equal(New List(Of String) From {"0|Barra", "1|Terraza"}, Filas(New SqlCeCommand("SELECT IdZona, Nombre FROM Zonas ORDER BY IdZona", oCe)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FailedUnattendedConversionEndsWithAnErrorExitCode()
+        Dim sBase As String = CrearOrigen("Zonas")
+        Dim oError As TextWriter = Console.Error
+        Dim oSalida As New StringWriter()
+        Console.SetError(oSalida)
+        Environment.ExitCode = 0
+        Try
+            Convertir(sBase, "es-ES", oServidor.Clave & "x")
+            Assert.Equal(1, Environment.ExitCode)
+            Assert.Contains("Login failed for user 'sa'", oSalida.ToString())
+        Finally
+            Console.SetError(oError)
+            Environment.ExitCode = 0
+        End Try
+    End Sub
+
     <Fact>
     Public Sub WrongPasswordIsReportedAsTheLoginError()
         VGSQL.CerrarConexion()
