@@ -61,7 +61,7 @@ Public Class BotonSeccion
         End Get
 
         Set(ByVal vNewValue As Boolean)
-            blnActivo = False
+            blnActivo = vNewValue
 
         End Set
     End Property
