@@ -54,11 +54,11 @@ Namespace Parametros.SeleccionMesa
                 End If
 
 
-                ' Set before parsing, so a conversion that throws below still leaves the load
-                ' marked as done.
-                Instancia = 1
+                ' Set before parsing when a table was read, so a conversion that throws below
+                ' still leaves the load marked as done.
+                If dtDatos IsNot Nothing Then Instancia = 1
 
-                For i = 0 To dtDatos.Rows.Count - 1
+                For i = 0 To If(dtDatos Is Nothing, 0, dtDatos.Rows.Count) - 1
                     ' Keys are compared upper-cased, so Clave matching ignores case. A key absent
                     ' from the rows leaves its field at the previous value or the type default.
                     Select Case dtDatos.Rows(i)("Clave").ToString.ToUpper
@@ -192,17 +192,17 @@ Namespace Parametros.SeleccionMesa
 
                 strToken = UCase(TelviZa.Helpers.String.Token(Fuente, 4, ";"))
                 If strToken = "REGULAR" Then
-                    ' The second style is added to the first as its flag value (Bold 1, Italic 2,
+                    ' The second style is combined with the first as its flag value (Bold 1, Italic 2,
                     ' Underline 4, Strikeout 8); an unknown or missing token adds nothing.
                     fteFontStyle += 0
                 ElseIf strToken = "BOLD" Then
-                    fteFontStyle += 1
+                    fteFontStyle = fteFontStyle Or FontStyle.Bold
                 ElseIf strToken = "ITALIC" Then
-                    fteFontStyle += 2
+                    fteFontStyle = fteFontStyle Or FontStyle.Italic
                 ElseIf strToken = "UNDERLINE" Then
-                    fteFontStyle += 4
+                    fteFontStyle = fteFontStyle Or FontStyle.Underline
                 ElseIf strToken = "STRIKEOUT" Then
-                    fteFontStyle += 8
+                    fteFontStyle = fteFontStyle Or FontStyle.Strikeout
                 Else
                     fteFontStyle += 0
                 End If
