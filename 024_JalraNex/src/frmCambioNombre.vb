@@ -99,6 +99,8 @@ Public Class frmCambioNombre
                 TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction
             End If
 
+            Dim bConfirmada As Boolean = False
+
             Try
                 sConsulta = "UPDATE Secciones SET SeccionId=N" & "'" & Replace(txSeccion.Text, "'", "''") & "' " & " WHERE SeccionId=N" & "'" & Replace(sSeccion, "'", "''") & "'"
                 VGSQL.ExecuteSQL(sConsulta, False, True)
@@ -120,6 +122,7 @@ Public Class frmCambioNombre
                 Else
                     TransactionCobrarSQL.Commit()
                 End If
+                bConfirmada = True
 
                 '**************************************************
                 '    GEN Virtual Central            -- INI --
@@ -165,13 +168,15 @@ Public Class frmCambioNombre
             Catch ex As Exception
 
                 'Roolbak de la transaccion
-                If blnSQLCompac Then
-                    TransactionCobrarCOMPACT.Rollback()
-                Else
-                    TransactionCobrarSQL.Rollback()
-                End If
+                If Not bConfirmada Then
+                    If blnSQLCompac Then
+                        TransactionCobrarCOMPACT.Rollback()
+                    Else
+                        TransactionCobrarSQL.Rollback()
+                    End If
 
-                ReturnValue = False
+                    ReturnValue = False
+                End If
 
                 MsgBox("Error: " & ex.Message)
 
