@@ -35,7 +35,7 @@ Partial Public Class frmConfiguracion
             sqlcmd.ExecuteNonQuery()
 
         Catch ex As Exception
-            Return
+            Throw
         End Try
 
     End Sub
