@@ -61,7 +61,7 @@ Partial Public Class frmConfiguracion
                 ' colour cannot go on an empty row. The new value still goes to the clicked row,
                 ' e.RowIndex.
                 If DGVF.SelectedRows.Count = 0 AndAlso DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Sub
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 ' ToWin32 stores the colour as one integer with red in the low byte: pure red is
                 ' 255 and pure blue is 16711680. FromWin32 turns it back into a colour when the
                 ' grid binds.
@@ -72,7 +72,7 @@ Partial Public Class frmConfiguracion
                 If DGVF.SelectedRows.Count = 0 AndAlso DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Sub
                 ' The dialog opens on the font the cell currently shows.
                 FontDialog.Font = DGVF.Rows(DGVF.CurrentRow.Index).Cells("Fuente").Style.Font
-                FontDialog.ShowDialog()
+                If FontDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 ' Stored as "Name;Size;Style", e.g. "Tahoma;11.25;Bold". A decimal comma in the
                 ' size becomes a point, so the text is the same under a comma-decimal culture.
                 ' StrFont2Font reads this format back when the grid binds.
@@ -81,7 +81,7 @@ Partial Public Class frmConfiguracion
                 'ABRE AUTOMATICAMENTE EL SELECTOR DE COLOR PARA LA FUENTE
             Case "ColorFuente"
                 If DGVF.SelectedRows.Count = 0 AndAlso DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Sub
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGVF.Item("ColorFuente", e.RowIndex).Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                 DGVF.RefreshEdit()
 
@@ -219,14 +219,14 @@ Partial Public Class frmConfiguracion
                 'ABRE AUTOMATICAMENTE EL SELECTOR DE COLOR
             Case "Color"
                 If DGV.SelectedRows.Count = 0 AndAlso DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Sub
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGV.Item("Color", e.RowIndex).Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                 DGV.RefreshEdit()
                 'ABRE AUTOMATICAMENTE EL SELECTOR DE FUENTE
             Case "Fuente"
                 If DGV.SelectedRows.Count = 0 AndAlso DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Sub
                 FontDialog.Font = DGV.Rows(DGV.CurrentRow.Index).Cells("Fuente").Style.Font
-                FontDialog.ShowDialog()
+                If FontDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 ' Same "Name;Size;Style" format as the family grid, e.g. "Arial;9.75;Italic". A
                 ' combined style comes out as "Bold, Italic", which holds no semicolon, so the
                 ' three fields stay apart.
@@ -235,7 +235,7 @@ Partial Public Class frmConfiguracion
                 'ABRE AUTOMATICAMENTE EL SELECTOR DE COLOR PARA LA FUENTE
             Case "ColorFuente"
                 If DGV.SelectedRows.Count = 0 AndAlso DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Sub
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGV.Item("ColorFuente", e.RowIndex).Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                 DGV.RefreshEdit()
             Case "NombrePeriferico1"
@@ -313,12 +313,12 @@ Partial Public Class frmConfiguracion
     Private Sub DGVF_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGVF.CellEnter
         ' Once a row has a code, the CodigoDeArticulo column is made read-only so the code cannot
         ' be retyped. An empty cell leaves it open for entry.
-        If DGVF.Columns(e.ColumnIndex).Name = "CodigoDeArticulo" AndAlso DGVF.Item(e.ColumnIndex, e.RowIndex).Value.ToString.Length > 0 Then
+        If DGVF.Columns(e.ColumnIndex).Name = "CodigoDeArticulo" AndAlso (DGVF.Item(e.ColumnIndex, e.RowIndex).Value & "").Length > 0 Then
             DGVF.Columns("CodigoDeArticulo").ReadOnly = True
         Else : DGVF.Columns("CodigoDeArticulo").ReadOnly = False
         End If
         ' Colour, font, font colour and Ocultar are locked until the current row has a code.
-        If DGVF.CurrentRow.Cells("CodigoDeArticulo") Is DBNull.Value OrElse DGVF.CurrentRow.Cells("CodigoDeArticulo").Value.ToString.Length = 0 Then
+        If DGVF.CurrentRow.Cells("CodigoDeArticulo").Value Is DBNull.Value OrElse (DGVF.CurrentRow.Cells("CodigoDeArticulo").Value & "").Length = 0 Then
             DGVF.Columns("Color").ReadOnly = True
             DGVF.Columns("Fuente").ReadOnly = True
             DGVF.Columns("ColorFuente").ReadOnly = True
@@ -331,11 +331,11 @@ Partial Public Class frmConfiguracion
         End If
     End Sub
     Private Sub DGV_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGV.CellEnter
-        If DGV.Columns(e.ColumnIndex).Name = "CodigoDeArticulo" AndAlso DGV.Item(e.ColumnIndex, e.RowIndex).Value.ToString.Length > 0 Then
+        If DGV.Columns(e.ColumnIndex).Name = "CodigoDeArticulo" AndAlso (DGV.Item(e.ColumnIndex, e.RowIndex).Value & "").Length > 0 Then
             DGV.Columns("CodigoDeArticulo").ReadOnly = True
         Else : DGV.Columns("CodigoDeArticulo").ReadOnly = False
         End If
-        If DGV.CurrentRow.Cells("CodigoDeArticulo") Is DBNull.Value OrElse DGV.CurrentRow.Cells("CodigoDeArticulo").Value.ToString.Length = 0 Then
+        If DGV.CurrentRow.Cells("CodigoDeArticulo").Value Is DBNull.Value OrElse (DGV.CurrentRow.Cells("CodigoDeArticulo").Value & "").Length = 0 Then
             DGV.Columns("Color").ReadOnly = True
             DGV.Columns("Fuente").ReadOnly = True
             DGV.Columns("ColorFuente").ReadOnly = True
