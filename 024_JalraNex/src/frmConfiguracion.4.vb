@@ -41,18 +41,18 @@ Partial Public Class frmConfiguracion
             End Select
             Select Case UCase([Token](Fuente, 4, ";"))
                 Case "REGULAR"
-                    ' The second style token is added to the first, so Bold (1) plus Italic (2)
+                    ' The second style token is combined with the first by Or, so Bold (1) with Italic (2)
                     ' gives 3, bold italic. Regular is 0 and adds nothing, and an unknown or empty
                     ' token counts as Regular.
                     TmpFontStyle += FontStyle.Regular
                 Case "BOLD"
-                    TmpFontStyle += FontStyle.Bold
+                    TmpFontStyle = TmpFontStyle Or FontStyle.Bold
                 Case "ITALIC"
-                    TmpFontStyle += FontStyle.Italic
+                    TmpFontStyle = TmpFontStyle Or FontStyle.Italic
                 Case "UNDERLINE"
-                    TmpFontStyle += FontStyle.Underline
+                    TmpFontStyle = TmpFontStyle Or FontStyle.Underline
                 Case "STRIKEOUT"
-                    TmpFontStyle += FontStyle.Strikeout
+                    TmpFontStyle = TmpFontStyle Or FontStyle.Strikeout
                 Case Else
                     TmpFontStyle += FontStyle.Regular
             End Select
@@ -143,7 +143,7 @@ Partial Public Class frmConfiguracion
             Dim s As String = DGVF.Rows(e.RowIndex).Cells("CodigoDeArticulo").Value
             ' Index is the first matching row in dttFamilias and stays -1 when the code is not in
             ' it yet.
-            Dim dra() As DataRow = dttFamilias.Select("CodigoDeArticulo='" & s & "'")
+            Dim dra() As DataRow = dttFamilias.Select("CodigoDeArticulo='" & Replace(s, "'", "''") & "'")
             If dra.Length > 0 Then
                 Index = dttFamilias.Rows.IndexOf(dra(0))
             End If
@@ -179,6 +179,7 @@ Partial Public Class frmConfiguracion
                     If DGVF.Item(e.ColumnIndex, e.RowIndex).Value IsNot DBNull.Value AndAlso DGVF.Item(e.ColumnIndex, e.RowIndex).Value.ToString.Length > 0 Then
                         Dim s2 As New Drawing.Text.InstalledFontCollection
                         Dim Families() As System.Drawing.FontFamily = s2.Families
+                        s2.Dispose()
                         sFuente = DGVF.Item(e.ColumnIndex, e.RowIndex).Value
                         ' Only the part before the first ";" is the family name, so
                         ' "Arial;10;Bold;Regular" is checked as "Arial".
@@ -220,6 +221,7 @@ Partial Public Class frmConfiguracion
             ' Copies the edited cell into the matching dttFamilias row by column name, so each
             ' edited grid column needs a table column with the same name. New codes, repeats and
             ' refused fonts exit before this point.
+            If Index = -1 Then Exit Sub
             dttFamilias.Rows(Index)(DGVF.Columns(e.ColumnIndex).Name) = DGVF.Item(e.ColumnIndex, e.RowIndex).Value
             Select Case DGVF.Columns(e.ColumnIndex).Name
                 ' The generic copy above moves only the edited column. A peripheral slot's number,
@@ -253,7 +255,7 @@ Partial Public Class frmConfiguracion
             Dim s As String = DGV.Rows(e.RowIndex).Cells("CodigoDeArticulo").Value
             ' Index is the first matching row in dttArticulos and stays -1 when the code is not in
             ' it yet.
-            dra = dttArticulos.Select("CodigoDeArticulo='" & s & "'")
+            dra = dttArticulos.Select("CodigoDeArticulo='" & Replace(s, "'", "''") & "'")
             If dra.Length > 0 Then
                 Index = dttArticulos.Rows.IndexOf(dra(0))
             End If
@@ -283,6 +285,7 @@ Partial Public Class frmConfiguracion
                     If DGV.Item(e.ColumnIndex, e.RowIndex).Value IsNot DBNull.Value AndAlso DGV.Item(e.ColumnIndex, e.RowIndex).Value.ToString.Length > 0 Then
                         Dim s2 As New Drawing.Text.InstalledFontCollection
                         Dim Families() As System.Drawing.FontFamily = s2.Families
+                        s2.Dispose()
                         sFuente = DGV.Item(e.ColumnIndex, e.RowIndex).Value
                         ' Only the family name before the first ";" is checked.
                         If InStr(sFuente, ";") > 0 Then sFuente = Mid(sFuente, 1, InStr(sFuente, ";") - 1)
@@ -316,6 +319,7 @@ Partial Public Class frmConfiguracion
                         End Select
                     End If
             End Select
+            If Index = -1 Then Exit Sub
             dttArticulos.Rows(Index)(DGV.Columns(e.ColumnIndex).Name) = DGV.Item(e.ColumnIndex, e.RowIndex).Value
             Select Case DGV.Columns(e.ColumnIndex).Name
                 Case "NombrePeriferico1"
