@@ -27,7 +27,7 @@ Partial Public Class frmConfiguracion
                     End If
                 End With
             Case "Color"
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 ' The colour is kept in its Win32 form, where red sits in the low byte. Color.Red
                 ' is stored as 255 and pure blue as 16711680.
                 DGVAFiltro.Item("Color", e.RowIndex).Value = ColorTranslator.ToWin32(ColorDialog.Color)
@@ -36,10 +36,10 @@ Partial Public Class frmConfiguracion
                 ' the cell shows only the colour swatch.
                 DGVAFiltro.Rows(e.RowIndex).Cells("Color").Style.ForeColor = DGVAFiltro.Rows(e.RowIndex).Cells("Color").Style.BackColor
             Case "Fuente"
-                FontDialog.ShowDialog()
+                If FontDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGVAFiltro.Item("Fuente", e.RowIndex).Value = FontDialog.Font.Name
             Case "ColorFuente"
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGVAFiltro.Item("ColorFuente", e.RowIndex).Value = ColorTranslator.ToWin32(ColorDialog.Color)
             Case "NombrePeriferico1", "NombrePeriferico2", "NombrePeriferico3"
                 With frmListados
@@ -84,16 +84,16 @@ Partial Public Class frmConfiguracion
                     End If
                 End With
             Case "Color"
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGVFFiltro.Item("Color", e.RowIndex).Value = ColorTranslator.ToWin32(ColorDialog.Color)
                 DGVFFiltro.Rows(e.RowIndex).Cells("Color").Style.BackColor = ColorTranslator.FromWin32(DGVFFiltro.Rows(e.RowIndex).Cells("Color").Value)
                 DGVFFiltro.Rows(e.RowIndex).Cells("Color").Style.ForeColor = DGVFFiltro.Rows(e.RowIndex).Cells("Color").Style.BackColor
             Case "Fuente"
-                FontDialog.ShowDialog()
+                If FontDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGVFFiltro.Item("Fuente", e.RowIndex).Value = FontDialog.Font.Name
 
             Case "ColorFuente"
-                ColorDialog.ShowDialog()
+                If ColorDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
                 DGVFFiltro.Item("ColorFuente", e.RowIndex).Value = ColorTranslator.ToWin32(ColorDialog.Color)
 
             Case "NombrePeriferico1", "NombrePeriferico2", "NombrePeriferico3"
@@ -117,8 +117,7 @@ Partial Public Class frmConfiguracion
 
     ''' <summary>
     ''' Clicking a header in the family filter row sorts the family grid DGVF below it, not the
-    ''' filter row, so the filter row and DGVF must keep the same column names and order for
-    ''' e.ColumnIndex to point at the matching column.
+    ''' filter row, so the DGVF column is looked up by the name of the clicked filter column.
     ''' </summary>
     Private Sub DGVFFiltro_ColumnHeaderMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DGVFFiltro.ColumnHeaderMouseClick
         If e.Button <> MouseButtons.Left Then Exit Sub
@@ -127,29 +126,31 @@ Partial Public Class frmConfiguracion
             ' Tag holds the direction last applied to that column. CargarDatos sets every Tag to
             ' Ascending, so the first click on a column sorts it descending and the next click
             ' sorts it ascending.
-            If .Columns(e.ColumnIndex).Tag = ListSortDirection.Ascending Then
-                .Sort(.Columns(e.ColumnIndex), ListSortDirection.Descending)
-                .Columns(e.ColumnIndex).Tag = ListSortDirection.Descending
+            Dim columna As DataGridViewColumn = .Columns(DGVFFiltro.Columns(e.ColumnIndex).Name)
+            If columna.Tag = ListSortDirection.Ascending Then
+                .Sort(columna, ListSortDirection.Descending)
+                columna.Tag = ListSortDirection.Descending
             Else
-                .Sort(.Columns(e.ColumnIndex), ListSortDirection.Ascending)
-                .Columns(e.ColumnIndex).Tag = ListSortDirection.Ascending
+                .Sort(columna, ListSortDirection.Ascending)
+                columna.Tag = ListSortDirection.Ascending
             End If
         End With
     End Sub
 
     ''' <summary>
-    ''' Clicking a header in the article filter row sorts the article grid DGV, relying on both
-    ''' grids sharing column names and order, as with DGVF above.
+    ''' Clicking a header in the article filter row sorts the article grid DGV, matching the
+    ''' column by name, as with DGVF above.
     ''' </summary>
     Private Sub DGVAFiltro_ColumnHeaderMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DGVAFiltro.ColumnHeaderMouseClick
         If e.Button <> MouseButtons.Left Then Exit Sub
         With DGV
-            If .Columns(e.ColumnIndex).Tag = ListSortDirection.Ascending Then
-                .Sort(.Columns(e.ColumnIndex), ListSortDirection.Descending)
-                .Columns(e.ColumnIndex).Tag = ListSortDirection.Descending
+            Dim columna As DataGridViewColumn = .Columns(DGVAFiltro.Columns(e.ColumnIndex).Name)
+            If columna.Tag = ListSortDirection.Ascending Then
+                .Sort(columna, ListSortDirection.Descending)
+                columna.Tag = ListSortDirection.Descending
             Else
-                .Sort(.Columns(e.ColumnIndex), ListSortDirection.Ascending)
-                .Columns(e.ColumnIndex).Tag = ListSortDirection.Ascending
+                .Sort(columna, ListSortDirection.Ascending)
+                columna.Tag = ListSortDirection.Ascending
             End If
         End With
     End Sub
@@ -185,7 +186,9 @@ Partial Public Class frmConfiguracion
                         ' Shows the chosen typeface in the cell at 11 point bold. Only the font
                         ' name is stored.
                         fuente = New Font(.Rows(0).Cells("Fuente").Value.ToString, 11, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+                        Dim anterior As Font = .Rows(0).Cells("Fuente").Style.Font
                         .Rows(0).Cells("Fuente").Style.Font = fuente
+                        If anterior IsNot Nothing Then anterior.Dispose()
                     End If
             End Select
         End With
@@ -206,7 +209,9 @@ Partial Public Class frmConfiguracion
                     If .Rows(0).Cells("Fuente").Value IsNot DBNull.Value Then
                         Dim fuente As Font
                         fuente = New Font(.Rows(0).Cells("Fuente").Value.ToString, 11, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
+                        Dim anterior As Font = .Rows(0).Cells("Fuente").Style.Font
                         .Rows(0).Cells("Fuente").Style.Font = fuente
+                        If anterior IsNot Nothing Then anterior.Dispose()
                     End If
             End Select
         End With
