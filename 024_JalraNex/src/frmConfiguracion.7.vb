@@ -48,7 +48,7 @@ Partial Public Class frmConfiguracion
                     ' article code stops the whole action before the dialog opens.
                     If DGV.SelectedRows.Count <> 0 Then
                         If DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
-                        ColorDialog.ShowDialog()
+                        If ColorDialog.ShowDialog() <> DialogResult.OK Then Exit Function
                         For Each Row As DataGridViewRow In DGV.SelectedRows
                             ' ToWin32 stores the colour as a COLORREF integer with red in the low
                             ' byte. Pure red (255,0,0) becomes 255, and pure blue (0,0,255)
@@ -64,7 +64,7 @@ Partial Public Class frmConfiguracion
                     If DGVF.SelectedRows.Count <> 0 Then
                         ' The families grid also keys its rows on a column named CodigoDeArticulo.
                         If DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
-                        ColorDialog.ShowDialog()
+                        If ColorDialog.ShowDialog() <> DialogResult.OK Then Exit Function
                         For Each Row As DataGridViewRow In DGVF.SelectedRows
                             Row.Cells("Color").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                         Next
@@ -81,7 +81,7 @@ Partial Public Class frmConfiguracion
                         ' The dialog opens with the font the current cell is shown in, so keeping
                         ' it unchanged reapplies that font.
                         FontDialog.Font = DGV.Rows(DGV.CurrentRow.Index).Cells("Fuente").Style.Font
-                        FontDialog.ShowDialog()
+                        If FontDialog.ShowDialog() <> DialogResult.OK Then Exit Function
                         For Each Row As DataGridViewRow In DGV.SelectedRows
                             ' Fuente is stored as "Name;Size;Style". Size is turned into text with
                             ' the current culture and any decimal comma becomes a dot, so Arial
@@ -98,7 +98,7 @@ Partial Public Class frmConfiguracion
                     If DGVF.SelectedRows.Count <> 0 Then
                         If DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                         FontDialog.Font = DGVF.Rows(DGVF.CurrentRow.Index).Cells("Fuente").Style.Font
-                        FontDialog.ShowDialog()
+                        If FontDialog.ShowDialog() <> DialogResult.OK Then Exit Function
                         For Each Row As DataGridViewRow In DGVF.SelectedRows
                             Row.Cells("Fuente").Value = FontDialog.Font.Name & ";" & Replace(FontDialog.Font.Size, ",", ".") & ";" & FontDialog.Font.Style.ToString
                         Next
@@ -115,13 +115,13 @@ Partial Public Class frmConfiguracion
                     ' The empty-code check only applies when nothing is selected. With a
                     ' selection, rows go ahead without being checked one by one.
                     If DGV.SelectedRows.Count = 0 Then
-                        If DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGV.CurrentRow Is Nothing OrElse DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
                 If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Familias" Then
                     If DGVF.SelectedRows.Count = 0 Then
-                        If DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGVF.CurrentRow Is Nothing OrElse DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
@@ -177,13 +177,13 @@ Partial Public Class frmConfiguracion
             Case Keys.F8
                 If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
                     If DGV.SelectedRows.Count = 0 Then
-                        If DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGV.CurrentRow Is Nothing OrElse DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
                 If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Familias" Then
                     If DGVF.SelectedRows.Count = 0 Then
-                        If DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGVF.CurrentRow Is Nothing OrElse DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
@@ -231,13 +231,13 @@ Partial Public Class frmConfiguracion
             Case Keys.F9
                 If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
                     If DGV.SelectedRows.Count = 0 Then
-                        If DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGV.CurrentRow Is Nothing OrElse DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
                 If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Familias" Then
                     If DGVF.SelectedRows.Count = 0 Then
-                        If DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGVF.CurrentRow Is Nothing OrElse DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
@@ -306,9 +306,9 @@ Partial Public Class frmConfiguracion
             Case Keys.F2
                 If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
                     If DGV.SelectedRows.Count = 0 Then
-                        If DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGV.CurrentRow Is Nothing OrElse DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
-                    ColorDialog.ShowDialog()
+                    If ColorDialog.ShowDialog() <> DialogResult.OK Then Exit Function
                     For Each Row As DataGridViewRow In DGV.SelectedRows
                         Row.Cells("ColorFuente").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                     Next
@@ -321,9 +321,9 @@ Partial Public Class frmConfiguracion
                 Else
 
                     If DGVF.SelectedRows.Count = 0 Then
-                        If DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
+                        If DGVF.CurrentRow Is Nothing OrElse DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
-                    ColorDialog.ShowDialog()
+                    If ColorDialog.ShowDialog() <> DialogResult.OK Then Exit Function
                     For Each Row As DataGridViewRow In DGVF.SelectedRows
                         Row.Cells("ColorFuente").Value = System.Drawing.ColorTranslator.ToWin32(ColorDialog.Color)
                     Next
