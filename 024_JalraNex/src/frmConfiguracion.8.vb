@@ -184,7 +184,11 @@ Partial Public Class frmConfiguracion
 
         ' The affected-row count is ignored. If no row matches the article and section, nothing
         ' changes, no error is raised, and the caller still accepts the row.
-        oCommand.ExecuteNonQuery()
+        Try
+            oCommand.ExecuteNonQuery()
+        Finally
+            DirectCast(oCommand, IDisposable).Dispose()
+        End Try
 
     End Sub
 
