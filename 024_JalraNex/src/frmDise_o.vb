@@ -75,7 +75,11 @@ Public Class frmDiseño
                 Try
                     Me.Cursor = Cursors.WaitCursor
                     Me.txFondo.Text = OFD.FileName
-                    Me.BarraMesas1.BackgroundImage = Image.FromFile(OFD.FileName)
+                    Dim imgAnterior As Image = Me.BarraMesas1.BackgroundImage
+                    Using imgArchivo As Image = Image.FromFile(OFD.FileName)
+                        Me.BarraMesas1.BackgroundImage = New Bitmap(imgArchivo)
+                    End Using
+                    If imgAnterior IsNot Nothing Then imgAnterior.Dispose()
 
                     Dim SQL As String = "UPDATE Secciones SET ImagenFondoSalon=@Imagen WHERE SeccionID=N'" & SQLTexto(Seccion) & "'"
 
@@ -98,7 +102,8 @@ Public Class frmDiseño
                     End If
 
                 Catch ex As Exception
-
+                    Me.txFondo.Text = ""
+                    MsgBox(ex.Message)
                 End Try
             End If
 
@@ -175,9 +180,9 @@ Public Class frmDiseño
         ' List slot 0 holds the occupied colour. It is appended only when the list is empty,
         ' otherwise overwritten.
         If Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Count = 0 Then
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(System.Drawing.Color.FromName(CEOcupada.Color.Name))
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(CEOcupada.Color)
         Else
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(0) = System.Drawing.Color.FromName(CEOcupada.Color.Name)
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(0) = CEOcupada.Color
         End If
         BarraMesas1.Reinicializar(Me.Seccion)
     End Sub
@@ -187,9 +192,9 @@ Public Class frmDiseño
         ' Slot 1 holds the invoiced colour. Appending only when the count is exactly 1 keeps slots
         ' in order. With an empty list the index assignment throws.
         If Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Count = 1 Then
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(System.Drawing.Color.FromName(CEFacturada.Color.Name))
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(CEFacturada.Color)
         Else
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(1) = System.Drawing.Color.FromName(CEFacturada.Color.Name)
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(1) = CEFacturada.Color
         End If
         BarraMesas1.Reinicializar(Me.Seccion)
     End Sub
@@ -198,9 +203,9 @@ Public Class frmDiseño
         If blnCargando Then Exit Sub
         ' Slot 2 holds the attached colour. Slots 0 and 1 must already exist.
         If Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Count = 2 Then
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(System.Drawing.Color.FromName(CEAdjunta.Color.Name))
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(CEAdjunta.Color)
         Else
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(2) = System.Drawing.Color.FromName(CEAdjunta.Color.Name)
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(2) = CEAdjunta.Color
         End If
         BarraMesas1.Reinicializar(Me.Seccion)
     End Sub
@@ -209,9 +214,9 @@ Public Class frmDiseño
         If blnCargando Then Exit Sub
         ' Slot 3 holds the other-till colour. Slots 0 to 2 must already exist.
         If Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Count = 3 Then
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(System.Drawing.Color.FromName(CEOtraCaja.Color.Name))
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores.Add(CEOtraCaja.Color)
         Else
-            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(3) = System.Drawing.Color.FromName(CEOtraCaja.Color.Name)
+            Parametros.SeleccionMesa.Formulario.arlBarraListaColores(3) = CEOtraCaja.Color
         End If
         BarraMesas1.Reinicializar(Me.Seccion)
     End Sub
@@ -542,9 +547,9 @@ Public Class frmDiseño
             Exit Sub
         End If
 
-        ' Runs with the loop bound inclusive. Each pass asks ObtenerUltimaMesa again, so each
+        ' Runs once per missing table. Each pass asks ObtenerUltimaMesa again, so each
         ' insert sees the table added by the previous pass.
-        For intCont = 0 To intNumeroDeMesasFaltantes
+        For intCont = 0 To intNumeroDeMesasFaltantes - 1
 
             'Siguiente hueco
             intProximaMesa = ObtenerUltimaMesa()
