@@ -105,8 +105,13 @@ Public Class frmINI
             ' The name lookups read the server, database, user and password from the controls, so
             ' those four must be filled before this line. If no row matches, ExecuteScalar returns
             ' Nothing and the text becomes "3 - " with no name.
-            cbTienda.Text = Aplicacion.intNumeroDeTienda & " - " & NombreTienda(Aplicacion.intNumeroDeTienda)
-            cbCaja.Text = Aplicacion.intNumeroDeCaja & " - " & NombreCaja(Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja)
+            Try
+                cbTienda.Text = Aplicacion.intNumeroDeTienda & " - " & NombreTienda(Aplicacion.intNumeroDeTienda)
+                cbCaja.Text = Aplicacion.intNumeroDeCaja & " - " & NombreCaja(Aplicacion.intNumeroDeTienda, Aplicacion.intNumeroDeCaja)
+            Catch ex As Exception
+                cbTienda.Text = Aplicacion.intNumeroDeTienda & " - "
+                cbCaja.Text = Aplicacion.intNumeroDeCaja & " - "
+            End Try
             If Aplicacion.blnSQLCompac Then
                 txUsuario.Enabled = False
                 btBuscar.Visible = True
@@ -135,16 +140,18 @@ Public Class frmINI
             ' For a Compact file, Data Source is the .sdf path taken from the database box. The
             ' size limits are in megabytes (4091) and kilobytes (1024).
             CadenaConea = "Data Source=" & cbBases.Text & "; Max Database Size =4091; Max Buffer Size = 1024;Password =" & txPassword.Text
-            Dim SqlCe1Conn As New SqlServerCe.SqlCeConnection(CadenaConea)
-            Dim DataCom1 As New SqlServerCe.SqlCeCommand(sCommand, SqlCe1Conn)
-            SqlCe1Conn.Open()
-            Return DataCom1.ExecuteScalar
+            Using SqlCe1Conn As New SqlServerCe.SqlCeConnection(CadenaConea)
+                Dim DataCom1 As New SqlServerCe.SqlCeCommand(sCommand, SqlCe1Conn)
+                SqlCe1Conn.Open()
+                Return DataCom1.ExecuteScalar
+            End Using
         Else
             CadenaConea = "Initial Catalog=" & cbBases.Text & ";Data Source=" & cbServidor.Text & ";User Id=" & txUsuario.Text & ";Pwd=" & txPassword.Text
-            Dim SQLCon1 As New SqlClient.SqlConnection(CadenaConea)
-            SQLCon1.Open()
-            Dim DataCom1 As New SqlClient.SqlCommand(sCommand, SQLCon1)
-            Return DataCom1.ExecuteScalar
+            Using SQLCon1 As New SqlClient.SqlConnection(CadenaConea)
+                SQLCon1.Open()
+                Dim DataCom1 As New SqlClient.SqlCommand(sCommand, SQLCon1)
+                Return DataCom1.ExecuteScalar
+            End Using
         End If
     End Function
 
@@ -153,16 +160,18 @@ Public Class frmINI
         Dim CadenaConea As String
         If cbServidor.Text = "SQL Server Compact" Then
             CadenaConea = "Data Source=" & cbBases.Text & "; Max Database Size =4091; Max Buffer Size = 1024;Password =" & txPassword.Text
-            Dim SqlCe1Conn As New SqlServerCe.SqlCeConnection(CadenaConea)
-            Dim DataCom1 As New SqlServerCe.SqlCeCommand(sCommand, SqlCe1Conn)
-            SqlCe1Conn.Open()
-            Return DataCom1.ExecuteScalar
+            Using SqlCe1Conn As New SqlServerCe.SqlCeConnection(CadenaConea)
+                Dim DataCom1 As New SqlServerCe.SqlCeCommand(sCommand, SqlCe1Conn)
+                SqlCe1Conn.Open()
+                Return DataCom1.ExecuteScalar
+            End Using
         Else
             CadenaConea = "Initial Catalog=" & cbBases.Text & ";Data Source=" & cbServidor.Text & ";User Id=" & txUsuario.Text & ";Pwd=" & txPassword.Text
-            Dim SQLCon1 As New SqlClient.SqlConnection(CadenaConea)
-            SQLCon1.Open()
-            Dim DataCom1 As New SqlClient.SqlCommand(sCommand, SQLCon1)
-            Return DataCom1.ExecuteScalar
+            Using SQLCon1 As New SqlClient.SqlConnection(CadenaConea)
+                SQLCon1.Open()
+                Dim DataCom1 As New SqlClient.SqlCommand(sCommand, SQLCon1)
+                Return DataCom1.ExecuteScalar
+            End Using
         End If
     End Function
 
@@ -174,6 +183,11 @@ Public Class frmINI
         Dim bProcesado As Boolean = True
         Select Case Key
             Case Keys.F12
+
+                If cbTienda.Text = "" Or cbCaja.Text = "" Then
+                    MsgBox("Seleccione tienda y caja")
+                    Exit Select
+                End If
 
                 ' The settings file sits next to the executable.
                 sRutaINI = Application.StartupPath & "\VGETpvNet.ini"
@@ -239,6 +253,8 @@ Public Class frmINI
                 Loop
                 rowDeCommand1.Close()
             Catch ex As Exception
+                SqlCe1Conn.Close()
+                MsgBox("Error Obteniendo tiendas " & ex.Message, MsgBoxStyle.Critical)
                 cbTienda.Text = ""
                 Exit Sub
             End Try
@@ -262,6 +278,8 @@ Public Class frmINI
                 Loop
                 rowDeCommand.Close()
             Catch ex As Exception
+                SQLCon1.Close()
+                MsgBox("Error Obteniendo tiendas " & ex.Message, MsgBoxStyle.Critical)
                 cbTienda.Text = ""
                 Exit Sub
             End Try
@@ -303,6 +321,8 @@ Public Class frmINI
                 Loop
                 rowDeCommand1.Close()
             Catch ex As Exception
+                SqlCe1Conn.Close()
+                MsgBox("Error Obteniendo cajas " & ex.Message, MsgBoxStyle.Critical)
                 cbCaja.Text = ""
                 Exit Sub
             End Try
@@ -328,6 +348,8 @@ Public Class frmINI
                 Loop
                 rowDeCommand.Close()
             Catch ex As Exception
+                SQLCon1.Close()
+                MsgBox("Error Obteniendo cajas " & ex.Message, MsgBoxStyle.Critical)
                 cbCaja.Text = ""
                 Exit Sub
             End Try
@@ -399,6 +421,10 @@ Public Class frmINI
 
     Private Sub cbTienda_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTienda.Enter
         If cbTienda.Properties.Items.Count = 0 Then CargarTiendas()
+    End Sub
+
+    Private Sub cbTienda_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbTienda.TextChanged
+        cbCaja.Properties.Items.Clear()
     End Sub
 
     Private Sub cbCaja_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCaja.Enter
