@@ -92,6 +92,7 @@ Public Class frmListados
 
     Private Sub DGVFiltro_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DGVFiltro.ColumnHeaderMouseClick
         If e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
+        If Not DGV.Columns(e.ColumnIndex).IsDataBound Then Exit Sub
 
         ' Tag keeps the last direction and starts as Ascending, so the first click sorts
         ' descending. The filter grid's headers stand in for DGV's hidden ones and sort by the
@@ -112,11 +113,11 @@ Public Class frmListados
         Dim sFiltro As String = ""
 
         For iCol As Integer = 0 To DGVFiltro.Columns.Count - 1
-            If Not DGVFiltro.Rows(0).Cells(iCol).Value Is Nothing AndAlso DGVFiltro.Rows(0).Cells(iCol).Value.ToString.Length > 0 Then
-                ' Builds a prefix match per non-empty cell, joined with AND, e.g. "Nombre like
-                ' 'O''B%'" for O'B. Quotes are doubled for RowFilter syntax. If every cell is
+            If dtt.Columns.Contains(DGVFiltro.Columns(iCol).Name) AndAlso Not DGVFiltro.Rows(0).Cells(iCol).Value Is Nothing AndAlso DGVFiltro.Rows(0).Cells(iCol).Value.ToString.Length > 0 Then
+                ' Builds a prefix match per non-empty cell, joined with AND, e.g. "Convert(Nombre,
+                ' 'System.String') like 'O''B%'" for O'B. Quotes are doubled for RowFilter syntax. If every cell is
                 ' empty, the filter is blank and all rows show.
-                sFiltro &= IIf(sFiltro.Length > 0, " AND " & DGVFiltro.Columns(iCol).Name & " like '" & DGVFiltro.Rows(0).Cells(DGVFiltro.Columns(iCol).Name).Value.ToString.Replace("'", "''") & "%'", DGVFiltro.Columns(iCol).Name & " like '" & DGVFiltro.Rows(0).Cells(DGVFiltro.Columns(iCol).Name).Value.ToString.Replace("'", "''") & "%'")
+                sFiltro &= IIf(sFiltro.Length > 0, " AND Convert(" & DGVFiltro.Columns(iCol).Name & ", 'System.String') like '" & DGVFiltro.Rows(0).Cells(DGVFiltro.Columns(iCol).Name).Value.ToString.Replace("'", "''") & "%'", "Convert(" & DGVFiltro.Columns(iCol).Name & ", 'System.String') like '" & DGVFiltro.Rows(0).Cells(DGVFiltro.Columns(iCol).Name).Value.ToString.Replace("'", "''") & "%'")
             End If
         Next
 
@@ -176,16 +177,21 @@ Public Class frmListados
         ' characters, "SELECT a FROM t ". The search is case-sensitive, so a lowercase "where" is
         ' not cut.
         Dim iIni As Integer = InStr(SQL, "WHERE", CompareMethod.Binary) - 1
+        Dim sResto As String = ""
+        If iIni < 0 Then iIni = InStr(SQL, "GROUP BY", CompareMethod.Binary) - 1
+        If iIni < 0 Then iIni = InStr(SQL, "ORDER BY", CompareMethod.Binary) - 1
 
         If iIni > 0 Then
+            If Mid(SQL, iIni + 1, 5) <> "WHERE" Then sResto = " " & Mid(SQL, iIni + 1)
             sConsulta = Mid(SQL, 1, iIni)
         Else
             sConsulta = SQL
         End If
 
         ' The condition matches no rows, so the filter grid gets the query's columns but no data.
-        ' Anything after WHERE, ORDER BY included, is dropped.
-        sConsulta &= " WHERE 1<>1"
+        ' Anything after WHERE, ORDER BY included, is dropped; without WHERE, a GROUP BY or
+        ' ORDER BY is kept after the condition.
+        sConsulta &= " WHERE 1<>1" & sResto
 
         dttFiltro = VGSQL.ExecuteSQL2DT(sConsulta, False, True)
         DGVFiltro.DataSource = dttFiltro
