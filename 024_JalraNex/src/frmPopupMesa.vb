@@ -118,7 +118,9 @@ Public Class frmPopupMesa
                 If OFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                     Try
                         Me.Cursor = Cursors.WaitCursor
-                        Pi.EditValue = CType(Bitmap.FromFile(OFD.FileName), Image)
+                        Using imgArchivo As Image = Bitmap.FromFile(OFD.FileName)
+                            Pi.EditValue = CType(New Bitmap(imgArchivo), Image)
+                        End Using
                         If Pi.Height > Pi.Image.Height And Pi.Width > Pi.Image.Width Then
                             Pi.Properties.SizeMode = PictureSizeMode.Clip
                         Else
@@ -132,12 +134,13 @@ Public Class frmPopupMesa
                         ' file.
                         Dim MILISTREAM As New FileStream(Windows.Forms.Application.StartupPath & "\imagen.png", IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
                         Dim Varbyte() As Byte
-                        ReDim Varbyte(MILISTREAM.Length)
+                        ReDim Varbyte(MILISTREAM.Length - 1)
                         MILISTREAM.Read(Varbyte, 0, MILISTREAM.Length)
                         MILISTREAM.Close()
                         File.Delete(Windows.Forms.Application.StartupPath & "\imagen.png")
                         dttMesa.Rows(0).Item("Imagen") = Varbyte
                     Catch ex As Exception
+                        MsgBox(ex.Message)
                     End Try
                 End If
                 ' Runs whether or not the file dialog was accepted, so the wait cursor never stays
