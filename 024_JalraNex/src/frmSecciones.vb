@@ -145,7 +145,9 @@ Public Class frmSecciones
             For I As Integer = Me.Controls.Count - 1 To 0 Step -1
                 If Me.Controls(I).GetType.ToString = "JalraNex.BotonSeccion" Then
                     bSegir = True
+                    Dim ctlBoton As Control = Me.Controls(I)
                     Me.Controls.RemoveAt(I) 'Recolocar los botones
+                    ctlBoton.Dispose()
                 End If
             Next
         Loop
@@ -270,6 +272,7 @@ Public Class frmSecciones
                     End If
                     ' The parameter is added once and reused; each later statement only swaps
                     ' CommandText and keeps @Seccion.
+                    Try
                     Comm.Parameters.AddWithValue("@Seccion", sBotonSeleccionado)
                     Comm.ExecuteNonQuery()
 
@@ -292,6 +295,10 @@ Public Class frmSecciones
                     sSQL = "DELETE FROM Secciones WHERE SeccionId=@Seccion"
                     Comm.CommandText = sSQL
                     Comm.ExecuteNonQuery()
+                    Finally
+                        Comm.Dispose()
+                    End Try
+                    sBotonSeleccionado = ""
 
                     Reinicializar()
                     CargarSecciones()
