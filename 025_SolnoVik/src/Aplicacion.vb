@@ -128,6 +128,8 @@ Public Class Aplicacion
                 AplicarSkin()
                 If sIdioma = "" Then ConfigurarIdioma()
                 CambioIdioma()
+            Else
+                Return False
             End If
 
             Return True
@@ -308,7 +310,7 @@ Public Class Aplicacion
 
     Public Shared Function CadenaTraducida(ByVal strSection As String, ByVal strKey As String) As String
         Dim strTexto As String = ""
-        strTexto = resIdioma.GetString(strSection & "_" & strKey)
+        If resIdioma IsNot Nothing Then strTexto = resIdioma.GetString(strSection & "_" & strKey) Else strTexto = Nothing
         If strTexto Is Nothing Then strTexto = "[" & strKey & "]"
         CadenaTraducida = strTexto
     End Function

@@ -1645,6 +1645,7 @@ L0:
                 If ex.GetHashCode = 59109011 Then
                     If iContadorRestore >= 10 Then
                         MsgBox("Error adjuntando base: " & ex.Message)
+                        tmpConnection.Close()
                         Return False
                     End If
                     iContadorRestore += 1
@@ -1654,10 +1655,12 @@ L0:
                     ret = 1
                 Else
                     MsgBox("Error adjuntando base: " & ex.Message)
+                    tmpConnection.Close()
                     Return False
                 End If
             End Try
         End While
+        tmpConnection.Close()
         oIniIO.WriteInteger("Backup", "TimeOut", lTimeOut)
         Return True
 
