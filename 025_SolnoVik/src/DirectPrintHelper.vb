@@ -242,13 +242,13 @@ Public Class DirectPrintHelper
         Val = 0
         For I = 0 To strCodeBar.Length - 1
             Val = Convert.ToInt32(strCodeBar.Substring(I, 1))
-            If (I Mod 2) = 0 Then
+            If ((strCodeBar.Length - I) Mod 2) = 0 Then
                 SUM = SUM + (Val * 1)
             Else
                 SUM = SUM + (Val * 3)
             End If
         Next
-        ' Weights are 1, 3, 1, 3… from the left. For example, "123456789012" gives a sum of 92,
+        ' Weights are 3, 1, 3, 1… from the right. For example, "123456789012" gives a sum of 92,
         ' and (10 - 2) Mod 10 = 8. The outer Mod turns a sum ending in 0 into the digit 0 rather
         ' than 10. A non-digit makes Convert.ToInt32 throw.
         DC = (10 - (SUM Mod 10)) Mod 10
@@ -330,6 +330,12 @@ Public Class DirectPrintHelper
         ' The image is always written to this fixed path, overwriting the previous one.
         ' BmpImpresoraDALBEBEX reads it back from there.
         BitmapTest.Save(Application.StartupPath & "\CodeBar.bmp", Imaging.ImageFormat.Bmp)
+        Gra.Dispose()
+        BrushNegro.Dispose()
+        BrushBlanco.Dispose()
+        FontText.Dispose()
+        FontBar.Dispose()
+        BitmapTest.Dispose()
     End Sub
 
     Public Function BmpImpresoraDALBEBEX() As Boolean
@@ -467,9 +473,8 @@ Public Class DirectPrintHelper
             If File.Exists(Application.StartupPath & "\LogoTicket.bmp") Then
                 If bImprimirLogo Then
                     objLogo = Image.FromFile(Application.StartupPath & "\LogoTicket.bmp")
-                    ' The logo height is converted at a fixed 96 dpi. A 150 px logo adds about
-                    ' 112.
-                    lngAlturaImagen += (objLogo.Height * 72 / 96)
+                    ' The full logo height in pixels is added. A 150 px logo adds 150.
+                    lngAlturaImagen += objLogo.Height
                 End If
             End If
             Dim objImagen As New Bitmap(inWidthImagen, lngAlturaImagen, Imaging.PixelFormat.Format24bppRgb)
@@ -489,9 +494,8 @@ Public Class DirectPrintHelper
                 ' result of 0 or less draws the logo at x = 5.
                 posX = CSng(((inWidthImagen - 10) / 2) - ((objLogo.Width * 72 / objGrp.DpiY) / 2)) * objGrp.DpiY / 72
                 objGrp.DrawImage(objLogo, IIf(posX > 0, posX, 5), 5)
-                ' Text starts below the logo's height in points minus 75. At 96 dpi, a 150 px logo
-                ' moves it down 37.5.
-                posicion.Y = posicion.Y + ((objLogo.Height * 72 / objGrp.DpiX) - 75)
+                ' Text starts below the logo's full height in pixels.
+                posicion.Y = posicion.Y + objLogo.Height
             End If
 
             Dim strLinea As String = ""
@@ -547,7 +551,7 @@ Public Class DirectPrintHelper
                         End If
                         If strLinea.Length > 0 Then
                             For i = 0 To strLinea.Length - 1
-                                If strLinea.Substring(i, 1) = "#" Then
+                                While i < strLinea.Length AndAlso strLinea.Substring(i, 1) = "#"
 
                                     ' Every '#' begins a four-character code: known codes switch
                                     ' the font, and unknown ones (such as a lone #REC) are skipped
@@ -583,7 +587,7 @@ Public Class DirectPrintHelper
                                     End Select
 
                                     i = i + 4
-                                End If
+                                End While
                                 If i < strLinea.Length AndAlso Not bCodeBar Then
                                     If bRecargo Then
                                         ' The box is drawn once, when the character loop reaches
@@ -622,9 +626,14 @@ Public Class DirectPrintHelper
                                 End If
                             Next
 
-                            ' The line height comes from the font active at the end of the line.
-                            ' Each new line starts again in the normal font.
-                            posicion.Y = posicion.Y + (fuenteAImprimir.Height)
+                            ' The line height comes from the font active at the end of the line,
+                            ' or from the barcode image when it was drawn on the line. Each new
+                            ' line starts again in the normal font.
+                            If bLogoImpreso Then
+                                posicion.Y = posicion.Y + Math.Max(objCodeBar.Height + 5, fuenteAImprimir.Height)
+                            Else
+                                posicion.Y = posicion.Y + (fuenteAImprimir.Height)
+                            End If
                             posicion.X = posInicioX
                         Else
                             ' An empty line still moves down one normal-font line.
@@ -640,6 +649,7 @@ Public Class DirectPrintHelper
             objStringLector.Close()
 
             objImagen.Save(Application.StartupPath & "\" & nombreImagen & ".bmp", Imaging.ImageFormat.Bmp)
+            If Not objCodeBar Is Nothing Then objCodeBar.Dispose()
             BmpImpresoraDALBEBEX = True
         Catch Ex As Exception
             MsgBox(Ex.Message)
@@ -802,8 +812,8 @@ Public Class DirectPrintHelper
                             End With
                         End If
 
-                        ' Only this branch returns True. Every other branch ends with the
-                        ' function's default False, as does the outer Catch that hides all errors.
+                        ' Each printing branch returns True once the ticket is sent. Other paths end
+                        ' with the function's default False, as does the outer Catch that hides all errors.
                         Return True
                     Catch Ex As Exception
                         MsgBox(Ex.Message)
@@ -816,6 +826,7 @@ Public Class DirectPrintHelper
                         If .Open() Then
                             .Print(TextoImpresora())
                             .Close()
+                            Return True
                         End If
                     End With
                 Case "W"
@@ -825,6 +836,7 @@ Public Class DirectPrintHelper
                             If .Open() Then
                                 .Print(TextoImpresora())
                                 .Close()
+                                Return True
                             End If
                         End With
                     Catch Ex As Exception
@@ -843,7 +855,7 @@ Public Class DirectPrintHelper
                                 DispositivosOPOS.InicializaDispositivoOPOS(dttTPVPeriferico.Rows(0).Item("NombreWin"), "I")
                                 For i = 0 To DispositivosOPOS.Printers.Count - 1
                                     ' If no name matches, i ends at Count and Item(i) throws. The
-                                    ' empty Catch below then ends the call silently.
+                                    ' Catch below then reports it.
                                     If DispositivosOPOS.Printers.Item(i).NamePrinter.ToUpper = dttTPVPeriferico.Rows(0).Item("NombreWin").ToString.ToUpper Then Exit For
                                 Next
                                 ' A printer named "DALBEBEX POSPRINTER", in any case, receives the
@@ -879,9 +891,11 @@ Public Class DirectPrintHelper
                                             ' Nothing is printed when BmpImpresoraDALBEBEX returned
                                             ' False.
                                             DispositivosOPOS.Printers.Item(i).Printer.PrintBitmap(PrinterStation.Receipt, Application.StartupPath & "\TicketTPV.bmp", 0, 0)
+                                            Return True
                                         End If
                                     Else
                                         DispositivosOPOS.Printers.Item(i).Printer.PrintNormal(PrinterStation.Receipt, strTexto.ToString)
+                                        Return True
                                     End If
                                 Catch Ex As Exception
                                     MsgBox(Ex.Message)
@@ -902,7 +916,7 @@ Public Class DirectPrintHelper
 
                         End Select
                     Catch Ex As Exception
-
+                        MsgBox(Ex.Message)
                     End Try
 
                 Case "X"
@@ -930,6 +944,7 @@ Public Class DirectPrintHelper
                                 ' The lines are sent untranslated: no application-code filter,
                                 ' macros or charset are applied.
                                 DispositivosIP.Imprimir(alTexto, dttTPVPeriferico.Rows(0).Item("NombreWin"))
+                                Return True
                             Case "C"
                                 DispositivosIP.AbrirCajon(dttTPVPeriferico.Rows(0).Item("NombreWin"))
                         End Select
