@@ -68,11 +68,13 @@ Public Class DirectPrintHelperParallel
     Public Sub Print(ByVal Stream As String)
         Try
 
-            ' Each call makes a new writer on the same stream. With AutoFlush off, text may stay
+            ' The first call makes the writer on the stream and later calls reuse it. With AutoFlush off, text may stay
             ' buffered until Close flushes it. Characters outside code page 850 cannot be sent as
             ' written.
-            Me.fileWriter = New IO.StreamWriter(Me.outFile, Encoding.GetEncoding(850))
-            Me.fileWriter.AutoFlush = False
+            If IsNothing(Me.fileWriter) Then
+                Me.fileWriter = New IO.StreamWriter(Me.outFile, Encoding.GetEncoding(850))
+                Me.fileWriter.AutoFlush = False
+            End If
             Me.fileWriter.Write(Stream)
 
         Catch ex As Exception
@@ -84,12 +86,18 @@ Public Class DirectPrintHelperParallel
     ''' Cierra el puerto paralelo, llamar siempre para evitar que quede deshabilitado
     ''' </summary>
     Public Sub Close()
-        ' fileWriter is set only in Print, so Print must run before Close. The flush must come
+        ' fileWriter is set only in Print, so it may be Nothing here. The flush must come
         ' before the stream is closed, or buffered receipt text is lost.
-        Me.fileWriter.Flush()
-        Me.fileWriter.Close()
-        Me.outFile.Close()
-        CloseHandle(Me.hPort)
+        If Not IsNothing(Me.fileWriter) Then
+            Me.fileWriter.Flush()
+            Me.fileWriter.Close()
+            Me.fileWriter = Nothing
+        End If
+        If Not IsNothing(Me.outFile) Then
+            Me.outFile.Close()
+        Else
+            CloseHandle(Me.hPort)
+        End If
     End Sub
 
 End Class
