@@ -130,7 +130,7 @@ Public Class DirectPrintHelperSerial
             End If
 
         Catch ex As Exception
-
+            MsgBox("error imprimiendo puerto serie : " + ex.Message)
         End Try
     End Sub
 
@@ -229,7 +229,7 @@ Public Class DirectPrintHelperSerial
                     Case &HA
                         StringLeido.Write("\n")
                     Case Else
-                        StringLeido.Write(String.Format("\x{0}", Uri.HexEscape(CChar(CStr(b)))))
+                        StringLeido.Write(String.Format("\x{0}", Uri.HexEscape(ChrW(b))))
                 End Select
             End If
 
