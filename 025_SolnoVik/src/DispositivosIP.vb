@@ -58,7 +58,9 @@ Public Class DispositivosIP
 
     Private Shared Sub UploadStringCompletedEventHandler(ByVal sender As Object, ByVal e As UploadStringCompletedEventArgs)
         Try
-
+            If e.Error IsNot Nothing Then
+                MsgBox("Error: " & e.Error.Message)
+            End If
         Catch ex As Exception
 
         End Try
