@@ -40,7 +40,7 @@ Public Class DispositivosOPOS
             Visor.Close()
         End If
         If Not Balanza Is Nothing Then
-            Balanza.Release()
+            If Balanza.Claimed Then Balanza.Release()
             Balanza.Close()
         End If
 
@@ -70,9 +70,8 @@ Public Class DispositivosOPOS
         Dim blnInsertada As Boolean
 
         ' A printer name found in the ';'-separated list is skipped without touching the device.
-        ' The match is by substring, so a name contained in an already loaded name also counts as
-        ' loaded.
-        If InStr(sNombresDispositivosCargados & ";", sNombreWin.ToUpper) > 0 And sTipoPeriferico.ToUpper = "I" Then
+        ' The match is on whole names between separators.
+        If InStr(";" & sNombresDispositivosCargados, ";" & sNombreWin.ToUpper & ";") > 0 And sTipoPeriferico.ToUpper = "I" Then
             Exit Sub
         End If
         ' The device list is read once and kept for the whole process, so devices installed after
@@ -81,7 +80,7 @@ Public Class DispositivosOPOS
             oDispositivos = oPosExplorer.GetDevices()
         End If
 
-        ' Errors for every type except "F" are dropped silently, and the device stays unset.
+        ' Errors for every type except "F" are shown in a message, and the device stays unset.
         Try
             For iDisp As Integer = 0 To oDispositivos.Count - 1
                 If sNombreWin.ToUpper = oDispositivos.Item(iDisp).ServiceObjectName.ToUpper Then
@@ -100,7 +99,12 @@ Public Class DispositivosOPOS
                                 oImpresora.Printer.Open()
                                 ' Open, Claim and DeviceEnabled must run in this order. Claim
                                 ' waits up to 50 ms for exclusive access.
-                                oImpresora.Printer.Claim(50)
+                                Try
+                                    oImpresora.Printer.Claim(50)
+                                Catch
+                                    oImpresora.Printer.Close()
+                                    Throw
+                                End Try
                                 oImpresora.Printer.DeviceEnabled = True
                                 oImpresora.NamePrinter = sNombreWin.ToUpper
                                 Printers.Add(oImpresora)
@@ -149,7 +153,7 @@ Public Class DispositivosOPOS
                 End If
             Next
         Catch ex As Exception
-
+            MsgBox("ERROR Instanciando dispositivo: " & ex.Message)
         End Try
     End Sub
     Public Shared Function BmpImpresoraDALBEBEX(ByVal strTextoImpresora As String) As Boolean
@@ -172,7 +176,13 @@ Public Class DispositivosOPOS
             Dim strFuente As String
 
 
-            intAlturaImagen = fntImpresora.Height() * intDalbebex
+            Dim srCuentaLineas As New StringReader(strTextoImpresora)
+            Do While srCuentaLineas.Peek > -1
+                srCuentaLineas.ReadLine()
+                intDalbebex = intDalbebex + 1
+            Loop
+            srCuentaLineas.Close()
+            intAlturaImagen = fntImpresora.Height() * intDalbebex + 5
             intAnchuraImagen = 432
             strFuente = "TicketTPV"
             Dim imgLogoTicket As Image = Nothing
@@ -237,6 +247,17 @@ Public Class DispositivosOPOS
             srLineasTicket.Close()
             ' This overwrites TicketTPV.bmp in the startup folder on every call.
             bmpTicket.Save(Application.StartupPath & "\" & strFuente & ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+            grafImg.Dispose()
+            bmpTicket.Dispose()
+            If imgLogoTicket IsNot Nothing Then imgLogoTicket.Dispose()
+            brochaLetraImp.Dispose()
+            brochaFondoImp.Dispose()
+            fntImpresora.Dispose()
+            fntImpresoraB.Dispose()
+            fntImpresora20.Dispose()
+            fntImpresora20B.Dispose()
+            fntPeque.Dispose()
+            fntPequeB.Dispose()
 
             blnResultado = True
         Catch ex As Exception
@@ -258,16 +279,16 @@ Public Class DispositivosOPOS
             dt = ds.Tables("Lineas")
             For intFila = 0 To dt.Rows.Count - 1
                 If dt.Rows(intFila).Item("CantidadFacturada") < 0 Then
-                    ' A negative quantity prints as a void of that line. CInt rounds fractional
-                    ' quantities to whole units, with halves going to the even number.
-                    ImpresoraFiscal.Printer.PrintRecItemVoid(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), CInt(dt.Rows(intFila).Item("CantidadFacturada")), 2, 0D, 0)
+                    ' A negative quantity prints as a void of that line. The quantity is scaled
+                    ' by the device's quantity decimal places before CInt.
+                    ImpresoraFiscal.Printer.PrintRecItemVoid(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), CInt(CDec(dt.Rows(intFila).Item("CantidadFacturada")) * CDec(10 ^ ImpresoraFiscal.Printer.QuantityDecimalPlaces)), 2, 0D, 0)
                     If dt.Rows(intFila).Item("PorDescuento") > 0 Then
-                        ImpresoraFiscal.Printer.PrintRecItemAdjustmentVoid(FiscalAdjustment.PercentageDiscount, Aplicacion.CadenaTraducida("Generico", "Dto"), 0D, 0)
+                        ImpresoraFiscal.Printer.PrintRecItemAdjustmentVoid(FiscalAdjustment.PercentageDiscount, Aplicacion.CadenaTraducida("Generico", "Dto"), CDec(dt.Rows(intFila).Item("PorDescuento")), 0)
                     End If
                 Else
-                    ImpresoraFiscal.Printer.PrintRecItem(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), CInt(dt.Rows(intFila).Item("CantidadFacturada")), 0, 0D, "")
+                    ImpresoraFiscal.Printer.PrintRecItem(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), CInt(CDec(dt.Rows(intFila).Item("CantidadFacturada")) * CDec(10 ^ ImpresoraFiscal.Printer.QuantityDecimalPlaces)), 0, 0D, "")
                     If dt.Rows(intFila).Item("PorDescuento") > 0 Then
-                        ImpresoraFiscal.Printer.PrintRecItemAdjustment(FiscalAdjustment.PercentageDiscount, Aplicacion.CadenaTraducida("Generico", "Dto"), 0D, 0)
+                        ImpresoraFiscal.Printer.PrintRecItemAdjustment(FiscalAdjustment.PercentageDiscount, Aplicacion.CadenaTraducida("Generico", "Dto"), CDec(dt.Rows(intFila).Item("PorDescuento")), 0)
                     End If
                 End If
             Next

@@ -26,6 +26,7 @@ namespace Microsoft.PointOfService
     public abstract class FiscalPrinter : PosCommon
     {
         public abstract bool CapDuplicateReceipt { get; }
+        public abstract int QuantityDecimalPlaces { get; }
         public abstract void BeginFiscalReceipt(bool printHeader);
         public abstract void EndFiscalReceipt(bool printHeader);
         public abstract void PrintRecItem(string description, decimal price, int quantity, int vatInfo, decimal unitPrice, string unitName);

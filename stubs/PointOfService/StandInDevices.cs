@@ -1,5 +1,6 @@
 // Stands in for the physical POS devices named in PosDevices.xml (see PosExplorer.cs): a printer or fiscal printer
-// appends what it prints to <Name>.txt beside the program, a drawer opens and says so (on the console and in
+// appends what it prints to <Name>.txt beside the program (a fiscal printer reads its quantities with the
+// QuantityDecimalPlaces attribute's decimals, 3 when not given), a drawer opens and says so (on the console and in
 // <Name>.txt), a display keeps its text, a scale returns the weight it is set to (Weight attribute, in kg).
 using System;
 using System.Globalization;
@@ -18,7 +19,8 @@ namespace Microsoft.PointOfService
                 case DeviceType.PosPrinter:
                     return new FilePosPrinter(output);
                 case DeviceType.FiscalPrinter:
-                    return new FileFiscalPrinter(output);
+                    string places = device.Settings.GetAttribute("QuantityDecimalPlaces");
+                    return new FileFiscalPrinter(output, places.Length > 0 ? int.Parse(places, CultureInfo.InvariantCulture) : 3);
                 case DeviceType.CashDrawer:
                     return new StandInCashDrawer(device.ServiceObjectName, output);
                 case DeviceType.LineDisplay:
@@ -67,10 +69,12 @@ namespace Microsoft.PointOfService
     internal class FileFiscalPrinter : FiscalPrinter
     {
         private readonly string file;
+        private readonly int quantityDecimalPlaces;
 
-        internal FileFiscalPrinter(string file)
+        internal FileFiscalPrinter(string file, int quantityDecimalPlaces)
         {
             this.file = file;
+            this.quantityDecimalPlaces = quantityDecimalPlaces;
         }
 
         private void Line(string text)
@@ -84,11 +88,17 @@ namespace Microsoft.PointOfService
             return value.ToString("0.00##", CultureInfo.InvariantCulture);
         }
 
+        private string Quantity(int quantity)
+        {
+            return (quantity / (decimal)Math.Pow(10, quantityDecimalPlaces)).ToString("0.###", CultureInfo.InvariantCulture);
+        }
+
         public override bool CapDuplicateReceipt { get { return true; } }
+        public override int QuantityDecimalPlaces { get { return quantityDecimalPlaces; } }
         public override void BeginFiscalReceipt(bool printHeader) { Line("BEGIN RECEIPT"); }
         public override void EndFiscalReceipt(bool printHeader) { Line("END RECEIPT"); }
-        public override void PrintRecItem(string description, decimal price, int quantity, int vatInfo, decimal unitPrice, string unitName) { Line("ITEM " + description + " " + Amount(price) + " x" + quantity + " VAT" + vatInfo + " " + Amount(unitPrice) + " " + unitName); }
-        public override void PrintRecItemVoid(string description, decimal price, int quantity, int vatInfo, decimal unitPrice, string unitName) { Line("ITEM VOID " + description + " " + Amount(price) + " x" + quantity + " VAT" + vatInfo + " " + Amount(unitPrice) + " " + unitName); }
+        public override void PrintRecItem(string description, decimal price, int quantity, int vatInfo, decimal unitPrice, string unitName) { Line("ITEM " + description + " " + Amount(price) + " x" + Quantity(quantity) + " VAT" + vatInfo + " " + Amount(unitPrice) + " " + unitName); }
+        public override void PrintRecItemVoid(string description, decimal price, int quantity, int vatInfo, decimal unitPrice, string unitName) { Line("ITEM VOID " + description + " " + Amount(price) + " x" + Quantity(quantity) + " VAT" + vatInfo + " " + Amount(unitPrice) + " " + unitName); }
         public override void PrintRecItemAdjustment(FiscalAdjustment adjustmentType, string description, decimal amount, int vatInfo) { Line("ADJUSTMENT " + adjustmentType + " " + description + " " + Amount(amount) + " VAT" + vatInfo); }
         public override void PrintRecItemAdjustmentVoid(FiscalAdjustment adjustmentType, string description, decimal amount, int vatInfo) { Line("ADJUSTMENT VOID " + adjustmentType + " " + description + " " + Amount(amount) + " VAT" + vatInfo); }
         public override void PrintRecRefund(string description, decimal amount, int vatInfo) { Line("REFUND " + description + " " + Amount(amount) + " VAT" + vatInfo); }
