@@ -215,10 +215,10 @@ Public Class DocumentoInforme
           If dtEmpresa.Rows(0).Item("RegistroMercantil") IsNot DBNull.Value Then
             strNombreEmpresa = strNombreEmpresa & dtEmpresa.Rows(0).Item("RegistroMercantil")
           End If
-          strNombreEmpresa = Replace(strNombreEmpresa, vbCrLf, " + chr(13) + ")
-					SetValorFormula(oFormula, strNombreEmpresa)
+          strNombreEmpresa = "'" & Replace(Replace(strNombreEmpresa, "'", "''"), vbCrLf, "' + chr(13) + '") & "'"
+					oFormula.Text = strNombreEmpresa
 				Case "Origen"
-					SetValorFormula(oFormula, Replace(Aplicacion.CadenaTraducida("Generico", "DatosEnvio"), "'", "''") & ":")
+					SetValorFormula(oFormula, Aplicacion.CadenaTraducida("Generico", "DatosEnvio") & ":")
 				Case "TextoPagina"
 					SetValorFormula(oFormula, Aplicacion.CadenaTraducida("Generico", "Pagina"))
 				Case "TextoDe", "TextoDel"
@@ -606,7 +606,9 @@ Public Class DocumentoInforme
 				cr.SetDataSource(dsDataSet)
 			Case (DataSourceType.XMLFile)
 				If strReportDocumentFileName.Length > 0 Then
-          t.Location = strXMLFile
+					For Each t In cr.Database.Tables
+						t.Location = strXMLFile
+					Next
 				End If
 		End Select
 		Return True
@@ -667,7 +669,7 @@ Public Class DocumentoInforme
 			' DataSource None does nothing, and the DataSet path skips parameters and record
 			' selection entirely.
 			If Not (enmDataSourceType = DataSourceType.None) And Not (enmDataSourceType = DataSourceType.DataSet) Then
-				Logon(rptDocument)
+				If Not Logon(rptDocument) Then Return False
 				SetParameters()
 				SetRecordSelection()
 			End If
