@@ -60,10 +60,9 @@ Public Class DocumentoTicket
                 End While
 
             Finally
+                'cierra el fichero
+                srIn.Close()
             End Try
-
-            'cierra el fichero
-            srIn.Close()
         End If
     End Sub
 
@@ -125,6 +124,8 @@ Public Class DocumentoTicket
         strWork = sExpresion
 
         While (InStr(strWork, "@EVAL(") > 0)
+            lPosicion = 0
+            sOperador = ""
             'Nos quedamos con la 
             'condición a evaluar
             sExpresion = Mid(strWork, 1, InStr(InStr(strWork, "@EVAL("), strWork, ")"))
@@ -558,9 +559,9 @@ Public Class DocumentoTicket
             'Vaciamos los Ceros
 
             If Campo.PermiteVacios Then
-                ' A Double, Int16 or Int32 zero becomes Longitud blanks.
+                ' A Double, Single, Decimal, Int16 or Int32 zero becomes Longitud blanks.
                 Select Case Valor.GetType.ToString
-                    Case "System.Double", "System.Int16", "System.Int32"
+                    Case "System.Double", "System.Single", "System.Decimal", "System.Int16", "System.Int32"
                         If Valor = 0 Then
                             Return TelviZa.Helpers.String.PadRight("", Campo.Longitud)
                         End If
