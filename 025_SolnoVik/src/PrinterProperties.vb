@@ -151,13 +151,17 @@ Public Class PrinterProperties
         Dim strNameTmp As String
 
         For Each strName In Printing.PrinterSettings.InstalledPrinters
-            GetPrinterInfo(strName)
+            Try
+                GetPrinterInfo(strName)
+            Catch ex As Exception
+                Continue For
+            End Try
 
             ' A local printer has an empty server name, so the machine name is used. Example:
             ' share TICKET on machine POS1 gives \\POS1\TICKET.
             strNameTmp = CStr(IIf(mServerName.Length = 0, "\\" & Environment.MachineName, mServerName) & "\" & mShareName)
-            ' Matches either the installed name or the built UNC path, ignoring case. An exception
-            ' from any printer ends the whole search.
+            ' Matches either the installed name or the built UNC path, ignoring case. A printer
+            ' whose details cannot be read is skipped.
             If (strUNCPrinterName.ToUpper = strName.ToUpper) OrElse (strUNCPrinterName.ToUpper = strNameTmp.ToUpper) Then
                 blTmp = True
                 Exit For
