@@ -100,12 +100,16 @@ Public Class VGSQL
                 End Try
 
                 odataAdapter = New SqlServerCe.SqlCeDataAdapter(ocmdComand)
-                odataAdapter.Fill(dtReturnDT)
+                Try
+                    odataAdapter.Fill(dtReturnDT)
 
-                ' The copy gives the caller a table with no link to the adapter, which is disposed
-                ' next.
-                ExecuteSQL2DT = dtReturnDT.Copy()
-                odataAdapter.Dispose()
+                    ' The copy gives the caller a table with no link to the adapter, which is disposed
+                    ' next.
+                    ExecuteSQL2DT = dtReturnDT.Copy()
+                Finally
+                    odataAdapter.Dispose()
+                    ocmdComand.Dispose()
+                End Try
 
             Catch ex As Exception
                 ' Reconnect only when no transaction is open. Closing the connection would lose
@@ -147,9 +151,13 @@ Public Class VGSQL
                 If Not Aplicacion.TransactionCobrarSQL Is Nothing Then ocmdComand.Transaction = Aplicacion.TransactionCobrarSQL
 
                 odataAdapter = New SqlClient.SqlDataAdapter(ocmdComand)
-                odataAdapter.Fill(dtReturnDT)
-                ExecuteSQL2DT = dtReturnDT.Copy()
-                odataAdapter.Dispose()
+                Try
+                    odataAdapter.Fill(dtReturnDT)
+                    ExecuteSQL2DT = dtReturnDT.Copy()
+                Finally
+                    odataAdapter.Dispose()
+                    ocmdComand.Dispose()
+                End Try
             Catch ex As Exception
                 If Aplicacion.TransactionCobrarSQL Is Nothing Then
                     Reconectar()
@@ -274,7 +282,11 @@ Public Class VGSQL
             If Not Aplicacion.TransactionCobrarSQL Is Nothing Then ocmd.Transaction = Aplicacion.TransactionCobrarSQL
             
             If Not param1 Is Nothing Then ocmd.Parameters.Add(param1)
-            ocmd.ExecuteNonQuery()
+            Try
+                ocmd.ExecuteNonQuery()
+            Finally
+                ocmd.Parameters.Clear()
+            End Try
             ocmd.Dispose()
            
         Catch ex As Exception
@@ -308,7 +320,11 @@ Public Class VGSQL
             End Try
 
             If Not param1 Is Nothing Then ocmd.Parameters.Add(param1)
-            ocmd.ExecuteNonQuery()
+            Try
+                ocmd.ExecuteNonQuery()
+            Finally
+                ocmd.Parameters.Clear()
+            End Try
             ocmd.Dispose()
             
         Catch ex As Exception
