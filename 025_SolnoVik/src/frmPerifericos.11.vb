@@ -91,7 +91,7 @@ Partial Public Class frmPerifericos
                         " NombreWin,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)" & _
                        " VALUES(" & Aplicacion.intNumeroDeTienda & "," & _
                                   Aplicacion.intNumeroDeCaja & ",5,N'" & _
-                                  Replace(Me.txNomB.Text, "'", "''") & "','B','O','" & _
+                                  Replace(Me.txNomB.Text, "'", "''") & "','B','O',N'" & _
                                   Replace(Me.txBOPOS.Text, "'", "''") & "'," & _
                                   "1," & NumeroSQL(Me.cbBCharset.Text) & "," & _
                                   NumeroSQL(Me.cbBCC.Text) & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
@@ -108,7 +108,7 @@ Partial Public Class frmPerifericos
         ElseIf Me.RDBPuertoLPT.Checked AndAlso Me.cbLPTB.Text <> "" Then
             'GUARDAMOS PUERTO LPT 
             If DtBalanza Is Nothing OrElse DtBalanza.Rows.Count = 0 Then
-                ' Mid(...,3) keeps the printer-port text from its third character on before it
+                ' Mid(...,4) keeps the printer-port text from its fourth character on before it
                 ' goes through NumeroSQL.
                 sSQL = "INSERT INTO TPVPerifericos " & _
                        " (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto," & _
@@ -116,14 +116,14 @@ Partial Public Class frmPerifericos
                        " VALUES(" & Aplicacion.intNumeroDeTienda & "," & _
                                   Aplicacion.intNumeroDeCaja & ",5,N'" & _
                                   Replace(Me.txNomB.Text, "'", "''") & "','B','P'," & _
-                                  NumeroSQL(Mid(Me.cbLPTB.Text, 3)) & "," & _
+                                  NumeroSQL(Mid(Me.cbLPTB.Text, 4)) & "," & _
                                   "1," & NumeroSQL(Me.cbBCharset.Text) & "," & _
                                   NumeroSQL(Me.cbBCC.Text) & ",'" & _
                                   Replace(Me.cbModelo.Text, "'", "''") & "',CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
 
             Else
                 sSQL = "UPDATE TPVPerifericos " & _
-                       "  SET NombrePeriferico = '" & Replace(Me.txNomB.Text, "'", "''") & "',TipoPuerto ='P',NumeroDePuerto = " & NumeroSQL(Mid(Me.cbLPTB.Text, 3)) & "," & _
+                       "  SET NombrePeriferico = N'" & Replace(Me.txNomB.Text, "'", "''") & "',TipoPuerto ='P',NumeroDePuerto = " & NumeroSQL(Mid(Me.cbLPTB.Text, 4)) & "," & _
                        "IdCharset = " & NumeroSQL(Me.cbBCharset.Text) & ",IdCodigoDeControl = " & NumeroSQL(Me.cbBCC.Text)
 
                 sSQL &= ",FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103)"
@@ -140,7 +140,7 @@ Partial Public Class frmPerifericos
                         " NombreWin,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)" & _
                        " VALUES(" & Aplicacion.intNumeroDeTienda & "," & _
                                   Aplicacion.intNumeroDeCaja & ",5,N'" & _
-                                  Replace(Me.txNomB.Text, "'", "''") & "','B','X','" & _
+                                  Replace(Me.txNomB.Text, "'", "''") & "','B','X',N'" & _
                                   Replace(Me.txBDLL.Text, "'", "''") & "'," & _
                                   "1," & NumeroSQL(Me.cbBCharset.Text) & "," & _
                                   NumeroSQL(Me.cbBCC.Text) & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
@@ -158,8 +158,8 @@ Partial Public Class frmPerifericos
             ' This control-code update runs at once, before the scale row itself is written at the
             ' end of the method. It changes the row for the chosen control code whose macro is
             ' (#CDRAWER).
-            If InStr(Me.txBDLL.Text, ".EXE") > 0 Then
-                VGSQL.ExecuteSQLScalar("UPDATE TPVPerifericosCodigosDeControl SET ValorHexPeriferico='" & Replace(Me.txBDLL.Text, "'", "''") & " ' WHERE IdCodigoDeControl=" & NumeroSQL(Me.cbBCC.Text) & " AND Macro='(#CDRAWER)'", True)
+            If InStr(1, Me.txBDLL.Text, ".EXE", CompareMethod.Text) > 0 Then
+                VGSQL.ExecuteSQLScalar("UPDATE TPVPerifericosCodigosDeControl SET ValorHexPeriferico='" & Replace(Me.txBDLL.Text, "'", "''") & "' WHERE IdCodigoDeControl=" & NumeroSQL(Me.cbBCC.Text) & " AND Macro='(#CDRAWER)'", True)
             End If
         End If
 
@@ -175,17 +175,18 @@ Partial Public Class frmPerifericos
         End If
 
         Me.Cursor = Cursors.Default
+        MessageBox.Show(sMensaje, Me.Text, MessageBoxButtons.OK, nTipo)
     End Sub
 
     ''' <summary>
-    ''' Builds a SQL literal from combo or text values. Blank input comes back unchanged. Text that
+    ''' Builds a SQL literal from combo or text values. Blank input comes back as NULL. Text that
     ''' parses with the invariant culture, allowing only a leading sign and a decimal point, goes
     ''' back bare: "9600" stays 9600 and "-1.5" stays -1.5. Anything else becomes a quoted Unicode
     ''' string with quotes doubled. For example, "1,5" gives N'1,5' and "O'K" gives N'O''K'.
     ''' </summary>
     Private Function NumeroSQL(ByVal sValor As String) As String
         Dim dValor As Decimal
-        If String.IsNullOrWhiteSpace(sValor) Then Return sValor
+        If String.IsNullOrWhiteSpace(sValor) Then Return "NULL"
         If Decimal.TryParse(sValor, System.Globalization.NumberStyles.AllowLeadingSign Or System.Globalization.NumberStyles.AllowDecimalPoint, System.Globalization.CultureInfo.InvariantCulture, dValor) Then
             Return sValor
         End If
