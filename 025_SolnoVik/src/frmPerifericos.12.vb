@@ -14,6 +14,7 @@ Partial Public Class frmPerifericos
         Dim DtPerifericos As DataTable
         Dim TipoMensaje As MessageBoxIcon
         Dim Msg As String
+        Dim RutaEjecutable As Boolean = False
         Cursor = Cursors.WaitCursor
 
         ' The drawer is always peripheral 4 for the current shop and till. This lookup only
@@ -135,7 +136,7 @@ Partial Public Class frmPerifericos
                  "IdCharset," & _
                  "IdCodigoDeControl," & _
                  "FechaUltimaModificacion)" & _
-                 " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",4,N'" & Replace(txNomC.Text, "'", "''") & "','C','O','"
+                 " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",4,N'" & Replace(txNomC.Text, "'", "''") & "','C','O',N'"
                 instruc &= Replace(txCOPOS.Text, "'", "''") & "',"
                 instruc &= "1," & ValorNumericoSQL(cbCCharset.Text) & "," & ValorNumericoSQL(cbCCC.Text) & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
             Else
@@ -170,7 +171,7 @@ Partial Public Class frmPerifericos
                  "IdCodigoDeControl," & _
                  "FechaUltimaModificacion)" & _
                  " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",4,N'" & Replace(txNomC.Text, "'", "''") & "','C','P',"
-                instruc &= ValorNumericoSQL(Mid(cbLPTC.Text, 3)) & ","
+                instruc &= ValorNumericoSQL(Mid(cbLPTC.Text, 4)) & ","
                 instruc &= "1," & ValorNumericoSQL(cbCCharset.Text) & "," & ValorNumericoSQL(cbCCC.Text) & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
             Else
 
@@ -178,7 +179,7 @@ Partial Public Class frmPerifericos
                  " SET " & _
                  "NombrePeriferico = N'" & Replace(txNomC.Text, "'", "''") & "'," & _
                  "TipoPuerto ='P'," & _
-                "NumeroDePuerto = " & ValorNumericoSQL(Mid(cbLPTC.Text, 3)) & "," & _
+                "NumeroDePuerto = " & ValorNumericoSQL(Mid(cbLPTC.Text, 4)) & "," & _
                 "IdCharset = " & ValorNumericoSQL(cbCCharset.Text) & "," & _
                  "IdCodigoDeControl = " & ValorNumericoSQL(cbCCC.Text) & "," & _
                 "FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103)" & _
@@ -218,8 +219,9 @@ Partial Public Class frmPerifericos
             End If
             ' This write runs at once, before the peripheral statement. It targets the (#CDRAWER)
             ' row of the chosen control code set.
-            If InStr(txCDLL.Text, ".EXE") > 0 Then
-                VGSQL.ExecuteSQLScalar("UPDATE TPVPerifericosCodigosDeControl SET ValorHexPeriferico='" & Replace(txCDLL.Text, "'", "''") & " ' WHERE IdCodigoDeControl=" & ValorNumericoSQL(cbCCC.Text) & " AND Macro='(#CDRAWER)'", True)
+            If InStr(1, txCDLL.Text, ".EXE", CompareMethod.Text) > 0 Then
+                VGSQL.ExecuteSQLScalar("UPDATE TPVPerifericosCodigosDeControl SET ValorHexPeriferico='" & Replace(txCDLL.Text, "'", "''") & "' WHERE IdCodigoDeControl=" & ValorNumericoSQL(cbCCC.Text) & " AND Macro='(#CDRAWER)'", True)
+                RutaEjecutable = True
             End If
         ElseIf (RDCPuertoIP.Checked AndAlso txCIP.Text <> "") Then
             If (DtPerifericos Is Nothing OrElse DtPerifericos.Rows.Count = 0) Then
@@ -264,8 +266,10 @@ Partial Public Class frmPerifericos
             ' The sequence belongs to the control code set chosen in cbCCC, not to this till.
             ' Every till that uses the same set gets the same opening sequence. If the set has no
             ' (#CDRAWER) row, this update changes nothing.
-            instruc = "UPDATE TPVPerifericosCodigosDeControl SET ValorHexPeriferico='" & Replace(cbSecuenciaCajon.Text, "'", "''") & "',FechaUltimaModificacion =CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103) WHERE IdCodigoDeControl=" & ValorNumericoSQL(cbCCC.Text) & " AND Macro='(#CDRAWER)'"
-            VGSQL.ExecuteSQL(instruc, False, True)
+            If Not RutaEjecutable Then
+                instruc = "UPDATE TPVPerifericosCodigosDeControl SET ValorHexPeriferico='" & Replace(cbSecuenciaCajon.Text, "'", "''") & "',FechaUltimaModificacion =CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103) WHERE IdCodigoDeControl=" & ValorNumericoSQL(cbCCC.Text) & " AND Macro='(#CDRAWER)'"
+                VGSQL.ExecuteSQL(instruc, False, True)
+            End If
             Cursor = Cursors.Default
             Msg = Aplicacion.CadenaTraducida("Generico", "GrabacionOK")
             TipoMensaje = MessageBoxIcon.None
@@ -276,6 +280,7 @@ Partial Public Class frmPerifericos
             TipoMensaje = MessageBoxIcon.Error
         End If
         Cursor = Cursors.Default
+        MessageBox.Show(Msg, Me.Text, MessageBoxButtons.OK, TipoMensaje)
     End Sub
 
     ''' <summary>
