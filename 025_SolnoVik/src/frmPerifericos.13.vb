@@ -111,7 +111,7 @@ Partial Public Class frmPerifericos
         ElseIf RDPrint4PuertoLPT.Checked AndAlso cbLPTPrint4.Text <> "" Then
             If Not DTPerif Is Nothing AndAlso DTPerif.Rows.Count > 0 Then
                 strSQL = "UPDATE TPVPerifericos   SET NombrePeriferico = N'" & Replace(txNomPrint4.Text, "'", "''") _
-               & "',TipoPuerto ='P',NumeroDePuerto = " & TextoSQL(Mid(cbLPTPrint4.Text, 3)) & "," _
+               & "',TipoPuerto ='P',NumeroDePuerto = " & TextoSQL(Mid(cbLPTPrint4.Text, 4)) & "," _
                & "IdCharset = " & TextoSQL(cbPrint4Charset.Text) & "," _
                & "IdCodigoDeControl = " & TextoSQL(cbPrint4CC.Text) & "," _
                & "FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now(), "dd/MM/yyyy HH:mm:ss") & "',103)" _
@@ -122,7 +122,7 @@ Partial Public Class frmPerifericos
            & "(NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto," _
            & " NumeroDePuerto,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)" _
            & " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja _
-           & ",7,N'" & Replace(txNomPrint4.Text, "'", "''") & "','I','P'," & TextoSQL(Mid(cbLPTPrint4.Text, 3)) & "," _
+           & ",7,N'" & Replace(txNomPrint4.Text, "'", "''") & "','I','P'," & TextoSQL(Mid(cbLPTPrint4.Text, 4)) & "," _
            & "1," & TextoSQL(cbPrint4Charset.Text) & "," & TextoSQL(cbPrint4CC.Text) & "," _
            & "CONVERT(Datetime,'" & Format(Now(), "dd/MM/yyyy HH:mm:ss") & "',103))"
             End If
@@ -141,7 +141,7 @@ Partial Public Class frmPerifericos
                 & "(NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto," _
                 & " NombreWin,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)" _
                 & " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja _
-                & ",7,N'" & Replace(txNomPrint4.Text, "'", "''") & "','I','X','" & Replace(txPrint4DLL.Text, "'", "''") & "'," _
+                & ",7,N'" & Replace(txNomPrint4.Text, "'", "''") & "','I','X',N'" & Replace(txPrint4DLL.Text, "'", "''") & "'," _
                 & "1," & TextoSQL(cbPrint4Charset.Text) & "," & TextoSQL(cbPrint4CC.Text) & "," _
                 & "CONVERT(Datetime,'" & Format(Now(), "dd/MM/yyyy HH:mm:ss") & "',103))"
             End If
@@ -182,6 +182,7 @@ Partial Public Class frmPerifericos
             MSGETp = MessageBoxIcon.Stop
         End If
         Cursor = Cursors.Default
+        MessageBox.Show(MSGE, Me.Text, MessageBoxButtons.OK, MSGETp)
     End Sub
 
     ''' <summary>
