@@ -101,12 +101,12 @@ Partial Public Class frmPerifericos
                 strQuery = "INSERT INTO TPVPerifericos  (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto,"
                 strQuery = strQuery + " NumeroDePuerto,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
                 strQuery = strQuery & " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",8,N'" & Replace(txNomPrint5.Text, "'", "''") & "','I','P',"
-                strQuery = strQuery & Mid(cbLPTPrint5.Text, 3) & ","
+                strQuery = strQuery & Mid(cbLPTPrint5.Text, 4) & ","
                 strQuery = strQuery & "1," & cbPrint5Charset.Text & "," & cbPrint5CC.Text & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
 
             Else
                 strQuery = "UPDATE TPVPerifericos   SET NombrePeriferico = N'" & Replace(txNomPrint5.Text, "'", "''") & "',TipoPuerto ='P',"
-                strQuery = strQuery & "NumeroDePuerto = " & Mid(cbLPTPrint5.Text, 3) & ","
+                strQuery = strQuery & "NumeroDePuerto = " & Mid(cbLPTPrint5.Text, 4) & ","
                 strQuery = strQuery & "IdCharset = " & cbPrint5Charset.Text & ","
                 strQuery = strQuery & "IdCodigoDeControl = " & cbPrint5CC.Text & ","
                 strQuery = strQuery & "FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103)"
@@ -117,7 +117,7 @@ Partial Public Class frmPerifericos
             If rdoPrint5 Is Nothing OrElse rdoPrint5.Rows.Count = 0 Then
                 strQuery = "INSERT INTO TPVPerifericos  (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto,"
                 strQuery = strQuery + " NombreWin,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
-                strQuery = strQuery & " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",8,N'" & Replace(txNomPrint5.Text, "'", "''") & "','I','X','" & Replace(txPrint5DLL.Text, "'", "''") & "',"
+                strQuery = strQuery & " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ",8,N'" & Replace(txNomPrint5.Text, "'", "''") & "','I','X',N'" & Replace(txPrint5DLL.Text, "'", "''") & "',"
                 strQuery = strQuery & "1," & cbPrint5Charset.Text & "," & cbPrint5CC.Text & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
             Else
                 strQuery = "UPDATE TPVPerifericos   SET NombrePeriferico = N'" & Replace(txNomPrint5.Text, "'", "''") & "',TipoPuerto ='X',"
@@ -163,6 +163,7 @@ Partial Public Class frmPerifericos
         End If
 
         Me.Cursor = Cursors.Default
+        MessageBox.Show(msg, Me.Text, MessageBoxButtons.OK, MsgIcon)
 
     End Sub
 
