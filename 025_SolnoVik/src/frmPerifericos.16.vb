@@ -52,7 +52,7 @@ Partial Public Class frmPerifericos
             dtrFila("HoraOperacion") = Format(Now, " HH:mm:ss")
             dtrFila("PosicionCinta") = 0
             dtrFila("TotalLineas") = 1
-            dtrFila("TotalUnidades") = 1
+            dtrFila("TotalUnidades") = 2
             dtrFila("ImporteTotalVenta") = dobImporteTotalVTA
             dtrFila("ImporteTotalVentaDivisa1") = 0
             dtrFila("Ahorro") = 0
@@ -297,9 +297,12 @@ Partial Public Class frmPerifericos
             ' are skipped.
             If dttTPVPerifericos.Rows(0)("TipoPuerto") = "O" AndAlso dttTPVPerifericos.Rows(0)("TipoPeriferico") = "F" Then
                 DispositivosOPOS.InicializaDispositivoOPOS(dttTPVPerifericos.Rows(0)("NombreWin"), dttTPVPerifericos.Rows(0)("TipoPeriferico"))
-                DispositivosOPOS.ImprimirTicket(dttsTicket)
-                blnTicketImpreso = True
-                DispositivosOPOS.LiberaDispositivoOPOS()
+                Try
+                    DispositivosOPOS.ImprimirTicket(dttsTicket)
+                    blnTicketImpreso = True
+                Finally
+                    DispositivosOPOS.LiberaDispositivoOPOS()
+                End Try
             End If
             Try
                 ' The template path is used only when OPOS did not print.
@@ -365,7 +368,7 @@ Partial Public Class frmPerifericos
         objDirecImpre.Linea = "(#CDRAWER)"
         ' InStr returns 0 when ".EXE" is absent, so any other value in txCDLL falls through to the
         ' print path.
-        If dttTPVPerifericos.Rows(0)("TipoPuerto").ToString.ToUpper = "X" AndAlso InStr(txCDLL.Text, ".EXE") > 0 Then
+        If dttTPVPerifericos.Rows(0)("TipoPuerto").ToString.ToUpper = "X" AndAlso InStr(1, txCDLL.Text, ".EXE", CompareMethod.Text) > 0 Then
             objDirecImpre.SecuenciaAperturaCajon = txCDLL.Text
             TelviZa.Win.Helpers.Shell.Shell(Application.StartupPath & "\" & txCDLL.Text, AppWinStyle.NormalFocus)
         Else
