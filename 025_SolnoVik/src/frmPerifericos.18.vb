@@ -132,7 +132,7 @@ Partial Public Class frmPerifericos
             ' Payment rows with a zero amount are neither printed nor added to ImportePagado.
             If CDbl(dsDatos.Tables("ImportesDePago").Rows(i).Item("ImporteDivisaOrigen")) <> 0.0 Then
                 sBody += "     <tr>"
-                sBody += "        <td colspan='5'</td>"
+                sBody += "        <td colspan='5'></td>"
                 sBody += "        <td colspan='5'><span style='font-size: 10pt;'>" & dsDatos.Tables("ImportesDePago").Rows(i).Item("DocumentoDePago") & "</span></td>"
                 sBody += "        <td colspan='8' style='TEXT-ALIGN: left;font-size: 10pt'>" & Format(CDbl(dsDatos.Tables("ImportesDePago").Rows(i).Item("ImporteDivisaOrigen").ToString), "n" & dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) & "</td>"
                 sBody += "     </tr>"
@@ -144,7 +144,7 @@ Partial Public Class frmPerifericos
         ' underpayment shows a negative value.
         If Math.Round(ImportePagado - TotalTicket, dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) <> 0 Then
             sBody += "     <tr>"
-            sBody += "        <td colspan='5'</td>"
+            sBody += "        <td colspan='5'></td>"
             sBody += "        <td colspan='5'><span style='font-size: 10pt;'>" & "Change" & "</span></td>"
             sBody += "        <td colspan='8' style='TEXT-ALIGN: left; font-size: 10pt'>" & Format(Math.Round(ImportePagado - TotalTicket, dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")), "n" & dsDatos.Tables("Empresa").Rows(0).Item("DecimalesImporte")) & "</td>"
             sBody += "     </tr>"
@@ -258,8 +258,7 @@ Partial Public Class frmPerifericos
             End If
 
             Dim MyCreds As NetworkCredential = New NetworkCredential()
-            Dim objEmail As New MailMessage()
-            Dim client As New SmtpClient(sSMTPHost)
+            Using objEmail As New MailMessage(), client As New SmtpClient(sSMTPHost)
 
             objEmail.From = New System.Net.Mail.MailAddress(sMailOrigen)
             objEmail.To.Add(sPara)
@@ -296,6 +295,7 @@ Partial Public Class frmPerifericos
                 client.EnableSsl = True
                 client.Send(objEmail)
             End Try
+            End Using
 
         Catch ex
             sError += " 2-> " & ex.Message
