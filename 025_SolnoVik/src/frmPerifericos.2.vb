@@ -71,10 +71,11 @@ Partial Public Class frmPerifericos
             objScope.Connect()
             ' Seleccionamos popr ejemplo las "Win32_Printer..."
             Dim objQuery As New Management.SelectQuery("Select * from Win32_Printer")
-            Dim objSearch As New Management.ManagementObjectSearcher(objScope, objQuery)
-            Dim objCol As Management.ManagementObjectCollection = objSearch.Get()
+            Using objSearch As New Management.ManagementObjectSearcher(objScope, objQuery)
+            Using objCol As Management.ManagementObjectCollection = objSearch.Get()
             Dim objItem As Management.ManagementObject
             For Each objItem In objCol
+              Try
                 ' The name must match exactly. If no printer matches, bConectada stays False.
                 If objItem("Name") = sImpresora Then
                     ' Dentro del objeto obstenido estara la propiedad de
@@ -89,7 +90,12 @@ Partial Public Class frmPerifericos
                     ' with the same name is ignored.
                     Exit For
                 End If
+              Finally
+                objItem.Dispose()
+              End Try
             Next
+            End Using
+            End Using
             ' y devolvemos el estado en el que se encontrara
             Return bConectada
         Catch ex As Exception
