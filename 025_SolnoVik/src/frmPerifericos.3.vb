@@ -95,7 +95,7 @@ Partial Public Class frmPerifericos
                             Case "O", "F"
                                 RDTPuertoOPOS.Checked = True
                                 ' Only an "F" row checks ckFiscal. Nothing here unchecks it.
-                                If dtsPerif.Rows(i)("TipoPeriferico") = "F" Then
+                                If dtsPerif.Rows(i)("TipoPeriferico").ToString.ToUpper = "F" Then
                                     ckFiscal.Checked = True
                                 End If
                                 ConfiguracionPantalla()
