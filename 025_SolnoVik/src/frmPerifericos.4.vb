@@ -51,7 +51,7 @@ Partial Public Class frmPerifericos
         End If
 
         If Me.RDBPuertoDriver.Checked = True Then
-            Me.cbDriverB.Enabled = False
+            Me.cbDriverB.Enabled = True
             Me.cbModelo.Enabled = True
             Me.cbLPTB.Enabled = False
             Me.txBOPOS.Enabled = False
