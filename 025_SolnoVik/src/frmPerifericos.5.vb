@@ -298,7 +298,7 @@ Partial Public Class frmPerifericos
         cbLPTPrint5.Properties.Items.Clear()
 
         ' Only names beginning with "LPT" are kept for the parallel-port combos.
-        For Each sPuertoLPT In My.Computer.Ports.SerialPortNames
+        For Each sPuertoLPT In NombresPuertosLPT()
             If Mid$(sPuertoLPT, 1, 3) = "LPT" Then
                 cbLPT.Properties.Items.Add(sPuertoLPT)
                 cbLPTC.Properties.Items.Add(sPuertoLPT)
@@ -464,5 +464,21 @@ Partial Public Class frmPerifericos
         cbSecuenciaCajon.SelectedIndex = 0
 
     End Sub
+
+    ''' <summary>
+    ''' Devuelve los nombres de los puertos paralelos registrados en la máquina (LPT1, LPT2...).
+    ''' </summary>
+    Private Function NombresPuertosLPT() As String()
+        Dim lista As New System.Collections.Generic.List(Of String)
+        Using clave As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\PARALLEL PORTS")
+            If clave IsNot Nothing Then
+                For Each sValor As String In clave.GetValueNames()
+                    Dim sDato As String = CStr(clave.GetValue(sValor))
+                    lista.Add(sDato.Substring(sDato.LastIndexOf("\"c) + 1))
+                Next
+            End If
+        End Using
+        Return lista.ToArray()
+    End Function
 
 End Class
