@@ -228,7 +228,7 @@ Partial Public Class frmPerifericos
         Dim resp As DialogResult = XtraMessageBox.Show(Aplicacion.CadenaTraducida("Generico", "GuardarConfImpr"), sNombre, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
         If resp = Windows.Forms.DialogResult.Yes Then
             GuardarConfPrint5()
-            PiPrint4OK.Visible = True
+            PiPrint5OK.Visible = True
             Return True
         ElseIf resp = Windows.Forms.DialogResult.Cancel Then
             Return True
