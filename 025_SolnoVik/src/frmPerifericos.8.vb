@@ -81,12 +81,12 @@ Partial Public Class frmPerifericos
             If tb Is Nothing OrElse tb.Rows.Count = 0 Then
                 sSQL = "INSERT INTO TPVPerifericos  (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto,"
                 sSQL = sSQL & " NumeroDePuerto,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
-                sSQL = sSQL & " VALUES(" & intNumeroDeTienda & "," & intNumeroDeCaja & ",6,N'" & Replace(txNomE.Text, "'", "''") & "','I','P'," & ValorNumericoSQL(Mid(cbLPTE.Text, 3)) & ","
+                sSQL = sSQL & " VALUES(" & intNumeroDeTienda & "," & intNumeroDeCaja & ",6,N'" & Replace(txNomE.Text, "'", "''") & "','I','P'," & ValorNumericoSQL(Mid(cbLPTE.Text, 4)) & ","
                 sSQL = sSQL & "1," & ValorNumericoSQL(cbECharset.Text) & "," & ValorNumericoSQL(cbECC.Text)
                 sSQL = sSQL & ",CONVERT(Datetime,'" & Format(Now(), "dd/MM/yyyy HH:mm:ss") & "',103))"
             Else
                 sSQL = "UPDATE TPVPerifericos  " & _
-                    " SET NombrePeriferico = N'" & Replace(txNomE.Text, "'", "''") & "',TipoPuerto ='P',NumeroDePuerto = " & ValorNumericoSQL(Mid(cbLPTE.Text, 3)) & "," & _
+                    " SET NombrePeriferico = N'" & Replace(txNomE.Text, "'", "''") & "',TipoPuerto ='P',NumeroDePuerto = " & ValorNumericoSQL(Mid(cbLPTE.Text, 4)) & "," & _
                     "IdCharset = " & ValorNumericoSQL(cbECharset.Text) & ",IdCodigoDeControl = " & ValorNumericoSQL(cbECC.Text)
                 sSQL = sSQL & ",FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now(), "dd/MM/yyyy HH:mm:ss") & "',103)"
                 sSQL = sSQL & " WHERE NumeroDeTienda=" & intNumeroDeTienda & " AND NumeroDeCaja=" & intNumeroDeCaja & " AND NumeroDePeriferico=6"
@@ -96,7 +96,7 @@ Partial Public Class frmPerifericos
             If tb Is Nothing OrElse tb.Rows.Count = 0 Then
                 sSQL = "INSERT INTO TPVPerifericos  (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto,"
                 sSQL = sSQL & " NombreWin,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
-                sSQL = sSQL & " VALUES(" & intNumeroDeTienda & "," & intNumeroDeCaja & ",6,N'" & Replace(txNomE.Text, "'", "''") & "','I','X','" & Replace(txEDLL.Text, "'", "''") & "',"
+                sSQL = sSQL & " VALUES(" & intNumeroDeTienda & "," & intNumeroDeCaja & ",6,N'" & Replace(txNomE.Text, "'", "''") & "','I','X',N'" & Replace(txEDLL.Text, "'", "''") & "',"
                 sSQL = sSQL & "1," & ValorNumericoSQL(cbECharset.Text) & "," & ValorNumericoSQL(cbECC.Text)
                 sSQL = sSQL & ",CONVERT(Datetime,'" & Format(Now(), "dd/MM/yyyy HH:mm:ss") & "',103))"
             Else
@@ -150,6 +150,7 @@ Partial Public Class frmPerifericos
         End If
 
         Me.Cursor = Cursors.Default
+        MessageBox.Show(sMsg, Me.Text, MessageBoxButtons.OK, iIcon)
 
     End Sub
 
