@@ -121,7 +121,7 @@ Partial Public Class frmPerifericos
 
         ElseIf RDTPuertoLPT.Checked = True AndAlso cbLPT.Text <> "" Then
             If Not dtaTK Is Nothing AndAlso dtaTK.Rows.Count <> 0 Then
-                strSQL = "UPDATE TPVPerifericos   SET NombrePeriferico = N'" & Replace(txNomT.Text, "'", "''") & "',TipoPuerto ='P',NumeroDePuerto = " & ValorNumericoSQL(Mid(cbLPT.Text, 3)) & ","
+                strSQL = "UPDATE TPVPerifericos   SET NombrePeriferico = N'" & Replace(txNomT.Text, "'", "''") & "',TipoPuerto ='P',NumeroDePuerto = " & ValorNumericoSQL(Mid(cbLPT.Text, 4)) & ","
                 strSQL &= "IdCharset = " & ValorNumericoSQL(cbTCharset.Text) & ",IdCodigoDeControl = " & ValorNumericoSQL(cbTCC.Text)
                 strSQL &= ",FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103)"
                 strSQL &= " WHERE NumeroDeTienda=" & intNumeroDeTienda & " AND NumeroDeCaja=" & intNumeroDeCaja & " AND NumeroDePeriferico=1"
@@ -130,7 +130,7 @@ Partial Public Class frmPerifericos
                 strSQL &= " NumeroDePuerto,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
                 strTicket = {strSQL, " VALUES(", intNumeroDeTienda, ",", intNumeroDeCaja, ",1,N'", _
                         Replace(txNomT.Text, "'", "''"), "','I','P',", _
-                        ValorNumericoSQL(Mid(cbLPT.Text, 3)), ",", "1,", ValorNumericoSQL(cbTCharset.Text), ",", _
+                        ValorNumericoSQL(Mid(cbLPT.Text, 4)), ",", "1,", ValorNumericoSQL(cbTCharset.Text), ",", _
                         ValorNumericoSQL(cbTCC.Text), ",CONVERT(Datetime,'", Format(Now, "dd/MM/yyyy HH:mm:ss"), "',103))"}
                 strSQL = String.Concat(strTicket)
             End If
@@ -144,7 +144,7 @@ Partial Public Class frmPerifericos
                 strSQL = "INSERT INTO TPVPerifericos  (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto,"
                 strSQL &= " NombreWin,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
                 strTicket = {strSQL, " VALUES(", intNumeroDeTienda, ",", intNumeroDeCaja, ",1,N'", _
-                        Replace(txNomT.Text, "'", "''"), "','I','X','", Replace(txTDLL.Text, "'", "''"), "',", _
+                        Replace(txNomT.Text, "'", "''"), "','I','X',N'", Replace(txTDLL.Text, "'", "''"), "',", _
                         "1,", ValorNumericoSQL(cbTCharset.Text), ",", ValorNumericoSQL(cbTCC.Text), ",CONVERT(Datetime,'", Format(Now, "dd/MM/yyyy HH:mm:ss"), "',103))"}
                 strSQL = String.Concat(strTicket)
             End If
