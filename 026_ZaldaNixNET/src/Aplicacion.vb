@@ -151,9 +151,9 @@ Public Class Aplicacion
         Dim Valor_Aux As Object
 
         Valor_Aux = obj
-        If IsDBNull(obj) Then Valor_Aux = ""
-
-        If Not bDateTime Then
+        If IsDBNull(obj) Then
+            Valor_Aux = ""
+        ElseIf Not bDateTime Then
             Valor_Aux = Format(CDate(obj), "yyyyMMdd")
         Else
             Valor_Aux = Format(CDate(obj), "yyyyMMdd HH:mm:ss")
@@ -417,7 +417,7 @@ L0:
     ''' <param name="bEncontrado">St's que s'ha trobat el registre a la base de dades</param>
     ''' <returns>boolean</returns>
     Public Shared Function ObtenerDatos(ByVal MiConexion As SqlConnection, ByVal sSql As String, ByVal sCampos() As String, ByRef sValores() As String, Optional ByRef bEncontrado As Boolean = False) As Boolean
-        Dim RsConsulta As SqlDataReader
+        Dim RsConsulta As SqlDataReader = Nothing
         Dim iCont As Integer
         ReDim sValores(UBound(sCampos))
         Dim oCommand As SqlCommand
@@ -437,9 +437,12 @@ L0:
                 bEncontrado = True
             End While
             RsConsulta.Close()
+            ObtenerDatos = True
 
         Catch e As Exception
             MsgBox("Error al devolver los datos: " & e.Message)
+        Finally
+            If RsConsulta IsNot Nothing AndAlso Not RsConsulta.IsClosed Then RsConsulta.Close()
         End Try
 
     End Function
@@ -451,7 +454,7 @@ L0:
         If Servidor = "" Then
         Else
             Dim sQuery As String
-            Dim MiConexion As SqlConnection
+            Dim MiConexion As SqlConnection = Nothing
             Dim sConnectionString As String
 
             Try
@@ -481,8 +484,12 @@ L0:
                         End If
                     Next
                 End If
+                dttBasesDeDatos.AcceptChanges()
+                ObtenerBDSQLVisual = dttBasesDeDatos.Rows.Count > 0
             Catch ex As Exception
                 MsgBox("Error abriendo empresa " + ex.Message, MsgBoxStyle.Critical)
+            Finally
+                If MiConexion IsNot Nothing Then MiConexion.Close()
             End Try
         End If
 
@@ -499,9 +506,9 @@ L0:
             Exit Sub
         End If
 
+        Dim MiConexion As SqlConnection = Nothing
         Try
             Dim sQuery As String
-            Dim MiConexion As SqlConnection
             Dim sConnectionString As String
             Dim sBaseNombre As String
             sBaseNombre = ""
@@ -549,6 +556,8 @@ L0:
             End If
         Catch ex As Exception
             MsgBox("Error abriendo empresa " + ex.Message, MsgBoxStyle.Critical)
+        Finally
+            If MiConexion IsNot Nothing Then MiConexion.Close()
         End Try
 
     End Sub
@@ -647,7 +656,7 @@ L0:
         dttResults = EjecutarDT(sSql, MiConexion)
         If dttResults.Rows.Count > 0 Then
             sValor = CheckDBNull(dttResults.Rows(0).Item("Valor"))
-            If CheckDBNull(dttResults.Rows(0).Item("Alternativo")) And (sUsuario <> "" Or sPC <> "") Then
+            If CheckDBNull(dttResults.Rows(0).Item("Alternativo"), enumObjectType.BoolType) And (sUsuario <> "" Or sPC <> "") Then
                 sSql = "SELECT Valor FROM EmpresaParametrosAlternativos " & _
                         " WHERE Seccion = '" + Replace(Seccion, "'", "''") + "' " & _
                         " AND Clave = '" + Replace(Clave, "'", "''") + "' "
@@ -1451,24 +1460,27 @@ L0:
                 ret = cmd.ExecuteNonQuery
 
             Catch ex As Exception
-                If ex.GetHashCode = 59109011 Then
+                If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = -2 Then
                     If iContadorRestore >= 10 Then
                         MsgBox("Error restaurando copia: " & ex.Message)
+                        tmpConnection.Close()
                         Return False
                     End If
                     iContadorRestore += 1
                     lTimeOut += 30
                     cmd.CommandTimeout = lTimeOut
-                ElseIf ex.GetHashCode = 42659827 Then ' la conexion estn cerrada
+                ElseIf tmpConnection.State = ConnectionState.Closed Then ' la conexion estn cerrada
                     tmpConnection.Open()
                 ElseIf ex.GetHashCode = 40644060 Then
                     ret = 1
                 Else
                     MsgBox("Error restaurando copia: " & ex.Message)
+                    tmpConnection.Close()
                     Return False
                 End If
             End Try
         End While
+        tmpConnection.Close()
         oIniIO.WriteInteger("Backup", "TimeOut", lTimeOut)
         Return True
 
@@ -1497,7 +1509,7 @@ L0:
                 tmpConnection.Open()
 
                 cmd = New SqlCommand(sqlStr, tmpConnection)
-                ret = oIniIO.GetInteger("Backup", "TimeOut", 30)
+                lTimeOut = oIniIO.GetInteger("Backup", "TimeOut", 30)
                 cmd.CommandTimeout = lTimeOut
                 cmd.ExecuteNonQuery()
                 tmpConnection.Close()
@@ -1514,7 +1526,7 @@ L0:
     End Function
 
     Public Shared Function EliminarBase(ByVal sNombreBase As String, ByVal sServidor As String, ByVal sUsuario As String, Optional ByVal sPass As String = "") As Boolean
-        Dim MiConexion As SqlConnection
+        Dim MiConexion As SqlConnection = Nothing
         Dim sSQL As String
         Dim sMensaje As String = ""
         Dim ret As Integer
@@ -1552,11 +1564,13 @@ L0:
         Catch ex As Exception
             MsgBox("Error borrando base :" & sNombreBase & " " & ex.Message)
             Return False
+        Finally
+            If MiConexion IsNot Nothing Then MiConexion.Close()
         End Try
         Return True
     End Function
     Public Shared Function SepararBase(ByVal sNombreBase As String, ByVal sServidor As String, ByVal sUsuario As String, Optional ByVal sPass As String = "") As Boolean
-        Dim MiConexion As SqlConnection
+        Dim MiConexion As SqlConnection = Nothing
         Dim sSQL As String
         Dim sMensaje As String = ""
         Dim ret As Integer
@@ -1596,6 +1610,8 @@ L0:
         Catch ex As Exception
             MsgBox("Error separando base :" & sNombreBase & " " & ex.Message)
             Return False
+        Finally
+            If MiConexion IsNot Nothing Then MiConexion.Close()
         End Try
         Return True
 
@@ -1642,7 +1658,7 @@ L0:
             Try
                 ret = cmd.ExecuteNonQuery
             Catch ex As Exception
-                If ex.GetHashCode = 59109011 Then
+                If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = -2 Then
                     If iContadorRestore >= 10 Then
                         MsgBox("Error adjuntando base: " & ex.Message)
                         tmpConnection.Close()
@@ -1651,7 +1667,7 @@ L0:
                     iContadorRestore += 1
                     lTimeOut += 30
                     cmd.CommandTimeout = lTimeOut
-                ElseIf ex.GetHashCode = 40644060 OrElse ex.GetHashCode = 42659827 Then ' la conexion estn cerrada
+                ElseIf ex.GetHashCode = 40644060 OrElse tmpConnection.State = ConnectionState.Closed Then ' la conexion estn cerrada
                     ret = 1
                 Else
                     MsgBox("Error adjuntando base: " & ex.Message)
