@@ -809,7 +809,7 @@ error_handler:
         End If
 
         ' Comprovar si disposa de permís.
-        If sCodiTasca > 0 Then
+        If sCodiTasca <> "" AndAlso sCodiTasca > 0 Then
             EsTascaPermesa = Permisos(sCodiTasca).TascaPermesa
         Else
             If Permisos.Count > 0 Then
