@@ -130,7 +130,7 @@ Public Class DocumentoInforme
 
     Public Sub Dispose()
         ci = Nothing
-        rptDocument.Dispose()
+        If rptDocument IsNot Nothing Then rptDocument.Dispose()
     End Sub
 
     ''' <summary>
@@ -193,15 +193,15 @@ Public Class DocumentoInforme
                 ' Telefono:  91 - Fax:  92 - ".
                 Case "Dades_empresa", "Dades_Empresa"
                     sText = ""
-                    sText = sText & Replace(dt.Rows(0)("Nombre").ToUpper, "'", "''") & "   "
-                    sText = sText & Replace(dt.Rows(0)("Domicilio"), "'", "''") & " - "
-                    sText = sText & Replace(dt.Rows(0)("CodigoPostal"), "'", "''") & " " & Replace(dt.Rows(0)("Poblacion"), "'", "''") & " - "
-                    sText = sText & "NIF:  " & Replace(dt.Rows(0)("Nif"), "'", "''") & " - "
-                    sText = sText & "Telefono:  " & Replace(dt.Rows(0)("Telefono1"), "'", "''") & " - "
-                    sText = sText & "Fax:  " & Replace(dt.Rows(0)("Fax"), "'", "''") & " - "
+                    sText = sText & dt.Rows(0)("Nombre").ToUpper & "   "
+                    sText = sText & dt.Rows(0)("Domicilio") & " - "
+                    sText = sText & dt.Rows(0)("CodigoPostal") & " " & dt.Rows(0)("Poblacion") & " - "
+                    sText = sText & "NIF:  " & dt.Rows(0)("Nif") & " - "
+                    sText = sText & "Telefono:  " & dt.Rows(0)("Telefono1") & " - "
+                    sText = sText & "Fax:  " & dt.Rows(0)("Fax") & " - "
                     ' Only RegistroMercantil is tested for DBNull, and a null there adds nothing
                     ' after the last " - ".
-                    sText = sText + IIf(dt.Rows(0)("RegistroMercantil") Is System.DBNull.Value, "", Replace(dt.Rows(0)("RegistroMercantil"), "'", "''"))
+                    sText = sText + IIf(dt.Rows(0)("RegistroMercantil") Is System.DBNull.Value, "", dt.Rows(0)("RegistroMercantil"))
                     SetValorFormula(oFormula, sText)
 
                 Case "Origen"
@@ -792,7 +792,7 @@ Public Class DocumentoInforme
 
         Try
             If enmDataSourceType <> DataSourceType.None And enmDataSourceType <> DataSourceType.DataSet Then
-                Logon(rptDocument)
+                If Not Logon(rptDocument) Then Return False
                 SetParameters()
                 SetRecordSelection()
             End If
