@@ -24,7 +24,7 @@ Ending:
         Dim sStr2 As String
         sStr1 = "Error al intentar borrar el grupo:"
         sStr2 = sStr1 & Space(1) & CodiGrup & "." & vbCr & Err.Description
-        If ContinuarTrasError(sStr2, MsgBoxStyle.Critical, False) Then Resume
+        If ContinuarTrasError(sStr2, MsgBoxStyle.Critical, False) = MsgBoxResult.Retry Then Resume
     End Function
     ''' <summary>
     ''' Estat's first character is the action written to the audit table. "A" only inserts. Any
