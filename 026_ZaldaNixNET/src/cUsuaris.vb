@@ -139,7 +139,7 @@ Public Class cUsuaris
                     .ForzarNivel = CBool(CheckDBNull(Dt.Rows(i).Item("ForzarNivel"), enumObjectType.BoolType))
                     .VerCostesTiendas = CBool(CheckDBNull(Dt.Rows(i).Item("VerCostesTiendas"), enumObjectType.BoolType))
                     .Credenciales = CBool(CheckDBNull(Dt.Rows(i).Item("Credenciales"), enumObjectType.BoolType))
-                    .SMTPEnvio = CBool(CheckDBNull(Dt.Rows(i).Item("SMTPEnvio"), enumObjectType.StrType))
+                    .SMTPEnvio = CBool(CheckDBNull(Dt.Rows(i).Item("SMTPEnvio"), enumObjectType.BoolType))
                     .SMTPServidor = CStr(CheckDBNull(Dt.Rows(i).Item("SMTPServidor"), enumObjectType.StrType))
                     .SMTPPuerto = CStr(CheckDBNull(Dt.Rows(i).Item("SMTPPuerto"), enumObjectType.StrType))
                     .SMTPUsuario = CStr(CheckDBNull(Dt.Rows(i).Item("SMTPUsuario"), enumObjectType.StrType))
