@@ -214,7 +214,7 @@ Public Class frmAdjuntarDemos
             ' F12 works as Aceptar because KeyPreview lets the form see keys before the focused
             ' control.
             Case Keys.F12
-                BtAceptar_Click(sender, e)
+                If Me.BtAceptar.Enabled Then BtAceptar_Click(sender, e)
             Case Keys.Escape
                 Me.Dispose()
         End Select
