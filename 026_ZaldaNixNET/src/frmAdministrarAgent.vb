@@ -60,6 +60,7 @@ Public Class frmAdministrarAgent
                 Aplicacion.oIniIO.WriteString("Tareas programadas", "TareasTerminadas", "")
 
                 Aplicacion.oIniIO.WriteString("Tareas programadas", "TareasTerminadas", "")
+                Aplicacion.oIniIO.WriteString("Seguridad", "Servidor", sServidorOriginal)
                 BtEjecutar.Enabled = True
                 Me.Dispose()
             End If
@@ -88,10 +89,10 @@ Public Class frmAdministrarAgent
         ' focus.
         Select Case e.KeyData
             Case Keys.Escape
-                Me.Dispose()
+                BtSalir_Click(sender, e)
             Case Keys.F12
                 ' F12 takes the same path as the Ejecutar button.
-                BtEjecutar_Click(sender, e)
+                If BtEjecutar.Enabled Then BtEjecutar_Click(sender, e)
         End Select
     End Sub
 
@@ -317,6 +318,8 @@ Public Class frmAdministrarAgent
         Else
             ' With nothing checked, the timer is never started and no row waits for a result.
             Me.Cursor = Cursors.Default
+            Aplicacion.oIniIO.WriteString("Seguridad", "Servidor", sServidorOriginal)
+            BtEjecutar.Enabled = True
         End If
     End Sub
 
@@ -363,7 +366,7 @@ Public Class frmAdministrarAgent
         ' The agent reports through the TareasTerminadas INI value as "BASE-TASK,RESULT;" entries.
         ' With "TIENDA1-1,1;TIENDA1-2,0;" and a head row for TIENDA1 task 2, the key "TIENDA1-2,"
         ' is found at position 13.
-        nPos = InStr(sProcesadas, dttTareas.Rows(0)("Base").ToString.ToUpper & "-" & dttTareas.Rows(0)("Tarea") & ",")
+        nPos = InStr(";" & sProcesadas, ";" & dttTareas.Rows(0)("Base").ToString.ToUpper & "-" & dttTareas.Rows(0)("Tarea") & ",")
         ' When the entry is not there yet, the row stays at the head and the next tick looks
         ' again. There is no timeout, so the queue only advances as entries appear or the form is
         ' closed.
@@ -574,7 +577,7 @@ Public Class frmAdministrarAgent
                 If sResultado = "0" Then lb18.ForeColor = Color.DarkRed : lb18.Text = "KO"
                 If sResultado = "1" Then lb18.ForeColor = Color.DarkGreen : lb18.Text = "OK"
                 lb18.Visible = bActivar OrElse (sResultado = "0" OrElse sResultado = "1")
-            Case 19
+            Case 19, 50
                 PB19.Visible = bActivar
                 lb19.ForeColor = Color.Black
                 If bActivar Then lb19.Text = "Procesando..."
@@ -734,7 +737,7 @@ Public Class frmAdministrarAgent
         End Try
 
         ' Without a server name there is nothing to read bases from.
-        If cbServidor.Text = "" Then Exit Sub
+        If cbServidor.Text = "" Then bCargando = False : Me.Cursor = Cursors.Default : Exit Sub
 
         Try
             Dim j As Integer
