@@ -106,12 +106,13 @@ Public Class frmAuditoria
             If taAuditoria.Rows.Count > 0 Then
                 taAuditoria.Rows(0).EndEdit()
                 ' Rows removed with Eliminar stay in the table marked as deleted. They are removed
-                ' from the database only here, when the form is closed. Any failure returns False
-                ' without a message.
+                ' from the database only here, when the form is closed. Any failure is reported
+                ' and returns False.
                 daAuditoria.Update(taAuditoria)
                 GuardarDatosBD = True
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             GuardarDatosBD = False
         End Try
     End Function
@@ -177,7 +178,10 @@ Public Class frmAuditoria
             nSel = GridView1.SelectedRowsCount
             bSoloSeleccionados = (nSel > 0)
             sFiltroGrid = GridView1.ActiveFilterString
-            drFiltro = taAuditoria.Select(sFiltroGrid)
+            ReDim drFiltro(GridView1.DataRowCount - 1)
+            For i = 0 To GridView1.DataRowCount - 1
+                drFiltro(i) = GridView1.GetDataRow(i)
+            Next
             ' The selection covers every filtered row when the counts match, so the whole filtered
             ' set is printed. With 40 filtered rows, 40 selected prints the filter and 5 selected
             ' prints only those 5. GetUpperBound(0) + 1 is the array length, and it is 0 when
@@ -251,6 +255,7 @@ Public Class frmAuditoria
 
     Private Sub frmAuditoria_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         SalirForzadoConfiguracionEmpresa(False)
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
     End Sub
 
 #End Region
@@ -260,7 +265,7 @@ Public Class frmAuditoria
         Call ConectarBD()
 
         ' This must follow ConectarBD, which creates taAuditoria.
-        AddHandler taAuditoria.ColumnChanged, AddressOf OnColumnChanged
+        If taAuditoria IsNot Nothing Then AddHandler taAuditoria.ColumnChanged, AddressOf OnColumnChanged
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click, Button4.Click, Button2.Click
