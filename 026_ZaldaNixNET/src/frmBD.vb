@@ -211,7 +211,8 @@ Public Class frmBD
         Dim iCont As Integer = 0
 
         Dim db As Microsoft.SqlServer.Management.Smo.Database
-        Dim srv As Microsoft.SqlServer.Management.Smo.Server
+        Dim srv As Microsoft.SqlServer.Management.Smo.Server = Nothing
+        Dim iSufijo As Integer = 0
 
         Try
             If IO.File.Exists(sLic) Then
@@ -241,13 +242,14 @@ Public Class frmBD
                 srv.ConnectionContext.Connect()
                 ' The names are compared ignoring case. iCont counts databases passed without a
                 ' clash. On a clash it resets, the name switches to "VG" plus four characters plus
-                ' "01" (e.g. "VGABCD01"), and the scan starts over. The loop ends once a whole
-                ' pass finds no match. With no databases it never runs.
+                ' a counter starting at "01" (e.g. "VGABCD01", then "VGABCD02"), and the scan starts
+                ' over. The loop ends once a whole pass finds no match. With no databases it never runs.
                 Do While iCont < srv.Databases.Count
                     For Each db In srv.Databases
                         If db.Name.ToUpper = sBase.ToUpper Then
                             iCont = 0
-                            sBase = "VG" & Mid(sCarga2(0), 1, 4).ToUpper & "01"
+                            iSufijo = iSufijo + 1
+                            sBase = "VG" & Mid(sCarga2(0), 1, 4).ToUpper & Format(iSufijo, "00")
                             Exit For
                         End If
                         iCont = iCont + 1
@@ -256,6 +258,8 @@ Public Class frmBD
                 txtNombre.Text = sBase
             End If
         Catch ex As Exception
+        Finally
+            If srv IsNot Nothing Then srv.ConnectionContext.Disconnect()
         End Try
 
     End Sub
@@ -358,8 +362,8 @@ Public Class frmBD
         Me.Cursor = Cursors.WaitCursor
         Select Case sModo
             Case "Nueva"
-                If txtUbicacion.Text = "" Then Exit Sub
-                If txtNombre.Text = "" Then Exit Sub
+                If txtUbicacion.Text = "" Then Exit Select
+                If txtNombre.Text = "" Then Exit Select
                 ' A new database is the template .mdf copied to the chosen place and then
                 ' attached. A failed copy has already shown its own message.
                 If CopiarBD() = True Then
@@ -374,8 +378,8 @@ Public Class frmBD
                     End If
                 End If
             Case "Adjuntar"
-                If txtUbicacion.Text = "" Then Exit Sub
-                If txtNombre.Text = "" Then Exit Sub
+                If txtUbicacion.Text = "" Then Exit Select
+                If txtNombre.Text = "" Then Exit Select
                 scBase = txtUbicacion.Text
                 ' The log path uses the .mdf's folder but the typed name, not the file's name. For
                 ' example, "C:\Data\Emp.mdf" with name "EMPRESA" gives "C:\Data\EMPRESA_log.LDF".

@@ -31,6 +31,14 @@ namespace Microsoft.SqlServer.Management.Common
             c.Open();
             Connection = c;
         }
+
+        /// <summary>Closes the connection if open; nothing to do when not connected.</summary>
+        public void Disconnect()
+        {
+            if (Connection == null) return;
+            Connection.Close();
+            Connection = null;
+        }
     }
 }
 
