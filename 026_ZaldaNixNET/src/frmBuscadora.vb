@@ -19,6 +19,7 @@ Public Class frmBuscadora
     Private iUltimoValor As Integer
     Private iSalirScroll As Integer
     Private iTotalRegistros As Integer
+    Private bCargando As Boolean
     Private sMiConexionConta As String = ""
 
     Public Property MiConexionConta() As String
@@ -102,12 +103,12 @@ Public Class frmBuscadora
     End Sub
 
     Private Sub frmBuscadora_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim dta As SqlDataAdapter
+        Dim dta As SqlDataAdapter = Nothing
         Dim dts As DataSet
         Dim i As Integer, r As Integer, c As Integer, iVeces As Integer
         Dim dtco As DataColumn
-        Dim cmd As SqlCommand
-        Dim cn As SqlConnection
+        Dim cmd As SqlCommand = Nothing
+        Dim cn As SqlConnection = Nothing
         Dim s As String
         Dim ee As Exception
         Dim dc As DataColumn
@@ -206,6 +207,10 @@ Public Class frmBuscadora
             ' Callers find Resultado empty whenever loading fails.
             Resultado = ""
             DialogResult = DialogResult.Cancel
+        Finally
+            If dta IsNot Nothing Then dta.Dispose()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If cn IsNot Nothing Then cn.Dispose()
         End Try
 
     End Sub
@@ -258,15 +263,16 @@ Public Class frmBuscadora
 
         If bPaginacion Then
             ' Scrolling back needs no loading, since earlier rows are already in the grid.
-            If e.NewValue < e.OldValue Then
+            If e.ScrollOrientation = ScrollOrientation.HorizontalScroll OrElse e.NewValue < e.OldValue Then
                 Exit Sub
             End If
-            If iUltimoValor >= iTotalRegistros Then
+            If iUltimoValor >= iTotalRegistros OrElse bCargando Then
                 Exit Sub
             End If
             iAvance = e.NewValue - e.OldValue
+            bCargando = True
             ' Loads a block sized by the scroll distance and stops at the end of the table.
-            For i = iUltimoValor To iUltimoValor + iAvance
+            For i = iUltimoValor To iUltimoValor + iAvance - 1
                 If i >= iTotalRegistros Then
                     Exit For
                 End If
@@ -279,6 +285,7 @@ Public Class frmBuscadora
                 GridView.Rows.Insert(i, dr)
             Next
             iUltimoValor = iUltimoValor + iAvance
+            bCargando = False
             iSalirScroll = e.NewValue
         End If
     End Sub
