@@ -75,10 +75,14 @@ Public Class frmConceptosCuentasAlternativas
             GridView1.Columns(6).Caption = "Valor"
 
             GridView1.Columns(1).SortOrder = DevExpress.Data.ColumnSortOrder.Ascending
+            ConectarBD = True
 
         Catch ex As Exception
             MsgBox("Error abriendo la conexión con " & BaseDatos & ": " & ex.Message, MsgBoxStyle.Critical)
             ConectarBD = False
+        Finally
+            ' El adaptador abre y cierra la conexión por sí mismo al grabar.
+            If MiConexion IsNot Nothing Then MiConexion.Close()
         End Try
     End Function
 
@@ -135,7 +139,10 @@ Public Class frmConceptosCuentasAlternativas
     End Sub
 
     Private Sub frmConceptosCuentasAlternativas_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.ConectarBD()
+        If Not Me.ConectarBD() Then
+            Me.Close()
+            Exit Sub
+        End If
         ' Needs taCuentas, so ConectarBD has to run first.
         AddHandler taCuentas.ColumnChanged, AddressOf Me.OnColumnChanged
     End Sub
@@ -149,12 +156,14 @@ Public Class frmConceptosCuentasAlternativas
             Case UCase("btAceptar")
                 If taCuentas.Rows.Count > 0 Then
                     Try
-                        taCuentas.Rows(0).EndEdit()
-                        ' On an error the message is shown and the form still closes, so the
-                        ' pending changes are lost.
+                        GridView1.CloseEditor()
+                        GridView1.UpdateCurrentRow()
+                        ' On an error the message is shown and the form stays open, so the
+                        ' pending changes are kept.
                         daCuentas.Update(taCuentas)
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
+                        Exit Sub
                     End Try
                 End If
 
@@ -166,10 +175,12 @@ Public Class frmConceptosCuentasAlternativas
                     If MsgBox(sStr, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
                         If taCuentas.Rows.Count > 0 Then
                             Try
-                                taCuentas.Rows(0).EndEdit()
+                                GridView1.CloseEditor()
+                                GridView1.UpdateCurrentRow()
                                 daCuentas.Update(taCuentas)
                             Catch ex As Exception
                                 MessageBox.Show(ex.Message)
+                                Exit Sub
                             End Try
                         End If
                     End If
@@ -196,7 +207,7 @@ Public Class frmConceptosCuentasAlternativas
                 edit.Properties.MaxLength = 5
             Case UCase("FormaDePago")
                 edit.Properties.MaxLength = 5
-            Case UCase("CuentaDebe")
+            Case UCase("CuentaDebe"), UCase("CuentaHaber")
                 edit.Properties.MaxLength = frmConfigurarEmpresaFinanciero.MaxLongCuentas
             Case UCase("Valor")
                 edit.Properties.MaxLength = 250
