@@ -24,10 +24,10 @@ Partial Public Class frmConfigurarAgent
     End Sub
 
     Private Sub BtRuta_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtRuta.Click
-        ' The dialog result is not checked, so after Cancel the text box takes whatever path the
-        ' dialog already held.
-        BD.ShowDialog()
-        txtUbicacionCopia.Text = BD.SelectedPath
+        ' The dialog result is checked, so after Cancel the text box keeps its current path.
+        If BD.ShowDialog() = DialogResult.OK Then
+            txtUbicacionCopia.Text = BD.SelectedPath
+        End If
     End Sub
 
     Private Sub BTNuevo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BTNuevo.Click
