@@ -387,6 +387,7 @@ Public Class frmConfigurarEmpresaAlmacen
     ''' </summary>
     Private Sub frmConfigurarEmpresaAlmacen_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         ' Cerrar el formulario forzadamente
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
         Aplicacion.SalirForzadoConfiguracionEmpresa(False)
     End Sub
 #End Region
@@ -424,6 +425,10 @@ Public Class frmConfigurarEmpresaAlmacen
         Aplicacion.HelpTopicId = "99900005"
         ' Almacén/Localizaciones
         ConectarBD()
+        If taEmpresa Is Nothing Then
+            Me.Close()
+            Exit Sub
+        End If
         ' The radio buttons are not bound, so they are set from row 0 once the data is loaded.
         RellenarCamposDesligados()
         ' Must follow ConectarBD, which opens MiConexion, the connection the audit adapter uses.
@@ -507,7 +512,8 @@ Public Class frmConfigurarEmpresaAlmacen
             daEmpresa.Update(taEmpresa)
             daAuditoria.Update(taAuditoria)
             Return True
-        Catch
+        Catch myerror As Exception
+            MsgBox("Error guardando los datos: " & myerror.Message, MsgBoxStyle.Critical)
             Return False
         End Try
 
@@ -599,7 +605,8 @@ Public Class frmConfigurarEmpresaAlmacen
     ''' checked button leaves its column as it is.
     ''' </summary>
     Private Sub RadioButton1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged, _
-        RadioButton4.CheckedChanged, RadioButton5.CheckedChanged, RadioButton6.CheckedChanged, RadioButton7.CheckedChanged
+        RadioButton4.CheckedChanged, RadioButton5.CheckedChanged, RadioButton6.CheckedChanged, RadioButton7.CheckedChanged, _
+        RadioButton8.CheckedChanged, RadioButton9.CheckedChanged
 
 
         If Not taEmpresa Is Nothing Then
@@ -780,6 +787,7 @@ Public Class frmConfigurarEmpresaAlmacen
             daAuditoria.DeleteCommand = Builder1.GetDeleteCommand
             Return True
         Catch myerror As Exception
+            MsgBox("Error cargando la auditoría: " & myerror.Message, MsgBoxStyle.Critical)
             Return False
         End Try
 
