@@ -167,7 +167,8 @@ Partial Public Class frmConfigurarEmpresaArchivo
 
             GuardarDatosBD = bBien
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Guardar datos")
             GuardarDatosBD = False
         End Try
 
@@ -311,6 +312,7 @@ Partial Public Class frmConfigurarEmpresaArchivo
         Dim fTraspasar As New frmTraspaso
 
         TransformarATallasYColores = fTraspasar.ShowDialog() = DialogResult.OK
+        fTraspasar.Dispose()
 
     End Function
 
@@ -319,6 +321,7 @@ Partial Public Class frmConfigurarEmpresaArchivo
     Private Sub frmConfigurarEmpresaArchivo_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
 
         SalirForzadoConfiguracionEmpresa(False)
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
 
     End Sub
 
@@ -348,6 +351,10 @@ Partial Public Class frmConfigurarEmpresaArchivo
         HelpTopicId = "99900005"
 
         ConectarBD()
+        If taEmpresa Is Nothing Then
+            Me.Close()
+            Exit Sub
+        End If
 
         RellenarCamposDesligados()
 
