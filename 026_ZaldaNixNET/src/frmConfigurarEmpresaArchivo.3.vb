@@ -60,11 +60,11 @@ Partial Public Class frmConfigurarEmpresaArchivo
                                                     "PROVINCIA," & _
                                                     "PAIS," & _
                                                     "ZONA,"
-                    ' The typed name is trimmed, upper-cased and given a trailing comma, so it
-                    ' matches only where a list entry ends. For example, " familia" becomes
-                    ' "FAMILIA," and is rejected, while "MAR" is not found in "MARCA,". The list
+                    ' The typed name is trimmed, upper-cased and given commas on both sides, so it
+                    ' matches only a whole list entry. For example, " familia" becomes
+                    ' ",FAMILIA," and is rejected, while "CIA" is not found in ",PROVINCIA,". The list
                     ' ends with a comma so that ZONA matches too.
-                    If InStr(stNomDimensiones, Trim(UCase(sender.text)) & ",") > 0 Then
+                    If InStr("," & stNomDimensiones, "," & Trim(UCase(sender.text)) & ",") > 0 Then
                         sStr = "No puede asignar un nombre asociado a otra dimensión o campo clave."
                         MsgBox(sStr, MsgBoxStyle.Information, Aplicacion.Traducir("Aviso"))
                         sender.text = ""
@@ -245,7 +245,8 @@ Partial Public Class frmConfigurarEmpresaArchivo
                     End If
 
             End Select
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
         End Try
 
     End Sub
