@@ -298,7 +298,7 @@ Public Class frmConfigurarEmpresaCRM
                             End If
                         End If
                     End If
-                    If bRes Then
+                    If bRes AndAlso sRes <> "" Then
                         Try
                             TextBox1.Text = sRes
                             ' Reloading discards pending edits, hence the confirmation above.
@@ -391,6 +391,7 @@ Public Class frmConfigurarEmpresaCRM
 
     Private Sub frmConfigurarEmpresaCRM_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         SalirForzadoConfiguracionEmpresa(False)
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
     End Sub
     Private Sub frmConfigurarEmpresaCRM_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         Intro(sender, e)
@@ -484,11 +485,11 @@ Public Class frmConfigurarEmpresaCRM
                         If MsgBox(sStr, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
                             ' Delete only marks rows. They leave the database at the Update calls
                             ' below.
-                            For Each dataRowCurrent In (dsCRM.Tables("Estados").Rows)
+                            For Each dataRowCurrent In (dsCRM.Tables("Estados").Select())
                                 dataRowCurrent.Delete()
                             Next
 
-                            For Each dataRowCurrent In (dsCRM.Tables("Tipos").Rows)
+                            For Each dataRowCurrent In (dsCRM.Tables("Tipos").Select())
                                 dataRowCurrent.Delete()
                             Next
 
@@ -521,12 +522,13 @@ Public Class frmConfigurarEmpresaCRM
                             daCRMDet2.Update(dsCRM, "Tipos")
                         Catch dbeException As Exception
                             System.Windows.Forms.MessageBox.Show(dbeException.Message)
+                            bRes = False
                         End Try
                     End If
 
                 End If
 
-                bModificado = False
+                If bRes Then bModificado = False
             Case UCase("BtCancelar")
                 bRes = True
                 If bModificado Then
