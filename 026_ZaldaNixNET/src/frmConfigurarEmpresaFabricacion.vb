@@ -266,9 +266,10 @@ Public Class frmConfigurarEmpresaFabricacion
         Dim sCdoNumero, sAux As String
         Try
             ' The duplicate check on the order number runs only when the row or the radio buttons
-            ' changed. An order number that already exists in OrdenesFabricacion cancels the whole
-            ' save, so neither Empresa nor Auditoria is written.
-            If taEmpresa.Rows(0).RowState = DataRowState.Modified Or bModificado Then
+            ' changed and the order number differs from the stored one. An order number that already
+            ' exists in OrdenesFabricacion cancels the whole save, so neither Empresa nor Auditoria
+            ' is written.
+            If (taEmpresa.Rows(0).RowState = DataRowState.Modified Or bModificado) AndAlso (IsDBNull(taEmpresa.Rows(0)("UltimoNumeroOrdenFabricacion", DataRowVersion.Original)) OrElse CLng(taEmpresa.Rows(0)("UltimoNumeroOrdenFabricacion", DataRowVersion.Original)) <> CLng(NumericUpDown2.Value)) Then
 
                 'comprobaciones de datos correctos antes de guardar
                 Dim lNumeroOrdenModificado As Long = 0
@@ -290,12 +291,13 @@ Public Class frmConfigurarEmpresaFabricacion
             taEmpresa.Rows(0).EndEdit()
             daEmpresa.Update(taEmpresa)
 
-            ' Any exception from either Update is swallowed and reported only as False, which
+            ' Any exception from either Update is shown to the user and reported as False, which
             ' keeps the dialog open.
             daAuditoria.Update(taAuditoria)
 
             Return True
-        Catch
+        Catch ex As Exception
+            MsgBox("Error guardando los datos: " & ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
     End Function
@@ -375,6 +377,7 @@ Public Class frmConfigurarEmpresaFabricacion
     End Sub
 
     Private Sub frmConfigurarEmpresaFabricacion_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
         SalirForzadoConfiguracionEmpresa(False)
     End Sub
 
@@ -401,6 +404,10 @@ Public Class frmConfigurarEmpresaFabricacion
         ' CargarAuditoria must run before any save, because GuardarDatosBD calls
         ' daAuditoria.Update.
         ConectarBD()
+        If taEmpresa Is Nothing Then
+            Me.Close()
+            Exit Sub
+        End If
         RellenarCamposDesligados()
         CargarAuditoria()
 
