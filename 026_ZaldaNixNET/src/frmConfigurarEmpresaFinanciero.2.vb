@@ -333,6 +333,7 @@ Partial Public Class frmConfigurarEmpresaFinanciero
             frmNuevo.InicializarForm(CLng(Val(TextBox29.Text)))
             ' ShowDialog blocks this form until the mappings window is closed.
             frmNuevo.ShowDialog()
+            frmNuevo.Dispose()
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
