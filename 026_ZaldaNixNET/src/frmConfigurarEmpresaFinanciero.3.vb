@@ -18,7 +18,7 @@ Partial Public Class frmConfigurarEmpresaFinanciero
         ' The name of the lookup icon or text box picks the lookup. The match ignores case, so F8
         ' and a click on the icon reach the same branch.
         Select Case UCase(sNombreLupa)
-            Case UCase("piLupa1"), UCase("piLupa2"), UCase("piLupa3"), UCase("piLupa4"), UCase("piLupa5"), UCase("piLupa6"), UCase("piLupa8"), UCase("piLupa9"), UCase("piLupa10"), UCase("piLupa11"), UCase("piLupa12"), UCase("piLupa13"), UCase("piLupa14"), UCase("piLupa15"), UCase("piLupa18"), UCase("piLupa20"), UCase("piLupa21"), UCase("TextBox2"), UCase("TextBox3"), UCase("TextBox4"), UCase("TextBox5"), UCase("TextBox6"), UCase("TextBox7"), UCase("TextBox8"), UCase("TextBox11"), UCase("TextBox13"), UCase("TextBox14"), UCase("TextBox15"), UCase("TextBox16"), UCase("TextBox17"), UCase("TextBox18"), UCase("TextBox12"), UCase("TextBox9"), UCase("TextBox37"), UCase("TextBox38")
+            Case UCase("piLupa1"), UCase("piLupa2"), UCase("piLupa3"), UCase("piLupa4"), UCase("piLupa5"), UCase("piLupa6"), UCase("piLupa8"), UCase("piLupa9"), UCase("piLupa10"), UCase("piLupa11"), UCase("piLupa12"), UCase("piLupa13"), UCase("piLupa14"), UCase("piLupa15"), UCase("piLupa18"), UCase("piLupa19"), UCase("piLupa20"), UCase("piLupa21"), UCase("TextBox2"), UCase("TextBox3"), UCase("TextBox4"), UCase("TextBox5"), UCase("TextBox6"), UCase("TextBox7"), UCase("TextBox8"), UCase("TextBox11"), UCase("TextBox13"), UCase("TextBox14"), UCase("TextBox15"), UCase("TextBox16"), UCase("TextBox17"), UCase("TextBox18"), UCase("TextBox12"), UCase("TextBox9"), UCase("TextBox37"), UCase("TextBox38")
                 sServidor = Aplicacion.Servidor
                 sBasedeDatos = Aplicacion.BaseDatos
                 sUsuario = Aplicacion.Usuario
@@ -279,6 +279,7 @@ Partial Public Class frmConfigurarEmpresaFinanciero
     ''' </summary>
     Private Sub frmConfigurarEmpresaFinanciero_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         SalirForzadoConfiguracionEmpresa(False)
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
     End Sub
 
 #End Region
@@ -312,7 +313,10 @@ Partial Public Class frmConfigurarEmpresaFinanciero
 
         ' The connection must exist before CargarAuditoria, which builds its adapter on
         ' MiConexion.
-        Me.ConectarBD()
+        If Not Me.ConectarBD() Then
+            Me.Close()
+            Exit Sub
+        End If
         Me.CargarAuditoria()
 
         ' The handlers are attached only after the tables are loaded, so loading the data does not
