@@ -43,8 +43,7 @@ Partial Public Class frmConfigurarEmpresaFinanciero
     ''' <summary>
     ''' Opens the connection kept in MiConexion for the adapters' later use, loads the company row
     ''' and the concepts-to-accounts table, then sets up the grid. The result comes from
-    ''' RellenarDataBindings; a failure after that step shows a message but leaves the result as it
-    ''' was.
+    ''' RellenarDataBindings; any failure shows a message and makes the result False.
     ''' </summary>
     Private Function ConectarBD() As Boolean
 
@@ -236,6 +235,7 @@ Partial Public Class frmConfigurarEmpresaFinanciero
 
             ' Any failure in this block, grid setup included, is reported as a connection error.
             MsgBox("Error abriendo la conexión con " & Aplicacion.BaseDatos & ": " & ex.Message, MsgBoxStyle.Critical)
+            bResultado = False
 
         End Try
 
@@ -316,8 +316,10 @@ Partial Public Class frmConfigurarEmpresaFinanciero
             End Try
 
             If taConceptosCuentas.Rows.Count > 0 Then
-                ' Only the first row's edit is ended here.
-                taConceptosCuentas.Rows(0).EndEdit()
+                ' Every row's pending edit is ended here.
+                For Each rowConcepto As DataRow In taConceptosCuentas.Rows
+                    rowConcepto.EndEdit()
+                Next
             End If
             daConceptosCuentas.Update(taConceptosCuentas)
 
