@@ -54,6 +54,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
             iEjercicioActual = CType(taEmpresa.Rows(0).Item("EjercicioActual"), Integer)
 
         Catch ex As Exception
+            bResultado = False
             MsgBox("Error abriendo la conexión con " & Aplicacion.BaseDatos & ": " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
@@ -73,6 +74,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
             txt02.DataBindings.Add("text", taEmpresa, "Nombre")
             txt03.DataBindings.Add("text", taEmpresa, "Domicilio")
             txt04.DataBindings.Add("text", taEmpresa, "CodigoPostal")
+            txt05.DataBindings.Add("text", taEmpresa, "Poblacion")
             txt06.DataBindings.Add("text", taEmpresa, "Provincia")
             txt08.DataBindings.Add("text", taEmpresa, "Telefono1")
             txt09.DataBindings.Add("text", taEmpresa, "Telefono2")
