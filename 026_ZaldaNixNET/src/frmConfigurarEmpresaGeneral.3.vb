@@ -217,6 +217,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
 
     Private Sub frmConfigurarEmpresaGeneral_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Call SalirForzadoConfiguracionEmpresa(False)
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
     End Sub
 
     Private Sub frmConfigurarEmpresaGeneral_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
@@ -249,6 +250,10 @@ Partial Public Class frmConfigurarEmpresaGeneral
         HelpTopicId = "99900005"
         If ConectarBD() = True Then
             Call CargarImagen()
+        End If
+        If taEmpresa Is Nothing Then
+            Me.Close()
+            Exit Sub
         End If
 
         Try
@@ -313,9 +318,11 @@ Partial Public Class frmConfigurarEmpresaGeneral
                 taEmpresa.Rows(0)("NumeroDeTiendaTpv") = Val(txt27.Text)
             End If
 
-            ' The picker is always written back. A record loaded with no closing date is therefore
-            ' saved as 1 January 1900, the value Load put into the picker.
-            taEmpresa.Rows(0)("FechaCierre") = dt01.Value
+            ' The picker is written back, except that a record loaded with no closing date stays
+            ' empty while the picker still shows 1 January 1900, the value Load put into it.
+            If Not (taEmpresa.Rows(0)("FechaCierre") Is DBNull.Value AndAlso dt01.Value.Date = DateSerial(1900, 1, 1)) Then
+                taEmpresa.Rows(0)("FechaCierre") = dt01.Value
+            End If
             ' rajao # Los puestos a mano
             taEmpresa.Rows(0)("Poblacion") = txt05.Text
 
@@ -370,7 +377,8 @@ Partial Public Class frmConfigurarEmpresaGeneral
             daAuditoria.Update(taAuditoria)
 
             Return True
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Guardar datos")
             Return False
         End Try
     End Function
