@@ -10,12 +10,13 @@ Partial Public Class frmConfigurarEmpresaGeneral
         Select Case UCase(sender.name)
             Case UCase("btAceptar")
                 ' The save only runs when the table holds a row. Its error is shown, and the form
-                ' is disposed afterwards either way, so unsaved changes are lost.
+                ' stays open so the changes can be saved again.
                 If taEmpresa.Rows.Count > 0 Then
                     Try
-                        GuardarDatosBD(True)
+                        If Not GuardarDatosBD(True) Then Exit Sub
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
+                        Exit Sub
                     End Try
                 End If
                 Me.Dispose()
@@ -43,7 +44,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
                 ' returns False, and so does the early exit when an frmSeleccionarImagen MDI child
                 ' is already open.
                 If Not bOk Then
-                    MessageBox.Show("Error", "No se puede cargar la imagen", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("No se puede cargar la imagen", "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
         End Select
 
@@ -238,7 +239,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
                 Dim lTamanyo As Long = Convert.ToInt32(lLongitud)
 
                 ' Create a byte array that will contain all of the data in the file
-                Dim Bytes(lTamanyo) As Byte
+                Dim Bytes(lTamanyo - 1) As Byte
 
                 ' Read the data using the FileStream object we created
                 myFileStream.Read(Bytes, 0, lTamanyo)
