@@ -164,7 +164,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
 
         sMsg = "Cambio de ejercicio"
 
-        iResp = VB.MsgBox(sTit, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, sMsg)
+        iResp = VB.MsgBox(sTit, MsgBoxStyle.YesNo + MsgBoxStyle.Question, sMsg)
 
         If (iResp = MsgBoxResult.Yes) Then
             bNuevaNumeracion = True
