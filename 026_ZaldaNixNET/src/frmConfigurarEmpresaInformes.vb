@@ -65,6 +65,7 @@ Public Class frmConfigurarEmpresaInformes
 
             GridView1.OptionsCustomization.AllowFilter = False
             RecuperaGridLayout(MiConexion, GridView1, "frmConfEmprInformes", "CONFIGURACION COLUMNAS")
+            bDevolverConectarBD = True
         Catch oExcept As Exception
             MsgBox("Error abriendo la conexión con " + BaseDatos + ": " + oExcept.Message, MsgBoxStyle.Critical, Traducir("Aviso"))
             bDevolverConectarBD = False
@@ -82,8 +83,8 @@ Public Class frmConfigurarEmpresaInformes
         Dim iInd As Integer
 
         Try
-            For iInd = 0 To taInformes.Rows.Count
-                If taInformes.Rows.Item(iInd)("Clave") = sInforme Then
+            For iInd = 0 To taInformes.Rows.Count - 1
+                If taInformes.Rows.Item(iInd).RowState <> DataRowState.Deleted AndAlso taInformes.Rows.Item(iInd)("Clave") = sInforme Then
                     Return True
                 End If
             Next
@@ -95,24 +96,34 @@ Public Class frmConfigurarEmpresaInformes
     End Function
     ''' <summary>
     ''' Replaces the trailing digits of the name with the next free number. For example, "INFORME 1"
-    ''' gives i = 2, and Mid keeps the first 9 - 1 = 8 characters, so the result is "INFORME 2". If
+    ''' gives i = 2, and Mid keeps the text up to the last space, so the result is "INFORME 2". If
     ''' that name exists, it keeps counting upward. On any error the name is returned unchanged.
     ''' </summary>
     Private Function ObtenerNuevoNombreInforme(ByVal sInforme As String) As String
         Dim i As Integer
         Dim sNombreInforme As String
         Dim Of_ObtenerNuevoNombreInforme As String
+        Dim iPos As Integer
 
         sNombreInforme = ""
         Of_ObtenerNuevoNombreInforme = sInforme
 
         Try
+            iPos = InStrRev(sInforme, " ")
             i = ObtenerClaveInforme(sInforme) + 1
-            sNombreInforme = Mid(sInforme, 1, Len(sInforme) - Len(Convert.ToString(i))) + CStr(i)
+            If iPos > 0 Then
+                sNombreInforme = Mid(sInforme, 1, iPos) + CStr(i)
+            Else
+                sNombreInforme = Mid(sInforme, 1, Len(sInforme) - Len(Convert.ToString(i))) + CStr(i)
+            End If
             Try
                 While ExisteNombreInforme(sNombreInforme)
                     i = i + 1
-                    sNombreInforme = Mid(sInforme, 1, Len(sInforme) - Len(Convert.ToString(i))) + CStr(i)
+                    If iPos > 0 Then
+                        sNombreInforme = Mid(sInforme, 1, iPos) + CStr(i)
+                    Else
+                        sNombreInforme = Mid(sInforme, 1, Len(sInforme) - Len(Convert.ToString(i))) + CStr(i)
+                    End If
                 End While
                 Of_ObtenerNuevoNombreInforme = sNombreInforme
             Catch ex As Exception
@@ -309,7 +320,7 @@ Public Class frmConfigurarEmpresaInformes
         ' Button1 saves and then calls Dispose, which raises this event. The flag keeps the data
         ' from being saved a second time.
         If Not m_bHemosGuardado Then
-            If taInformes.Rows.Count > 0 Then
+            If taInformes IsNot Nothing AndAlso taInformes.Rows.Count > 0 Then
                 Try
                     GuardarDatosBD()
                 Catch ex As Exception
@@ -318,6 +329,7 @@ Public Class frmConfigurarEmpresaInformes
             End If
         End If
         SalirForzadoConfiguracionEmpresa(False)
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
     End Sub
     Private Sub frmConfigurarEmpresaInformes_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F1 Then
@@ -333,7 +345,9 @@ Public Class frmConfigurarEmpresaInformes
         CargarAuditoria()
         ' The handler is attached after the table is filled, so loading rows does not set
         ' bModificado.
-        AddHandler taInformes.ColumnChanged, AddressOf OnColumnChanged
+        If taInformes IsNot Nothing Then
+            AddHandler taInformes.ColumnChanged, AddressOf OnColumnChanged
+        End If
     End Sub
     ''' <summary>
     ''' One handler serves all five buttons and dispatches on the control's Name, so renaming a
@@ -381,9 +395,9 @@ Public Class frmConfigurarEmpresaInformes
                 ' Looks up the focused row to read its Alternativo flag. Nothing happens when no
                 ' row matches.
                 foundRows = _
-                    taInformes.Select("Clave = '" & GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") & "' ")
+                    taInformes.Select("Clave = '" & Replace(CStr(GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave")), "'", "''") & "' ")
                 If foundRows.Length > 0 Then
-                    If Convert.ToBoolean(foundRows(0).Item("Alternativo")) Then
+                    If Not IsDBNull(foundRows(0).Item("Alternativo")) AndAlso Convert.ToBoolean(foundRows(0).Item("Alternativo")) Then
                         Alternativo()
                     Else
                         sStr = "El informe no tiene alternativos."
