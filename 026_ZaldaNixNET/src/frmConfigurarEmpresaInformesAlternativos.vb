@@ -45,10 +45,11 @@ Public Class frmConfigurarEmpresaInformesAlternativos
 
         frmDocum.ModoNuevo = True
 
+        daInformes.Update(taInformes)
         frmDocum.ShowDialog()
 
-        ' Fill appends rows, so the table is cleared first to avoid duplicates. Clearing also
-        ' discards grid deletions that have not been saved yet.
+        ' Fill appends rows, so the table is cleared first to avoid duplicates. Pending grid
+        ' changes are written before the dialog opens, so clearing loses nothing.
         taInformes.Clear()
         daInformes.Fill(taInformes)
 
@@ -92,6 +93,8 @@ Public Class frmConfigurarEmpresaInformesAlternativos
             ' This runs after the column setup, so a stored layout is applied on top of it.
             Aplicacion.RecuperaGridLayout(Miconexion, GridView1, "frmConfEmprInformesAlternativos", "CONFIGURACION COLUMNAS")
 
+            bRes = True
+
         Catch ex As Exception
             MsgBox("Error abriendo la conexión con " & BaseDatos & ": " & ex.Message, MsgBoxStyle.Critical)
             bRes = False
@@ -123,6 +126,7 @@ Public Class frmConfigurarEmpresaInformesAlternativos
 
         frmDocum.ModoNuevo = False
 
+        daInformes.Update(taInformes)
         frmDocum.ShowDialog()
 
         taInformes.Clear()
@@ -187,6 +191,7 @@ Public Class frmConfigurarEmpresaInformesAlternativos
             Return True
 
         Catch ex As Exception
+            MsgBox("Error cargando la auditoría: " & ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
 
@@ -221,6 +226,7 @@ Public Class frmConfigurarEmpresaInformesAlternativos
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
 
@@ -238,7 +244,9 @@ Public Class frmConfigurarEmpresaInformesAlternativos
         Text = Text & TipoInforme
 
         ConectarBD()
-        CargarAuditoria()
+        If Not CargarAuditoria() Then
+            Me.Close()
+        End If
 
     End Sub
 
@@ -256,13 +264,15 @@ Public Class frmConfigurarEmpresaInformesAlternativos
                 If taInformes.Rows.Count > 0 Then
                     Try
 
-                        GuardarDatosBD()
+                        If Not GuardarDatosBD() Then
+                            Exit Sub
+                        End If
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
                     End Try
                 End If
                 ' Button1 is the form's CancelButton, so pressing Escape also comes here and
-                ' saves. The form is disposed whether or not the save succeeded.
+                ' saves. The form stays open when the save reports a failure.
                 Me.Dispose()
 
             Case UCase("Button2")
@@ -282,7 +292,7 @@ Public Class frmConfigurarEmpresaInformesAlternativos
                     If i = vbYes Then
                         Try
                             ' This only marks the row as deleted in taInformes. The database is
-                            ' changed when the form is closed.
+                            ' changed when the form is closed or an editor dialog is opened.
                             GridView1.DeleteSelectedRows()
                         Catch ex As Exception
 
@@ -302,7 +312,9 @@ Public Class frmConfigurarEmpresaInformesAlternativos
     End Sub
 
     Private Sub GridControl1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridControl1.DoubleClick
-        EditarInforme()
+        If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") IsNot Nothing Then
+            EditarInforme()
+        End If
     End Sub
 
 End Class
