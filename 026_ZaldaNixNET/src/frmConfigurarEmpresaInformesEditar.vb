@@ -206,18 +206,18 @@ Public Class frmConfigurarEmpresaInformesEditar
         Try
             ' The registry keys are tried in order and the first non-empty default value is used.
             rk = Registry.ClassesRoot.OpenSubKey("Applications\crw32.exe\shell\Open\command", False)
-            sProgCrystal = rk.GetValue("")
+            If Not rk Is Nothing Then sProgCrystal = rk.GetValue("") : rk.Close()
             If Len(sProgCrystal) = 0 Then
                 rk = Registry.ClassesRoot.OpenSubKey("CrystalReports\shell\Open\command", False)
-                sProgCrystal = rk.GetValue("")
+                If Not rk Is Nothing Then sProgCrystal = rk.GetValue("") : rk.Close()
             End If
             If Len(sProgCrystal) = 0 Then
                 rk = Registry.ClassesRoot.OpenSubKey("Classes\Applications\crw32.exe\shell\Open\command", False)
-                sProgCrystal = rk.GetValue("")
+                If Not rk Is Nothing Then sProgCrystal = rk.GetValue("") : rk.Close()
             End If
             If Len(sProgCrystal) = 0 Then
                 rk = Registry.ClassesRoot.OpenSubKey("Classes\CrystalReports\shell\Open\command", False)
-                sProgCrystal = rk.GetValue("")
+                If Not rk Is Nothing Then sProgCrystal = rk.GetValue("") : rk.Close()
             End If
             ' The DDE switch and the quotes are removed so that the value can be checked with
             ' File.Exists and used to build the command line.
