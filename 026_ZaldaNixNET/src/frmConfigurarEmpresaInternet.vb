@@ -248,13 +248,15 @@ Public Class frmConfigurarEmpresaInternet
                 End If
             Catch ex As Exception
                 GuardarDatosBD = False
+                MsgBox("Error guardando los datos: " & ex.Message, vbCritical)
                 Exit Function
             End Try
 
             GuardarDatosBD = True
         Catch ex As Exception
             GuardarDatosBD = False
-        End Try 'No se muestra mensaje de error
+            MsgBox("Error guardando los datos: " & ex.Message, vbCritical)
+        End Try
     End Function
 
     Private Sub EditarTiendaPS()
@@ -306,6 +308,7 @@ Public Class frmConfigurarEmpresaInternet
 
     Private Sub frmConfigurarEmpresaInternet_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
         SalirForzadoConfiguracionEmpresa(False)
+        If MiConexion IsNot Nothing Then MiConexion.Dispose()
 
     End Sub
 
@@ -332,6 +335,10 @@ Public Class frmConfigurarEmpresaInternet
         HelpTopicId = "99900005"
 
         Call ConectarBD()
+        If taEmpresa Is Nothing Then
+            Me.Close()
+            Exit Sub
+        End If
         ' The audit table is the target for the rows added during GuardarDatosBD.
         Call CargarAuditoria()
 
@@ -384,9 +391,9 @@ Public Class frmConfigurarEmpresaInternet
                 ' Editar Tienda PS
                 If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "NumeroDeTienda") > 0 Then
                     EditarTiendaPS()
-                    ' Sets the flag to whether taPS holds pending changes, replacing any earlier
+                    ' Sets the flag when taPS holds pending changes, keeping any earlier
                     ' value.
-                    bModificado = (Not (taPS.GetChanges Is Nothing)) AndAlso (taPS.GetChanges.Rows.Count > 0)
+                    bModificado = bModificado OrElse ((Not (taPS.GetChanges Is Nothing)) AndAlso (taPS.GetChanges.Rows.Count > 0))
                 End If
 
             Case UCase("btEliminarTiendaPS")
@@ -407,7 +414,7 @@ Public Class frmConfigurarEmpresaInternet
             Case UCase("btNuevaTiendaPS")
                 'Nueva Tienda PS
                 NuevaTiendaPS()
-                bModificado = (Not (taPS.GetChanges Is Nothing)) AndAlso (taPS.GetChanges.Rows.Count > 0)
+                bModificado = bModificado OrElse ((Not (taPS.GetChanges Is Nothing)) AndAlso (taPS.GetChanges.Rows.Count > 0))
 
         End Select
     End Sub
