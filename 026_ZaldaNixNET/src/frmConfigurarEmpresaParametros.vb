@@ -66,6 +66,7 @@ Public Class frmConfigurarEmpresaParametros
             ' The form key and section here must match the ones used by GuardaGridLayout in
             ' Deactivate.
             RecuperaGridLayout(Me.MiConexion, Me.GridView1, "frmConfEmprParametros", "CONFIGURACION COLUMNAS")
+            Return True
 
         Catch ex As Exception
             MsgBox("Error abriendo la conexión con " & Aplicacion.BaseDatos & ": " & ex.Message, MsgBoxStyle.Critical)
@@ -98,9 +99,9 @@ Public Class frmConfigurarEmpresaParametros
         ObtenerClaveParametro = 1
         Try
             lPos = InStrRev(sTarea, " ")
-            If lPos > 0 Then
+            If lPos > 0 AndAlso IsNumeric(Mid(sTarea, lPos + 1, Len(sTarea) - lPos)) Then
                 ' The text after the last space must convert with CInt, e.g. "Ruta 12" gives 12;
-                ' otherwise the error is shown and 1 is returned.
+                ' otherwise 1 is returned.
                 ObtenerClaveParametro = CInt(Mid(sTarea, lPos + 1, Len(sTarea) - lPos))
             End If
         Catch ex As Exception
@@ -196,6 +197,7 @@ Public Class frmConfigurarEmpresaParametros
             CargarAuditoria = True
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             CargarAuditoria = False
         End Try
     End Function
@@ -246,8 +248,9 @@ Public Class frmConfigurarEmpresaParametros
                 GuardarDatosBD = True
             End If
 
-        Catch
+        Catch ex As Exception
             ' Algo raro ha ocurrido
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             GuardarDatosBD = False
         End Try
     End Function
@@ -272,6 +275,7 @@ Public Class frmConfigurarEmpresaParametros
 
         ' Runs on every close, whether or not a save happened.
         SalirForzadoConfiguracionEmpresa(False)
+        If Me.MiConexion IsNot Nothing Then Me.MiConexion.Dispose()
     End Sub
     Private Sub frmConfigurarEmpresaParametros_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode() = Keys.F1 Then
@@ -282,7 +286,11 @@ Public Class frmConfigurarEmpresaParametros
     Private Sub frmConfigurarEmpresaParametros_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Aplicacion.HelpTopicId = "99900005"
         m_bHemosGuardado = False
-        Me.ConectarBD()
+        If Not Me.ConectarBD() Then
+            m_bHemosGuardado = True
+            Me.Close()
+            Exit Sub
+        End If
         Call CargarAuditoria()
         ' Attached after the fill in ConectarBD, so loading the rows does not mark the table as
         ' modified.
@@ -301,7 +309,7 @@ Public Class frmConfigurarEmpresaParametros
             Case UCase("Button1")
                 If Me.taParametros.Rows.Count > 0 Then
                     Try
-                        GuardarDatosBD()
+                        If Not GuardarDatosBD() Then Exit Sub
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
                     End Try
