@@ -178,6 +178,7 @@ Public Class frmConfigurarEmpresaParametrosAlternativos
                 Return True
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
     End Function
@@ -236,7 +237,9 @@ Public Class frmConfigurarEmpresaParametrosAlternativos
 
     End Sub
     Private Sub GridControl1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridControl1.DoubleClick
-        Call EditarParametro()
+        If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") IsNot Nothing Then
+            Call EditarParametro()
+        End If
     End Sub
 #End Region
 
