@@ -82,6 +82,7 @@ Partial Class frmConfigurarEmpresaVentas
         Me.Label36 = New System.Windows.Forms.Label
         Me.CheckBox26 = New System.Windows.Forms.CheckBox
         Me.RadioButton1 = New System.Windows.Forms.RadioButton
+        Me.pnlTipoComision = New System.Windows.Forms.Panel
         Me.Label35 = New System.Windows.Forms.Label
         Me.TextBox4 = New System.Windows.Forms.TextBox
         Me.Label34 = New System.Windows.Forms.Label
@@ -677,7 +678,7 @@ Partial Class frmConfigurarEmpresaVentas
         Me.tbOtros.Controls.Add(Me.RadioButton2)
         Me.tbOtros.Controls.Add(Me.Label36)
         Me.tbOtros.Controls.Add(Me.CheckBox26)
-        Me.tbOtros.Controls.Add(Me.RadioButton1)
+        Me.tbOtros.Controls.Add(Me.pnlTipoComision)
         Me.tbOtros.Controls.Add(Me.Label35)
         Me.tbOtros.Controls.Add(Me.TextBox4)
         Me.tbOtros.Controls.Add(Me.Label34)
@@ -749,12 +750,20 @@ Partial Class frmConfigurarEmpresaVentas
         Me.CheckBox26.Text = "Base comisión con impuestos"
         Me.CheckBox26.UseVisualStyleBackColor = True
         '
+        'pnlTipoComision
+        '
+        Me.pnlTipoComision.Controls.Add(Me.RadioButton1)
+        Me.pnlTipoComision.Location = New System.Drawing.Point(114, 143)
+        Me.pnlTipoComision.Name = "pnlTipoComision"
+        Me.pnlTipoComision.Size = New System.Drawing.Size(96, 20)
+        Me.pnlTipoComision.TabIndex = 10
+        '
         'RadioButton1
         '
         Me.RadioButton1.AutoSize = True
         Me.RadioButton1.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.RadioButton1.Checked = True
-        Me.RadioButton1.Location = New System.Drawing.Point(114, 143)
+        Me.RadioButton1.Location = New System.Drawing.Point(0, 0)
         Me.RadioButton1.Name = "RadioButton1"
         Me.RadioButton1.Size = New System.Drawing.Size(96, 20)
         Me.RadioButton1.TabIndex = 10
@@ -1010,6 +1019,7 @@ Partial Class frmConfigurarEmpresaVentas
     Friend WithEvents Label33 As System.Windows.Forms.Label
     Friend WithEvents CheckBox25 As System.Windows.Forms.CheckBox
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlTipoComision As System.Windows.Forms.Panel
     Friend WithEvents Label35 As System.Windows.Forms.Label
     Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
     Friend WithEvents Label34 As System.Windows.Forms.Label
