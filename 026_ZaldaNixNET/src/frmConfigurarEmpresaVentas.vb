@@ -216,14 +216,16 @@ Public Class frmConfigurarEmpresaVentas
             daAuditoria.Update(taAuditoria)
             GuardarDatosBD = True
 
-        Catch
+        Catch ex As Exception
             GuardarDatosBD = False
+            MsgBox("Error guardando los datos: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Function
     ''' <summary>
     ''' This runs on every close, whether through Aceptar, Cancelar or Escape.
     ''' </summary>
     Private Sub frmConfigurarEmpresaVentas_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If Not MiConexion Is Nothing Then MiConexion.Dispose()
         Aplicacion.SalirForzadoConfiguracionEmpresa(False)
     End Sub
 
@@ -244,7 +246,10 @@ Public Class frmConfigurarEmpresaVentas
 
     Private Sub frmConfigurarEmpresaVentas_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Aplicacion.HelpTopicId = "99900005"
-        ConectarBD()
+        If Not ConectarBD() Then
+            Me.Close()
+            Exit Sub
+        End If
         RellenarCamposDesligados()
         CargarAuditoria()
         ' The handler is attached only after loading. Otherwise filling the bindings and selecting
