@@ -28,7 +28,7 @@ Public Class frmControlPresencia
             Case Keys.F12
                 BtAceptar_Click(sender, e)
             Case Keys.Escape
-                Me.Dispose()
+                Me.Close()
         End Select
     End Sub
 
@@ -43,7 +43,7 @@ Public Class frmControlPresencia
     End Sub
 
     Private Sub BtSalir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtSalir.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -245,9 +245,9 @@ Public Class frmControlPresencia
                 iMaxHorasEntreMarcaje = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametros WHERE Seccion='ControlHorario' AND Clave='MaxHorasEntreMarcaje'", "")
                 sTurnos = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametros WHERE Seccion='ControlHorario' AND Clave='Turnos'", "")
             Else
-                MargenPuntualidad = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametrosAlternativos WHERE Seccion='ControlHorario' AND Clave='MargenPuntualidad'", "")
-                iMaxHorasEntreMarcaje = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametrosAlternativos WHERE Seccion='ControlHorario' AND Clave='MaxHorasEntreMarcaje'", "")
-                sTurnos = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametrosAlternativos WHERE Seccion='ControlHorario' AND Clave='Turnos'", "")
+                MargenPuntualidad = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametrosAlternativos WHERE Seccion='ControlHorario' AND Clave='MargenPuntualidad' AND NumeroDeTienda=" & CInt(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text, " - "))) & " AND NumeroDeCaja=0", "")
+                iMaxHorasEntreMarcaje = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametrosAlternativos WHERE Seccion='ControlHorario' AND Clave='MaxHorasEntreMarcaje' AND NumeroDeTienda=" & CInt(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text, " - "))) & " AND NumeroDeCaja=0", "")
+                sTurnos = EjecutarScalar(MiConexion, "SELECT Valor FROM TpvParametrosAlternativos WHERE Seccion='ControlHorario' AND Clave='Turnos' AND NumeroDeTienda=" & CInt(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text, " - "))) & " AND NumeroDeCaja=0", "")
             End If
 
             dsDatos = New DataSet("ControlHorario")
@@ -351,7 +351,7 @@ __VALIDA_IMPUNTUALIDAD:
                         ' flagged: a limit of 12 and 13:30 worked give 12:00:00. A limit of 0
                         ' disables the check.
                         slDiferencia = fechaSalidaTurno.Subtract(fechaEntradaTurno)
-                        If iMaxHorasEntreMarcaje > 0 AndAlso slDiferencia.Hours >= iMaxHorasEntreMarcaje Then
+                        If iMaxHorasEntreMarcaje > 0 AndAlso slDiferencia.TotalHours >= iMaxHorasEntreMarcaje Then
                             TimeSpan.TryParse(iMaxHorasEntreMarcaje & ":00:00", slDiferencia)
                             dr("TiempoMaximoSuperado") = True
                         Else
@@ -494,11 +494,11 @@ __VALIDA_IMPUNTUALIDAD:
                     End With
                     dr("Entrada") = drs(0)("FechaEntrada").ToString
                     dr("Salida") = drs(0)("FechaSalida").ToString
-                    ' TimeSpan text of one day or more starts with the day count, as "1.00:15:00",
-                    ' and exactly one day plus minutes becomes "24:15:00". Other values keep their
+                    ' A span of one day or more is written as total hours, as "24:15:00" or
+                    ' "29:00:00". Other values keep their
                     ' first eight characters, as "08:30:00".
-                    If Mid(Mid(drs(0)("TotalTiempo").ToString, 1, 8), 1, 4) = "1.00" Then
-                        dr("Total") = "24" & Mid(drs(0)("TotalTiempo").ToString, 5, 6)
+                    If CType(drs(0)("TotalTiempo"), TimeSpan).Days > 0 Then
+                        dr("Total") = FormatoHorasTotales(CType(drs(0)("TotalTiempo"), TimeSpan))
                     Else
                         dr("Total") = Mid(drs(0)("TotalTiempo").ToString, 1, 8)
                     End If
@@ -507,8 +507,8 @@ __VALIDA_IMPUNTUALIDAD:
                         dr = dttHorarioTicket.NewRow
                         dr("Entrada") = drs(j)("FechaEntrada").ToString
                         dr("Salida") = drs(j)("FechaSalida").ToString
-                        If Mid(Mid(drs(j)("TotalTiempo").ToString, 1, 8), 1, 4) = "1.00" Then
-                            dr("Total") = "24" & Mid(drs(j)("TotalTiempo").ToString, 5, 6)
+                        If CType(drs(j)("TotalTiempo"), TimeSpan).Days > 0 Then
+                            dr("Total") = FormatoHorasTotales(CType(drs(j)("TotalTiempo"), TimeSpan))
                         Else
                             dr("Total") = Mid(drs(j)("TotalTiempo").ToString, 1, 8)
                         End If
@@ -552,6 +552,10 @@ __VALIDA_IMPUNTUALIDAD:
             MsgBox(ex.Message)
         End Try
     End Sub
+
+    Private Function FormatoHorasTotales(ByVal ts As TimeSpan) As String
+        Return (ts.Days * 24 + ts.Hours).ToString("00") & ":" & ts.Minutes.ToString("00") & ":" & ts.Seconds.ToString("00")
+    End Function
 
     Private Function TablaEmpresa() As DataTable
         Dim dtt As DataTable
@@ -611,6 +615,7 @@ __VALIDA_IMPUNTUALIDAD:
 
         sSqlstring = "SELECT Vendedor FROM TpvControlHorario WHERE Fecha>='" & sDesde & "' AND Fecha<='" & sHasta & "'"
         If iVendedor > 0 Then sSqlstring &= " AND Vendedor=" & iVendedor
+        sSqlstring &= " AND Tienda=" & CInt(Mid(cbTiendas.Text, 1, InStr(cbTiendas.Text, " - ")))
         sSqlstring &= " GROUP BY Vendedor ORDER BY Vendedor"
         dtt = EjecutarDT(sSqlstring, MiConexion)
         dtt.TableName = "VendedoresHorario"
@@ -638,7 +643,7 @@ __VALIDA_IMPUNTUALIDAD:
             End If
             For i = 0 To MListaHoras.Length - 1
                 Try
-                    MHorario = CDate(MListaHoras(i))
+                    MHorario = CDate(Split(MListaHoras(i), "-")(0))
                     Select Case sTipo
                         Case "E"
                             If lDiff = -1 OrElse Math.Abs(DateDiff(DateInterval.Minute, Mhora, CDate(Split(MListaHoras(i), "-")(0)))) < lDiff Then
