@@ -241,14 +241,16 @@ Public Class frmCopiaPersonalizada
             End If
 
             'Obtenemos los datos de usuario de la conexión
-            ini = New IniFileIO(Mid(gsFicheroIni, 1, InStrRev(gsFicheroIni, "\")) & "VgeSecur.ini")
-            txtUsuario.Text = Encriptar(ini.GetString("Seguridad", "IdUsuario", ""), True)
-            txtPwd.Text = Encriptar(ini.GetString("Seguridad", "Password", ""), True)
+            If Estado <> "E" Then
+                ini = New IniFileIO(Mid(gsFicheroIni, 1, InStrRev(gsFicheroIni, "\")) & "VgeSecur.ini")
+                txtUsuario.Text = Encriptar(ini.GetString("Seguridad", "IdUsuario", ""), True)
+                txtPwd.Text = Encriptar(ini.GetString("Seguridad", "Password", ""), True)
 
-            If txtUsuario.Text = "" Then
-                txtUsuario.Text = oIniIO.GetString("Seguridad", "Usuario", "vg")
-                If txtUsuario.Text = "vg" AndAlso txtPwd.Text = "" Then
-                    txtPwd.Text = "PASSWORD_PLACEHOLDER"
+                If txtUsuario.Text = "" Then
+                    txtUsuario.Text = oIniIO.GetString("Seguridad", "Usuario", "vg")
+                    If txtUsuario.Text = "vg" AndAlso txtPwd.Text = "" Then
+                        txtPwd.Text = "PASSWORD_PLACEHOLDER"
+                    End If
                 End If
             End If
 
@@ -305,7 +307,7 @@ Public Class frmCopiaPersonalizada
                 Next
             End If
 
-            If cbBases.Text = "" AndAlso Not bForzar Then cbBases.Text = oIniIO.GetString("Seguridad", "BaseDeDatos", cbBases.Items(0))
+            If cbBases.Text = "" AndAlso Not bForzar Then cbBases.Text = oIniIO.GetString("Seguridad", "BaseDeDatos", If(cbBases.Items.Count > 0, cbBases.Items(0).ToString, ""))
             If cbBases.Text = "" AndAlso cbBases.Items.Count > 0 Then cbBases.Text = cbBases.Items(0)
             If bForzar AndAlso cbBases.Items.Count > 0 Then cbBases.Text = cbBases.Items(0)
 
@@ -316,6 +318,8 @@ Public Class frmCopiaPersonalizada
         Catch exc As Exception
             Me.Cursor = Cursors.Default
             MsgBox("Error abriendo empresa " & exc.Message, MsgBoxStyle.Critical)
+        Finally
+            conBases.Dispose()
         End Try
 
     End Sub
