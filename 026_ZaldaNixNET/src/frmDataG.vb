@@ -193,6 +193,8 @@ Public Class frmDataG
                         Case E_EDICIO_GRUP
                             GrupModificat = False
                     End Select
+                Else
+                    Exit Sub
                 End If
 
             Case UCase("btCancelar")
