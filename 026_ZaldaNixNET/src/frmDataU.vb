@@ -44,6 +44,8 @@ Public Class frmDataU
 
     Private bCargando As Boolean = False
 
+    Private bConexionPropia As Boolean = False
+
     Private Const CONTA_VGE As String = "TelviZa Conta"
 
     Private Function ContabilidadTEN() As Boolean
@@ -75,6 +77,7 @@ Public Class frmDataU
         strConnectionString = Aplicacion.ObtenerConnectionStringConfiguracionEmpresa()
         Try
             MiConexion = New SqlClient.SqlConnection
+            bConexionPropia = True
             MiConexion.ConnectionString = strConnectionString
             MiConexion.Open()
         Catch ex As Exception
@@ -612,7 +615,9 @@ Public Class frmDataU
     End Sub
 
     Private Sub frmDataU_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-
+        If bConexionPropia AndAlso Not MiConexion Is Nothing Then
+            MiConexion.Dispose()
+        End If
     End Sub
 
     Private Sub frmDataU_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
@@ -773,6 +778,7 @@ Public Class frmDataU
         ' upper-cased, so "BtAceptar" matches the control "btAceptar".
         Select Case UCase(sender.name)
             Case UCase("BtAceptar")
+                bAceptar = True
                 If Validar_Dades(TextBoxUsuario) Then
 
                     Select Case EstatForm
@@ -798,6 +804,7 @@ Public Class frmDataU
                     Me.Visible = False
 
                 End If
+                bAceptar = False
                 ' Aceptar sets DialogResult OK on every path, including when code validation
                 ' fails, and Cancelar does the same. Callers learn the outcome from AltaUsuari and
                 ' UsuariModificat, not from the dialog result.
@@ -858,11 +865,10 @@ Public Class frmDataU
             .Usuari = Usuari
             .StartPosition = FormStartPosition.CenterScreen
             If .ShowDialog() = DialogResult.OK Then
-                ' The password dialog is disposed and the user marked changed only when it returns
-                ' OK.
-                .Dispose()
+                ' The user is marked changed only when the password dialog returns OK.
                 Canvis()
             End If
+            .Dispose()
         End With
     End Sub
 
@@ -891,7 +897,12 @@ Public Class frmDataU
         Dim sUsuarioSMTP As String = Trim(Aplicacion.UsuariAplicacio.SMTPUsuario)
         Dim sPasswordSMTP As String = Aplicacion.UsuariAplicacio.SMTPPassword
         ' CType of a non-numeric port throws InvalidCastException.
-        iPuerto = CType(Aplicacion.UsuariAplicacio.SMTPPuerto, Integer)
+        Try
+            iPuerto = CType(Aplicacion.UsuariAplicacio.SMTPPuerto, Integer)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Aplicacion.Traducir("Aviso"))
+            Exit Sub
+        End Try
         ' Nothing is sent unless both the sender and recipient addresses are non-empty.
         If Not sUsuari = "" And Not dUsuari = "" Then
             Aplicacion.EnviarMail(sUsuari, dUsuari, sServidor, sUsuarioSMTP, sPasswordSMTP, iPuerto)
