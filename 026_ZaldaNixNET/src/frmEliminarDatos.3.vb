@@ -4,6 +4,8 @@ Partial Public Class frmEliminarDatos
     Inherits System.Windows.Forms.Form
 
 #Region "Funciones de eliminación de datos"
+    Private blnErrorMarcando As Boolean
+
     Private Function EliminandoDatos() As Boolean
         Dim dt As DataTable
         Dim da As SqlDataAdapter
@@ -325,8 +327,10 @@ Partial Public Class frmEliminarDatos
 
             ElseIf RBDescatalogar.Checked Then
                 MarcarArticulos("Descatalogado", sWHERE)
+                If blnErrorMarcando Then Return False
             ElseIf RBObsoleto.Checked Then
                 MarcarArticulos("Obsoleto", sWHERE)
+                If blnErrorMarcando Then Return False
             End If
         End If
 
@@ -347,6 +351,7 @@ Partial Public Class frmEliminarDatos
 
         cmd = New SqlCommand
         sSQL = "" 'no debe dar error
+        blnErrorMarcando = False
 
         Try
             Me.Cursor = Cursors.WaitCursor
@@ -408,7 +413,7 @@ Partial Public Class frmEliminarDatos
             sSQL = sSQL & " WHERE ArticulosModelo.CodigoDeArticulo IN (SELECT ArticulosModelo.CodigoDeArticulo FROM ArticulosModelo"
             sSQL = sSQL & sInner
             sSQL = sSQL & " WHERE " & sCampo & " = 0"
-            sSQL = sSQL & IIf(sWHERE.Length > 0, " AND " & sWHERE, "")
+            sSQL = sSQL & IIf(sWHERE.Length > 0, " AND " & Replace(sWHERE, "Articulos.", "ArticulosModelo."), "")
             sSQL = sSQL & sGroup
             sSQL = sSQL & ")"
 
@@ -438,6 +443,7 @@ Partial Public Class frmEliminarDatos
             EscribirEnLog("Actualizados correctamente " & RA & " de ARTICULOS MODELO")
 
         Catch ex As Exception
+            blnErrorMarcando = True
             EscribirEnLog("Error actualizando artículos " & sSQL & ": " & ex.Message)
 
         End Try
