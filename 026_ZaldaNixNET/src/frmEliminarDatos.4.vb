@@ -427,9 +427,10 @@ Partial Public Class frmEliminarDatos
             PB.Value = 0
 
             sSQL = "INSERT INTO MovimientosCliente (CodigoCliente,Cuenta,Fecha,NumeroDocumento,CodigoConcepto,Serie,Importe,DH,Justificante) "
-            sSQL = sSQL & " SELECT CodigoCliente,Cuenta, CONVERT(DATETIME," & Me.DTMovClientesH.Text & "),0,CodigoConcepto,Serie,"
+            sSQL = sSQL & " SELECT CodigoCliente,Cuenta, CONVERT(DATETIME,'" & Me.DTMovClientesH.Text & "'),0,CodigoConcepto,Serie,"
             sSQL = sSQL & " SUM(Importe),DH,'Agru ' + CONVERT(nvarchar(10), GETDATE(), 103) "
             sSQL = sSQL & " FROM MovimientosCliente WHERE " & sWHERE & " GROUP BY CodigoCliente,Cuenta,CodigoConcepto,Serie,DH"
+            cm.CommandText = sSQL
             lNum = cm.ExecuteNonQuery()
             If PB.Value + 1 <= PB.Maximum Then PB.Value += 1
 
@@ -490,9 +491,10 @@ Partial Public Class frmEliminarDatos
             PB.Value = 0
 
             sSQL = "INSERT INTO MovimientosProveedor (CodigoProveedor,Cuenta,Fecha,NumeroDocumento,CodigoConcepto,Serie,Importe,DH,Justificante) "
-            sSQL = sSQL & " SELECT CodigoProveedor,Cuenta, CONVERT(DATETIME," & Me.DTMovProveedoresH.Text & "),0,CodigoConcepto,Serie,"
+            sSQL = sSQL & " SELECT CodigoProveedor,Cuenta, CONVERT(DATETIME,'" & Me.DTMovProveedoresH.Text & "'),0,CodigoConcepto,Serie,"
             sSQL = sSQL & " SUM(Importe),DH,'Agru ' + CONVERT(nvarchar(10), GETDATE(), 103) "
             sSQL = sSQL & " FROM MovimientosProveedor WHERE " & sWHERE & " GROUP BY CodigoProveedor,Cuenta,CodigoConcepto,Serie,DH"
+            cm.CommandText = sSQL
             lNum = cm.ExecuteNonQuery()
             If PB.Value + 1 <= PB.Maximum Then PB.Value += 1
 
@@ -555,9 +557,10 @@ Partial Public Class frmEliminarDatos
             PB.Value = 0
 
             sSQL = "INSERT INTO MovimientosBanco (CodigoDeBanco,Cuenta,Fecha,NumeroDocumento,CodigoConcepto,Serie,Importe,DH,Justificante) "
-            sSQL = sSQL & " SELECT CodigoDeBanco,Cuenta, CONVERT(DATETIME," & Me.DTMovBancosH.Text & "),0,CodigoConcepto,Serie,"
+            sSQL = sSQL & " SELECT CodigoDeBanco,Cuenta, CONVERT(DATETIME,'" & Me.DTMovBancosH.Text & "'),0,CodigoConcepto,Serie,"
             sSQL = sSQL & " SUM(Importe),DH,'Agru ' + CONVERT(nvarchar(10), GETDATE(), 103) "
             sSQL = sSQL & " FROM MovimientosBanco WHERE " & sWHERE & " GROUP BY CodigoDeBanco,Cuenta,CodigoConcepto,Serie,DH"
+            cm.CommandText = sSQL
             lNum = cm.ExecuteNonQuery()
             If PB.Value + 1 <= PB.Maximum Then PB.Value += 1
 
