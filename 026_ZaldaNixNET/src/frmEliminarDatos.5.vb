@@ -233,6 +233,7 @@ Partial Public Class frmEliminarDatos
         ' Builds a SQL Server login connection from the form fields. The connection stays open for
         ' the form's lifetime and is used by ObtenerFechaMenor.
         strConnectionString = "Initial Catalog=" & cbBases.Text & ";Data Source=" & cbServidor.Text & ";User Id=" & txtUsuario.Text & ";Pwd=" & txtPwd.Text
+        If MiConexion IsNot Nothing Then MiConexion.Close()
         MiConexion = New SqlConnection(strConnectionString)
         Try
             MiConexion.Open()
