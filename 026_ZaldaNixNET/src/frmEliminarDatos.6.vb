@@ -310,8 +310,12 @@ Partial Public Class frmEliminarDatos
                 ' and disables the shared controls.
                 ckMovAlmEliminar.Checked = False
                 If ckMovAlmacen.Checked = True Then
-                    ' The date and store controls are shared with ckMovAlmacen. Leaving here keeps
-                    ' them enabled for that box instead of running the disabling code below.
+                    ' The date and store controls are shared with ckMovAlmacen. They are turned back
+                    ' on for that box before leaving, instead of running the disabling code below.
+                    DTMovAlmacenD.Enabled = True
+                    DTMovAlmacenH.Enabled = True
+                    txtMovAlmacen.Enabled = True
+                    PiLupaMovAlmacen.Enabled = True
                     Exit Sub
                 End If
             End If
