@@ -37,8 +37,8 @@ Partial Public Class frmSeguretat
                 AltaGrup = .AltaGrup
                 GrupNou = .Grup
 
-                MiForm.Dispose()
             End If
+            MiForm.Dispose()
         End With
 
         If AltaGrup Then
@@ -161,8 +161,8 @@ Partial Public Class frmSeguretat
                 AltaGrup = .GrupModificat
                 GrupViejo = .Grup
 
-                MiForm.Dispose()
             End If
+            MiForm.Dispose()
 
             If .GrupModificat Then
 
@@ -203,6 +203,7 @@ Partial Public Class frmSeguretat
                         If itmX.CodiGrup = CodiGrupAntic Then
                             MiUsuario.GrupsUsuari.Remove(CodiGrupAntic)
                             MiUsuario.GrupsUsuari.Add(GrupNouModificat, GrupNouModificat.CodiGrup)
+                            Exit For
                         End If
                     Next
                 Next
@@ -322,12 +323,15 @@ Partial Public Class frmSeguretat
                     .GrupsAplicacio = Me.GrupsAplicacio
 
                     .StartPosition = FormStartPosition.CenterScreen
-                    If .ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    Try
+                        If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                        NomGrup = .GrupSeleccionat
+                            NomGrup = .GrupSeleccionat
 
+                        End If
+                    Finally
                         MiForm.Dispose()
-                    End If
+                    End Try
 
                 End With
 
