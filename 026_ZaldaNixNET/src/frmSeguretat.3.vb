@@ -71,10 +71,9 @@ Partial Public Class frmSeguretat
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     UsuariCorrecte = .AltaUsuari
                     Usuari = .Usuari
-                    ' The dialog's results are read before it is disposed. On Cancel it is not
-                    ' disposed here.
-                    fDataU.Dispose()
+                    ' The dialog's results are read before it is disposed.
                 End If
+                fDataU.Dispose()
             End With
 
             'Si s'ha introduit correctament, afegeix l'element a la llista
@@ -237,8 +236,8 @@ Partial Public Class frmSeguretat
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     UsuariCorrecte = .UsuariModificat
                     UsuariCol = .Usuari
-                    fDataU.Dispose()
                 End If
+                fDataU.Dispose()
             End With
 
             'Si s'ha introduit correctament, afegeix l'element a la llista
@@ -305,6 +304,7 @@ Partial Public Class frmSeguretat
 
         End Try
 
+        Return UsuariCorrecte
     End Function
 
     Private Sub EsborrarUsuari()
@@ -420,8 +420,8 @@ Partial Public Class frmSeguretat
                     .StartPosition = FormStartPosition.CenterScreen
                     If .ShowDialog = Windows.Forms.DialogResult.OK Then
                         UsuariPermisos = .UsuariSeleccionat
-                        frm.Dispose()
                     End If
+                    frm.Dispose()
                 End With
 
                 ' No chosen user means nothing changes and the function returns False.
@@ -527,8 +527,8 @@ Partial Public Class frmSeguretat
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
                     UsuariCorrecte = True
                     Usuari = .Usuari
-                    fPWD.Dispose()
                 End If
+                fPWD.Dispose()
             End With
 
             If UsuariCorrecte = True Then
