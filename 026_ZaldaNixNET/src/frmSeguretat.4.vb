@@ -217,6 +217,7 @@ Partial Public Class frmSeguretat
                         TransactionTraspaso.Commit()
                     Else
                         TransactionTraspaso.Rollback()
+                        TraspassarSSAEmpresa = False
                     End If
                 End If  'TransactionEngadirEmpresa=True
 
@@ -228,6 +229,7 @@ Partial Public Class frmSeguretat
                 Me.Cursor = Cursors.Default
             End If
         Catch x As Exception
+            TraspassarSSAEmpresa = False
             i = "Error traspasando seguridad a"
             Me.LabelInfo.Text = i & Space(1) & empresa
             System.Windows.Forms.Application.DoEvents()
@@ -394,13 +396,17 @@ Partial Public Class frmSeguretat
 
             'Ahora montamos el insert completo y solo queda (sin identidades):
             Dim MiStrColumns As String = ""
-            ' ROW_NUMBER needs an ORDER BY; a constant satisfies it without naming a column.
+            ' ROW_NUMBER needs an ORDER BY; lUnico gives a stable order when the table has it,
+            ' otherwise a constant satisfies it without naming a column.
             Dim strColumnaSelect As String = "(select 0)"
             For i = 0 To MiDt2.Rows.Count - 1
                 Dim bAuxiliar As Boolean
                 If MiDt2.Rows(i).Item("Columna").ToString.ToUpper = "UPSIZE_TS" _
                 OrElse MiDt2.Rows(i).Item("Columna").ToString.ToUpper = "LUNICO" Then
                     bAuxiliar = False
+                    If MiDt2.Rows(i).Item("Columna").ToString.ToUpper = "LUNICO" Then
+                        strColumnaSelect = "[" & MiDt2.Rows(i).Item("Columna") & "]"
+                    End If
                 Else
                     bAuxiliar = True
                 End If
