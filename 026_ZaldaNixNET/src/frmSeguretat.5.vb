@@ -459,6 +459,7 @@ Error_trap:
                         Usuari = Me.UsuarisAplicacio.Usuaris(Me.ListUsuarios.Items(Me.ListUsuarios.SelectedIndices(0)).Text)
                         Gridpermis = GridControlPermisosUsuario
                     Else
+                        bUpdatando = False
                         Return
                     End If
                 Case 1 'Cambio de permisosa un grupo
@@ -528,7 +529,7 @@ Error_trap:
                             Me.UsuarisAplicacio.Usuaris(Usuari.CodiUsuari).AfegirAGrup(Grup)
 
                             'se comprueba si el usuario es el mismo que esta viendose para refrescar la pestaña de permisos
-                            If Usuari.CodiUsuari = Me.UsuarisAplicacio.Usuaris(Me.ListUsuarios.Items(Me.ListUsuarios.SelectedIndices(0)).Text).CodiUsuari Then
+                            If Me.ListUsuarios.SelectedItems.Count > 0 AndAlso Usuari.CodiUsuari = Me.UsuarisAplicacio.Usuaris(Me.ListUsuarios.Items(Me.ListUsuarios.SelectedIndices(0)).Text).CodiUsuari Then
                                 Me.RefrescarPermisosUsuariEnSSTab = True
                             End If
 
