@@ -107,7 +107,7 @@ Partial Public Class frmSeguretat
                         Aplicacion.HelpTopicId = "99900601"
                 End Select
                 If Not bFet Then
-                    TabSeguretat.TabPages(I).Focus()
+                    TabSeguretat.SelectedTab = TabSeguretat.TabPages(I)
                     HabilitarCmds(I)
                 End If
             End If
@@ -366,10 +366,11 @@ Partial Public Class frmSeguretat
     Protected Sub ItemList_OnClick(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Dispatch is by menu caption, so these cases must match the texts added in
-        ' ActivarMenuContextualUsuarios/Grupos exactly. Every case assumes an item is selected in
-        ' its list.
+        ' ActivarMenuContextualUsuarios/Grupos exactly. Every case does nothing unless an item is
+        ' selected in its list.
         Select Case sender.text
             Case "Editar usuario..."
+                If ListUsuarios.SelectedIndices.Count = 0 Then Exit Sub
 
                 If ControlUsuarioAdministrador(True) Then
 
@@ -377,10 +378,12 @@ Partial Public Class frmSeguretat
                 End If
 
             Case "Cambiar contraseña..."
+                If ListUsuarios.SelectedIndices.Count = 0 Then Exit Sub
                 CambiarPassWord((ListUsuarios.Items(ListUsuarios.SelectedIndices(0)).Text))
 
 
             Case "Copiar permisos de usuario..."
+                If ListUsuarios.SelectedIndices.Count = 0 Then Exit Sub
 
                 If ControlUsuarioAdministrador(False) Then
                     If CopiarPermisosUsuari((ListUsuarios.Items(ListUsuarios.SelectedIndices(0)).Text)) Then
@@ -390,12 +393,14 @@ Partial Public Class frmSeguretat
                 End If
 
             Case "Editar grupo..."
+                If ListGrupos.SelectedIndices.Count = 0 Then Exit Sub
 
                 If ControlGrupoAdministradores(True) Then
                     EditarGrup(ListGrupos.Items(ListGrupos.SelectedIndices(0)).Text)
                 End If
 
             Case "Copiar permisos de grupo..."
+                If ListGrupos.SelectedIndices.Count = 0 Then Exit Sub
                 If ControlGrupoAdministradores(False) Then
 
                     CopiarPermisosGrup((ListGrupos.Items(ListGrupos.SelectedIndices(0)).Text))
