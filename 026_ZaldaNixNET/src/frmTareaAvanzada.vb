@@ -151,6 +151,7 @@ Public Class frmTareaAvanzada
                 End If
             Else
                 ckAct.Checked = True
+                UPHora.Value = DatePart(DateInterval.Hour, Now)
             End If
         Catch ex As Exception
             MsgBox("Error cargando tarea: " & ex.Message)
@@ -218,8 +219,8 @@ Public Class frmTareaAvanzada
     End Sub
 
     Private Sub BtRuta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtRuta.Click
-        FD.ShowDialog()
         FD.Filter = "Ejecutables|*.exe|Archivos bat|*.bat"
+        If FD.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         txtAplicacion.Text = FD.FileName
         PosicionarControles()
         If InStr(txtAplicacion.Text.ToUpper, "VGECOM") > 0 Then
@@ -240,8 +241,7 @@ Public Class frmTareaAvanzada
             If path = "" Then path = Application.StartupPath
             FD.InitialDirectory = path
             FD.Filter = "Todos los archivos|*.*"
-            FD.ShowDialog()
-            TxtFicheroFlag.Text = FD.InitialDirectory
+            If FD.ShowDialog() = Windows.Forms.DialogResult.OK Then TxtFicheroFlag.Text = System.IO.Path.GetDirectoryName(FD.FileName)
         Catch
         End Try
     End Sub
@@ -324,9 +324,10 @@ Public Class frmTareaAvanzada
             If InStr(txtAplicacion.Text.ToUpper, "VGECOM") > 0 Then
 
 
-                ' New tasks default to the current hour, which is always within the 0 to 23 range
-                ' of UPHora.
-                UPHora.Value = IIf(Estado = "E", Hora, DatePart(DateInterval.Hour, Now))
+                ' New tasks keep the hour shown, or the current hour when the control was disabled;
+                ' both are always within the 0 to 23 range of UPHora.
+                UPHora.Value = IIf(Estado = "E", Hora, IIf(UPHora.Enabled, UPHora.Value, DatePart(DateInterval.Hour, Now)))
+                UPHora.Enabled = True
                 ckApp.Visible = IIf(Estado = "E", False, True)
                 ckApp.Enabled = True
                 ckApp.Checked = False
@@ -335,7 +336,7 @@ Public Class frmTareaAvanzada
                 PnApp.Visible = False
                 Me.Height = 460
             Else
-                UPHora.Value = IIf(Estado = "E", Hora, DatePart(DateInterval.Hour, Now))
+                UPHora.Value = IIf(Estado = "E", Hora, IIf(UPHora.Enabled, UPHora.Value, DatePart(DateInterval.Hour, Now)))
                 UPHora.Enabled = True
                 ckApp.Visible = IIf(Estado = "E", False, True)
                 ckApp.Enabled = True
@@ -378,7 +379,7 @@ Public Class frmTareaAvanzada
                 cbServidor.Items.Add(sServidor)
 
             Next
-            If cbServidor.Items.Count = 0 Then
+            If oDS.Rows.Count = 0 Then
                 If strServidor <> "" Then
                     cbServidor.Items.Clear()
                     cbServidor.Items.Add(strServidor)
@@ -391,8 +392,8 @@ Public Class frmTareaAvanzada
 
             End If
 
-            ' "(LOCAL)" is always added first, so it becomes the default selection.
-            cbServidor.Text = cbServidor.Items(0)
+            ' The first entry becomes the default selection when no server is set yet.
+            If cbServidor.Text = "" Then cbServidor.Text = cbServidor.Items(0)
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
