@@ -78,6 +78,7 @@ Public Class frmTraspaso
             Dim strWhere As String
             Dim sTablaAnt As String = ""
             Dim sErrores As String = ""
+            Dim bIncompleto As Boolean = False
 
             Call SeleccionarTablasMigrar()
 
@@ -115,6 +116,7 @@ Public Class frmTraspaso
                             EscribeLog(Format(Now, "HH:mm:ss") & "  IMPOSIBLE TRASPASAR: " & dr("Tabla"))
                             lbTabla.Text = "IMPOSIBLE TRASPASAR: " & dr("Tabla")
                             Application.DoEvents()
+                            bIncompleto = True
                             Exit For
                         End If
                     End If
@@ -127,7 +129,10 @@ Public Class frmTraspaso
                     ' A False result ends the run only when "Parar proceso si existe error" is
                     ' checked. Otherwise the next table is processed.
                     If TraspasarTodosLosDatos(dr("Tabla"), 1, "CodigoDeArticulo") = False Then
-                        If ckErrores.Checked Then Exit For
+                        If ckErrores.Checked Then
+                            bIncompleto = True
+                            Exit For
+                        End If
                     End If
                     If bPararProceso Then Exit For
                 End If
@@ -138,10 +143,12 @@ Public Class frmTraspaso
 
             If bPararProceso Then
                 MsgBox("Tranferencia interrumpida por el usuario", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Traspaso de Datos")
+            ElseIf bIncompleto Then
+                MsgBox("Tranferencia no completada", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Traspaso de Datos")
             Else
                 pbTotal.Value = pbTotal.Maximum
                 MsgBox("Tranferencia completada", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Traspaso de Datos")
-                ' OK is set only when the run ends without a stop request.
+                ' OK is set only when the run ends without a stop request or an early exit.
                 btSalir.DialogResult = DialogResult.OK
             End If
 
@@ -187,7 +194,7 @@ Public Class frmTraspaso
         Dim iCont, iTot As Integer
         Dim StDatos As DataTable
         Dim rdoVersions As Long
-        Dim bCampoIdentidad As Boolean
+        Dim bCampoIdentidad, bTriggersDeshabilitados As Boolean
 
         'Inicializar estándares
         sSQL = ""
@@ -210,6 +217,7 @@ Public Class frmTraspaso
             sCampoIdentidad = "(select 0)"
 
             Call ModificarTriggers(sTabla, False)
+            bTriggersDeshabilitados = True
 
             If sTabla = "InventarioFisico" Then
                 sCampoArticulo = "Articulo"
@@ -283,7 +291,7 @@ Public Class frmTraspaso
                 sErr = ""
                 Ejecutar(MiConexion, sSQL, sErr, rdoVersions)
                 ' An SQL error is shown and ends this table's loop. The function then goes on to
-                ' re-enable triggers and return True.
+                ' re-enable triggers and return False.
                 If sErr <> "" Then
                     MsgBox(sErr)
                     rdoVersions = 0
@@ -297,7 +305,10 @@ Public Class frmTraspaso
                 End If
                 pbTabla.Value = iCont
                 Application.DoEvents()
-                If bPararProceso Then Exit Try 'usuario cancela
+                If bPararProceso Then
+                    Call ModificarTriggers(sTabla, True)
+                    Exit Try 'usuario cancela
+                End If
                 If rdoVersions <= 0 Then
                     rdoVersions = 0
                 Else
@@ -311,10 +322,10 @@ Public Class frmTraspaso
 
             Call ModificarTriggers(sTabla, True)
 
-            Return True
+            Return sErr = ""
 
         Catch ex As Exception
-            If sTabla = "ArticulosModelo" Then
+            If bTriggersDeshabilitados Then
                 Call ModificarTriggers(sTabla, True)
             End If
             EscribeLog("Error traspasando tabla " & sTabla & " :" & ex.Message & " sSQL: " & sSQL)
