@@ -96,7 +96,7 @@ Public Class frmSeccionFicha
             Else
                 sNombre = Trim(txCliente.Text)
             End If
-            If ComprobarExisteCliente(sNombre) Then
+            If IsNumeric(sNombre) AndAlso ComprobarExisteCliente(sNombre) Then
                 txCliente.Text = sNombre & " - " & NombreCliente(CLng(sNombre))
                 If txCliente.Text <> Cliente Then
                     For i = 0 To dttMesas.Rows.Count - 1
@@ -203,21 +203,20 @@ Public Class frmSeccionFicha
                     With drMesa
                         Select Case .RowState
                             Case DataRowState.Added
-                                GuardarEnBase = Insert(drMesa)
-                                If GuardarEnBase Then .AcceptChanges()
+                                If Insert(drMesa) Then .AcceptChanges() Else GuardarEnBase = False
                             Case DataRowState.Deleted
                                 .RejectChanges()
                                 Delete(drMesa)
                                 .Delete()
                                 .AcceptChanges()
                             Case DataRowState.Modified
-                                GuardarEnBase = Actualizar(drMesa)
-                                If GuardarEnBase Then .AcceptChanges()
+                                If Actualizar(drMesa) Then .AcceptChanges() Else GuardarEnBase = False
                         End Select
                     End With
                 Next
             End With
 
+            If dttMesas.Rows.Count > 0 Then
             Const sQuery = "SELECT * FROM Secciones WHERE SeccionId=N'"
             Dim sSentencia As String
 
@@ -244,6 +243,7 @@ Public Class frmSeccionFicha
                     sSentencia = sSentencia & " WHERE SeccionID=N'" & TextoSQL(dttMesas.Rows(0).Item("Salon")) & "'"
                     VGSQL.ExecuteSQL(sSentencia, False, True)
                 End If
+            End If
             End If
 
         Else
@@ -295,7 +295,7 @@ Public Class frmSeccionFicha
         End If
         oComm.ExecuteNonQuery()
 
-        dttResultado = VGSQL.ExecuteSQL2DT("SELECT * FROM TpvVentasEnReposo WHERE NumeroDeTienda=" & dr.Item("NumeroDeTienda") & " AND NumeroDeCaja=" & dr.Item("Caja") & " AND SeccionID='" & TextoSQL(dr.Item("Salon")) & "'", False, True)
+        dttResultado = VGSQL.ExecuteSQL2DT("SELECT * FROM TpvVentasEnReposo WHERE NumeroDeTienda=" & dr.Item("NumeroDeTienda") & " AND NumeroDeCaja=" & dr.Item("Caja") & " AND Mesa=" & dr.Item("Mesa") & " AND SeccionID='" & TextoSQL(dr.Item("Salon")) & "'", False, True)
         If Not dttResultado Is Nothing AndAlso dttResultado.Rows.Count > 0 Then
             sSentencia = "UPDATE TpvVentasEnReposo SET Observaciones = @Nombre, CodigoDeCliente = @CodigoDeCliente, Tarifa=@Tarifa WHERE Mesa = @Mesa AND NumeroDeTienda=@NumeroDeTienda AND NumeroDeCaja=@Caja AND SeccionID=@Salon"
         Else
@@ -581,7 +581,7 @@ Public Class frmSeccionFicha
 
             dttResultado = VGSQL.ExecuteSQL2DT(sSentencia, False, True)
             For i = 0 To dttResultado.Rows.Count - 1
-                sSentencia = "DELETE FROM TPVVentasEnReposo WHERE NumeroDeTienda=" & dttResultado.Rows(i).Item("NumeroDeTienda") & " AND NumeroDeCaja=" & dttResultado.Rows(i).Item("NumeroDeCaja") & " AND Mesa=" & dttResultado.Rows(i).Item("Mesa")
+                sSentencia = "DELETE FROM TPVVentasEnReposo WHERE NumeroDeTienda=" & dttResultado.Rows(i).Item("NumeroDeTienda") & " AND NumeroDeCaja=" & dttResultado.Rows(i).Item("NumeroDeCaja") & " AND Mesa=" & dttResultado.Rows(i).Item("Mesa") & " AND SeccionId='" & TextoSQL(dttResultado.Rows(i).Item("SeccionId")) & "'"
                 oComm.CommandText = sSentencia
                 oComm.ExecuteNonQuery()
             Next
@@ -602,7 +602,7 @@ Public Class frmSeccionFicha
 
             dttResultado = VGSQL.ExecuteSQL2DT(sSentencia, False, True)
             For i = 0 To dttResultado.Rows.Count - 1
-                sSentencia = "DELETE FROM TPVVentasEnReposoLin WHERE NumeroDeTienda=" & dttResultado.Rows(i).Item("NumeroDeTienda") & " AND NumeroDeCaja=" & dttResultado.Rows(i).Item("NumeroDeCaja") & " AND Mesa=" & dttResultado.Rows(i).Item("Mesa") & " AND Contador=" & dttResultado.Rows(i).Item("Contador")
+                sSentencia = "DELETE FROM TPVVentasEnReposoLin WHERE NumeroDeTienda=" & dttResultado.Rows(i).Item("NumeroDeTienda") & " AND NumeroDeCaja=" & dttResultado.Rows(i).Item("NumeroDeCaja") & " AND Mesa=" & dttResultado.Rows(i).Item("Mesa") & " AND Contador=" & dttResultado.Rows(i).Item("Contador") & " AND SeccionId='" & TextoSQL(dttResultado.Rows(i).Item("SeccionId")) & "'"
                 oComm.CommandText = sSentencia
                 oComm.ExecuteNonQuery()
             Next
@@ -658,6 +658,10 @@ Public Class frmSeccionFicha
                 If pnbEliminar.Visible Then
                     dr = dttMesas.Rows(GC.Tag)
                     dr.Delete()
+                    If dr.RowState = DataRowState.Detached Then
+                        pnbSiguiente.Tag = Math.Min(CInt(GC.Tag), dttMesas.Rows.Count - 1)
+                        GC.Tag = pnbSiguiente.Tag
+                    End If
                     If pnbSiguiente.Tag < 0 Then
                         Me.DialogResult = Windows.Forms.DialogResult.Cancel
                         Me.Dispose()
@@ -778,7 +782,9 @@ Public Class frmSeccionFicha
             If OFD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Try
                     Me.Cursor = Cursors.WaitCursor
-                    Pi.EditValue = System.Drawing.Image.FromFile(OFD.FileName)
+                    Using imgArchivo As Image = System.Drawing.Image.FromFile(OFD.FileName)
+                        Pi.EditValue = CType(New Bitmap(imgArchivo), Image)
+                    End Using
                     If Me.Pi.Height > Pi.Image.Height And Me.Pi.Width > Me.Pi.Image.Width Then
                         Pi.Properties.SizeMode = DevExpress.XtraEditors.Controls.PictureSizeMode.Clip
                     Else
@@ -792,6 +798,7 @@ Public Class frmSeccionFicha
                     File.Delete(Application.StartupPath & "\imagen.png")
                     dttMesas.Rows(GC.Tag).Item("Imagen") = arrImagen
                 Catch ex As Exception
+                    MsgBox(ex.Message)
                 End Try
             End If
             Me.Cursor = Cursors.Default
