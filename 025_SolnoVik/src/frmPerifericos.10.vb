@@ -140,7 +140,7 @@ Partial Public Class frmPerifericos
                 Sql = "INSERT INTO TPVPerifericos  (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto,"
                 Sql &= " NombreWin,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
 
-                Sql &= " VALUES(" & intNumeroDeTienda & "," & intNumeroDeCaja & ",3,N'" & Replace(txNomV.Text, "'", "''") & "','V','W','" & _
+                Sql &= " VALUES(" & intNumeroDeTienda & "," & intNumeroDeCaja & ",3,N'" & Replace(txNomV.Text, "'", "''") & "','V','W',N'" & _
                     Replace(CType(cbDriverV, DevExpress.XtraEditors.TextEdit).Text, "'", "''") & "',"
                 Sql &= "1," & NumeroSQL(CType(cbVCharset, DevExpress.XtraEditors.TextEdit).Text) & "," & _
                     NumeroSQL(CType(cbVCC, DevExpress.XtraEditors.TextEdit).Text) & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
@@ -186,14 +186,14 @@ Partial Public Class frmPerifericos
                 Sql &= " NumeroDePuerto,Activo,IdCharset,IdCodigoDeControl,FechaUltimaModificacion)"
 
                 Sql &= " VALUES(" & intNumeroDeTienda & "," & intNumeroDeCaja & ",3,N'" & Replace(txNomV.Text, "'", "''") & "','V','P'," & _
-                        NumeroSQL(Mid(CType(cbLPTV, DevExpress.XtraEditors.TextEdit).Text, 3)) & "," 'en el puerto paralelo LPT
+                        NumeroSQL(Mid(CType(cbLPTV, DevExpress.XtraEditors.TextEdit).Text, 4)) & "," 'en el puerto paralelo LPT
 
                 Sql &= "1," & NumeroSQL(CType(cbVCharset, DevExpress.XtraEditors.TextEdit).Text) & "," & _
                     NumeroSQL(CType(cbVCC, DevExpress.XtraEditors.TextEdit).Text) & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
 
             Else
                 Sql = "UPDATE TPVPerifericos   SET NombrePeriferico =N'" & Replace(txNomV.Text, "'", "''") & "',TipoPuerto ='P',NumeroDePuerto = " & _
-                        NumeroSQL(Mid(CType(cbLPTV, DevExpress.XtraEditors.TextEdit).Text, 3)) & ","
+                        NumeroSQL(Mid(CType(cbLPTV, DevExpress.XtraEditors.TextEdit).Text, 4)) & ","
                 Sql &= "IdCharset = " & NumeroSQL(CType(cbVCharset, DevExpress.XtraEditors.TextEdit).Text) & ",IdCodigoDeControl = " & _
                     NumeroSQL(CType(cbVCC, DevExpress.XtraEditors.TextEdit).Text)
                 Sql &= ",FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103)"
