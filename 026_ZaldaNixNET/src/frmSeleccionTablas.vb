@@ -47,10 +47,10 @@ Public Class frmSeleccionTablas
         sTbl = Split(Tablas, ";")
 
         If CargarTabla() Then
-            ' The last element of Split is never marked, so each preselected name must end with
-            ' ";". For example, "A;B;" marks A and B.
-            For n = 0 To UBound(sTbl) - 1
-                MarcarTablas(sTbl(n), True)
+            ' Every non-empty element of Split is marked, with or without a trailing ";". For
+            ' example, "A;B" and "A;B;" both mark A and B.
+            For n = 0 To UBound(sTbl)
+                If sTbl(n) <> "" Then MarcarTablas(sTbl(n), True)
             Next
             CargarGrid()
         Else
