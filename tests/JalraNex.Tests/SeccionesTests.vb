@@ -236,4 +236,62 @@ Public Class SeccionesTests
         End Using
     End Sub
 
+    ' Runs a step while a timer answers every other form it opens (a message box) with OK.
+    Private Shared Sub ConAvisos(ByVal frm As Windows.Forms.Form, ByVal oPaso As Action)
+        Using oTemporizador As New Windows.Forms.Timer With {.Interval = 200}
+            AddHandler oTemporizador.Tick, Sub()
+                                               For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToList()
+                                                   If f IsNot frm Then f.DialogResult = Windows.Forms.DialogResult.OK
+                                               Next
+                                           End Sub
+            oTemporizador.Start()
+            oPaso()
+            oTemporizador.Stop()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AcceptWithNoStoreChosenAsksForOne()
+        Dim sIni As String = Windows.Forms.Application.StartupPath & "\VGETpvNet.ini"
+        Try
+            Using frm As frmINI = FormularioINI()
+                Control(frm, "cbTienda").Text = ""
+                Control(frm, "cbCaja").Text = ""
+                ConAvisos(frm, Sub() Control(frm, "pnbAceptar").PerformClick())
+                Assert.NotEqual(Windows.Forms.DialogResult.OK, frm.DialogResult)
+            End Using
+        Finally
+            If File.Exists(sIni) Then File.Delete(sIni)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClientCodeWithTrailingLettersIsRefused()
+        Using frm As New frmSeccionFicha()
+            frm.Modo = "E"
+            frm.Seccion = "Terraza"
+            frm.Show()
+            Windows.Forms.Application.DoEvents()
+            Control(frm, "txCliente").Text = "1abc"
+            ConAvisos(frm, Sub() GetType(frmSeccionFicha).GetMethod("txCliente_LostFocus", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, {frm, EventArgs.Empty}))
+            Assert.Equal("", Control(frm, "txCliente").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RenameStandsWhenTheCentralServiceCannotBeReached()
+        ' The company's central web service is set, but nothing answers at its address.
+        VGSQL.ExecuteSQL("UPDATE Empresa SET UrlWS='http://127.0.0.1:9/'", False, False)
+        Assert.True(Aplicacion.CargarValores(False))
+        Using frm As New frmCambioNombre()
+            frm.Seccion = "Terraza"
+            frm.Show()
+            Windows.Forms.Application.DoEvents()
+            Control(frm, "txSeccion").Text = "Jardín"
+            ConAvisos(frm, Sub() Control(frm, "pnbAceptar").PerformClick())
+            Assert.Equal(Windows.Forms.DialogResult.OK, frm.DialogResult)
+        End Using
+        Assert.Equal({1}, Mesas("Jardín"))
+    End Sub
+
 End Class

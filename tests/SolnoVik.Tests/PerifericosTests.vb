@@ -199,4 +199,79 @@ Public Class PerifericosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TestPrintCountsTheTwoUnitsOfItsLine()
+        Dim sSalida As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt")
+        Dim oPrograma As Process = Programa(AppDomain.CurrentDomain.BaseDirectory)
+        Try
+            Assert.Contains("Unidades:   2,00", Esperar(Function() If(File.Exists(sSalida), File.ReadAllText(sSalida), "")))
+        Finally
+            Terminar(oPrograma)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FiscalTicketPrinterTestPrintRecordsTheLineQuantity()
+        ' A till whose ticket printer is the OPOS fiscal printer FISCAL (a row as the central sends it).
+        VGSQL.ExecuteSQL("UPDATE TPVPerifericos SET TipoPeriferico='F', NombreWin='FISCAL' WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=1", False, True)
+        File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PosDevices.xml"), "<PosDevices><Device Type=""FiscalPrinter"" Name=""FISCAL"" /></PosDevices>")
+        Dim sSalida As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FISCAL.txt")
+        File.Delete(sSalida)
+        Dim oPrograma As Process = Programa(AppDomain.CurrentDomain.BaseDirectory)
+        Try
+            Dim iIntentos As Integer = 0
+            While Not (File.Exists(sSalida) AndAlso File.ReadAllText(sSalida).Contains("END RECEIPT")) AndAlso iIntentos < 300
+                Threading.Thread.Sleep(100) : iIntentos += 1
+            End While
+            Assert.Matches("ITEM .* 50\.00 x2 ", File.ReadAllText(sSalida))
+        Finally
+            Terminar(oPrograma)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TicketPrinterOnParallelPortIsSavedWithItsPortNumber()
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDTPuertoLPT").Checked = True
+        Control("cbLPT").Text = "LPT1"
+        Control("btGrabarT").PerformClick()
+        Dim dt As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM TPVPerifericos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=1", False, False)
+        Assert.Equal("P", dt.Rows(0)("TipoPuerto"))
+        Assert.Equal(1, CInt(dt.Rows(0)("NumeroDePuerto")))
+    End Sub
+
+    <Fact>
+    Public Sub ScaleDriverCanBeChosenUnderTheDriverOption()
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDBPuertoDriver").Checked = True
+        Assert.True(Control("cbDriverB").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ScaleSavedWithoutCharsetOrControlCodeIsStoredAndReported()
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDBPuertoDriver").Checked = True
+        Control("cbBCharset").Text = ""
+        Control("cbBCC").Text = ""
+        ' The user reads each message the save shows (Mono's message box keeps it in msgbox_text) and closes it.
+        Dim alMensajes As New List(Of String)
+        Dim oTemporizador As New Timer With {.Interval = 200}
+        AddHandler oTemporizador.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms
+                                               If f IsNot frm Then alMensajes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))) : f.Close() : Exit For
+                                           Next
+                                       End Sub
+        oTemporizador.Start()
+        Control("btGrabarB").PerformClick()
+        oTemporizador.Stop()
+        Assert.Equal("B", VGSQL.ExecuteSQLScalar("SELECT TipoPeriferico FROM TPVPerifericos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=5", False))
+        Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionOK")}, alMensajes)
+    End Sub
+
 End Class

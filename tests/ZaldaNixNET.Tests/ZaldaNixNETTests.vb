@@ -315,6 +315,165 @@ Public Class ZaldaNixNETTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UsuarioSinMarcaDeEnvioSmtpSaleEnUsuariosYGrupos()
+        ' A user as the till's central service writes it (no SMTP sending flag); the administrator
+        ' may manage users
+        srv.Ejecutar("INSERT INTO Usuarios (Codigo, Clave, Credenciales) VALUES ('tienda1', 'pw', 1)")
+        srv.Ejecutar("INSERT INTO PermisosUsuarios (Codigo, Tarea, Escritura) VALUES ('Administrador', 'U0601', 1)")
+        Aplicacion.Usuario_Aplicacion = ""
+        Try
+            Dim frm As New frmSeguretat
+            frm.Show()
+            Application.DoEvents()
+            ' The user opens the Usuarios tab
+            Miembro(frm, "TabSeguretat").SelectedTab = Miembro(frm, "TabUsuarios")
+            Assert.True(CType(Miembro(frm, "ListUsuarios"), ListView).Items.ContainsKey("tienda1"))
+            frm.Dispose()
+        Finally
+            srv.Ejecutar("DELETE FROM Usuarios WHERE Codigo='tienda1'")
+            srv.Ejecutar("DELETE FROM PermisosUsuarios WHERE Codigo='Administrador'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ParametroSinMarcaDeAlternativoSeLee()
+        ' A parameter row as other programs write it (no Alternativo)
+        srv.Ejecutar("INSERT INTO EmpresaParametros (Seccion, Clave, Valor) VALUES ('General', 'UsuariosForzarNivel', 'S')")
+        Try
+            Using cn As SqlConnection = srv.Conexion()
+                Assert.Equal("S", Aplicacion.Parametro(cn, "General", "UsuariosForzarNivel"))
+            End Using
+        Finally
+            srv.Ejecutar("DELETE FROM EmpresaParametros WHERE Seccion='General' AND Clave='UsuariosForzarNivel'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EliminarMovimientosDeClienteDejaElSaldoAgrupado()
+        srv.Ejecutar("INSERT INTO MovimientosCliente (CodigoCliente, Cuenta, Fecha, CodigoConcepto, Serie, Importe, DH) VALUES (7, '430007', '2025-03-10', 'FAC', 'A', 100, 'D')")
+        srv.Ejecutar("INSERT INTO MovimientosCliente (CodigoCliente, Cuenta, Fecha, CodigoConcepto, Serie, Importe, DH) VALUES (7, '430007', '2025-03-12', 'FAC', 'A', 50, 'D')")
+        Dim frm As New frmEliminarDatos
+        frm.Show()
+        Miembro(frm, "cbServidor").Text = Aplicacion.Servidor
+        Miembro(frm, "txtUsuario").Text = "vg"
+        Miembro(frm, "txtPwd").Text = Servidores.Clave
+        Miembro(frm, "cbBases").Focus()
+        Miembro(frm, "cbBases").Text = "EMPRESA"
+        Miembro(frm, "btConectar").PerformClick()
+        Miembro(frm, "TbEliminar").SelectedTab = Miembro(frm, "TbMov")
+        Miembro(frm, "ckMovClientes").Checked = True
+        Miembro(frm, "DTMovClientesD").Value = New Date(2025, 1, 1)
+        ' As Aceptar runs it once the user confirms
+        Assert.True(Llamar(frm, "EliminandoDatos"))
+        frm.Dispose()
+        ' The movements up to today are left as one grouped movement, dated today, with their sum
+        Assert.Equal(1, CInt(srv.Ejecutar("SELECT COUNT(*) FROM MovimientosCliente WHERE CodigoCliente=7")))
+        Assert.Equal(150D, CDec(srv.Ejecutar("SELECT Importe FROM MovimientosCliente WHERE CodigoCliente=7")))
+        Assert.Equal(Today, CDate(srv.Ejecutar("SELECT Fecha FROM MovimientosCliente WHERE CodigoCliente=7")))
+    End Sub
+
+    <Fact>
+    Public Sub ControlDePresenciaLimitaUnMarcajeDeMasDeUnDia()
+        srv.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('General', 'ControlHorario', 'MaxHorasEntreMarcaje', '12')")
+        srv.Ejecutar("INSERT INTO Vendedores (Vendedor, Nombre, Obsoleto) VALUES (6, 'Leo', 0)")
+        ' Entry yesterday, exit forgotten until today: 25 hours
+        srv.Ejecutar("INSERT INTO TPVControlHorario (Tienda, Caja, Vendedor, Fecha, ConceptoId) VALUES (1, 1, 6, '" & Format(Today.AddDays(-1), "yyyy-MM-dd") & " 09:00:00', 'HE')")
+        srv.Ejecutar("INSERT INTO TPVControlHorario (Tienda, Caja, Vendedor, Fecha, ConceptoId) VALUES (1, 1, 6, '" & Format(Today, "yyyy-MM-dd") & " 10:00:00', 'HS')")
+        Try
+            Dim frm As New frmControlPresencia
+            frm.Show()
+            Miembro(frm, "cbVendedores").SelectedItem = "6 - Leo"
+            Miembro(frm, "cbPeriodo").SelectedItem = "Ayer"
+            Miembro(frm, "BtAceptar").PerformClick()
+            frm.Dispose()
+        Finally
+            srv.Ejecutar("DELETE FROM TPVParametros WHERE Seccion='ControlHorario'")
+        End Try
+        Dim ds As New DataSet
+        ds.ReadXml(Aplicacion.ObtenerDirectorioVge() & "reports\ControlHorario.xml")
+        Assert.Equal("12:00:00", ds.Tables("VendedoresHorario").Rows(0)("SumTotalTiempo").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub SeleccionDeTablasConservaLaUltimaTablaElegida()
+        ' Copia personalizada > Tablas, opened again on the list it saved ("A;B", no trailing ";")
+        Dim frm As New frmSeleccionTablas With {.Conexion = srv.CadenaConexion, .Tablas = "Bancos;Auditoria"}
+        frm.Show()
+        Miembro(frm, "BtAceptar").PerformClick()
+        Assert.Contains("Auditoria", Split(frm.Tablas, ";"))
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AlmacenGrabaLaSeleccionPorAntiguedad()
+        Dim frm As New frmConfigurarEmpresaAlmacen
+        frm.Show()
+        Miembro(frm, "RadioButton5").Checked = True
+        Miembro(frm, "RadioButton9").Checked = True
+        Miembro(frm, "Button1").PerformClick()
+        Miembro(frm, "btAceptar").PerformClick()
+        Assert.Equal("A", srv.Ejecutar("SELECT TipoSeleccion FROM Empresa"))
+    End Sub
+
+    <Fact>
+    Public Sub GeneralAceptadaGuardaLaPoblacionYLaFechaDeCierreQueTenia()
+        srv.Ejecutar("UPDATE Empresa SET FechaCierre=NULL, CodigoPostal='17001', Poblacion='Girona'")
+        Dim frm As New frmConfigurarEmpresaGeneral
+        frm.Show()
+        Miembro(frm, "btAceptar").PerformClick()
+        Assert.Equal(DBNull.Value, srv.Ejecutar("SELECT FechaCierre FROM Empresa"))
+        Assert.Equal("Girona", srv.Ejecutar("SELECT Poblacion FROM Empresa"))
+    End Sub
+
+    <Fact>
+    Public Sub FabricacionGrabaUnaCasillaConElUltimoNumeroDeOrdenYaUsado()
+        srv.Ejecutar("UPDATE Empresa SET UltimoNumeroOrdenFabricacion='5', CalculoNecesidadesModoExtendido=0")
+        srv.Ejecutar("INSERT INTO OrdenesFabricacion (NumeroOF) VALUES (5)")
+        Dim frm As New frmConfigurarEmpresaFabricacion
+        frm.Show()
+        ' The order number box shows the stored 5 (Mono leaves a Text-bound NumericUpDown's Value at 0)
+        Miembro(frm, "NumericUpDown2").Value = 5
+        Miembro(frm, "CheckBox5").Focus()
+        Miembro(frm, "CheckBox5").Checked = True
+        Miembro(frm, "btAceptar").Focus()
+        Miembro(frm, "btAceptar").PerformClick()
+        Assert.Equal(True, srv.Ejecutar("SELECT CalculoNecesidadesModoExtendido FROM Empresa"))
+    End Sub
+
+    <Fact>
+    Public Sub InformeNuevoTrasElNueveEsElDiez()
+        srv.Ejecutar("DELETE FROM EmpresaInformes")
+        srv.Ejecutar("INSERT INTO EmpresaInformes (Clave, Valor, Documento) VALUES ('ALBARAN 9', 'Albaran', '0')")
+        Dim inf As New frmConfigurarEmpresaInformes
+        inf.Show()
+        Dim sClave As String = Nothing
+        Dim tmr As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler tmr.Tick, Sub()
+                                 For Each ed As frmConfigurarEmpresaInformesEditar In Application.OpenForms.OfType(Of frmConfigurarEmpresaInformesEditar).ToList()
+                                     tmr.Stop()
+                                     sClave = Miembro(ed, "TextBox1").Text
+                                     ed.Close()
+                                 Next
+                             End Sub
+        Miembro(inf, "Button2").PerformClick()
+        inf.Dispose()
+        srv.Ejecutar("DELETE FROM EmpresaInformes")
+        Assert.Equal("ALBARAN 10", sClave)
+    End Sub
+
+    <Fact>
+    Public Sub ArchivoAceptaUnNombreQueAcabaComoUnaDimension()
+        Dim frm As New frmConfigurarEmpresaArchivo
+        frm.Show()
+        ' "Ante" (suede) is how FABRICANTE ends, but no dimension of that name exists
+        Miembro(frm, "TextBox1").Focus()
+        Miembro(frm, "TextBox1").Text = "Ante"
+        Miembro(frm, "TextBox2").Focus()
+        Assert.Equal("Ante", Miembro(frm, "TextBox1").Text)
+        frm.Dispose()
+    End Sub
+
     ' A message box shown by the program is an error of the job under test
     Public Sub Dispose() Implements IDisposable.Dispose
         dialogos.Dispose()
