@@ -87,11 +87,11 @@ Public Class PerifericosTests
         If Not oPrograma.WaitForExit(10000) Then oPrograma.Kill()
     End Sub
 
-    ''' <summary>What sLeer gives once it holds the whole ticket (its CAMBIO line), or after 30 s.</summary>
-    Private Shared Function Esperar(ByVal sLeer As Func(Of String)) As String
+    ''' <summary>What sLeer gives once it holds sFin (by default the CAMBIO line that ends a ticket), or after 30 s.</summary>
+    Private Shared Function Esperar(ByVal sLeer As Func(Of String), Optional ByVal sFin As String = "CAMBIO") As String
         Dim sTexto As String = sLeer()
         Dim iIntentos As Integer = 0
-        While Not sTexto.Contains("CAMBIO") AndAlso iIntentos < 300
+        While Not sTexto.Contains(sFin) AndAlso iIntentos < 300
             Threading.Thread.Sleep(100) : iIntentos += 1
             sTexto = sLeer()
         End While
@@ -107,6 +107,7 @@ Public Class PerifericosTests
             Dim sTexto As String = Esperar(Function() If(File.Exists(sSalida), File.ReadAllText(sSalida), ""))
             Assert.Contains("           Empresa de prueba            ", sTexto)
             Assert.Contains("TOTAL                             100,00", sTexto)
+            Assert.Contains("Unidades:   2,00", sTexto)
         Finally
             Terminar(oPrograma)
         End Try
@@ -200,17 +201,6 @@ Public Class PerifericosTests
     End Sub
 
     <Fact>
-    Public Sub TestPrintCountsTheTwoUnitsOfItsLine()
-        Dim sSalida As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt")
-        Dim oPrograma As Process = Programa(AppDomain.CurrentDomain.BaseDirectory)
-        Try
-            Assert.Contains("Unidades:   2,00", Esperar(Function() If(File.Exists(sSalida), File.ReadAllText(sSalida), "")))
-        Finally
-            Terminar(oPrograma)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub FiscalTicketPrinterTestPrintRecordsTheLineQuantity()
         ' A till whose ticket printer is the OPOS fiscal printer FISCAL (a row as the central sends it).
         VGSQL.ExecuteSQL("UPDATE TPVPerifericos SET TipoPeriferico='F', NombreWin='FISCAL' WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=1", False, True)
@@ -219,11 +209,7 @@ Public Class PerifericosTests
         File.Delete(sSalida)
         Dim oPrograma As Process = Programa(AppDomain.CurrentDomain.BaseDirectory)
         Try
-            Dim iIntentos As Integer = 0
-            While Not (File.Exists(sSalida) AndAlso File.ReadAllText(sSalida).Contains("END RECEIPT")) AndAlso iIntentos < 300
-                Threading.Thread.Sleep(100) : iIntentos += 1
-            End While
-            Assert.Matches("ITEM .* 50\.00 x2 ", File.ReadAllText(sSalida))
+            Assert.Matches("ITEM .* 50\.00 x2 ", Esperar(Function() If(File.Exists(sSalida), File.ReadAllText(sSalida), ""), "END RECEIPT"))
         Finally
             Terminar(oPrograma)
         End Try
