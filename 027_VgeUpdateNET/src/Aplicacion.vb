@@ -414,7 +414,7 @@ Public Class Aplicacion
             sVersion = Leer_Ini(sEntrada1, sEntrada, sFichero, True)
             sVersionVG = Split(sVersion, ".")
             If UBound(sVersionVG) = 3 Then
-                sVersion = sVersionVG(0) & "." & sVersionVG(1) & "." & sVersionVG(3)
+                sVersion = sVersionVG(0) & "." & sVersionVG(1) & "." & sVersionVG(2)
 
                 Grabar_Ini(sEntrada1, sEntrada, sVersion, sFichero)
                 sVersion = Leer_Ini(sEntrada1, sEntrada, sFichero, True)
@@ -1017,7 +1017,7 @@ Public Class Aplicacion
                                     If lFile = ZIP_VGETenDataIO Then
                                         CopiarFichero(sRutaAplicacion & "\ClientUpdate\Conta\Resources\TENDATAIO.DLL", sRutaAplicacion & "\ClientUpdate\Conta\TENDATAIO.DLL")
                                     End If
-                                    bOk = 1
+                                    If bOk <> 0 Then bOk = 1
                                     ObtenerVersionesArchivosDescomprimidos(sVersiones, lFile)
                                     ActualizarVersionUpdateFTP(lFile, sVersiones(lFile))
                                 Else
@@ -1032,7 +1032,7 @@ Public Class Aplicacion
                             End If
                         End If
                     Else
-                        bOk = 4
+                        If bOk <> 0 Then bOk = 4
                         sMensaje = "El fichero no se encuentra en el equipo host (" & m_FicherosZip(lFile) & ")."
                         If LicenciaFREE Then
                             If m_FicherosZip(lFile).ToUpper = "VGE.ZIP" Then Continue For
@@ -1528,17 +1528,17 @@ Public Class Aplicacion
         Next
         If Not servicio Is Nothing Then
             servicio.Refresh()
-            servicio.WaitForStatus(ServiceControllerStatus.Stopped)
+            If servicio.Status = ServiceControllerStatus.StopPending Then servicio.WaitForStatus(ServiceControllerStatus.Stopped)
             If servicio.Status <> ServiceControllerStatus.Running Then
                 Try
                     servicio.Start()
                     servicio.Refresh()
-                    Do While Not servicio.Status = ServiceControllerStatus.Running
+                    Do While servicio.Status = ServiceControllerStatus.StartPending
                         servicio.Refresh()
                     Loop
                     If bVisualizarDatosParaINI Then MsgBox("Servicio iniciado con éxito", MsgBoxStyle.Information, "Aviso")
                     EscribirEnLog("Iniciado servicio " & sServicio & " -> Desde VgeUpdateNet")
-                    IniciarServicio = True
+                    IniciarServicio = (servicio.Status = ServiceControllerStatus.Running)
                 Catch ex As Exception
                     If bVisualizarDatosParaINI Then MsgBox("Error iniciando el servicio: " & ex.Message, MsgBoxStyle.Exclamation, "Aviso")
                 End Try
@@ -2058,7 +2058,7 @@ Public Class Aplicacion
                 For lCont = 0 To lTamanyoCopia - 1
                     If System.IO.File.Exists(sRutaOrigenCopiaFicheros & datFicheros(lCont)) Then
                         SetAttr(sRutaOrigenCopiaFicheros & datFicheros(lCont), FileAttribute.Normal)
-                        bCopiado = CopiarFichero(sRutaOrigenCopiaFicheros & datFicheros(lCont), sRutaDestinoCopiaFicheros & datFicheros(lCont))
+                        bCopiado = CopiarFichero(sRutaOrigenCopiaFicheros & datFicheros(lCont), sRutaDestinoCopiaFicheros & datFicheros(lCont)) And bCopiado
                     End If
                 Next
             End If
@@ -2082,7 +2082,7 @@ Public Class Aplicacion
                         BarraProceso(1, sProcessMessage, lCont)
                         If System.IO.File.Exists(sRutaOrigenCopiaFicheros & "bin\" & datFicheros(lCont)) Then
                             SetAttr(sRutaOrigenCopiaFicheros & "bin\" & datFicheros(lCont), FileAttribute.Normal)
-                            bCopiado = CopiarFichero(sRutaOrigenCopiaFicheros & "bin\" & datFicheros(lCont), sRutaDestinoCopiaFicheros & "bin\" & datFicheros(lCont))
+                            bCopiado = CopiarFichero(sRutaOrigenCopiaFicheros & "bin\" & datFicheros(lCont), sRutaDestinoCopiaFicheros & "bin\" & datFicheros(lCont)) And bCopiado
                         End If
                     Next
                 End If
