@@ -27,18 +27,30 @@ Public Class ActualizacionTests
                 End Using
             End Using
             File.WriteAllText(Path.Combine(ftp.Carpeta, "VGE.zip"), "no descargar")
-            File.WriteAllText(Path.Combine(Application.StartupPath, "VGEUpdate.INI"), "[ConfiguracionFTP]" & vbCrLf & "HostFtp=ftp://127.0.0.1:" & ftp.Puerto & vbCrLf & "UsuarioFtp=update" & vbCrLf & "PasswordFtp=update" & vbCrLf & "ModoPasivo=S" & vbCrLf)
-            Dim sIni As String = Path.Combine(sInstalacion, "ZALDANIX.INI")
-            File.WriteAllText(sIni, "[Path aplicación]" & vbCrLf & "Path=" & sInstalacion & vbCrLf)
-            Aplicacion.gsFicheroini = sIni
-            Aplicacion.sServidorSQL = "127.0.0.1"
-            Aplicacion.sTipoAplicacion = "1"
-            Aplicacion.sDerechosActualizacion = "TelviZa_Tpv_EXE~1.2.3~2;"
-
-            Assert.True(Aplicacion.ComprobarYActualizarDelFTP())
+            Assert.True(DescargarTpv(ftp, sInstalacion, "1.2.2.9"))
 
             Assert.Equal("version nueva", File.ReadAllText(Path.Combine(sInstalacion, "ClientUpdate", "Tpv", "Nuevo.txt")))
             Assert.False(File.Exists(Path.Combine(sInstalacion, "ClientUpdate", "Temp", "VGE.zip")))
+        End Using
+    End Sub
+
+    Private Shared Function DescargarTpv(ByVal ftp As FtpServidor, ByVal sInstalacion As String, ByVal sVersionGuardada As String) As Boolean
+        File.WriteAllText(Path.Combine(Application.StartupPath, "VGEUpdate.INI"), "[ConfiguracionFTP]" & vbCrLf & "HostFtp=ftp://127.0.0.1:" & ftp.Puerto & vbCrLf & "UsuarioFtp=update" & vbCrLf & "PasswordFtp=update" & vbCrLf & "ModoPasivo=S" & vbCrLf & "[UltimaActualizacionCliente]" & vbCrLf & "VersionTPVNet=" & sVersionGuardada & vbCrLf)
+        Dim sIni As String = Path.Combine(sInstalacion, "ZALDANIX.INI")
+        File.WriteAllText(sIni, "[Path aplicación]" & vbCrLf & "Path=" & sInstalacion & vbCrLf)
+        Aplicacion.gsFicheroini = sIni
+        Aplicacion.sServidorSQL = "127.0.0.1"
+        Aplicacion.sTipoAplicacion = "1"
+        Aplicacion.sDerechosActualizacion = "TelviZa_Tpv_EXE~1.2.3~2;"
+        Return Aplicacion.ComprobarYActualizarDelFTP()
+    End Function
+
+    <Fact>
+    Public Sub ComprobarYActualizarDelFTP_ZipDanadoSeInformaComoErrorAunqueFaltenOtrosZip()
+        Using ftp As New FtpServidor("update", "update")
+            File.WriteAllText(Path.Combine(ftp.Carpeta, "VGETpvNet.zip"), "no es un zip")
+
+            Assert.False(DescargarTpv(ftp, Temporal(), ""))
         End Using
     End Sub
 
