@@ -1,4 +1,0 @@
-Partial Public Class frmVentas
-    Inherits DevExpress.XtraEditors.XtraForm
-
-End Class

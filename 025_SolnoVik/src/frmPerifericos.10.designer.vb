@@ -1,4 +1,0 @@
-Partial Class frmPerifericos
-    Inherits DevExpress.XtraEditors.XtraForm
-
-End Class

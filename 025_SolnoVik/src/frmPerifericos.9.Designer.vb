@@ -1,4 +1,0 @@
-Partial Public Class frmPerifericos
-    Inherits DevExpress.XtraEditors.XtraForm
-
-End Class
