@@ -1,4 +1,4 @@
-// Stands in for the outside SMS gateway that 018's EnviarSMS (4-EnviarSMS.vb) calls: an XML
+// Stands in for the outside SMS gateway that 018's EnviarSMS (EnviarSMS.vb) calls: an XML
 // document in the "xml" query argument of a POST to /xmlapi/smsgw.cgi. An <sms> (user, password,
 // src, dst/num, txt, schedule) is checked against the account, appended to the outbox file and
 // charged one credit per number; a <userinfo> returns the credit left. Answers

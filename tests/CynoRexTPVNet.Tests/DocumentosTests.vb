@@ -246,7 +246,7 @@ Public Class DocumentosTests
         oBase.Ejecutar("DELETE FROM Modistas")
         oBase.Ejecutar("INSERT INTO Modistas (Codigo, Nombre, Tienda) VALUES ('1', 'Carmen', '1')")
         oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('General', 'Configuracion', 'Sector', 'CONF')")
-        ' The parameters loaded anew, as the sales screen's restart does (frmVentas.46).
+        ' The parameters loaded anew, as the sales screen's restart does (frmVentas.RefrescarPantalla).
         Parametros.[Shared].Instancia = 0
         Parametros.General.Configuracion.Instancia = 0
         Aplicacion.CargarParametros()

@@ -43,7 +43,7 @@ Public Module Tienda
         oBase.Ejecutar("INSERT INTO TPVVentasEnReposo (NumeroDeTienda, Mesa, NumeroDeCaja, Capacidad, Situacion, Observaciones, TipoDeDocumento, NumeroDeDocumento, TipoDeDocumentoOrigen, SerieDocumento, DocumentoImpreso, CodigoDeCliente, SeccionId, ClienteVentasConImpuestosIncluido, ClienteRegargoEnImpuestos, ClienteExentoDeImpuestos, Tarifa, TarifaImpuestosIncluidos, ClienteHabitual, CodigoDeVendedorUltimo, PorDescuentoUltimo, NumeroDeDocumentoOrigen, PosicionCinta, FormatoDocumento, Posicion) VALUES (1, 0, 1, 0, 0, 'Venta 0', '', 0, '', '', 0, 0, '1', 1, 0, 0, '1', 1, 0, 1, 0, '', 0, '', 0)")
         Aplicacion.CambioIdioma("ESP")
         Aplicacion.CargarDatosTienda()
-        ' The parameters are loaded anew, as the sales screen's restart does (frmVentas.46).
+        ' The parameters are loaded anew, as the sales screen's restart does (frmVentas.RefrescarPantalla).
         Parametros.[Shared].Instancia = 0
         Parametros.Impresion.Existencias.Instancia = 0
         Parametros.Impresion.Ticket.Instancia = 0
