@@ -4,6 +4,6 @@ Module Main
     ''' </summary>
     Public Sub Main()
         Application.EnableVisualStyles()
-        Application.Run(New Form1)
+        Application.Run(New frmINI)
     End Sub
 End Module

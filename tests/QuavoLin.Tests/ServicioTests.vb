@@ -18,9 +18,9 @@ Public Class ServicioTests
 
     ''' <summary>Fills the editor's fields and saves them as its Aceptar button does after the connection test.</summary>
     Private Sub GuardarConEditor(ByVal sServidor As String, ByVal sBase As String, ByVal sUsuario As String, ByVal sClave As String)
-        Dim tForm As Type = GetType(TorvaRia.INI.Form1)
+        Dim tForm As Type = GetType(TorvaRia.INI.frmINI)
         tForm.GetField("sSettingsPath", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, sXml)
-        Using f As New TorvaRia.INI.Form1
+        Using f As New TorvaRia.INI.frmINI
             tForm.GetMethod("LoadSettings", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
             f.Controls.Find("cbServidor", True)(0).Text = sServidor
             f.Controls.Find("cbBases", True)(0).Text = sBase
@@ -176,8 +176,8 @@ Public Class ServicioTests
 
     <Fact>
     Public Sub ElEditorConservaLaBaseSiSeCancelaLaBusquedaDelFichero()
-        Dim tForm As Type = GetType(TorvaRia.INI.Form1)
-        Using f As New TorvaRia.INI.Form1
+        Dim tForm As Type = GetType(TorvaRia.INI.frmINI)
+        Using f As New TorvaRia.INI.frmINI
             f.Controls.Find("txPwd", True)(0).Text = "clave"
             f.Controls.Find("cbBases", True)(0).Text = "/datos/tienda.sdf"
             ' The user closes the file dialog with Cancel.

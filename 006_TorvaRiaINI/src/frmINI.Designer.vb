@@ -1,4 +1,4 @@
-Partial Public Class Form1
+Partial Public Class frmINI
     Inherits DevExpress.XtraEditors.XtraForm
 
     'Form reemplaza a Dispose para limpiar la lista de componentes.
@@ -260,7 +260,7 @@ Partial Public Class Form1
         '
         Me.OFD.DefaultExt = "sdf"
         '
-        'Form1
+        'frmINI
         '
         Me.Appearance.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Appearance.Options.UseFont = True
@@ -289,7 +289,7 @@ Partial Public Class Form1
         Me.Controls.Add(Me.Label2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.KeyPreview = True
-        Me.Name = "Form1"
+        Me.Name = "frmINI"
         Me.Text = "Configuración Servicio Comunicaciones Central"
         CType(Me.cbServidor.Properties, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.txUsuario.Properties, System.ComponentModel.ISupportInitialize).EndInit()

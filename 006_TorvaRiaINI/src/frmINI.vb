@@ -7,7 +7,7 @@ Imports System.Data.SqlServerCe
 Imports Microsoft.SqlServer.Management.Smo
 
 
-Partial Public Class Form1
+Partial Public Class frmINI
 
     Public Sub New()
         MyBase.New()
@@ -260,7 +260,7 @@ Partial Public Class Form1
         txUsuario.Enabled = Not Aplicacion.blnSQLCompact
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmINI_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The settings file sits next to the executable, named by dropping "2.INI.exe". For
         ' example "C:\Svc\Com2.INI.exe" becomes "C:\Svc\Com.xml".
         sSettingsPath = Assembly.GetEntryAssembly.Location.Replace("2.INI.exe", ".xml")
