@@ -10,7 +10,7 @@ Public Class frmManagement
     ''' </summary>
     Private sError As String = ""
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmManagement_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Ini As IniFileIO = Nothing
 
         If System.IO.File.Exists(Application.StartupPath & "\VGETpvNet.ini") Then
@@ -138,7 +138,7 @@ Public Class frmManagement
     End Sub
 #End Region
 
-    Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub frmManagement_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' 40 leaves room for the form border, e.g. 600 - 96 - 22 - 40 = 442.
         TVTablas.Height = Me.Height - TVTablas.Top - Me.BarraEstado.Height - 40
         DGV.Height = Me.Height - DGV.Top - Me.BarraEstado.Height - 40

@@ -2,7 +2,7 @@ Imports IniFileIO = TelviZa.Helpers.IniFileIO
 
 Public Class frmMantenimiento
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMantenimiento_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ICFG As IniFileIO = Nothing
         ' Without the settings file, both fields stay empty and the user must choose a database.
         If System.IO.File.Exists(Application.StartupPath & "\VGETpvNet.ini") Then

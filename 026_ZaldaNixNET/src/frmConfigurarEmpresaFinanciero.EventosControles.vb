@@ -149,11 +149,11 @@ Partial Public Class frmConfigurarEmpresaFinanciero
         End Try
     End Sub
 
-    Private Sub TextBox39_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxINI.TextChanged
+    Private Sub TextBoxINI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxINI.TextChanged
 
     End Sub
 
-    Private Sub Label104_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelINI.Click
+    Private Sub LabelINI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelINI.Click
 
     End Sub
 

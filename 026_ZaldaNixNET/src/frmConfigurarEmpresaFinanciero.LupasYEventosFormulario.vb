@@ -286,7 +286,7 @@ Partial Public Class frmConfigurarEmpresaFinanciero
 
 #Region "Simular Tabulador con INTRO"
 
-    Private Sub frmConfigurarEmpresaArchivo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
+    Private Sub frmConfigurarEmpresaFinanciero_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         ' Aplicacion.Intro makes the Enter key act as Tab.
         Aplicacion.Intro(sender, e)
     End Sub
@@ -306,7 +306,7 @@ Partial Public Class frmConfigurarEmpresaFinanciero
         End If
     End Sub
 
-    Private Sub frmConfigurarEmpresaArchivo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmConfigurarEmpresaFinanciero_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' This is set on load so that F1 opens this screen's help topic.
         Aplicacion.HelpTopicId = "99900005"

@@ -245,7 +245,7 @@ Partial Public Class frmConfigurarEmpresaGeneral
 
     End Sub
 
-    Private Sub frmConfigurarEmpresa_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmConfigurarEmpresaGeneral_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         HelpTopicId = "99900005"
         If ConectarBD() = True Then
