@@ -11,7 +11,7 @@ Imports ICSharpCode.SharpZipLib
 
 Partial Public Class ServicioComunicaciones
 
-#Region " - Clases -"
+#Region "Alta/Modificacion Conceptos, Departamentos, Divisas e Idiomas"
 
     ''' <summary>
     ''' Inserts (bAlta true) or updates one accounting concept. The parameters are untyped, and

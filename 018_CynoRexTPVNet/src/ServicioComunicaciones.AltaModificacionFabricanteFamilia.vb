@@ -3,7 +3,7 @@ Imports CynoRex.TPV.Net.Utilidades.XML
 Partial Public Class ServicioComunicaciones
 
 
-#Region "Utilidades/Funciones auxiliares"
+#Region "Alta/Modificacion Fabricante y Familia"
 
     ''' <summary>
     ''' Inserts or updates one manufacturer by building the SQL text inline, except the image, which

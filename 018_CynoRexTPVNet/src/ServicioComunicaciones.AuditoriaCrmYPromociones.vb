@@ -9,7 +9,7 @@ Imports ICSharpCode.SharpZipLib.Zip
 Partial Public Class ServicioComunicaciones
 
 
-#Region "Auditoria y Cola de mensajes"
+#Region "Auditoria, CRM y promociones"
 
 
     ''' <summary>

@@ -2,7 +2,7 @@ Imports CynoRex.Helpers
 
 Partial Public Class ServicioComunicaciones
 
-#Region "Funciones de Verifone"
+#Region "Generar movimientos de almacen"
 
 
     ''' <summary>

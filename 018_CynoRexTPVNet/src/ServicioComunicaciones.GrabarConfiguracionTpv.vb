@@ -270,7 +270,7 @@ Partial Public Class ServicioComunicaciones
 
 #End Region
 
-#Region "TpvConsultasDeAsistencia"
+#Region "Codigos de control y permisos de vendedores"
 
     ''' <summary>
     ''' Fetches the peripheral control code for iControl and sMacro and inserts or updates it

@@ -11,7 +11,7 @@ Partial Public Class Venta
 
 #End Region
 
-#Region "Propiedades..."
+#Region "Calculo de totales"
 
     ''' <summary>
     ''' Rebuilds the base, sale, tax and surcharge amounts for each tax rate from the sale lines,

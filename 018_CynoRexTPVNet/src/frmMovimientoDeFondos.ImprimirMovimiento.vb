@@ -14,7 +14,7 @@ Imports DevExpress.XtraBars
 Partial Public Class frmMovimientoDeFondos
     Inherits DevExpress.XtraEditors.XtraForm
 
-#Region " Memebros "
+#Region " Miembros "
 
 #Region " Imprimir "
 

@@ -1,7 +1,7 @@
 Partial Public Class frmEliminarDatos
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
+#Region " Métodos de Ventas, Movimientos y Varios "
 
 
     ''' <summary>

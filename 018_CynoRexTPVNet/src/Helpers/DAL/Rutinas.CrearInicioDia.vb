@@ -7,7 +7,7 @@ Imports CynoRex.TPV.Net.Helpers
 Namespace Helpers.DAL
 Partial Public Class Rutinas
 
-#Region " Rutinas para la Carga de Artículos y Mesas "
+#Region " Inicio de día "
 
 
     Public Shared Function CrearInicioDia(ByVal dttGridDeclaracion As DataTable, Optional ByVal dttGridSalida As DataTable = Nothing, Optional ByVal blnAutomatica As Boolean = False) As Long
