@@ -376,7 +376,7 @@ Partial Public Class frmVentas
                 ' repeated.
                 bOk = False
                 Select Case CynoRex.TPV.Net.Parametros.Impresion.Ticket.intTipoImpresoraFiscal
-                    Case 0 'texto fichero plano
+                    Case Constantes.TipoImpresoraFiscal.Talleres 'texto fichero plano
                         If CynoRex.TPV.Net.Parametros.Impresion.Ticket.strRutaImpresoraFiscal <> "" Then
                             'Escribir en fichero
                             strBarras = ""
@@ -427,7 +427,7 @@ Partial Public Class frmVentas
 
                             My.Computer.FileSystem.WriteAllText(strFicheroImagenBarcode, strBarras, False, System.Text.Encoding.Default)
                         End If
-                    Case 1 'TPV OPOS
+                    Case Constantes.TipoImpresoraFiscal.Opos 'TPV OPOS
                         Try
                             DispositivosOPOS.ImprimirTicket(dts, "F")
                             bOk = True

@@ -839,7 +839,7 @@ Partial Public Class frmVentas
                 ' blnImpresoraFiscal stays false and the normal print goes ahead. Any other value
                 ' does neither.
                 Select Case Parametros.Impresion.Ticket.intTipoImpresoraFiscal
-                    Case 0    'Usamos el metodo clasico del archivo .bon del tpvAgent
+                    Case Constantes.TipoImpresoraFiscal.Talleres    'Usamos el metodo clasico del archivo .bon del tpvAgent
                         'Comprobar si es fiscal y escribe el Fichero.
                         If Parametros.Impresion.Ticket.strRutaImpresoraFiscal <> "" Then
 
@@ -890,7 +890,7 @@ Partial Public Class frmVentas
                             ' file per store, till and document number.
                             My.Computer.FileSystem.WriteAllText(strFicheroImpresoraFiscal, strFicheroImpresora, False, Encoding.Default)
                         End If
-                    Case 1    'Usamos el motor precodificado de Olivetti para el POS Printer
+                    Case Constantes.TipoImpresoraFiscal.Opos    'Usamos el motor precodificado de Olivetti para el POS Printer
                         Try
                             DispositivosOPOS.ImprimirTicket(dsTicket, "T")
                             blnImpresoraFiscal = True

@@ -46,7 +46,7 @@ Partial Public Class frmVentas
 
         Try
             'Verificar si es impresora fiscal si es el caso mandar a imprimir el Copy del ticket:
-            If Parametros.Impresion.Ticket.strRutaImpresoraFiscal <> "" AndAlso Parametros.Impresion.Ticket.intTipoImpresoraFiscal = 0 Then
+            If Parametros.Impresion.Ticket.strRutaImpresoraFiscal <> "" AndAlso Parametros.Impresion.Ticket.intTipoImpresoraFiscal = Constantes.TipoImpresoraFiscal.Talleres Then
                 Dim sLinea As String = "#C"
                 ' The copy file name is built from shop and till numbers, so shop 3, till 2 gives
                 ' "T3C2_Copy.bon" in the fiscal printer folder.
@@ -58,7 +58,7 @@ Partial Public Class frmVentas
                 ' This overwrites the file (append False) with just the "#C" command, in the
                 ' system default encoding.
                 My.Computer.FileSystem.WriteAllText(FicheroCopy, sLinea, False, System.Text.Encoding.Default)
-            ElseIf Parametros.Impresion.Ticket.intTipoImpresoraFiscal = 1 Then
+            ElseIf Parametros.Impresion.Ticket.intTipoImpresoraFiscal = Constantes.TipoImpresoraFiscal.Opos Then
 
                 DispositivosOPOS.ImprimirUltimoTicket()
             Else

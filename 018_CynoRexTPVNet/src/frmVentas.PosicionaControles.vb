@@ -68,11 +68,11 @@ SaltaPantallaNormal:
 
         ' A window below the minimum gets the fixed 240x320 size.
         If Me.Width < Mi_Ancho Then
-            Me.Width = 240
+            Me.Width = Mi_Ancho
         End If
 
         If Me.Height < Mi_Alto Then
-            Me.Height = 320
+            Me.Height = Mi_Alto
         End If
 
         Dim iBarraAcciones As Integer

@@ -13,7 +13,7 @@ Namespace Helpers.DAL
             Dim blnGrabadaCinta As Boolean = True
             ' Without fiscal printer type 1 and a folder, the flag stays True and the tape is
             ' archived directly.
-            If Parametros.Impresion.Ticket.intTipoImpresoraFiscal = 1 AndAlso Parametros.Impresion.Ticket.strRutaImpresoraFiscal <> "" Then
+            If Parametros.Impresion.Ticket.intTipoImpresoraFiscal = Constantes.TipoImpresoraFiscal.Opos AndAlso Parametros.Impresion.Ticket.strRutaImpresoraFiscal <> "" Then
                 Try
                     ' The copy is named after the tape file, without folder or ".txt", plus "_"
                     ' and the current time, so each copy gets its own name.

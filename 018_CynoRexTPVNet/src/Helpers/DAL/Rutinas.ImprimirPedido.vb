@@ -28,9 +28,9 @@ Namespace Helpers.DAL
                 ' uses OnlinePedidosCliente, 0 uses OnlineEncargos and 1 uses
                 ' OnlinePedidosClientePRT. Any other type, or blnUtilizarWS off, reads the local
                 ' database.
-                If iTipoPedido = 2 AndAlso blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlinePedidosCliente") OrElse
-                    iTipoPedido = 0 AndAlso blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineEncargos") OrElse
-                    iTipoPedido = 1 AndAlso blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlinePedidosClientePRT") Then
+                If iTipoPedido = Constantes.TipoDePedido.PedidoClienteContado AndAlso blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlinePedidosCliente") OrElse
+                    iTipoPedido = Constantes.TipoDePedido.Encargo AndAlso blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineEncargos") OrElse
+                    iTipoPedido = Constantes.TipoDePedido.PedidoProductoRestauracion AndAlso blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlinePedidosClientePRT") Then
                     Try
                         ' One retry after a two-second pause. A second failure shows the message,
                         ' logs only the second exception, and leaves without printing.
@@ -204,7 +204,7 @@ Namespace Helpers.DAL
                             EscribeAFichero(sListado, ArrImpresionListados)
                             ' The confirmation comes after the .dti file is written. Answering No
                             ' leaves the file on disk, prints nothing, and skips label printing.
-                            If iTipoPedido = 1 AndAlso CynoRex.TPV.Net.Parametros.Impresion.PedidoCliente.blnPreguntarImprimirPRT Then
+                            If iTipoPedido = Constantes.TipoDePedido.PedidoProductoRestauracion AndAlso CynoRex.TPV.Net.Parametros.Impresion.PedidoCliente.blnPreguntarImprimirPRT Then
                                 If XtraMessageBox.Show(CadenaTraducida("frmPedidoDeClienteAcciones", "msg_DocOk", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                                     Exit Sub
                                 End If
@@ -247,7 +247,7 @@ Namespace Helpers.DAL
 
                             ' As with tickets, the .rpt file already exists when the user
                             ' declines. Exit Sub here also skips label printing.
-                            If iTipoPedido = 1 AndAlso CynoRex.TPV.Net.Parametros.Impresion.PedidoCliente.blnPreguntarImprimirPRT Then
+                            If iTipoPedido = Constantes.TipoDePedido.PedidoProductoRestauracion AndAlso CynoRex.TPV.Net.Parametros.Impresion.PedidoCliente.blnPreguntarImprimirPRT Then
                                 If XtraMessageBox.Show(CadenaTraducida("frmPedidoDeClienteAcciones", "msg_DocOk", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                                     Exit Sub
                                 End If

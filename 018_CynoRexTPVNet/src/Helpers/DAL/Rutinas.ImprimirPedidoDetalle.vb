@@ -99,9 +99,9 @@ Partial Public Class Rutinas
 
 		' Each order type checks its own online flag. Types other than 0, 1 and 2 always load from
 		' the local database.
-		blnCargarPedidoWS = (iTipoPedido = 2 AndAlso Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlinePedidosCliente"))) OrElse
-			(iTipoPedido = 0 AndAlso Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineEncargos"))) OrElse
-			(iTipoPedido = 1 AndAlso Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlinePedidosClientePRT")))
+		blnCargarPedidoWS = (iTipoPedido = Constantes.TipoDePedido.PedidoClienteContado AndAlso Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlinePedidosCliente"))) OrElse
+			(iTipoPedido = Constantes.TipoDePedido.Encargo AndAlso Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineEncargos"))) OrElse
+			(iTipoPedido = Constantes.TipoDePedido.PedidoProductoRestauracion AndAlso Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlinePedidosClientePRT")))
 
 		Dim lPedidoDs As DataSet
 		Dim dttPedido As DataTable

@@ -233,9 +233,9 @@ Partial Public Class Rutinas
 
         Dim i As Integer = 0
 
-        If sTipo = "EC" Then i = 0
-        If sTipo = "PR" Then i = 1
-        If sTipo = "PC" Then i = 2
+        If sTipo = "EC" Then i = Constantes.TipoDePedido.Encargo
+        If sTipo = "PR" Then i = Constantes.TipoDePedido.PedidoProductoRestauracion
+        If sTipo = "PC" Then i = Constantes.TipoDePedido.PedidoClienteContado
 
         dsPedido.Tables.Add(Tablas.DetallePedidos(CType(lAño, Integer), sSerie, lNumero, i, ""))
 
