@@ -62,7 +62,6 @@ Partial Public Class frmArqueoOCierreDeCaja
                     '
                     If .Rows(intFila)("Declaracion") <> 0 Then
                         '
-                        '   N#392.
                         '   Arqueos de caja: registro de sobrantes y faltantes.
                         '
                         '       Ampliación:
@@ -150,7 +149,7 @@ Partial Public Class frmArqueoOCierreDeCaja
 
                 If Parametros.ArqueoDeCaja.Configuracion.blnArquearPorVendedor Then
                     '
-                    ' #348. Arqueo por vendedor.
+                    ' Arqueo por vendedor.
                     '
                     strSql &= "  Vendedor = " & Venta.Vendedor.Rows(0)("Vendedor") & " AND "
 
@@ -248,7 +247,7 @@ Partial Public Class frmArqueoOCierreDeCaja
 
         If Parametros.ArqueoDeCaja.Configuracion.blnArquearPorVendedor Then
             '
-            ' #348. Arqueo por vendedor.
+            ' Arqueo por vendedor.
             '
             strSql &= "  Vendedor = " & Venta.Vendedor.Rows(0)("Vendedor") & " AND "
 
@@ -315,7 +314,7 @@ Partial Public Class frmArqueoOCierreDeCaja
                 strSql &= "N'" & TextoSql(dttGridDeclaracion.Rows(intFila)("FormaDePago")) & "',"
 
                 '
-                ' #349 3.1.34 Devolución de Vale Emitido.
+                ' 3.1.34 Devolución de Vale Emitido.
                 '
                 If dttGridDeclaracion.Rows(intFila)("FormaDePago") = Parametros.FormasDePago.Configuracion.strCodigoValeEmitido Then
                     strSql &= "'P',"
