@@ -1,7 +1,7 @@
 using System.Drawing;
 
 /// <summary>
-/// Images of the versions window. The pictures did not come with the sources: blank placeholders of the same names.
+/// Images of the versions window: blank placeholders of the same names.
 /// </summary>
 internal class Images
 {

@@ -11,8 +11,7 @@ Public Class Numerics
     ''' <remarks></remarks>
     Public Shared Function NewProcessId() As Long
         Randomize()
-        Dim ProcId As Long = CLng(Format(Now, "ddMMyyHHmmss") & Format(Int(9999 * Rnd()), "0000"))
-        Return ProcId
+        Return CLng(Format(Now, "ddMMyyHHmmss") & Format(Int(9999 * Rnd()), "0000"))
     End Function
 
 End Class

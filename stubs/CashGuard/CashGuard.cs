@@ -41,7 +41,7 @@ namespace cgactivexapi
         public event CGLevelWarningEventHandler CGLevelWarningEvent;
         public event CGCashSessionEventHandler CGCashSessionEvent;
 
-        private System.Windows.Forms.Timer customer;
+        private System.Windows.Forms.Timer cashTimer;
         private bool loggedIn;
         private int inserted;
 
@@ -53,11 +53,11 @@ namespace cgactivexapi
 
         public int initCG(string initString, string traceFileName, ref string result)
         {
-            if (customer == null)
+            if (cashTimer == null)
             {
-                customer = new System.Windows.Forms.Timer { Interval = 300 };
-                customer.Tick += delegate { TakeCash(); };
-                customer.Start();
+                cashTimer = new System.Windows.Forms.Timer { Interval = 300 };
+                cashTimer.Tick += delegate { TakeCash(); };
+                cashTimer.Start();
             }
             result = "OK";
             return (int)CASHGUARDErrorCodes.CGERR_NONE;
@@ -65,7 +65,7 @@ namespace cgactivexapi
 
         public int loginStrCG(int shop, int till, ref string result)
         {
-            if (customer == null) { result = "Not initialised"; return (int)CASHGUARDErrorCodes.CGERR_NOTINIT; }
+            if (cashTimer == null) { result = "Not initialised"; return (int)CASHGUARDErrorCodes.CGERR_NOTINIT; }
             loggedIn = true;
             result = "OK";
             return (int)CASHGUARDErrorCodes.CGERR_NONE;
@@ -80,7 +80,7 @@ namespace cgactivexapi
 
         public int exitCG(ref string result)
         {
-            if (customer != null) { customer.Dispose(); customer = null; }
+            if (cashTimer != null) { cashTimer.Dispose(); cashTimer = null; }
             loggedIn = false;
             result = "OK";
             return (int)CASHGUARDErrorCodes.CGERR_NONE;
@@ -90,7 +90,7 @@ namespace cgactivexapi
         {
             inserted = 0;
             result = "OK";
-            return (int)(customer == null ? CASHGUARDErrorCodes.CGERR_NOTINIT : CASHGUARDErrorCodes.CGERR_NONE);
+            return (int)(cashTimer == null ? CASHGUARDErrorCodes.CGERR_NOTINIT : CASHGUARDErrorCodes.CGERR_NONE);
         }
 
         /// <summary>Settles a payment of amount (cents) against the cash inserted; change in cents.</summary>

@@ -41,8 +41,7 @@ namespace PaymentTerminal
         public void Start()
         {
             listener.Start();
-            var thread = new Thread(Accept) { IsBackground = true };
-            thread.Start();
+            new Thread(Accept) { IsBackground = true }.Start();
         }
 
         public void Stop()

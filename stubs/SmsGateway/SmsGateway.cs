@@ -110,11 +110,11 @@ namespace SmsGateway
         static string Resultado(string estado, string mensaje, string credito)
         {
             var sb = new StringBuilder("<?xml version=\"1.0\" encoding=\"UTF-8\"?><result>");
-            sb.Append("<status>").Append(estado).Append("</status><msg>").Append(SecurityElement(mensaje)).Append("</msg>");
+            sb.Append("<status>").Append(estado).Append("</status><msg>").Append(EscaparXml(mensaje)).Append("</msg>");
             if (credito != null) sb.Append("<userinfo><credit>").Append(credito).Append("</credit></userinfo>");
             return sb.Append("</result>").ToString();
         }
 
-        static string SecurityElement(string s) => System.Security.SecurityElement.Escape(s);
+        static string EscaparXml(string s) => System.Security.SecurityElement.Escape(s);
     }
 }

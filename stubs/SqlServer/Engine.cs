@@ -530,8 +530,7 @@ namespace SqlServerStandIn
         ResultSet Query(string tsql)
         {
             string sql = Prepare(tsql);
-            var got = RunSqlite(sql, false);
-            return got;
+            return RunSqlite(sql, false);
         }
 
         static readonly Regex CatalogRx = new Regex(@"\bsys\.|\bmaster\.|\bsys(objects|columns|types|indexes|processes|databases)\b", RegexOptions.IgnoreCase);

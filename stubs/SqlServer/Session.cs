@@ -349,8 +349,7 @@ namespace SqlServerStandIn
                             default:
                                 {
                                     var b = new byte[16]; Buffer.BlockCopy(d, s + 1, b, 0, len - 1);
-                                    decimal v = new decimal(BitConverter.ToInt32(b, 0), BitConverter.ToInt32(b, 4), BitConverter.ToInt32(b, 8), d[s] == 0, scale);
-                                    return v;
+                                    return new decimal(BitConverter.ToInt32(b, 0), BitConverter.ToInt32(b, 4), BitConverter.ToInt32(b, 8), d[s] == 0, scale);
                                 }
                         }
                     }
