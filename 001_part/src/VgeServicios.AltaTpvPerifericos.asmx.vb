@@ -20,7 +20,7 @@ Partial Public Class VgeServicios
         Dim sCnx As String = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
         Dim oCnx As SqlClient.SqlConnection = Nothing
         Dim trnPv As SqlClient.SqlTransaction = Nothing
-        Dim oRow As DataTable
+        Dim dtt As DataTable
         Dim bNuevo As Boolean = False
         Dim sSQL As String
         Dim sRes As String = ""
@@ -45,10 +45,10 @@ Partial Public Class VgeServicios
             With dttRegistro
                 ' Only the first row of the table is used and any further rows are ignored. An
                 ' empty table throws here and the message is returned.
-                oRow = Aplicacion.ExecuteSQL2DT(oCnx, "SELECT * FROM TPVPerifericos WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0)("NumeroDeTienda")) & " AND NumeroDeCaja=" & ValorNumericoSQL(.Rows(0)("NumeroDeCaja")) & " AND NumeroDePeriferico=" & ValorNumericoSQL(.Rows(0)("NumeroDePeriferico")), trnPv)
+                dtt = Aplicacion.ExecuteSQL2DT(oCnx, "SELECT * FROM TPVPerifericos WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0)("NumeroDeTienda")) & " AND NumeroDeCaja=" & ValorNumericoSQL(.Rows(0)("NumeroDeCaja")) & " AND NumeroDePeriferico=" & ValorNumericoSQL(.Rows(0)("NumeroDePeriferico")), trnPv)
                 ' A missing result and an empty result are both treated as "not present", which
                 ' leads to an INSERT.
-                If oRow Is Nothing OrElse oRow.Rows.Count = 0 Then
+                If dtt Is Nothing OrElse dtt.Rows.Count = 0 Then
                     bNuevo = True
                 End If
 
@@ -58,10 +58,10 @@ Partial Public Class VgeServicios
                 If bNuevo Then
 
                     'Se ha metido Cajas porque puede pasar que se borren las cajas (por haberse cambiado el numero de cajas) y quedarse huérfana la tabla TPVPerifericos
-                    oRow = Aplicacion.ExecuteSQL2DT(oCnx, "SELECT * FROM Cajas WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0)("NumeroDeTienda")) & " AND NumeroDeCaja=" & ValorNumericoSQL(.Rows(0)("NumeroDeCaja")), trnPv)
+                    dtt = Aplicacion.ExecuteSQL2DT(oCnx, "SELECT * FROM Cajas WHERE NumeroDeTienda=" & ValorNumericoSQL(.Rows(0)("NumeroDeTienda")) & " AND NumeroDeCaja=" & ValorNumericoSQL(.Rows(0)("NumeroDeCaja")), trnPv)
                     ' With no matching Cajas row nothing is written for this till, and the method
                     ' returns an empty string.
-                    If oRow Is Nothing OrElse oRow.Rows.Count = 0 Then
+                    If dtt Is Nothing OrElse dtt.Rows.Count = 0 Then
                         Exit Try
                     End If
                     sSQL = "INSERT INTO TPVPerifericos (NumeroDeTienda,NumeroDeCaja,NumeroDePeriferico,NombrePeriferico,TipoPeriferico,TipoPuerto,NumeroDePuerto,"
@@ -268,7 +268,7 @@ Partial Public Class VgeServicios
         Dim sCnx As String = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
         Dim oCnx As SqlClient.SqlConnection = Nothing
         Dim trnPv As SqlClient.SqlTransaction = Nothing
-        Dim oRow As DataTable
+        Dim dtt As DataTable
         Dim bNuevo As Boolean = False
         Dim sSQL As String
         Dim sRes As String = ""
@@ -290,10 +290,10 @@ Partial Public Class VgeServicios
                 ' The key is IdCharset plus SecuenciaEntrada compared case- and
                 ' accent-sensitively, so "a" and "A" are separate entries rather than one
                 ' overwriting the other.
-                oRow = Aplicacion.ExecuteSQL2DT(oCnx, "SELECT * FROM TPVPerifericosCharset WHERE IdCharset=" & ValorNumericoSQL(.Rows(0)("IdCharset")) & " AND SecuenciaEntrada COLLATE Latin1_General_CS_AS=N'" & Replace(.Rows(0)("SecuenciaEntrada"), "'", "''") & "'", trnPv)
+                dtt = Aplicacion.ExecuteSQL2DT(oCnx, "SELECT * FROM TPVPerifericosCharset WHERE IdCharset=" & ValorNumericoSQL(.Rows(0)("IdCharset")) & " AND SecuenciaEntrada COLLATE Latin1_General_CS_AS=N'" & Replace(.Rows(0)("SecuenciaEntrada"), "'", "''") & "'", trnPv)
                 ' A missing result and an empty result are both treated as "not present", which
                 ' leads to an INSERT.
-                If oRow Is Nothing OrElse oRow.Rows.Count = 0 Then
+                If dtt Is Nothing OrElse dtt.Rows.Count = 0 Then
                     bNuevo = True
                 End If
 

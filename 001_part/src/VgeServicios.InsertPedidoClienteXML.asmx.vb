@@ -34,13 +34,13 @@ Partial Public Class VgeServicios
 
         End Try
 
-        Dim sAplicacion As String = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
+        Dim sCadenaConexion As String = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
         Dim sSql As String = ""
         Dim sTraza As String = ""
-        Dim bdTransaccion As SqlClient.SqlConnection = Aplicacion.AbrirConexion(sAplicacion)
+        Dim oConexion As SqlClient.SqlConnection = Aplicacion.AbrirConexion(sCadenaConexion)
         ' Everything from here to the commit runs on this transaction. Every command must pass
         ' trans, and every exit must either roll back or commit, and then close the connection.
-        Dim trans As SqlClient.SqlTransaction = bdTransaccion.BeginTransaction
+        Dim trans As SqlClient.SqlTransaction = oConexion.BeginTransaction
         Try
             Dim iTiendaDestino As Integer = 0
             Dim dtSerie As DataTable
@@ -67,13 +67,13 @@ Partial Public Class VgeServicios
                 sTraza = "Obteniendo serie"
                 ' Any failure while reading the series rolls the transaction back and returns 0.
                 sSql = "SELECT * FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("Serie"), "'", "''") & "'"
-                dtSerie = Aplicacion.ExecuteSQL2DT(bdTransaccion, sSql, trans)
+                dtSerie = Aplicacion.ExecuteSQL2DT(oConexion, sSql, trans)
                 sTraza = "serie OK"
             Catch ex As Exception
                 sMensajeError = "La serie " & ds.Tables("CabeceraPedidos").Rows(0).Item("Serie") & " no existe en central: " & ex.Message
 
                 trans.Rollback()
-                Aplicacion.CerrarConexion(bdTransaccion)
+                Aplicacion.CerrarConexion(oConexion)
 
 
                 Return 0
@@ -85,7 +85,7 @@ Partial Public Class VgeServicios
                 sMensajeError = "La serie " & ds.Tables("CabeceraPedidos").Rows(0).Item("Serie") & " no existe en central"
 
                 trans.Rollback()
-                Aplicacion.CerrarConexion(bdTransaccion)
+                Aplicacion.CerrarConexion(oConexion)
                 Return 0
             End If
             sTraza = "Obteniendo Numero"
@@ -101,14 +101,14 @@ Partial Public Class VgeServicios
 
             sTraza = "Update serie"
             sSql = "UPDATE SeriesDocumentos SET UltimoPedidoClienteAñoActual=" & iNumeroPedido & " WHERE Serie='" & Replace(ds.Tables("CabeceraPedidos").Rows(0).Item("Serie"), "'", "''") & "'"
-            Aplicacion.ExecuteSQL(bdTransaccion, sSql, trans)
+            Aplicacion.ExecuteSQL(oConexion, sSql, trans)
 
 
             sTraza = "Buscando central"
             ' When no central store is found, no order is redirected and no movement gets the "C"
             ' prefix.
             sSql = "SELECT * FROM Tiendas WHERE InstalacionCentral=1"
-            dtCentral = Aplicacion.ExecuteSQL2DT(bdTransaccion, sSql, trans)
+            dtCentral = Aplicacion.ExecuteSQL2DT(oConexion, sSql, trans)
 
 
             ' Only the first header row is read. Any further CabeceraPedidos rows are ignored.
@@ -445,7 +445,7 @@ Partial Public Class VgeServicios
                 End If
                 sSql = sSql & "1)"
             End With
-            Aplicacion.ExecuteSQL(bdTransaccion, sSql, trans)
+            Aplicacion.ExecuteSQL(oConexion, sSql, trans)
 
             ' Line numbers are assigned 1, 2, 3… in the order the rows appear in the XML. Any
             ' numbering sent by the store is not used.
@@ -460,13 +460,13 @@ Partial Public Class VgeServicios
                 For i = 0 To ds.Tables("DetallePedidos").Rows.Count - 1
 
                     sSql = "SELECT CodigoDeArticulo FROM Articulos WHERE CodigoDeArticulo='" & Replace(ds.Tables("DetallePedidos").Rows(i).Item("CodigoDeArticulo"), "'", "''") & "'"
-                    sNumero = Aplicacion.ExecuteScalar(bdTransaccion, sSql, trans)
+                    sNumero = Aplicacion.ExecuteScalar(oConexion, sSql, trans)
                     ' An article unknown at central is replaced by the destination store's
                     ' ArticuloVarios. This happens only when that store's catalogue is not
                     ' exclusive and the field is set.
                     If sNumero Is Nothing OrElse sNumero = "" Then
                         sSql = "SELECT CatalogoArticulosTratamientoExclusivo,ArticuloVarios,Franquicia FROM Tiendas WHERE NumeroDeTienda=" & iTiendaDestino
-                        Dim dtTiendasDestino As DataTable = Aplicacion.ExecuteSQL2DT(bdTransaccion, sSql, trans)
+                        Dim dtTiendasDestino As DataTable = Aplicacion.ExecuteSQL2DT(oConexion, sSql, trans)
                         If Not dtTiendasDestino.Rows(0).Item("CatalogoArticulosTratamientoExclusivo") AndAlso dtTiendasDestino.Rows(0).Item("ArticuloVarios") IsNot DBNull.Value AndAlso dtTiendasDestino.Rows(0).Item("ArticuloVarios") <> "" Then
                             sNumero = dtTiendasDestino.Rows(0).Item("ArticuloVarios")
                         Else
@@ -474,7 +474,7 @@ Partial Public Class VgeServicios
 
                             sTraza = "Articulo: " & ds.Tables("DetallePedidos").Rows(i).Item("CodigoDeArticulo") & " no existe en central."
                             trans.Rollback()
-                            Aplicacion.CerrarConexion(bdTransaccion)
+                            Aplicacion.CerrarConexion(oConexion)
                             Return 0
                         End If
 
@@ -600,7 +600,7 @@ Partial Public Class VgeServicios
                         sSql = sSql & IIf(CBool(.Rows(i).Item("ComentarioImpreso")), 1, 0) & ")"
                     End If
 
-                    Aplicacion.ExecuteSQL(bdTransaccion, sSql, trans)
+                    Aplicacion.ExecuteSQL(oConexion, sSql, trans)
 
                 Next
 
@@ -626,7 +626,7 @@ Partial Public Class VgeServicios
                         End If
                     End If
 
-                    sDescripcionConcepto = Aplicacion.ExecuteScalar(bdTransaccion, "SELECT Descripcion FROM Conceptos WHERE CodigoConcepto='AN'", trans)
+                    sDescripcionConcepto = Aplicacion.ExecuteScalar(oConexion, "SELECT Descripcion FROM Conceptos WHERE CodigoConcepto='AN'", trans)
                     ' The year keeps only its last two digits, taken by Mid from position 3 of a
                     ' four-digit year.
                     sDescripcionConcepto = sDescripcionConcepto & " Pedido " & .Rows(0).Item("Serie") & "-" & iNumeroPedido & "/" & Mid(.Rows(0).Item("Año").ToString, 3)
@@ -641,7 +641,7 @@ Partial Public Class VgeServicios
                     ' The argument order must match the placeholders {0} to {6}.
                     sSql = String.Format(sSql, LiteralNumerico(.Rows(0).Item("CodigoDeCliente")), FechaSQL(.Rows(0).Item("FechaDocumento")), Replace(.Rows(0).Item("Serie"), "'", "''"), iNumeroPedido, LiteralNumerico(.Rows(0).Item("Tienda")), LiteralNumerico(Replace(.Rows(0).Item("EntregaACuenta"), ",", ".")), Replace(sDescripcionConcepto, "'", "''"))
 
-                    Dim lId As Long = Aplicacion.ExecuteScalar(bdTransaccion, sSql, trans)
+                    Dim lId As Long = Aplicacion.ExecuteScalar(oConexion, sSql, trans)
 
 
                     sSql = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
@@ -651,20 +651,20 @@ Partial Public Class VgeServicios
                     ' "MCA00", then YY, then "00001532". The receipt at 625 builds the same value.
                     sSql = String.Format(sSql, sTienda & "-" & lId.ToString, "MC" & Replace(Left(.Rows(0).Item("Serie") & "000", 3), "'", "''") & Right(.Rows(0).Item("FechaDocumento").Year, 2) & Right("00000000" & lId.ToString, 8), lId)
 
-                    Aplicacion.ExecuteSQL(bdTransaccion, sSql, trans)
+                    Aplicacion.ExecuteSQL(oConexion, sSql, trans)
 
 
                     ' Receipt numbers come from a single counter in Empresa. A null counter is
                     ' read as 0, so the first receipt is 1.
                     sSql = "SELECT ISNULL(UltimoNumeroReciboCliente,0) FROM Empresa WITH (UPDLOCK, HOLDLOCK)"
-                    iNumReciboCliente = Aplicacion.ExecuteScalar(bdTransaccion, sSql, trans)
+                    iNumReciboCliente = Aplicacion.ExecuteScalar(oConexion, sSql, trans)
 
                     iNumReciboCliente = iNumReciboCliente + 1
 
                     sSql = "UPDATE Empresa SET UltimoNumeroReciboCliente={0}"
                     sSql = String.Format(sSql, iNumReciboCliente)
 
-                    Aplicacion.ExecuteSQL(bdTransaccion, sSql, trans)
+                    Aplicacion.ExecuteSQL(oConexion, sSql, trans)
 
                     Dim dblFactorDivisas As Double
 
@@ -696,7 +696,7 @@ Partial Public Class VgeServicios
                     ' Importe1, and with a factor of 1.2 as -60 in Importe2. The numbers are
                     ' turned into text and any comma becomes a point.
                     sSql = String.Format(sSql, iNumReciboCliente, FechaSQL(.Rows(0).Item("FechaDocumento")), iNumeroPedido, LiteralNumerico(.Rows(0).Item("Tienda")), LiteralNumerico(.Rows(0).Item("Vendedor")), Replace(-1 * .Rows(0).Item("EntregaACuenta"), ",", "."), LiteralNumerico(.Rows(0).Item("CodigoDeCliente")), Replace(.Rows(0).Item("FormaDePago"), "'", "''"), Replace(.Rows(0).Item("Serie"), "'", "''"), Replace(.Rows(0).Item("Divisa"), "'", "''"), Replace(.Rows(0).Item("Divisa1"), "'", "''"), Replace(-1 * (.Rows(0).Item("EntregaACuenta") * dblFactorDivisas), ",", "."), "MC" & Replace(Left(.Rows(0).Item("Serie") & "000", 3), "'", "''") & Right(.Rows(0).Item("FechaDocumento").Year, 2) & Right("00000000" & lId.ToString, 8), .Rows(0).Item("FechaDocumento").Year.ToString)
-                    Aplicacion.ExecuteSQL(bdTransaccion, sSql, trans)
+                    Aplicacion.ExecuteSQL(oConexion, sSql, trans)
 
                 End If
 
@@ -705,7 +705,7 @@ Partial Public Class VgeServicios
             ' The commit happens only after the header, all lines and any deposit are written. The
             ' caller gets the number only then.
             trans.Commit()
-            Aplicacion.CerrarConexion(bdTransaccion)
+            Aplicacion.CerrarConexion(oConexion)
 
             Return iNumeroPedido
 
@@ -717,7 +717,7 @@ Partial Public Class VgeServicios
             EscribeLog("INSERTPEDIDOCLIENTEXML: " & sMensajeError & " sTraza: " & sTraza & " SQL: " & sSql)
 
             If trans.Connection IsNot Nothing Then trans.Rollback()
-            Aplicacion.CerrarConexion(bdTransaccion)
+            Aplicacion.CerrarConexion(oConexion)
 
             ' 0 always means failure, since order numbers start at 1.
             Return 0

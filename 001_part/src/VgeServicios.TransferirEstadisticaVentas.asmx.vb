@@ -18,7 +18,7 @@ Partial Public Class VgeServicios
     <WebMethod(), System.Web.Services.Protocols.SoapHeaderAttribute("oCredenciales", Direction:=Protocols.SoapHeaderDirection.InOut)>
     Public Function TransferirEstadisticaVentas(ByVal IdClienteSydeRel As Integer, ByVal dsEsta As System.Data.DataSet) As String
         Dim ssql As String = ""
-        Dim sCatalago As String
+        Dim sCodigoDeArticulo As String
         Dim sValor As String = ""
         Dim dt As DataTable
         Dim scn As New SqlClient.SqlConnection
@@ -39,17 +39,17 @@ Partial Public Class VgeServicios
                     ssql = "SELECT CatalogoArticulosTratamientoExclusivo,ArticuloVarios,Franquicia FROM Tiendas WHERE NumeroDeTienda=" & ValorNumericoSQL(dsEsta.Tables(0).Rows(0).Item("NumeroDeTienda"))
                     dt = Aplicacion.ExecuteSQL2DT(scn, ssql, ADO_tran)
                     If dsEsta.Tables(0).Rows(0).Item("CodigoDeArticulo") Is DBNull.Value Then
-                        sCatalago = ""
+                        sCodigoDeArticulo = ""
                     Else
-                        sCatalago = dsEsta.Tables(0).Rows(0).Item("CodigoDeArticulo")
+                        sCodigoDeArticulo = dsEsta.Tables(0).Rows(0).Item("CodigoDeArticulo")
                     End If
 
-                    ssql = "SELECT CodigoDeArticulo FROM Articulos WHERE CodigoDeArticulo=N'" & Replace(sCatalago, "'", "''") & "'"
+                    ssql = "SELECT CodigoDeArticulo FROM Articulos WHERE CodigoDeArticulo=N'" & Replace(sCodigoDeArticulo, "'", "''") & "'"
                     sValor = CStr(Aplicacion.ExecuteScalar(scn, ssql, ADO_tran))
                     If sValor Is Nothing OrElse sValor = "" Then
                         If Not dt.Rows(0).Item("CatalogoArticulosTratamientoExclusivo") AndAlso Not (dt.Rows(0).Item("ArticuloVarios") Is DBNull.Value) AndAlso dt.Rows(0).Item("ArticuloVarios") <> "" Then
 
-                            sCatalago = CStr(dt.Rows(0).Item("ArticuloVarios"))
+                            sCodigoDeArticulo = CStr(dt.Rows(0).Item("ArticuloVarios"))
 
                         End If
                     End If
@@ -62,10 +62,10 @@ Partial Public Class VgeServicios
                             ssql = ssql & " NumDoc2,Situacion,Pais, Zona, Color, Talla, Divisa, Impreso,CodigoBarrasBalanza, CobradoACredito,CodigoDeAlmacen,Sala,Modista,Comensales,"
                             ssql = ssql & " lUnico,CodigoParLotSerie) "
                             ssql = ssql & " VALUES ('" & FechaSQL(.Rows(0).Item("FechaFactura")) & "'," & ValorNumericoSQL(.Rows(0).Item("NumeroDeTienda")) & "," & ValorNumericoSQL(.Rows(0).Item("NumeroDeCaja")) & ","
-                            If sCatalago Is DBNull.Value OrElse sCatalago = "" Then
+                            If sCodigoDeArticulo Is DBNull.Value OrElse sCodigoDeArticulo = "" Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & "N'" & Replace(sCatalago, "'", "''") & "',"
+                                ssql = ssql & "N'" & Replace(sCodigoDeArticulo, "'", "''") & "',"
                             End If
                             If .Rows(0).Item("Familia") Is DBNull.Value Then
                                 ssql = ssql & "null,"
@@ -251,10 +251,10 @@ Partial Public Class VgeServicios
                             ssql = ssql & " NumDoc2,Situacion,Pais, Zona, Color, Talla, Divisa, Impreso,CodigoBarrasBalanza, CobradoACredito,CodigoDeAlmacen,Sala,Modista,Comensales,"
                             ssql = ssql & " lUnico) "
                             ssql = ssql & " VALUES ('" & FechaSQL(.Rows(0).Item("FechaFactura")) & "'," & ValorNumericoSQL(.Rows(0).Item("NumeroDeTienda")) & "," & ValorNumericoSQL(.Rows(0).Item("NumeroDeCaja")) & ","
-                            If sCatalago Is DBNull.Value OrElse sCatalago = "" Then
+                            If sCodigoDeArticulo Is DBNull.Value OrElse sCodigoDeArticulo = "" Then
                                 ssql = ssql & "null,"
                             Else
-                                ssql = ssql & "N'" & Replace(sCatalago, "'", "''") & "',"
+                                ssql = ssql & "N'" & Replace(sCodigoDeArticulo, "'", "''") & "',"
                             End If
                             If .Rows(0).Item("Familia") Is DBNull.Value Then
                                 ssql = ssql & "null,"

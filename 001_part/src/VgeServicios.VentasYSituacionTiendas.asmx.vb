@@ -333,7 +333,7 @@ Partial Public Class VgeServicios
                                     s = Val(arrayOfStrings(h))
 
                                     sInstruccionSQL = "SELECT Posicion FROM DiarioCaja WHERE Tienda= {0} AND Ticket={1} AND FormaDePago='{2}' AND Situacion='C'"
-                                    sInstruccionSQL = String.Format(sInstruccionSQL, dt.Rows(j)("Tienda"), s, Replace(CStr(dt.Rows(j)("FormaDePago").ToString()), "'", "''"))
+                                    sInstruccionSQL = String.Format(sInstruccionSQL, dt.Rows(j)("Tienda"), s, Replace(dt.Rows(j)("FormaDePago").ToString(), "'", "''"))
                                     lPosicion = Aplicacion.ExecuteScalar(strConn, sInstruccionSQL)
                                     ' The credit note amount is applied once, for the first listed
                                     ' ticket that has a matching entry with Situacion 'C'.

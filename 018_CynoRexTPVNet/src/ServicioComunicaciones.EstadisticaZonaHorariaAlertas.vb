@@ -548,7 +548,7 @@ Partial Public Class ServicioComunicaciones
                 Dim fs As FileStream = New FileStream(sDestinationFile, FileMode.Open, FileAccess.Read)
                 straza = "3"
 
-                oMailAttachment = New Attachment(CType(fs, Stream), "")
+                oMailAttachment = New Attachment(fs, "")
                 straza = "4"
                 ' The name carries today's date, not the date of the log file.
                 oMailAttachment.Name = "VGECC_" & Format(Now.Date, "yyyyMMdd") & ".log"

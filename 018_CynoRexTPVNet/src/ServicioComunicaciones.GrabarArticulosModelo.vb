@@ -148,7 +148,7 @@ Partial Public Class ServicioComunicaciones
                     ' The store's associated supplier replaces the usual supplier only when the
                     ' store does not sync suppliers (null or False) and has an associated
                     ' supplier. OrElse matters here: it stops Not being applied to a DBNull value.
-                    If (CType(Aplicacion.dttTienda.Rows(0)("SincronizarProveedores") Is System.DBNull.Value, Boolean) OrElse Not Aplicacion.dttTienda.Rows(0)("SincronizarProveedores")) AndAlso (Not CType(Aplicacion.dttTienda.Rows(0)("ProveedorAsociado") Is System.DBNull.Value, Boolean)) Then
+                    If (Aplicacion.dttTienda.Rows(0)("SincronizarProveedores") Is System.DBNull.Value OrElse Not Aplicacion.dttTienda.Rows(0)("SincronizarProveedores")) AndAlso (Aplicacion.dttTienda.Rows(0)("ProveedorAsociado") IsNot System.DBNull.Value) Then
                         .Rows(0)("ProveedorHabitual") = Aplicacion.dttTienda.Rows(0)("ProveedorAsociado")
                     End If
 

@@ -33,7 +33,7 @@ Partial Public Class ServicioComunicaciones
                 With tabProveedor
 
                     Dim tabExiste As DataTable
-                    Dim tabFormavDePago As DataTable
+                    Dim tabFormaDePago As DataTable
 
                     ' The existence check uses the requested code, not the code in the returned
                     ' row. Proveedor is an Integer, so it is concatenated without quotes.
@@ -45,9 +45,9 @@ Partial Public Class ServicioComunicaciones
 
                         ' Doubling single quotes keeps a name such as O'Neil inside the literal.
                         ' The N prefix keeps the comparison in Unicode.
-                        tabFormavDePago = VGSQL.ExecuteSQL2DT("SELECT * FROM FormasDePago WHERE FormaDePago=N'" & Replace(.Rows(0)!FormaDePago, "'", "''") & "'")
+                        tabFormaDePago = VGSQL.ExecuteSQL2DT("SELECT * FROM FormasDePago WHERE FormaDePago=N'" & Replace(.Rows(0)!FormaDePago, "'", "''") & "'")
 
-                        If tabFormavDePago Is Nothing OrElse tabFormavDePago.Rows.Count = 0 Then
+                        If tabFormaDePago Is Nothing OrElse tabFormaDePago.Rows.Count = 0 Then
                             ' The Boolean returned here is not used. The re-read below decides
                             ' whether the supplier may be saved, though any text this call writes
                             ' to sMsg still counts.
@@ -56,9 +56,9 @@ Partial Public Class ServicioComunicaciones
 
                         ' Second lookup after the attempted insert. It confirms the payment method
                         ' now exists, whichever way it got there.
-                        tabFormavDePago = VGSQL.ExecuteSQL2DT("SELECT * FROM FormasDePago WHERE FormaDePago=N'" & Replace(.Rows(0)!FormaDePago, "'", "''") & "'")
+                        tabFormaDePago = VGSQL.ExecuteSQL2DT("SELECT * FROM FormasDePago WHERE FormaDePago=N'" & Replace(.Rows(0)!FormaDePago, "'", "''") & "'")
 
-                        If tabFormavDePago Is Nothing OrElse tabFormavDePago.Rows.Count = 0 Then
+                        If tabFormaDePago Is Nothing OrElse tabFormaDePago.Rows.Count = 0 Then
                             ' Appended to sMsg rather than assigned, so text already written by
                             ' GrabarFormaDePago is kept. The supplier is then not saved, so it
                             ' never points at a payment method absent from FormasDePago.

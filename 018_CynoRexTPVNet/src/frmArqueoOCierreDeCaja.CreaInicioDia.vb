@@ -8,10 +8,10 @@ Partial Public Class frmArqueoOCierreDeCaja
 
 
     Private Sub CreaInicioDia()
-        Dim O As String
+        Dim strDescripcionDeConceptoID As String
         Dim i1 As Integer
         Dim strSQL As String
-        O = DescripcionConceptoCuenta("ID")
+        strDescripcionDeConceptoID = DescripcionConceptoCuenta("ID")
         ' Every journal entry for this start of day shares one tape position.
         lngPosicionCintaInicioDia = NuevaPosicionCinta()
         ' This total holds the sum of the rounded amounts posted to the journal.
@@ -44,7 +44,7 @@ Partial Public Class frmArqueoOCierreDeCaja
                 Else
                     strSQL &= "CONVERT(Datetime,'" & dteFechaOperacion & "',103),"
                 End If
-                strSQL &= "0," & "N'" & O & "',N'" & dttGridDeclaracion.Rows(i1).Item("FormaDePago") & "','C',0,'P'," & Venta.Vendedor.Rows(0).Item("Vendedor") & ","
+                strSQL &= "0," & "N'" & strDescripcionDeConceptoID & "',N'" & dttGridDeclaracion.Rows(i1).Item("FormaDePago") & "','C',0,'P'," & Venta.Vendedor.Rows(0).Item("Vendedor") & ","
                 strSQL &= "'ID',N'" & strDivisa & "',N'" & General.Configuracion.dttTienda.Rows(0).Item("Serie") & "',0,0,"
                 If blnSalidaVariable = False AndAlso blnSalidaDeFondosTotal = False Then
                     ' SQL numeric literals need a dot, so the local decimal separator is swapped.

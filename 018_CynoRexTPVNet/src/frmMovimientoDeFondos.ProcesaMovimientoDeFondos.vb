@@ -597,7 +597,7 @@ Partial Public Class frmMovimientoDeFondos
                             If Aplicacion.blnUtilizarWS = True AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineClienteTesoreria") Then
                                 If Not InsertarMovimientoClienteWS(intIdCliente, IIf(dttDatosCliente.Rows(0).Item("CuentaContable") Is DBNull.Value, "", dttDatosCliente.Rows(0).Item("CuentaContable")), dteFechaMovimiento.Date, _
                                                                   Conceptos.Configuracion.strCodigoNuestroCobro, Conceptos.Configuracion.strDescripcionNuestroCobro, _
-                                                                  dttTienda.Rows(0).Item("SerieFacturas"), lngPosicion, CDbl(dblImportePorFormasDePago), "H", "", TipoDocumento.TPVCobro, _
+                                                                  dttTienda.Rows(0).Item("SerieFacturas"), lngPosicion, dblImportePorFormasDePago, "H", "", TipoDocumento.TPVCobro, _
                                                                   Aplicacion.intNumeroDeTienda, strIdMovimientoCliente) Then
                                     If Aplicacion.blnSQLCompac = True Then
                                         Aplicacion.TransactionCobrarCOMPACT.Rollback()

@@ -38,7 +38,7 @@ Partial Public Class frmPedidoDeClienteAcciones
             Dim iAño As Integer
             Dim iNumero As Long
             CodigoDeDocumento(CodigoEncargo, sSerie, iNumero, iAño)
-            Encargo = Aplicacion.WS.CargarPedidoCliente(Aplicacion.iOfficeClienteID, iAño, sSerie, CLng(iNumero)).Tables(0).Copy
+            Encargo = Aplicacion.WS.CargarPedidoCliente(Aplicacion.iOfficeClienteID, iAño, sSerie, iNumero).Tables(0).Copy
 
             sDocumento = "SELECT * FROM DetallePedidosCliente WHERE Año={0} AND Serie='{1}' AND Numero={2}"
             sDocumento = String.Format(sDocumento, iAño, Replace(sSerie, "'", "''"), iNumero)

@@ -161,7 +161,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                                  Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), _
                                                       System.Windows.Forms.MessageBoxButtons.YesNo, Windows.Forms.MessageBoxIcon.Information) = Windows.Forms.DialogResult.No Then Exit Function
 
-                    If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineEncargos")) Then
+                    If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineEncargos")) Then
                         If Aplicacion.blnSQLCompac Then
                             Aplicacion.TransactionCobrarCOMPACT = VGSQL.VGCnn.BeginTransaction
                         Else
@@ -358,7 +358,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                             strSql &= " Situacion='{0}' AND NumeroDocumento={1} AND TipoDocumento={2} AND Serie='{3}' AND DATEPART(year,FechaDocumento)={4} AND CodigoDeCliente={5} AND NumeroDeTienda={6}"
                             strSql = String.Format(strSql, "AN", GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero"), TipoDocumento.TPVEncargo, strSerie, intAño, detPedidosClientes.Rows(0)("CodigoDeCliente"), Aplicacion.intNumeroDeTienda)
 
-                            If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
+                            If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                 Try
                                     dblImporte = Math.Abs(CDbl(Aplicacion.WS.ObtenerValor(Aplicacion.iOfficeClienteID, strSql)))
                                 Catch ex As Exception
@@ -384,7 +384,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                     End If
                                 End If
 
-                                If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
+                                If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                     If Not DAL.Rutinas.InsertarMovimientoClienteWS(intCodigoDeCliente, "", Aplicacion.ObtenerFecha(False), Parametros.Conceptos.Configuracion.strCodigoDevolucionACuenta, _
                                                                                                        Parametros.Conceptos.Configuracion.strDescripcionDevolucionACuenta & " " & Aplicacion.CadenaTraducida("Generico", "Encargo", False) & " " & GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Codigo"), strSerie, GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero"), dblImporte, "D", "", TipoDocumento.TPVEncargo, Aplicacion.intNumeroDeTienda, strCodigoJustificante) Then
                                         If Aplicacion.blnSQLCompac Then
@@ -463,7 +463,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 Dim Recibo As System.Data.DataTable = Nothing
                                 strElemento = "Situacion='{0}' AND NumeroDocumento={1} AND TipoDocumento={2} AND Serie='{3}' AND CodigoDeCliente={4} AND NumeroDeTienda={5}"
                                 strElemento = String.Format(strElemento, "AN", GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero"), TipoDocumento.TPVEncargo, strSerie, intCodigoDeCliente, Aplicacion.intNumeroDeTienda)
-                                If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
+                                If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                     If Not DAL.Rutinas.ObtenerRecibosVariosWS(strElemento, Recibo) Then
                                         If Aplicacion.blnSQLCompac Then : Aplicacion.TransactionCobrarCOMPACT.Rollback() : Else : Aplicacion.TransactionCobrarSQL.Rollback() : End If
                                         Exit Function
@@ -471,7 +471,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 Else
                                     Recibo = VGSQL.ExecuteSQL2DT("SELECT * FROM Recibos WHERE " & strElemento & " ORDER BY NumeroRecibo", False, True)
                                 End If
-                                If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
+                                If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                     For i As Integer = 0 To Recibo.Rows.Count - 1
                                         If Not Aplicacion.WS.UpdateRecibo(Aplicacion.iOfficeClienteID, Recibo.Rows(i)("NumeroRecibo"), "CA", "") Then
                                             If Aplicacion.blnSQLCompac Then : Aplicacion.TransactionCobrarCOMPACT.Rollback() : Else : Aplicacion.TransactionCobrarSQL.Rollback() : End If
@@ -485,7 +485,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                 If Not blnImprimirTicket Then
                                     Dim lngNumeroRecibo As Long
                                     lngNumeroRecibo = DAL.Rutinas.NuevoNumeroRecibo()
-                                    If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
+                                    If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                         If Not DAL.Rutinas.InsertarReciboWS(Aplicacion.ObtenerFecha(False), GCabecera.GetRowCellValue(GCabecera.FocusedRowHandle, "Numero"), Aplicacion.ObtenerFecha(False), Aplicacion.ObtenerFecha(False), _
                                                                       -1 * dblImporte, lngRecibo, Parametros.FormasDePago.Configuracion.strCodigoValeEmitido, False, 1, False, Venta.Vendedor.Rows(0)("Vendedor"), _
                                                                       "AN", Aplicacion.strDivisa, -1 * dblImporte, Aplicacion.strDivisa1, -1 * dblImporte * Aplicacion.dblFactorCambioDeDivisaADivisa1, _
@@ -527,7 +527,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
                                         dttRecibo = VGSQL.ExecuteSQL2DT("SELECT * FROM Recibos WHERE NumeroRecibo=" & lngNumeroRecibo, False, True)
                                     End If
 
-                                    If CBool(Aplicacion.blnUtilizarWS) AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
+                                    If Aplicacion.blnUtilizarWS AndAlso CBool(Aplicacion.dttTienda.Rows(0)("OnlineClienteTesoreria")) Then
                                         If Not DAL.Rutinas.InsertarMovimientoClienteWS(lngRecibo, "", Aplicacion.ObtenerFecha(False), Parametros.Conceptos.Configuracion.strCodigoAnticipo, Parametros.Conceptos.Configuracion.strDescripcionAnticipo, _
                                                                 Parametros.General.Configuracion.dttTienda.Rows(0)("SerieFacturas"), lngNumero, dblImporte, "H", "", TipoDocumento.TPVTicket, Aplicacion.intNumeroDeTienda, strCodigoJustificante) Then
                                             If Aplicacion.blnSQLCompac Then

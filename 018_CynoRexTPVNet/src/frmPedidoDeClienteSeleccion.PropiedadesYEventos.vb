@@ -297,20 +297,20 @@ FinAlbaran:
             ' online work for this order type. The column is OnlinePedidosCliente for central
             ' orders, OnlinePedidosClientePRT for restock and OnlineEncargos otherwise. Only row 0
             ' of dttTienda is read, so it must hold a row.
-            Me.lbWS.Visible = CBool(IIf(CBool(blnUtilizarWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, _
-                                    IIf(CBool(blnDesactivadosWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, False)))
-            Me.PiWS.Visible = CBool(IIf(CBool(blnUtilizarWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, _
-                                    IIf(CBool(blnDesactivadosWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, False)))
+            Me.lbWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, _
+                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, False)))
+            Me.PiWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, _
+                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, False)))
         ElseIf Me.PedidoReposicionTienda Then
-            Me.lbWS.Visible = CBool(IIf(CBool(blnUtilizarWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, _
-                                    IIf(CBool(blnDesactivadosWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, False)))
-            Me.PiWS.Visible = CBool(IIf(CBool(blnUtilizarWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, _
-                                    IIf(CBool(blnDesactivadosWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, False)))
+            Me.lbWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, _
+                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, False)))
+            Me.PiWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, _
+                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, False)))
         Else
-            Me.lbWS.Visible = CBool(IIf(CBool(blnUtilizarWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, _
-                                    IIf(CBool(blnDesactivadosWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, False)))
-            Me.PiWS.Visible = CBool(IIf(CBool(blnUtilizarWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, _
-                                    IIf(CBool(blnDesactivadosWS) AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, False)))
+            Me.lbWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, _
+                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, False)))
+            Me.PiWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, _
+                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, False)))
         End If
 
         ' Button panel width: on a 1920-pixel screen it is 274 on a PDA till and 192 otherwise.

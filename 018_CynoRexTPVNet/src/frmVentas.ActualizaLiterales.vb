@@ -162,7 +162,7 @@ Partial Public Class frmVentas
                         ' disposing it can make later drawing of the image fail.
                         Dim M As New MemoryStream(ImagenDatos)
                         Try
-                            oBotonVenta.Imagenes(0) = New Bitmap(CType(M, Stream))
+                            oBotonVenta.Imagenes(0) = New Bitmap(M)
                         Catch ex As Exception
                             ' Bytes that don't form an image fall back to an icon: the
                             ' table-selection one for an empty sale, the parked-sales one
@@ -277,7 +277,7 @@ Partial Public Class frmVentas
                         Dim ImagenDatos() As Byte = CType(Venta.Vendedor.Rows(0)("Imagen"), Byte())
                         Dim M As New MemoryStream(ImagenDatos)
                         Try
-                            oBotonVendedor.Imagenes(intLiteralAccionVendedor) = New Bitmap(CType(M, Stream))
+                            oBotonVendedor.Imagenes(intLiteralAccionVendedor) = New Bitmap(M)
                             oBotonVendedor.Textos(intLiteralAccionVendedor) = ""
                         Catch ex As Exception
                             If Parametros.General.Configuracion.strSector = "RES" Then
@@ -308,7 +308,7 @@ Partial Public Class frmVentas
                         Dim ImagenDatos() As Byte = CType(Parametros.General.Configuracion.dttVendedorHabitual.Rows(0)("Imagen"), Byte())
                         Dim M As New MemoryStream(ImagenDatos)
                         Try
-                            oBotonVendedor.Imagenes(intLiteralAccionVendedor) = New Bitmap(CType(M, Stream))
+                            oBotonVendedor.Imagenes(intLiteralAccionVendedor) = New Bitmap(M)
                             oBotonVendedor.Textos(intLiteralAccionVendedor) = ""
                         Catch ex As Exception
                             If Parametros.General.Configuracion.strSector = "RES" Then
@@ -394,7 +394,7 @@ Partial Public Class frmVentas
                     Dim ImagenDatos() As Byte = CType(Venta.Cliente.Rows(0)("Imagen"), Byte())
                     Dim M As New MemoryStream(ImagenDatos)
                     Try
-                        oBotonCliente.Imagenes(intLiteralAccionCliente) = New Bitmap(CType(M, Stream))
+                        oBotonCliente.Imagenes(intLiteralAccionCliente) = New Bitmap(M)
                         oBotonCliente.Textos(intLiteralAccionCliente) = ""
                     Catch ex As Exception
                         oBotonCliente.Imagenes(intLiteralAccionCliente) = Aplicacion.resImagenes.GetResource("TPVTareas.ArchivoClientes.png")
@@ -413,7 +413,7 @@ Partial Public Class frmVentas
                     Dim ImagenDatos() As Byte = CType(Parametros.General.Configuracion.dttClienteHabitual.Rows(0)("Imagen"), Byte())
                     Dim M As New MemoryStream(ImagenDatos)
                     Try
-                        oBotonCliente.Imagenes(intLiteralAccionCliente) = New Bitmap(CType(M, Stream))
+                        oBotonCliente.Imagenes(intLiteralAccionCliente) = New Bitmap(M)
                         oBotonCliente.Textos(intLiteralAccionCliente) = ""
                     Catch ex As Exception
                         oBotonCliente.Imagenes(intLiteralAccionCliente) = Aplicacion.resImagenes.GetResource("TPVTareas.ArchivoClientes.png")

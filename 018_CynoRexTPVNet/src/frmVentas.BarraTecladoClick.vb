@@ -317,7 +317,7 @@ Partial Public Class frmVentas
                                                     ' A missing or zero limit leaves the line unchanged.
                                                     ' The press then adds nothing.
                                                     If Not tblArticuloLinea.Rows(0)("ArticulosExtendidoNumerador3") Is DBNull.Value AndAlso tblArticuloLinea.Rows(0)("ArticulosExtendidoNumerador3") > 0 Then
-                                                        Dim dlbCantidadSuplementoInicial As Double = CType(tblArticuloLinea.Rows(0)("ArticulosExtendidoNumerador3"), Double)
+                                                        Dim dblCantidadSuplementoInicial As Double = CType(tblArticuloLinea.Rows(0)("ArticulosExtendidoNumerador3"), Double)
                                                         Dim dblCantidadArticuloPrincipal As Double
 
                                                         Dim dblCantidadSuplemento As Double
@@ -337,7 +337,7 @@ Partial Public Class frmVentas
                                                         ' The per-unit supplement limit is multiplied by the
                                                         ' main quantity. Example: 2 allowed per unit with 3
                                                         ' units gives 6.
-                                                        dlbCantidadSuplementoInicial = dlbCantidadSuplementoInicial * dblCantidadArticuloPrincipal
+                                                        dblCantidadSuplementoInicial = dblCantidadSuplementoInicial * dblCantidadArticuloPrincipal
                                                         contador2 = contador + 1
                                                         ' This adds up the consecutive lines after the main
                                                         ' article whose description contains "..". The
@@ -358,7 +358,7 @@ Partial Public Class frmVentas
 
                                                         ' The test is strictly greater, so reaching the
                                                         ' limit exactly is still accepted.
-                                                        If dblCantidadSuplemento > dlbCantidadSuplementoInicial Then
+                                                        If dblCantidadSuplemento > dblCantidadSuplementoInicial Then
                                                             Dim strMensaje As String = CadenaTraducida("Generico", "msg_SuperadosSuplementos", False)
                                                             strMensaje = String.Format(strMensaje, tblArticuloLinea.Rows(0)("Descripcion"))
                                                             XtraMessageBox.Show(Me, strMensaje, _
@@ -405,7 +405,7 @@ Partial Public Class frmVentas
                         End With
                         ' A form shown with ShowDialog is not disposed when it closes, so it
                         ' is disposed here.
-                        CType(frm, IDisposable).Dispose()
+                        frm.Dispose()
 
                     ' Any unrecognised command code is shown as-is in a message box.
                     Case Else

@@ -179,18 +179,15 @@ Partial Public Class frmVentas
     ' The pop-up keyboard is used only on touch screens. The form's position and the status bar
     ' height let it place itself over the sale screen.
     If General.Configuracion.blnPantallaTactil Then
-      Dim frmTelcado As New frmTecladoEmergente(txt.Text)
-      With frmTelcado
+      Dim frmTeclado As New frmTecladoEmergente(txt.Text)
+      With frmTeclado
         .PadreTop = Me.Top
         .PadreHeight = Me.Height
         .PadreWight = Me.Width
         .HeightStatus = StbDatosVenta.Height
         .LeftVenta = Me.Left
-        Dim ret As DialogResult
-
-        ret = .ShowDialog(Me)
         ' The text changes only when the keyboard closes with OK.
-        If ret = Windows.Forms.DialogResult.OK Then
+        If .ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
           txt.Text = .Buffer
         End If
         ' A form shown with ShowDialog is not disposed when it closes.

@@ -49,7 +49,7 @@ Partial Public Class frmVentas
         ckVendedoresColores.Checked = Parametros.Vendedores.Formulario.blnBarraUsarColores
         ckVerNombreFoto.Checked = Parametros.Vendedores.Formulario.blnVerNombreConFoto
 
-        Dim dttr As DataRow
+        Dim drwColor As DataRow
         Dim i As Integer
 
         'carrega el llistat de colors
@@ -62,11 +62,11 @@ Partial Public Class frmVentas
             ' counting its entries.
             j = TelviZa.Helpers.String.NumToken(sValores & ";", ";")
             For i = 1 To j
-                dttr = dttFamColores.NewRow
+                drwColor = dttFamColores.NewRow
                 ' Each entry is read as a Win32 color integer in BGR order, so "255" becomes red.
                 ' Every entry must be a whole number, because CInt is not guarded here.
-                dttr.Item("Colores") = System.Drawing.ColorTranslator.FromWin32(CInt(TelviZa.Helpers.String.Token(sValores, i, ";")))
-                dttFamColores.Rows.Add(dttr)
+                drwColor.Item("Colores") = System.Drawing.ColorTranslator.FromWin32(CInt(TelviZa.Helpers.String.Token(sValores, i, ";")))
+                dttFamColores.Rows.Add(drwColor)
             Next
         End If
         GCVendedores.DataSource = dttFamColores

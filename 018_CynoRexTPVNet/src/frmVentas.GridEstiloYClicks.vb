@@ -126,7 +126,7 @@ Partial Public Class frmVentas
     ''' the article every time the grid asks for the row's preview text.
     ''' </summary>
     Private Sub GridView_CalcPreviewText(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.CalcPreviewTextEventArgs) Handles GridView.CalcPreviewText
-        Dim dtTabla As DataTable, blnControlParlotserie As Boolean = False, blnPositiveStock As Boolean = False
+        Dim dtTabla As DataTable, blnControlParlotserie As Boolean = False, blnMostrarNumerosDeSerie As Boolean = False
 
         If Aplicacion.bEstadoModoDiseño Then Exit Sub
 
@@ -135,18 +135,18 @@ Partial Public Class frmVentas
                 ' Apostrophes are doubled so that article codes containing quotes still form a
                 ' valid SQL string literal.
                 dtTabla = VGSQL.ExecuteSQL2DT("SELECT ControlParlotserie FROM Articulos WHERE CodigoDeArticulo='" & Replace(CStr(GridView.GetRowCellValue(e.RowHandle, "CodigoDeArticulo")), "'", "''") & "'", False, True)
-                If (CBool(dtTabla IsNot Nothing) AndAlso CBool(dtTabla.Rows.Count > 0)) Then
+                If (dtTabla IsNot Nothing AndAlso dtTabla.Rows.Count > 0) Then
                     blnControlParlotserie = dtTabla.Rows(0).Item("ControlParlotserie")
                 End If
 
                 ' A preview is shown if the article uses lot/serial control, or if picking is
                 ' active and the document comes from a customer order ("PC").
                 If blnControlParlotserie OrElse (Parametros.PedidoCliente.Configuracion.blnActivarPicking AndAlso CBool(Venta.Cabecera.Rows(0)("TipoDeDocumentoOrigen") = "PC")) Then
-                    blnPositiveStock = True
+                    blnMostrarNumerosDeSerie = True
                 End If
 
                 ' When no label is configured, the translated default label is used instead.
-                If blnPositiveStock Then e.PreviewText = IIf(Parametros.PantallaPrincipal.Grid.strTextoNumerosDeSerie = "", CadenaTraducida(Me.Name, "NumeroSerie", False), Parametros.PantallaPrincipal.Grid.strTextoNumerosDeSerie) & ": " & GridView.GetRowCellValue(e.RowHandle, "Observaciones")
+                If blnMostrarNumerosDeSerie Then e.PreviewText = IIf(Parametros.PantallaPrincipal.Grid.strTextoNumerosDeSerie = "", CadenaTraducida(Me.Name, "NumeroSerie", False), Parametros.PantallaPrincipal.Grid.strTextoNumerosDeSerie) & ": " & GridView.GetRowCellValue(e.RowHandle, "Observaciones")
             End If
         End If
     End Sub
@@ -251,7 +251,7 @@ Partial Public Class frmVentas
         If Aplicacion.bEstadoModoDiseño Then Exit Sub
         ' While the touch input box is visible, focus is sent to it so typed or scanned input
         ' reaches it rather than the grid.
-        If CBool(General.Configuracion.blnPantallaTactil) AndAlso txtInput.Visible Then txtInput.Focus()
+        If General.Configuracion.blnPantallaTactil AndAlso txtInput.Visible Then txtInput.Focus()
     End Sub
 
     Private Sub GridView_InitNewRow(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.InitNewRowEventArgs) Handles GridView.InitNewRow

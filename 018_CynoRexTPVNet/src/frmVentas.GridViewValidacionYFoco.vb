@@ -124,7 +124,7 @@ Partial Public Class frmVentas
                                             ' updated, but the typed text is still discarded.
                                             Dim idxRow As Integer = GridView.RowCount - 2
                                             If idxRow >= 0 Then
-                                                GridView.SetRowCellValue(idxRow, "CantidadFacturada", CDbl(dblCantidad))
+                                                GridView.SetRowCellValue(idxRow, "CantidadFacturada", dblCantidad)
                                                 ' The grid cell and the sale line are both updated,
                                                 ' so the grid and Venta keep the same quantity.
                                                 Aplicacion.Venta.ActualizaLinea(CInt(GridView.GetRowCellValue(idxRow, "Contador")), "CantidadFacturada", dblCantidad, True)

@@ -312,9 +312,9 @@ Partial Public Class frmVentas
                         End If
 
                         dttVenta.Rows(0).Item("NumeroDeDocumento") = lngNumeroFactura
-                        If CStr(CynoRex.TPV.Net.Parametros.General.Configuracion.strSector).ToUpper = "RES" Then
+                        If CynoRex.TPV.Net.Parametros.General.Configuracion.strSector.ToUpper = "RES" Then
                             ' Añadir el concepto 
-                            Dim dttMesasTemp As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM Mesas WHERE Mesa=" & Venta.Cabecera.Rows(0).Item("Mesa") & " AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND Caja=" & Aplicacion.intNumeroDeCaja & " AND Salon=N'" & Replace(CStr(Aplicacion.Seccion), "'", "''") & "'", False, True)
+                            Dim dttMesasTemp As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM Mesas WHERE Mesa=" & Venta.Cabecera.Rows(0).Item("Mesa") & " AND NumeroDeTienda=" & Aplicacion.intNumeroDeTienda & " AND Caja=" & Aplicacion.intNumeroDeCaja & " AND Salon=N'" & Replace(Aplicacion.Seccion, "'", "''") & "'", False, True)
 
                             If Not dttMesasTemp Is Nothing AndAlso dttMesasTemp.Rows.Count > 0 Then
                                 If (dttVenta.Rows(0).Item("Observaciones") Is DBNull.Value OrElse InStr(dttVenta.Rows(0).Item("Observaciones"), Venta.Cabecera.Rows(0).Item("Mesa") & "#") <= 0) Then

@@ -377,7 +377,7 @@ Partial Public Class frmVentas
                 End Select
                 Dim dblValorEntrada As Double
 
-                dblValorEntrada = CType(Math.Round(0, CynoRex.TPV.Net.Parametros.General.Empresa.intDecimalesImporte), Double)
+                dblValorEntrada = Math.Round(0, CynoRex.TPV.Net.Parametros.General.Empresa.intDecimalesImporte)
                 strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Concepto, "
                 strSQL = strSQL & " FormaDePago, CobroOPago, Importe, "
                 strSQL = strSQL & " Situacion, Vendedor,ConceptoId, Cliente, Divisa,"

@@ -40,7 +40,7 @@ Partial Public Class CCServicio
                     ' dttTienda. AndAlso stops at DBNull, so the comparison with "" never sees a
                     ' null. dttTienda must have a row here, or the indexer throws into the Catch.
                     If Not dttTiendaCentral.Rows(0)("Promociones") Is DBNull.Value AndAlso dttTiendaCentral.Rows(0)("Promociones") <> "" AndAlso dttTiendaCentral.Rows(0)("NumeroDeTienda") = dttTienda.Rows(0)("NumeroDeTienda") Then
-                        Dim bActacualizar As Boolean = False
+                        Dim bActualizar As Boolean = False
 
                         ' Comma separated codes. Each entry is trimmed before every use, so "A, B"
                         ' gives "A" and "B".
@@ -49,7 +49,7 @@ Partial Public Class CCServicio
                         ' iCont is shared with the price loops further down. That only works
                         ' because the loops run one after another.
                         For iCont = 0 To aPromociones.Length - 1
-                            Dim bActacualizar2 As Boolean = False
+                            Dim bPromocionNueva As Boolean = False
 
                             ' Single quotes are doubled so a code containing ' stays inside the
                             ' SQL literal.
@@ -64,8 +64,8 @@ Partial Public Class CCServicio
 
                                 ' Marks this code as added in this pass, so its tiers are fetched
                                 ' below.
-                                bActacualizar2 = True
-                                bActacualizar = True
+                                bPromocionNueva = True
+                                bActualizar = True
                             End If
 
                             ' Queried again to confirm the insert, rather than trusting
@@ -80,7 +80,7 @@ Partial Public Class CCServicio
                                 Return False
                             End If
 
-                            If bActacualizar2 Then
+                            If bPromocionNueva Then
 
                                 Aplicacion.EscribeLog(Now & "   Tiendas   --> Tabla: PromocionesEscalado")
 

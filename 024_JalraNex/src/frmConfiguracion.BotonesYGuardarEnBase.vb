@@ -187,7 +187,7 @@ Partial Public Class frmConfiguracion
         Try
             oCommand.ExecuteNonQuery()
         Finally
-            DirectCast(oCommand, IDisposable).Dispose()
+            oCommand.Dispose()
         End Try
 
     End Sub

@@ -43,7 +43,7 @@ Partial Public Class frmConfiguracion
             Case Keys.F3
                 ' Any page other than one named "Articulos" is handled with DGVF, the families
                 ' grid.
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     ' F3 acts only when at least one row is selected. A current row without an
                     ' article code stops the whole action before the dialog opens.
                     If DGV.SelectedRows.Count <> 0 Then
@@ -75,7 +75,7 @@ Partial Public Class frmConfiguracion
                     End If
                 End If
             Case Keys.F4
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     If DGV.SelectedRows.Count <> 0 Then
                         If DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                         ' The dialog opens with the font the current cell is shown in, so keeping
@@ -111,7 +111,7 @@ Partial Public Class frmConfiguracion
             ' F5, F8 and F9 fill printer slots 1, 2 and 3 from the same list. Each slot is four
             ' cells (number, name, shop, till) that are always written together.
             Case Keys.F5
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     ' The empty-code check only applies when nothing is selected. With a
                     ' selection, rows go ahead without being checked one by one.
                     If DGV.SelectedRows.Count = 0 Then
@@ -119,7 +119,7 @@ Partial Public Class frmConfiguracion
                     End If
                 End If
 
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Familias" Then
+                If TB.SelectedTabPage.Name = "Familias" Then
                     If DGVF.SelectedRows.Count = 0 Then
                         If DGVF.CurrentRow Is Nothing OrElse DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
@@ -138,7 +138,7 @@ Partial Public Class frmConfiguracion
 
                     .RedimensionarControles()
                     If .ShowDialog() = DialogResult.OK Then
-                        If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                        If TB.SelectedTabPage.Name = "Articulos" Then
                             For Each Row As DataGridViewRow In DGV.SelectedRows
                                 ' These four values are read from Periferico, Impresora, Tienda
                                 ' and Caja once the list closes with OK.
@@ -175,13 +175,13 @@ Partial Public Class frmConfiguracion
                     End If
                 End With
             Case Keys.F8
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     If DGV.SelectedRows.Count = 0 Then
                         If DGV.CurrentRow Is Nothing OrElse DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Familias" Then
+                If TB.SelectedTabPage.Name = "Familias" Then
                     If DGVF.SelectedRows.Count = 0 Then
                         If DGVF.CurrentRow Is Nothing OrElse DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
@@ -196,7 +196,7 @@ Partial Public Class frmConfiguracion
 
                     .RedimensionarControles()
                     If .ShowDialog() = DialogResult.OK Then
-                        If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                        If TB.SelectedTabPage.Name = "Articulos" Then
                             For Each Row As DataGridViewRow In DGV.SelectedRows
                                 Row.Cells("NumeroPeriferico2").Value = Periferico
                                 Row.Cells("NombrePeriferico2").Value = Impresora
@@ -229,13 +229,13 @@ Partial Public Class frmConfiguracion
                     End If
                 End With
             Case Keys.F9
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     If DGV.SelectedRows.Count = 0 Then
                         If DGV.CurrentRow Is Nothing OrElse DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
                 End If
 
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Familias" Then
+                If TB.SelectedTabPage.Name = "Familias" Then
                     If DGVF.SelectedRows.Count = 0 Then
                         If DGVF.CurrentRow Is Nothing OrElse DGVF.Rows(DGVF.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
@@ -250,7 +250,7 @@ Partial Public Class frmConfiguracion
 
                     .RedimensionarControles()
                     If .ShowDialog() = DialogResult.OK Then
-                        If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                        If TB.SelectedTabPage.Name = "Articulos" Then
                             For Each Row As DataGridViewRow In DGV.SelectedRows
                                 Row.Cells("NumeroPeriferico3").Value = Periferico
                                 Row.Cells("NombrePeriferico3").Value = Impresora
@@ -283,7 +283,7 @@ Partial Public Class frmConfiguracion
                     End If
                 End With
             Case Keys.F6, Keys.Delete
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     For Each Row As DataGridViewRow In DGV.SelectedRows
                         If Row.Cells("CodigoDeArticulo").Value IsNot DBNull.Value Then
                             ' SelectedRows builds a new collection each time it is read, so
@@ -304,7 +304,7 @@ Partial Public Class frmConfiguracion
             ' Unlike F3 and F4, the text colour can be set with no selection, and then only the
             ' current row is changed.
             Case Keys.F2
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     If DGV.SelectedRows.Count = 0 Then
                         If DGV.CurrentRow Is Nothing OrElse DGV.Rows(DGV.CurrentRow.Index).Cells("CodigoDeArticulo").Value Is DBNull.Value Then Exit Function
                     End If
@@ -338,7 +338,7 @@ Partial Public Class frmConfiguracion
                 ' bNoValidar stays True only while rows are being added from the pick list and is
                 ' lowered again once the addition is done.
                 bNoValidar = True
-                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                If TB.SelectedTabPage.Name = "Articulos" Then
                     With frmListados
                         ' TallasActivadas switches the source between ArticulosModelo and
                         ' Articulos. Both lists leave out obsolete items and items hidden in the
@@ -431,7 +431,7 @@ Partial Public Class frmConfiguracion
                         Dim tblitem As New DataTable
                         For Each itemx As DataGridViewRow In .DGV.SelectedRows
                             Dim strSQL As String
-                            If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                            If TB.SelectedTabPage.Name = "Articulos" Then
                                 strSQL = "SELECT * FROM TpvArticulosConfiguracion WHERE SeccionId='" & Replace(itemx.Cells("Salon").Value & "", "'", "''") & "' AND EsFamilia=0"
                             Else
                                 strSQL = "SELECT * FROM TpvArticulosConfiguracion WHERE SeccionId='" & Replace(itemx.Cells("Salon").Value & "", "'", "''") & "' AND EsFamilia=1"
@@ -439,14 +439,14 @@ Partial Public Class frmConfiguracion
                             tblitem = VGSQL.ExecuteSQL2DT(strSQL, False, True)
 
                             For i As Integer = 0 To tblitem.Rows.Count - 1
-                                If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                                If TB.SelectedTabPage.Name = "Articulos" Then
                                     datas = dttArticulos.Select("CodigoDeArticulo='" & tblitem.Rows(i)("CodigoDeArticulo").ToString & "'")
                                 Else
                                     datas = dttFamilias.Select("CodigoDeArticulo='" & tblitem.Rows(i)("CodigoDeArticulo").ToString & "'")
                                 End If
                                 If datas.Length = 0 Then
                                     Dim dtr As DataRow
-                                    If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                                    If TB.SelectedTabPage.Name = "Articulos" Then
                                         dtr = dttArticulos.NewRow
                                     Else
                                         dtr = dttFamilias.NewRow
@@ -509,21 +509,21 @@ Partial Public Class frmConfiguracion
                                     End If
                                     ' Rows added on the Articulos page are articles, and rows
                                     ' added on any other page are families.
-                                    dtr("EsFamilia") = If(CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos", False, True)
+                                    dtr("EsFamilia") = If(TB.SelectedTabPage.Name = "Articulos", False, True)
                                     ' Copied rows are moved to the current section. EsFamilia
                                     ' above comes from the current tab, not from the source row.
                                     dtr("SeccionId") = Seccion
-                                    If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                                    If TB.SelectedTabPage.Name = "Articulos" Then
                                         dttArticulos.Rows.Add(dtr)
                                     Else
                                         dttFamilias.Rows.Add(dtr)
                                     End If
                                 End If
                             Next
-                            If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Articulos" Then
+                            If TB.SelectedTabPage.Name = "Articulos" Then
                                 DGV.RefreshEdit()
                             End If
-                            If CType(TB.SelectedTabPage, System.Windows.Forms.Control).Name = "Familias" Then
+                            If TB.SelectedTabPage.Name = "Familias" Then
                                 DGVF.RefreshEdit()
                             End If
                         Next

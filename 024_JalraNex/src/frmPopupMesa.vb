@@ -119,7 +119,7 @@ Public Class frmPopupMesa
                     Try
                         Me.Cursor = Cursors.WaitCursor
                         Using imgArchivo As Image = Bitmap.FromFile(OFD.FileName)
-                            Pi.EditValue = CType(New Bitmap(imgArchivo), Image)
+                            Pi.EditValue = New Bitmap(imgArchivo)
                         End Using
                         If Pi.Height > Pi.Image.Height And Pi.Width > Pi.Image.Width Then
                             Pi.Properties.SizeMode = PictureSizeMode.Clip

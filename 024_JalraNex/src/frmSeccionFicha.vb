@@ -783,7 +783,7 @@ Public Class frmSeccionFicha
                 Try
                     Me.Cursor = Cursors.WaitCursor
                     Using imgArchivo As Image = System.Drawing.Image.FromFile(OFD.FileName)
-                        Pi.EditValue = CType(New Bitmap(imgArchivo), Image)
+                        Pi.EditValue = New Bitmap(imgArchivo)
                     End Using
                     If Me.Pi.Height > Pi.Image.Height And Me.Pi.Width > Me.Pi.Image.Width Then
                         Pi.Properties.SizeMode = DevExpress.XtraEditors.Controls.PictureSizeMode.Clip

@@ -255,7 +255,7 @@ Namespace Helpers.DAL
                     dttPedidosLineasActualizar = VGSQL.ExecuteSQL2DT("SELECT * FROM DetallePedidosCliente WHERE " & strSQL, False, True)
                     If Not (dttPedidosLineasActualizar Is Nothing) AndAlso dttPedidosLineasActualizar.Rows.Count > 0 Then
                         dblImporteLineasPedidoIVA1 = dttPedidosLineasActualizar.Compute("SUM(Importe)", "")
-                        dblImporteLineasPedidoIVA1 = Venta.RedondearDecimalesImporte((CDbl(dblImporteLineasPedidoIVA1) * 100) / (100 + Venta.Impuestos.Rows(0).Item("Valor")), -1)
+                        dblImporteLineasPedidoIVA1 = Venta.RedondearDecimalesImporte((dblImporteLineasPedidoIVA1 * 100) / (100 + Venta.Impuestos.Rows(0).Item("Valor")), -1)
                     End If
 
                     strSQL = " Año={0} AND Serie='{1}' AND Numero={2} AND PorIva={3}"
@@ -264,7 +264,7 @@ Namespace Helpers.DAL
                     dttPedidosLineasActualizar = VGSQL.ExecuteSQL2DT("SELECT * FROM DetallePedidosCliente WHERE " & strSQL, False, True)
                     If Not (dttPedidosLineasActualizar Is Nothing) AndAlso dttPedidosLineasActualizar.Rows.Count > 0 Then
                         dblImporteLineasPedidoIVA2 = dttPedidosLineasActualizar.Compute("SUM(Importe)", "")
-                        dblImporteLineasPedidoIVA2 = Venta.RedondearDecimalesImporte((CDbl(dblImporteLineasPedidoIVA2) * 100) / (100 + Venta.Impuestos.Rows(1).Item("Valor")), -1)
+                        dblImporteLineasPedidoIVA2 = Venta.RedondearDecimalesImporte((dblImporteLineasPedidoIVA2 * 100) / (100 + Venta.Impuestos.Rows(1).Item("Valor")), -1)
                     End If
 
                     strSQL = " Año={0} AND Serie='{1}' AND Numero={2} AND PorIva={3}"
@@ -273,7 +273,7 @@ Namespace Helpers.DAL
                     dttPedidosLineasActualizar = VGSQL.ExecuteSQL2DT("SELECT * FROM DetallePedidosCliente WHERE " & strSQL, False, True)
                     If Not (dttPedidosLineasActualizar Is Nothing) AndAlso dttPedidosLineasActualizar.Rows.Count > 0 Then
                         dblImporteLineasPedidoIVA3 = dttPedidosLineasActualizar.Compute("SUM(Importe)", "")
-                        dblImporteLineasPedidoIVA3 = Venta.RedondearDecimalesImporte((CDbl(dblImporteLineasPedidoIVA3) * 100) / (100 + Venta.Impuestos.Rows(2).Item("Valor")), -1)
+                        dblImporteLineasPedidoIVA3 = Venta.RedondearDecimalesImporte((dblImporteLineasPedidoIVA3 * 100) / (100 + Venta.Impuestos.Rows(2).Item("Valor")), -1)
                     End If
 
 
@@ -303,14 +303,14 @@ Namespace Helpers.DAL
                     strSQL += " BaseImponible1 =" & Replace(dblImporteLineasPedidoIVA1, Aplicacion.sSeparadorDecimales, ".") & ","
                     strSQL += " PorIva1 =" & Replace(Venta.Impuestos.Rows(0).Item("Valor"), Aplicacion.sSeparadorDecimales, ".") & ","
                     If Not Venta.CabeceraPed.Rows(0).Item("ClienteExentoDeIva") Then
-                        strSQL += " CuotaIva1 =" & Replace(Venta.RedondearDecimalesImporte((CDbl(dblImporteLineasPedidoIVA1) * Venta.Impuestos.Rows(0).Item("Valor")) / 100, -1), Aplicacion.sSeparadorDecimales, ".") & ","
+                        strSQL += " CuotaIva1 =" & Replace(Venta.RedondearDecimalesImporte((dblImporteLineasPedidoIVA1 * Venta.Impuestos.Rows(0).Item("Valor")) / 100, -1), Aplicacion.sSeparadorDecimales, ".") & ","
                     Else
                         strSQL += " CuotaIva1 =0,"
                     End If
 
                     strSQL += " PorRecargo1 =" & Replace(Venta.Impuestos.Rows(0).Item("RecargoEquivalencia"), Aplicacion.sSeparadorDecimales, ".") & ","
                     If Venta.CabeceraPed.Rows(0).Item("ClienteConRecargoDeEquivalencia") Then
-                        strSQL += " CuotaRecargo1 =" & Replace(CDbl(dblImporteLineasPedidoIVA1) * Venta.Impuestos.Rows(0).Item("RecargoEquivalencia") / 100, Aplicacion.sSeparadorDecimales, ".") & ","
+                        strSQL += " CuotaRecargo1 =" & Replace(dblImporteLineasPedidoIVA1 * Venta.Impuestos.Rows(0).Item("RecargoEquivalencia") / 100, Aplicacion.sSeparadorDecimales, ".") & ","
                     Else
                         strSQL += " CuotaRecargo1 =0,"
                     End If
@@ -318,14 +318,14 @@ Namespace Helpers.DAL
                     strSQL += " BaseImponible2 =" & Replace(dblImporteLineasPedidoIVA2, Aplicacion.sSeparadorDecimales, ".") & ","
                     strSQL += " PorIva2 =" & Replace(Venta.Impuestos.Rows(1).Item("Valor"), Aplicacion.sSeparadorDecimales, ".") & ","
                     If Not Venta.CabeceraPed.Rows(0).Item("ClienteExentoDeIva") Then
-                        strSQL += " CuotaIva2 =" & Replace(Venta.RedondearDecimalesImporte((CDbl(dblImporteLineasPedidoIVA2) * Venta.Impuestos.Rows(1).Item("Valor")) / 100, -1), Aplicacion.sSeparadorDecimales, ".") & ","
+                        strSQL += " CuotaIva2 =" & Replace(Venta.RedondearDecimalesImporte((dblImporteLineasPedidoIVA2 * Venta.Impuestos.Rows(1).Item("Valor")) / 100, -1), Aplicacion.sSeparadorDecimales, ".") & ","
                     Else
                         strSQL += " CuotaIva2 =0,"
                     End If
 
                     strSQL += " PorRecargo2 =" & Replace(Venta.Impuestos.Rows(1).Item("RecargoEquivalencia"), Aplicacion.sSeparadorDecimales, ".") & ","
                     If Venta.CabeceraPed.Rows(0).Item("ClienteConRecargoDeEquivalencia") Then
-                        strSQL += " CuotaRecargo2 =" & Replace(CDbl(dblImporteLineasPedidoIVA2) * Venta.Impuestos.Rows(1).Item("RecargoEquivalencia") / 100, Aplicacion.sSeparadorDecimales, ".") & ","
+                        strSQL += " CuotaRecargo2 =" & Replace(dblImporteLineasPedidoIVA2 * Venta.Impuestos.Rows(1).Item("RecargoEquivalencia") / 100, Aplicacion.sSeparadorDecimales, ".") & ","
                     Else
                         strSQL += " CuotaRecargo2 =0,"
                     End If
@@ -333,29 +333,29 @@ Namespace Helpers.DAL
                     strSQL += " BaseImponible3 =" & Replace(dblImporteLineasPedidoIVA3, Aplicacion.sSeparadorDecimales, ".") & ","
                     strSQL += " PorIva3 =" & Replace(Venta.Impuestos.Rows(2).Item("Valor"), Aplicacion.sSeparadorDecimales, ".") & ","
                     If Not Venta.CabeceraPed.Rows(0).Item("ClienteExentoDeIva") Then
-                        strSQL += " CuotaIva3 =" & Replace(Venta.RedondearDecimalesImporte(CDbl(dblImporteLineasPedidoIVA3) * Venta.Impuestos.Rows(2).Item("Valor") / 100, -1), Aplicacion.sSeparadorDecimales, ".") & ","
+                        strSQL += " CuotaIva3 =" & Replace(Venta.RedondearDecimalesImporte(dblImporteLineasPedidoIVA3 * Venta.Impuestos.Rows(2).Item("Valor") / 100, -1), Aplicacion.sSeparadorDecimales, ".") & ","
                     Else
                         strSQL += " CuotaIva3 =0,"
                     End If
 
                     strSQL += " PorRecargo3 =" & Replace(Venta.Impuestos.Rows(2).Item("RecargoEquivalencia"), Aplicacion.sSeparadorDecimales, ".") & ","
                     If Venta.CabeceraPed.Rows(0).Item("ClienteConRecargoDeEquivalencia") Then
-                        strSQL += " CuotaRecargo3 =" & Replace(CDbl(dblImporteLineasPedidoIVA3) * Venta.Impuestos.Rows(2).Item("RecargoEquivalencia") / 100, Aplicacion.sSeparadorDecimales, ".") & ","
+                        strSQL += " CuotaRecargo3 =" & Replace(dblImporteLineasPedidoIVA3 * Venta.Impuestos.Rows(2).Item("RecargoEquivalencia") / 100, Aplicacion.sSeparadorDecimales, ".") & ","
                     Else
                         strSQL += " CuotaRecargo3 =0,"
                     End If
 
                     strSQL += " BaseImponible1a =" & Replace(dblImporteLineasPedidoIVA1 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
-                    strSQL += " CuotaIva1a =" & Replace(CDbl(dblImporteLineasPedidoIVA1) * Venta.Impuestos.Rows(0).Item("Valor") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
-                    strSQL += " CuotaRecargo1a =" & Replace(CDbl(dblImporteLineasPedidoIVA1) * Venta.Impuestos.Rows(0).Item("RecargoEquivalencia") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " CuotaIva1a =" & Replace(dblImporteLineasPedidoIVA1 * Venta.Impuestos.Rows(0).Item("Valor") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " CuotaRecargo1a =" & Replace(dblImporteLineasPedidoIVA1 * Venta.Impuestos.Rows(0).Item("RecargoEquivalencia") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
 
                     strSQL += " BaseImponible2a =" & Replace(dblImporteLineasPedidoIVA2 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
-                    strSQL += " CuotaIva2a =" & Replace(CDbl(dblImporteLineasPedidoIVA2) * Venta.Impuestos.Rows(1).Item("Valor") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
-                    strSQL += " CuotaRecargo2a =" & Replace(CDbl(dblImporteLineasPedidoIVA2) * Venta.Impuestos.Rows(1).Item("RecargoEquivalencia") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " CuotaIva2a =" & Replace(dblImporteLineasPedidoIVA2 * Venta.Impuestos.Rows(1).Item("Valor") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " CuotaRecargo2a =" & Replace(dblImporteLineasPedidoIVA2 * Venta.Impuestos.Rows(1).Item("RecargoEquivalencia") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
 
                     strSQL += " BaseImponible3a =" & Replace(dblImporteLineasPedidoIVA3 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
-                    strSQL += " CuotaIva3a =" & Replace(CDbl(dblImporteLineasPedidoIVA3) * Venta.Impuestos.Rows(2).Item("Valor") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
-                    strSQL += " CuotaRecargo3a =" & Replace(CDbl(dblImporteLineasPedidoIVA3) * Venta.Impuestos.Rows(2).Item("RecargoEquivalencia") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " CuotaIva3a =" & Replace(dblImporteLineasPedidoIVA3 * Venta.Impuestos.Rows(2).Item("Valor") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
+                    strSQL += " CuotaRecargo3a =" & Replace(dblImporteLineasPedidoIVA3 * Venta.Impuestos.Rows(2).Item("RecargoEquivalencia") / 100 * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
 
                     strSQL += " TotalA =" & Replace(dblImporteLineasPedidoTotal * Aplicacion.dblFactorCambioDeDivisaADivisa1, Aplicacion.sSeparadorDecimales, ".") & ","
 

@@ -37,7 +37,7 @@ Namespace Helpers.DAL
 
                 If con.Rows(0)("Pais") Is DBNull.Value OrElse con.Rows(0)("Pais") = "" Then
                     '' Si es null o esta vacio se pone el pais de la empresa
-                    If CType(General.Empresa.dttEmpresa.Rows(0)("Pais"), Object) IsNot DBNull.Value Then
+                    If General.Empresa.dttEmpresa.Rows(0)("Pais") IsNot DBNull.Value Then
                         con.Rows(0)("Pais") = General.Empresa.dttEmpresa.Rows(0)("Pais")
                     Else
                         '' Si no esta informado en ningun lugar se pone por defecto el de una autoventa

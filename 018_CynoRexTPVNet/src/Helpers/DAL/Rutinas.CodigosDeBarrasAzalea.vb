@@ -226,21 +226,20 @@ Partial Public Class Rutinas
         Return tmpsuppl
     End Function
 
-    Private Shared Function odd(ByVal the As String) As String
+    Private Shared Function odd(ByVal sDigito As String) As String
         ' The odd set maps 0 to Chr(33) and 9 to Chr(42). CDbl throws on a non-numeric character.
-        Dim oddvalue As String = Chr(CDbl(the) + 33)
-        Return oddvalue
+        Return Chr(CDbl(sDigito) + 33)
     End Function
 
-    Private Shared Function even(ByVal the As String) As String
+    Private Shared Function even(ByVal sDigito As String) As String
         Dim evenvalue As String = ""
         ' The even set is not contiguous. 0 to 4 map to Chr(43) to Chr(47), 5 to 8 map to Chr(59)
         ' to Chr(62), and 9 maps to "^".
-        Select Case the
+        Select Case sDigito
             Case 0 To 4
-                evenvalue = Chr(CDbl(the) + 43)
+                evenvalue = Chr(CDbl(sDigito) + 43)
             Case 5 To 8
-                evenvalue = Chr(CDbl(the) + 54)
+                evenvalue = Chr(CDbl(sDigito) + 54)
             Case 9
                 evenvalue = "^"
         End Select

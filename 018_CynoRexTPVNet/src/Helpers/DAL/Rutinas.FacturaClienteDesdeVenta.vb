@@ -448,7 +448,7 @@ Namespace Helpers.DAL
                 strSQL = strSQL & Replace(CStr(Venta.ImporteTotalVenta * Aplicacion.dblFactorCambioDeDivisaADivisa1), Aplicacion.sSeparadorDecimales, ".") & ","
 
                 'DIVISA,FACTOR CAMBIO
-                strSQL = strSQL & "'" & Replace(Convert.ToString(Aplicacion.strDivisa), "'", "''") & "','" & Replace(Convert.ToString(strDivisa1), "'", "''") & "'," & Replace(CStr(dblFactorDeCambio), Aplicacion.sSeparadorDecimales, ".") & ","
+                strSQL = strSQL & "'" & Replace(Aplicacion.strDivisa, "'", "''") & "','" & Replace(strDivisa1, "'", "''") & "'," & Replace(CStr(dblFactorDeCambio), Aplicacion.sSeparadorDecimales, ".") & ","
 
                 'FORMA DE PAGO,ENTREGA A CTA,ENTREGA A CTA DIVISA1,OBSERVACIONES
                 strSQL = strSQL & "'" & Replace(Convert.ToString(strFormaPago), "'", "''") & "',0,0,N'" & Replace(strObservaciones, "'", "''") & "',"

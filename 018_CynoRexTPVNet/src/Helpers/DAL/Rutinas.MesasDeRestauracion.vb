@@ -210,7 +210,7 @@ Namespace Helpers.DAL
 
                 ' The check applies only with the web service and online transfers both on.
                 ' Otherwise the result is False.
-                If CType(Aplicacion.blnUtilizarWS, Boolean) AndAlso CType(Aplicacion.dttTienda.Rows(0)("OnlineTraspasos"), Boolean) Then
+                If Aplicacion.blnUtilizarWS AndAlso CType(Aplicacion.dttTienda.Rows(0)("OnlineTraspasos"), Boolean) Then
                     dtTienda = VGSQL.ExecuteSQL2DT("SELECT * FROM Tiendas WHERE InstalacionCentral=1", False, True)
                     dtAlmacen = VGSQL.ExecuteSQL2DT("SELECT * FROM Almacenes WHERE CodigoDeAlmacen=" & iAlmacenOrigen & " AND EsTienda=1", False, True)
 

@@ -402,12 +402,12 @@ Partial Public Class Rutinas
 
         Return result
     End Function
-    Private Shared Function AzaleaOddBar(the As String) As String
-        AzaleaOddBar = Chr(65 + Val(the))
+    Private Shared Function AzaleaOddBar(sDigito As String) As String
+        AzaleaOddBar = Chr(65 + Val(sDigito))
     End Function
 
-    Private Shared Function AzaleaEvenBar(the As String) As String
-        AzaleaEvenBar = Chr(75 + Val(the))
+    Private Shared Function AzaleaEvenBar(sDigito As String) As String
+        AzaleaEvenBar = Chr(75 + Val(sDigito))
     End Function
 End Class
 End Namespace

@@ -96,11 +96,9 @@ Namespace Helpers.DAL
         End Function
 
         Public Shared Function ImporteSegunPuntos(ByVal lPuntos As Integer) As Double
-            Dim dblImporte As Double
             ' This is the inverse of PuntosSegunImporte, with no rounding. With Cambio 2 and
             ' BaseCambio 1, 12 points are worth 24.
-            dblImporte = (lPuntos * VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Cambio IS NULL THEN 1 ELSE Cambio END FROM Divisas WHERE Divisa='" & Parametros.FormasDePago.Configuracion.strCodigoPuntos & "'", True)) / VGSQL.ExecuteSQLScalar("SELECT CASE WHEN BaseCambio IS NULL THEN 1 ELSE BaseCambio END FROM Divisas WHERE Divisa='" & Parametros.FormasDePago.Configuracion.strCodigoPuntos & "'", True)
-            Return dblImporte
+            Return (lPuntos * VGSQL.ExecuteSQLScalar("SELECT CASE WHEN Cambio IS NULL THEN 1 ELSE Cambio END FROM Divisas WHERE Divisa='" & Parametros.FormasDePago.Configuracion.strCodigoPuntos & "'", True)) / VGSQL.ExecuteSQLScalar("SELECT CASE WHEN BaseCambio IS NULL THEN 1 ELSE BaseCambio END FROM Divisas WHERE Divisa='" & Parametros.FormasDePago.Configuracion.strCodigoPuntos & "'", True)
         End Function
 
         ''' <summary>

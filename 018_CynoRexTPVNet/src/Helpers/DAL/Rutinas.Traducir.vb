@@ -46,7 +46,7 @@ Namespace Helpers.DAL
                 ' index.
                 Array.Sort(strColumns)
                 For i = 0 To strColumns.Length - 1
-                    dttT.Columns.Add(CStr(strColumns(i)), GetType(System.String))
+                    dttT.Columns.Add(strColumns(i), GetType(System.String))
                 Next
 
                 ' Exactly one row is created, and every assignment below writes to Rows(0).
