@@ -1461,12 +1461,12 @@ L0:
 
             Catch ex As Exception
                 If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = -2 Then
+                    iContadorRestore += 1
                     If iContadorRestore >= 10 Then
                         MsgBox("Error restaurando copia: " & ex.Message)
                         tmpConnection.Close()
                         Return False
                     End If
-                    iContadorRestore += 1
                     lTimeOut += 30
                     cmd.CommandTimeout = lTimeOut
                 ElseIf tmpConnection.State = ConnectionState.Closed Then ' la conexion estn cerrada
@@ -1659,12 +1659,12 @@ L0:
                 ret = cmd.ExecuteNonQuery
             Catch ex As Exception
                 If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = -2 Then
+                    iContadorRestore += 1
                     If iContadorRestore >= 10 Then
                         MsgBox("Error adjuntando base: " & ex.Message)
                         tmpConnection.Close()
                         Return False
                     End If
-                    iContadorRestore += 1
                     lTimeOut += 30
                     cmd.CommandTimeout = lTimeOut
                 ElseIf ex.GetHashCode = 40644060 OrElse tmpConnection.State = ConnectionState.Closed Then ' la conexion estn cerrada
