@@ -500,7 +500,7 @@ Partial Public Class frmMovimientoDeFondos
                                 ' used.
                                 If dblTotalIgual = dblImportePorFormasDePago Then
                                     arlDataRow = dttConceptos.Select("IdConcepto='" & strIdConcepto & "'", "IdConcepto")
-                                    If Not arlDataRow Is Nothing AndAlso arlDataRow(0).Item("Asiento") <> 4 Then arlDataRow = dttConceptos.Select("IdConcepto='CO'", "IdConcepto")
+                                    If arlDataRow.Length > 0 AndAlso arlDataRow(0).Item("Asiento") <> 4 Then arlDataRow = dttConceptos.Select("IdConcepto='CO'", "IdConcepto")
                                     If arlDataRow.Length > 0 Then
                                         strDescripcion = Mid(arlDataRow(0).Item("Descripcion") & " - " & txtDescripcion.Text, 1, 50)
                                         strIdConcepto = arlDataRow(0).Item("IdConcepto")

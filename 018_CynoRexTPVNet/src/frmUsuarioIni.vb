@@ -24,7 +24,7 @@ Public Class frmUsuarioIni
         Get
             ' Same rule as TiendaPOS: "3 - Caja 1 (DISPONIBLE)" gives "3 ". Only the first hyphen
             ' counts, so hyphens inside the till name do not matter.
-            Return Mid(cbCaja.Text, 1, InStr(cbCaja.Text, "-") - 1)
+            Return cbCaja.Text.Split("-"c)(0)
         End Get
     End Property
     ''' <summary>

@@ -582,7 +582,7 @@ Partial Public Class frmVentas
                         sSQL = String.Format(sSQL, CabeceraPed.Rows(0)("Año"), Replace(CabeceraPed.Rows(0)("Serie").ToString, "'", "''"), CabeceraPed.Rows(0)("Numero"), "D")
 
                         'ACTUALIZAMOS STOCK EN RESERVA
-                        If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                        If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                             dtHelper = VGSQL.ExecuteSQL2DT("SELECT * FROM DetallePedidosCliente WHERE " & sSQL & " ORDER BY NumLinea", False, True)
                             For x = 0 To dtHelper.Rows.Count - 1
                                 'Reponemos el stock que le estaban descontando al artículo.
@@ -623,7 +623,7 @@ Partial Public Class frmVentas
                                 ' the new Cantidad and CantidadPteServir.
                                 If .Rows(0)("Cantidad") < Venta.Lineas.Rows(y)("CantidadFacturada") Then
                                     'ACTUALIZAMOS STOCK EN RESERVA
-                                    If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                    If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                         'Reponemos el stock que le estaban descontando al artículo.
                                         DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPedAct, dttPed.Rows(0), True)
                                     End If
@@ -632,7 +632,7 @@ Partial Public Class frmVentas
                                     ' served 1 gives pending 3.
                                     .Rows(0)("CantidadPteServir") = Venta.Lineas.Rows(y)("CantidadFacturada") - IIf(.Rows(0)("CantidadServida") Is DBNull.Value, 0, .Rows(0)("CantidadServida"))
                                     'ACTUALIZAMOS STOCK EN RESERVA
-                                    If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                    If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                         DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPedAct, dttPed.Rows(0), False)
                                     End If
                                 Else
@@ -640,7 +640,7 @@ Partial Public Class frmVentas
                                         'Si ha cambiado la cantidad en pantalla
                                         If Venta.Lineas.Rows(y)("CantidadFacturada") <> .Rows(0)("CantidadPteServir") Then
                                             'ACTUALIZAMOS STOCK EN RESERVA
-                                            If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                            If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                                 'Reponemos el stock que le estaban descontando al artículo.
                                                 DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPedAct, dttPed.Rows(0), True)
                                             End If
@@ -652,7 +652,7 @@ Partial Public Class frmVentas
                                             End If
                                             .Rows(0)("CantidadPteServir") = Venta.Lineas.Rows(y)("CantidadFacturada")
                                             'ACTUALIZAMOS STOCK EN RESERVA
-                                            If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                                            If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                                                 'Le quitamos el stock que le estamos sumando al artículo (La CantidadFacturada).
                                                 DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPedAct, dttPed.Rows(0), False)
                                             End If
@@ -836,7 +836,7 @@ Partial Public Class frmVentas
                         ' The inserted row is read back so the reserve movement receives a
                         ' DetallePedidosCliente row rather than the grid row.
                         dtHelper = VGSQL.ExecuteSQL2DT("SELECT * FROM DetallePedidosCliente WHERE Contador=" & lngId, False, True)
-                        If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
+                        If Not dttLeerPedAct Is Nothing AndAlso dttLeerPedAct.Rows.Count > 0 AndAlso dttLeerPedAct.Rows(0)("Situacion") IsNot DBNull.Value AndAlso dttLeerPedAct.Rows(0)("Situacion") = "RE" AndAlso CynoRex.TPV.Net.Parametros.General.Configuracion.blnActualizarStockEnReserva = True Then
                             'Le quitamos el stock que le estamos sumando al artículo (La CantidadFacturada).
                             DAL.Rutinas.GenerarMovimientoAlmacenReserva(dttLeerPedAct, dtHelper.Rows(0), False)
                         End If

@@ -932,6 +932,7 @@ Public Class DirectPrintHelper
                                 ' Nothing and is passed on as it is.
                                 alImprimir = TicketBalanzaMettler(bLogo)
                                 BalanzaMettlerToledo.Imprimir(alImprimir, bLogo)
+                                Return True
                             Case "C"
                                 BalanzaMettlerToledo.AbrirCajon()
                         End Select
