@@ -509,8 +509,9 @@ Public Class frmTraspasoTiendas
                         ' source note takes this quantity. An article repeated in the sale records
                         ' the total of its lines so far. The decimal separator is swapped for ".", for
                         ' example 2,5 becomes 2.5.
-                        VGSQL.ExecuteSQL("UPDATE DetalleAlbaranTraspaso SET CantidadRecepcionada=" & Replace(dttDetTraspaso.Compute("SUM(Cantidad)", "CodigoDeArticulo='" & Replace(drLineaDetalle.Item("CodigoDeArticulo"), "'", "''") & "'"), Aplicacion.sSeparadorDecimales, ".") & " , Comentario='" & Replace(drLineaDetalle.Item("Comentario"), "'", "''") & "' WHERE " & sSQL, False, True)
-                        If dttDetTraspasoFinal.Rows(0).Item("Cantidad") <> drLineaDetalle.Item("Cantidad") Then
+                        Dim oCantidadTotal As Object = dttDetTraspaso.Compute("SUM(Cantidad)", "CodigoDeArticulo='" & Replace(drLineaDetalle.Item("CodigoDeArticulo"), "'", "''") & "'")
+                        VGSQL.ExecuteSQL("UPDATE DetalleAlbaranTraspaso SET CantidadRecepcionada=" & Replace(oCantidadTotal, Aplicacion.sSeparadorDecimales, ".") & " , Comentario='" & Replace(drLineaDetalle.Item("Comentario"), "'", "''") & "' WHERE " & sSQL, False, True)
+                        If dttDetTraspasoFinal.Rows(0).Item("Cantidad") <> oCantidadTotal Then
                             Dim sCadena1 As String
                             sCadena1 = dttDetTraspasoFinal.Rows(0).Item("CodigoDeArticulo") & " - " & dttDetTraspasoFinal.Rows(0).Item("Descripcion")
                             ' The title and the rule line are added only before the first
@@ -520,9 +521,9 @@ Public Class frmTraspasoTiendas
                             If arrDatos.Count = 0 Then
                                 arrDatos.Add(Aplicacion.CadenaTraducida("frmPedidoDeClienteSeleccion", "Grid_Col_Articulo", False) & Space(40) & Aplicacion.CadenaTraducida("Generico", "Cantidad", False) & " " & Aplicacion.CadenaTraducida("Generico", "Albaran", False) & Space(10) & Aplicacion.CadenaTraducida("Generico", "Cantidad", False) & " " & Aplicacion.CadenaTraducida("Generico", "Recepcion", False))
                                 arrDatos.Add("____________________________________________________________________________________________________")
-                                arrDatos.Add(sCadena1.PadRight(55, " ") & dttDetTraspasoFinal.Rows(0).Item("Cantidad").ToString.PadRight(30, " ") & drLineaDetalle.Item("Cantidad").ToString)
+                                arrDatos.Add(sCadena1.PadRight(55, " ") & dttDetTraspasoFinal.Rows(0).Item("Cantidad").ToString.PadRight(30, " ") & oCantidadTotal.ToString)
                             Else
-                                arrDatos.Add(sCadena1.PadRight(55, " ") & dttDetTraspasoFinal.Rows(0).Item("Cantidad").ToString.PadRight(30, " ") & drLineaDetalle.Item("Cantidad").ToString)
+                                arrDatos.Add(sCadena1.PadRight(55, " ") & dttDetTraspasoFinal.Rows(0).Item("Cantidad").ToString.PadRight(30, " ") & oCantidadTotal.ToString)
                             End If
                         End If
                     Else
