@@ -19,7 +19,7 @@ Partial Public Class ServicioComunicaciones
                     dttTablaLocal = VGSQL.ExecuteSQL2DT(miQuery, False, True)
                     ' Inserts when the local lookup returns nothing or no rows, otherwise updates.
                     ' Only the first returned row is used.
-                    AltaModificacionBancos(If(dttTablaLocal Is Nothing OrElse dttTablaLocal.Rows.Count = 0, True, False), .Rows(0)("CodigoDeBanco"), .Rows(0)("Nombre"), .Rows(0)("NombreAbreviado"), .Rows(0)("Domicilio"), .Rows(0)("Poblacion"), .Rows(0)("CodigoPostal"), .Rows(0)("Telefono1"), .Rows(0)("Telefono2"), .Rows(0)("Fax"), .Rows(0)("Email"), .Rows(0)("Web"), .Rows(0)("NumeroDeCuentaCorriente"), .Rows(0)("LimiteDeRiesgo"), .Rows(0)("DiasVencimientoMaximo"), .Rows(0)("CIF"), .Rows(0)("Observaciones"), .Rows(0)("CuentaContable"), .Rows(0)("Logo"), .Rows(0)("CaducidadTalones"), .Rows(0)("DiasCarencia"), .Rows(0)("Pais"), .Rows(0)("Sufijo"), .Rows(0)("Iban"), .Rows(0)("Serie"), sMensaje)
+                    AltaModificacionBancos(dttTablaLocal Is Nothing OrElse dttTablaLocal.Rows.Count = 0, .Rows(0)("CodigoDeBanco"), .Rows(0)("Nombre"), .Rows(0)("NombreAbreviado"), .Rows(0)("Domicilio"), .Rows(0)("Poblacion"), .Rows(0)("CodigoPostal"), .Rows(0)("Telefono1"), .Rows(0)("Telefono2"), .Rows(0)("Fax"), .Rows(0)("Email"), .Rows(0)("Web"), .Rows(0)("NumeroDeCuentaCorriente"), .Rows(0)("LimiteDeRiesgo"), .Rows(0)("DiasVencimientoMaximo"), .Rows(0)("CIF"), .Rows(0)("Observaciones"), .Rows(0)("CuentaContable"), .Rows(0)("Logo"), .Rows(0)("CaducidadTalones"), .Rows(0)("DiasCarencia"), .Rows(0)("Pais"), .Rows(0)("Sufijo"), .Rows(0)("Iban"), .Rows(0)("Serie"), sMensaje)
                 End With
                 sMsg = sMensaje
             ElseIf sMensaje <> "" Then

@@ -32,9 +32,7 @@ Partial Public Class frmMovimientoDeFondos
 #End Region
 
     Private Sub CancelarRecibos()
-        Dim arlPosicionesCancelacion As New ArrayList
         Dim dtrNueva As DataRow
-        Dim j As Integer
         Dim i As Integer
         Dim strSql As String
         Dim lngIdentity As Long
@@ -108,9 +106,6 @@ Partial Public Class frmMovimientoDeFondos
                 End If
                 VGSQL.ExecuteSQL("UPDATE DiarioCaja SET Ticket=" & lngIdentity _
                 & " WHERE Posicion=" & lngIdentity, False, True)
-
-                ' Añadimos la posición al Array de Cambios.
-                arlPosicionesCancelacion.Add(lngIdentity)
 
                 dttCliente = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes" & _
                                                  " WHERE CodigoDeCliente=" & intIdCliente, False, True)
@@ -196,9 +191,7 @@ Partial Public Class frmMovimientoDeFondos
                 End If
 
                 ' Actualizamos la Cinta, al asiento de este recibo con la Serie y Factura correspondiente.
-                For j = arlPosicionesCancelacion.Count - 1 To arlPosicionesCancelacion.Count - 1
-                    VGSQL.ExecuteSQL("UPDATE DiarioCaja SET IdMovimientoCliente='" & strIdMovimiento & "' WHERE Posicion=" & arlPosicionesCancelacion.Item(j), False, True)
-                Next
+                VGSQL.ExecuteSQL("UPDATE DiarioCaja SET IdMovimientoCliente='" & strIdMovimiento & "' WHERE Posicion=" & lngIdentity, False, True)
 
                 DAL.Rutinas.GrabarAuditoria(Aplicacion.CadenaTraducidaT("Generico", "pnbRecibos", False).ToUpper, _
                                             Aplicacion.CadenaTraducidaT("frmMovimientoDeFondos", "FormText_Cobro", False), _

@@ -1103,7 +1103,6 @@ Partial Public Class frmMovimientoDeFondos
             sSerie = CStr(dttAlbaranCliente.Rows(0)("Serie"))
             iNumero = CInt(dttAlbaranCliente.Rows(0)("Numero"))
             dttDetalleAlbaran = VGSQL.ExecuteSQL2DT("SELECT * FROM DetalleAlbaranCliente WHERE Contador=-1", False, True)
-            dttDetallePedido = Nothing
             For j = 0 To Venta.Lineas.Rows.Count - 1
                 ' The order line is looked up only for lines that came from the order
                 ' (LineaDeDocumentoOrigen > 0). Its link fields and warehouse then replace the

@@ -185,7 +185,7 @@ Partial Public Class frmPedidoDeClienteSeleccion
             If e.Value < 0 Then e.Value = 0
 
         Catch ex As Exception
-            System.Diagnostics.Trace.TraceError(ex.ToString())
+            Aplicacion.GuardarError("GCabecera_CustomUnboundColumnData: " & ex.Message, ex.StackTrace)
         End Try
 
     End Sub

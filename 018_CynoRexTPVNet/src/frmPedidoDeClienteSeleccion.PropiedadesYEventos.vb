@@ -292,26 +292,14 @@ FinAlbaran:
         Me.Width = CInt(Me.lAnchoMaximizado)
         Me.Height = CInt(Me.lAltoMaximizado)
 
-        If Me.PedidoClienteCentral Then
-            ' The online-service status shows when either WS flag is set and the store allows
-            ' online work for this order type. The column is OnlinePedidosCliente for central
-            ' orders, OnlinePedidosClientePRT for restock and OnlineEncargos otherwise. Only row 0
-            ' of dttTienda is read, so it must hold a row.
-            Me.lbWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, _
-                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, False)))
-            Me.PiWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, _
-                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosCliente")), True, False)))
-        ElseIf Me.PedidoReposicionTienda Then
-            Me.lbWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, _
-                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, False)))
-            Me.PiWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, _
-                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlinePedidosClientePRT")), True, False)))
-        Else
-            Me.lbWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, _
-                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, False)))
-            Me.PiWS.Visible = CBool(IIf(blnUtilizarWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, _
-                                    IIf(blnDesactivadosWS AndAlso CBool(dttTienda.Rows(0).Item("OnlineEncargos")), True, False)))
-        End If
+        ' The online-service status shows when either WS flag is set and the store allows
+        ' online work for this order type. The column is OnlinePedidosCliente for central
+        ' orders, OnlinePedidosClientePRT for restock and OnlineEncargos otherwise. Only row 0
+        ' of dttTienda is read, so it must hold a row.
+        Dim strColumnaOnline As String = If(Me.PedidoClienteCentral, "OnlinePedidosCliente", If(Me.PedidoReposicionTienda, "OnlinePedidosClientePRT", "OnlineEncargos"))
+        Dim blnVisibleWS As Boolean = (blnUtilizarWS OrElse blnDesactivadosWS) AndAlso CBool(dttTienda.Rows(0).Item(strColumnaOnline))
+        Me.lbWS.Visible = blnVisibleWS
+        Me.PiWS.Visible = blnVisibleWS
 
         ' Button panel width: on a 1920-pixel screen it is 274 on a PDA till and 192 otherwise.
         If CBool(dttCaja.Rows(0).Item("Pda")) Then

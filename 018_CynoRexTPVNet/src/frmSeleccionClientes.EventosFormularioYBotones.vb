@@ -119,7 +119,7 @@ Partial Public Class frmSeleccionClientes
         ' True when the web service is in use and OnlineConsultaCliente is set and true. It is
         ' also true when the service is deactivated but the store still has the flag. This is set
         ' before PosicionaControles runs.
-        Me.bMensajeOnline = If(blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente"), True, If(blnDesactivadosWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente"), True, False))
+        Me.bMensajeOnline = If(blnUtilizarWS AndAlso ConsultaClienteOnline, True, If(blnDesactivadosWS AndAlso ConsultaClienteOnline, True, False))
         Me.PosicionaControles()
 
         'Inicializar campos
@@ -130,7 +130,7 @@ Partial Public Class frmSeleccionClientes
         Me.txtAsociadoBusqueda.Text = ""
 
         'Si funciona el WS, carga directamente los registros del WS
-        If blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") AndAlso Not blnDesactivadosWS Then
+        If blnUtilizarWS AndAlso ConsultaClienteOnline AndAlso Not blnDesactivadosWS Then
             ' The full list is not pulled from the web service when the configured query size is
             ' above the service maximum. The search screen opens instead, unless a single customer
             ' card was requested or the automatic refresh setting is off.
@@ -159,7 +159,7 @@ Partial Public Class frmSeleccionClientes
         End If
         ' The status shows OK only when the load above returned True. A skipped or failed load
         ' shows KO.
-        If blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+        If blnUtilizarWS AndAlso ConsultaClienteOnline Then
             If bClientesCargados Then
                 Me.lbWS.ForeColor = Color.ForestGreen
                 Me.lbWS.Text = CadenaTraducida("Generico", "WSOK", False).ToUpper
@@ -178,7 +178,7 @@ Partial Public Class frmSeleccionClientes
         Else
             ' With the service deactivated but the store flag on, the status is always KO. Without
             ' the flag, the indicator is hidden.
-            If blnDesactivadosWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+            If blnDesactivadosWS AndAlso ConsultaClienteOnline Then
                 Me.lbWS.ForeColor = Color.Red
                 Me.lbWS.Text = CadenaTraducida("Generico", "WSKO", False).ToUpper
                 Me.PiWS.Image = resImagenes.GetResource("General.WSKO.png")
@@ -432,7 +432,7 @@ Partial Public Class frmSeleccionClientes
         Dim dttCliente As DataTable = ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & CLng(Val(txtCodigoDeClienteFicha.Text)), False, True)
         ' A customer missing locally is first registered from the central service and then read
         ' again. If that registration fails, nothing is shown.
-        If (dttCliente Is Nothing OrElse dttCliente.Rows.Count = 0) AndAlso blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+        If (dttCliente Is Nothing OrElse dttCliente.Rows.Count = 0) AndAlso blnUtilizarWS AndAlso ConsultaClienteOnline Then
             If Helpers.DAL.Rutinas.AltaClienteDesdeCentral(CInt(Val(txtCodigoDeClienteFicha.Text))) Then
                 dttCliente = ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & CLng(Val(txtCodigoDeClienteFicha.Text)), False, True)
             Else

@@ -40,7 +40,7 @@ Partial Public Class frmSeleccionClientes
 
             ' The online lookup is used only when the service is enabled and the shop row asks for
             ' online customer lookups. Otherwise the local table is queried.
-            If Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso Aplicacion.dttTienda.Rows(0)("OnlineConsultaCliente") Then
+            If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                 Try
                     ' Reset before each attempt, so one earlier failure does not keep the status
                     ' label red.
@@ -270,7 +270,7 @@ Partial Public Class frmSeleccionClientes
         ' Types come from the online service when enabled. On failure they are read locally and
         ' the service is marked down, without a message. MuestraFicha resets that mark before its
         ' own call.
-        If Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso Aplicacion.dttTienda.Rows(0)("OnlineConsultaCliente") Then
+        If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
             Try
                 dttTipos = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sSQL).Tables(0).Copy
             Catch ex As Exception

@@ -175,8 +175,8 @@ Partial Public Class frmSeleccionClientes
         ' blnUtilizarWS or blnDesactivadosWS is True. It reads row 0, so dttTienda must hold at
         ' least one row. This must run before the grid height is set, because that height depends
         ' on lbWS.Visible.
-        Me.lbWS.Visible = If(Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso (Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente")), True, If(Aplicacion.blnDesactivadosWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso (Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente")), True, False))
-        Me.PiWS.Visible = If(Aplicacion.blnUtilizarWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso (Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente")), True, If(Aplicacion.blnDesactivadosWS AndAlso Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso (Aplicacion.dttTienda.Rows(0).Item("OnlineConsultaCliente")), True, False))
+        Me.lbWS.Visible = (Aplicacion.blnUtilizarWS OrElse Aplicacion.blnDesactivadosWS) AndAlso ConsultaClienteOnline
+        Me.PiWS.Visible = (Aplicacion.blnUtilizarWS OrElse Aplicacion.blnDesactivadosWS) AndAlso ConsultaClienteOnline
 
         With Me.Grid
             .Top = 6

@@ -102,7 +102,7 @@ Partial Public Class frmSeleccionClientes
                 txtCodigoDeClienteFicha.Focus()
 
                 ' This only shows the service state from the flag; the service is not called here.
-                If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+                If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                     If Not Aplicacion.blnDesactivadosWS Then
                         lbWS1.ForeColor = Color.ForestGreen
                         lbWS1.Text = Aplicacion.CadenaTraducida("Generico", "WSOK", False).ToUpper
@@ -137,7 +137,7 @@ Partial Public Class frmSeleccionClientes
                 BtSaldo.Visible = True
                 BtRecibos.Visible = True
 
-                If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+                If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                     BtAvanzada.Visible = False
                 Else
                     BtAvanzada.Visible = True
@@ -179,7 +179,7 @@ Partial Public Class frmSeleccionClientes
                         SendKeys.Send("{ENTER}")
                     End If
 
-                    If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+                    If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                         If Not Aplicacion.blnDesactivadosWS Then
                             lbWS.ForeColor = Color.ForestGreen
                             lbWS.Text = Aplicacion.CadenaTraducida("Generico", "WSOK", False).ToUpper
@@ -209,7 +209,7 @@ Partial Public Class frmSeleccionClientes
                             BtSaldo.Visible = True
                             BtRecibos.Visible = True
                             BtUltimasCompras.Visible = True
-                            If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+                            If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                                 BtAvanzada.Visible = False
                             Else
                                 BtAvanzada.Visible = True
@@ -250,7 +250,7 @@ Partial Public Class frmSeleccionClientes
                     ' intRegistrosMaximosConsultaWS, or at zero, the search is cancelled and the
                     ' search panel stays open. With a limit of 500, a count of 501 is refused and
                     ' 500 is loaded.
-                    If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+                    If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                         Dim blnResultado As Boolean
                         Dim lngRegistros As Integer
 
@@ -437,7 +437,7 @@ Partial Public Class frmSeleccionClientes
                                     ' The online mode reloads with the last search filter.
                                     ' Offline, the list reloads only if
                                     ' blnRefrescarAutomaticamente is set.
-                                    If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+                                    If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                                         CargaClientesEnTablaAplicacion(Filtro, False)
                                         CargaGrid()
                                     ElseIf Parametros.Clientes.Formulario.blnRefrescarAutomaticamente Then
@@ -501,7 +501,7 @@ Partial Public Class frmSeleccionClientes
             ' the receipts of the customer on the card.
             Case Parametros.Navegacion.keyRecibos, Parametros.Navegacion.keyRefrescar
                 If pnlLista.Visible Then
-                    If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") AndAlso Not Aplicacion.blnDesactivadosWS Then
+                    If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline AndAlso Not Aplicacion.blnDesactivadosWS Then
                         ' The service cursor is used only while the online lookup is enabled and
                         ' not marked down.
                         Me.Cursor = CargarCursorWS(True)
@@ -557,7 +557,7 @@ Partial Public Class frmSeleccionClientes
 
                     ' In online mode, cancelling a search closes the whole picker instead of
                     ' reloading the grid.
-                    If Aplicacion.blnUtilizarWS AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") IsNot System.DBNull.Value AndAlso dttTienda.Rows(0)("OnlineConsultaCliente") Then
+                    If Aplicacion.blnUtilizarWS AndAlso ConsultaClienteOnline Then
                         Me.DialogResult = DialogResult.Cancel
                     Else
                         CargaGrid()

@@ -70,6 +70,17 @@ Partial Public Class frmSeleccionClientes
         End Set
     End Property
 
+    ''' <summary>
+    ''' True when OnlineConsultaCliente on row 0 of dttTienda is set and true; a null value counts
+    ''' as False. It reads row 0, so dttTienda must hold at least one row.
+    ''' </summary>
+    Private ReadOnly Property ConsultaClienteOnline() As Boolean
+        Get
+            Dim oValor As Object = Aplicacion.dttTienda.Rows(0)("OnlineConsultaCliente")
+            Return oValor IsNot System.DBNull.Value AndAlso CBool(oValor)
+        End Get
+    End Property
+
 #End Region
 
     ''' <summary>

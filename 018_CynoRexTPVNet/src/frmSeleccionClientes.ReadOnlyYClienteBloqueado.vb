@@ -104,7 +104,7 @@ Partial Public Class frmSeleccionClientes
             lngPass = Val(InputBox(Aplicacion.CadenaTraducida("frmMovimientoDeFondos", "msg_IntroducirClave", False) & " :", Aplicacion.CadenaTraducida("frmMovimientoDeFondos", "msg_ClienteBloqueado", False), ""))
             sSQL = "SELECT CASE WHEN IdParte IS NULL THEN 0 ELSE IdParte END AS IdParte,Asunto FROM Partes WHERE CodigoDeCliente={0} AND IdParte={1}"
             sSQL = String.Format(sSQL, Buffer, lngPass)
-            If Not (Not Aplicacion.blnUtilizarWS OrElse Aplicacion.dttTienda.Rows(0)("OnlineConsultaCliente") Is System.DBNull.Value OrElse Not CBool(Aplicacion.dttTienda.Rows(0)("OnlineConsultaCliente")) OrElse Aplicacion.blnDesactivadosWS) Then
+            If Not (Not Aplicacion.blnUtilizarWS OrElse Not ConsultaClienteOnline OrElse Aplicacion.blnDesactivadosWS) Then
                 Try
                     dttProtocolo = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sSQL).Tables(0).Copy
                 Catch ex As Exception

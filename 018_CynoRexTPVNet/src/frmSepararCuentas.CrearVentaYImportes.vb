@@ -44,7 +44,7 @@ Partial Public Class frmSepararCuentas
                     _sSQL &= "ImporteRecargoImpuestos,ImporteVenta,ImpresoCocina,Facturado) VALUES ("
                     _sSQL &= _dtt.Rows(0).Item("NumeroDeTienda") & "," & _dtt.Rows(0).Item("Mesa") & "," & _dtt.Rows(0).Item("NumeroDeCaja") & ","
                     ' Style 103 makes SQL Server read the date text as day/month/year.
-                    _sSQL &= "N'" & Replace(_dtt.Rows(0).Item("SeccionId").ToString(), "'", "''") & "',CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "',103),'" & Replace(dttDestino.Rows(i).Item("CodigoDeArticulo"), "'", "''", , , CompareMethod.Binary) & "',"
+                    _sSQL &= "N'" & Replace(_dtt.Rows(0).Item("SeccionId").ToString(), "'", "''") & "',CONVERT(Datetime,'" & Helpers.DAL.Rutinas.FechaEstilo103(Now) & "',103),'" & Replace(dttDestino.Rows(i).Item("CodigoDeArticulo"), "'", "''", , , CompareMethod.Binary) & "',"
                     _sSQL &= "N'" & Replace(dttDestino.Rows(i).Item("Descripcion"), "'", "''", , , CompareMethod.Binary) & "',"
                     ' The local decimal separator is swapped for "." so SQL reads the number the
                     ' same way on any regional setting.

@@ -378,7 +378,7 @@ Public Class frmUsuarioIni
         ' with no leading digit becomes 0. Only that number goes into the SQL.
         strSQL = " SELECT NumeroDeCaja,NombreCaja,CASE WHEN SydeRelActiva IS NULL THEN 0 ELSE SydeRelActiva END as Activa" & _
                     " FROM Cajas" & _
-                    " WHERE NumeroDeTienda=" & CLng(Val(cbTienda.Text.Split("-"c)(0)))
+                    " WHERE NumeroDeTienda=" & CLng(Val(TiendaPOS))
         If EsSydeRel Then
             dt = WSSydeRel.ObtenerDatosF(iOfficeClienteID, strSQL).Tables(0).Copy()
             strIdioma = strSydeRelIdioma

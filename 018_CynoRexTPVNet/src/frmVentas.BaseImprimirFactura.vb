@@ -681,10 +681,8 @@ Partial Public Class frmVentas
                 End If
 
                 dts.Tables.Clear()
-                Me.Cursor = Cursors.Default
             Catch ex As Exception
                 MsgBox(ex.Message)
-                Me.Cursor = Cursors.Default
                 dts.Tables.Clear()
             Finally
                 ' Also reached by the eTicket-only exits above.

@@ -67,7 +67,7 @@ Partial Public Class frmVentas
                 strSQL &= " VALUES(" & Aplicacion.intNumeroDeTienda & "," & Aplicacion.intNumeroDeCaja & ","
                 ' Style 103 reads the text as dd/mm/yyyy, so FechaOperacion is written in that
                 ' order with the invariant culture.
-                strSQL &= " CONVERT(Datetime,'" & CDate(Venta.Cabecera.Rows(0).Item("FechaOperacion")).ToString("dd/MM/yyyy HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "',103)," & Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ","
+                strSQL &= " CONVERT(Datetime,'" & Helpers.DAL.Rutinas.FechaEstilo103(CDate(Venta.Cabecera.Rows(0).Item("FechaOperacion"))) & "',103)," & Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") & ","
                 strSQL &= "'" & Venta.Cabecera.Rows(0).Item("TipoDeDocumento") & "'," & Venta.Cliente.Rows(0).Item("CodigoDeCliente") & ","
                 strSQL &= "'" & Venta.Cabecera.Rows(0).Item("SerieDocumento") & "','" & Replace(Venta.Lineas.Rows(i).Item("CodigoDeArticulo"), "'", "''") & "',"
                 strSQL &= "N'" & Replace(dta.Rows(0).Item("Descripcion"), "'", "''") & "'"

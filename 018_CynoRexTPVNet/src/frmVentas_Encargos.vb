@@ -157,7 +157,8 @@ Partial Public Class frmVentas
                 ' Treated as a partial charge when lines marked 'D' exist, or when the pending
                 ' quantity exceeds what is on screen. Example: pending 5 and screen total 3
                 ' gives 5 > 3, so the question is asked.
-                If arrLin > 0 OrElse (Venta.Lineas.Compute("SUM(CantidadFacturada)", "") IsNot DBNull.Value AndAlso dblPteDevolver > Venta.Lineas.Compute("SUM(CantidadFacturada)", "")) Then
+                Dim objSumaCantidadFacturada As Object = Venta.Lineas.Compute("SUM(CantidadFacturada)", "")
+                If arrLin > 0 OrElse (objSumaCantidadFacturada IsNot DBNull.Value AndAlso dblPteDevolver > objSumaCantidadFacturada) Then
                     ' The question is only asked while charging. When only saving, bBorrarPed
                     ' stays False, so 'D' lines are deleted without asking.
                     If bCobrandoEncargo = True Then
@@ -560,8 +561,9 @@ Partial Public Class frmVentas
 
                 ' Compute("SUM(...)") returns DBNull when Venta.Lineas has no rows, so that is
                 ' checked before comparing.
+                Dim objSumaCantidadFacturada As Object = Venta.Lineas.Compute("SUM(CantidadFacturada)", "")
                 If (Not dttPed Is Nothing AndAlso dttPed.Rows.Count > 0 AndAlso (dttPed.Rows(0)("Total") IsNot DBNull.Value AndAlso dttPed.Rows(0)("Total") > 0)) OrElse _
-                   (Venta.Lineas.Compute("SUM(CantidadFacturada)", "") IsNot DBNull.Value AndAlso Not dtHelper Is Nothing AndAlso dtHelper.Rows.Count > 0 AndAlso dtHelper.Rows(0)("CantidadPte") IsNot DBNull.Value AndAlso dtHelper.Rows(0)("CantidadPte") > Venta.Lineas.Compute("SUM(CantidadFacturada)", "")) Then
+                   (objSumaCantidadFacturada IsNot DBNull.Value AndAlso Not dtHelper Is Nothing AndAlso dtHelper.Rows.Count > 0 AndAlso dtHelper.Rows(0)("CantidadPte") IsNot DBNull.Value AndAlso dtHelper.Rows(0)("CantidadPte") > objSumaCantidadFacturada) Then
 
                     If bCobrandoEncargo = True Then
                         Select Case DevExpress.XtraEditors.XtraMessageBox.Show(Me, CadenaTraducida(Me.Name, "msg_CobroParcialEncargo", False), CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
