@@ -119,12 +119,13 @@ Public Class frmManagement
             ' schema view, so both open in the grid; column nodes (level 3) are ignored.
             If e.Node.Level = 2 Then 'son las tablas
                 ' Doubling ] keeps a table name containing ] as one bracketed identifier.
-                Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT * FROM " & If(e.Node.Parent.Name = "Vistas", e.Node.Name, "[" & e.Node.Name.Replace("]", "]]") & "]"), sError)
+                Dim sOrigen As String = If(e.Node.Parent.Name = "Vistas", e.Node.Name, "[" & e.Node.Name.Replace("]", "]]") & "]")
+                Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT * FROM " & sOrigen, sError)
                 DGV.DataSource = dt
                 FilasDatatable.Text = dt.Rows.Count & " filas"
                 lbUltimaTabla.Text = e.Node.Name
                 ' The query box is filled only when it is empty, so text typed there is kept.
-                If txtSQL.Visible AndAlso txtSQL.Text = "" Then txtSQL.Text = "SELECT * FROM " & If(e.Node.Parent.Name = "Vistas", lbUltimaTabla.Text, "[" & lbUltimaTabla.Text & "]")
+                If txtSQL.Visible AndAlso txtSQL.Text = "" Then txtSQL.Text = "SELECT * FROM " & sOrigen
 
                 If txtError.Visible Then
                     txtError.Text = ""
@@ -186,10 +187,16 @@ Public Class frmManagement
             If txtSQL.Text <> "" Then
                 Dim sSQL As String = ""
                 Dim sSQL2 As String = txtSQL.Text
-                While InStr(sSQL2, "/*") > 0 AndAlso InStr(InStr(sSQL2, "/*") + 2, sSQL2, "*/") > 0
-                    sSQL = sSQL & Mid(sSQL2, 1, InStr(sSQL2, "/*") - 1)
-                    sSQL2 = Mid(sSQL2, InStr(InStr(sSQL2, "/*") + 2, sSQL2, "*/") + 2)
-                End While
+                Dim iIni As Integer
+                Dim iFin As Integer
+                Do
+                    iIni = InStr(sSQL2, "/*")
+                    If iIni = 0 Then Exit Do
+                    iFin = InStr(iIni + 2, sSQL2, "*/")
+                    If iFin = 0 Then Exit Do
+                    sSQL = sSQL & Mid(sSQL2, 1, iIni - 1)
+                    sSQL2 = Mid(sSQL2, iFin + 2)
+                Loop
                 sSQL = sSQL & sSQL2
 
                 Me.Cursor = Cursors.WaitCursor

@@ -78,14 +78,14 @@ Public Class Aplicacion
         intNumeroDeCaja = oIniIO.GetString("Caja", "NumeroDeCaja", "")
         blnSQLCompac = (oIniIO.GetString("UltimaEmpresa", "SQLCOMPACT", "N").ToUpper = "S")
       End If
-      Return CBool(ComprobarConexion())
+      Return ComprobarConexion()
     Catch ex As Exception
       MsgBox(ex.Message)
       Return False
     End Try
   End Function
 
-  Public Shared Function ComprobarConexion() As String
+  Public Shared Function ComprobarConexion() As Boolean
     Dim blnOk As Boolean = False
     Dim conTest As Object
     Dim sConTest As String

@@ -426,12 +426,12 @@ Imports System.IO
 
                 End If
                 oCm.ExecuteNonQuery()
-                oCn.Close()
                 SqlConnection.ClearPool(oCn)
                 Return True
             Catch ex As Exception
-                oCn.Close()
                 Return False
+            Finally
+                oCn.Close()
             End Try
         End If
     End Function

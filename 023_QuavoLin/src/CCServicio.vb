@@ -22,48 +22,42 @@ Partial Public Class CCServicio
     Private Shared blnServicio As Boolean 'Esta variable global se usará como semáforo
     Private Shared ReadOnly oBloqueoCola As New Object
 
-    Private Shared Sub RelojDiario_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        ' A job name is queued at most once, so repeated ticks while the queue is stalled add
-        ' nothing.
+    ''' <summary>
+    ''' Queues a job name under the queue lock. A job name is queued at most once, so repeated
+    ''' ticks while the queue is stalled add nothing.
+    ''' </summary>
+    Private Shared Sub Encolar(ByVal sTarea As String)
         SyncLock aCola
-            If Not aCola.Contains("ProcesaDiario") Then aCola.Enqueue("ProcesaDiario")
+            If Not aCola.Contains(sTarea) Then aCola.Enqueue(sTarea)
         End SyncLock
+    End Sub
+
+    Private Shared Sub RelojDiario_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
+        Encolar("ProcesaDiario")
     End Sub
 
     Private Shared Sub RelojPuntos_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        SyncLock aCola
-            If Not aCola.Contains("ProcesaPuntos") Then aCola.Enqueue("ProcesaPuntos")
-        End SyncLock
+        Encolar("ProcesaPuntos")
     End Sub
 
     Private Shared Sub RelojMensajes_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        SyncLock aCola
-            If Not aCola.Contains("ProcesaMensajes") Then aCola.Enqueue("ProcesaMensajes")
-        End SyncLock
+        Encolar("ProcesaMensajes")
     End Sub
 
     Private Shared Sub RelojAuditoria_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        SyncLock aCola
-            If Not aCola.Contains("ProcesaAuditoria") Then aCola.Enqueue("ProcesaAuditoria")
-        End SyncLock
+        Encolar("ProcesaAuditoria")
     End Sub
 
     Private Shared Sub RelojEstVen_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        SyncLock aCola
-            If Not aCola.Contains("ProcesaEstVen") Then aCola.Enqueue("ProcesaEstVen")
-        End SyncLock
+        Encolar("ProcesaEstVen")
     End Sub
 
     Private Shared Sub RelojMovAlm_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        SyncLock aCola
-            If Not aCola.Contains("ProcesaMovAlm") Then aCola.Enqueue("ProcesaMovAlm")
-        End SyncLock
+        Encolar("ProcesaMovAlm")
     End Sub
 
     Private Shared Sub RelojSincronizar_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)
-        SyncLock aCola
-            If Not aCola.Contains("SincronizarConLaBaseDeCentral") Then aCola.Enqueue("SincronizarConLaBaseDeCentral")
-        End SyncLock
+        Encolar("SincronizarConLaBaseDeCentral")
     End Sub
 
     Private Shared Sub RelojGeneralCola_Elapsed(ByVal sender As Object, ByVal e As ElapsedEventArgs)

@@ -253,12 +253,12 @@ Public Class frmINI
                 Loop
                 rowDeCommand1.Close()
             Catch ex As Exception
-                SqlCe1Conn.Close()
                 MsgBox("Error Obteniendo tiendas " & ex.Message, MsgBoxStyle.Critical)
                 cbTienda.Text = ""
                 Exit Sub
+            Finally
+                SqlCe1Conn.Close()
             End Try
-            SqlCe1Conn.Close()
 
         Else
 
@@ -278,12 +278,12 @@ Public Class frmINI
                 Loop
                 rowDeCommand.Close()
             Catch ex As Exception
-                SQLCon1.Close()
                 MsgBox("Error Obteniendo tiendas " & ex.Message, MsgBoxStyle.Critical)
                 cbTienda.Text = ""
                 Exit Sub
+            Finally
+                SQLCon1.Close()
             End Try
-            SQLCon1.Close()
         End If
 
     End Sub
@@ -321,12 +321,12 @@ Public Class frmINI
                 Loop
                 rowDeCommand1.Close()
             Catch ex As Exception
-                SqlCe1Conn.Close()
                 MsgBox("Error Obteniendo cajas " & ex.Message, MsgBoxStyle.Critical)
                 cbCaja.Text = ""
                 Exit Sub
+            Finally
+                SqlCe1Conn.Close()
             End Try
-            SqlCe1Conn.Close()
 
         Else
 
@@ -348,12 +348,12 @@ Public Class frmINI
                 Loop
                 rowDeCommand.Close()
             Catch ex As Exception
-                SQLCon1.Close()
                 MsgBox("Error Obteniendo cajas " & ex.Message, MsgBoxStyle.Critical)
                 cbCaja.Text = ""
                 Exit Sub
+            Finally
+                SQLCon1.Close()
             End Try
-            SQLCon1.Close()
         End If
 
     End Sub

@@ -117,7 +117,7 @@ Public Class frmListados
                 ' Builds a prefix match per non-empty cell, joined with AND, e.g. "Convert(Nombre,
                 ' 'System.String') like 'O''B%'" for O'B. Quotes are doubled for RowFilter syntax. If every cell is
                 ' empty, the filter is blank and all rows show.
-                sFiltro &= IIf(sFiltro.Length > 0, " AND Convert(" & DGVFiltro.Columns(iCol).Name & ", 'System.String') like '" & DGVFiltro.Rows(0).Cells(DGVFiltro.Columns(iCol).Name).Value.ToString.Replace("'", "''") & "%'", "Convert(" & DGVFiltro.Columns(iCol).Name & ", 'System.String') like '" & DGVFiltro.Rows(0).Cells(DGVFiltro.Columns(iCol).Name).Value.ToString.Replace("'", "''") & "%'")
+                sFiltro &= If(sFiltro.Length > 0, " AND ", "") & "Convert(" & DGVFiltro.Columns(iCol).Name & ", 'System.String') like '" & DGVFiltro.Rows(0).Cells(DGVFiltro.Columns(iCol).Name).Value.ToString.Replace("'", "''") & "%'"
             End If
         Next
 
@@ -159,7 +159,6 @@ Public Class frmListados
     End Sub
 
     Private Sub PreparaLayout()
-        Dim sConsulta As String
         Dim dr As DataRow
         Dim f1 As Font
 
@@ -171,29 +170,8 @@ Public Class frmListados
             DGV.Columns(i).Tag = System.ComponentModel.ListSortDirection.Ascending
         Next
 
-        sConsulta = ""
-        ' InStr is 1-based, so subtracting 1 gives the length of the text before "WHERE". For
-        ' "SELECT a FROM t WHERE x=1", WHERE starts at 17, so the prefix is the first 16
-        ' characters, "SELECT a FROM t ". The search is case-sensitive, so a lowercase "where" is
-        ' not cut.
-        Dim iIni As Integer = InStr(SQL, "WHERE", CompareMethod.Binary) - 1
-        Dim sResto As String = ""
-        If iIni < 0 Then iIni = InStr(SQL, "GROUP BY", CompareMethod.Binary) - 1
-        If iIni < 0 Then iIni = InStr(SQL, "ORDER BY", CompareMethod.Binary) - 1
-
-        If iIni > 0 Then
-            If Mid(SQL, iIni + 1, 5) <> "WHERE" Then sResto = " " & Mid(SQL, iIni + 1)
-            sConsulta = Mid(SQL, 1, iIni)
-        Else
-            sConsulta = SQL
-        End If
-
-        ' The condition matches no rows, so the filter grid gets the query's columns but no data.
-        ' Anything after WHERE, ORDER BY included, is dropped; without WHERE, a GROUP BY or
-        ' ORDER BY is kept after the condition.
-        sConsulta &= " WHERE 1<>1" & sResto
-
-        dttFiltro = VGSQL.ExecuteSQL2DT(sConsulta, False, True)
+        ' The filter grid gets the query's columns but no data.
+        dttFiltro = dtt.Clone()
         DGVFiltro.DataSource = dttFiltro
 
         ' The single empty row is the one the filter handler reads as Rows(0).

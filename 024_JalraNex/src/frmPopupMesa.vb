@@ -128,17 +128,7 @@ Public Class frmPopupMesa
                         End If
 
                         'guardo la imagen seleccionada para su posterior uso en la base de datos
-                        Pi.Image.Save(Windows.Forms.Application.StartupPath & "\imagen.png", Drawing.Imaging.ImageFormat.Png)
-
-                        ' Reads the PNG just written back into bytes, then deletes the temporary
-                        ' file.
-                        Dim MILISTREAM As New FileStream(Windows.Forms.Application.StartupPath & "\imagen.png", IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
-                        Dim Varbyte() As Byte
-                        ReDim Varbyte(MILISTREAM.Length - 1)
-                        MILISTREAM.Read(Varbyte, 0, MILISTREAM.Length)
-                        MILISTREAM.Close()
-                        File.Delete(Windows.Forms.Application.StartupPath & "\imagen.png")
-                        dttMesa.Rows(0).Item("Imagen") = Varbyte
+                        dttMesa.Rows(0).Item("Imagen") = ByteImageConverter.ToByteArray(Pi.Image, System.Drawing.Imaging.ImageFormat.Png)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try

@@ -773,7 +773,6 @@ Public Class frmSeccionFicha
 #Region " Imagen "
 
     Private Sub btFoto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFoto.Click
-        Dim fstArchivoBinario As FileStream
         Try
             OFD.Filter = "Imagenes (*.png;*.jpg)|*.png;*.jpg"
             OFD.Title = Aplicacion.CadenaTraducida("Generico", "SeleccionImagen")
@@ -790,13 +789,7 @@ Public Class frmSeccionFicha
                     Else
                         Pi.Properties.SizeMode = DevExpress.XtraEditors.Controls.PictureSizeMode.Stretch
                     End If
-                    Pi.Image.Save(Application.StartupPath & "\imagen.png", ImageFormat.Png)
-                    fstArchivoBinario = New FileStream(Application.StartupPath & "\imagen.png", FileMode.OpenOrCreate, FileAccess.Read)
-                    Dim arrImagen(fstArchivoBinario.Length - 1) As Byte
-                    fstArchivoBinario.Read(arrImagen, 0, fstArchivoBinario.Length)
-                    fstArchivoBinario.Close()
-                    File.Delete(Application.StartupPath & "\imagen.png")
-                    dttMesas.Rows(GC.Tag).Item("Imagen") = arrImagen
+                    dttMesas.Rows(GC.Tag).Item("Imagen") = DevExpress.XtraEditors.Controls.ByteImageConverter.ToByteArray(Pi.Image, ImageFormat.Png)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try

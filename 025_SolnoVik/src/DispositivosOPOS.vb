@@ -277,16 +277,18 @@ Public Class DispositivosOPOS
         Try
             ImpresoraFiscal.Printer.BeginFiscalReceipt(True)
             dt = ds.Tables("Lineas")
+            Dim decEscala As Decimal = CDec(10 ^ ImpresoraFiscal.Printer.QuantityDecimalPlaces)
             For intFila = 0 To dt.Rows.Count - 1
+                ' The quantity is scaled by the device's quantity decimal places before CInt.
+                Dim iCantidad As Integer = CInt(CDec(dt.Rows(intFila).Item("CantidadFacturada")) * decEscala)
                 If dt.Rows(intFila).Item("CantidadFacturada") < 0 Then
-                    ' A negative quantity prints as a void of that line. The quantity is scaled
-                    ' by the device's quantity decimal places before CInt.
-                    ImpresoraFiscal.Printer.PrintRecItemVoid(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), CInt(CDec(dt.Rows(intFila).Item("CantidadFacturada")) * CDec(10 ^ ImpresoraFiscal.Printer.QuantityDecimalPlaces)), 2, 0D, 0)
+                    ' A negative quantity prints as a void of that line.
+                    ImpresoraFiscal.Printer.PrintRecItemVoid(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), iCantidad, 2, 0D, 0)
                     If dt.Rows(intFila).Item("PorDescuento") > 0 Then
                         ImpresoraFiscal.Printer.PrintRecItemAdjustmentVoid(FiscalAdjustment.PercentageDiscount, Aplicacion.CadenaTraducida("Generico", "Dto"), CDec(dt.Rows(intFila).Item("PorDescuento")), 0)
                     End If
                 Else
-                    ImpresoraFiscal.Printer.PrintRecItem(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), CInt(CDec(dt.Rows(intFila).Item("CantidadFacturada")) * CDec(10 ^ ImpresoraFiscal.Printer.QuantityDecimalPlaces)), 0, 0D, "")
+                    ImpresoraFiscal.Printer.PrintRecItem(CStr(dt.Rows(intFila).Item("Descripcion")), CDec(dt.Rows(intFila).Item("PrecioVenta")), iCantidad, 0, 0D, "")
                     If dt.Rows(intFila).Item("PorDescuento") > 0 Then
                         ImpresoraFiscal.Printer.PrintRecItemAdjustment(FiscalAdjustment.PercentageDiscount, Aplicacion.CadenaTraducida("Generico", "Dto"), CDec(dt.Rows(intFila).Item("PorDescuento")), 0)
                     End If
