@@ -1490,7 +1490,6 @@ L0:
         Dim tmpConnection As SqlConnection
         Dim sqlStr As String
         Dim lTimeOut As Long
-        Dim ret As Integer
         Try
             If Directory.Exists(sUbicacion) Then
                 Dim sConnectionBuilder As New SqlConnectionStringBuilder

@@ -106,6 +106,8 @@ Public Class frmConfigurarEmpresaInformesAlternativos
 
     Private Sub EditarInforme()
         Dim Formulario As Form
+        If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") Is Nothing Then Exit Sub
+
         For Each Formulario In Me.MdiChildren
 
             If Formulario.Name = "frmConfigurarEmpresaInformesAlternativosEditar" Then
@@ -279,9 +281,7 @@ Public Class frmConfigurarEmpresaInformesAlternativos
                 NuevoInforme()
 
             Case UCase("Button3")
-                If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") IsNot Nothing Then
-                    EditarInforme()
-                End If
+                EditarInforme()
 
             Case UCase("Button4")
 
@@ -312,9 +312,7 @@ Public Class frmConfigurarEmpresaInformesAlternativos
     End Sub
 
     Private Sub GridControl1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridControl1.DoubleClick
-        If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") IsNot Nothing Then
-            EditarInforme()
-        End If
+        EditarInforme()
     End Sub
 
 End Class

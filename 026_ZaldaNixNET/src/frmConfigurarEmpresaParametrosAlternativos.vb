@@ -89,6 +89,9 @@ Public Class frmConfigurarEmpresaParametrosAlternativos
     Private Sub EditarParametro()
         Dim Formulario As Form
         Dim frmPa As frmConfigurarEmpresaParametrosAlternativosEditar
+        ' Clave is Nothing when no data row is focused, for example when the grid is
+        ' empty.
+        If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") Is Nothing Then Exit Sub
         For Each Formulario In Me.MdiChildren
             If Formulario.Name = "frmConfigurarEmpresaParametrosAlternativosEditar" Then
                 Formulario.Activate()
@@ -213,11 +216,7 @@ Public Class frmConfigurarEmpresaParametrosAlternativos
             Case UCase("Button2")
                 Call NuevoParametro()
             Case UCase("Button3")
-                ' Clave is Nothing when no data row is focused, for example when the grid is
-                ' empty.
-                If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") IsNot Nothing Then
-                    Call EditarParametro()
-                End If
+                Call EditarParametro()
             Case UCase("Button4")
                 If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") IsNot Nothing Then
                     sStr = "¿Está seguro que quiere eliminar este registro?"
@@ -237,9 +236,7 @@ Public Class frmConfigurarEmpresaParametrosAlternativos
 
     End Sub
     Private Sub GridControl1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridControl1.DoubleClick
-        If GridView1.GetRowCellValue(GridView1.FocusedRowHandle, "Clave") IsNot Nothing Then
-            Call EditarParametro()
-        End If
+        Call EditarParametro()
     End Sub
 #End Region
 

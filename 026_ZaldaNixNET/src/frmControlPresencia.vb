@@ -646,9 +646,9 @@ __VALIDA_IMPUNTUALIDAD:
                     MHorario = CDate(Split(MListaHoras(i), "-")(0))
                     Select Case sTipo
                         Case "E"
-                            If lDiff = -1 OrElse Math.Abs(DateDiff(DateInterval.Minute, Mhora, CDate(Split(MListaHoras(i), "-")(0)))) < lDiff Then
+                            If lDiff = -1 OrElse Math.Abs(DateDiff(DateInterval.Minute, Mhora, MHorario)) < lDiff Then
                                 sTurnoTipo = Split(MListaHoras(i), "-")(0)
-                                Mtiempo = Split(MListaHoras(i), "-")(0)
+                                Mtiempo = MHorario
                                 lDiff = Math.Abs(DateDiff(DateInterval.Minute, Mhora, Mtiempo))
                             End If
                         Case "S"

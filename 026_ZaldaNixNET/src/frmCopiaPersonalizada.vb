@@ -307,11 +307,9 @@ Public Class frmCopiaPersonalizada
                 Next
             End If
 
-            If cbBases.Text = "" AndAlso Not bForzar Then cbBases.Text = oIniIO.GetString("Seguridad", "BaseDeDatos", If(cbBases.Items.Count > 0, cbBases.Items(0).ToString, ""))
+            If cbBases.Text = "" AndAlso Not bForzar Then cbBases.Text = oIniIO.GetString("Seguridad", "BaseDeDatos", "")
             If cbBases.Text = "" AndAlso cbBases.Items.Count > 0 Then cbBases.Text = cbBases.Items(0)
             If bForzar AndAlso cbBases.Items.Count > 0 Then cbBases.Text = cbBases.Items(0)
-
-            conBases.Close()
 
             Me.Cursor = Cursors.Default
 
