@@ -446,7 +446,7 @@ Public Class CajaTests
     End Function
 
     ''' <summary>The till's payment methods as read at start, now that the test's rows are in.</summary>
-    Private Sub FormasDePago()
+    Friend Shared Sub FormasDePago()
         Parametros.FormasDePago.Configuracion.Instancia = 0
         Dim oFormasDePago As New Parametros.FormasDePago.Configuracion()
         Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EF"

@@ -39,9 +39,7 @@ Public Class DocumentosTests
         oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTPV, EsMoneda) VALUES ('EF', 'Efectivo', 1, 0)")
         Aplicacion.CargarDatosTienda()
         Parametros.General.Configuracion.dttTienda = Aplicacion.dttTienda
-        Parametros.FormasDePago.Configuracion.Instancia = 0
-        Dim oFormas As New Parametros.FormasDePago.Configuracion()
-        Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EF"
+        CajaTests.FormasDePago()
         Aplicacion.Venta = New Venta(0)
         AddHandler Aplicacion.Venta.CambioEnTotales, AddressOf Aplicacion.Venta.CalculaTotales
         ' The receipt of a payment on account (the shipped Cobro.dti beside the program) goes to the control tape.
@@ -148,9 +146,7 @@ Public Class DocumentosTests
     <Fact>
     Public Sub UnEncargoPagadoConDosFormasLlevaSuJustificanteEnCadaRecibo()
         oBase.Ejecutar("INSERT INTO FormasDePago (FormaDePago, DocumentoDePago, EsDeTPV, EsMoneda) VALUES ('TJ', 'Tarjeta', 1, 0)")
-        Parametros.FormasDePago.Configuracion.Instancia = 0
-        Dim oFormas As New Parametros.FormasDePago.Configuracion()
-        Parametros.FormasDePago.Configuracion.strFormaDePagoHabitual = "EF"
+        CajaTests.FormasDePago()
         VentaDeRosa()
         Using f As New frmPedidoDeClienteEditarCab
             f.Pedido = ""

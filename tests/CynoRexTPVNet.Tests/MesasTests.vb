@@ -272,25 +272,7 @@ Public Class MesasTests
         Aplicacion.Venta.Libera()
 
         ' Table 2 and then table 1 go to the list; the last one in it (1) takes the other.
-        Using f As New frmUnirMesas
-            f.Sala = "1"
-            f.Show()
-            Application.DoEvents()
-            Dim GCabecera As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GCabecera")
-            For Each iMesa As Integer In {2, 1}
-                For i As Integer = 0 To GCabecera.RowCount - 1
-                    If CInt(GCabecera.GetRowCellValue(i, "Mesa")) = iMesa Then
-                        GCabecera.ClearSelection()
-                        GCabecera.FocusedRowHandle = i
-                        GCabecera.SelectRow(i)
-                        Exit For
-                    End If
-                Next
-                Campo(f, "btMas").PerformClick()
-            Next
-            Campo(f, "BtUnir").PerformClick()
-            Assert.Equal(DialogResult.OK, f.DialogResult)
-        End Using
+        Assert.Equal(DialogResult.OK, EnLaLista({2, 1}, "BtUnir"))
 
         Assert.Equal(3, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=2 AND SeccionId='1'", True)))
         Aplicacion.Venta = New Venta(1)

@@ -120,16 +120,9 @@ Public Class ConversionTests
         End Using
         Assert.Equal(2, esperadas.Count)
 
-        Dim sSdf As String = Path.Combine(oServidor.Carpeta, sBase & ".sdf")
-        Dim oCultura As CultureInfo = Thread.CurrentThread.CurrentCulture
-        ' The copy writes dates in the current culture's text and reads them back as dd/MM/yyyy.
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
-        Try
-            Dim oAplicacion As New Aplicacion(New String() {"ORIGEN=" & oServidor.Direccion & "," & sBase & "," & ServidorSqlPrueba.Usuario & "," & oServidor.Clave & ";DESTINO=" & sSdf & ",clave"})
-        Finally
-            Thread.CurrentThread.CurrentCulture = oCultura
-            MdfToSdf.CerrarConexiones()
-        End Try
+        ' The copy writes dates as dd/MM/yyyy text whatever the culture and reads them back with
+        ' style 103; es-ES is a day-first culture.
+        Dim sSdf As String = Convertir(sBase, "es-ES")
 
         Using oCe As New SqlCeConnection("Data Source=" & sSdf & ";Password=clave")
             oCe.Open()

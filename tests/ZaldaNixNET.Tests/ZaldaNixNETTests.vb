@@ -48,6 +48,20 @@ Public Class ZaldaNixNETTests
         Miembro(frm, "BtAceptar").PerformClick()
     End Sub
 
+    ' Eliminar datos shown and connected to the company, as the user does it.
+    Private Shared Function EliminarDatosConectado() As frmEliminarDatos
+        Dim frm As New frmEliminarDatos
+        frm.Show()
+        Miembro(frm, "cbServidor").Text = Aplicacion.Servidor
+        Miembro(frm, "txtUsuario").Text = "vg"
+        Miembro(frm, "txtPwd").Text = Servidores.Clave
+        ' Entering the list of databases fills it
+        Miembro(frm, "cbBases").Focus()
+        Miembro(frm, "cbBases").Text = "EMPRESA"
+        Miembro(frm, "btConectar").PerformClick()
+        Return frm
+    End Function
+
     <Fact>
     Public Sub UsuarioDeUnGrupoVeLaOpcionQueElPermisoDelGrupoPermite()
         srv.Ejecutar("DELETE FROM Tareas")
@@ -256,15 +270,7 @@ Public Class ZaldaNixNETTests
     <Fact>
     Public Sub EliminarDatosPoneLaFechaMasAntiguaConHora()
         srv.Ejecutar("INSERT INTO DiarioCaja (Fecha, Tienda, Caja) VALUES ('2025-03-10 14:30:00', 1, 1)")
-        Dim frm As New frmEliminarDatos
-        frm.Show()
-        Miembro(frm, "cbServidor").Text = Aplicacion.Servidor
-        Miembro(frm, "txtUsuario").Text = "vg"
-        Miembro(frm, "txtPwd").Text = Servidores.Clave
-        ' Entering the list of databases fills it
-        Miembro(frm, "cbBases").Focus()
-        Miembro(frm, "cbBases").Text = "EMPRESA"
-        Miembro(frm, "btConectar").PerformClick()
+        Dim frm As frmEliminarDatos = EliminarDatosConectado()
         Miembro(frm, "TbEliminar").SelectedTab = Miembro(frm, "TbVarios")
         Miembro(frm, "ckVariosDiario").Checked = True
         Assert.Equal(New Date(2025, 3, 10), Miembro(frm, "DTDiarioD").Value.Date)
@@ -353,14 +359,7 @@ Public Class ZaldaNixNETTests
     Public Sub EliminarMovimientosDeClienteDejaElSaldoAgrupado()
         srv.Ejecutar("INSERT INTO MovimientosCliente (CodigoCliente, Cuenta, Fecha, CodigoConcepto, Serie, Importe, DH) VALUES (7, '430007', '2025-03-10', 'FAC', 'A', 100, 'D')")
         srv.Ejecutar("INSERT INTO MovimientosCliente (CodigoCliente, Cuenta, Fecha, CodigoConcepto, Serie, Importe, DH) VALUES (7, '430007', '2025-03-12', 'FAC', 'A', 50, 'D')")
-        Dim frm As New frmEliminarDatos
-        frm.Show()
-        Miembro(frm, "cbServidor").Text = Aplicacion.Servidor
-        Miembro(frm, "txtUsuario").Text = "vg"
-        Miembro(frm, "txtPwd").Text = Servidores.Clave
-        Miembro(frm, "cbBases").Focus()
-        Miembro(frm, "cbBases").Text = "EMPRESA"
-        Miembro(frm, "btConectar").PerformClick()
+        Dim frm As frmEliminarDatos = EliminarDatosConectado()
         Miembro(frm, "TbEliminar").SelectedTab = Miembro(frm, "TbMov")
         Miembro(frm, "ckMovClientes").Checked = True
         Miembro(frm, "DTMovClientesD").Value = New Date(2025, 1, 1)
