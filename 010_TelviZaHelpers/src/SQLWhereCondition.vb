@@ -184,7 +184,7 @@ Public Class SQLWhereCondition
                         mSearchCondition &= "CONVERT(DATETIME,'" & QuoteValue(Format(Expresion, "yyyy-MM-dd HH:mm:ss")) & "',102)"
                     End If
                 Case SQLWhereDataType.SQLWhereNumeric
-                    mSearchCondition &= Expresion
+                    mSearchCondition &= NumericValue(Expresion)
             End Select
 
         End If
@@ -263,7 +263,7 @@ Public Class SQLWhereCondition
                     mSearchCondition &= "CONVERT(DATETIME,'" & QuoteValue(Format(Expresion1, "yyyy-MM-dd")) & "',102) AND CONVERT(DATETIME,'" & QuoteValue(Format(Expresion2, "yyyy-MM-dd")) & "',102)"
                 End If
             Case SQLWhereDataType.SQLWhereNumeric
-                mSearchCondition &= Expresion1 & " AND " & Expresion2
+                mSearchCondition &= NumericValue(Expresion1) & " AND " & NumericValue(Expresion2)
         End Select
         mSearchCondition &= " ) "
     End Sub
@@ -327,7 +327,7 @@ Public Class SQLWhereCondition
                     mSearchCondition &= "CONVERT(DATETIME,'" & QuoteValue(Format(Expresion1, "yyyy-MM-dd HH:mm:ss")) & "',102)"
                 End If
             Case SQLWhereDataType.SQLWhereNumeric
-                mSearchCondition &= Expresion1
+                mSearchCondition &= NumericValue(Expresion1)
         End Select
         mSearchCondition &= ", "
     End Sub
@@ -335,6 +335,10 @@ Public Class SQLWhereCondition
 
     Private Shared Function QuoteValue(ByVal Value As Object) As String
         Return SQL.Quote(CStr("" & Value))
+    End Function
+
+    Private Shared Function NumericValue(ByVal Value As Object) As String
+        Return Convert.ToDecimal(Value, Globalization.CultureInfo.InvariantCulture).ToString(Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Private Function NecesitaConcatenacion() As Boolean
