@@ -115,7 +115,7 @@ Public Class Aplicacion
     ''' The caller owns the connection, which is left open. A transaction passed in must belong to
     ''' this same connection.
     ''' </summary>
-    Public Shared Function ExecuteSQL2DT(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing) As DataTable
+    Public Shared Function ExecuteSQL2DT(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing, Optional ByVal Parametros As SqlParameter() = Nothing) As DataTable
         If oConexion.State = ConnectionState.Closed Then oConexion.Open()
         Dim oCommand As New SqlCommand
         Dim oTable As New DataTable
@@ -125,6 +125,7 @@ Public Class Aplicacion
             oCommand.Transaction = Transaccion
         End If
         oCommand.CommandText = sSQL
+        If Parametros IsNot Nothing Then oCommand.Parameters.AddRange(Parametros)
         Dim oAdaptador As New SqlDataAdapter(oCommand)
         oAdaptador.Fill(oTable)
         oAdaptador.Dispose()
@@ -227,7 +228,7 @@ Public Class Aplicacion
         End Try
         Return ret
     End Function
-    Public Shared Function ExecuteScalar(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing) As Object
+    Public Shared Function ExecuteScalar(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing, Optional ByVal Parametros As SqlParameter() = Nothing) As Object
         If oConexion.State = ConnectionState.Closed Then oConexion.Open()
         Dim oCommand As New SqlCommand
         oCommand.Connection = oConexion
@@ -236,6 +237,7 @@ Public Class Aplicacion
         End If
         oCommand.CommandTimeout = 300
         oCommand.CommandText = sSQL
+        If Parametros IsNot Nothing Then oCommand.Parameters.AddRange(Parametros)
         Dim oValor As Object = oCommand.ExecuteScalar
         Return oValor
     End Function
@@ -269,7 +271,7 @@ Public Class Aplicacion
         End Try
         Return True
     End Function
-    Public Shared Function ExecuteSQL(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing) As Boolean
+    Public Shared Function ExecuteSQL(ByVal oConexion As SqlConnection, ByVal sSQL As String, Optional ByVal Transaccion As SqlTransaction = Nothing, Optional ByVal Parametros As SqlParameter() = Nothing) As Boolean
         If oConexion.State = ConnectionState.Closed Then oConexion.Open()
         Dim oCommand As New SqlCommand
         oCommand.Connection = oConexion
@@ -278,6 +280,7 @@ Public Class Aplicacion
         End If
         oCommand.CommandTimeout = 300
         oCommand.CommandText = sSQL
+        If Parametros IsNot Nothing Then oCommand.Parameters.AddRange(Parametros)
         oCommand.ExecuteNonQuery()
         Return True
     End Function

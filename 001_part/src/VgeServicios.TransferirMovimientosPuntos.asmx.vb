@@ -36,6 +36,9 @@ Partial Class VgeServicios
         Dim dblCambio As Double = 0
         Dim strFechaCad As String = ""
         Dim lUnico As String = ""
+        ' The caller's values go to the SQL as parameters named after their columns.
+        Dim Parametros = Function() (From sCampo In {"CodigoCliente", "NumeroTarjeta", "Puntos", "TipoDocumento", "NumeroDocumento", "Serie", "FechaEntrada", "ImportePuntos", "ImporteVenta", "Vendedor", "NumeroDeTienda", "NumeroDeCaja", "lUnico", "Estado"}
+                                     Select New SqlParameter("@" & sCampo, dsPuntos.Tables(0).Rows(0).Item(sCampo))).ToArray()
 
         strVgeIni = Aplicacion.RutaVgeUpdate() & "ZALDANIX.INI"
         ''Obtener la fecha de caducidad en meses
@@ -56,15 +59,15 @@ Partial Class VgeServicios
                 Dim bGenerarChequeRegalo As Boolean = False
                 If dsPuntos.Tables(0).Rows(0).Item("Puntos") < 0 AndAlso intMeses > 0 Then
                     ''INDICA, SI SE GENERAN PUNTOS A PARTIR DE CHEQUES REGALO
-                    bGenerarChequeRegalo = CBool(Aplicacion.ExecuteScalar(objConexion, "SELECT GenerarChequeRegalo FROM Clientes WHERE CodigoDeCliente=" & dsPuntos.Tables(0).Rows(0).Item("CodigoCliente"), Nothing))
+                    bGenerarChequeRegalo = CBool(Aplicacion.ExecuteScalar(objConexion, "SELECT GenerarChequeRegalo FROM Clientes WHERE CodigoDeCliente=@CodigoCliente", Nothing, Parametros()))
                     strConsultaPuntos = "SELECT SUM(Puntos) as Puntos,FechaCaducidad FROM MovimientosPuntos "
-                    strConsultaPuntos &= " WHERE CodigoCliente=" & dsPuntos.Tables(0).Rows(0).Item("CodigoCliente") & " AND Estado is NULL "
+                    strConsultaPuntos &= " WHERE CodigoCliente=@CodigoCliente AND Estado is NULL "
                     strConsultaPuntos &= " AND FechaCaducidad IS NOT NULL"
                     If bGenerarChequeRegalo Then
                         strConsultaPuntos &= " AND TipoDocumento='X'"
                     End If
                     strConsultaPuntos &= " GROUP BY FechaCaducidad HAVING SUM(Puntos)>0 ORDER BY FechaCaducidad"
-                    dt = Aplicacion.ExecuteSQL2DT(objConexion, strConsultaPuntos, Nothing)
+                    dt = Aplicacion.ExecuteSQL2DT(objConexion, strConsultaPuntos, Nothing, Parametros())
                 End If
                 mTransacc = objConexion.BeginTransaction
                 Try
@@ -74,8 +77,8 @@ Partial Class VgeServicios
                         Dim strDivisa As String
                         If Not dsPuntos.Tables(0).Rows(0).Item("NumeroDeCaja") Is DBNull.Value Then
                             strConsulta = "SELECT Valor FROM TPVParametrosAlternativos WHERE NumeroDeTienda={0} AND NumeroDeCaja={1} AND Ambito='{2}' AND Seccion='{3}' AND Clave='{4}'"
-                            strConsulta = String.Format(strConsulta, dsPuntos.Tables(0).Rows(0).Item("NumeroDeTienda"), dsPuntos.Tables(0).Rows(0).Item("NumeroDeCaja"), "FormasDePago", "Configuracion", "CodigoPuntos")
-                            strDivisa = Aplicacion.ExecuteScalar(objConexion, strConsulta, mTransacc)
+                            strConsulta = String.Format(strConsulta, "@NumeroDeTienda", "@NumeroDeCaja", "FormasDePago", "Configuracion", "CodigoPuntos")
+                            strDivisa = Aplicacion.ExecuteScalar(objConexion, strConsulta, mTransacc, Parametros())
                         Else
                             strDivisa = ""
                         End If
@@ -84,8 +87,8 @@ Partial Class VgeServicios
                             ''PRIMERO BUSCAMOS LA CONFIGURACION DE LA TIENDA
                             Try
                                 strConsulta = "SELECT Valor FROM TPVParametrosAlternativos WHERE NumeroDeTienda={0}  AND Ambito='{1}' AND Seccion='{2}' AND Clave='{3}'"
-                                strConsulta = String.Format(strConsulta, dsPuntos.Tables(0).Rows(0).Item("NumeroDeTienda"), "FormasDePago", "Configuracion", "CodigoPuntos")
-                                strDivisa = Aplicacion.ExecuteScalar(objConexion, strConsulta, mTransacc)
+                                strConsulta = String.Format(strConsulta, "@NumeroDeTienda", "FormasDePago", "Configuracion", "CodigoPuntos")
+                                strDivisa = Aplicacion.ExecuteScalar(objConexion, strConsulta, mTransacc, Parametros())
                             Catch ex As Exception
                             End Try
                         End If
@@ -111,26 +114,26 @@ Partial Class VgeServicios
                                 If lUnico <> "" Then
                                     strConsulta = "INSERT INTO MovimientosPuntos (CodigoCliente,NumeroTarjeta,Puntos,TipoDocumento,NumeroDocumento, Serie,FechaEntrada,"
                                     strConsulta &= " FechaCaducidad, ImportePuntos,ImporteVenta, Vendedor,NumeroDeTienda,NumeroDeCaja,lUnico,Estado)"
-                                    strConsulta &= " VALUES (" & .Rows(0).Item("CodigoCliente") & ",'" & .Rows(0).Item("NumeroTarjeta") & "'," & -lPuntosTramo & ","
+                                    strConsulta &= " VALUES (@CodigoCliente,@NumeroTarjeta," & -lPuntosTramo & ","
                                     If .Rows(0).Item("TipoDocumento") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= "'" & .Rows(0).Item("TipoDocumento") & "',"
+                                        strConsulta &= "@TipoDocumento,"
                                     End If
                                     If .Rows(0).Item("NumeroDocumento") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("NumeroDocumento") & ","
+                                        strConsulta &= "@NumeroDocumento,"
                                     End If
                                     If .Rows(0).Item("Serie") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= "N'" & .Rows(0).Item("Serie") & "',"
+                                        strConsulta &= "@Serie,"
                                     End If
                                     If .Rows(0).Item("FechaEntrada") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= "'" & .Rows(0).Item("FechaEntrada") & "',"
+                                        strConsulta &= "@FechaEntrada,"
                                     End If
                                     If dt.Rows(indice).Item("FechaCaducidad") Is DBNull.Value Then
                                         strConsulta &= "null,"
@@ -140,61 +143,61 @@ Partial Class VgeServicios
                                     If .Rows(0).Item("ImportePuntos") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta = strConsulta & Replace(.Rows(0).Item("ImportePuntos"), ",", ".") & ","
+                                        strConsulta &= "@ImportePuntos,"
                                     End If
                                     If .Rows(0).Item("ImporteVenta") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta = strConsulta & Replace(.Rows(0).Item("ImporteVenta"), ",", ".") & ","
+                                        strConsulta &= "@ImporteVenta,"
                                     End If
                                     If .Rows(0).Item("Vendedor") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("Vendedor") & ","
+                                        strConsulta &= "@Vendedor,"
                                     End If
                                     If .Rows(0).Item("NumeroDeTienda") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("NumeroDeTienda") & ","
+                                        strConsulta &= "@NumeroDeTienda,"
                                     End If
                                     If .Rows(0).Item("NumeroDeCaja") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("NumeroDeCaja") & ","
+                                        strConsulta &= "@NumeroDeCaja,"
                                     End If
                                     If .Rows(0).Item("lUnico") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta = strConsulta & "'" & lUnico & "',"
+                                        strConsulta &= "@lUnico,"
                                     End If
                                     If .Rows(0).Item("Estado") Is DBNull.Value Then
                                         strConsulta &= "null)"
                                     Else
-                                        strConsulta &= "'" & .Rows(0).Item("Estado") & "')"
+                                        strConsulta &= "@Estado)"
                                     End If
                                 Else
                                     strConsulta = "INSERT INTO MovimientosPuntos (CodigoCliente,NumeroTarjeta,Puntos,TipoDocumento,NumeroDocumento, Serie,FechaEntrada,"
                                     strConsulta &= " FechaCaducidad, ImportePuntos,ImporteVenta, Vendedor,NumeroDeTienda,NumeroDeCaja,Estado)"
-                                    strConsulta &= " VALUES (" & .Rows(0).Item("CodigoCliente") & ",'" & .Rows(0).Item("NumeroTarjeta") & "'," & -lPuntosTramo & ","
+                                    strConsulta &= " VALUES (@CodigoCliente,@NumeroTarjeta," & -lPuntosTramo & ","
                                     If .Rows(0).Item("TipoDocumento") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= "'" & .Rows(0).Item("TipoDocumento") & "',"
+                                        strConsulta &= "@TipoDocumento,"
                                     End If
                                     If .Rows(0).Item("NumeroDocumento") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("NumeroDocumento") & ","
+                                        strConsulta &= "@NumeroDocumento,"
                                     End If
                                     If .Rows(0).Item("Serie") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= "N'" & .Rows(0).Item("Serie") & "',"
+                                        strConsulta &= "@Serie,"
                                     End If
                                     If .Rows(0).Item("FechaEntrada") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= "'" & .Rows(0).Item("FechaEntrada") & "',"
+                                        strConsulta &= "@FechaEntrada,"
                                     End If
                                     If dt.Rows(indice).Item("FechaCaducidad") Is DBNull.Value Then
                                         strConsulta &= "null,"
@@ -204,38 +207,38 @@ Partial Class VgeServicios
                                     If .Rows(0).Item("ImportePuntos") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta = strConsulta & Replace(.Rows(0).Item("ImportePuntos"), ",", ".") & ","
+                                        strConsulta &= "@ImportePuntos,"
                                     End If
                                     If .Rows(0).Item("ImporteVenta") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta = strConsulta & Replace(.Rows(0).Item("ImporteVenta"), ",", ".") & ","
+                                        strConsulta &= "@ImporteVenta,"
                                     End If
                                     If .Rows(0).Item("Vendedor") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("Vendedor") & ","
+                                        strConsulta &= "@Vendedor,"
                                     End If
                                     If .Rows(0).Item("NumeroDeTienda") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("NumeroDeTienda") & ","
+                                        strConsulta &= "@NumeroDeTienda,"
                                     End If
                                     If .Rows(0).Item("NumeroDeCaja") Is DBNull.Value Then
                                         strConsulta &= "null,"
                                     Else
-                                        strConsulta &= .Rows(0).Item("NumeroDeCaja") & ","
+                                        strConsulta &= "@NumeroDeCaja,"
                                     End If
                                     If .Rows(0).Item("Estado") Is DBNull.Value Then
                                         strConsulta &= "null)"
                                     Else
-                                        strConsulta &= "'" & .Rows(0).Item("Estado") & "')"
+                                        strConsulta &= "@Estado)"
                                     End If
                                 End If
                                 lUnico = ""
                             End With
 
-                            Aplicacion.ExecuteSQL(objConexion, strConsulta, mTransacc)
+                            Aplicacion.ExecuteSQL(objConexion, strConsulta, mTransacc, Parametros())
                             indice += 1
                         End While
                     Else
@@ -243,127 +246,127 @@ Partial Class VgeServicios
                             If strFechaCad = "" Then
                                 strConsulta = "INSERT INTO MovimientosPuntos (CodigoCliente,NumeroTarjeta,Puntos,TipoDocumento,NumeroDocumento, Serie,FechaEntrada,"
                                 strConsulta &= " ImportePuntos,ImporteVenta, Vendedor,NumeroDeTienda,NumeroDeCaja,lUnico,Estado)"
-                                strConsulta &= " VALUES (" & .Rows(0).Item("CodigoCliente") & ",'" & .Rows(0).Item("NumeroTarjeta") & "'," & .Rows(0).Item("Puntos") & ","
+                                strConsulta &= " VALUES (@CodigoCliente,@NumeroTarjeta,@Puntos,"
                                 If .Rows(0).Item("TipoDocumento") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= "'" & .Rows(0).Item("TipoDocumento") & "',"
+                                    strConsulta &= "@TipoDocumento,"
                                 End If
                                 If .Rows(0).Item("NumeroDocumento") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("NumeroDocumento") & ","
+                                    strConsulta &= "@NumeroDocumento,"
                                 End If
                                 If .Rows(0).Item("Serie") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= "N'" & .Rows(0).Item("Serie") & "',"
+                                    strConsulta &= "@Serie,"
                                 End If
                                 If .Rows(0).Item("FechaEntrada") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= "'" & .Rows(0).Item("FechaEntrada") & "',"
+                                    strConsulta &= "@FechaEntrada,"
                                 End If
                                 If .Rows(0).Item("ImportePuntos") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta = strConsulta & Replace(.Rows(0).Item("ImportePuntos"), ",", ".") & ","
+                                    strConsulta &= "@ImportePuntos,"
                                 End If
                                 If .Rows(0).Item("ImporteVenta") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta = strConsulta & Replace(.Rows(0).Item("ImporteVenta"), ",", ".") & ","
+                                    strConsulta &= "@ImporteVenta,"
                                 End If
                                 If .Rows(0).Item("Vendedor") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("Vendedor") & ","
+                                    strConsulta &= "@Vendedor,"
                                 End If
                                 If .Rows(0).Item("NumeroDeTienda") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("NumeroDeTienda") & ","
+                                    strConsulta &= "@NumeroDeTienda,"
                                 End If
                                 If .Rows(0).Item("NumeroDeCaja") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("NumeroDeCaja") & ","
+                                    strConsulta &= "@NumeroDeCaja,"
                                 End If
                                 If .Rows(0).Item("lUnico") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta = strConsulta & "'" & .Rows(0).Item("lUnico").ToString & "',"
+                                    strConsulta &= "@lUnico,"
                                 End If
                                 If .Rows(0).Item("Estado") Is DBNull.Value Then
                                     strConsulta &= "null)"
                                 Else
-                                    strConsulta &= "'" & .Rows(0).Item("Estado") & "')"
+                                    strConsulta &= "@Estado)"
                                 End If
                             Else
                                 strConsulta = "INSERT INTO MovimientosPuntos (CodigoCliente,NumeroTarjeta,Puntos,TipoDocumento,NumeroDocumento, Serie,FechaEntrada,"
                                 strConsulta &= " FechaCaducidad, ImportePuntos,ImporteVenta, Vendedor,NumeroDeTienda,NumeroDeCaja,lUnico,Estado)"
-                                strConsulta &= " VALUES (" & .Rows(0).Item("CodigoCliente") & ",'" & .Rows(0).Item("NumeroTarjeta") & "'," & .Rows(0).Item("Puntos") & ","
+                                strConsulta &= " VALUES (@CodigoCliente,@NumeroTarjeta,@Puntos,"
                                 If .Rows(0).Item("TipoDocumento") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= "'" & .Rows(0).Item("TipoDocumento") & "',"
+                                    strConsulta &= "@TipoDocumento,"
                                 End If
                                 If .Rows(0).Item("NumeroDocumento") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("NumeroDocumento") & ","
+                                    strConsulta &= "@NumeroDocumento,"
                                 End If
                                 If .Rows(0).Item("Serie") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= "N'" & .Rows(0).Item("Serie") & "',"
+                                    strConsulta &= "@Serie,"
                                 End If
                                 If .Rows(0).Item("FechaEntrada") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= "'" & .Rows(0).Item("FechaEntrada") & "',"
+                                    strConsulta &= "@FechaEntrada,"
                                 End If
                                 strConsulta = strConsulta & "'" & strFechaCad & "',"
                                 If .Rows(0).Item("ImportePuntos") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta = strConsulta & Replace(.Rows(0).Item("ImportePuntos"), ",", ".") & ","
+                                    strConsulta &= "@ImportePuntos,"
                                 End If
                                 If .Rows(0).Item("ImporteVenta") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta = strConsulta & Replace(.Rows(0).Item("ImporteVenta"), ",", ".") & ","
+                                    strConsulta &= "@ImporteVenta,"
                                 End If
                                 If .Rows(0).Item("Vendedor") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("Vendedor") & ","
+                                    strConsulta &= "@Vendedor,"
                                 End If
                                 If .Rows(0).Item("NumeroDeTienda") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("NumeroDeTienda") & ","
+                                    strConsulta &= "@NumeroDeTienda,"
                                 End If
                                 If .Rows(0).Item("NumeroDeCaja") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta &= .Rows(0).Item("NumeroDeCaja") & ","
+                                    strConsulta &= "@NumeroDeCaja,"
                                 End If
                                 If .Rows(0).Item("lUnico") Is DBNull.Value Then
                                     strConsulta &= "null,"
                                 Else
-                                    strConsulta = strConsulta & "'" & .Rows(0).Item("lUnico").ToString & "',"
+                                    strConsulta &= "@lUnico,"
                                 End If
                                 If .Rows(0).Item("Estado") Is DBNull.Value Then
                                     strConsulta &= "null)"
                                 Else
-                                    strConsulta &= "'" & .Rows(0).Item("Estado") & "')"
+                                    strConsulta &= "@Estado)"
                                 End If
                             End If
 
                         End With
 
-                        Aplicacion.ExecuteSQL(objConexion, strConsulta, mTransacc)
+                        Aplicacion.ExecuteSQL(objConexion, strConsulta, mTransacc, Parametros())
                     End If
 
                 Catch ex As Exception
@@ -378,7 +381,7 @@ Partial Class VgeServicios
                 Return "-2"
             End If
         Catch ex As Exception
-            Return "Error conectar base: " + strConexionVGA
+            Return "Error conectar base: " + ex.Message
         End Try
 
     End Function
