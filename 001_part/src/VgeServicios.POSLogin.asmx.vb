@@ -36,6 +36,14 @@ Partial Public Class VgeServicios
             Dim tiendaCaja As POSTienda = JsonConvert.DeserializeObject(Of POSTienda)(objetoPlano("tiendaCaja").ToString())
             Dim CadenaConexión = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
             Dim CadenaPlanConnection As String = ConfigurationManager.AppSettings("cnsWebDB")
+            ' Only an open portal session of this user and this customer may load the POS.
+            Using cnPlan As New SqlConnection(CadenaPlanConnection), cmdSesion As New SqlCommand("SELECT COUNT(*) FROM WCacheSession WHERE SessionID=@Sesion AND Usuario=@Usuario AND CodigoCliente=@Cliente AND FechaCierre IS NULL", cnPlan)
+                cmdSesion.Parameters.AddWithValue("@Sesion", IdSesion)
+                cmdSesion.Parameters.AddWithValue("@Usuario", Usuario)
+                cmdSesion.Parameters.AddWithValue("@Cliente", IdClienteSydeRel.ToString)
+                cnPlan.Open()
+                If CInt(cmdSesion.ExecuteScalar()) = 0 Then Throw New Exception("SESION CADUCADA")
+            End Using
             Dim ds As New DataSet
             Dim Idioma As String = ""
 
