@@ -252,6 +252,7 @@ Partial Public Class VgeServicios
 
     <WebMethod()> <SoapHeaderAttribute("oCredenciales", Direction:=SoapHeaderDirection.InOut)>
     Public Sub MatarCola()
+        If Not oCredenciales.ComprobarCredenciales(Aplicacion.CadenaDeConexion()) Then Exit Sub
         Try
             Dim matar As Process()
             matar = Process.GetProcessesByName("w3wp")
