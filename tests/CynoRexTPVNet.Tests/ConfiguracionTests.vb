@@ -162,14 +162,21 @@ Public Class ConfiguracionTests
             ' ArchivoConfiguracionAvanzada (frmVentas.HLConexionBD_OpenLink) starts it with no arguments.
             Dim oProceso As Process = Arrancado("SyvoTra.exe")
             Try
-                For t As Integer = 1 To 60
+                ' Up to two minutes for 012 to show, as the other test projects run beside it.
+                For t As Integer = 1 To 240
                     strVentanas = Ventanas(oProceso)
                     If strVentanas.Contains("F12 - ") OrElse oProceso.HasExited Then Exit For
                 Next
-                ' F12 saves; the notice that follows is accepted and the program ends.
+                ' F12 saves; the notice that follows is accepted and the program ends. F12 goes again
+                ' while neither has happened, as a key sent while the window is being redrawn is lost.
                 Ventanas(oProceso, "F12", "^F12 - ")
                 For t As Integer = 1 To 20
-                    If Ventanas(oProceso).Contains(" OK") Then Ventanas(oProceso, "Return", "^OK$")
+                    strVentanas = Ventanas(oProceso)
+                    If strVentanas.Contains(" OK") Then
+                        Ventanas(oProceso, "Return", "^OK$")
+                    ElseIf strVentanas.Contains("F12 - ") Then
+                        Ventanas(oProceso, "F12", "^F12 - ")
+                    End If
                     If oProceso.WaitForExit(500) Then Exit For
                 Next
             Finally
