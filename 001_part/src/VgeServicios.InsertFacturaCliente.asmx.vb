@@ -67,11 +67,13 @@ Partial Public Class VgeServicios
             '14-06-2013 Si la Serie no exitste en Central da error
             Try
                 ' ISNULL turns an empty counter into 0, so a fresh series starts at 1. The counter
-                ' holds the last number used, hence the +1 below.
+                ' holds the last number used, hence the +1 below. A series with no row is refused.
                 sSQL = "SELECT ISNULL(UltimaFacturaClienteAñoActual,0) FROM SeriesDocumentos WHERE Serie='{0}'"
                 sSQL = String.Format(sSQL, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"))
 
-                lNumeroDeFactura = Aplicacion.ExecuteScalar(oConexion, sSQL, Nothing)
+                Dim oUltimaFactura As Object = Aplicacion.ExecuteScalar(oConexion, sSQL, Nothing)
+                If oUltimaFactura Is Nothing Then Throw New Exception("SeriesDocumentos")
+                lNumeroDeFactura = oUltimaFactura
                 lNumeroDeFactura = lNumeroDeFactura + 1
 
                 sSQL = "SELECT * FROM FacturasClientes WHERE Numero={0} AND Serie='{1}' AND Año={2}"
