@@ -139,9 +139,8 @@ Partial Public Class VgeServicios
                     ' without it.
                     sSQL = sSQL & "N'" & Replace(.Rows(0).Item("Nombre"), "'", "''") & "',"
                 End If
-                ' The date is converted to text by VB and sent as a quoted literal, so SQL Server
-                ' has to read that text as a date under its own settings.
-                sSQL = sSQL & "'" & Replace(.Rows(0).Item("FechaDocumento"), "'", "''") & "'," & LiteralNumerico(.Rows(0).Item("Vendedor")) & ","
+                ' The date is sent as yyyyMMdd, which SQL Server reads the same under any language.
+                sSQL = sSQL & "'" & CDate(.Rows(0).Item("FechaDocumento")).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'," & LiteralNumerico(.Rows(0).Item("Vendedor")) & ","
                 sSQL = sSQL & LiteralNumerico(.Rows(0).Item("CodigoDeAlmacen")) & ","
                 ' A missing exemption flag counts as 0. The two flags on the next line have no
                 ' such check.
