@@ -108,6 +108,38 @@ Public Class EditoresTests
     End Sub
 
     ''' <summary>
+    ''' A button not autoscaled, showing an image larger than itself, is made larger: once the image
+    ''' fits, it is drawn at its own size (150x150), not as the thumbnail the small button drew.
+    ''' </summary>
+    <Fact>
+    Public Sub WiCPanelButtonAgrandadoDibujaLaImagenASuTamano()
+        Using frm As New Form(), boton As New WiCPanelButton(), imagen As New Drawing.Bitmap(150, 150)
+            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(imagen)
+                g.Clear(Drawing.Color.Red)
+            End Using
+            boton.ImageAutoScale = False
+            boton.Text = ""
+            boton.Size = New Drawing.Size(100, 100)
+            boton.ImageButton = imagen
+            frm.ClientSize = New Drawing.Size(320, 320)
+            frm.Controls.Add(boton)
+            frm.Show()
+            boton.Refresh()
+            boton.Size = New Drawing.Size(300, 300)
+            Using pantalla As New Drawing.Bitmap(300, 300)
+                boton.DrawToBitmap(pantalla, New Drawing.Rectangle(0, 0, 300, 300))
+                Dim iRojos As Integer = 0
+                For x As Integer = 0 To 299
+                    For y As Integer = 0 To 299
+                        If pantalla.GetPixel(x, y).ToArgb() = Drawing.Color.Red.ToArgb() Then iRojos += 1
+                    Next
+                Next
+                Assert.True(iRojos >= 140 * 140, "rojos: " & iRojos)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Presses the keys, one each 150 ms, on the numeric pad once it is shown (activated first, so
     ''' that SendKeys reaches it).
     ''' </summary>

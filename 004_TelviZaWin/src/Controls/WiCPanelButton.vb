@@ -184,9 +184,9 @@ Public Class WiCPanelButton
                     If (oImgButton.Width > rectPanelPictureImage.Width) Or (oImgButton.Height > rectPanelPictureImage.Height) Then
                         ' El ancho o el alto son mayor ( al menos uno)
                         TelviZa.Helpers.Image.DimensionsOfThumbnail(oImgButton, rectPanelPictureImage.Width, rectPanelPictureImage.Height, intX, intY)
-                        ' Replaces the stored ImageButton with the thumbnail. Later paints find
-                        ' that it fits and take the other branch.
-                        oImgButton = oImgButton.GetThumbnailImage(intX, intY, Nothing, IntPtr.Zero)
+                        ' Draws a thumbnail of ImageButton; the stored image is kept, so a larger
+                        ' box later shows it at its own size again.
+                        Dim oImgThumbnail As Image = oImgButton.GetThumbnailImage(intX, intY, Nothing, IntPtr.Zero)
                         If blnImageDrawBorder = True Then
                             ' The border marks the whole box; it is drawn before the box is
                             ' narrowed to the image.
@@ -198,12 +198,13 @@ Public Class WiCPanelButton
                         ' Centers the image using integer division. The field is rebuilt on every
                         ' paint, so these in-place edits never accumulate. Example: a box of 80x65
                         ' and an image of 40x30 shift by 20 and 17.
-                        rectPanelPictureImage.X += (rectPanelPictureImage.Width - oImgButton.Width) \ 2
-                        rectPanelPictureImage.Y += (rectPanelPictureImage.Height - oImgButton.Height) \ 2
-                        rectPanelPictureImage.Width = oImgButton.Width
-                        rectPanelPictureImage.Height = oImgButton.Height
+                        rectPanelPictureImage.X += (rectPanelPictureImage.Width - oImgThumbnail.Width) \ 2
+                        rectPanelPictureImage.Y += (rectPanelPictureImage.Height - oImgThumbnail.Height) \ 2
+                        rectPanelPictureImage.Width = oImgThumbnail.Width
+                        rectPanelPictureImage.Height = oImgThumbnail.Height
 
-                        e.Graphics.DrawImage(oImgButton, rectPanelPictureImage)
+                        e.Graphics.DrawImage(oImgThumbnail, rectPanelPictureImage)
+                        oImgThumbnail.Dispose()
 
                     Else
                         ' Ancho y alto son menores 
