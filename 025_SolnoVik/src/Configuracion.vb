@@ -156,12 +156,12 @@ Partial Public Class Configuracion
     Public Function GetImpresoraCocina(ByVal index As IndexImpresora) As Impresora
         Dim impresora As New Impresora
         Select Case index
-            ' Cases match the enum's underlying value; any other value returns an empty
-            ' Impresora (Nothing strings, zero numbers).
-            Case 1
+            ' Impresora1 gives kitchen printer 1 and Impresora2 kitchen printer 2; any other
+            ' value returns an empty Impresora (Nothing strings, zero numbers).
+            Case IndexImpresora.Impresora1
                 impresora = Me.ImpresoraCocina1
 
-            Case 2
+            Case IndexImpresora.Impresora2
                 impresora = Me.ImpresoraCocina2
 
         End Select
