@@ -11,12 +11,12 @@ Public Class Main
 
         'Nueva gestión de argumentos de entrada
         sArgumentosInicio = CmdArgs
-        ' The culture is set only after this constructor returns. CurrentUICulture, which resource
-        ' lookups use, stays unchanged.
-        oAplicacion = New Aplicacion(CmdArgs)
-
         'Establece el idioma español como idioma por defecto.
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+
+        ' The constructor runs the forms, under the culture set above. CurrentUICulture, which
+        ' resource lookups use, stays unchanged.
+        oAplicacion = New Aplicacion(CmdArgs)
 
     End Sub
 

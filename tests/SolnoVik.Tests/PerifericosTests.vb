@@ -75,10 +75,10 @@ Public Class PerifericosTests
     ''' ships its ticket layout and data folder beside it (ImpresionDePrueba): it runs its ticket
     ''' printer's test print and ends when told.
     ''' </summary>
-    Private Function Programa(ByVal sDirectorio As String) As Process
+    Private Function Programa(ByVal sDirectorio As String, Optional ByVal sLang As String = "es_ES.UTF-8") As Process
         Dim oInicio As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SolnoVik.Tests.exe") & """ ""BD=" & sBase & ",SQL=127.0.0.1,USUARIOSQL=,PWSQL=,TIENDA=1,CAJA=1,SQLCOMPACT=S""") With {.UseShellExecute = False, .RedirectStandardInput = True, .WorkingDirectory = sDirectorio}
         ' The till's culture, which the program started by the till inherits.
-        oInicio.EnvironmentVariables("LANG") = "es_ES.UTF-8"
+        oInicio.EnvironmentVariables("LANG") = sLang
         Return Process.Start(oInicio)
     End Function
 
@@ -108,6 +108,19 @@ Public Class PerifericosTests
             Assert.Contains("           Empresa de prueba            ", sTexto)
             Assert.Contains("TOTAL                             100,00", sTexto)
             Assert.Contains("Unidades:   2,00", sTexto)
+        Finally
+            Terminar(oPrograma)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TestPrintOnAMachineWithoutSpanishLocaleUsesSpanishNumbers()
+        ' The machine's default locale (C.UTF-8): the program sets Spanish as its culture.
+        Dim sSalida As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TICKET.txt")
+        Dim oPrograma As Process = Programa(AppDomain.CurrentDomain.BaseDirectory, "C.UTF-8")
+        Try
+            Dim sTexto As String = Esperar(Function() If(File.Exists(sSalida), File.ReadAllText(sSalida), ""))
+            Assert.Contains("TOTAL                             100,00", sTexto)
         Finally
             Terminar(oPrograma)
         End Try
