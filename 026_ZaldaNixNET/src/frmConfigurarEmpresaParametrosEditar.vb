@@ -19,24 +19,24 @@ Public Class frmConfigurarEmpresaParametrosEditar
             CargarDatos(sSeccion, sClave)
         End If
     End Sub
-    Private Sub GuardarDatos()
+    Private Function GuardarDatos() As Boolean
         Try
             ' Checks use trimmed text, so blanks-only counts as empty and the table is left
             ' untouched.
             If Trim(TextBox1.Text) = "" Then
                 sStr = "No se puede grabar el registro sin una sección asociada."
                 MsgBox(sStr, MsgBoxStyle.Exclamation)
-                Exit Sub
+                Exit Function
             End If
             If Trim(TextBox2.Text) = "" Then
                 sStr = "No se puede grabar el registro sin una clave asociada."
                 MsgBox(sStr, MsgBoxStyle.Exclamation)
-                Exit Sub
+                Exit Function
             End If
             If Trim(TextBox3.Text) = "" Then
                 sStr = "No se puede grabar el registro sin un valor asociado."
                 MsgBox(sStr, MsgBoxStyle.Exclamation)
-                Exit Sub
+                Exit Function
             End If
 
             If bNuevoRegistro Then
@@ -60,11 +60,12 @@ Public Class frmConfigurarEmpresaParametrosEditar
                     dr(0).Item(("Alternativo")) = CheckBox1.Checked
                 End If  'si hay datos
             End If  're-utilizamos el datarowaceptado
+            GuardarDatos = True
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
-    End Sub
+    End Function
 
     Private Sub Nuevo(ByVal sSeccion As String, ByVal sClave As String)
         Try
@@ -135,7 +136,7 @@ Public Class frmConfigurarEmpresaParametrosEditar
         ' Both buttons share this handler and are told apart by control name, ignoring case.
         Select Case UCase(sender.name)
             Case UCase("BtAceptar")
-                If bModificado Then GuardarDatos()
+                If bModificado AndAlso Not GuardarDatos() Then Exit Sub
                 Me.Dispose()
 
             Case UCase("BtCancelar")
@@ -146,7 +147,7 @@ Public Class frmConfigurarEmpresaParametrosEditar
                         'miramos si realmente se ha modificado algo.
                         If bNuevoRegistro OrElse dr.Length > 0 Then
                             Try
-                                GuardarDatos()
+                                If Not GuardarDatos() Then Exit Sub
                             Catch ex As Exception
                                 MessageBox.Show(ex.Message)
                             End Try

@@ -113,6 +113,34 @@ Public Class ZaldaNixNETTests
     End Sub
 
     <Fact>
+    Public Sub ParametroSinValorSigueEnElEditorHastaCompletarlo()
+        Dim frm As New frmConfigurarEmpresaParametros
+        frm.Show()
+        Dim ta As DataTable = Miembro(frm, "taParametros")
+        Dim ed As New frmConfigurarEmpresaParametrosEditar
+        ed.InicializarForm(ta, "", "", True, False)
+        ed.Show()
+        Miembro(ed, "TextBox1").Text = "General"
+        Miembro(ed, "TextBox2").Text = "Divisa"
+        ' Aceptar with no value: the editor says so and stays open with what was typed
+        Miembro(ed, "BtAceptar").PerformClick()
+        Assert.Equal({"No se puede grabar el registro sin un valor asociado."}, dialogos.Textos.ToArray())
+        dialogos.Textos.Clear()
+        Assert.False(ed.IsDisposed)
+        Miembro(ed, "TextBox3").Text = "USD"
+        Miembro(ed, "BtAceptar").PerformClick()
+        Assert.True(ed.IsDisposed)
+        Miembro(frm, "Button1").PerformClick()
+        Try
+            Using cn As SqlConnection = srv.Conexion()
+                Assert.Equal("USD", Aplicacion.Parametro(cn, "General", "Divisa"))
+            End Using
+        Finally
+            srv.Ejecutar("DELETE FROM EmpresaParametros WHERE Seccion='General' AND Clave='Divisa'")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CopiaDeSeguridadYRestauracionDevuelvenLasFilas()
         Dim sCarpeta As String = Path.Combine(srv.Carpeta, "copias")
         Directory.CreateDirectory(sCarpeta)
