@@ -262,7 +262,7 @@ Public Class frmConfigurarEmpresaInformes
     ''' Audit rows are built before daInformes.Update because Update accepts the changes, after
     ''' which GetChanges no longer finds added, modified or deleted rows. GetChanges returns Nothing
     ''' when no row is in that state, and the empty Catch blocks absorb that. Returns False when the
-    ''' table has no rows or saving throws.
+    ''' table has no rows or saving throws; a failed save shows its error.
     ''' </summary>
     Private Function GuardarDatosBD(Optional ByVal bActualizarAuditoria As Boolean = True) As Boolean
         Try
@@ -307,6 +307,7 @@ Public Class frmConfigurarEmpresaInformes
                 Return True
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Traducir("Aviso"))
             Return False
         End Try
     End Function

@@ -501,6 +501,33 @@ Public Class ZaldaNixNETTests
         frm.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub InformeQueNoSePuedeGrabarLoDiceAlCerrar()
+        srv.Ejecutar("DELETE FROM EmpresaInformes")
+        srv.Ejecutar("INSERT INTO EmpresaInformes (Clave, Valor, Documento) VALUES ('ALBARAN 1', 'Albaran', '0')")
+        Dim inf As New frmConfigurarEmpresaInformes
+        inf.Show()
+        ' Nuevo: the report ALBARAN 2, typed in the dialog
+        Dim tmr As New Timer With {.Interval = 300, .Enabled = True}
+        AddHandler tmr.Tick, Sub()
+                                 For Each ed As frmConfigurarEmpresaInformesEditar In Application.OpenForms.OfType(Of frmConfigurarEmpresaInformesEditar).ToList()
+                                     tmr.Stop()
+                                     Miembro(ed, "TextBox2").Text = "AlbaranValorado"
+                                     Miembro(ed, "BtAceptar").PerformClick()
+                                 Next
+                             End Sub
+        Miembro(inf, "Button2").PerformClick()
+        ' Meanwhile another station saves a report of the same key, so Cerrar cannot insert it
+        srv.Ejecutar("INSERT INTO EmpresaInformes (Clave, Valor, Documento) VALUES ('ALBARAN 2', 'Albaran', '0')")
+        Miembro(inf, "Button1").PerformClick()
+        Try
+            Assert.Equal(1, dialogos.Textos.Count)
+        Finally
+            dialogos.Textos.Clear()
+            srv.Ejecutar("DELETE FROM EmpresaInformes")
+        End Try
+    End Sub
+
     ' A message box shown by the program is an error of the job under test
     Public Sub Dispose() Implements IDisposable.Dispose
         dialogos.Dispose()
