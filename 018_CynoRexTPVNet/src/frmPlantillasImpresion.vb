@@ -356,7 +356,7 @@ Public Class frmPlantillasImpresion
                     Case CadenaTraducida("frmConsultaDiarioDeCaja", "FormText", False) & " " & CadenaTraducida("Generico", "pnbResumen", False).ToLower
                         TPVParametrosAlternativosGuarda("Impresion", "DiarioDeCaja", "FicheroDocumentoResumen", strNumerosDeSerie)
                         Parametros.Impresion.DiarioDeCaja.strListadoDocumentoResumen = Split(strNumerosDeSerie, ";")
-                        Parametros.Impresion.DiarioDeCaja.strFicheroDocumentoResumen = cbPlantilla.Text
+                        Parametros.Impresion.DiarioDeCaja.strFicheroDocumentoResumen = strFichero
 
                     Case CadenaTraducida("Generico", "Etiquetas", False)
                         TPVParametrosAlternativosGuarda("Impresion", "Etiquetas", "FicheroDocumento", strNumerosDeSerie)

@@ -120,6 +120,40 @@ Public Class ReImpresionTests
         Assert.Equal("TicketCorto.dti", Parametros.Impresion.Ticket.strFicheroDocumento)
     End Sub
 
+    ''' <summary>
+    ''' A till whose documents carry the suffix _2 (General/Configuracion SufijoDocumentos): the cash
+    ''' journal summary's template chosen again in the template window stays the file the start
+    ''' gave it, DiarioCajaResumen_2.dti.
+    ''' </summary>
+    <Fact>
+    Public Sub ElResumenDelDiarioDeCajaElegidoLlevaElSufijoDeLaCaja()
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('General', 'Configuracion', 'SufijoDocumentos', '_2')")
+        Try
+            Parametros.[Shared].Instancia = 0
+            Parametros.General.Configuracion.Instancia = 0
+            Parametros.Impresion.DiarioDeCaja.Instancia = 0
+            Aplicacion.CargarParametros()
+            Assert.Equal("DiarioCajaResumen_2.dti", Parametros.Impresion.DiarioDeCaja.strFicheroDocumentoResumen)
+            Pantalla.Accion("UtilidadesPlantillas", Sub(f)
+                                                        Dim cbDocumentos = Pantalla.Campo(f, "cbDocumentos")
+                                                        cbDocumentos.SelectedIndex = cbDocumentos.Properties.Items.IndexOf(Aplicacion.CadenaTraducida("frmConsultaDiarioDeCaja", "FormText", False) & " " & Aplicacion.CadenaTraducida("Generico", "pnbResumen", False).ToLower)
+                                                        Pantalla.Campo(f, "cbPlantilla").SelectedIndex = 0
+                                                        Pantalla.Llamar(f, "BtAceptar_Click", f, EventArgs.Empty)
+                                                    End Sub)
+            Assert.Empty(Pantalla.Avisos)
+            Assert.Equal("DiarioCajaResumen.dti", CStr(Pantalla.Valor("SELECT Valor FROM TPVParametrosAlternativos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Ambito='Impresion' AND Seccion='DiarioDeCaja' AND Clave='FicheroDocumentoResumen'")))
+            Assert.Equal("DiarioCajaResumen_2.dti", Parametros.Impresion.DiarioDeCaja.strFicheroDocumentoResumen)
+        Finally
+            ' The other tests' till has no suffix.
+            oBase.Ejecutar("DELETE FROM TPVParametros WHERE Clave='SufijoDocumentos'")
+            oBase.Ejecutar("DELETE FROM TPVParametrosAlternativos")
+            Parametros.[Shared].Instancia = 0
+            Parametros.General.Configuracion.Instancia = 0
+            Parametros.Impresion.DiarioDeCaja.Instancia = 0
+            Aplicacion.CargarParametros()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ElTicketEnviadoElegidoDeNuevoSigueImprimiendose()
         ' The reports folder as the start sets it (Informes beside the program).
