@@ -112,7 +112,7 @@ Partial Public Class frmSepararCuentas
                     dtNumeroTicket = Helpers.DAL.Rutinas.NuevoNumeroDeTicket(Venta.Cabecera.Rows(0).Item("SerieDocumento"), False, Nothing)
                     Venta.Cabecera.Rows(0).Item("NumeroDeDocumento") = dtNumeroTicket.Rows(0).Item("NumeroDeTicketCliente")
                     VGSQL.ExecuteSQL("UPDATE Cajas SET NumeroDeTicketCliente=" & dtNumeroTicket.Rows(0).Item("NumeroDeTicketCliente") & " WHERE NumeroDeTienda=" & dtNumeroTicket.Rows(0).Item("NumeroDeTienda") & " AND NumeroDeCaja=" & dtNumeroTicket.Rows(0).Item("NumeroDeCaja"), False, True)
-                    Aplicacion.oIniIO.WriteString("Caja", "TicketT" & intNumeroDeTienda & "C" & intNumeroDeCaja, dtNumeroTicket.Rows(0).Item("NumeroDeTicketCliente"))
+                    Aplicacion.oIniIO.WriteString(Aplicacion.strNombreBaseDatos, "TicketT" & intNumeroDeTienda & "C" & intNumeroDeCaja, dtNumeroTicket.Rows(0).Item("NumeroDeTicketCliente"))
                 End If
 
             End If

@@ -19,6 +19,7 @@ Public Class MesasTests
     Private ReadOnly sSector As String
     Private ReadOnly bReposo As Boolean
     Private ReadOnly oIni As TelviZa.Helpers.IniFileIO = Aplicacion.oIniIO
+    Private ReadOnly sNombreBaseDatos As String = Aplicacion.strNombreBaseDatos
 
     Public Sub New(ByVal oBase As BaseDePrueba)
         Me.oBase = oBase
@@ -48,6 +49,7 @@ Public Class MesasTests
         Parametros.General.Configuracion.strSector = sSector
         Parametros.General.Configuracion.blnVentasEnReposo = bReposo
         Aplicacion.oIniIO = oIni
+        Aplicacion.strNombreBaseDatos = sNombreBaseDatos
         Threading.Thread.CurrentThread.CurrentCulture = oCultura
     End Sub
 
@@ -129,6 +131,33 @@ Public Class MesasTests
         Assert.Equal(2.25, dblCobrado, 2)
         Assert.Equal(1.5, dblPendiente, 2)
         Assert.Equal(3.75, dblCobrado + dblPendiente, 2)
+    End Sub
+
+    ''' <summary>
+    ''' A split bill paid as ticket 1: the till's counter and its copy in the ini file (the section of
+    ''' the till's database, where the emergency start reads it) both hold 1.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaCuentaSeparadaDejaSuNumeroEnLaCajaYEnElIni()
+        ' The section as the start names it (Aplicacion.LeerIni).
+        Aplicacion.strNombreBaseDatos = ConnectionParams.Database
+        Aplicacion.oIniIO.DeleteKey(Aplicacion.strNombreBaseDatos, "TicketT1C1")
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.CalculaTotales()
+        Using f As New frmSepararCuentas
+            f.Show()
+            Application.DoEvents()
+            Dim GVO As DevExpress.XtraGrid.Views.Grid.GridView = Campo(f, "GVO")
+            GVO.ClearSelection()
+            GVO.SelectRow(1)
+            Campo(f, "btMas").PerformClick()
+            Campo(f, "BtCobrar").PerformClick()
+        End Using
+        Assert.Equal(1L, CLng(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM Estadisticas WHERE NumeroDeFactura=1", True)))
+        Assert.Equal(1L, CLng(VGSQL.ExecuteSQLScalar("SELECT NumeroDeTicketCliente FROM Cajas WHERE NumeroDeTienda=1 AND NumeroDeCaja=1", True)))
+        Assert.Equal("1", Aplicacion.oIniIO.GetString(Aplicacion.strNombreBaseDatos, "TicketT1C1", ""))
     End Sub
 
     ''' <summary>
