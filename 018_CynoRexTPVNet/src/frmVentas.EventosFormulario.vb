@@ -195,13 +195,14 @@ Partial Public Class frmVentas
                     If txtInput.Visible Then
                         If IsNumeric(txtInput.Text) AndAlso CDbl(txtInput.Text) > 0 Then
                             If Not Parametros.PantallaPrincipal.Teclado.blnDesactivarPulsarXParaCantidad Then
-                                ' Going over the maximum only shows a message. The quantity is
-                                ' still applied below.
+                                ' Going over the maximum only shows a message and leaves the
+                                ' default quantity as it was.
                                 If Parametros.General.Configuracion.dblCantidadMaxima < txtInput.Text Then
                                     XtraMessageBox.Show(Me, Aplicacion.CadenaTraducida(strForm, "msg_CantidadMaxSuperada", False), Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Else
+                                    Venta.CantidadPorDefecto = CDbl(txtInput.Text)
+                                    StbDatosVenta.Caption = Venta.CantidadPorDefecto & "x"
                                 End If
-                                Venta.CantidadPorDefecto = CDbl(txtInput.Text)
-                                StbDatosVenta.Caption = Venta.CantidadPorDefecto & "x"
                                 OcultarInput(False)
                             End If
                         End If
