@@ -58,7 +58,8 @@ Partial Public Class Venta
             ' DE LA PROMOCIÓN y se le aplicará el PrecioEspecial.
             sSqlAux = "SELECT Valor FROM EmpresaParametros WHERE Seccion='Ventas' AND Clave='AplicarMejorPrecioPromocionesPreciosEspeciales'"
             ' Only the value "S" is tested below. With it, promotion tiers are compared even when
-            ' a customer tier already gave a price.
+            ' a customer tier already gave a price, and a promotion price is applied only when it
+            ' is below the lines' current price.
             ActualizarPrecioPromocionPSCHK = VGSQL.ExecuteSQLScalar(sSqlAux, True)
 
             ' Clone copies only the schema. Rows are imported so that removing processed rows from
@@ -419,9 +420,10 @@ Partial Public Class Venta
                             strArticuloRegaloSuper = strArticuloXRegaloSuper
                         End If
 
-                        ' Any nonzero promotion price is applied. A zero price leaves the lines
-                        ' unchanged.
-                        If (ActualizarPrecioPromocionPSCHK = "S" AndAlso precioPromocion <> 0 AndAlso precioPromocion < precioBase) OrElse precioPromocion <> 0 Then
+                        ' A zero price leaves the lines unchanged. With "S", a nonzero promotion
+                        ' price is applied only when it is below the lines' average price;
+                        ' otherwise any nonzero promotion price is applied.
+                        If (ActualizarPrecioPromocionPSCHK = "S" AndAlso precioPromocion <> 0 AndAlso precioPromocion < precioBase) OrElse (ActualizarPrecioPromocionPSCHK <> "S" AndAlso precioPromocion <> 0) Then
                             Select Case sPromocion
                                 Case "CP"
                                     ' CP passes a price, CD passes a discount, and AXB, ADB and CR

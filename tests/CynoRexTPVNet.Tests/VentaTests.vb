@@ -128,6 +128,33 @@ Public Class VentaTests
         Assert.Contains(GetType(frmAbout), lstVentanas)
     End Sub
 
+    ''' <summary>
+    ''' A company that applies the better of promotion and current price (parameter "S"): the
+    ''' article's quantity promotion (CP) would raise its 1,50 to 2,00, so the line keeps 1,50.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaPromocionMasCaraQueElPrecioNoSubeLaLinea()
+        oBase.Ejecutar("INSERT INTO EmpresaParametros (Seccion, Clave, Valor) VALUES ('Ventas', 'AplicarMejorPrecioPromocionesPreciosEspeciales', 'S')")
+        oBase.Ejecutar("INSERT INTO Promociones (CodigoPromocion, Activa, Finalizada, TipoPromocion) VALUES ('P1', 1, 0, 'CP')")
+        oBase.Ejecutar("INSERT INTO PromocionesEscalado (CodigoDeArticulo, CodigoPromocion, DesdeCantidad, PrecioNeto) VALUES ('A1', 'P1', 1, 2)")
+        Try
+            oBase.Ejecutar("UPDATE Articulos SET EnOferta=1, TipoPromocion='CP', CodigoPromocion='P1' WHERE CodigoDeArticulo='A1'")
+            oBase.Ejecutar("UPDATE TiposDeTarifa SET AplicarPromocion=1")
+            oBase.Ejecutar("UPDATE Tiendas SET Promociones='P1'")
+            Aplicacion.CargarDatosTienda()
+            Aplicacion.Venta = New Venta(0)
+            AddHandler Aplicacion.Venta.CambioEnTotales, AddressOf Aplicacion.Venta.CalculaTotales
+            Aplicacion.Venta.InsertaLinea("A1")
+            Assert.Equal("CP", Venta.Lineas.Rows(0)("Promocion"))
+            Aplicacion.Venta.CalcularPromocionesGlobales()
+            Assert.Equal(1.5, CDbl(Venta.Lineas.Rows(0)("PrecioVenta")), 2)
+        Finally
+            oBase.Ejecutar("DELETE FROM EmpresaParametros WHERE Clave='AplicarMejorPrecioPromocionesPreciosEspeciales'")
+            oBase.Ejecutar("DELETE FROM Promociones")
+            oBase.Ejecutar("DELETE FROM PromocionesEscalado")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CadaArticuloDeUnModeloEntraConSuPrecio()
         ' Two buttons of the model window, each with its article's price as the window shows it
