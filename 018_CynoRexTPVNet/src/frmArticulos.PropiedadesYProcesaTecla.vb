@@ -85,7 +85,9 @@ WhereCondiciones:
             ' With sizes and colours active and single selection, the search runs against
             ' ArticulosModelo instead of Articulos. The same test picks the loader in
             ' ProcesaTecla, so both places must change together or the filter will name the wrong
-            ' table.
+            ' table. The code and barcode patterns are bracketed so that the other criteria
+            ' still apply to both.
+            strCondicion.AddBrackets(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, SQLWhereCondition.SQLWhereBrackets.SQLWhereOpen)
             If Parametros.General.Configuracion.blnActivarTallasYColores AndAlso Not SeleccionMultiple Then
                 strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, _
                                                             False, "ArticulosModelo.CodigoDeArticulo", strPatron & Quote(AllTrim(txtCodigoDeArticuloBusqueda.Text)) & "%")
@@ -99,6 +101,7 @@ WhereCondiciones:
                 strCondicion.AddPattern(SQLWhereCondition.SQLWhereConcatenation.SQLWhereOr, _
                                                                         False, "Articulos.CodigoBarras_ean13", strPatron & Quote(AllTrim(txtCodigoDeArticuloBusqueda.Text)) & "%")
             End If
+            strCondicion.AddBrackets(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, SQLWhereCondition.SQLWhereBrackets.SQLWhereClose)
         End If
 
         ' Filtro Descripcion

@@ -246,6 +246,24 @@ Public Class StockTests
         Mostrar(fFoto)
     End Sub
 
+    ''' <summary>
+    ''' The items' search with a code and a description: only the item matching both is listed
+    ''' (code "A" fits both install items, the description only Leche).
+    ''' </summary>
+    <Fact>
+    Public Sub LaBusquedaPorCodigoYDescripcionCumpleAmbas()
+        Dim f As New frmArticulos With {.Buffer = "", .ArticuloFoco = ""}
+        Dim iFilas As Integer = -1
+        Mostrar(f, Sub()
+                       Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyBuscar)
+                       CType(Miembro(f, "txtCodigoDeArticuloBusqueda"), Control).Text = "A"
+                       CType(Miembro(f, "txtDescripcionBusqueda"), Control).Text = "Leche"
+                       Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar)
+                       iFilas = Miembro(f, "GridViewArticulos").RowCount
+                   End Sub)
+        Assert.Equal(1, iFilas)
+    End Sub
+
     <Fact>
     Public Sub UnMovimientoSinMarcaDeEntradaSumaSegunSuTipo()
         ' A purchase movement whose entry/exit mark was left empty; its type says entry.
