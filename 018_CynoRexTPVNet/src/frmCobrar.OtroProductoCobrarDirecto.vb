@@ -12,6 +12,9 @@ Partial Public Class frmCobrar
         IniciarPagoMesaCobrarCuenta()
 
         IniciarEscucha("Vueltas")
+        ' This resets the card and combined flags before the card is loaded, so procesarTarjeta
+        ' sets them last and the change panel stays hidden for a card.
+        ConfigurarDatosPago()
         'Mostrar los datos
         If _strTarjeta = strTarjetaEfectivo Then
             ComenzarVenta()
@@ -24,9 +27,6 @@ Partial Public Class frmCobrar
             pnCriterioVuelta.Visible = False
         End If
 
-        ' This runs after the card is loaded and resets the card and combined flags. For a sale
-        ' movement it shows the change panel again.
-        ConfigurarDatosPago()
         _blnCuentaDividida = False
         TotalizadorPagos = Nothing
 
