@@ -1350,10 +1350,11 @@ Partial Public Class frmMovimientoDeFondos
 
                     ' The receipt code starts with "MC". Next come the first three characters
                     ' of the series padded with zeros ("A" becomes "A00", "ABCD" becomes
-                    ' "ABC"), then the last two digits of the current year, then an
-                    ' eight-digit tail.
+                    ' "ABC"), then the last two digits of the current year, then the last
+                    ' eight characters of the treasury movement reference after its "-",
+                    ' zero-padded.
                     If Not DAL.Rutinas.InsertarReciboWS(Aplicacion.ObtenerFecha(False), dttPedido.Rows(0)("Numero"), dttPedido.Rows(0)("FechaDocumento"), dttPedido.Rows(0)("FechaDocumento"), -1 * (dblEntregaACuenta - dblCobrado), dttPedido.Rows(0)("CodigoDeCliente"), Venta.CabeceraPed.Rows(0)("FormaDePago"), False, 1, False, Venta.Vendedor.Rows(0)("Vendedor"), "AN", dttPedido.Rows(0)("Divisa"), -1 * (dblEntregaACuenta - dblCobrado),
-                                                  dttPedido.Rows(0)("Divisa1"), -1 * ((dblEntregaACuenta - dblCobrado) * dblFactorCambioDeDivisaADivisa1), dttPedido.Rows(0)("Serie"), "MC" & Strings.Left(dttPedido.Rows(0)("Serie") & "000", 3) & Strings.Right(Year(ObtenerFecha(False)), 2) & Strings.Right("00000000" & strNumeroVenta.Substring(InStr(strNumeroVenta, "-")), 8), intNumeroDeTienda, TipoDocumento.TPVEncargo, Year(dttPedido.Rows(0)("FechaDocumento")),
+                                                  dttPedido.Rows(0)("Divisa1"), -1 * ((dblEntregaACuenta - dblCobrado) * dblFactorCambioDeDivisaADivisa1), dttPedido.Rows(0)("Serie"), "MC" & Strings.Left(dttPedido.Rows(0)("Serie") & "000", 3) & Strings.Right(Year(ObtenerFecha(False)), 2) & Strings.Right("00000000" & strReferenciaDevolucion.Substring(InStr(strReferenciaDevolucion, "-")), 8), intNumeroDeTienda, TipoDocumento.TPVEncargo, Year(dttPedido.Rows(0)("FechaDocumento")),
                                                   dttPedido.Rows(0)("Serie"), dttPedido.Rows(0)("Numero"), True) Then
                         If blnSQLCompac = True Then
                             TransactionCobrarCOMPACT.Rollback()
