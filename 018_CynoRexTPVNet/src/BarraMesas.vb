@@ -407,9 +407,11 @@ Public Class BarraMesas
 
                         ' 2. Hay mesas en la seccion que no tienen venta en reposo
                         ' Les creamos la venta en reposo
-                        If dtVentasEnReposo.Rows.Count > 0 Then EliminarVentasEnReposo(sSQL1)
+                        ' The free ones are rebuilt; a table whose held sale is open keeps it.
+                        If dtVentasEnReposo.Rows.Count > 0 Then EliminarVentasEnReposo(sSQL1 & " AND Situacion=0")
 
                         For j As Integer = 0 To dtMesas.Rows.Count - 1
+                            If dtVentasEnReposo.Select("Mesa=" & dtMesas.Rows(j)("Mesa") & " AND Situacion<>0").Length > 0 Then Continue For
                             sSQLInsert = "INSERT INTO TPVVentasEnReposo (NumeroDeTienda,Mesa,NumeroDeCaja ,Capacidad ,Situacion,Observaciones,TipoDeDocumento ,NumeroDeDocumento,"
                             sSQLInsert = sSQLInsert & "TipoDeDocumentoOrigen,SerieDocumento,DocumentoImpreso ,CodigoDeCliente ,SeccionId ,ClienteVentasConImpuestosIncluido,"
                             sSQLInsert = sSQLInsert & "ClienteRegargoEnImpuestos ,ClienteExentoDeImpuestos ,Tarifa ,TarifaImpuestosIncluidos ,ClienteHabitual ,CodigoDeVendedorUltimo,PorDescuentoUltimo,"

@@ -107,6 +107,26 @@ Public Class MesasTests
         Assert.Equal(5, ElegirMesa("5"))
     End Sub
 
+    ''' <summary>
+    ''' Table 1 holds an open order when tables 3 and 4 are added to the section: the table window
+    ''' gives the new tables their rows, and table 1 is still occupied.
+    ''' </summary>
+    <Fact>
+    Public Sub DosMesasNuevasNoLiberanUnaMesaOcupada()
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.Libera()
+        For iMesa As Integer = 3 To 4
+            oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', " & iMesa & ", '" & iMesa & "', 4, 0, 1)")
+        Next
+
+        Assert.Equal(2, ElegirMesa("2"))
+
+        Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=1 AND SeccionId='1'", True)))
+        Assert.Equal(2, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE Mesa IN (3, 4) AND SeccionId='1' AND Situacion=0", True)))
+        Assert.Equal(4, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE SeccionId='1'", True)))
+    End Sub
+
     <Fact>
     Public Sub UnaCuentaSeparadaYLoQueQuedaSumanElTotal()
         Aplicacion.Venta = New Venta(1)
