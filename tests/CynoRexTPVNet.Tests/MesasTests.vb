@@ -127,6 +127,26 @@ Public Class MesasTests
         Assert.Equal(4, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE SeccionId='1'", True)))
     End Sub
 
+    ''' <summary>
+    ''' The same while the till checks the section's tables (Rutinas.ComprobarSiHayQueCrearMesasDeRestauracion):
+    ''' the new tables get their slots and table 1 keeps its open order.
+    ''' </summary>
+    <Fact>
+    Public Sub LaComprobacionDeMesasNoLiberaUnaMesaOcupada()
+        Aplicacion.Venta = New Venta(1)
+        Aplicacion.Venta.InsertaLinea("A1")
+        Aplicacion.Venta.Libera()
+        For iMesa As Integer = 3 To 4
+            oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', " & iMesa & ", '" & iMesa & "', 4, 0, 1)")
+        Next
+
+        Helpers.DAL.Rutinas.ComprobarSiHayQueCrearMesasDeRestauracion()
+
+        Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=1 AND SeccionId='1'", True)))
+        Assert.Equal(2, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE Mesa IN (3, 4) AND SeccionId='1' AND Situacion=0", True)))
+        Assert.Equal(4, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE SeccionId='1'", True)))
+    End Sub
+
     <Fact>
     Public Sub UnaCuentaSeparadaYLoQueQuedaSumanElTotal()
         Aplicacion.Venta = New Venta(1)

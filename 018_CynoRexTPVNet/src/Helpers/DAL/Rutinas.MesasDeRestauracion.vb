@@ -8,8 +8,8 @@ Namespace Helpers.DAL
 
         ''' <summary>
         ''' Makes sure the current dining area has its tables and one parked-sale slot per table.
-        ''' Tables are created only when the area has none, and slots are rebuilt whenever their
-        ''' count differs from the table count.
+        ''' Tables are created only when the area has none, and free slots are rebuilt whenever the
+        ''' slot count differs from the table count; a slot holding an open sale is kept.
         ''' </summary>
         Public Shared Sub ComprobarSiHayQueCrearMesasDeRestauracion()
 
@@ -81,17 +81,20 @@ Namespace Helpers.DAL
                     Next
 
                     dtComprobar = VGSQL.ExecuteSQL2DT("SELECT * FROM Mesas WHERE " & strWhereMesas & " ORDER BY Mesa", False, True)
+                    dtVentasEnReposo = VGSQL.ExecuteSQL2DT("SELECT * FROM TPVVentasEnReposo WHERE " & strWhere & " ORDER BY Mesa", False, True)
                 End If
 
                 If dtComprobar.Rows.Count > 0 Then
 
-                    ' On any count mismatch, every slot matching strWhere is dropped and
-                    ' recreated, using the same filter as the count.
+                    ' On any count mismatch, the free slots matching strWhere are dropped and
+                    ' recreated, using the same filter as the count. A slot holding an open sale
+                    ' is kept.
                     If dtVentasEnReposo.Rows.Count <> dtComprobar.Rows.Count Then
 
-                        If dtVentasEnReposo.Rows.Count > 0 Then EliminarVentasEnReposo(strWhere)
+                        If dtVentasEnReposo.Rows.Count > 0 Then EliminarVentasEnReposo(strWhere & " AND Situacion=0")
 
                         For i = 0 To dtComprobar.Rows.Count - 1
+                            If dtVentasEnReposo.Select("Mesa=" & dtComprobar.Rows(i)("Mesa") & " AND Situacion<>0").Length > 0 Then Continue For
 
                             sqlInsertVentaRestaurante = "INSERT INTO TPVVentasEnReposo (NumeroDeTienda,Mesa,NumeroDeCaja ,Capacidad ,Situacion,Observaciones,TipoDeDocumento ,NumeroDeDocumento,"
                             sqlInsertVentaRestaurante &= "TipoDeDocumentoOrigen,SerieDocumento,DocumentoImpreso ,CodigoDeCliente ,SeccionId ,ClienteVentasConImpuestosIncluido,"
