@@ -320,6 +320,39 @@ Public Class DocumentosTests
     End Sub
 
     ''' <summary>
+    ''' Rosa's order reserved (RE) with 2,5 of "Pan": it comes into the sale, the cashier serves 1
+    ''' of it and collects; the order's line keeps the 1,5 still to serve, and reserved.
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoReservadoServidoEnParteGuardaLoReservado()
+        Dim lstAvisos As List(Of String) = Nothing
+        ' The ticket of an order lists each line's family.
+        oBase.Ejecutar("UPDATE Articulos SET Familia='ALI'")
+        EncargoDeRosa()
+        oBase.Ejecutar("UPDATE PedidosClientes SET Situacion='RE'")
+        oBase.Ejecutar("UPDATE DetallePedidosCliente SET Cantidad=2.5, CantidadPteServir=2.5, Importe=3.75, ImportePte=3.75 WHERE CodigoDeArticulo='A1'")
+
+        Cobro.Accion("VentasEncargosDeCliente", GetType(frmPedidoDeClienteSeleccion), Sub(f)
+                                                                                         Campo(f, "GCabecera").FocusedRowHandle = 0
+                                                                                         Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar, "")
+                                                                                     End Sub, lstAvisos)
+        ' The cashier changes the quantity of "Pan" to 1, as the sale's grid does.
+        Dim oPan As DataRow = Venta.Lineas.Select("CodigoDeArticulo='A1'")(0)
+        Assert.Equal(2.5, CDbl(oPan("CantidadFacturada")), 2)
+        Aplicacion.Venta.ActualizaLinea(CInt(oPan("Contador")), "CantidadFacturada", 1.0)
+        ' Asked whether the order is collected in part: yes; it is paid with a 5 euro note.
+        EnLaVenta("OcultoCobrar", Sub(f)
+                                      If TypeOf f Is frmCobrar Then
+                                          Cobro.Pulsar(f, "pnbMonedero_Click", Cobro.Control(f, "pnbEurBillete5"))
+                                          Cobro.Pulsar(f, "BtAceptar_Click", Nothing)
+                                      End If
+                                  End Sub)
+
+        Dim dttLinea As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM DetallePedidosCliente WHERE CodigoDeArticulo='A1'", False, True)
+        Assert.Equal({"1", "1,5", "1,5"}, {"CantidadServida", "CantidadPteServir", "CantidadReservada"}.Select(Function(c) dttLinea.Rows(0)(c).ToString()).ToArray())
+    End Sub
+
+    ''' <summary>
     ''' Rosa's sale of 3,75 made an invoice (VentasFacturaDeCliente on a sale not yet numbered
     ''' collects it as an invoice, OcultoFacturarYCobrar, at its full amount in the usual payment
     ''' method): invoice 1 of the shop's invoice series with both lines, the cash journal's FC row,
