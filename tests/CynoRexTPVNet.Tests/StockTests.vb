@@ -357,4 +357,33 @@ Public Class StockTests
         Assert.Contains(lstAvisos, Function(s) s.Contains("MessageBox"))
         Assert.Equal(0, Venta.Lineas.Rows.Count)
     End Sub
+
+    ''' <summary>
+    ''' A sale of one "Pan" (5 in stock) checked before it is served (Rutinas.ComprobarCantidadesATraspasar)
+    ''' while the shop reads its stock from the central service and the central does not answer:
+    ''' the quantities were not checked, so they are not reported as enough.
+    ''' </summary>
+    <Fact>
+    Public Sub SinRespuestaDeLaCentralLasCantidadesNoSeDanPorSuficientes()
+        Aplicacion.Venta.InsertaLinea("A1")
+        Dim oUrl As Object = Valor("SELECT UrlWS FROM Empresa")
+        ' The shop works against a central address where nothing listens, its stock read from there.
+        oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, OnlineStocks=1 WHERE NumeroDeTienda=1")
+        oBase.Ejecutar("UPDATE Empresa SET UrlWS='http://127.0.0.1:9/VgeServicios.asmx'")
+        Try
+            Aplicacion.CargarDatosTienda()
+            Parametros.[Shared].Instancia = 0
+            Aplicacion.CargarParametros()
+            Aplicacion.CrearServiciosWeb()
+
+            Assert.False(Helpers.DAL.Rutinas.ComprobarCantidadesATraspasar())
+        Finally
+            oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=1, OnlineStocks=0 WHERE NumeroDeTienda=1")
+            oBase.Ejecutar("UPDATE Empresa SET UrlWS=" & If(oUrl Is Nothing OrElse oUrl Is DBNull.Value, "NULL", "'" & CStr(oUrl) & "'"))
+            Aplicacion.CargarDatosTienda()
+            Parametros.[Shared].Instancia = 0
+            Aplicacion.CargarParametros()
+            Aplicacion.CrearServiciosWeb()
+        End Try
+    End Sub
 End Class

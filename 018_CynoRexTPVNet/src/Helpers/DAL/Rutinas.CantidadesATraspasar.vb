@@ -249,9 +249,8 @@ Partial Public Class Rutinas
             ComprobarCantidadesATraspasar = bHayCantidadesSuficientes
 
         Catch ex As Exception
-            ' On error, the result found so far is returned. This is True if no shortage had been
-            ' recorded before the failure.
-            ComprobarCantidadesATraspasar = bHayCantidadesSuficientes
+            ' Any error counts as "not enough stock", as the quantities were not all checked.
+            ComprobarCantidadesATraspasar = False
 
         End Try
 
