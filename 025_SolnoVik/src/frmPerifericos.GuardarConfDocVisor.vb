@@ -66,8 +66,10 @@ Partial Public Class frmPerifericos
             ckActivarT.Checked = True
         Else
             Msj = CadenaTraducida("Generico", "GrabacionKO")
+            Ico = MessageBoxIcon.Hand
         End If
         Me.Cursor = Cursors.Default
+        MessageBox.Show(Msj, Me.Text, MessageBoxButtons.OK, Ico)
 
     End Sub
 

@@ -273,4 +273,38 @@ Public Class PerifericosTests
         Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionOK")}, alMensajes)
     End Sub
 
+    ''' <summary>
+    ''' The messages clicking the button shows, each as its text and " (!)" when it has an icon: the
+    ''' user reads each one (Mono's message box keeps it in msgbox_text and icon_image) and closes it.
+    ''' </summary>
+    Private Function Mensajes(ByVal sBoton As String) As List(Of String)
+        Dim alMensajes As New List(Of String)
+        Dim oTemporizador As New Timer With {.Interval = 200}
+        AddHandler oTemporizador.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms
+                                               If f IsNot frm Then
+                                                   Dim oIcono As Object = f.GetType().GetField("icon_image", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+                                                   alMensajes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)) & If(oIcono Is Nothing, "", " (!)"))
+                                                   f.Close() : Exit For
+                                               End If
+                                           Next
+                                       End Sub
+        oTemporizador.Start()
+        Control(sBoton).PerformClick()
+        oTemporizador.Stop()
+        Return alMensajes
+    End Function
+
+    <Fact>
+    Public Sub DocumentPrinterSaveTellsWhetherItWasSaved()
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDDPuertoDriver").Checked = True
+        Control("cbDriverDoc").Text = ""
+        Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionKO") & " (!)"}, Mensajes("btGrabarD"))
+        Control("cbDriverDoc").Text = "Documentos"
+        Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionOK")}, Mensajes("btGrabarD"))
+    End Sub
+
 End Class
