@@ -236,6 +236,7 @@ Partial Public Class frmPerifericos
             Ico = MessageBoxIcon.Hand
         End If
         Me.Cursor = Cursors.Default
+        MessageBox.Show(Msj, Me.Text, MessageBoxButtons.OK, Ico)
 
     End Sub
 

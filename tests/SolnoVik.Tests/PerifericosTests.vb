@@ -307,4 +307,14 @@ Public Class PerifericosTests
         Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionOK")}, Mensajes("btGrabarD"))
     End Sub
 
+    <Fact>
+    Public Sub DisplaySaveWithNoCompleteOptionTellsNothingWasSaved()
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDVPuertoCOM").Checked = True
+        Control("cbCOMV").Text = ""
+        Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionKO") & " (!)"}, Mensajes("btGrabarV"))
+    End Sub
+
 End Class
