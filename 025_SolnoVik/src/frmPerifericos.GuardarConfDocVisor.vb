@@ -45,10 +45,11 @@ Partial Public Class frmPerifericos
                 Sql &= "1," & NumeroSQL(CType(cbTCharset, DevExpress.XtraEditors.TextEdit).Text) & "," & NumeroSQL(CType(cbTCC, DevExpress.XtraEditors.TextEdit).Text) & ",CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103))"
 
             Else
-                ' The update rewrites only the name, port type, driver and date. Charset, control
-                ' code, Activo and TipoPeriferico keep their stored values.
+                ' The update rewrites the name, port type, driver, charset, control code and date.
+                ' Activo and TipoPeriferico keep their stored values.
                 Sql = "UPDATE TPVPerifericos   SET NombrePeriferico = N'" & Replace(txNomD.Text, "'", "''") & "',TipoPuerto ='W',NombreWin = N'" & _
                     Replace(DirectCast(cbDriverDoc, DevExpress.XtraEditors.TextEdit).Text, "'", "''") & "'"
+                Sql &= ",IdCharset = " & NumeroSQL(CType(cbTCharset, DevExpress.XtraEditors.TextEdit).Text) & ",IdCodigoDeControl = " & NumeroSQL(CType(cbTCC, DevExpress.XtraEditors.TextEdit).Text)
 
                 Sql &= ",FechaUltimaModificacion = CONVERT(Datetime,'" & Format(Now, "dd/MM/yyyy HH:mm:ss") & "',103)"
 

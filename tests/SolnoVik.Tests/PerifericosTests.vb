@@ -317,4 +317,20 @@ Public Class PerifericosTests
         Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionKO") & " (!)"}, Mensajes("btGrabarV"))
     End Sub
 
+    <Fact>
+    Public Sub DocumentPrinterSavedAgainKeepsItsNewCharsetAndControlCode()
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDDPuertoDriver").Checked = True
+        Control("cbDriverDoc").Text = "Documentos"
+        Mensajes("btGrabarD")
+        Control("cbTCharset").Text = "2"
+        Control("cbTCC").Text = "2"
+        Mensajes("btGrabarD")
+        Dim dt As DataTable = VGSQL.ExecuteSQL2DT("SELECT * FROM TPVPerifericos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=2", False, False)
+        Assert.Equal(2, CInt(dt.Rows(0)("IdCharset")))
+        Assert.Equal(2, CInt(dt.Rows(0)("IdCodigoDeControl")))
+    End Sub
+
 End Class
