@@ -64,7 +64,7 @@ Partial Public Class frmPerifericos
             Msj = CadenaTraducida("Generico", "GrabacionOK")
             Ico = MessageBoxIcon.None
             ' Set only when a statement was run.
-            ckActivarT.Checked = True
+            ckActivarD.Checked = True
         Else
             Msj = CadenaTraducida("Generico", "GrabacionKO")
             Ico = MessageBoxIcon.Hand

@@ -333,4 +333,18 @@ Public Class PerifericosTests
         Assert.Equal(2, CInt(dt.Rows(0)("IdCodigoDeControl")))
     End Sub
 
+    <Fact>
+    Public Sub DocumentPrinterSaveLeavesTheTicketPrinterSwitchedOff()
+        ' The ticket printer switched off by its check box in an earlier session.
+        VGSQL.ExecuteSQL("UPDATE TPVPerifericos SET Activo=0 WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=1", False, True)
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDDPuertoDriver").Checked = True
+        Control("cbDriverDoc").Text = "Documentos"
+        Mensajes("btGrabarD")
+        Assert.False(CBool(Control("ckActivarT").Checked))
+        Assert.True(CBool(Control("ckActivarD").Checked))
+    End Sub
+
 End Class
