@@ -15,6 +15,15 @@ Public Class SQLWhereConditionTests
         Assert.Equal("WHERE ( Nombre = 'O''Brien' ) OR ( ( Fecha >= CONVERT(DATETIME,'2024-03-05 15:30:00',102) ) AND ( Caja IS NOT NULL ) )", s)
     End Sub
 
+    <Fact>
+    Public Sub ListaDeFechasEnFormato24Horas()
+        Dim w As New SQLWhereCondition()
+        w.AddValuesList(SQLWhereCondition.SQLWhereConcatenation.SQLWhereAnd, False, SQLWhereCondition.SQLWhereDataType.SQLWhereDate, "Fecha", New Date(2024, 3, 5, 9, 0, 0), New Date(2024, 3, 5, 15, 30, 0))
+
+        Dim s As String = System.Text.RegularExpressions.Regex.Replace(w.SearchCondition, "\s+", " ").Trim()
+        Assert.Equal("WHERE ( Fecha IN (CONVERT(DATETIME,'2024-03-05 09:00:00',102), CONVERT(DATETIME,'2024-03-05 15:30:00',102)) )", s)
+    End Sub
+
     ''' <summary>
     ''' Numbers keep the point SQL reads on a Spanish machine, in a comparison, a range and a list.
     ''' </summary>
