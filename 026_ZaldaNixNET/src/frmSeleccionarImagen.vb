@@ -31,8 +31,9 @@ Public Class frmSeleccionarImagen
         Try
             Dim lMaxPixeles As Long = 0
             ' A change of selection also fires for the button being unchecked, and only the
-            ' checked one acts.
-            If sender.checked Then
+            ' checked one acts. While "Borrar imagen" is ticked the preview stays empty, so the
+            ' accept still deletes the picture.
+            If sender.checked AndAlso Not CheckBox1.Checked Then
                 Select Case sender.name
                     Case "RadioButton1"
                         lMaxPixeles = 120

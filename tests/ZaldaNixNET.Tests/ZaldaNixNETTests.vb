@@ -528,6 +528,19 @@ Public Class ZaldaNixNETTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub LogoBorradoSigueBorradoTrasElegirOtroTamano()
+        ' The logo picker as General's Bt03 opens it, with the company's logo
+        Dim frm As New frmSeleccionarImagen
+        frm.InicializarForm(New Drawing.Bitmap(800, 600))
+        frm.Show()
+        Miembro(frm, "CheckBox1").Checked = True
+        Miembro(frm, "RadioButton3").Checked = True
+        Miembro(frm, "bt01").PerformClick()
+        Assert.True(frm.bAceptado)
+        Assert.Null(frm.oImagen)
+    End Sub
+
     ' A message box shown by the program is an error of the job under test
     Public Sub Dispose() Implements IDisposable.Dispose
         dialogos.Dispose()
