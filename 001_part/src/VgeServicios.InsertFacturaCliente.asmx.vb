@@ -77,20 +77,20 @@ Partial Public Class VgeServicios
                 lNumeroDeFactura = lNumeroDeFactura + 1
 
                 sSQL = "SELECT * FROM FacturasClientes WHERE Numero={0} AND Serie='{1}' AND Año={2}"
-                ' Existence is checked against the server's current year (Now.Year), not the Año
-                ' sent in the header, which is what the header insert below stores.
-                sSQL = String.Format(sSQL, lNumeroDeFactura, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"), Now.Year)
+                ' Existence is checked against the Año sent in the header, which is what the
+                ' header insert below stores.
+                sSQL = String.Format(sSQL, lNumeroDeFactura, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"), LiteralNumerico(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Año")))
                 dt = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, Nothing)
 
                 'Mirar que no exista ya la cabecera de la factura en central
                 '(no puede existir una factura en central con el mismo numero de nuestra tienda si eso ocurre ya se ha insertado la factura de clientes)
                 Do While Not dt Is Nothing AndAlso dt.Rows.Count > 0
-                    ' Skips numbers already taken in the series for this year. Example: the
+                    ' Skips numbers already taken in the series for the invoice's year. Example: the
                     ' counter holds 41 and invoices 42 and 43 already exist, so this invoice gets
                     ' 44 and the counter is set to 44.
                     lNumeroDeFactura = lNumeroDeFactura + 1
                     sSQL = "SELECT * FROM FacturasClientes WHERE Numero={0} AND Serie='{1}' AND Año={2}"
-                    sSQL = String.Format(sSQL, lNumeroDeFactura, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"), Now.Year)
+                    sSQL = String.Format(sSQL, lNumeroDeFactura, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"), LiteralNumerico(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Año")))
                     dt = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, Nothing)
                 Loop
             Catch ex
