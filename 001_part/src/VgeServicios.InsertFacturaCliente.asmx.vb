@@ -50,6 +50,7 @@ Partial Public Class VgeServicios
 
         Dim dtTmp As DataTable
         Dim dtDatosTienda As DataTable
+        Dim oTransaccion As SqlTransaction = Nothing
 
         sConexion = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
         ' Cleared first because the line loop sets this message and the final Catch appends to it.
@@ -63,6 +64,9 @@ Partial Public Class VgeServicios
         oConexion = Aplicacion.AbrirConexion(sConexion)
 
         Try
+            ' The counter, the header and the lines share one transaction, so a failure anywhere
+            ' leaves none of them stored.
+            oTransaccion = oConexion.BeginTransaction()
 
             '14-06-2013 Si la Serie no exitste en Central da error
             Try
@@ -71,7 +75,7 @@ Partial Public Class VgeServicios
                 sSQL = "SELECT ISNULL(UltimaFacturaClienteAñoActual,0) FROM SeriesDocumentos WHERE Serie='{0}'"
                 sSQL = String.Format(sSQL, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"))
 
-                Dim oUltimaFactura As Object = Aplicacion.ExecuteScalar(oConexion, sSQL, Nothing)
+                Dim oUltimaFactura As Object = Aplicacion.ExecuteScalar(oConexion, sSQL, oTransaccion)
                 If oUltimaFactura Is Nothing Then Throw New Exception("SeriesDocumentos")
                 lNumeroDeFactura = oUltimaFactura
                 lNumeroDeFactura = lNumeroDeFactura + 1
@@ -80,7 +84,7 @@ Partial Public Class VgeServicios
                 ' Existence is checked against the Año sent in the header, which is what the
                 ' header insert below stores.
                 sSQL = String.Format(sSQL, lNumeroDeFactura, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"), LiteralNumerico(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Año")))
-                dt = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, Nothing)
+                dt = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, oTransaccion)
 
                 'Mirar que no exista ya la cabecera de la factura en central
                 '(no puede existir una factura en central con el mismo numero de nuestra tienda si eso ocurre ya se ha insertado la factura de clientes)
@@ -91,24 +95,24 @@ Partial Public Class VgeServicios
                     lNumeroDeFactura = lNumeroDeFactura + 1
                     sSQL = "SELECT * FROM FacturasClientes WHERE Numero={0} AND Serie='{1}' AND Año={2}"
                     sSQL = String.Format(sSQL, lNumeroDeFactura, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"), LiteralNumerico(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Año")))
-                    dt = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, Nothing)
+                    dt = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, oTransaccion)
                 Loop
             Catch ex
                 ' Any failure in the counter read or the existence probe lands here and is
                 ' reported as a missing series. The counter has not been touched yet, and the
                 ' connection is closed before returning.
                 sMensajeError = "La serie " & dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie") & " no existe en central: " & ex.Message
+                oTransaccion.Rollback()
                 Aplicacion.CerrarConexion(oConexion)
                 Return False
             End Try
 
             'actualizar tabla seriesdocumentos
             sSQL = "UPDATE SeriesDocumentos SET UltimaFacturaClienteAñoActual={0} WHERE Serie='{1}'"
-            ' The counter is written before the header and lines are inserted, and none of these
-            ' statements are rolled back. A failure further down still leaves the series counter
-            ' at this number.
+            ' The counter is written before the header and lines are inserted. A failure further
+            ' down rolls it back with them.
             sSQL = String.Format(sSQL, lNumeroDeFactura, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"))
-            Aplicacion.ExecuteSQL(oConexion, sSQL, Nothing)
+            Aplicacion.ExecuteSQL(oConexion, sSQL, oTransaccion)
 
             '07-06-14 Campos portes
             sSQL = "INSERT INTO FacturasClientes (Año,Numero,Serie,CodigoDeCliente,Nombre,FechaDocumento,Vendedor,CodigoDeAlmacen,ClienteExentoDeIva,"
@@ -366,7 +370,7 @@ Partial Public Class VgeServicios
                 If .Rows(0).Item("FormaDePago") Is DBNull.Value Then
                     ' When the shop sends no payment method, the company default from Empresa is
                     ' used, and '11' when that is null too.
-                    sFormaDePago = Aplicacion.ExecuteScalar(oConexion, "SELECT ISNULL(FormaDePago,'11') FROM Empresa", Nothing)
+                    sFormaDePago = Aplicacion.ExecuteScalar(oConexion, "SELECT ISNULL(FormaDePago,'11') FROM Empresa", oTransaccion)
                     sSQL = sSQL & "'" & Replace(sFormaDePago, "'", "''") & "',"
                 Else
                     sSQL = sSQL & "'" & Replace(.Rows(0).Item("FormaDePago"), "'", "''") & "',"
@@ -473,13 +477,13 @@ Partial Public Class VgeServicios
 
             End With
 
-            Aplicacion.ExecuteSQL(oConexion, sSQL, Nothing)
+            Aplicacion.ExecuteSQL(oConexion, sSQL, oTransaccion)
 
             'insertar detalle
             For iIndice = 0 To dsFactura.Tables("DetalleFactura").Rows.Count - 1
                 sSQL = "SELECT CodigoDeArticulo FROM Articulos WHERE CodigoDeArticulo=N'" & Replace(dsFactura.Tables("DetalleFactura").Rows(iIndice).Item("CodigoDeArticulo"), "'", "''") & "'"
 
-                sNuevoCodigoDeArticulo = Aplicacion.ExecuteScalar(oConexion, sSQL, Nothing)
+                sNuevoCodigoDeArticulo = Aplicacion.ExecuteScalar(oConexion, sSQL, oTransaccion)
                 ' An empty or missing result means central has no article with this code.
                 If sNuevoCodigoDeArticulo Is Nothing OrElse sNuevoCodigoDeArticulo = "" Then
 
@@ -487,7 +491,7 @@ Partial Public Class VgeServicios
                     ' and the code expects a row to exist. With no matching Tiendas row, Rows(0)
                     ' throws and the call returns False.
                     sSQL = "SELECT CatalogoArticulosTratamientoExclusivo,ArticuloVarios,Franquicia FROM Tiendas WHERE NumeroDeTienda=" & LiteralNumerico(dsFactura.Tables("CabeceraFactura").Rows(0).Item("CodigoDeAlmacen"))
-                    dtTmp = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, Nothing)
+                    dtTmp = Aplicacion.ExecuteSQL2DT(oConexion, sSQL, oTransaccion)
 
                     ' The catch-all article replaces the shop's code only when the store's
                     ' catalogue is not exclusive and the store has an ArticuloVarios set.
@@ -592,11 +596,13 @@ Partial Public Class VgeServicios
 
                 End With
 
-                ' Lines are inserted one statement at a time. If one fails, the header and the
-                ' earlier lines stay stored and the call returns False.
-                Aplicacion.ExecuteSQL(oConexion, sSQL, Nothing)
+                ' Lines are inserted one statement at a time. If one fails, the counter, the header
+                ' and the earlier lines are rolled back and the call returns False.
+                Aplicacion.ExecuteSQL(oConexion, sSQL, oTransaccion)
 
             Next iIndice
+
+            oTransaccion.Commit()
 
             'Devolvemos el número de factura de central
             NumeroDeFacturaCentral = lNumeroDeFactura
@@ -610,6 +616,10 @@ Partial Public Class VgeServicios
             ' The exception text is appended after any missing-article message already set in the
             ' line loop.
             sMensajeError = sMensajeError & ex.Message
+            Try
+                oTransaccion.Rollback()
+            Catch
+            End Try
             Aplicacion.CerrarConexion(oConexion)
             Return False
         End Try
