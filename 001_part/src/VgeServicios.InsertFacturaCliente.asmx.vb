@@ -72,7 +72,9 @@ Partial Public Class VgeServicios
             Try
                 ' ISNULL turns an empty counter into 0, so a fresh series starts at 1. The counter
                 ' holds the last number used, hence the +1 below. A series with no row is refused.
-                sSQL = "SELECT ISNULL(UltimaFacturaClienteAñoActual,0) FROM SeriesDocumentos WHERE Serie='{0}'"
+                ' The row stays locked until the transaction ends, so a shop filing in the same
+                ' series at the same time reads the counter after this invoice's number.
+                sSQL = "SELECT ISNULL(UltimaFacturaClienteAñoActual,0) FROM SeriesDocumentos WITH (UPDLOCK, HOLDLOCK) WHERE Serie='{0}'"
                 sSQL = String.Format(sSQL, Replace(dsFactura.Tables("CabeceraFactura").Rows(0).Item("Serie").ToString(), "'", "''"))
 
                 Dim oUltimaFactura As Object = Aplicacion.ExecuteScalar(oConexion, sSQL, oTransaccion)
