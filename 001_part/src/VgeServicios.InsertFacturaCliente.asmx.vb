@@ -504,13 +504,12 @@ Partial Public Class VgeServicios
                         sNuevoCodigoDeArticulo = dtTmp.Rows(0).Item("ArticuloVarios")
 
                     Else
-                        ' Only the message is set here. The line below is still inserted with an
-                        ' empty article code, and if every later statement succeeds the call
-                        ' returns True, so a caller has to read sMensajeError even on success.
-                        ' Each missing article overwrites the message, so it names only the last
-                        ' one.
+                        ' The whole invoice is rolled back and False is returned with the article
+                        ' named in sMensajeError, so the shop keeps the invoice and sends it again.
                         sMensajeError = " Articulo: " & dsFactura.Tables("DetalleFactura").Rows(iIndice).Item("CodigoDeArticulo") & " no existe en central. "
-
+                        oTransaccion.Rollback()
+                        Aplicacion.CerrarConexion(oConexion)
+                        Return False
                     End If
                 End If
 
@@ -615,8 +614,7 @@ Partial Public Class VgeServicios
             Return True
 
         Catch ex
-            ' The exception text is appended after any missing-article message already set in the
-            ' line loop.
+            ' sMensajeError is still empty here, so it ends up holding the exception text.
             sMensajeError = sMensajeError & ex.Message
             Try
                 oTransaccion.Rollback()
