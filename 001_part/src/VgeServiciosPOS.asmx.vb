@@ -23,6 +23,8 @@ Partial Public Class VgeServicios
     <WebMethod()> _
      <ScriptMethod(UseHttpGet:=True, ResponseFormat:=ResponseFormat.Json, XmlSerializeString:=False)> _
     Public Sub POSArqueoEjecucion(ByVal data As String)
+        Dim oConexion As SqlConnection = Nothing
+        Dim oTransaccion As SqlTransaction = Nothing
         Try
 
 
@@ -100,12 +102,17 @@ Partial Public Class VgeServicios
             TextoSF = Aplicacion.ExecuteScalar(cn, "SELECT CASE WHEN Descripcion IS NULL THEN '' ELSE Descripcion END FROM ConceptosCuentas WHERE IdConcepto='SF'")
 
 
+            ' The tape position, the Z number and every journal entry of the count share one
+            ' transaction, so a failure on the way leaves none of them stored.
+            oConexion = Aplicacion.AbrirConexion(cn)
+            oTransaccion = oConexion.BeginTransaction()
+
             'Obtenemos la posicion en cinta
-            PosicionEnCinta = NuevaPosicionCinta(idCliente, tiendacaja.NumeroDeTienda, tiendacaja.NumeroDeCaja)
+            PosicionEnCinta = NuevaPosicionCinta(idCliente, tiendacaja.NumeroDeTienda, tiendacaja.NumeroDeCaja, oConexion, oTransaccion)
             ZCodigo = 0
             'Si es de tipo Z obtenemos el siguiente Codigo de la Z
             If Tipo = "Z" Then
-                ZCodigo = NuevaZ(idCliente, tiendacaja.NumeroDeTienda, tiendacaja.NumeroDeCaja)
+                ZCodigo = NuevaZ(idCliente, tiendacaja.NumeroDeTienda, tiendacaja.NumeroDeCaja, oConexion, oTransaccion)
             End If
 
             ''Seleccionamos el importe que ha sido declarado y lo tratamos  (las que no se han tocado  son las combinaciones con importe 0)
@@ -157,7 +164,7 @@ Partial Public Class VgeServicios
                         strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoCuadre, "'", "''") & "','" & dtDeclaraciones.Rows(d)("Id") & "',"
                         strSQL = strSQL & "'C'," & Replace(dtDeclaraciones.Rows(d)("Declaracion"), CSeparador, ".") & ",'C'," & vendedorNumero & ",'X','" & Divisa & "',"
                         strSQL = strSQL & Replace(dtDeclaraciones.Rows(d)("Declaracion"), CSeparador, ".") & "," & PosicionEnCinta & ",'T')"
-                        Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
+                        Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion, {New SqlParameter("@Fecha", FechaDeEjecucion)})
                         'Y) Sobra (se graba en DiarioCajas con un Cuadre de DE).
                         If dtDeclaraciones.Rows(d)("Importe") > dtDeclaraciones.Rows(d)("Declaracion") Then
                             strSQL = " INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie,Concepto, FormaDePago, CobroOPago, Importe, Situacion, Vendedor,ConceptoId,"
@@ -165,7 +172,7 @@ Partial Public Class VgeServicios
                             strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoSobrante, "'", "''") & " (X)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'P'," & Replace((dtDeclaraciones.Rows(d)("Importe") - dtDeclaraciones.Rows(d)("Declaracion")), CSeparador, ".") & ",'C'," & vendedorNumero & ",'DE','" & Divisa & "',"
                             strSQL = strSQL & PosicionEnCinta & ",'T')"
-                            Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
+                            Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion, {New SqlParameter("@Fecha", FechaDeEjecucion)})
                         End If
 
                         'Z) Falta se graba en DiarioCajas de Falta (SU).
@@ -175,7 +182,7 @@ Partial Public Class VgeServicios
                             strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoFalta, "'", "''") & " (X)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'C'," & Replace((dtDeclaraciones.Rows(d)("Declaracion") - dtDeclaraciones.Rows(d)("Importe")), CSeparador, ".") & ",'C'," & vendedorNumero & ",'SU','" & Divisa & "',"
                             strSQL = strSQL & PosicionEnCinta & ",'T')"
-                            Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
+                            Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion, {New SqlParameter("@Fecha", FechaDeEjecucion)})
                         End If
                     Else
                         'Despues cuando el tipo es Z
@@ -186,7 +193,7 @@ Partial Public Class VgeServicios
                         strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoIngreso, "'", "''") & "','" & dtDeclaraciones.Rows(d)("Id") & "','P',0,'C'," & vendedorNumero & ",'CD','" & Divisa & "',"
                         strSQL = strSQL & Replace(dtDeclaraciones.Rows(d)("Declaracion"), CSeparador, ".") & ","
                         strSQL = strSQL & ZCodigo & "," & PosicionEnCinta & ",'T')"
-                        Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
+                        Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion, {New SqlParameter("@Fecha", FechaDeEjecucion)})
 
                         'Y) Sobra (se graba en DiarioCajas con un Cuadre de DE).
                         If dtDeclaraciones.Rows(d)("Importe") > dtDeclaraciones.Rows(d)("Declaracion") Then
@@ -195,7 +202,7 @@ Partial Public Class VgeServicios
                             strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoSobrante, "'", "''") & " (Z)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'P'," & Replace((dtDeclaraciones.Rows(d)("Importe") - dtDeclaraciones.Rows(d)("Declaracion")), CSeparador, ".") & ",'C'," & vendedorNumero & ","
                             strSQL = strSQL & "'DE','" & Divisa & "'," & ZCodigo & "," & PosicionEnCinta & ",'T')"
-                            Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
+                            Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion, {New SqlParameter("@Fecha", FechaDeEjecucion)})
                         End If
 
                         'Z) Falta se graba en DiarioCajas de Falta (SU).
@@ -205,7 +212,7 @@ Partial Public Class VgeServicios
                             strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoFalta, "'", "''") & " (Z)','" & dtDeclaraciones.Rows(d)("Id") & "',"
                             strSQL = strSQL & "'C'," & Replace((dtDeclaraciones.Rows(d)("Declaracion") - dtDeclaraciones.Rows(d)("Importe")), CSeparador, ".") & ",'C'," & vendedorNumero & ","
                             strSQL = strSQL & "'SU','" & Divisa & "'," & ZCodigo & "," & PosicionEnCinta & ",'T')"
-                            Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
+                            Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion, {New SqlParameter("@Fecha", FechaDeEjecucion)})
                         End If
                     End If
                 End If
@@ -217,7 +224,7 @@ Partial Public Class VgeServicios
                     " Caja={2} AND " &
                     " (Situacion='P' OR (ConceptoID='X' AND CodigoZ IS NULL))"
                 strSQL = String.Format(strSQL, ZCodigo, tiendaNumero, cajaNumero)
-                Aplicacion.ExecuteSQL(cn, strSQL)
+                Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion)
             End If
 
 
@@ -230,7 +237,7 @@ Partial Public Class VgeServicios
                 strSQL = String.Format(strSQL, PosicionEnCinta, tiendaNumero, cajaNumero)
             End If
 
-            dtDiarioCaja = Aplicacion.ExecuteSQL2DT(cn, strSQL)
+            dtDiarioCaja = Aplicacion.ExecuteSQL2DT(oConexion, strSQL, oTransaccion)
 
 
             'Ahora Seleccionamos las declaraciones que tienen DE,SU y las diferenciamos por formas de pago.
@@ -238,7 +245,7 @@ Partial Public Class VgeServicios
             dtDiarioCajaDeclaracionTipo = New DataTable
             n = 0
             If Tipo = "Z" Then
-                n = NuevaPosicionCinta(idCliente, tiendacaja.NumeroDeTienda, tiendacaja.NumeroDeCaja)
+                n = NuevaPosicionCinta(idCliente, tiendacaja.NumeroDeTienda, tiendacaja.NumeroDeCaja, oConexion, oTransaccion)
                 For f = 0 To dtDeclaraciones.Rows.Count - 1
                     'Importe Siempre sera mayor que cero si no no se ha introducido ninguna declaracion en el cuadre correspondiante
                     If dtDeclaraciones.Rows(f)("Declaracion") <> 0 Then
@@ -247,10 +254,13 @@ Partial Public Class VgeServicios
                         strSQL = strSQL & " VALUES (" & tiendaNumero & "," & cajaNumero & ",CONVERT(Datetime,@Fecha,103),0," & "'" & TienSerie & "','" & Replace(TextoSF, "'", "''") & "','SF',"
                         strSQL = strSQL & "'" & dtDeclaraciones.Rows(f)("Id") & "','P'," & Replace(dtDeclaraciones.Rows(f)("Declaracion"), CSeparador, ".") & ",'C'," & vendedorNumero & ",'" & Divisa & "',"
                         strSQL = strSQL & ZCodigo & "," & n & ",'T')"
-                        Aplicacion.ExecuteSQL(cn, strSQL, New SqlParameter("@Fecha", FechaDeEjecucion))
+                        Aplicacion.ExecuteSQL(oConexion, strSQL, oTransaccion, {New SqlParameter("@Fecha", FechaDeEjecucion)})
                     End If
                 Next f
             End If
+
+            oTransaccion.Commit()
+            Aplicacion.CerrarConexion(oConexion)
 
             textojsoncartterString = ImprimirDeclaracion(idCliente, tiendacaja, ZCodigo, dtDeclaraciones, dtDiarioCaja, PosicionEnCinta, n, Tipo, vendedor, FechaDeEjecucion)
             declaracionJSonString = JsonConvert.SerializeObject(textojsoncartterString, {New IHtmlStringConverter()})
@@ -261,6 +271,11 @@ Partial Public Class VgeServicios
             Context.Response.ContentType = "application/json"
             Context.Response.Write(jsonString)
         Catch ex As Exception
+            Try
+                oTransaccion.Rollback()
+            Catch
+            End Try
+            Aplicacion.CerrarConexion(oConexion)
             Context.Response.Clear()
             Context.Response.Write(ex.Message)
         End Try

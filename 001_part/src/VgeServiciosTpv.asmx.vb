@@ -190,7 +190,7 @@ Partial Public Class VgeServicios
         Return Respuesta
     End Function
 
-    Private Function NuevaZ(ByVal IdClienteSydeRel As String, ByVal iTienda As Integer, ByVal iCaja As Integer) As Integer
+    Private Function NuevaZ(ByVal IdClienteSydeRel As String, ByVal iTienda As Integer, ByVal iCaja As Integer, Optional ByVal oConexion As SqlConnection = Nothing, Optional ByVal oTransaccion As SqlTransaction = Nothing) As Integer
         Dim sCadenaPOS As String
         Dim Consulta As String
         Dim Respuesta As Integer
@@ -201,22 +201,30 @@ Partial Public Class VgeServicios
             " AND  NumeroDeCaja={1}"
         Consulta = String.Format(Consulta, iTienda, iCaja)
         ' Z numbers run per store and till. The first closing gets 1, and each later one gets the
-        ' highest so far plus 1.
-        iZ = Aplicacion.ExecuteScalar(sCadenaPOS, Consulta) + 1
+        ' highest so far plus 1. A caller's connection and transaction, when given, are used.
+        If oConexion Is Nothing Then
+            iZ = Aplicacion.ExecuteScalar(sCadenaPOS, Consulta) + 1
+        Else
+            iZ = Aplicacion.ExecuteScalar(oConexion, Consulta, oTransaccion) + 1
+        End If
 
         ' Style 103 reads the text as dd/mm/yyyy, so the string form of Now must put the day
         ' first.
         Consulta = "INSERT INTO TPVCintaDeControlCajas " &
             "(NumeroDeTienda,NumeroDeCaja,Z,Fecha) VALUES (" & iTienda & "," & iCaja & "," &
             iZ & ",CONVERT(Datetime,'" & Now & "',103))"
-        Aplicacion.ExecuteSQL(sCadenaPOS, Consulta)
+        If oConexion Is Nothing Then
+            Aplicacion.ExecuteSQL(sCadenaPOS, Consulta)
+        Else
+            Aplicacion.ExecuteSQL(oConexion, Consulta, oTransaccion)
+        End If
 
         Respuesta = iZ
 
         Return Respuesta
     End Function
 
-    Private Function NuevaPosicionCinta(ByVal IdClienteSydeRel As String, ByVal iTienda As Integer, ByVal iCaja As Integer) As Long
+    Private Function NuevaPosicionCinta(ByVal IdClienteSydeRel As String, ByVal iTienda As Integer, ByVal iCaja As Integer, Optional ByVal oConexion As SqlConnection = Nothing, Optional ByVal oTransaccion As SqlTransaction = Nothing) As Long
         Dim sCadenaPOS As String
         Dim Consulta As String
         Dim Respuesta As Long = 0
@@ -235,7 +243,12 @@ Partial Public Class VgeServicios
 
             Consulta = "SELECT * FROM TpvContadores WHERE NumeroDeTienda={0} AND NumeroDeCaja={1}"
             Consulta = String.Format(Consulta, iTienda, iCaja)
-            dt = Aplicacion.ExecuteSQL2DT(sCadenaPOS, Consulta)
+            ' A caller's connection and transaction, when given, are used.
+            If oConexion Is Nothing Then
+                dt = Aplicacion.ExecuteSQL2DT(sCadenaPOS, Consulta)
+            Else
+                dt = Aplicacion.ExecuteSQL2DT(oConexion, Consulta, oTransaccion)
+            End If
             If dt Is Nothing OrElse dt.Rows.Count = 0 Then
                 ' The first call for a till creates its counter row at position 1.
                 iPosicionCinta = 1
@@ -248,7 +261,11 @@ Partial Public Class VgeServicios
                 Consulta = String.Format(Consulta, iPosicionCinta, iTienda, iCaja)
             End If
             Try
-                Aplicacion.ExecuteSQL(sCadenaPOS, Consulta)
+                If oConexion Is Nothing Then
+                    Aplicacion.ExecuteSQL(sCadenaPOS, Consulta)
+                Else
+                    Aplicacion.ExecuteSQL(oConexion, Consulta, oTransaccion)
+                End If
                 bFin = True
             Catch ex
             End Try
