@@ -18,8 +18,9 @@ Partial Public Class VgeServicios
 
     ''' <summary>
     ''' Reads the sector row chosen by iTipoNegocio from the web database, then writes screen,
-    ''' printing and seller settings into the client's own database. Every error is swallowed, so
-    ''' the caller never learns whether the setup finished or stopped halfway.
+    ''' printing and seller settings into the client's own database. An error stops the setup and
+    ''' is thrown to the caller, so it learns that the setup stopped halfway. Only the closing copy
+    ''' into the alternative tables ignores its errors.
     ''' </summary>
     Private Shared Sub ConfigurarBaseSegunEstablecimiento(iTipoNegocio As Integer, IdClienteSydeRel As Long, sIdioma As String, sMoneda As String)
 
@@ -346,7 +347,7 @@ Partial Public Class VgeServicios
             End Try
 
         Catch ex As Exception
-            'No hacer nada
+            Throw
         Finally
             ' No transaction is opened in this method, so updates applied before a failure stay in
             ' place.
