@@ -91,6 +91,59 @@ Public Class PasarelaTests
         Assert.Equal(Now.ToString("dd/MM/yyyy"), PasarelaPago.PayLINK.Fecha)
     End Sub
 
+    ''' <summary>A ConexFlow terminal whose replies (those of the stand-in) reach the till in two TCP segments.</summary>
+    Private Class TerminalPorPartes
+        Inherits PaymentTerminal.ConexFlow
+
+        Private ReadOnly oEscucha As New Sockets.TcpListener(IPAddress.Parse("127.0.0.45"), 5001)
+
+        Public Sub New()
+            MyBase.New(IPAddress.Loopback, 0, True)
+            oEscucha.Start()
+            Dim oHilo As New Threading.Thread(AddressOf Atender) With {.IsBackground = True}
+            oHilo.Start()
+        End Sub
+
+        Private Sub Atender()
+            Try
+                Do
+                    Using oCliente As Sockets.TcpClient = oEscucha.AcceptTcpClient()
+                        Dim s As Sockets.NetworkStream = oCliente.GetStream()
+                        Dim aRespuesta() As Byte = Text.Encoding.ASCII.GetBytes(Answer(Read(s)))
+                        ' The frame's header and "PE01" first, the fields a moment later.
+                        s.Write(aRespuesta, 0, 10)
+                        Threading.Thread.Sleep(300)
+                        s.Write(aRespuesta, 10, aRespuesta.Length - 10)
+                        Read(s)
+                    End Using
+                Loop
+            Catch ex As Exception
+            End Try
+        End Sub
+
+        Public Sub Parar()
+            oEscucha.Stop()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub UnaRespuestaDelTerminalEnVariosSegmentosSeLeeEntera()
+        PasarelaConexFlow("127.0.0.45")
+        Dim oTerminal As New TerminalPorPartes()
+        Try
+            Pagos("TARJETA", 12.5)
+            Assert.True(Cobrar())
+            Assert.True(Aplicacion.blnCobradoConPasarelaPago)
+            Assert.Equal(12.5, PasarelaPago.PayLINK.Importe, 2)
+            Assert.NotEqual("", PasarelaPago.PayLINK.NOperacion)
+            ' The cancellation's reply comes the same way.
+            Assert.True(VentanasCerradas(Function() Aplicacion.PasarelaDePago(True, Constantes.TipoMovimientoDeFondos.Otros)))
+            Assert.False(Aplicacion.blnCobradoConPasarelaPago)
+        Finally
+            oTerminal.Parar()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub UnPagoConTarjetaDenegadoNoCobraLaVenta()
         PasarelaConexFlow("127.0.0.42")
