@@ -155,7 +155,7 @@ Public Class SistemaEmergencia
                         Dim oComm As SqlCommand = New SqlCommand
                         robocnnstr.DataSource = Servidor
                         robocnnstr.InitialCatalog = "master"
-                        robocnnstr.IntegratedSecurity = True
+                        robocnnstr.IntegratedSecurity = False
                         robocnnstr.UserID = Usuario
                         robocnnstr.Password = Password
                         oCnn2 = New SqlConnection(robocnnstr.ConnectionString)
@@ -967,7 +967,7 @@ Public Class SistemaEmergencia
         Dim strSQL As String = "BACKUP DATABASE VgeEmer TO DISK = '" & Application.StartupPath & "\VgeEmerOLD.bak' WITH INIT, NAME = 'VgeEmerOLD.bak -Full Database Backup',SKIP, STATS = 10"
         robocnnstr.DataSource = Servidor
         robocnnstr.InitialCatalog = "master"
-        robocnnstr.IntegratedSecurity = True
+        robocnnstr.IntegratedSecurity = False
         robocnnstr.UserID = Usuario
         robocnnstr.Password = Password
         oCnn = New SqlConnection(robocnnstr.ConnectionString)
@@ -1004,7 +1004,7 @@ Public Class SistemaEmergencia
         " REPLACE "
         robocnnstr.DataSource = Servidor
         robocnnstr.InitialCatalog = "master"
-        robocnnstr.IntegratedSecurity = True
+        robocnnstr.IntegratedSecurity = False
         robocnnstr.UserID = Usuario
         robocnnstr.Password = Password
         oCnn = New SqlConnection(robocnnstr.ConnectionString)

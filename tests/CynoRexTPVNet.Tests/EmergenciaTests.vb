@@ -138,4 +138,36 @@ Public Class EmergenciaTests
         Assert.Equal(1L, CLng(Cobro.Valor("SELECT COUNT(*) FROM Estadisticas WHERE NumeroDeFactura=2")))
     End Sub
 
+    ''' <summary>
+    ''' The emergency server has no VgeEmer yet: with the main server down the till restores it
+    ''' from the VgeEmer.bak beside the program, on the [Emergencia] user and password, and sells there.
+    ''' </summary>
+    <Fact>
+    Public Sub SinBaseDeEmergenciaLaRestauraDeLaCopiaConElUsuarioDelIni()
+        Dim oPrincipal As Process = Servidor("127.0.0.21", "principal", "TPV")
+        Servidor("127.0.0.22", "emergencia", "VgeEmer")
+        Dim sCopia As String = Path.Combine(Application.StartupPath, "VgeEmer.bak")
+        Using oCnn As New SqlClient.SqlConnection("Initial Catalog=master;Data Source=127.0.0.22;User Id=sa;Pwd=" & Clave)
+            oCnn.Open()
+            Call New SqlClient.SqlCommand("BACKUP DATABASE VgeEmer TO DISK = '" & sCopia & "'", oCnn).ExecuteNonQuery()
+            Call New SqlClient.SqlCommand("DROP DATABASE VgeEmer", oCnn).ExecuteNonQuery()
+        End Using
+        Try
+            Dim sClave As String = Helpers.DAL.Rutinas.Encriptar(Clave, True)
+            File.WriteAllText(Path.Combine(sCarpeta, "Caja", "VGETpvNet.ini"),
+                              "[UltimaEmpresa]" & vbCrLf & "Servidor=127.0.0.21" & vbCrLf & "BaseDeDatos=TPV" & vbCrLf & "Usuario=sa" & vbCrLf & "Password=" & sClave & vbCrLf & "SQLCOMPACT=N" & vbCrLf &
+                              "[Tienda]" & vbCrLf & "NumeroDeTienda=1" & vbCrLf & "[Caja]" & vbCrLf & "NumeroDeCaja=1" & vbCrLf &
+                              "[Emergencia]" & vbCrLf & "Servidor=127.0.0.22" & vbCrLf & "Usuario=sa" & vbCrLf & "Password=" & sClave & vbCrLf)
+            Dim lstAvisos As New List(Of String)
+            Assert.True(Arrancar(lstAvisos, True), String.Join(" / ", lstAvisos))
+            oPrincipal.Kill()
+            oPrincipal.WaitForExit()
+            Assert.True(Arrancar(lstAvisos, True), String.Join(" / ", lstAvisos))
+            Assert.Equal("VgeEmer", ConnectionParams.Database)
+            Assert.Equal(2L, CLng(Cobro.Valor("SELECT NumeroDeTicketCliente FROM Cajas")))
+        Finally
+            File.Delete(sCopia)
+        End Try
+    End Sub
+
 End Class
