@@ -857,8 +857,8 @@ Public Class SistemaEmergencia
     End Function
 
     ''' <summary>
-    ''' Finds the local SQL Server service and starts it if it is stopped. Returns False when no
-    ''' matching service exists.
+    ''' Finds the local SQL Server service and starts it if it is stopped, waiting until it runs.
+    ''' Returns False when no matching service exists.
     ''' </summary>
     Private Shared Function ServicioIniciadoOK() As Boolean
         Dim i As Integer
@@ -939,10 +939,11 @@ Public Class SistemaEmergencia
             servicio.Refresh()
             If servicio.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
                 Try
-                    ' Start only requests the start and returns without waiting. True therefore
-                    ' means the request was accepted, not that the instance already accepts
-                    ' connections.
+                    ' Start only requests the start and returns without waiting, so True waits
+                    ' until the service runs; one not running within 120 seconds (the emergency
+                    ' connections' own timeout) counts as not started.
                     servicio.Start()
+                    servicio.WaitForStatus(ServiceProcess.ServiceControllerStatus.Running, TimeSpan.FromSeconds(120))
                     ServicioIniciadoOK = True
                 Catch ex As Exception
                     ServicioIniciadoOK = False
