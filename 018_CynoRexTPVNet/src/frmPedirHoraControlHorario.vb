@@ -145,19 +145,19 @@ Public Class frmPedirHoraControlHorario
                         'Ponemos hora de entrada
                         sSQL = " INSERT INTO TPVControlHorario (Caja,Tienda,Fecha,Concepto,ConceptoId,Vendedor,FechaUltimaModificacion)"
                         ' Style 103 makes SQL Server read the text day first as dd/mm/yyyy, so
-                        ' '06/02/2009 14:30:00' is 6 February. The date is concatenated with the
-                        ' current culture's formatting, which must put the day first too.
-                        sSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & DEntrada.EditValue & "',103),"
+                        ' '06/02/2009 14:30:00' is 6 February. The dates are written in that form
+                        ' whatever the current culture.
+                        sSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & CDate(DEntrada.EditValue).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
                         ' The concept is the translated label plus the seller name, with single
                         ' quotes doubled for the SQL literal. Rows(0) is read inside the Try, so a
                         ' missing seller row ends in the error message instead of a write.
-                        sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraEntrada", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HE'," & Vendedor & ",CONVERT(Datetime,'" & Now & "',103))"
+                        sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraEntrada", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HE'," & Vendedor & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
                         VGSQL.ExecuteSQL(sSQL, False, True)
 
                         'Ponemos hora de salida
                         sSQL = " INSERT INTO TPVControlHorario (Caja,Tienda,Fecha,Concepto,ConceptoId,Vendedor,FechaUltimaModificacion)"
-                        sSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & DSalida.EditValue & "',103),"
-                        sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraSalida", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HS'," & Vendedor & ",CONVERT(Datetime,'" & Now & "',103))"
+                        sSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & CDate(DSalida.EditValue).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
+                        sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraSalida", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HS'," & Vendedor & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
                         VGSQL.ExecuteSQL(sSQL, False, True)
 
                         Beep()
@@ -174,15 +174,15 @@ Public Class frmPedirHoraControlHorario
 
                         'Ponemos hora de entrada
                         sSQL = " INSERT INTO TPVControlHorario (Caja,Tienda,Fecha,Concepto,ConceptoId,Vendedor,FechaUltimaModificacion)"
-                        sSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & DE.EditValue & "',103),"
+                        sSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & CDate(DE.EditValue).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
 
                         'Debemos componer la cadena de entrada
                         'Si es entrada debemos poner la hora de entrada
                         If EsSalida Then
-                            sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraEntrada", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HE'," & Vendedor & ",CONVERT(Datetime,'" & Now & "',103))"
+                            sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraEntrada", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HE'," & Vendedor & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
                         Else
                             'Si no debemos poner la hora de salida
-                            sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraSalida", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HS'," & Vendedor & ",CONVERT(Datetime,'" & Now & "',103))"
+                            sSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraSalida", False) & " " & dtVendedor.Rows(0)("Nombre").ToString(), "'", "''") & "','HS'," & Vendedor & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
                         End If
                         VGSQL.ExecuteSQL(sSQL, False, True)
 

@@ -179,15 +179,15 @@ Public Class frmSeleccionVendedor
             End With
         End If
         strSQL = " INSERT INTO TPVControlHorario (Caja,Tienda,Fecha,Concepto,ConceptoId,Vendedor,FechaUltimaModificacion)"
-        ' Style 103 reads the text as dd/mm/yyyy. The strings from ObtenerFecha and Now must be
-        ' day-first for the stored dates to be right.
-        strSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(True) & "',103),"
+        ' Style 103 reads the text as dd/mm/yyyy, so ObtenerFecha and Now are written day first
+        ' whatever the current culture.
+        strSQL &= " VALUES (" & Aplicacion.intNumeroDeCaja & "," & Aplicacion.intNumeroDeTienda & ",CONVERT(Datetime,'" & Aplicacion.ObtenerFecha(True).ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103),"
         If EsSalida Then
             ' Doubling single quotes keeps a name such as O'Neill from ending the SQL string
             ' literal early.
-            strSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraSalida", False) & " " & dttDatos.Rows(0)("Nombre"), "'", "''") & "','HS'," & Me.Vendedor & ",CONVERT(Datetime,'" & Now & "',103))"
+            strSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraSalida", False) & " " & dttDatos.Rows(0)("Nombre"), "'", "''") & "','HS'," & Me.Vendedor & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
         Else
-            strSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraEntrada", False) & " " & dttDatos.Rows(0)("Nombre"), "'", "''") & "','HE'," & Me.Vendedor & ",CONVERT(Datetime,'" & Now & "',103))"
+            strSQL &= "'" & Replace(Aplicacion.CadenaTraducida(Me.Name, "HoraEntrada", False) & " " & dttDatos.Rows(0)("Nombre"), "'", "''") & "','HE'," & Me.Vendedor & ",CONVERT(Datetime,'" & Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "',103))"
         End If
         VGSQL.ExecuteSQL(strSQL, False, True)
         If EsSalida Then

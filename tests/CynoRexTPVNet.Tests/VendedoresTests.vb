@@ -62,4 +62,30 @@ Public Class VendedoresTests
         Assert.Empty(Avisos)
     End Sub
 
+    <Fact>
+    Public Sub ConUnaCulturaDeMesPrimeroLosFichajesGuardanSuFecha()
+        ' A terminal whose regional culture writes the month first; seller 2 may clock in.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        oBase.Ejecutar("UPDATE Vendedores SET TipoTrabajador='S' WHERE Vendedor=2")
+        Dim dEntrada As New Date(2026, 2, 5, 9, 0, 0)
+        ' An entry now, then an entry and an exit on 5 February typed in the forced marking (F6).
+        Accion("UtilidadesControlHorario", Sub(f)
+                                               If TypeOf f Is frmSeleccionVendedor Then
+                                                   Campo(f, "txtVendedor").EditValue = "2"
+                                                   Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyEntrada)
+                                                   Campo(f, "txtVendedor").EditValue = "2"
+                                                   Llamar(f, "ProcesaTecla", f, Keys.F6)
+                                               Else
+                                                   Campo(f, "DEntrada").EditValue = dEntrada
+                                                   Campo(f, "DSalida").EditValue = dEntrada.AddHours(8)
+                                                   Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAceptar)
+                                               End If
+                                           End Sub)
+        Dim dtt As DataTable = VGSQL.ExecuteSQL2DT("SELECT Fecha, ConceptoId FROM TPVControlHorario ORDER BY Fecha", False, True)
+        Assert.Equal(3, dtt.Rows.Count)
+        Assert.Equal(New Object() {dEntrada, "HE"}, dtt.Rows(0).ItemArray)
+        Assert.Equal(New Object() {dEntrada.AddHours(8), "HS"}, dtt.Rows(1).ItemArray)
+        Assert.Equal(Today, CDate(dtt.Rows(2)("Fecha")).Date)
+    End Sub
+
 End Class
