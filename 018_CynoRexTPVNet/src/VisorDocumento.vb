@@ -12,6 +12,7 @@ Public Class VisorDocumento
     Private strCodigoEncargo As String
     Private blnEncargo As Boolean
     Private mintCaja As Integer
+    Private mintTienda As Integer
 
 
     Property EsEncargo() As Boolean
@@ -68,6 +69,9 @@ Public Class VisorDocumento
         Dim dt As DataTable = Nothing
         If iCaja = 0 Then iCaja = Aplicacion.intNumeroDeCaja
         If iTienda = 0 Then iTienda = Aplicacion.intNumeroDeTienda
+        ' Kept for the report file names, which carry the document's store and register.
+        Me.mintCaja = iCaja
+        Me.mintTienda = iTienda
         Me.mlngPosicionCinta = lngPosicionCinta
         Dim intContador As Integer
         Dim strFiltro As String = "Tienda={0} AND "
@@ -118,7 +122,7 @@ Public Class VisorDocumento
         If FormatoDocumento = "I" Then
             ' Exact name, e.g. store 3, register 2, order code 77 gives "T3C2P77.dti"; only
             ' the first match is used.
-            strFiltroArchivos = "T" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja & "P" & CodigoEncargo & ".dti"
+            strFiltroArchivos = "T" & mintTienda & "C" & mintCaja & "P" & CodigoEncargo & ".dti"
             aFiles = System.IO.Directory.GetFiles(Impresion.General.strDirectorioInformesImpresos, strFiltroArchivos)
             If aFiles.Length > 0 Then
                 Encargo = New DocumentoTicket(aFiles(0))
@@ -139,14 +143,14 @@ Public Class VisorDocumento
                 Case "Ticket"
                     ' E.g. store 3, register 2, tape position 150 gives
                     ' "T3C2P150_Ticket_*.rpt".
-                    strFiltroArchivos = "T" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja & "P" & Me.PosicionCinta & "_Ticket_*.rpt"
+                    strFiltroArchivos = "T" & mintTienda & "C" & mintCaja & "P" & Me.PosicionCinta & "_Ticket_*.rpt"
                 Case Else
                     If lNumDoc > 0 Then
                         ' A document number overrides the tape position and matches any file
-                        ' of this register ending in "_<number>.rpt".
-                        strFiltroArchivos = "T" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja & "*_" & lNumDoc & ".rpt"
+                        ' of the document's register ending in "_<number>.rpt".
+                        strFiltroArchivos = "T" & mintTienda & "C" & mintCaja & "*_" & lNumDoc & ".rpt"
                     Else
-                        strFiltroArchivos = "T" & Aplicacion.intNumeroDeTienda & "C" & Aplicacion.intNumeroDeCaja & "P" & Me.PosicionCinta & "_*.rpt"
+                        strFiltroArchivos = "T" & mintTienda & "C" & mintCaja & "P" & Me.PosicionCinta & "_*.rpt"
                     End If
             End Select
 

@@ -181,4 +181,18 @@ Public Class ReImpresionTests
         Assert.Contains(Impreso(), Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("1,50"))
     End Sub
 
+    <Fact>
+    Public Sub ElInformeDeUnTicketDeOtraCajaEsElDeEsaCaja()
+        ' Ticket 77 of till 2 of this shop, kept as a report when it printed, looked at from till 1
+        ' with the shop and till of its journal row.
+        oBase.Ejecutar("INSERT INTO DiarioCaja (Tienda, Caja, PosicionCinta, Ticket, ConceptoId, FormatoDocumento, FormaDePago, Importe) VALUES (1, 2, 900, 77, 'TK', 'I', 'EFECTIVO', 4)")
+        ' The folder of the printed reports as the start reads it (this till's data folder).
+        Parametros.Impresion.General.Instancia = 0
+        Dim oGeneral As New Parametros.Impresion.General()
+        File.WriteAllText(Path.Combine(Parametros.Impresion.General.strDirectorioInformesImpresos, "T1C2P900_Ticket_77.rpt"), "")
+        Dim oInforme As DocumentoInforme = New VisorDocumento(900, 0, 2, 1).Informe(0, "Ticket", 0)
+        Assert.NotNull(oInforme)
+        Assert.EndsWith("T1C2P900_Ticket_77.rpt", oInforme.ReportDocumentFileName)
+    End Sub
+
 End Class
