@@ -174,8 +174,9 @@ Public Class BarraMesas
             If dtAux Is Nothing OrElse dtAux.Rows.Count = 0 Then
 
                 sSql = "INSERT INTO Mesas (Caja,NumeroDeTienda,Capacidad,Mesa,Nombre,Salon,CodigoDeCliente,Visible,Imagen) VALUES ("
-                ' Capacidad is always written as 1, whatever the online value.
-                sSql = sSql & LiteralNumerico(dtWS.Rows(i)("Caja")) & "," & LiteralNumerico(dtWS.Rows(i)("NumeroDeTienda")) & ",1," & LiteralNumerico(dtWS.Rows(i)("Mesa")) & ",N'" & Replace(dtWS.Rows(i)("Nombre"), "'", "''") & "',N'" & Replace(dtWS.Rows(i)("Salon"), "'", "''") & "'," & LiteralNumerico(dtWS.Rows(i)("CodigoDeCliente")) & "," & IIf(dtWS.Rows(i)("Visible"), 1, 0) & ","
+                ' Capacidad is always written as 1, whatever the online value. A missing name or
+                ' customer is written as null and a missing Visible as 1, as AltaModificacionMesas does.
+                sSql = sSql & LiteralNumerico(dtWS.Rows(i)("Caja")) & "," & LiteralNumerico(dtWS.Rows(i)("NumeroDeTienda")) & ",1," & LiteralNumerico(dtWS.Rows(i)("Mesa")) & "," & If(dtWS.Rows(i)("Nombre") Is DBNull.Value, "null", "N'" & Replace(dtWS.Rows(i)("Nombre"), "'", "''") & "'") & ",N'" & Replace(dtWS.Rows(i)("Salon"), "'", "''") & "'," & If(dtWS.Rows(i)("CodigoDeCliente") Is DBNull.Value, "null", LiteralNumerico(dtWS.Rows(i)("CodigoDeCliente"))) & "," & If(dtWS.Rows(i)("Visible") Is DBNull.Value, 1, IIf(dtWS.Rows(i)("Visible"), 1, 0)) & ","
 
                 If dtWS.Rows(i)("Imagen") Is DBNull.Value Then
                     ' Imagen

@@ -461,3 +461,44 @@ Public Class MesasTests
     End Sub
 
 End Class
+
+''' <summary>
+''' A restaurant till working against the central (connection mode 5, taking its set-up): the
+''' section's tables the central holds come down to the till.
+''' </summary>
+Public Class MesasOnlineTests
+    Implements IClassFixture(Of BaseDePrueba), IClassFixture(Of Central)
+
+    Private ReadOnly oCentral As Central
+
+    Public Sub New(ByVal oBase As BaseDePrueba, ByVal oCentral As Central)
+        Me.oCentral = oCentral
+        Tienda.Preparar(oBase)
+        oBase.Ejecutar("DELETE FROM Mesas")
+        oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, SincronizarConfTpv=1")
+        oBase.Ejecutar("UPDATE Empresa SET UrlWS='" & oCentral.Url & "', UsuarioWS='tienda1', PasswordWS='pw'")
+        Aplicacion.CargarDatosTienda()
+        Aplicacion.CrearServiciosWeb()
+        Aplicacion.iOfficeClienteID = 0
+    End Sub
+
+    ''' <summary>
+    ''' Table 1 of section "2" has neither customer nor name at the central, table 2 is "Ventana"
+    ''' with no visibility set: both come down, table 1 without customer and without a name of its
+    ''' own (the till shows its number), table 2 visible.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaMesaSinClienteNiNombreSeTraeDeLaCentral()
+        oCentral.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '2', 1, NULL, 4, NULL, 1)")
+        oCentral.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '2', 2, 'Ventana', 4, 0, NULL)")
+
+        Using oBarra As New BarraMesas
+            GetType(BarraMesas).GetMethod("CrearSeccionesYMesasOnline", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oBarra, Nothing)
+        End Using
+
+        Dim dtMesas As DataTable = VGSQL.ExecuteSQL2DT("SELECT Mesa, Nombre, CodigoDeCliente, Visible FROM Mesas WHERE Salon='2' ORDER BY Mesa", False, True)
+        Assert.Equal({"1|||True", "2|Ventana|0|True"}, dtMesas.Rows.Cast(Of DataRow)().Select(Function(r) r("Mesa") & "|" & r("Nombre").ToString() & "|" & r("CodigoDeCliente").ToString() & "|" & CBool(r("Visible"))).ToArray())
+        Assert.Equal(DBNull.Value, dtMesas.Rows(0)("Nombre"))
+    End Sub
+
+End Class
