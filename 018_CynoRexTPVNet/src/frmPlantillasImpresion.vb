@@ -291,10 +291,12 @@ Public Class frmPlantillasImpresion
                 Next i
 
                 strFichero = cbPlantilla.Text
-                ' The suffix goes in front of the first dot of the template name, so the name must
-                ' contain a dot. With "Ticket.repx" and a suffix "_2" the result is
-                ' "Ticket_2.repx"; with "a.b.repx" it is "a_2.b.repx".
-                strFichero = Mid(strFichero, 1, InStr(strFichero, ".") - 1) & Parametros.General.Configuracion.strSufijoDoc & Mid(strFichero, InStr(strFichero, "."))
+                ' The suffix goes in front of the first dot of the template name. With "Ticket.repx"
+                ' and a suffix "_2" the result is "Ticket_2.repx"; with "a.b.repx" it is
+                ' "a_2.b.repx". A name without a dot, or none chosen, is kept as is, as the start does.
+                If InStr(strFichero, ".") > 0 Then
+                    strFichero = Mid(strFichero, 1, InStr(strFichero, ".") - 1) & Parametros.General.Configuracion.strSufijoDoc & Mid(strFichero, InStr(strFichero, "."))
+                End If
                 ' The name is kept as the parameters load it at start (the layouts beside the
                 ' program; the kitchen notice's and the labels' readers add Informes themselves).
 

@@ -195,4 +195,30 @@ Public Class ReImpresionTests
         Assert.EndsWith("T1C2P900_Ticket_77.rpt", oInforme.ReportDocumentFileName)
     End Sub
 
+    ''' <summary>
+    ''' Accept pressed in the template window before a document is chosen closes it and saves
+    ''' nothing; a ticket template named without an extension, chosen, is kept under its name, as
+    ''' the start loads such a name.
+    ''' </summary>
+    <Fact>
+    Public Sub SinDocumentoOConPlantillaSinPuntoLaVentanaDePlantillasAcepta()
+        Pantalla.Accion("UtilidadesPlantillas", Sub(f) Pantalla.Llamar(f, "BtAceptar_Click", f, EventArgs.Empty))
+        Assert.Empty(Pantalla.Avisos)
+        Assert.Equal(0, CInt(Pantalla.Valor("SELECT COUNT(*) FROM TPVParametrosAlternativos")))
+
+        oBase.Ejecutar("UPDATE TPVParametros SET Valor='Ticket.dti;TicketCorto' WHERE Seccion='Ticket' AND Clave='FicheroDocumento'")
+        Parametros.[Shared].Instancia = 0
+        Parametros.Impresion.Ticket.Instancia = 0
+        Aplicacion.CargarParametros()
+        Pantalla.Accion("UtilidadesPlantillas", Sub(f)
+                                                    Dim cbDocumentos = Pantalla.Campo(f, "cbDocumentos")
+                                                    cbDocumentos.SelectedIndex = cbDocumentos.Properties.Items.IndexOf(Aplicacion.CadenaTraducida("Generico", "Ticket", False))
+                                                    Pantalla.Campo(f, "cbPlantilla").SelectedIndex = 1
+                                                    Pantalla.Llamar(f, "BtAceptar_Click", f, EventArgs.Empty)
+                                                End Sub)
+        Assert.Empty(Pantalla.Avisos)
+        Assert.Equal("TicketCorto;Ticket.dti", CStr(Pantalla.Valor("SELECT Valor FROM TPVParametrosAlternativos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND Ambito='Impresion' AND Seccion='Ticket' AND Clave='FicheroDocumento'")))
+        Assert.Equal("TicketCorto", Parametros.Impresion.Ticket.strFicheroDocumento)
+    End Sub
+
 End Class
