@@ -63,6 +63,8 @@ Partial Public Class Venta
                     ' current section.
                     If Parametros.General.Configuracion.strSector.ToUpper = "RES" Then
                         Cliente = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & .Rows(0).Item("CodigoDeCliente"), False, True)
+                        ' A customer no longer on the till gives way to the usual one, as below.
+                        If Cliente Is Nothing OrElse Cliente.Rows.Count = 0 Then Cliente = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & Parametros.General.Configuracion.dttClienteHabitual.Rows.Item(0).Item("CodigoDeCliente"), False, True)
                     Else
                         .Rows(0).Item("Observaciones") = "Venta " & .Rows(0).Item("Mesa")
                         .Rows(0).Item("SeccionId") = Rutinas.SeccionActual
@@ -122,10 +124,9 @@ Partial Public Class Venta
                         MsgBox(.Rows(0).Item("CodigoDeCliente"))
                     End If
                     Cliente = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & .Rows(0).Item("CodigoDeCliente"), False, True)
-                    ' The usual customer replaces the header's customer only when the query
-                    ' returns Nothing. A query that returns an empty table still fails at
-                    ' Rows(0).
-                    If Cliente Is Nothing Then Cliente = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & Parametros.General.Configuracion.dttClienteHabitual.Rows.Item(0).Item("CodigoDeCliente"), False, True)
+                    ' The usual customer replaces the header's customer when the query returns
+                    ' Nothing or no row (a customer deleted since the table was served).
+                    If Cliente Is Nothing OrElse Cliente.Rows.Count = 0 Then Cliente = VGSQL.ExecuteSQL2DT("SELECT * FROM Clientes WHERE CodigoDeCliente=" & Parametros.General.Configuracion.dttClienteHabitual.Rows.Item(0).Item("CodigoDeCliente"), False, True)
 
                     If Cliente.Rows.Item(0).Item("Descuento1") Is DBNull.Value Then
                         Cliente.Rows.Item(0).Item("Descuento1") = 0

@@ -317,6 +317,32 @@ Public Class MesasTests
     End Function
 
     ''' <summary>
+    ''' Tables whose customer is no longer on the till: table 2 served to customer 7, who is then
+    ''' deleted, and table 3 laid out for customer 8, who was never brought down. Each opens with
+    ''' its own lines (not those of the table served before) under the usual customer.
+    ''' </summary>
+    <Fact>
+    Public Sub UnaMesaDeUnClienteQueNoEstaSeAbreConSusLineas()
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto) VALUES (7, 'Luis', 1, 0, 0, 0, 0)")
+        Aplicacion.Venta = New Venta(2)
+        Assert.True(Aplicacion.Venta.CambioDeCliente(7))
+        Aplicacion.Venta.InsertaLinea("A2")
+        Aplicacion.Venta.Libera()
+        oBase.Ejecutar("DELETE FROM Clientes WHERE CodigoDeCliente=7")
+        oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', 3, '3', 4, 8, 1)")
+        Dim aMesas As New List(Of String)
+        For Each sMesa As String In {"2", "3"}
+            Aplicacion.Venta = New Venta(1)
+            Aplicacion.Venta.InsertaLinea("A1")
+            Aplicacion.Venta.Libera()
+            Aplicacion.Venta = New Venta(ElegirMesa(sMesa))
+            aMesas.Add(CStr(Venta.Cabecera.Rows(0)("Mesa")) & ":" & String.Join(",", Venta.Lineas.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo")))) & ":" & String.Join(",", Venta.Cliente.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeCliente")))))
+            Aplicacion.Venta.Libera()
+        Next
+        Assert.Equal({"2:A2:0", "3::0"}, aMesas.ToArray())
+    End Sub
+
+    ''' <summary>
     ''' Closes the message boxes the forms show, as the cashier's OK; a question closed so is not
     ''' answered No, so the code goes on.
     ''' </summary>
