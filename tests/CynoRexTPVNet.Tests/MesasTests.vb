@@ -68,7 +68,7 @@ Public Class MesasTests
     ''' The cashier types the table number in the table window and presses Enter; the window
     ''' gives back the table it chose.
     ''' </summary>
-    Private Shared Function ElegirMesa(ByVal sMesa As String) As Integer
+    Friend Shared Function ElegirMesa(ByVal sMesa As String) As Integer
         Using f As New frmSeleccionMesa
             f.RedimensionarControles()
             f.Show()
@@ -346,7 +346,7 @@ Public Class MesasTests
     ''' Closes the message boxes the forms show, as the cashier's OK; a question closed so is not
     ''' answered No, so the code goes on.
     ''' </summary>
-    Private Shared Function Avisos() As Timer
+    Friend Shared Function Avisos() As Timer
         Dim oAvisos As New Timer With {.Interval = 300}
         AddHandler oAvisos.Tick, Sub()
                                      For Each oAviso As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
@@ -509,22 +509,34 @@ Public Class MesasOnlineTests
     End Sub
 
     ''' <summary>
-    ''' Table 1 of section "2" has neither customer nor name at the central, table 2 is "Ventana"
-    ''' with no visibility set: both come down, table 1 without customer and without a name of its
-    ''' own (the till shows its number), table 2 visible.
+    ''' Section "2" has no tables on this restaurant till; the central holds table 1 "Barra", table 2
+    ''' with neither customer nor name and table 3 "Ventana" with no visibility set. The cashier opens
+    ''' the table window on that section, which brings them down, and chooses table 2: all three come
+    ''' down, table 2 without customer and without a name of its own, table 3 visible.
     ''' </summary>
     <Fact>
     Public Sub UnaMesaSinClienteNiNombreSeTraeDeLaCentral()
-        oCentral.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '2', 1, NULL, 4, NULL, 1)")
-        oCentral.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '2', 2, 'Ventana', 4, 0, NULL)")
-
-        Using oBarra As New BarraMesas
-            GetType(BarraMesas).GetMethod("CrearSeccionesYMesasOnline", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(oBarra, Nothing)
-        End Using
+        oCentral.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '2', 1, 'Barra', 4, 0, 1)")
+        oCentral.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '2', 2, NULL, 4, NULL, 1)")
+        oCentral.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '2', 3, 'Ventana', 4, 0, NULL)")
+        Dim sSector As String = Parametros.General.Configuracion.strSector
+        Dim bReposo As Boolean = Parametros.General.Configuracion.blnVentasEnReposo
+        Parametros.General.Configuracion.strSector = "RES"
+        Parametros.General.Configuracion.blnVentasEnReposo = True
+        Aplicacion.resImagenes = New Helpers.ResourceManager("CynoRex.Tpv.Net.Imagenes")
+        Aplicacion.Seccion = "2"
+        Try
+            Using oAvisos As Timer = MesasTests.Avisos()
+                Assert.Equal(2, MesasTests.ElegirMesa("2"))
+            End Using
+        Finally
+            Parametros.General.Configuracion.strSector = sSector
+            Parametros.General.Configuracion.blnVentasEnReposo = bReposo
+        End Try
 
         Dim dtMesas As DataTable = VGSQL.ExecuteSQL2DT("SELECT Mesa, Nombre, CodigoDeCliente, Visible FROM Mesas WHERE Salon='2' ORDER BY Mesa", False, True)
-        Assert.Equal({"1|||True", "2|Ventana|0|True"}, dtMesas.Rows.Cast(Of DataRow)().Select(Function(r) r("Mesa") & "|" & r("Nombre").ToString() & "|" & r("CodigoDeCliente").ToString() & "|" & CBool(r("Visible"))).ToArray())
-        Assert.Equal(DBNull.Value, dtMesas.Rows(0)("Nombre"))
+        Assert.Equal({"1|Barra|0|True", "2|||True", "3|Ventana|0|True"}, dtMesas.Rows.Cast(Of DataRow)().Select(Function(r) r("Mesa") & "|" & r("Nombre").ToString() & "|" & r("CodigoDeCliente").ToString() & "|" & CBool(r("Visible"))).ToArray())
+        Assert.Equal(DBNull.Value, dtMesas.Rows(1)("Nombre"))
     End Sub
 
 End Class
