@@ -1286,7 +1286,15 @@ Partial Public Class frmMovimientoDeFondos
                 ' note collected, never below zero. Example: deposit 50 and total 30 leave 20;
                 ' deposit 50 and total 80 leave 0. dttEncargo still holds the value read before
                 ' the EntregaACuenta UPDATE above, so the earlier change is not seen here.
-                Rutinas.ActualizarEncargo(If(dttEncargo.Rows(0)("EntregaACuenta") Is DBNull.Value, 0.0, CDbl(dttEncargo.Rows(0)("EntregaACuenta")) - Math.Min(CDbl(dttEncargo.Rows(0)("EntregaACuenta")), dblImporteTotal)), CobrarEncargoTotal)
+                If Not Rutinas.ActualizarEncargo(If(dttEncargo.Rows(0)("EntregaACuenta") Is DBNull.Value, 0.0, CDbl(dttEncargo.Rows(0)("EntregaACuenta")) - Math.Min(CDbl(dttEncargo.Rows(0)("EntregaACuenta")), dblImporteTotal)), CobrarEncargoTotal) Then
+                    If Aplicacion.blnSQLCompac Then
+                        Aplicacion.TransactionCobrarCOMPACT.Rollback()
+                    Else
+                        Aplicacion.TransactionCobrarSQL.Rollback()
+                    End If
+                    Me.Cursor = Cursors.Default
+                    Return False
+                End If
                 Rutinas.GrabarAuditoria(Aplicacion.CadenaTraducidaT("Generico", "Encargo", False).ToUpper(), Aplicacion.CadenaTraducidaT("Generico", "Numero", False), CStr(dttEncargo.Rows(0)("Serie") & "-" & dttEncargo.Rows(0)("Numero") & "/" & dttEncargo.Rows(0)("Año")), "M")
             End If
             ' A note with no payment lines still gets one zero-amount till row under the habitual

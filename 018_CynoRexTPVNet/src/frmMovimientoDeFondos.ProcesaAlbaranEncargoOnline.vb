@@ -1382,7 +1382,15 @@ Partial Public Class frmMovimientoDeFondos
             ' The deposit left on the order is the deposit minus whatever part of it the till
             ' total covered. A deposit of 30 with 50 paid leaves 0, and a deposit of 80 with
             ' 50 paid leaves 30.
-            DAL.Rutinas.ActualizarEncargo(If(dttPedido.Rows(0)("EntregaACuenta") Is DBNull.Value, 0.0, dttPedido.Rows(0)("EntregaACuenta") - Math.Min(dttPedido.Rows(0)("EntregaACuenta"), dblImporteTotal)), CobrarEncargoTotal)
+            If Not DAL.Rutinas.ActualizarEncargo(If(dttPedido.Rows(0)("EntregaACuenta") Is DBNull.Value, 0.0, dttPedido.Rows(0)("EntregaACuenta") - Math.Min(dttPedido.Rows(0)("EntregaACuenta"), dblImporteTotal)), CobrarEncargoTotal) Then
+                If blnSQLCompac = True Then
+                    TransactionCobrarCOMPACT.Rollback()
+                Else
+                    TransactionCobrarSQL.Rollback()
+                End If
+                Me.Cursor = Cursors.Default
+                Return False
+            End If
             DAL.Rutinas.GrabarAuditoria(CadenaTraducidaT("Generico", "Encargo", False).ToUpper, CadenaTraducidaT("Generico", "Numero", False), dttPedido.Rows(0)("Serie") & "-" & dttPedido.Rows(0)("Numero") & "/" & dttPedido.Rows(0)("Año"), "M")
             ' These hold the key of the saved note once the method has returned True.
             iAño = Tabla1.Rows(0)("Año")

@@ -1758,7 +1758,23 @@ Partial Public Class frmVentas
                         Else
                             dblEntregaACuenta = VGSQL.ExecuteSQLScalar("SELECT CASE WHEN EntregaACuenta IS NULL THEN 0 ELSE EntregaACuenta END FROM PedidosClientes WHERE Año=" & intAñoPedido & " AND Serie='" & Replace(strSeriePedido, "'", "''") & "' AND Numero=" & lngNumeroPedido, True)
                         End If
-                        CynoRex.TPV.Net.Helpers.DAL.Rutinas.ActualizarEncargo(dblEntregaACuenta - frmCobro.PagadoACuenta, bCobrarEncargoTotalmente)
+                        ' The order's updates go in a transaction of their own, kept only when all of them ran.
+                        If Aplicacion.blnSQLCompac Then
+                            Aplicacion.TransactionCobrarCOMPACT = VGSQL.VGCnn.BeginTransaction()
+                        Else
+                            Aplicacion.TransactionCobrarSQL = VGSQL.VGCnn.BeginTransaction()
+                        End If
+                        If CynoRex.TPV.Net.Helpers.DAL.Rutinas.ActualizarEncargo(dblEntregaACuenta - frmCobro.PagadoACuenta, bCobrarEncargoTotalmente) Then
+                            If Aplicacion.blnSQLCompac Then
+                                Aplicacion.TransactionCobrarCOMPACT.Commit()
+                            Else
+                                Aplicacion.TransactionCobrarSQL.Commit()
+                            End If
+                        ElseIf Aplicacion.blnSQLCompac Then
+                            Aplicacion.TransactionCobrarCOMPACT.Rollback()
+                        Else
+                            Aplicacion.TransactionCobrarSQL.Rollback()
+                        End If
                     End If
 
                     If Venta.Cabecera.Rows(0).Item("TipoDeDocumentoOrigen") = "PP" Then

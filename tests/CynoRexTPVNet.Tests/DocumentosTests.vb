@@ -485,6 +485,33 @@ Public Class DocumentosTests
     End Sub
 
     ''' <summary>
+    ''' The same delivery while, with the payment window open, the back office takes "Leche" off
+    ''' the order: updating the order fails on that line and is shown; nothing of the delivery
+    ''' stays, no note and "Pan" not served.
+    ''' </summary>
+    <Fact>
+    Public Sub UnEncargoQueNoSePuedeActualizarNoDejaElAlbaranAMedias()
+        oBase.Ejecutar("DELETE FROM ConceptosCuentas")
+        oBase.Ejecutar("INSERT INTO ConceptosCuentas (IdConcepto, Descripcion, Cobros, Pagos, Asiento) VALUES ('AB', 'Albaran', 1, 0, 0)")
+        oBase.Ejecutar("DELETE FROM TpvTareas WHERE IdMenu='A3'")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, DeSector, VisibleEnBarraAcciones, VisibleEnMenu) VALUES ('A3', 'VentasAlbaranesDeCliente', '0', 1, 1)")
+        EncargoDeRosa()
+        oBase.Ejecutar("DELETE FROM AlbaranCliente")
+        EnLaVenta("VentasEncargosDeCliente", Sub(f)
+                                                 If TypeOf f Is frmPedidoDeClienteSeleccion Then
+                                                     Campo(f, "GCabecera").FocusedRowHandle = 0
+                                                     Llamar(f, "ProcesaTecla", f, Parametros.Navegacion.keyAlbaran, "")
+                                                 ElseIf TypeOf f Is frmMovimientoDeFondos Then
+                                                     oBase.Ejecutar("DELETE FROM DetallePedidosCliente WHERE CodigoDeArticulo='A2'")
+                                                     CType(CType(Campo(f, "BarraMovimientoFondos1"), Control).Controls("btnArticulo0"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                     CType(Campo(f, "BtAceptar"), DevExpress.XtraEditors.SimpleButton).PerformClick()
+                                                 End If
+                                             End Sub)
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM AlbaranCliente")))
+        Assert.Equal(0L, CLng(Valor("SELECT COUNT(*) FROM DetallePedidosCliente WHERE CantidadServida>0 OR EstadoLin='F'")))
+    End Sub
+
+    ''' <summary>
     ''' Rosa's order, its rows then as aCambios leave them, delivered from the orders window with
     ''' "Albarán" (its concept, nothing paid now, Aceptar). Returns the total of her delivery
     ''' notes (0 when none was saved); the notes are removed again.

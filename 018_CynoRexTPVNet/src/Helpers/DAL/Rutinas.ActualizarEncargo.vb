@@ -15,7 +15,11 @@ Imports CynoRex.Web.WebServiceTienda
 Namespace Helpers.DAL
     Partial Public Class Rutinas
 
-        Public Shared Sub ActualizarEncargo(ByVal EntradaACuenta As Double, ByVal blnCobrarEncargoTotal As Boolean)
+        ''' <summary>
+        ''' Brings the order in Venta.CabeceraPed up to date with the lines served. Returns False when
+        ''' it fails part-way (the error is shown), so the caller rolls back its transaction.
+        ''' </summary>
+        Public Shared Function ActualizarEncargo(ByVal EntradaACuenta As Double, ByVal blnCobrarEncargoTotal As Boolean) As Boolean
 
             Try
 
@@ -54,6 +58,7 @@ Namespace Helpers.DAL
 
                     If sMensaje <> "" Then
                         DevExpress.XtraEditors.XtraMessageBox.Show(sMensaje)
+                        Return False
                     End If
 
                 Else
@@ -219,7 +224,7 @@ Namespace Helpers.DAL
                     '-----------------------------------
                     'Totales
                     If Venta.CabeceraPed Is Nothing OrElse Venta.CabeceraPed.Rows.Count = 0 Then
-                        Exit Sub
+                        Return True
                     End If
 
 
@@ -375,11 +380,13 @@ Namespace Helpers.DAL
                     End If
                 End If
 
+                Return True
+
             Catch ex As Exception
                 DevExpress.XtraEditors.XtraMessageBox.Show(ex.Message)
-                Exit Sub
+                Return False
             End Try
-        End Sub
+        End Function
 
         Private Shared Function LiteralTextoSQL(ByVal valor As Object) As String
             Return Replace(Convert.ToString(valor), "'", "''")
