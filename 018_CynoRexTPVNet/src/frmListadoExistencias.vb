@@ -282,9 +282,16 @@ Public Class frmListadoExistencias
             strFROM = strFROM & " AND CASE WHEN vStocks.StockReal IS NULL THEN 0 ELSE vStocks.StockReal END<>0"
         End If
         'Parte para filtros
+        ' The texts of the grid's filter go as the parameters @p0, @p1... A filter on a column that
+        ' is no field of the query (Disponible, Precio, Importe) is not sent: the grid applies it.
+        Dim strFiltroSQL As String = ""
+        Dim lstValores As New List(Of Object)
         If GCabecera.RowFilter <> "" Then
             Dim strFTFiltro As String
-            strFTFiltro = GCabecera.RowFilter
+            strFTFiltro = System.Text.RegularExpressions.Regex.Replace(GCabecera.RowFilter, "'(?:[^']|'')*'", Function(m As System.Text.RegularExpressions.Match)
+                                                                                                                  lstValores.Add(Replace(Mid(m.Value, 2, m.Length - 2), "''", "'"))
+                                                                                                                  Return "@p" & (lstValores.Count - 1)
+                                                                                                              End Function)
             strFTFiltro = Replace(strFTFiltro, "[CodigoDeArticulo]", "Articulos.CodigoDeArticulo")
             strFTFiltro = Replace(strFTFiltro, "[Descripcion]", "Articulos.Descripcion")
             strFTFiltro = Replace(strFTFiltro, "[Familia]", "FamiliasDeArticulos.Descripcion")
@@ -299,7 +306,7 @@ Public Class frmListadoExistencias
             strFTFiltro = Replace(strFTFiltro, "[PteRecibir]", "vStocks.PendienteRecibir")
             strFTFiltro = Replace(strFTFiltro, "[StockReal]", "vStocks.StockReal")
 
-            strFROM = strFROM & " AND " & strFTFiltro
+            If InStr(strFTFiltro, "[") = 0 Then strFiltroSQL = " AND " & strFTFiltro
         End If
 
         If ckObsoletos.Checked Then
@@ -312,14 +319,15 @@ Public Class frmListadoExistencias
                 Try
                     Me.Cursor = DAL.Rutinas.CargarCursorWS(True)
                     Aplicacion.blnDesactivadosWS = False
+                    ' The web service takes no parameters, so it is asked without the grid's filter.
                     dttExistencias = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, strSQL).Tables(0).Copy
                 Catch ex As Exception
                     Me.Cursor = Cursors.WaitCursor
-                    dttExistencias = VGSQL.ExecuteSQL2DT(strSQL, False, True)
+                    dttExistencias = ExistenciasConParametros(strSQL & strFiltroSQL, lstValores)
                     Aplicacion.blnDesactivadosWS = True
                 End Try
             Else
-                dttExistencias = VGSQL.ExecuteSQL2DT(strSQL, False, True)
+                dttExistencias = ExistenciasConParametros(strSQL & strFiltroSQL, lstValores)
             End If
 
             If Aplicacion.blnSydeRel Then
@@ -368,6 +376,28 @@ Public Class frmListadoExistencias
         End Try
         Me.Cursor = Cursors.Default
     End Sub
+    ''' <summary>
+    ''' Rows of the listing with the values of lstValores as the parameters @p0, @p1..., filled by
+    ''' a data adapter as VGSQL.ExecuteSQL2DT fills them, so Precio and Importe can be written.
+    ''' </summary>
+    Private Shared Function ExistenciasConParametros(ByVal strSQL As String, ByVal lstValores As List(Of Object)) As DataTable
+        Dim dtt As New DataTable
+        Dim oCmd As System.Data.Common.DbCommand = VGSQL.VGCnn().CreateCommand()
+        oCmd.CommandText = strSQL
+        For i As Integer = 0 To lstValores.Count - 1
+            Dim oPar As System.Data.Common.DbParameter = oCmd.CreateParameter()
+            oPar.ParameterName = "@p" & i
+            oPar.Value = lstValores(i)
+            oCmd.Parameters.Add(oPar)
+        Next
+        If Aplicacion.blnSQLCompac Then
+            Call New System.Data.SqlServerCe.SqlCeDataAdapter(oCmd).Fill(dtt)
+        Else
+            oCmd.CommandTimeout = 180
+            Call New System.Data.SqlClient.SqlDataAdapter(oCmd).Fill(dtt)
+        End If
+        Return dtt
+    End Function
     Private Sub PosicionaControles()
         Me.Width = lAnchoMaximizado
         Me.Height = lAltoMaximizado

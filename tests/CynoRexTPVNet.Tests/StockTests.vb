@@ -117,6 +117,27 @@ Public Class StockTests
         Assert.Equal(5.0, CDbl(dtt.Select("CodigoDeArticulo='A1'")(0)("StockReal")))
     End Sub
 
+    ''' <summary>
+    ''' The listing refreshed with a filter typed in the grid: by description ("Pan") it brings only
+    ''' that item; by price, a column the window fills in after the query, it still loads both.
+    ''' </summary>
+    <Fact>
+    Public Sub LasExistenciasSeFiltranPorLoEscritoEnLaRejilla()
+        oBase.Ejecutar("INSERT INTO Stocks (Almacen, CodigoDeArticulo, StockReal, StockReservado, PendienteRecibir, PendienteServir) VALUES (1, 'A2', 3, 0, 0, 0)")
+        Dim f As New frmListadoExistencias
+        Dim lstListados As New List(Of String)
+        Mostrar(f, Sub()
+                       For Each strFiltro As String In {"[Descripcion] = 'Pan'", "[Precio] > 0"}
+                           Llamar(f, "pnbAceptar_Click", f, EventArgs.Empty)
+                           Miembro(f, "GCabecera").ActiveFilterString = strFiltro
+                           Llamar(f, "pnbAceptar_Click", f, EventArgs.Empty)
+                           lstListados.Add(String.Join(",", CType(Miembro(f, "GridListado").DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("CodigoDeArticulo"))).OrderBy(Function(c) c)))
+                       Next
+                   End Sub)
+        Assert.Equal({"A1", "A1,A2"}, lstListados.ToArray())
+        Assert.DoesNotContain(lstAvisos, Function(s) s.Contains("Error"))
+    End Sub
+
     <Fact>
     Public Sub ImprimirLasExistenciasAntesDeCargarlasNoFalla()
         Dim f As New frmListadoExistencias
