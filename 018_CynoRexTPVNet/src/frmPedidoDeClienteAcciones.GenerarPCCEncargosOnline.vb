@@ -514,14 +514,14 @@ Partial Public Class frmPedidoDeClienteAcciones
                     Dim strMovimientoCliente As String
                     Dim strIdentificacion As String
                     strMovimientoCliente = ""
-                    strIdentificacion = "MC" & Strings.Left(dttVentaInsertar.Rows(0).Item("Serie") & "000", 3) & Strings.Right(dttVentaInsertar.Rows(0).Item("Año"), 2) & Strings.Right("00000000" & strMovimientoCliente.Substring(InStr(strMovimientoCliente, "-")), 8)
+                    ' The movement goes first; its receipt, identified by the movement it returns, follows.
                     If Not Helpers.DAL.Rutinas.GrabarTesoreriaWS(dttCliente.Rows(0).Item("CodigoDeCliente"), dttCliente.Rows(0).Item("CuentaContable"), dttVentaInsertar.Rows(0).Item("FechaDocumento"), Parametros.Conceptos.Configuracion.strCodigoAnticipo, _
                     Parametros.Conceptos.Configuracion.strDescripcionAnticipo & " " & Aplicacion.CadenaTraducida("Generico", "Pedido", False) & " " & dttVentaInsertar.Rows(0).Item("Serie") & "-" & lngNumeroDocumentoPCC & "/" & Mid(dttVentaInsertar.Rows(0).Item("Año").ToString, 3), _
                     dttVentaInsertar.Rows(0).Item("Serie"), lngNumeroDocumentoPCC, dttRecibos.Rows(i).Item("Importe"), "H", "", TipoDocumento.TPVPCC, Aplicacion.intNumeroDeTienda, strMovimientoCliente, 0, _
                     dttVentaInsertar.Rows(0).Item("FechaDocumento"), lngNumeroDocumentoPCC, dttVentaInsertar.Rows(0).Item("FechaDocumento"), dttVentaInsertar.Rows(0).Item("FechaDocumento"), _
                     dttRecibos.Rows(i).Item("Importe") * -1, dttCliente.Rows(0).Item("CodigoDeCliente"), dttRecibos.Rows(i).Item("FormaDePago"), False, 0, False, Venta.Vendedor.Rows(0).Item("Vendedor"), "AN", _
                     dttVentaInsertar.Rows(0).Item("Divisa"), dttRecibos.Rows(i).Item("Importe") * -1, dttVentaInsertar.Rows(0).Item("Divisa1"), dttRecibos.Rows(i).Item("Importe") * -1 * Aplicacion.dblFactorCambioDeDivisaADivisa1, _
-                    dttVentaInsertar.Rows(0).Item("Serie"), strIdentificacion, Aplicacion.intNumeroDeTienda, TipoDocumento.TPVPCC, dttVentaInsertar.Rows(0).Item("Año"), dttVentaInsertar.Rows(0).Item("Serie"), lngNumeroDocumentoPCC, True, True, "") Then
+                    dttVentaInsertar.Rows(0).Item("Serie"), "", Aplicacion.intNumeroDeTienda, TipoDocumento.TPVPCC, dttVentaInsertar.Rows(0).Item("Año"), dttVentaInsertar.Rows(0).Item("Serie"), lngNumeroDocumentoPCC, True, False, "") Then
 
 
                         'FALLO o NO GENERADA CONTABILIZACION
@@ -533,6 +533,19 @@ Partial Public Class frmPedidoDeClienteAcciones
                         Me.Cursor = Cursors.Default
                         Return False
 
+                    End If
+                    strIdentificacion = "MC" & Strings.Left(dttVentaInsertar.Rows(0).Item("Serie") & "000", 3) & Strings.Right(dttVentaInsertar.Rows(0).Item("Año"), 2) & Strings.Right("00000000" & strMovimientoCliente.Substring(InStr(strMovimientoCliente, "-")), 8)
+                    If Not Helpers.DAL.Rutinas.InsertarReciboWS(dttVentaInsertar.Rows(0).Item("FechaDocumento"), lngNumeroDocumentoPCC, dttVentaInsertar.Rows(0).Item("FechaDocumento"), dttVentaInsertar.Rows(0).Item("FechaDocumento"), _
+                    dttRecibos.Rows(i).Item("Importe") * -1, dttCliente.Rows(0).Item("CodigoDeCliente"), dttRecibos.Rows(i).Item("FormaDePago"), False, 0, False, Venta.Vendedor.Rows(0).Item("Vendedor"), "AN", _
+                    dttVentaInsertar.Rows(0).Item("Divisa"), dttRecibos.Rows(i).Item("Importe") * -1, dttVentaInsertar.Rows(0).Item("Divisa1"), dttRecibos.Rows(i).Item("Importe") * -1 * Aplicacion.dblFactorCambioDeDivisaADivisa1, _
+                    dttVentaInsertar.Rows(0).Item("Serie"), strIdentificacion, Aplicacion.intNumeroDeTienda, TipoDocumento.TPVPCC, dttVentaInsertar.Rows(0).Item("Año"), dttVentaInsertar.Rows(0).Item("Serie"), lngNumeroDocumentoPCC, True) Then
+                        If Aplicacion.blnSQLCompac Then
+                            Aplicacion.TransactionCobrarCOMPACT.Rollback()
+                        Else
+                            Aplicacion.TransactionCobrarSQL.Rollback()
+                        End If
+                        Me.Cursor = Cursors.Default
+                        Return False
                     End If
                     'GENERAR NUEVO RECIBO EN ENTREGA A CUENTA===========================================
 

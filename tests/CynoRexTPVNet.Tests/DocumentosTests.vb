@@ -617,3 +617,62 @@ Public Class DocumentosTests
     End Sub
 
 End Class
+
+''' <summary>
+''' A customer order kept at the central (the shop works with online orders, not online customer
+''' orders) turned by the till into its order to the central, with what was paid on account.
+''' </summary>
+Public Class EncargosEnLaCentralTests
+    Implements IClassFixture(Of BaseDePrueba), IClassFixture(Of Central)
+
+    Private ReadOnly oBase As BaseDePrueba
+    Private ReadOnly oCentral As Central
+
+    Public Sub New(ByVal oBase As BaseDePrueba, ByVal oCentral As Central)
+        Me.oBase = oBase
+        Me.oCentral = oCentral
+        Cobro.PrepararCaja(oBase)
+        oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, OnlineEncargos=1, OnlinePedidosCliente=0, SerieFacturas='T1'")
+        oBase.Ejecutar("UPDATE Empresa SET UrlWS='" & oCentral.Url & "', UsuarioWS='tienda1', PasswordWS='pw', NumeroDeTiendaTPV=1, WCliente=0")
+        Aplicacion.CargarDatosTienda()
+        Aplicacion.Seccion = ""
+        Aplicacion.CargarParametros()
+        Aplicacion.CrearServiciosWeb()
+        Aplicacion.iOfficeClienteID = 0
+    End Sub
+
+    ''' <summary>
+    ''' Rosa's order T1-5 at the central, 3,75 with two payments on account of 1 each (two receipts
+    ''' on account there, two rows in the till's journal), generated from the orders window as the
+    ''' order to the central: each payment becomes a receipt of the new order, each named after its
+    ''' own customer movement.
+    ''' </summary>
+    <Fact>
+    Public Sub CadaEntregaACuentaDelPedidoGeneradoTieneSuPropioRecibo()
+        Dim iAño As Integer = Now.Year
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, CuentaContable, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1) VALUES (7, 'Rosa', '430000007', 1, 0, 0, 0)")
+        For Each sTabla As String In {"Empresa", "PedidosClientes", "DetallePedidosCliente", "Recibos", "MovimientosCliente"}
+            oCentral.Ejecutar("DELETE FROM " & sTabla)
+        Next
+        oCentral.Ejecutar("INSERT INTO Empresa (NumeroDeEmpresa, Nombre, Divisa, UltimoNumeroReciboCliente) VALUES (1, 'Empresa', 'EUR', 10)")
+        oCentral.Ejecutar("INSERT INTO PedidosClientes (Año, Serie, Numero, CodigoDeCliente, FechaDocumento, Vendedor, CodigoDeAlmacen, FormaDePago, ClienteExentoDeIva, ClienteConRecargoDeEquivalencia, ClienteConVentasIvaIncluido, Portes, EntregaACuenta, Total, Divisa, Divisa1, Situacion, EsPedidoTienda, Pais, Nombre, Tienda, NumeroDeEmpresa) " &
+                          "VALUES (" & iAño & ", 'T1', 5, 7, GETDATE(), 1, 1, 'EFECTIVO', 0, 0, 1, '', 2, 3.75, 'EUR', 'EUR', 'P', 0, 'ES', 'Rosa', 1, 1)")
+        oCentral.Ejecutar("INSERT INTO DetallePedidosCliente (Año, Serie, Numero, Almacen, NumLinea, CodigoDeArticulo, Descripcion, Cantidad, CantidadPteServir, PorDescuento, PrecioVenta, TipoDeIva, PorIva, PorRecargoDeEquivalencia, Importe) " &
+                          "VALUES (" & iAño & ", 'T1', 5, 1, 1, 'A1', 'Pan', 1, 1, 0, 3.75, 'G', 21, 0, 3.75)")
+        For Each iRecibo As Integer In {1, 2}
+            oCentral.Ejecutar("INSERT INTO Recibos (NumeroRecibo, NumeroDocumento, TipoDocumento, Serie, FechaDocumento, CodigoDeCliente, NumeroDeTienda, Situacion, Importe, EsACuenta) " &
+                              "VALUES (" & iRecibo & ", 5, " & TipoDocumento.TPVEncargo & ", 'T1', GETDATE(), 7, 1, 'AN', -1, 1)")
+            oBase.Ejecutar("INSERT INTO DiarioCaja (Tienda, Caja, Fecha, Ticket, Serie, Concepto, ConceptoId, FormaDePago, CobroOPago, Importe, Situacion, Vendedor, Divisa, CodigoDeCliente, Impreso, Cancelado, PosicionCinta, EnviadoACentral) " &
+                           "VALUES (1, 1, GETDATE(), 5, 'T1', 'A cuenta', 'AC', 'EFECTIVO', 'C', 1, 'P', 1, 'EUR', 7, 1, 0, 0, 0)")
+        Next
+
+        Dim f As New frmPedidoDeClienteAcciones With {.Generar = True, .CodigoEncargo = "T1-5/" & iAño}
+        DocumentosTests.ContestandoAvisos(Sub() DocumentosTests.Llamar(f, "BtPedCliCentral_Click", f, EventArgs.Empty))
+
+        Dim aJustificantes() As String = oCentral.Consultar("SELECT Justificante FROM Recibos WHERE TipoDocumento=" & TipoDocumento.TPVPCC).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
+        Assert.Equal(2, aJustificantes.Length)
+        Assert.Equal(2, aJustificantes.Distinct().Count())
+        Assert.DoesNotContain(aJustificantes, Function(s) s.EndsWith("00000000"))
+    End Sub
+
+End Class
