@@ -209,14 +209,26 @@ Namespace PasarelaPago
             End Try
         End Function
 
+        ' Reads a terminal reply into data. The reply is framed as "P" and a 5-digit length of
+        ' what follows, and it may arrive in several segments, so reads go on until the whole frame
+        ' is in or the terminal closes.
+        Private Shared Sub LeerTrama(ByVal nsStream As NetworkStream, ByVal data As [Byte]())
+            Dim iLeidos As Integer
+            Dim iBytes As Integer
+            iLeidos = nsStream.Read(data, 0, data.Length)
+            Do While iLeidos > 0 AndAlso (iLeidos < 6 OrElse iLeidos < 6 + Val(System.Text.Encoding.ASCII.GetString(data, 1, 5)))
+                iBytes = nsStream.Read(data, iLeidos, data.Length - iLeidos)
+                If iBytes = 0 Then Exit Do
+                iLeidos += iBytes
+            Loop
+        End Sub
+
         ''' <summary>
         ''' Sends a sale for a non-negative amount or a refund for a negative one, and returns the
         ''' parsed result. It returns False if the connection or the first read fails.
         ''' </summary>
         Public Shared Function Enviar(ByVal dImporte As Double) As Boolean
             Dim data(8192) As [Byte]
-            Dim iLeidos As Integer
-            Dim iBytes As Integer
             Dim respData As [String] = ""
             Dim respAnulacion As [String] = ""
             Dim idCommerce As String = Aplicacion.intNumeroDeTienda.ToString()
@@ -293,17 +305,10 @@ Namespace PasarelaPago
                 ' terminal. It is set after the write and applies to the reads.
                 oGateway.ReceiveTimeout = 7200000
                 Try
-                    ' The reply is framed as "P" and a 5-digit length of what follows, and it may
-                    ' arrive in several segments, so reads go on until the whole frame is in or
-                    ' the terminal closes. GetString decodes the whole buffer, so unread bytes
-                    ' become NUL characters. respData is therefore non-empty whenever Read
-                    ' returns, even with 0 bytes.
-                    iLeidos = nsStream.Read(data, 0, data.Length)
-                    Do While iLeidos > 0 AndAlso (iLeidos < 6 OrElse iLeidos < 6 + Val(System.Text.Encoding.ASCII.GetString(data, 1, 5)))
-                        iBytes = nsStream.Read(data, iLeidos, data.Length - iLeidos)
-                        If iBytes = 0 Then Exit Do
-                        iLeidos += iBytes
-                    Loop
+                    ' LeerTrama reads the whole frame. GetString decodes the whole buffer, so
+                    ' unread bytes become NUL characters. respData is therefore non-empty
+                    ' whenever Read returns, even with 0 bytes.
+                    LeerTrama(nsStream, data)
                     respData = System.Text.Encoding.ASCII.GetString(data)
                 Catch ex As Exception
                     XtraMessageBox.Show("Se ha excedido el tiempo de espera".ToUpper & " " & ex.Message, "ConexFlow")
@@ -350,8 +355,6 @@ Namespace PasarelaPago
         ''' </summary>
         Public Shared Function EnviarAnulacion() As Boolean
             Dim data As [Byte]()
-            Dim iLeidos As Integer
-            Dim iBytes As Integer
             Dim respData As [String] = ""
             Dim respAnulacion As [String] = ""
             Dim idCommerce As String = Aplicacion.intNumeroDeTienda.ToString()
@@ -418,13 +421,7 @@ Namespace PasarelaPago
                 oGateway.ReceiveTimeout = 7200000
                 data = New [Byte](8192) {}
                 Try
-                    ' Read until the whole frame is in, as in Enviar.
-                    iLeidos = nsStream.Read(data, 0, data.Length)
-                    Do While iLeidos > 0 AndAlso (iLeidos < 6 OrElse iLeidos < 6 + Val(System.Text.Encoding.ASCII.GetString(data, 1, 5)))
-                        iBytes = nsStream.Read(data, iLeidos, data.Length - iLeidos)
-                        If iBytes = 0 Then Exit Do
-                        iLeidos += iBytes
-                    Loop
+                    LeerTrama(nsStream, data)
                     respData = System.Text.Encoding.ASCII.GetString(data)
                 Catch ex As Exception
                     XtraMessageBox.Show("Se ha excedido el tiempo de espera".ToUpper & " " & ex.Message, "ConexFlow")
