@@ -113,18 +113,11 @@ Public Class MesasTests
     ''' </summary>
     <Fact>
     Public Sub DosMesasNuevasNoLiberanUnaMesaOcupada()
-        Aplicacion.Venta = New Venta(1)
-        Aplicacion.Venta.InsertaLinea("A1")
-        Aplicacion.Venta.Libera()
-        For iMesa As Integer = 3 To 4
-            oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', " & iMesa & ", '" & iMesa & "', 4, 0, 1)")
-        Next
+        OcuparMesa1YAñadirMesas3Y4()
 
         Assert.Equal(2, ElegirMesa("2"))
 
-        Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=1 AND SeccionId='1'", True)))
-        Assert.Equal(2, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE Mesa IN (3, 4) AND SeccionId='1' AND Situacion=0", True)))
-        Assert.Equal(4, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE SeccionId='1'", True)))
+        ComprobarMesa1OcupadaYMesas3Y4Libres()
     End Sub
 
     ''' <summary>
@@ -133,15 +126,29 @@ Public Class MesasTests
     ''' </summary>
     <Fact>
     Public Sub LaComprobacionDeMesasNoLiberaUnaMesaOcupada()
+        OcuparMesa1YAñadirMesas3Y4()
+
+        Helpers.DAL.Rutinas.ComprobarSiHayQueCrearMesasDeRestauracion()
+
+        ComprobarMesa1OcupadaYMesas3Y4Libres()
+    End Sub
+
+    ''' <summary>
+    ''' Table 1 takes an open order, then tables 3 and 4 are added to its section.
+    ''' </summary>
+    Private Sub OcuparMesa1YAñadirMesas3Y4()
         Aplicacion.Venta = New Venta(1)
         Aplicacion.Venta.InsertaLinea("A1")
         Aplicacion.Venta.Libera()
         For iMesa As Integer = 3 To 4
             oBase.Ejecutar("INSERT INTO Mesas (NumeroDeTienda, Caja, Salon, Mesa, Nombre, Capacidad, CodigoDeCliente, Visible) VALUES (1, 1, '1', " & iMesa & ", '" & iMesa & "', 4, 0, 1)")
         Next
+    End Sub
 
-        Helpers.DAL.Rutinas.ComprobarSiHayQueCrearMesasDeRestauracion()
-
+    ''' <summary>
+    ''' Table 1 keeps its open order, tables 3 and 4 have a free row each, and the section has no other.
+    ''' </summary>
+    Private Shared Sub ComprobarMesa1OcupadaYMesas3Y4Libres()
         Assert.Equal(1, CInt(VGSQL.ExecuteSQLScalar("SELECT Situacion FROM TPVVentasEnReposo WHERE Mesa=1 AND SeccionId='1'", True)))
         Assert.Equal(2, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE Mesa IN (3, 4) AND SeccionId='1' AND Situacion=0", True)))
         Assert.Equal(4, CInt(VGSQL.ExecuteSQLScalar("SELECT COUNT(*) FROM TPVVentasEnReposo WHERE SeccionId='1'", True)))

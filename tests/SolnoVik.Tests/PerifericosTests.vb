@@ -258,17 +258,7 @@ Public Class PerifericosTests
         Control("RDBPuertoDriver").Checked = True
         Control("cbBCharset").Text = ""
         Control("cbBCC").Text = ""
-        ' The user reads each message the save shows (Mono's message box keeps it in msgbox_text) and closes it.
-        Dim alMensajes As New List(Of String)
-        Dim oTemporizador As New Timer With {.Interval = 200}
-        AddHandler oTemporizador.Tick, Sub()
-                                           For Each f As Form In Application.OpenForms
-                                               If f IsNot frm Then alMensajes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))) : f.Close() : Exit For
-                                           Next
-                                       End Sub
-        oTemporizador.Start()
-        Control("btGrabarB").PerformClick()
-        oTemporizador.Stop()
+        Dim alMensajes As List(Of String) = Mensajes("btGrabarB")
         Assert.Equal("B", VGSQL.ExecuteSQLScalar("SELECT TipoPeriferico FROM TPVPerifericos WHERE NumeroDeTienda=1 AND NumeroDeCaja=1 AND NumeroDePeriferico=5", False))
         Assert.Equal({Aplicacion.CadenaTraducida("Generico", "GrabacionOK")}, alMensajes)
     End Sub
