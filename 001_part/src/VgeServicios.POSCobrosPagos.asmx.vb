@@ -27,6 +27,8 @@ Partial Public Class VgeServicios
     <WebMethod()> _
     <ScriptMethod(ResponseFormat:=ResponseFormat.Json, UseHttpGet:=True, XmlSerializeString:=False)> _
     Public Sub POSCobrosPagos(ByVal data As String)
+        Dim oConexion As SqlConnection = Nothing
+        Dim oTransaccion As SqlTransaction = Nothing
 
         Try
             Dim dict As Dictionary(Of String, Object) = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(data)
@@ -102,7 +104,12 @@ Partial Public Class VgeServicios
 
             tablaClientes = Aplicacion.ExecuteSQL2DT(CadenaConexion, "SELECT * FROM Clientes WHERE CodigoDeCliente=" & Cliente.CodigoDeCliente)
 
-            Posicion = NuevaPosicionCinta(IdClienteSydeRel, TiendaCaja.NumeroDeTienda, TiendaCaja.NumeroDeCaja)
+            ' The tape position, the receipt numbers and every entry's journal row, customer movement and
+            ' receipt share one transaction, so a failure on the way leaves none of them stored.
+            oConexion = Aplicacion.AbrirConexion(CadenaConexion)
+            oTransaccion = oConexion.BeginTransaction()
+
+            Posicion = NuevaPosicionCinta(IdClienteSydeRel, TiendaCaja.NumeroDeTienda, TiendaCaja.NumeroDeCaja, oConexion, oTransaccion)
 
             'Comprobar forma de pago
 
@@ -141,9 +148,9 @@ Partial Public Class VgeServicios
 
                     query &= " ;SELECT scope_identity();"
 
-                    TicketCobroPago = CLng(Aplicacion.ExecuteScalar(CadenaConexion, query))
+                    TicketCobroPago = CLng(Aplicacion.ExecuteScalar(oConexion, query, oTransaccion))
 
-                    Aplicacion.ExecuteSQL(CadenaConexion, "UPDATE DiarioCaja SET Ticket=" & TicketCobroPago & " WHERE Posicion=" & TicketCobroPago, Nothing)
+                    Aplicacion.ExecuteSQL(oConexion, "UPDATE DiarioCaja SET Ticket=" & TicketCobroPago & " WHERE Posicion=" & TicketCobroPago, oTransaccion)
 
                     'Insertar en MovimientosCliente e insertar en Recibos
                     If Tipo.ToUpper = "COBRO" Then
@@ -168,16 +175,16 @@ Partial Public Class VgeServicios
 
                         query &= " ;SELECT scope_identity();"
 
-                        TicketCobroCliente = CLng(Aplicacion.ExecuteScalar(CadenaConexion, query))
+                        TicketCobroCliente = CLng(Aplicacion.ExecuteScalar(oConexion, query, oTransaccion))
 
                         tipo_operacion = IIf(InstalacionCentral, "C", TiendaCaja.NumeroDeTienda) & "-" & TicketCobroCliente
 
                         query = "UPDATE MovimientosCliente SET IdMovimientoCliente='{0}',Justificante='{1}' WHERE Posicion={2}"
                         query = String.Format(query, tipo_operacion, "MC" & Left(tablaTiendas.Rows(0)("SerieFacturas") & "000", 3) & Right(Now.Year, 2) & Right("00000000" & tipo_operacion.Substring(InStr(tipo_operacion, "-")), 8), TicketCobroCliente)
 
-                        Aplicacion.ExecuteSQL(CadenaConexion, query, Nothing)
+                        Aplicacion.ExecuteSQL(oConexion, query, oTransaccion)
 
-                        Dim NuevoNumeroDeReciboCli As Long = NuevoNumeroRecibo(IdClienteSydeRel)
+                        Dim NuevoNumeroDeReciboCli As Long = NuevoNumeroRecibo(IdClienteSydeRel, oConexion, oTransaccion)
 
                         query = "INSERT INTO Recibos (NumeroRecibo,FechaExpedicion,NumeroDocumento,FechaDocumento,FechaVencimiento,Importe,CodigoDeCliente,FormaDePago,"
                         query &= " Contabilizado,TipoDocumento,Situacion,Divisa1,Divisa2,Importe1,Serie,NumeroDeTienda,Justificante,AñoDocumentoOrigen,"
@@ -189,13 +196,17 @@ Partial Public Class VgeServicios
                                               forma_pago, 60, DivisaTienda, Divisa1, Serie, TiendaCaja.NumeroDeTienda,
                                               "MC" & Left(Serie & "000", 3) & Right(Now.Year, 2) & Right("00000000" & tipo_operacion.Substring(InStr(tipo_operacion, "-")), 8), Now.Year, Vendedor.Vendedor)
 
-                        Aplicacion.ExecuteSQL(CadenaConexion, query, Nothing)
+                        Aplicacion.ExecuteSQL(oConexion, query, oTransaccion)
                         query = "UPDATE Empresa SET UltimoNumeroReciboCliente=" & NuevoNumeroDeReciboCli
-                        Aplicacion.ExecuteSQL(CadenaConexion, query, Nothing)
+                        Aplicacion.ExecuteSQL(oConexion, query, oTransaccion)
 
                     End If
                 End If
             Next
+
+            oTransaccion.Commit()
+            Aplicacion.CerrarConexion(oConexion)
+
             Dim lblTexto As String = ""
             If Tipo.ToUpper = "COBRO" Then
 
@@ -472,6 +483,11 @@ Partial Public Class VgeServicios
             Context.Response.Write(Json)
 
         Catch ex As Exception
+            Try
+                oTransaccion.Rollback()
+            Catch
+            End Try
+            Aplicacion.CerrarConexion(oConexion)
             Context.Response.Clear()
             Context.Response.Write(ex.Message)
         End Try

@@ -176,15 +176,24 @@ Partial Public Class VgeServicios
 
     End Function
 
-    Private Function NuevoNumeroRecibo(ByVal IdClienteSydeRel As String) As Integer
+    Private Function NuevoNumeroRecibo(ByVal IdClienteSydeRel As String, Optional ByVal oConexion As SqlConnection = Nothing, Optional ByVal oTransaccion As SqlTransaction = Nothing) As Integer
         Dim sCadenaPOS As String = Aplicacion.CadenaDeConexion(IdClienteSydeRel)
         Dim lUltimoNumeroReciboCliente As Long
         Dim Respuesta As Integer
 
-        lUltimoNumeroReciboCliente = Convert.ToInt32(Aplicacion.ExecuteScalar(sCadenaPOS, "SELECT CASE WHEN UltimoNumeroReciboCliente IS NULL THEN 0 ELSE UltimoNumeroReciboCliente END FROM Empresa")) + 1
+        ' A caller's connection and transaction, when given, are used.
+        If oConexion Is Nothing Then
+            lUltimoNumeroReciboCliente = Convert.ToInt32(Aplicacion.ExecuteScalar(sCadenaPOS, "SELECT CASE WHEN UltimoNumeroReciboCliente IS NULL THEN 0 ELSE UltimoNumeroReciboCliente END FROM Empresa")) + 1
+        Else
+            lUltimoNumeroReciboCliente = Convert.ToInt32(Aplicacion.ExecuteScalar(oConexion, "SELECT CASE WHEN UltimoNumeroReciboCliente IS NULL THEN 0 ELSE UltimoNumeroReciboCliente END FROM Empresa", oTransaccion)) + 1
+        End If
         ' The new number is stored before it is returned, so each call uses up one receipt number.
         ' The UPDATE has no filter, so it is written to every Empresa row.
-        Aplicacion.ExecuteScalar(sCadenaPOS, "UPDATE Empresa SET UltimoNumeroReciboCliente=" & lUltimoNumeroReciboCliente)
+        If oConexion Is Nothing Then
+            Aplicacion.ExecuteScalar(sCadenaPOS, "UPDATE Empresa SET UltimoNumeroReciboCliente=" & lUltimoNumeroReciboCliente)
+        Else
+            Aplicacion.ExecuteScalar(oConexion, "UPDATE Empresa SET UltimoNumeroReciboCliente=" & lUltimoNumeroReciboCliente, oTransaccion)
+        End If
 
         Respuesta = lUltimoNumeroReciboCliente
         Return Respuesta
