@@ -392,18 +392,17 @@ Public Class frmModelosStock
                     dttAlmacen = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sAlmacenes).Tables(0).Copy
                     dttModelos = Aplicacion.WS.Obtener(Aplicacion.iOfficeClienteID, sArticulos).Tables(0).Copy
                 Catch ex As Exception
-                    ' If the very first remote call fails, no table is loaded locally, so the
-                    ' later read of dttAlmacen ends in the outer Catch and the grid stays empty.
-                    ' If a later call fails, all three tables are reloaded from the local
-                    ' database.
+                    ' If the very first remote call fails, the error is only logged; if a later
+                    ' call fails, the user is warned. Either way all three tables are reloaded
+                    ' from the local database.
                     If dttArticulos Is Nothing Then
                         Aplicacion.ErrorHandler("Error de Credenciales en WS " & ex.Message, Aplicacion.SeveridadError.Informacion)
                     Else
                         XtraMessageBox.Show(Aplicacion.CadenaTraducida("Generico", "msg_ErrorWS", False) & " " & ex.Message, Aplicacion.CadenaTraducida("Generico", "msg_Aviso", False), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                        dttArticulos = VGSQL.ExecuteSQL2DT(sSql, False, True)
-                        dttAlmacen = VGSQL.ExecuteSQL2DT(sAlmacenes, False, True)
-                        dttModelos = VGSQL.ExecuteSQL2DT(sArticulos, False, True)
                     End If
+                    dttArticulos = VGSQL.ExecuteSQL2DT(sSql, False, True)
+                    dttAlmacen = VGSQL.ExecuteSQL2DT(sAlmacenes, False, True)
+                    dttModelos = VGSQL.ExecuteSQL2DT(sArticulos, False, True)
                     ' Set on either failure path, after the fallback has run.
                     Aplicacion.blnDesactivadosWS = True
                 End Try

@@ -407,4 +407,41 @@ Public Class StockTests
             Aplicacion.CrearServiciosWeb()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A model's stock by warehouse opened while the shop reads its stock from the central service
+    ''' and the central does not answer: the window shows the stock of this till's database.
+    ''' </summary>
+    <Fact>
+    Public Sub SinRespuestaDeLaCentralElStockDelModeloSeVeDeLaBaseLocal()
+        oBase.Ejecutar("DELETE FROM ArticulosModelo")
+        oBase.Ejecutar("INSERT INTO ArticulosModelo (CodigoDeArticulo, Descripcion) VALUES ('M1', 'Camiseta')")
+        oBase.Ejecutar("UPDATE Articulos SET Modelo='M1' WHERE CodigoDeArticulo='A1'")
+        oBase.Ejecutar("UPDATE Stocks SET Modelo='M1'")
+        Dim oUrl As Object = Valor("SELECT UrlWS FROM Empresa")
+        ' The shop works against a central address where nothing listens, its stock read from there.
+        oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, OnlineStocks=1 WHERE NumeroDeTienda=1")
+        oBase.Ejecutar("UPDATE Empresa SET UrlWS='http://127.0.0.1:9/VgeServicios.asmx'")
+        Dim bCargado As Boolean
+        Dim dtt As DataTable = Nothing
+        Try
+            Aplicacion.CargarDatosTienda()
+            Parametros.[Shared].Instancia = 0
+            Aplicacion.CargarParametros()
+            Aplicacion.CrearServiciosWeb()
+            Aplicacion.SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aplicacion.Aspecto.ActiveLookAndFeel)
+            Dim f As New frmModelosStock With {.Articulo = "A1", .Modelo = "M1"}
+            Mostrar(New Form, Sub() bCargado = f.CargarDatos())
+            Mostrar(f, Sub() dtt = CType(Miembro(f, "GCModelos").DataSource, DataTable))
+        Finally
+            oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=1, OnlineStocks=0 WHERE NumeroDeTienda=1")
+            oBase.Ejecutar("UPDATE Empresa SET UrlWS=" & If(oUrl Is Nothing OrElse oUrl Is DBNull.Value, "NULL", "'" & CStr(oUrl) & "'"))
+            Aplicacion.CargarDatosTienda()
+            Parametros.[Shared].Instancia = 0
+            Aplicacion.CargarParametros()
+            Aplicacion.CrearServiciosWeb()
+        End Try
+        Assert.True(bCargado, String.Join(" | ", lstAvisos))
+        Assert.Equal(New Object() {"A1", "5"}, New Object() {dtt.Rows(0)("CodigoDeArticulo"), dtt.Rows(0)("1 - Tienda")})
+    End Sub
 End Class
