@@ -885,14 +885,16 @@ Public Class frmRecepcionAlbaranes
                 doc2 = New DocumentoInforme(Parametros.Impresion.Etiquetas.strFicheroDocumento, DocumentoInforme.DataSourceType.DataSet, Parametros.Impresion.Etiquetas.dttTPVPeriferico)
                 doc2.ActivarFormulasInforme()
                 doc2.Generar(dsEtiquetas)
-                ' The report window opens only with preliminary view on; otherwise no window is
-                ' shown.
+                ' The report window opens only with the labels' preliminary view on; otherwise the
+                ' labels go straight to the printer.
                 If Parametros.Impresion.Etiquetas.dttTPVPeriferico.Rows(0).Item("Activo") Then
                     vi = New VisorInforme
                     With vi
                         .Documento = doc2
-                        If Parametros.Impresion.AlbaranTraspaso.blnVistaPreliminar Then
+                        If Parametros.Impresion.Etiquetas.blnVistaPreliminar Then
                             .ShowDialog()
+                        Else
+                            doc2.Imprimir(1)
                         End If
                     End With
                     vi.Dispose()

@@ -253,6 +253,48 @@ Public Class ConfiguracionTests
         Assert.Equal(New String() {"1 A1 Pan  1.5", "2 A2 Leche  2.25"}, aEtiquetas)
     End Sub
 
+    ''' <summary>
+    ''' The labels of a transfer note being received (Etiquetas in its receipt window), with a
+    ''' report layout and no preview set for labels: they go to the label printer, one per unit.
+    ''' </summary>
+    <Fact>
+    Public Sub LasEtiquetasDeUnAlbaranEnRecepcionSalenEnLaImpresoraDeEtiquetas()
+        For Each strTabla As String In New String() {"Almacenes", "AlbaranTraspaso", "DetalleAlbaranTraspaso", "TPVPerifericos", "TPVParametros"}
+            oBase.Ejecutar("DELETE FROM " & strTabla)
+        Next
+        oBase.Ejecutar("INSERT INTO Almacenes (CodigoDeAlmacen, NombreDelAlmacen, EsTienda, TratarTransito) VALUES (2, 'Centro', 1, 0)")
+        oBase.Ejecutar("INSERT INTO AlbaranTraspaso (Año, Serie, Numero, FechaDocumento, CodigoDeAlmacen, CodigoDeAlmacenDestino, Vendedor, Recepcionado, Retenido, Total, CodigoDeCliente) VALUES (2026, 'T2', 7, '2026-12-01', 2, 1, 1, 0, 0, 3, 0)")
+        oBase.Ejecutar("INSERT INTO DetalleAlbaranTraspaso (Año, Serie, Numero, NumLinea, CodigoDeArticulo, Descripcion, Cantidad, CantidadRecepcionada, PrecioVenta, Importe, PorDescuento) VALUES (2026, 'T2', 7, 1, 'A1', 'Pan', 2, 0, 1.5, 3, 0)")
+        oBase.Ejecutar("INSERT INTO TPVPerifericos (NumeroDeTienda, NumeroDeCaja, NumeroDePeriferico, Activo, NombrePeriferico, NombreWin, TipoPeriferico, TipoPuerto) VALUES (1, 1, 3, 1, 'Etiquetas', 'Etiquetadora', 'I', 'W')")
+        Dim strInforme As String = Path.Combine(oBase.Carpeta, "Etiquetas.rpt")
+        File.WriteAllText(strInforme, "")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Etiquetas', 'NumeroDePeriferico', '3')")
+        Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Etiquetas', 'FicheroDocumento', @p0)", strInforme)
+        Parametros.Impresion.Etiquetas.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
+        Aplicacion.CargarPerifericos()
+        Dim sImpresora As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Etiquetadora.txt")
+        If File.Exists(sImpresora) Then File.Delete(sImpresora)
+
+        Dim oRecepcion As New frmRecepcionAlbaranes
+        Try
+            oRecepcion.Show()
+            Application.DoEvents()
+            Llamar(oRecepcion, "BtEtiquetas_Click", Nothing, EventArgs.Empty)
+        Finally
+            oRecepcion.Close()
+            oRecepcion.Dispose()
+        End Try
+
+        Assert.True(File.Exists(sImpresora), "Nothing was printed")
+        Dim aLineas() As String = File.ReadAllLines(sImpresora)
+        Assert.Equal("Report: Etiquetas.rpt", aLineas(0))
+        Dim iTabla As Integer = Array.IndexOf(aLineas, "[Articulo]")
+        Dim aEtiquetas = aLineas.Skip(iTabla + 2).TakeWhile(Function(s) s <> "").Select(Function(s) String.Join(" ", s.Split(ControlChars.Tab).Take(3))).ToArray()
+        Assert.Equal(New String() {"A1 Pan 1.5", "A1 Pan 1.5"}, aEtiquetas)
+    End Sub
+
     <Fact>
     Public Sub LasPromocionesDestacadasSeMuestranConSusArticulos()
         oBase.Ejecutar("DELETE FROM Promociones")
