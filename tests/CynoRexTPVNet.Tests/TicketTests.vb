@@ -225,4 +225,44 @@ Public Class TicketTests
         Assert.Contains(strTicket, Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith(" 1204,25"))
     End Sub
 
+    ''' <summary>
+    ''' A refund of the bread and the milk (the sale's sign turned), collected and printed again
+    ''' from the mass reprint with the shop's own template listing the IVA by rate: the reprint
+    ''' shows the refund's IVA of 21%, -0,65.
+    ''' </summary>
+    <Fact>
+    Public Sub LaDevolucionVueltaAImprimirLlevaSuIva()
+        File.WriteAllLines(Path.Combine(strCarpeta, "TicketIva.dti"), {
+            "(#IniCampos)",
+            "General;ImporteTotalVenta;10;D;2",
+            "Impuestos;Valor;5;D;2",
+            "Impuestos;ImporteImpuestos;10;D;2",
+            "(#FinCampos)",
+            "TOTAL %General;ImporteTotalVenta%(#LF)",
+            "(#IniDetalle;Impuestos)",
+            "IVA %Impuestos;Valor% %Impuestos;ImporteImpuestos%(#LF)",
+            "(#FinDetalle;Impuestos)"})
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Ticket', 'FicheroDocumento', 'TicketIva.dti')")
+        Parametros.Impresion.Ticket.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
+        Aplicacion.CargarPerifericos()
+        ' The sign of each line turned, as the sales screen's sign key does (InvertirSigno).
+        For Each drLinea As Data.DataRow In Venta.Lineas.Select()
+            Aplicacion.Venta.ActualizaLinea(CInt(drLinea("Contador")), "CantidadFacturada", -CDbl(drLinea("CantidadFacturada")), True)
+        Next
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Cobrar(Sub(f) Cobro.Pulsar(f, "BtAceptar_Click", Nothing), lstAvisos)
+        Assert.Empty(lstAvisos)
+        File.Delete(Path.Combine(strCarpeta, "TICKET.txt"))
+        Pantalla.Accion("OtrosImpresionMasiva", Sub(f)
+                                                    Pantalla.Llamar(f, "BtBuscar_Click", f, EventArgs.Empty)
+                                                    Pantalla.Llamar(f, "BtImprimir_Click", f, EventArgs.Empty)
+                                                End Sub)
+        Assert.Empty(Pantalla.Avisos)
+        Dim strTicket() As String = File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("TOTAL") AndAlso l.EndsWith("-3,75"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("IVA") AndAlso l.Contains("21,00") AndAlso l.EndsWith("-0,65"))
+    End Sub
+
 End Class

@@ -701,12 +701,12 @@ Namespace Helpers.DAL
 
                 intPaso = 18
 
-                ' Clone copies only the schema. Only groups with IVA above zero are kept, and then
-                ' the surcharge columns are dropped.
+                ' Clone copies only the schema. Only groups with IVA other than zero (negative on a
+                ' refund) are kept, and then the surcharge columns are dropped.
                 dttImp = dttLiquidaImp.Clone
 
                 For int = 0 To dttLiquidaImp.Rows.Count - 1
-                    If dttLiquidaImp.Rows(int)("ImporteImpuestos") > 0 Then
+                    If dttLiquidaImp.Rows(int)("ImporteImpuestos") <> 0 Then
                         drLinea = dttImp.NewRow
                         drLinea.ItemArray = dttLiquidaImp.Rows.Item(int).ItemArray
                         dttImp.Rows.Add(drLinea)
@@ -720,12 +720,12 @@ Namespace Helpers.DAL
 
                 dsDatos.Tables.Add(dttImp)
 
-                ' Only groups with a surcharge above zero are kept, and then the IVA columns are
-                ' dropped.
+                ' Only groups with a surcharge other than zero (negative on a refund) are kept, and
+                ' then the IVA columns are dropped.
                 dttRecImp = dttLiquidaImp.Clone
 
                 For int = 0 To dttLiquidaImp.Rows.Count - 1
-                    If dttLiquidaImp.Rows(int)("ImporteRecargoImpuestos") > 0 Then
+                    If dttLiquidaImp.Rows(int)("ImporteRecargoImpuestos") <> 0 Then
                         drLinea = dttRecImp.NewRow
                         drLinea.ItemArray = dttLiquidaImp.Rows.Item(int).ItemArray
                         dttRecImp.Rows.Add(drLinea)
