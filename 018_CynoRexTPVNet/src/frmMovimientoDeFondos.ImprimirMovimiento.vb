@@ -333,13 +333,14 @@ Partial Public Class frmMovimientoDeFondos
                     'IMPUESTOS
                     Dim dttImpuestos, dttRecargoImpuestos As DataTable
 
-                    ' Clone copies the schema only. Only rows with ImporteImpuestos above zero are
-                    ' carried over, so zero-tax lines drop out of the tax summary.
+                    ' Clone copies the schema only. Only rows with ImporteImpuestos other than zero
+                    ' (negative on a refund) are carried over, so zero-tax lines drop out of the
+                    ' tax summary.
                     ' LiquidacionImpuestos still holds every row.
                     dttImpuestos = Venta.Impuestos.Clone
 
                     For intIndice = 0 To Venta.Impuestos.Rows.Count - 1
-                        If Venta.Impuestos.Rows(intIndice)("ImporteImpuestos") > 0 Then
+                        If Venta.Impuestos.Rows(intIndice)("ImporteImpuestos") <> 0 Then
                             dtrFilaAux = dttImpuestos.NewRow
                             dtrFilaAux.ItemArray = Venta.Impuestos.Rows(intIndice).ItemArray
                             dttImpuestos.Rows.Add(dtrFilaAux)
@@ -360,10 +361,10 @@ Partial Public Class frmMovimientoDeFondos
                     dttRecargoImpuestos = Venta.Impuestos.Clone
 
                     ' These are the same steps as for taxes, applied to surcharges. A row with
-                    ' both a tax and a surcharge above zero appears in both Impuestos and
+                    ' both a tax and a surcharge other than zero appears in both Impuestos and
                     ' RecargoImpuestos.
                     For intIndice = 0 To Venta.Impuestos.Rows.Count - 1
-                        If Venta.Impuestos.Rows(intIndice)("ImporteRecargoImpuestos") > 0 Then
+                        If Venta.Impuestos.Rows(intIndice)("ImporteRecargoImpuestos") <> 0 Then
                             dtrFilaAux = dttRecargoImpuestos.NewRow
                             dtrFilaAux.ItemArray = Venta.Impuestos.Rows(intIndice).ItemArray
                             dttRecargoImpuestos.Rows.Add(dtrFilaAux)

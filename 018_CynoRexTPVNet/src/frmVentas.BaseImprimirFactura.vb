@@ -190,12 +190,12 @@ Partial Public Class frmVentas
             dttImpuestosFacturado.TableName = "LiquidacionImpuestos"
             dts.Tables.Add(dttImpuestosFacturado)
 
-            ' Clone copies only the schema. Impuestos holds rows with positive tax and
-            ' RecargoImpuestos rows with positive surcharge, so zero or negative rows are only in
-            ' LiquidacionImpuestos.
+            ' Clone copies only the schema. Impuestos holds rows with tax other than zero and
+            ' RecargoImpuestos rows with surcharge other than zero (negative on a refund), so zero
+            ' rows are only in LiquidacionImpuestos.
             dttImpuestos = Venta.Impuestos.Clone()
             For intI = 0 To Venta.Impuestos.Rows.Count - 1
-                If Venta.Impuestos.Rows(intI)("ImporteImpuestos") > 0 Then
+                If Venta.Impuestos.Rows(intI)("ImporteImpuestos") <> 0 Then
                     dr = dttImpuestos.NewRow
                     dr.ItemArray = Venta.Impuestos.Rows(intI).ItemArray
                     dttImpuestos.Rows.Add(dr)
@@ -213,7 +213,7 @@ Partial Public Class frmVentas
 
             dttRecargoImpuestos = Venta.Impuestos.Clone()
             For intI = 0 To Venta.Impuestos.Rows.Count - 1
-                If Venta.Impuestos.Rows(intI)("ImporteRecargoImpuestos") > 0 Then
+                If Venta.Impuestos.Rows(intI)("ImporteRecargoImpuestos") <> 0 Then
                     dr = dttRecargoImpuestos.NewRow
                     dr.ItemArray = Venta.Impuestos.Rows(intI).ItemArray
                     dttRecargoImpuestos.Rows.Add(dr)

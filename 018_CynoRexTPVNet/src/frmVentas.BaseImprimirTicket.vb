@@ -647,7 +647,7 @@ Partial Public Class frmVentas
             'Esta tabla sólo contiene los casos en los que hay recargos de impuestos: recargos de equivalencia
             dttRecargoImpuestos = Venta.Impuestos.Clone()
             For i = 0 To Venta.Impuestos.Rows.Count - 1
-                If Venta.Impuestos.Rows(i).Item("ImporteRecargoImpuestos") > 0 Then
+                If Venta.Impuestos.Rows(i).Item("ImporteRecargoImpuestos") <> 0 Then
                     drFila = dttRecargoImpuestos.NewRow
                     drFila.ItemArray = Venta.Impuestos.Rows(i).ItemArray
                     dttRecargoImpuestos.Rows.Add(drFila)

@@ -265,4 +265,50 @@ Public Class TicketTests
         Assert.Contains(strTicket, Function(l) l.StartsWith("IVA") AndAlso l.Contains("21,00") AndAlso l.EndsWith("-0,65"))
     End Sub
 
+    ''' <summary>
+    ''' Rosa's refund of the bread and the milk (the sale's sign turned) collected as an invoice
+    ''' (VentasFacturaDeCliente), the invoice printed on the ticket printer from the shop's own
+    ''' invoice template listing the IVA by rate: the invoice shows the refund's IVA of 21%, -0,65.
+    ''' </summary>
+    <Fact>
+    Public Sub LaFacturaDeUnaDevolucionLlevaSuIva()
+        File.WriteAllLines(Path.Combine(strCarpeta, "FacturaIva.dti"), {
+            "(#IniCampos)",
+            "Factura;Total;10;D;2",
+            "Impuestos;DescripcionImpuesto;6;I",
+            "Impuestos;ImporteImpuestos;10;D;2",
+            "(#FinCampos)",
+            "FACTURA %Factura;Total%(#LF)",
+            "(#IniDetalle;Impuestos)",
+            "IVA %Impuestos;DescripcionImpuesto% %Impuestos;ImporteImpuestos%(#LF)",
+            "(#FinDetalle;Impuestos)"})
+        oBase.Ejecutar("INSERT INTO Clientes (CodigoDeCliente, Nombre, VentasConIvaIncluido, RecargoEnElIva, ExentoDeIva, Descuento1, ClienteObsoleto) VALUES (7, 'Rosa', 1, 0, 0, 0, 0)")
+        oBase.Ejecutar("INSERT INTO SeriesDocumentos (Serie, Nombre) VALUES ('F1', 'Facturas')")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Factura', 'FicheroDocumento', 'FacturaIva.dti')")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Factura', 'NumeroDePeriferico', '1')")
+        oBase.Ejecutar("INSERT INTO TPVParametros (Ambito, Seccion, Clave, Valor) VALUES ('Impresion', 'Factura', 'NumeroDeCopias', '1')")
+        ' The till's task keys (TpvTareas): the customer and the invoice actions each on a key.
+        oBase.Ejecutar("DELETE FROM TpvTareas")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, Tecla, DeSector) VALUES ('A1', 'ArchivoClientes', 'F5', '0')")
+        oBase.Ejecutar("INSERT INTO TpvTareas (IdMenu, Accion, Tecla, DeSector) VALUES ('A2', 'OcultoFacturarYCobrar', 'F9', '0')")
+        Parametros.Impresion.Factura.Instancia = 0
+        Parametros.[Shared].Instancia = 0
+        Dim oParametros As New Parametros.[Shared]()
+        Aplicacion.CargarPerifericos()
+        Aplicacion.Venta.CambioDeCliente(7, Nothing)
+        ' The sign of each line turned, as the sales screen's sign key does (InvertirSigno).
+        For Each drLinea As Data.DataRow In Venta.Lineas.Select()
+            Aplicacion.Venta.ActualizaLinea(CInt(drLinea("Contador")), "CantidadFacturada", -CDbl(drLinea("CantidadFacturada")), True)
+        Next
+        Dim lstAvisos As List(Of String) = Nothing
+        Cobro.Accion("VentasFacturaDeCliente", GetType(frmCobrar), Sub(f)
+                                                                   End Sub, lstAvisos)
+        ' The one window the cashier sees: the invoice's observations (closed empty).
+        Assert.Equal(1, lstAvisos.Count)
+        Assert.StartsWith("frmPedidoReposicionTienda", lstAvisos(0))
+        Dim strTicket() As String = File.ReadAllLines(Path.Combine(strCarpeta, "TICKET.txt"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("FACTURA") AndAlso l.EndsWith("-3,75"))
+        Assert.Contains(strTicket, Function(l) l.StartsWith("IVA") AndAlso l.Contains("(21%)") AndAlso l.EndsWith("-0,65"))
+    End Sub
+
 End Class
