@@ -813,7 +813,7 @@ Public Class DirectPrintHelper
                         End If
 
                         ' Each printing branch returns True once the ticket is sent. Other paths end
-                        ' with the function's default False, as does the outer Catch that hides all errors.
+                        ' with the function's default False, as does the outer Catch, which shows the error.
                         Return True
                     Catch Ex As Exception
                         MsgBox(Ex.Message)
@@ -953,6 +953,7 @@ Public Class DirectPrintHelper
                     End If
             End Select
         Catch Ex As Exception
+            MsgBox(Ex.Message)
         End Try
     End Function
 

@@ -286,6 +286,22 @@ Public Class PerifericosTests
     End Function
 
     <Fact>
+    Public Sub DrawerTestOnAScaleWithoutItsDriverTellsWhyItFailed()
+        ' The drawer wired to the Mettler Toledo scale, on a till where the scale's VcoScale.dll is not installed.
+        frm = New frmPerifericos()
+        frm.Show()
+        Application.DoEvents()
+        Control("RDCPuertoX").Checked = True
+        Control("txCDLL").Text = "MettlerToledo"
+        Control("cbCCharset").Text = "1"
+        Control("cbCCC").Text = "1"
+        Dim alMensajes As List(Of String) = Mensajes("BtCTest")
+        Assert.Equal(2, alMensajes.Count)
+        Assert.Contains("VcoScale.dll", alMensajes(0))
+        Assert.Equal(Aplicacion.CadenaTraducida("Generico", "GuardarConfCajon") & " (!)", alMensajes(1))
+    End Sub
+
+    <Fact>
     Public Sub DocumentPrinterSaveTellsWhetherItWasSaved()
         frm = New frmPerifericos()
         frm.Show()
