@@ -206,10 +206,10 @@ Public Class frmManagement
                     txtError.Visible = False
                     DGV.Height = Me.Height - DGV.Top - Me.BarraEstado.Height - 40
                 End If
-                ' The keywords are matched anywhere in the text, ignoring case; any match runs the
-                ' text as a command with an affected-row count, and anything else is read into the
-                ' grid.
-                If InStr(sSQL.ToUpper, "UPDATE") > 0 OrElse InStr(sSQL.ToUpper, "INSERT") > 0 OrElse InStr(sSQL.ToUpper, "DELETE") > 0 Then
+                ' A text that begins with one of the keywords, ignoring case and leading blanks, runs
+                ' as a command with an affected-row count, and anything else is read into the grid.
+                Dim sInicio As String = sSQL.TrimStart()
+                If sInicio.StartsWith("UPDATE", StringComparison.OrdinalIgnoreCase) OrElse sInicio.StartsWith("INSERT", StringComparison.OrdinalIgnoreCase) OrElse sInicio.StartsWith("DELETE", StringComparison.OrdinalIgnoreCase) Then
                     VGSQLCOMPACT.ExecuteSQL(sSQL, sError, lRet, Nothing)
                     If sError = "" Then
                         MsgBox("La última consulta afectó a " & lRet & " filas", MsgBoxStyle.Information, "SydeRel SQL Compact")

@@ -1,6 +1,7 @@
 Imports System.Data
 Imports System.Data.SqlServerCe
 Imports System.IO
+Imports System.Reflection
 Imports SydeRelSQLCompact
 Imports Xunit
 
@@ -104,5 +105,56 @@ Public Class VGSQLCOMPACTTests
         Assert.Equal(7, iFilas)
         Assert.Null(VGSQLCOMPACT.ExecuteSQL2DT("SELECT * FROM [NoExiste]", sError))
         Assert.Contains("NoExiste", sError)
+    End Sub
+
+    ' This project references no System.Windows.Forms, so the management window is reached through its own type.
+    Private Shared ReadOnly oWinForms As Assembly = GetType(frmManagement).BaseType.Assembly
+
+    Private Shared Function Ventana(ByVal frm As Object, ByVal sNombre As String) As Object
+        Return GetType(frmManagement).GetProperty(sNombre, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm, Nothing)
+    End Function
+
+    ''' <summary>Types the query in the management window and runs it; gives the messages it shows, each read and closed.</summary>
+    Private Shared Function Ejecutar(ByVal frm As Object, ByVal sSQL As String) As List(Of String)
+        Dim alMensajes As New List(Of String)
+        Dim oTemporizador As Object = Activator.CreateInstance(oWinForms.GetType("System.Windows.Forms.Timer"))
+        oTemporizador.Interval = 200
+        oTemporizador.GetType().GetEvent("Tick").AddEventHandler(oTemporizador, New EventHandler(
+            Sub()
+                For Each f As Object In oWinForms.GetType("System.Windows.Forms.Application").GetProperty("OpenForms").GetValue(Nothing, Nothing)
+                    If f IsNot frm Then
+                        alMensajes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+                        f.Close() : Exit For
+                    End If
+                Next
+            End Sub))
+        Ventana(frm, "txtSQL").Text = sSQL
+        oTemporizador.Start()
+        Ventana(frm, "btPlay").PerformClick()
+        oTemporizador.Stop()
+        Return alMensajes
+    End Function
+
+    <Fact>
+    Public Sub ManagementWindowShowsTheRowsOfASelectNamingAKeywordAndStillRunsAnUpdate()
+        ' A table whose column name holds the word Update.
+        Dim sError As String = ""
+        VGSQLCOMPACT.ExecuteSQL("CREATE TABLE [Sincronizacion] ([Tabla] NVARCHAR(50) NULL, [UltimoUpdate] DATETIME NULL)", sError)
+        VGSQLCOMPACT.ExecuteSQL("INSERT INTO [Sincronizacion] ([Tabla]) VALUES ('Articulos')", sError)
+        Dim frm As Object = Activator.CreateInstance(GetType(frmManagement))
+        Try
+            frm.Show()
+            Ventana(frm, "txtBase").Text = sFichero
+            Ventana(frm, "txtPwd").Text = "clave"
+            Ventana(frm, "btConectar").PerformClick()
+            Ventana(frm, "btSQL").PerformClick()
+            Assert.Empty(Ejecutar(frm, "SELECT Tabla, UltimoUpdate FROM Sincronizacion"))
+            Assert.Equal("Articulos", Ventana(frm, "DGV").DataSource.Rows(0)("Tabla"))
+            Assert.Equal("1 filas", Ventana(frm, "FilasDatatable").Text)
+            Assert.Equal({"La última consulta afectó a 1 filas"}, Ejecutar(frm, "/* marca */ UPDATE Sincronizacion SET UltimoUpdate = GETDATE()"))
+            Assert.Equal("1 filas afectadas", Ventana(frm, "FilasDatatable").Text)
+        Finally
+            frm.Dispose()
+        End Try
     End Sub
 End Class
