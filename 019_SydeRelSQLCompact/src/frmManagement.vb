@@ -48,8 +48,9 @@ Public Class frmManagement
             Me.Cursor = Cursors.WaitCursor
             TVTablas.Nodes.Clear()
 
-            ' The connection settings must be set before the schema queries below, which read
-            ' them.
+            ' The shared connection is closed and the settings set before the schema queries
+            ' below, which open it again with them.
+            VGSQLCOMPACT.CerrarConexion()
             BaseDeDatosSQLCompact.Database = txtBase.Text
             BaseDeDatosSQLCompact.Pwd = txtPwd.Text
 

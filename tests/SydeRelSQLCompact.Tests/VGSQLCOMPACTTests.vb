@@ -157,4 +157,34 @@ Public Class VGSQLCOMPACTTests
             frm.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ManagementWindowConnectedToAnotherDatabaseListsAndQueriesThatOne()
+        ' A second database, with a table of its own.
+        Dim sOtra As String = Path.Combine(sCarpeta, "otra.sdf")
+        Using oEng As New SqlCeEngine("Data Source=" & sOtra & "; Password =clave")
+            oEng.CreateDatabase()
+        End Using
+        Using cn As New SqlCeConnection("Data Source=" & sOtra & "; Password =clave")
+            cn.Open()
+            Using cmd As New SqlCeCommand("CREATE TABLE [Clientes] ([Id] INT NOT NULL, [Nombre] NVARCHAR(50) NULL)", cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim frm As Object = Activator.CreateInstance(GetType(frmManagement))
+        Try
+            frm.Show()
+            Ventana(frm, "txtBase").Text = sFichero
+            Ventana(frm, "txtPwd").Text = "clave"
+            Ventana(frm, "btConectar").PerformClick()
+            Ventana(frm, "txtBase").Text = sOtra
+            Ventana(frm, "btConectar").PerformClick()
+            Assert.Equal("Clientes", Ventana(frm, "TVTablas").Nodes("Base").Nodes("Tablas").Nodes(0).Name)
+            Ventana(frm, "btSQL").PerformClick()
+            Assert.Empty(Ejecutar(frm, "SELECT * FROM Clientes"))
+            Assert.Equal("0 filas", Ventana(frm, "FilasDatatable").Text)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
 End Class
