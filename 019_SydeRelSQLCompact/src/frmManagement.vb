@@ -57,6 +57,12 @@ Public Class frmManagement
             Dim dt As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES", sError)
             Dim dtCol As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT COLUMN_NAME,TABLE_NAME,DATA_TYPE,CHARACTER_MAXIMUM_LENGTH,IS_NULLABLE FROM INFORMATION_SCHEMA.COLUMNS", sError)
             Dim dtIndexes As DataTable = VGSQLCOMPACT.ExecuteSQL2DT("SELECT COLUMN_NAME,TABLE_NAME FROM INFORMATION_SCHEMA.INDEXES WHERE PRIMARY_KEY=1", sError)
+            ' A database that cannot be opened is reported, and the tree is left empty.
+            If dt Is Nothing Then
+                Me.Cursor = Cursors.Default
+                MsgBox(sError)
+                Exit Sub
+            End If
             Dim drAux As DataRow
             Dim dr() As DataRow
             Dim drIndexes() As DataRow

@@ -114,8 +114,8 @@ Public Class VGSQLCOMPACTTests
         Return GetType(frmManagement).GetProperty(sNombre, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm, Nothing)
     End Function
 
-    ''' <summary>Types the query in the management window and runs it; gives the messages it shows, each read and closed.</summary>
-    Private Shared Function Ejecutar(ByVal frm As Object, ByVal sSQL As String) As List(Of String)
+    ''' <summary>Clicks the button of the management window; gives the messages it shows, each read and closed.</summary>
+    Private Shared Function Mensajes(ByVal frm As Object, ByVal sBoton As String) As List(Of String)
         Dim alMensajes As New List(Of String)
         Dim oTemporizador As Object = Activator.CreateInstance(oWinForms.GetType("System.Windows.Forms.Timer"))
         oTemporizador.Interval = 200
@@ -128,11 +128,16 @@ Public Class VGSQLCOMPACTTests
                     End If
                 Next
             End Sub))
-        Ventana(frm, "txtSQL").Text = sSQL
         oTemporizador.Start()
-        Ventana(frm, "btPlay").PerformClick()
+        Ventana(frm, sBoton).PerformClick()
         oTemporizador.Stop()
         Return alMensajes
+    End Function
+
+    ''' <summary>Types the query in the management window and runs it; gives the messages it shows.</summary>
+    Private Shared Function Ejecutar(ByVal frm As Object, ByVal sSQL As String) As List(Of String)
+        Ventana(frm, "txtSQL").Text = sSQL
+        Return Mensajes(frm, "btPlay")
     End Function
 
     <Fact>
@@ -183,6 +188,22 @@ Public Class VGSQLCOMPACTTests
             Ventana(frm, "btSQL").PerformClick()
             Assert.Empty(Ejecutar(frm, "SELECT * FROM Clientes"))
             Assert.Equal("0 filas", Ventana(frm, "FilasDatatable").Text)
+        Finally
+            frm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ManagementWindowTellsWhenTheDatabaseCannotBeOpened()
+        ' A path typed with a mistake.
+        Dim frm As Object = Activator.CreateInstance(GetType(frmManagement))
+        Try
+            frm.Show()
+            Ventana(frm, "txtBase").Text = Path.Combine(sCarpeta, "tvp.sdf")
+            Ventana(frm, "txtPwd").Text = "clave"
+            Dim alMensajes As List(Of String) = Mensajes(frm, "btConectar")
+            Assert.Contains("tvp.sdf", Assert.Single(alMensajes))
+            Assert.Equal(0, Ventana(frm, "TVTablas").Nodes.Count)
         Finally
             frm.Dispose()
         End Try
