@@ -387,8 +387,15 @@ Public Class StockTests
     <Fact>
     Public Sub SinRespuestaDeLaCentralLasCantidadesNoSeDanPorSuficientes()
         Aplicacion.Venta.InsertaLinea("A1")
+        ConLaCentralSinResponder(Sub() Assert.False(Helpers.DAL.Rutinas.ComprobarCantidadesATraspasar()))
+    End Sub
+
+    ''' <summary>
+    ''' Runs the step while the shop works against a central address where nothing listens, its
+    ''' stock read from there, as its settings are loaded at the start; then puts the settings back.
+    ''' </summary>
+    Private Sub ConLaCentralSinResponder(ByVal paso As Action)
         Dim oUrl As Object = Valor("SELECT UrlWS FROM Empresa")
-        ' The shop works against a central address where nothing listens, its stock read from there.
         oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, OnlineStocks=1 WHERE NumeroDeTienda=1")
         oBase.Ejecutar("UPDATE Empresa SET UrlWS='http://127.0.0.1:9/VgeServicios.asmx'")
         Try
@@ -396,8 +403,7 @@ Public Class StockTests
             Parametros.[Shared].Instancia = 0
             Aplicacion.CargarParametros()
             Aplicacion.CrearServiciosWeb()
-
-            Assert.False(Helpers.DAL.Rutinas.ComprobarCantidadesATraspasar())
+            paso()
         Finally
             oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=1, OnlineStocks=0 WHERE NumeroDeTienda=1")
             oBase.Ejecutar("UPDATE Empresa SET UrlWS=" & If(oUrl Is Nothing OrElse oUrl Is DBNull.Value, "NULL", "'" & CStr(oUrl) & "'"))
@@ -418,29 +424,14 @@ Public Class StockTests
         oBase.Ejecutar("INSERT INTO ArticulosModelo (CodigoDeArticulo, Descripcion) VALUES ('M1', 'Camiseta')")
         oBase.Ejecutar("UPDATE Articulos SET Modelo='M1' WHERE CodigoDeArticulo='A1'")
         oBase.Ejecutar("UPDATE Stocks SET Modelo='M1'")
-        Dim oUrl As Object = Valor("SELECT UrlWS FROM Empresa")
-        ' The shop works against a central address where nothing listens, its stock read from there.
-        oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=5, OnlineStocks=1 WHERE NumeroDeTienda=1")
-        oBase.Ejecutar("UPDATE Empresa SET UrlWS='http://127.0.0.1:9/VgeServicios.asmx'")
         Dim bCargado As Boolean
         Dim dtt As DataTable = Nothing
-        Try
-            Aplicacion.CargarDatosTienda()
-            Parametros.[Shared].Instancia = 0
-            Aplicacion.CargarParametros()
-            Aplicacion.CrearServiciosWeb()
-            Aplicacion.SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aplicacion.Aspecto.ActiveLookAndFeel)
-            Dim f As New frmModelosStock With {.Articulo = "A1", .Modelo = "M1"}
-            Mostrar(New Form, Sub() bCargado = f.CargarDatos())
-            Mostrar(f, Sub() dtt = CType(Miembro(f, "GCModelos").DataSource, DataTable))
-        Finally
-            oBase.Ejecutar("UPDATE Tiendas SET ModoConexion=1, OnlineStocks=0 WHERE NumeroDeTienda=1")
-            oBase.Ejecutar("UPDATE Empresa SET UrlWS=" & If(oUrl Is Nothing OrElse oUrl Is DBNull.Value, "NULL", "'" & CStr(oUrl) & "'"))
-            Aplicacion.CargarDatosTienda()
-            Parametros.[Shared].Instancia = 0
-            Aplicacion.CargarParametros()
-            Aplicacion.CrearServiciosWeb()
-        End Try
+        ConLaCentralSinResponder(Sub()
+                                     Aplicacion.SkinActual = DevExpress.Skins.CommonSkins.GetSkin(Aplicacion.Aspecto.ActiveLookAndFeel)
+                                     Dim f As New frmModelosStock With {.Articulo = "A1", .Modelo = "M1"}
+                                     Mostrar(New Form, Sub() bCargado = f.CargarDatos())
+                                     Mostrar(f, Sub() dtt = CType(Miembro(f, "GCModelos").DataSource, DataTable))
+                                 End Sub)
         Assert.True(bCargado, String.Join(" | ", lstAvisos))
         Assert.Equal(New Object() {"A1", "5"}, New Object() {dtt.Rows(0)("CodigoDeArticulo"), dtt.Rows(0)("1 - Tienda")})
     End Sub
